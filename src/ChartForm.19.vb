@@ -1,0 +1,139 @@
+Partial Friend NotInheritable Class ChartForm
+    Inherits System.Windows.Forms.Form
+
+    Private Sub StartBubbleSort()
+        GetRichTextBox().Visible = False
+
+        ' Three columns are the minimum these checks allow.
+        If AppState.emq < 3 Then
+            MsgBox(StringTable2.awk(858289580), vbOKOnly)
+            Exit Sub
+        End If
+
+        ' The "from" column must be strictly below the "to" column.
+        If Val(Trim(GetTertiaryComboBox().Text)) >= Val(Trim(GetQuaternaryComboBox().Text)) Then
+            MsgBox(StringTable2.awk(858416618), vbOKOnly)
+            Exit Sub
+        End If
+
+        ' This keeps k3 = k2 + 1 within the emq columns.
+        If GetQuaternaryComboBox().Text = AppState.emq Then
+            MsgBox(StringTable2.awk(858416595) & Str(AppState.emq), vbOKOnly)
+            Exit Sub
+        End If
+
+        Dim R1 As Integer = AppState.emq
+
+        If Val(Trim(GetTertiaryComboBox().Text)) < 1 Or Val(Trim(GetTertiaryComboBox().Text)) > R1 Then
+            MsgBox(AppState.Messages(835), vbOKOnly)
+            GetTertiaryComboBox().Focus()
+            FileClose(2)
+            Exit Sub
+        End If
+
+        If Val(Trim(GetQuaternaryComboBox().Text)) < 1 Or Val(Trim(GetQuaternaryComboBox().Text)) > R1 Then
+            MsgBox(AppState.Messages(919), vbOKOnly)
+            GetQuaternaryComboBox().Focus()
+            FileClose(2)
+            Exit Sub
+        End If
+
+        If Not AppState._isLocked Then AppState.ekz(13) = StringTable2.awk(858380293)
+
+        'preparo le variabili:
+        Dim k1 As Short = Val(Trim(GetTertiaryComboBox().Text)) ' coord. da colonna
+        Dim k2 As Short = Val(Trim(GetQuaternaryComboBox().Text)) ' coord. a colonna
+        ' The value column is the one right after the "to" column, e.g. k1 = 2 and k2 = 5 give k3
+        ' = 6.
+        Dim k3 As Short = 1 + Val(Trim(GetQuaternaryComboBox().Text)) ' coord. valori 
+
+        If AppState.ele Then
+            AppState.ProbePath = StringTable2.awk(858694199) & Trim(Str(k1)) & StringTable2.awk(858404300) & Trim(Str(k2)) & StringTable2.awk(858404300) & Trim(Str(k3)) & StringTable2.awk(858694336) &
+               Trim(Str(k1)) & StringTable2.awk(858404300) & Trim(Str(k2)) & StringTable2.awk(858404300) & Trim(Str(k3)) &
+                 StringTable2.awk(858695038)
+        Else : AppState.ProbePath = StringTable2.awk(858695006) & Trim(Str(k1)) & StringTable2.awk(858404593) & Trim(Str(k2)) & StringTable2.awk(858404593) & Trim(Str(k3)) & StringTable2.awk(858695150) &
+            Trim(Str(k1)) & StringTable2.awk(858404593) & Trim(Str(k2)) & StringTable2.awk(858404593) & Trim(Str(k3)) &
+            StringTable2.awk(858695038)
+        End If
+        Dim Rs As DataTable = AppState.glf(AppState.ProbePath) ' Righe W1
+
+        ReDim AppState.erb(Rs.Rows.Count - 1)
+
+        Dim tempX As String
+        For _rowIndex = 0 To Rs.Rows.Count - 1
+            tempX = Rs.Rows(_rowIndex)(0)
+            AppState.erb(_rowIndex) = StringTable2.awk(858494920) & Trim(Str(Rs.Rows(_rowIndex)(0)))
+        Next _rowIndex
+
+        Dim nx As Integer = Rs.Rows.Count
+
+        ' These arrays get nx + 1 slots for the 1-based fill, while eqz stays 0-based with nx
+        ' slots.
+        ReDim AppState.eqw(nx)
+        ReDim AppState.eqx(nx)
+        ReDim AppState.eqv(nx)
+        ReDim AppState.eqy(nx)
+        ReDim AppState.eqz(nx - 1) ' raggio            
+
+        Dim k11 As Short = 2  'coordinate del grafico bubble
+        Dim k12 As Short = 3
+        Dim k13 As Short = 4
+
+        ' The value arrays are 1-based: row r of the table goes to index r + 1, and index 0 stays
+        ' unused.
+        For _rowIndex = 1 To Rs.Rows.Count
+            AppState.eqw(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(k11)
+            AppState.eqx(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(k12)
+            AppState.eqy(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(k13)
+            AppState.eqv(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(1)
+            ' A zero coordinate is stored as 0.001, so the chart arrays never hold an exact zero.
+            If AppState.eqw(_rowIndex) = 0 Then AppState.eqw(_rowIndex) = 0.001
+            If AppState.eqx(_rowIndex) = 0 Then AppState.eqx(_rowIndex) = 0.001
+            If AppState.eqy(_rowIndex) = 0 Then AppState.eqy(_rowIndex) = 0.001
+        Next _rowIndex
+        Dim N1 As Integer
+        If Not AppState.eny Then N1 = _rowIndex - 1
+
+        ' After the loop _rowIndex is Rows.Count + 1, so this rejects any result with more than 99
+        ' rows.
+        If _rowIndex > 100 Then
+            MsgBox(AppState.Messages(1745), vbOKOnly)
+            FileClose(2)
+            Exit Sub
+        End If
+
+        Dim Sc As Short = 1
+        N1 = _rowIndex - 1
+
+        If N1 > 100 Then MsgBox(AppState.Messages(1745) & StringTable2.awk(858414259) & Str(N1) & StringTable2.awk(858414269))
+
+        ' Every bubble gets the same radius of 2, one per row.
+        For _rowIndex = 0 To N1 - 1  'For bubble the raggio
+            AppState.eqz(_rowIndex) = 2
+        Next _rowIndex
+
+        AppState.erc = AppState.Messages(1151) & StringTable2.awk(858289631)
+
+        AppState.erd = StringTable2.awk(858403443) & Str(k1) & StringTable2.awk(858403395) & Str(k2) &
+                           StringTable2.awk(858414226) & Str(k3)
+        AppState.era = 1
+        AppState.ere = True  'Per fare comparire il titolo 
+
+        GraphControl.Visible = True
+        GraphControl.Refresh()
+
+        Dim Ut1 As New GalleFen.Form3Dbubble
+        Ut1.ShowDialog()
+
+        GraphControl.Visible = True : GraphControl.Refresh()
+
+        ' The dialog is modal, so the shared chart state is cleared only after it closes.
+        ReDim AppState.eqv(0) : ReDim AppState.eqw(0) : ReDim AppState.eqx(0)
+        ReDim AppState.eqy(0) : ReDim AppState.eqz(0)
+
+        ReDim AppState.erb(0) : AppState.era = 0 : AppState.erc = Nothing : AppState.erd = Nothing : AppState.ReadMode = 0
+
+
+    End Sub
+
+End Class

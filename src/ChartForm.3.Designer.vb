@@ -1,0 +1,50 @@
+Partial Class ChartForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents factorComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents fontDialog As System.Windows.Forms.FontDialog
+    Public WithEvents repertoireTextBox As System.Windows.Forms.RichTextBox
+    Public WithEvents lemmasComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents graphicsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents firstComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents xAxisGroup As System.Windows.Forms.GroupBox
+    Public WithEvents secondComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents yAxisGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents pepcoChart As Gigasoft.ProEssentials.Pepco
+    Friend WithEvents dataGridView As System.Windows.Forms.DataGridView
+    Friend WithEvents outputPanel As System.Windows.Forms.Panel
+    Public WithEvents factorSelectComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents startPanel As System.Windows.Forms.Panel
+    Friend WithEvents toolsPanel As System.Windows.Forms.Panel
+    Friend WithEvents buttonPanel As System.Windows.Forms.Panel
+    Friend WithEvents group As System.Windows.Forms.GroupBox
+    Public WithEvents buildLabel As System.Windows.Forms.Label
+    Public WithEvents archiveLabel As System.Windows.Forms.Label
+    Public WithEvents characterizationLabel As System.Windows.Forms.Label
+    Public WithEvents preparationLabel As System.Windows.Forms.Label
+    Public WithEvents analysisLabel As System.Windows.Forms.Label
+    Public WithEvents image As System.Windows.Forms.PictureBox
+    Public WithEvents captionLabel As System.Windows.Forms.Label
+    Public WithEvents picture As System.Windows.Forms.PictureBox
+    Friend WithEvents contextMenu3 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents menuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents overTreeButton As System.Windows.Forms.Button
+    Friend WithEvents showValuesMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents exportXlsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents exportCsvMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents clickRowsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents newLemmaRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents newVariableRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents toolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSplitButton As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents reduceMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents enlargeMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Protected WithEvents zoomTextBox As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents secondToolButton As System.Windows.Forms.ToolStripButton
+    Private WithEvents threeDButton As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents galleryPanel As System.Windows.Forms.Panel
+    Friend WithEvents galleryItem1 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents galleryItem2 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents galleryItem3 As Nevron.UI.WinForm.Controls.NGalleryItem
+End Class

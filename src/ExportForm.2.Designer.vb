@@ -1,0 +1,53 @@
+Partial Class ExportForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents toolTip As System.Windows.Forms.ToolTip
+    Public WithEvents saveButton As System.Windows.Forms.Button
+    Public WithEvents importListButton As System.Windows.Forms.Button
+    Public WithEvents helpButton As System.Windows.Forms.Button
+    Public WithEvents cancelledItemsListBox As System.Windows.Forms.ListBox
+    Public WithEvents exitButton As System.Windows.Forms.Button
+    Public WithEvents saveFileDialog As System.Windows.Forms.SaveFileDialog
+    Public WithEvents fontDialog As System.Windows.Forms.FontDialog
+    Public WithEvents colorDialog As System.Windows.Forms.ColorDialog
+    Public WithEvents openFileDialog As System.Windows.Forms.OpenFileDialog
+    Public WithEvents printDialog As System.Windows.Forms.PrintDialog
+    Public WithEvents itemListView As System.Windows.Forms.ListView
+    Public WithEvents selectedItemsLabel As System.Windows.Forms.Label
+    Public WithEvents availableItemsLabel As System.Windows.Forms.Label
+    Public WithEvents label2 As System.Windows.Forms.Label
+    Public WithEvents instructionsLabel As System.Windows.Forms.Label
+    Public WithEvents titleLabel As System.Windows.Forms.Label
+    Public WithEvents waitLabel As System.Windows.Forms.Label
+    Public WithEvents graphRadioButton4 As System.Windows.Forms.RadioButton
+    Public WithEvents graphRadioButton3 As System.Windows.Forms.RadioButton
+    Public WithEvents restartButton As System.Windows.Forms.Button
+    Public WithEvents clearButton As System.Windows.Forms.Button
+    Public WithEvents allButton As System.Windows.Forms.Button
+    Public WithEvents graphRadioButton2 As System.Windows.Forms.RadioButton
+    Public WithEvents graphGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents graphRadioButton1 As System.Windows.Forms.RadioButton
+    Public WithEvents graphRadioButton0 As System.Windows.Forms.RadioButton
+    Public WithEvents vnaLabel As System.Windows.Forms.Label
+    Public WithEvents netLabel As System.Windows.Forms.Label
+    Public WithEvents graphmlLabel As System.Windows.Forms.Label
+    Public WithEvents gmlLabel As System.Windows.Forms.Label
+    Public WithEvents dlLabel As System.Windows.Forms.Label
+    Friend WithEvents firstPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents secondPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents thirdPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents fourthPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents fifthPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents sunburstPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents chartsGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents galleryLabel As System.Windows.Forms.Label
+    Public WithEvents analysisButton As System.Windows.Forms.Button
+    Friend WithEvents trackBar As System.Windows.Forms.TrackBar
+    Public WithEvents fewItemsLabel As System.Windows.Forms.Label
+    Public WithEvents allItemsLabel As System.Windows.Forms.Label
+    Friend WithEvents wordCloudPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents mdsPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents barChartPictureBox As System.Windows.Forms.PictureBox
+    Public WithEvents csvLabel As System.Windows.Forms.Label
+    Public WithEvents graphRadioButton5 As System.Windows.Forms.RadioButton
+End Class

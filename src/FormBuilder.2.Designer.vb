@@ -1,0 +1,54 @@
+Partial Class FormBuilder
+    Inherits System.Windows.Forms.Form
+
+    Private WithEvents pbTopRight As System.Windows.Forms.PictureBox
+    Private WithEvents topCenter As System.Windows.Forms.PictureBox
+    Private WithEvents pnlTop As System.Windows.Forms.Panel
+    Private WithEvents lblVer As System.Windows.Forms.Label
+    Private WithEvents pnlMain As System.Windows.Forms.Panel
+    Private WithEvents splitExcel As System.Windows.Forms.SplitContainer
+    Public WithEvents gvExcel As System.Windows.Forms.DataGridView
+    Public WithEvents gvSelNameCol As System.Windows.Forms.DataGridView
+    Public WithEvents gvSelCols As System.Windows.Forms.DataGridView
+    Private WithEvents pnlExcelVars As System.Windows.Forms.Panel
+    Private WithEvents pnlVars As System.Windows.Forms.Panel
+    Public WithEvents lbVars As System.Windows.Forms.ListBox
+    Private WithEvents lblVarHead As System.Windows.Forms.Label
+    Private WithEvents pnlModes As System.Windows.Forms.Panel
+    Public WithEvents lbModes As System.Windows.Forms.ListBox
+    Private WithEvents lblModesHead As System.Windows.Forms.Label
+    Private WithEvents pnlAddVar As System.Windows.Forms.Panel
+    Private WithEvents lblAddVar As System.Windows.Forms.Label
+    Private WithEvents btnAddVar As System.Windows.Forms.Button
+    Private WithEvents txtAddVar As System.Windows.Forms.TextBox
+    Private WithEvents pnlAddMode As System.Windows.Forms.Panel
+    Private WithEvents lblAddMode As System.Windows.Forms.Label
+    Private WithEvents btnAddMode As System.Windows.Forms.Button
+    Private WithEvents txtAddMode As System.Windows.Forms.TextBox
+    Private WithEvents pnlSelCol As System.Windows.Forms.Panel
+    Private WithEvents btnApplyMode As System.Windows.Forms.Button
+    Private WithEvents lblEdit As System.Windows.Forms.Label
+    Private WithEvents splitText As System.Windows.Forms.Splitter
+    Private WithEvents pnlTextDetail As System.Windows.Forms.Panel
+    Private WithEvents btnDeleteText As System.Windows.Forms.Button
+    Private WithEvents btnCopy As System.Windows.Forms.Button
+    Private WithEvents btnPaste As System.Windows.Forms.Button
+    Public WithEvents txtCorpusDetail As System.Windows.Forms.TextBox
+    Private WithEvents btnApplyText As System.Windows.Forms.Button
+    Private WithEvents lblEditText As System.Windows.Forms.Label
+    Public WithEvents pbOutput As System.Windows.Forms.ProgressBar
+    Private WithEvents pnlExcelOpt As System.Windows.Forms.Panel
+    Private WithEvents btnOpenCorpus As System.Windows.Forms.Button
+    Private WithEvents btnNewCorpus As System.Windows.Forms.Button
+    Private WithEvents lblFName As System.Windows.Forms.Label
+    Public WithEvents lblFileNameField As System.Windows.Forms.Label
+    Private WithEvents btnEditColumnNames As System.Windows.Forms.Button
+    Private WithEvents cbExcelIdNumber As System.Windows.Forms.CheckBox
+    Private WithEvents cbFistRowHeader As System.Windows.Forms.CheckBox
+    Private WithEvents lblFileName As System.Windows.Forms.Label
+    Private WithEvents lblFileNameHead As System.Windows.Forms.Label
+    Private WithEvents btnCancelOpen As System.Windows.Forms.Button
+    Private WithEvents btnOkOpen As System.Windows.Forms.Button
+    Private WithEvents lblDesctOpt As System.Windows.Forms.Label
+    Private WithEvents cbCSVOptions As System.Windows.Forms.ComboBox
+End Class

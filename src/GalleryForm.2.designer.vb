@@ -1,0 +1,51 @@
+Partial Class GalleryForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents OptionsGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents TitleTextBox As System.Windows.Forms.TextBox
+    Public WithEvents HelpToolTip As System.Windows.Forms.ToolTip
+    Public WithEvents ApplyButton As System.Windows.Forms.Button
+    Public WithEvents ResetButton As System.Windows.Forms.Button
+    Public WithEvents TastoEsporta As System.Windows.Forms.Button
+    Friend WithEvents ChartControl As Gigasoft.ProEssentials.Pego
+    Friend WithEvents PrimaryChart As Gigasoft.ProEssentials.Pe3do
+    Friend WithEvents SecondaryChart As Gigasoft.ProEssentials.Pesgo
+    Public WithEvents IconImageList As System.Windows.Forms.ImageList
+    Public WithEvents PrintSettingsDialog As System.Windows.Forms.PrintDialog
+    Public WithEvents ColorPickerDialog As System.Windows.Forms.ColorDialog
+    Public WithEvents RefreshTimer As System.Windows.Forms.Timer
+    Public WithEvents SeriesComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents OpenDataDialog As System.Windows.Forms.OpenFileDialog
+    Public WithEvents SaveDataDialog As System.Windows.Forms.SaveFileDialog
+    Public WithEvents FontPickerDialog As System.Windows.Forms.FontDialog
+    Public WithEvents NotesTextBox As System.Windows.Forms.RichTextBox
+    Public WithEvents AxisComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents AxisGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents LegendComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents LegendGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents MarkerComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents MarkerGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents DataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
+    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
+    Friend WithEvents BodyPanel As System.Windows.Forms.Panel
+    Public WithEvents PaletteComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents PaletteGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents ComboFattore As System.Windows.Forms.ComboBox
+    Public WithEvents TastoEntrambe As System.Windows.Forms.ComboBox
+    Public WithEvents ScaleComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents ExportButton As System.Windows.Forms.Button
+    Public WithEvents PrintButton As System.Windows.Forms.Button
+    Public WithEvents PreviewPictureBox As System.Windows.Forms.PictureBox
+    Public WithEvents StatusLabel As System.Windows.Forms.Label
+    Public WithEvents SeriesListView As System.Windows.Forms.ListView
+    Friend WithEvents RowContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ShowGridMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolPanel As System.Windows.Forms.Panel
+    Public WithEvents ThemeGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents ThemeComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents CancelButton As System.Windows.Forms.Button
+    Public WithEvents OkButton As System.Windows.Forms.Button
+    Public WithEvents SummaryGroupBox As System.Windows.Forms.GroupBox
+End Class

@@ -1,0 +1,52 @@
+Partial Friend NotInheritable Class GalleryForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents groupBox1 As System.Windows.Forms.GroupBox
+    Public WithEvents ItemsView As System.Windows.Forms.ListView
+    Friend WithEvents ItemContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CancelButton2 As System.Windows.Forms.Button
+    Public WithEvents ActionButton As System.Windows.Forms.Button
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PreviewGroup As System.Windows.Forms.GroupBox
+    Public WithEvents btnVtest As System.Windows.Forms.Button
+    Public WithEvents PreviousButton As System.Windows.Forms.Button
+    Public WithEvents RefreshButton As System.Windows.Forms.Button
+    Friend WithEvents MainToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents AddButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SplitActionButton As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Protected WithEvents SearchBox As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents RemoveButton As System.Windows.Forms.ToolStripButton
+    Private WithEvents GalleryButton As Nevron.UI.WinForm.Controls.NButton
+    Private WithEvents GalleryResetButton As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents StatusLabel2 As System.Windows.Forms.Label
+    Friend WithEvents ThumbnailBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ContentPanel As System.Windows.Forms.Panel
+    Friend WithEvents ThumbnailImages As System.Windows.Forms.ImageList
+    Friend WithEvents GalleryItemOne As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemTwo As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemThree As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemFour As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemFive As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents galleryItem6 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemSeven As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemEight As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemNine As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemTen As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemEleven As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemTwelve As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemThirteen As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents galleryItem14 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemFifteen As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents galleryItem16 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemSeventeen As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents galleryItem18 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemNineteen As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemTwenty As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemTwentyOne As Nevron.UI.WinForm.Controls.NGalleryItem
+End Class

@@ -1,0 +1,52 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents MainGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents PrimaryButton As System.Windows.Forms.Button
+    Public WithEvents SecondaryButton As System.Windows.Forms.Button
+    Public WithEvents TertiaryButton As System.Windows.Forms.Button
+    Public WithEvents QuaternaryButton As System.Windows.Forms.Button
+    Public WithEvents InputTextBox As System.Windows.Forms.TextBox
+    Public WithEvents QuinaryButton As System.Windows.Forms.Button
+    Public WithEvents HintToolTip As System.Windows.Forms.ToolTip
+    Public WithEvents SelectionComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents SenaryButton As System.Windows.Forms.Button
+    Public WithEvents SeptenaryButton As System.Windows.Forms.Button
+    Public WithEvents OctonaryButton As System.Windows.Forms.Button
+    Friend WithEvents ChartControl As Gigasoft.ProEssentials.Pego
+    Friend WithEvents ThreeDChartControl As Gigasoft.ProEssentials.Pe3do
+    Friend WithEvents GraphControl As Gigasoft.ProEssentials.Pesgo
+    Public WithEvents IconList As System.Windows.Forms.ImageList
+    Public WithEvents PrintOptionsDialog As System.Windows.Forms.PrintDialog
+    Public WithEvents ColorChooserDialog As System.Windows.Forms.ColorDialog
+    Public WithEvents RefreshTimer As System.Windows.Forms.Timer
+    Public WithEvents ChartTypeComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents OpenDataDialog As System.Windows.Forms.OpenFileDialog
+    Public WithEvents SaveDataDialog As System.Windows.Forms.SaveFileDialog
+    Public WithEvents FontChooserDialog As System.Windows.Forms.FontDialog
+    Public WithEvents SeriesComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents SeriesGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents AxisComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents AxisGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents LegendComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents LegendGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents PlotControl As Gigasoft.ProEssentials.Pepco
+    Friend WithEvents ChartPanel As System.Windows.Forms.Panel
+    Friend WithEvents ToolPanel As System.Windows.Forms.Panel
+    Friend WithEvents StatusPanel As System.Windows.Forms.Panel
+    Public WithEvents ZoomButton As System.Windows.Forms.Button
+    Public WithEvents ResetZoomButton As System.Windows.Forms.Button
+    Public WithEvents ZoomGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents ExportFormatComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents StatusLabel As System.Windows.Forms.Label
+    Public WithEvents PrintButton As System.Windows.Forms.Button
+    Public WithEvents CloseButton As System.Windows.Forms.Button
+    Friend WithEvents MainToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolbarButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolbarSplitButton As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Protected WithEvents ToolbarTextBox As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolbarRefreshButton As System.Windows.Forms.ToolStripButton
+    Private WithEvents NavigationButton As Nevron.UI.WinForm.Controls.NButton
+End Class

@@ -1,0 +1,51 @@
+Partial Class MainForm10
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MainLayout As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents EntryGrid As System.Windows.Forms.DataGridView
+    Public WithEvents SubmitButton As System.Windows.Forms.Button
+    Public WithEvents TableButton As System.Windows.Forms.Button
+    Public WithEvents DetailsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents FilterGroup As System.Windows.Forms.GroupBox
+    Public WithEvents CategoryCombo As System.Windows.Forms.ComboBox
+    Public WithEvents TitleTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents HelpToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
+    Public WithEvents SortCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents RowContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveAllCooccurrencesMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportDialog As System.Windows.Forms.SaveFileDialog
+    Public WithEvents BrowseButton As System.Windows.Forms.Button
+    Public WithEvents ClearButton As System.Windows.Forms.Button
+    Friend WithEvents LogoPicture As System.Windows.Forms.PictureBox
+    Public WithEvents TitleLabel As System.Windows.Forms.Label
+    Public WithEvents StatusLabel As System.Windows.Forms.Label
+    Public WithEvents NewButton As System.Windows.Forms.Button
+    Public WithEvents DeleteButton2 As System.Windows.Forms.Button
+    Friend WithEvents MapPanel As System.Windows.Forms.Panel
+    Public WithEvents SearchGroup As System.Windows.Forms.GroupBox
+    Public WithEvents RegionCombo As System.Windows.Forms.ComboBox
+    Public WithEvents StatusCombo As System.Windows.Forms.ComboBox
+    Public WithEvents TypeCombo As System.Windows.Forms.ComboBox
+    Public WithEvents NameLabel As System.Windows.Forms.Label
+    Public WithEvents DateLabel As System.Windows.Forms.Label
+    Public WithEvents CountLabel As System.Windows.Forms.Label
+    Public WithEvents OptionsGroup2 As System.Windows.Forms.GroupBox
+    Public WithEvents OwnerCombo As System.Windows.Forms.ComboBox
+    Public WithEvents ApplyButton2 As System.Windows.Forms.Button
+    Public WithEvents ActionsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents SourceCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents ToolbarPanel As System.Windows.Forms.Panel
+    Public WithEvents RefreshButton2 As System.Windows.Forms.Button
+    Public WithEvents DragHandleButton As System.Windows.Forms.Button
+    Friend WithEvents SidePanel As System.Windows.Forms.Panel
+    Friend WithEvents SpacerPanel As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,50 @@
+Partial Friend NotInheritable Class MainForm10
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents _panelT1 As System.Windows.Forms.Panel
+    Public WithEvents _tastoUscitaT As System.Windows.Forms.Button
+    Public WithEvents _tastoHelpT As System.Windows.Forms.Button
+    Public WithEvents _tastoEsportaT As System.Windows.Forms.Button
+    Public WithEvents _tastoSalvaT As System.Windows.Forms.Button
+    Friend WithEvents _panelT2 As System.Windows.Forms.Panel
+    Public WithEvents _exportDizio As System.Windows.Forms.Button
+    Public WithEvents _mappaMDS As System.Windows.Forms.Button
+    Public WithEvents _esplora As System.Windows.Forms.GroupBox
+    Public WithEvents _selOut As System.Windows.Forms.ComboBox
+    Public WithEvents _modelTest As System.Windows.Forms.Button
+    Public WithEvents _rinominaTop As System.Windows.Forms.Button
+    Public WithEvents _cmdDendro As System.Windows.Forms.Button
+    Public WithEvents _tMappe As System.Windows.Forms.GroupBox
+    Public WithEvents _comboTemi As System.Windows.Forms.ComboBox
+    Friend WithEvents _contextMenu2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents _toolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _toolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _grMakAss As System.Windows.Forms.Button
+    Public WithEvents _overTree As System.Windows.Forms.Button
+    Public WithEvents _tastoEsporta As System.Windows.Forms.Button
+    Public WithEvents _tastoAdia As System.Windows.Forms.Button
+    Friend WithEvents _webBrowser1 As System.Windows.Forms.WebBrowser
+    Friend WithEvents _dataGridView2 As System.Windows.Forms.DataGridView
+    Public WithEvents _tastoHelp As System.Windows.Forms.Button
+    Public WithEvents _frTabelleAss As System.Windows.Forms.GroupBox
+    Public WithEvents _tabAssociazioni As System.Windows.Forms.ComboBox
+    Friend WithEvents _toolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents _toolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _toolStripSeparator1 As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents _reduceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _enlargeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Protected WithEvents _toolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents _toolStripButton2 As System.Windows.Forms.ToolStripButton
+    Public WithEvents _tableReportButton As System.Windows.Forms.Button
+    Friend WithEvents _panelRQA As System.Windows.Forms.Panel
+    Public WithEvents _btGrMakerRQA As System.Windows.Forms.Button
+    Public WithEvents _groupBox3rqa As System.Windows.Forms.GroupBox
+    Public WithEvents _cbVarRQA As System.Windows.Forms.ComboBox
+    Public WithEvents _btExportRQA As System.Windows.Forms.Button
+    Public WithEvents _btRenameRQA As System.Windows.Forms.Button
+    Public WithEvents _groupBox1rqa As System.Windows.Forms.GroupBox
+    Public WithEvents _cbTableRQA As System.Windows.Forms.ComboBox
+    Public WithEvents _button4 As System.Windows.Forms.Button
+    Public WithEvents _groupBox2rqa As System.Windows.Forms.GroupBox
+    Public WithEvents _cbChartRQA As System.Windows.Forms.ComboBox
+End Class

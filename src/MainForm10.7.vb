@@ -1,0 +1,496 @@
+Partial Friend NotInheritable Class MainForm10
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Runs on every close of this form. The user is asked to confirm only while the main panel is
+    ''' visible. When the panel is hidden, the form closes without a prompt, but all of the state
+    ''' and table resets below still run.
+    ''' </summary>
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+
+        Dim cancelClose As Boolean
+        Dim reason As System.Windows.Forms.CloseReason
+        Dim question As String
+        Dim answer As Short
+        Dim saveAnswer As Integer
+        Dim saveDialog As System.Windows.Forms.SaveFileDialog
+        Dim errorText As String
+        Dim table As DataTable
+        Dim tableName, sql, query As String
+
+        If GetMainPanel().Visible Then
+            question = String.Empty
+            ' A UnitIndex outside 1 to 4 leaves the question as an empty string, and the message
+            ' box is still shown with no text.
+            Select Case AppState.UnitIndex
+                Case 1 : question = StringTable2.GetString(858429248)
+                Case 2 : question = StringTable2.GetString(858429228)
+                Case 3 : question = StringTable2.GetString(858429215)
+                Case 4 : question = StringTable2.GetString(858429385)
+            End Select
+            ' Because DefaultButton2 makes No the default, pressing Enter keeps the form open.
+            answer = MsgBox(question, MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+            If answer = vbYes Then
+                ' IsClosing is already True when ResetState runs. It is set again below for the
+                ' path where no prompt was shown.
+                AppState.IsClosing = True
+                ResetState()
+            Else
+                ' Declining cancels the close and leaves every global and every table untouched,
+                ' because the handler exits before any reset.
+                e.Cancel = True
+                Exit Sub
+            End If
+        End If
+
+        '------------------------------------------------------ reset global variables, tables
+        AppState.CurrentStep = 0
+        AppState.ResetPending = True
+        AppState.IsAnalysisLoaded = False
+        AppState.IsClosing = True
+
+        ' Mode 5 runs only its own cleanup list. It skips the save offer, the shared statement
+        ' list, the mode 3 and 4 lists and the final assignment to e.Cancel. Nothing on this path
+        ' sets e.Cancel, so the close goes ahead.
+        If AppState.AnalysisMode = 5 Then
+            ' Only slot 1 of Tokens and slot 5 of ResultNames and Counters are cleared here. The
+            ' other modes clear Counters 1 to 50.
+            AppState.Tokens(1) = String.Empty
+            AppState.ResultNames(5) = String.Empty
+            AppState.Counters(5) = 0
+            ' ParameterLabels must have an upper bound of at least 11 for this loop.
+            For _rowIndex = 1 To 11
+                AppState.ParameterLabels(_rowIndex) = String.Empty
+            Next
+            AppState.SelectedItem = 0
+
+            ' Each statement runs in the listed order. Nothing in this handler catches exceptions,
+            ' so if an ExecuteSql call throws, the statements after it are not run.
+            sql = StringTable2.GetString(858406051)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429369)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429326)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858406757)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429027)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429046)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858428997)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858431303)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429023)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858428975)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858428931)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858425307)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858428944)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429155)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429168)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429168)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429122)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429133)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858426018)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429099)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858392180)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429116)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429068)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433896)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858406782)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858406747)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858406908)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433857)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433877)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433836)
+            AppState.ExecuteSql(sql)
+        Else
+
+            cancelClose = e.Cancel
+            reason = e.CloseReason
+            ' From here on cancelClose is always False and the value read from e is discarded. The
+            ' final assignment to e.Cancel therefore lets the close proceed.
+            cancelClose = False
+            reason = CloseReason.None
+
+            AppState.TextModified = 0
+            AppState.EditCount = 0
+            If AppState.TextModified <> 0 Then
+                If AppState.AnalysisMode = 4 And Not AppState.FreeMode = 1 Then
+                    saveAnswer = MsgBox(AppState.Messages(1351), MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+                    If saveAnswer = vbYes Then
+                        saveDialog = New System.Windows.Forms.SaveFileDialog
+                        saveDialog.Filter = StringTable2.GetString(858433792)
+                        saveDialog.Title = StringTable2.GetString(858433819)
+                        saveDialog.FileName = StringTable2.GetString(858434035)
+                        saveDialog.InitialDirectory = AppState.DefaultExportFolder
+
+                        If saveDialog.ShowDialog() = DialogResult.OK And saveDialog.FileName <> String.Empty Then
+
+                            System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+                            AppState.ProbePath = StringTable2.GetString(858434000) : table = AppState.LoadTable(AppState.ProbePath)
+                            tableName = StringTable2.GetString(858433538)
+                            errorText = AppState.Messages(1744) & StringTable2.GetString(858433548)
+                            If AppState.ExportTableToDocument(saveDialog.FileName, table, tableName, errorText) Then
+                                MsgBox(AppState.Messages(1709))
+                            Else
+                                MsgBox(AppState.Messages(1744) & StringTable2.GetString(858433548))
+                            End If
+                            System.Windows.Forms.Cursor.Current = Cursors.Default
+                        End If
+                    End If
+                End If
+            End If
+
+            ' This shared list runs for every mode except 5, before the mode 4 and mode 3 lists.
+            ' Some of its keys also appear in the mode-specific lists, so those statements run
+            ' again in that mode.
+            sql = StringTable2.GetString(858433556)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433769)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433730)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858418200)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433748)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429369)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433703)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433724)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858433690)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434417)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434375)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434390)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434341)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434366)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434315)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434333)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429046)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434559)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434522)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434465)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434482)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434495)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434451)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434461)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434159)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434169)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434123)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429133)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434133)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858424148)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434085)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434110)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434067)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434276)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434302)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434248)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434267)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434219)
+            AppState.ExecuteSql(sql)
+            ' ChartsReady, ChartCount and FreeMode are cleared partway through the list, not at
+            ' the start. If an earlier ExecuteSql call throws, these keep their old values.
+            AppState.ChartsReady = False
+            sql = StringTable2.GetString(858426429)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858405609)
+            AppState.ExecuteSql(sql)
+            AppState.ChartCount = 0
+            AppState.FreeMode = 0
+            sql = StringTable2.GetString(858434236)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434198)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434926)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434880)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434893)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434880)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858426062)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434850)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858429046)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434874)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858406051)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434824)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858434843)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858435051)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858426811)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858435068)
+            AppState.ExecuteSql(sql)
+            sql = StringTable2.GetString(858435022)
+            AppState.ExecuteSql(sql)
+
+            ' Mode 4 adds these statements after the shared list and before the counter reset.
+            If AppState.AnalysisMode = 4 Then
+                sql = StringTable2.GetString(858393557)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858393876)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858394068)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858435039)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858426811)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434992)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858394165)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434954)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434659)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434676)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858406051)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434639)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434598)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434623)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434577)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434795)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434763)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434729)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858405609)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858393630)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434690)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858434705)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858435430)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858435448)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858435408)
+                AppState.ExecuteSql(sql)
+                sql = StringTable2.GetString(858435366)
+                AppState.ExecuteSql(sql)
+            End If
+            ' Counters must have an upper bound of at least 50. All modes that reach this point
+            ' start the next session with slots 1 to 50 at zero.
+            For _rowIndex = 1 To 50
+                AppState.Counters(_rowIndex) = 0
+            Next
+            ' Mode 3 adds its own list after the counter reset.
+            If AppState.AnalysisMode = 3 Then
+                ' TryExecuteSql acts as a probe. Only when it succeeds are the next statement,
+                ' ClearTable and a second run of the same probe statement executed. When it fails,
+                ' those three steps are skipped and the unconditional mode 3 list still runs.
+                sql = StringTable2.GetString(858435387)
+                If AppState.TryExecuteSql(sql) Then
+                    query = StringTable2.GetString(858435355)
+                    AppState.ExecuteSql(query)
+                    ' ProbePath is global state and keeps this value after the form has closed.
+                    AppState.ProbePath = StringTable2.GetString(858435569)
+                    AppState.ClearTable(AppState.ProbePath)
+                    query = StringTable2.GetString(858435387)
+                    AppState.ExecuteSql(query)
+                End If
+                ' This key runs again near the end of this list, so its statement executes twice
+                ' in mode 3.
+                query = StringTable2.GetString(858435179)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858406051)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858426811)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435408)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858429046)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858428896)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435192)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434198)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434236)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434880)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858426062)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434893)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435158)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435068)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434850)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858426018)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434824)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434874)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435022)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434219)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434843)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435111)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434267)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858434926)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435051)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435127)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435081)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435303)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435327)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435273)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435292)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435247)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435256)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858406747)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435212)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431841)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431865)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431817)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431776)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431807)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431775)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858406782)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431994)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858426018)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858435179)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431945)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431965)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431921)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858428931)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431883)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431586)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431603)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431556)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431577)
+                AppState.ExecuteSql(query)
+                query = StringTable2.GetString(858431534)
+                AppState.ExecuteSql(query)
+            End If
+            ' These final statements run last for every mode except 5, after any mode-specific
+            ' list.
+            query = StringTable2.GetString(858431491)
+            AppState.ExecuteSql(query)
+            query = StringTable2.GetString(858431501)
+            AppState.ExecuteSql(query)
+            query = StringTable2.GetString(858431723)
+            AppState.ExecuteSql(query)
+            query = StringTable2.GetString(858431740)
+            AppState.ExecuteSql(query)
+            ' This is always False here, which undoes any cancel requested earlier in the close
+            ' sequence.
+            e.Cancel = cancelClose
+        End If
+
+    End Sub
+
+
+End Class

@@ -1,0 +1,52 @@
+Partial Class MainForm5
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ListContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RemoveMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenameMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KwicMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupingBox As System.Windows.Forms.GroupBox
+    Public WithEvents ChangeList As System.Windows.Forms.ListBox
+    Public WithEvents NewLemmaLabel As System.Windows.Forms.Label
+    Public WithEvents NewLemmaBox As System.Windows.Forms.TextBox
+    Public WithEvents SecondLabel As System.Windows.Forms.Label
+    Friend WithEvents GroupRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents RenameRadio As System.Windows.Forms.RadioButton
+    Public WithEvents AnalysisButton As System.Windows.Forms.Button
+    Public WithEvents RestoreLabel As System.Windows.Forms.Label
+    Public WithEvents AnalysisGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents AnalysisCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents OptionsGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents FirstMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResultsGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents SecondaryActionButton As System.Windows.Forms.Button
+    Public WithEvents TotalLemmataBox As System.Windows.Forms.TextBox
+    Public WithEvents LemmaCountBox As System.Windows.Forms.TextBox
+    Public WithEvents ThirdActionButton As System.Windows.Forms.Button
+    Public WithEvents AutoTotalBox As System.Windows.Forms.TextBox
+    Public WithEvents FirstActionButton As System.Windows.Forms.Button
+    Public WithEvents NinthActionButton As System.Windows.Forms.Button
+    Friend WithEvents FourthLabel As System.Windows.Forms.Label
+    Friend WithEvents SecondContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RestoreSingleItemMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RestoreAllItemsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ConfirmButton As System.Windows.Forms.Button
+    Friend WithEvents FactorUpDown As System.Windows.Forms.NumericUpDown
+    Public WithEvents FilterBox As System.Windows.Forms.TextBox
+    Public WithEvents ImportDictionaryButton As System.Windows.Forms.Button
+    Friend WithEvents DictionaryOpenDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ThirdContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents SecondMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThirdMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveAsListFileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents LetterCombo As System.Windows.Forms.ComboBox
+    Public WithEvents PreviewPictureBox As System.Windows.Forms.PictureBox
+    Public WithEvents ReplaceButton As System.Windows.Forms.Button
+    Public WithEvents LookUpLabel As System.Windows.Forms.Label
+    Public WithEvents UncheckAllButton As System.Windows.Forms.Button
+    Public WithEvents CheckAllButton As System.Windows.Forms.Button
+    Friend WithEvents MainTabControl As System.Windows.Forms.TabControl
+    Friend WithEvents FirstTabPage As System.Windows.Forms.TabPage
+    Friend WithEvents FirstDataGrid As System.Windows.Forms.DataGridView
+End Class

@@ -1,0 +1,54 @@
+Partial Friend NotInheritable Class MainForm6
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents SearchTextBox As TextBox
+    Public WithEvents HelpToolTip As ToolTip
+    Public WithEvents SaveButton As Button
+    Public Shadows WithEvents CancelButton As Button
+    Public WithEvents IconList As ImageList
+    Public WithEvents PrintSetup As PrintDialog
+    Public WithEvents ColorPicker As ColorDialog
+    Public WithEvents RefreshTimer As Timer
+    Public WithEvents OpenFileChooser As OpenFileDialog
+    Public WithEvents SaveFileChooser As SaveFileDialog
+    Public WithEvents FontPicker As FontDialog
+    Friend WithEvents ResultsGrid As DataGridView
+    Friend WithEvents HeaderPanel As Panel
+    Friend WithEvents FooterPanel As Panel
+    Friend WithEvents SidePanel As Panel
+    Public WithEvents ActionButton As System.Windows.Forms.Button
+    Friend WithEvents RowMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CellMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents DeleteMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents FilterGroup As System.Windows.Forms.GroupBox
+    Public WithEvents ModeRadioOne As System.Windows.Forms.RadioButton
+    Public WithEvents ModeRadioTwo As System.Windows.Forms.RadioButton
+    Public WithEvents TitleLabel As System.Windows.Forms.Label
+    Public WithEvents StatusLabel As System.Windows.Forms.Label
+    Public WithEvents OptionsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents ScopeRadioOne As System.Windows.Forms.RadioButton
+    Public WithEvents ScopeRadioTwo As System.Windows.Forms.RadioButton
+    Public WithEvents CountLabel As System.Windows.Forms.Label
+    Public WithEvents DetailLabel As System.Windows.Forms.Label
+    Public WithEvents FormatRadioOne As System.Windows.Forms.RadioButton
+    Public WithEvents FormatRadioTwo As System.Windows.Forms.RadioButton
+    Public WithEvents SourceCombo As System.Windows.Forms.ComboBox
+    Public WithEvents TargetCombo As System.Windows.Forms.ComboBox
+    Public WithEvents LimitCombo As System.Windows.Forms.ComboBox
+    Public WithEvents ActionGroup As System.Windows.Forms.GroupBox
+    Public WithEvents NoteLabel As System.Windows.Forms.Label
+    Public WithEvents HintLabel As System.Windows.Forms.Label
+    Public WithEvents CaptionLabel As System.Windows.Forms.Label
+    Public WithEvents ErrorLabel As System.Windows.Forms.Label
+    Public WithEvents WarningLabel As System.Windows.Forms.Label
+    Public WithEvents ApplyButton As System.Windows.Forms.Button
+    Friend WithEvents ReportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CloseButton As System.Windows.Forms.Button
+    Friend WithEvents MainToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+End Class

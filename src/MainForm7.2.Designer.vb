@@ -1,0 +1,50 @@
+Partial Friend NotInheritable Class MainForm7
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents HelpToolTip As System.Windows.Forms.ToolTip
+    Public WithEvents NameTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents MainPanel As System.Windows.Forms.Panel
+    Public WithEvents ApplyButton As System.Windows.Forms.Button
+    Public WithEvents CancelButton As System.Windows.Forms.Button
+    Public WithEvents ResetButton As System.Windows.Forms.Button
+    Public WithEvents SaveButton As System.Windows.Forms.Button
+    Public WithEvents CloseButton As System.Windows.Forms.Button
+    Friend WithEvents ButtonsPanel As System.Windows.Forms.Panel
+    Public WithEvents HelpButton As System.Windows.Forms.Button
+    Public WithEvents BrowseButton As System.Windows.Forms.Button
+    Public WithEvents OpenButton As System.Windows.Forms.Button
+    Public WithEvents DeleteButton As System.Windows.Forms.Button
+    Public WithEvents OptionsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents FilterComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents ExportGroup As System.Windows.Forms.GroupBox
+    Public WithEvents SortComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
+    Public WithEvents AddButton As System.Windows.Forms.Button
+    Public WithEvents EditButton As System.Windows.Forms.Button
+    Public WithEvents RemoveButton As System.Windows.Forms.Button
+    Public WithEvents MoveUpButton As System.Windows.Forms.Button
+    Public WithEvents MoveDownButton As System.Windows.Forms.Button
+    Public WithEvents RefreshButton As System.Windows.Forms.Button
+    Public WithEvents ExportButton As System.Windows.Forms.Button
+    Public WithEvents ImportButton As System.Windows.Forms.Button
+    Public WithEvents PrintButton As System.Windows.Forms.Button
+    Public WithEvents PreviewButton As System.Windows.Forms.Button
+    Public WithEvents DetailsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents StartButton As System.Windows.Forms.Button
+    Public WithEvents StopButton As System.Windows.Forms.Button
+    Public WithEvents LanguageComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents ProfileGroup As System.Windows.Forms.GroupBox
+    Public WithEvents NextButton As System.Windows.Forms.Button
+    Public WithEvents PreviousButton As System.Windows.Forms.Button
+    Public WithEvents UndoButton As System.Windows.Forms.Button
+    Public WithEvents RedoButton As System.Windows.Forms.Button
+    Public WithEvents EnabledRadio As System.Windows.Forms.RadioButton
+    Public WithEvents DisabledRadio As System.Windows.Forms.RadioButton
+    Public WithEvents StatusLabel As System.Windows.Forms.Label
+    Public WithEvents TitleLabel As System.Windows.Forms.Label
+    Public WithEvents FooterLabel As System.Windows.Forms.Label
+    Friend WithEvents LeftPanel As System.Windows.Forms.Panel
+    Friend WithEvents RightPanel As System.Windows.Forms.Panel
+    Public WithEvents ItemsList As System.Windows.Forms.ListView
+    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,51 @@
+Partial Friend NotInheritable Class MainForm8
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents labMainMenu As System.Windows.Forms.Button
+    Public WithEvents waitLabel As System.Windows.Forms.Label
+    Public WithEvents labVersion As System.Windows.Forms.Label
+    Public WithEvents label5 As System.Windows.Forms.Label
+    Public WithEvents pathStripButton As System.Windows.Forms.Button
+    Public WithEvents settingsStripButton As System.Windows.Forms.Button
+    Public WithEvents frameTt2Picture As System.Windows.Forms.PictureBox
+    Public WithEvents frameTt3Panel As System.Windows.Forms.Panel
+    Public WithEvents myNinterfaceLabel As System.Windows.Forms.Label
+    Public WithEvents labUln As System.Windows.Forms.Label
+    Public WithEvents textWork As System.Windows.Forms.Label
+    Public WithEvents labWork As System.Windows.Forms.Label
+    Public WithEvents mettereAnalisi2 As System.Windows.Forms.Label
+    Public WithEvents mnuBase As System.Windows.Forms.Label
+    Public WithEvents frecciaBase As System.Windows.Forms.PictureBox
+    Public WithEvents frecciaAvanzate As System.Windows.Forms.PictureBox
+    Public WithEvents labImpostazioni As System.Windows.Forms.Label
+    Public WithEvents warningPicture As System.Windows.Forms.PictureBox
+    Public WithEvents labAvvioMenu As System.Windows.Forms.Label
+    Public WithEvents mnuItem5 As System.Windows.Forms.Label
+    Public WithEvents mnuItem4 As System.Windows.Forms.Label
+    Public WithEvents mnuItem3 As System.Windows.Forms.Label
+    Public WithEvents mnuItem2 As System.Windows.Forms.Label
+    Public WithEvents mnuItem1 As System.Windows.Forms.Label
+    Friend WithEvents detachSelectedMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents openSelectedMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents riepUnita As System.Windows.Forms.TextBox
+    Public WithEvents riepRecord As System.Windows.Forms.TextBox
+    Public WithEvents riepSegmenti As System.Windows.Forms.TextBox
+    Public WithEvents riepLemmi As System.Windows.Forms.TextBox
+    Public WithEvents riepForme As System.Windows.Forms.TextBox
+    Public WithEvents riepBase As System.Windows.Forms.TextBox
+    Public WithEvents picture1 As System.Windows.Forms.PictureBox
+    Public WithEvents label1 As System.Windows.Forms.Label
+    Public WithEvents messaggio As System.Windows.Forms.Label
+    Public WithEvents labRiepLemmi As System.Windows.Forms.Label
+    Public WithEvents labRiepSegmenti As System.Windows.Forms.Label
+    Public WithEvents labRiepBase As System.Windows.Forms.Label
+    Public WithEvents labRiepRecord As System.Windows.Forms.Label
+    Public WithEvents labRiepForme As System.Windows.Forms.Label
+    Public WithEvents labNormalizzazione As System.Windows.Forms.Label
+    Public WithEvents labIndici As System.Windows.Forms.Label
+    Public WithEvents labLemmatizzazione As System.Windows.Forms.Label
+    Public WithEvents labVocabolario As System.Windows.Forms.Label
+    Public WithEvents labUpload As System.Windows.Forms.Label
+    Public WithEvents labRiepUnita As System.Windows.Forms.Label
+    Public WithEvents image2 As System.Windows.Forms.PictureBox
+End Class

@@ -1,0 +1,45 @@
+Partial Friend NotInheritable Class MainForm8
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents otherToolsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents variableManagerMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents corpusAdvancedSearchMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents contingencyTablesMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents editorMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents helpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents quickStartMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents manualMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents aboutMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents keyWordsListMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents startButton As System.Windows.Forms.Button
+    Public WithEvents labMenu6Button As System.Windows.Forms.Button
+    Public WithEvents labMenu5Button As System.Windows.Forms.Button
+    Public WithEvents builtLabel As System.Windows.Forms.Label
+    Public WithEvents fraRlcGroup As System.Windows.Forms.GroupBox
+    Public WithEvents shpStatusRls As System.Windows.Forms.PictureBox
+    Public WithEvents lblRlsIp As System.Windows.Forms.Label
+    Public WithEvents rlcMessageLabel As System.Windows.Forms.Label
+    Public WithEvents serverLabel As System.Windows.Forms.Label
+    Public WithEvents label12 As System.Windows.Forms.Label
+    Public WithEvents label13 As System.Windows.Forms.Label
+    Public WithEvents label14 As System.Windows.Forms.Label
+    Public WithEvents label15 As System.Windows.Forms.Label
+    Public WithEvents myInterfaceCombo As System.Windows.Forms.ComboBox
+    Public WithEvents imageInt As System.Windows.Forms.PictureBox
+    Friend WithEvents darkRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents blueRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents silverRadio As System.Windows.Forms.RadioButton
+    Public WithEvents pictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents showAllRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents useDefaultRadio As System.Windows.Forms.RadioButton
+    Public WithEvents imageLst As System.Windows.Forms.PictureBox
+    Public WithEvents mnuTualistaLabel As System.Windows.Forms.Label
+    Public WithEvents pictColor As System.Windows.Forms.PictureBox
+    Public WithEvents rimuoviLabel As System.Windows.Forms.Label
+    Public WithEvents imageRm As System.Windows.Forms.PictureBox
+    Friend WithEvents hBeginnerPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents identifierListMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents licenseMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents activateMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents removeMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,53 @@
+Partial Friend NotInheritable Class MainForm9
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents InputBox As System.Windows.Forms.TextBox
+    Public WithEvents HelpTooltip As System.Windows.Forms.ToolTip
+    Public WithEvents ApplyButton As System.Windows.Forms.Button
+    Public WithEvents HelpInfoButton As System.Windows.Forms.Button
+    Public WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents ChartControl As Gigasoft.ProEssentials.Pego
+    Friend WithEvents SecondaryChart As Gigasoft.ProEssentials.Pe3do
+    Friend WithEvents AnnotatedChart As Gigasoft.ProEssentials.Pesgo
+    Public WithEvents IconList As System.Windows.Forms.ImageList
+    Public WithEvents StatusLabel As System.Windows.Forms.Label
+    Public WithEvents PrintDialogBox As System.Windows.Forms.PrintDialog
+    Public WithEvents ColorPicker As System.Windows.Forms.ColorDialog
+    Public WithEvents RefreshTimer As System.Windows.Forms.Timer
+    Public WithEvents ScaleComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents OpenFileDialogBox As System.Windows.Forms.OpenFileDialog
+    Public WithEvents SaveFileDialogBox As System.Windows.Forms.SaveFileDialog
+    Public WithEvents FontPicker As System.Windows.Forms.FontDialog
+    Public WithEvents SecondaryComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents OptionsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents LayoutComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents ThemeGroup As System.Windows.Forms.GroupBox
+    Public WithEvents ModeComboBox As System.Windows.Forms.ComboBox
+    Public WithEvents ExportGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents MainPanel As System.Windows.Forms.Panel
+    Friend WithEvents ToolsPanel As System.Windows.Forms.Panel
+    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
+    Public WithEvents TitleLabel As System.Windows.Forms.Label
+    Public WithEvents SubtitleLabel As System.Windows.Forms.Label
+    Public WithEvents ExportButton As System.Windows.Forms.Button
+    Public WithEvents PreviewButton As System.Windows.Forms.Button
+    Public WithEvents NotesBox As System.Windows.Forms.RichTextBox
+    Public WithEvents LogoImage As System.Windows.Forms.PictureBox
+    Public WithEvents CaptionLabel As System.Windows.Forms.Label
+    Public WithEvents PreviewImage As System.Windows.Forms.PictureBox
+    Public WithEvents PrintButton As System.Windows.Forms.Button
+    Public WithEvents ThumbnailImage As System.Windows.Forms.PictureBox
+    Friend WithEvents ResultsGrid As System.Windows.Forms.DataGridView
+    Public WithEvents FilterGroup As System.Windows.Forms.GroupBox
+    Public WithEvents CloseButton As System.Windows.Forms.Button
+    Public WithEvents SvdDocumentsButton As System.Windows.Forms.Button
+    Public WithEvents HelpButton As System.Windows.Forms.Button
+    Friend WithEvents RowContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MainToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolbarButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolbarSplitButton As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class
