@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class AnalysisForm
     ''' Reloads the category list for the chosen source, computes the unit total, sets the option
     ''' radios and converts the counts to percentages.
     ''' </summary>
-    Private Sub RefreshResults(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RefreshResults(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SourceComboBox.SelectedIndexChanged
         FileListView.Items.Clear() : FileListView.Refresh()
         FileListView.Columns.Clear()
         FileListView.View = View.Details
@@ -120,12 +120,12 @@ Partial Friend NotInheritable Class AnalysisForm
     ''' Runs a new session in this order: optional CSV import, numbered table, calculation, rebuild
     ''' of working tables, then the chart window.
     ''' </summary>
-    Private Sub StartSession()
-        AppState.ActiveStep = 0 : AppState.OptionValues(15) = 2 : AppState.OptionValues(7) = 0
-        AppState.OptionTexts(13) = StringTable2.GetString(858391784) : AppState.MoreInfoEnabled = False
+    Private Sub StartSession() Handles CancelButton.Click
+        AppState.ActiveStep = 0 : AppState.elr(15) = 2 : AppState.elr(7) = 0
+        AppState.ekz(13) = StringTable2.GetString(858391784) : AppState.MoreInfoEnabled = False
         AppState.ValidationCode = 99
-        AppState.OptionValues(16) = 2
-        AppState.OptionTexts(13) = StringTable2.GetString(858395886)
+        AppState.elr(16) = 2
+        AppState.ekz(13) = StringTable2.GetString(858395886)
         AppState.ShowPrintReport = False
         Dim chartWindow As ChartForm
         Dim ffq As New MainForm2
@@ -148,19 +148,19 @@ Partial Friend NotInheritable Class AnalysisForm
         AppState.ReadMode = 2
         AppState.SessionState = 2
         ffq.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-        ffq.bytbtn_save_MODIFY.BackColor = ColorTranslator.FromOle(&HC0FFFF)
-        ffq.BYTBTN_LOAD_DATA.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+        ffq.HeaderLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
+        ffq.MessageLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
         ffq.Text = AppState.Messages(1410)
-        ffq.bytbtn_save_MODIFY.Text = AppState.Messages(407)
-        ffq.BYTBTN_LOAD_DATA.Text = UCase(AppState.Messages(219))
-        ffq.bytbtn_save_MODIFY.Visible = True
-        ffq.BYTBTN_LOAD_DATA.Visible = True
-        ffq.bytbtn_delete_BATCH.Visible = False
-        ffq.nedAddinput.Visible = False
-        ffq.BYTBTN_SAVE_PAGE_HISTORY.Visible = False
-        ffq.BYTBTN_CANCEL_AND_DELETE_NUMBER.Visible = False
-        ffq.BYTBTN_CLOSE_REOPEN.Visible = False
-        ffq.BYTBTN_REClassify.Visible = True
+        ffq.HeaderLabel.Text = AppState.Messages(407)
+        ffq.MessageLabel.Text = UCase(AppState.Messages(219))
+        ffq.HeaderLabel.Visible = True
+        ffq.MessageLabel.Visible = True
+        ffq.InfoLabel.Visible = False
+        ffq.FirstOption.Visible = False
+        ffq.SecondOption.Visible = False
+        ffq.ThirdOption.Visible = False
+        ffq.OkButton.Visible = False
+        ffq.ProgressIndicator.Visible = True
         ' MainForm2 stays on screen only while the numbered table and the calculation run. It is
         ' closed before any result is checked.
         ffq.Show()
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class AnalysisForm
         AppState.AnalysisKind = 8
         AppState.ValidationCode = 99
         AppState.SelectedUnits = AppState.UnitCount
-        AppState.OptionValues(13) = 3
+        AppState.elr(13) = 3
         tableName = StringTable2.GetString(858380373)
         AppState.DropTable(tableName)
         AppState.ProbePath = StringTable2.GetString(858540028)
@@ -243,8 +243,8 @@ Partial Friend NotInheritable Class AnalysisForm
         AppState.DropTable(tableName)
         ' In this branch no chart window opens. ReadMode becomes 21212 and the tables tied to that
         ' mode are dropped, including the one created conditionally above.
-        If AppState.OptionTexts(60) = StringTable2.GetString(858544569) And _
-                AppState.OptionTexts(62) <> StringTable2.GetString(858391784) Then
+        If AppState.ekz(60) = StringTable2.GetString(858544569) And _
+                AppState.ekz(62) <> StringTable2.GetString(858391784) Then
             AppState.ReadMode = 21212
             tableName = StringTable2.GetString(858433896)
             AppState.DropTable(tableName)
@@ -255,7 +255,7 @@ Partial Friend NotInheritable Class AnalysisForm
             tableName = StringTable2.GetString(858431807)
             AppState.DropTable(tableName)
         Else
-            AppState.OptionValues(13) = 3
+            AppState.elr(13) = 3
             ' The lock flag is set before the modal chart window opens.
             AppState._isLocked = True
             AppState.SaveSelectedData()
@@ -524,7 +524,7 @@ Partial Friend NotInheritable Class AnalysisForm
                     ' instead of replacing the first.
                     Using writer As New StreamWriter(saveDialog.FileName, True, System.Text.Encoding.UTF8)
                         FileClose(1)
-                        FileOpen(1, defaultName, OpenMode.Output)
+                        FileOpen(1, defaultName, Microsoft.VisualBasic.OpenMode.Output)
                         threshold = 3.84F
                         AppState.ProbePath = StringTable2.GetString(858322657)
                         scoreTable = AppState.GetTable(AppState.ProbePath)
@@ -590,7 +590,7 @@ Partial Friend NotInheritable Class AnalysisForm
 
 #Region "SUB VARIOUS"
 
-    Private Sub AdvanceProgress(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AdvanceProgress(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         Dim nProgress As Nevron.UI.WinForm.Controls.NProgressBar
         Dim vControl As Integer = Me.Controls.Count
         Dim cont As Integer = 0
@@ -612,7 +612,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Loop
     End Sub
 
-    Private Sub SelectDefaultOption(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectDefaultOption(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondaryButton.Click
         OptionAllRadio.Checked = True
     End Sub
 

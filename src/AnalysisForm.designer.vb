@@ -640,4 +640,59 @@ Partial Friend NotInheritable Class AnalysisForm
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents ResultsGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents LogCopyItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LogClearItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MainGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents TopPanel As System.Windows.Forms.Panel
+    Friend WithEvents HintLabel As System.Windows.Forms.Label
+    Friend WithEvents SourceComboBox As Nevron.UI.WinForm.Controls.NComboBox
+    Friend WithEvents ScanProgress As Nevron.UI.WinForm.Controls.NProgressBar
+    Friend WithEvents CountLabel As System.Windows.Forms.Label
+    Friend WithEvents FileListView As System.Windows.Forms.ListView
+    Friend WithEvents SizeLabel As System.Windows.Forms.Label
+    Friend WithEvents AxesGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents ModeOneRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents ModeTwoRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents FilterGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents DateLabel As System.Windows.Forms.Label
+    Friend WithEvents ThresholdTrackBar As Nevron.UI.WinForm.Controls.NTrackBar
+    Friend WithEvents PatternTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ScopeGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents ScopeFileRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents ScopeDefaultRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents OptionAllRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents SecondaryButton As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents ActionButton As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents FileLookup As Nevron.UI.WinForm.Controls.NFileLookup
+    Friend WithEvents InfoLabel As Nevron.UI.WinForm.Controls.NRichTextLabel
+    Friend WithEvents ContextCopyItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LogSaveItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextPasteItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResultsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents DetailLabel As Nevron.UI.WinForm.Controls.NRichTextLabel
+    Friend WithEvents LogTextBox As System.Windows.Forms.RichTextBox
+    Friend WithEvents LogGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents BottomPanel As System.Windows.Forms.Panel
+    Friend WithEvents BrowseButton As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents StartButton As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents OpenDialog As System.Windows.Forms.OpenFileDialog
+    Friend Shadows WithEvents CancelButton As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents LogContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ListContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
+
+    ' Older names the code uses for two of the controls above.
+    Private ReadOnly Property SpecificityTrackBar() As Nevron.UI.WinForm.Controls.NTrackBar
+        Get
+            Return ThresholdTrackBar
+        End Get
+    End Property
+    Private ReadOnly Property ElementsRadio() As RadioButton
+        Get
+            Return ScopeDefaultRadio
+        End Get
+    End Property
 End Class

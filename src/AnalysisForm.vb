@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class AnalysisForm
     ''' checks pass. Mode one computes weights; the other mode applies percentages unless
     ''' SourceComboBox shows the source that returns early.
     ''' </summary>
-    Private Sub ValidateAndRun()
+    Private Sub ValidateAndRun() Handles ActionButton.Click
         Dim elementName As String
 
         AppState.ProbePath = StringTable2.GetString(858540947)
@@ -56,7 +56,7 @@ Partial Friend NotInheritable Class AnalysisForm
         elementName = StringTable2.GetString(858435247)
         AppState.ToggleElement(elementName)
         AppState.ProbePath = StringTable2.GetString(858541485)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         '
         'verifica numero di caratteri nella matrice
         AppState.ProbePath = StringTable2.GetString(858780187)
@@ -126,13 +126,13 @@ Partial Friend NotInheritable Class AnalysisForm
             '
             ' elimina tmp files e work tables:
             AppState.ProbePath = StringTable2.GetString(858541889)
-            AppState.RunCommand(AppState.ProbePath)
+            AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetString(858541886)
-            AppState.RunCommand(AppState.ProbePath)
+            AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetString(858542079)
-            AppState.RunCommand(AppState.ProbePath)
+            AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetString(858541685)
-            AppState.RunCommand(AppState.ProbePath)
+            AppState.ExecuteSql(AppState.ProbePath)
             '
             elementName = StringTable2.GetString(858541942)
             AppState.ToggleElement(elementName)
@@ -204,21 +204,21 @@ Partial Friend NotInheritable Class AnalysisForm
         AppState.ToggleElement(elementName)
         '
         AppState.ProbePath = StringTable2.GetString(858385358)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         '
         AppState.ProbePath = StringTable2.GetString(858385079) & gggg & StringTable2.GetString(858385895)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         elementName = StringTable2.GetString(858434248)
         AppState.ToggleElement(elementName)
         '
         AppState.ProbePath = StringTable2.GetString(858385813)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         '
         AppState.ProbePath = StringTable2.GetString(858385496)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         '
         AppState.ProbePath = StringTable2.GetString(858385416)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         ' 
         AppState.ProbePath = StringTable2.GetString(858385654)
         Dim UDT As DataTable = AppState.GetTable(AppState.ProbePath)
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class AnalysisForm
         AppState.ToggleElement(elementName)
         '
         AppState.ProbePath = StringTable2.GetString(858386256)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         '
         elementName = StringTable2.GetString(858434248)
         AppState.ToggleElement(elementName)
@@ -344,7 +344,7 @@ Partial Friend NotInheritable Class AnalysisForm
         elementName = StringTable2.GetString(858538177)
         AppState.ToggleElement(elementName)
         AppState.ProbePath = StringTable2.GetString(858538199)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
 
         Dim sigma_table As DataTable = New DataTable
         sigma_table.Columns.Add(StringTable2.GetString(858538128), System.Type.GetType(StringTable2.GetString(858415280)))
@@ -364,7 +364,7 @@ Partial Friend NotInheritable Class AnalysisForm
         AppState.ToggleElement(elementName)
 
         AppState.ProbePath = StringTable2.GetString(858538862)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         '
         elementName = StringTable2.GetString(858538177)
         AppState.ToggleElement(elementName)
@@ -373,7 +373,7 @@ Partial Friend NotInheritable Class AnalysisForm
         AppState.ToggleElement(elementName)
 
         AppState.ProbePath = StringTable2.GetString(858538771)
-        AppState.RunCommand(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         AppState.ProbePath = StringTable2.GetString(858538559)
         Dim grFrequency_dataTable As DataTable = AppState.GetTable(AppState.ProbePath)
         grFrequency_dataTable.Columns(0).ColumnName = StringTable2.GetString(858417779)

@@ -11,11 +11,11 @@ Partial Module AppState
     ''' </summary>
     Public ProbePath As String,
     ProbeLength As Long,
-    Messages() As String,
+    Messages(1748) As String,
     UnitIndex As Short,
     ResultText As String,
     FilePath As String,
-    Tokens() As String,
+    Tokens(945) As String,
     ProfileName As String,
     ValidationCode As Short,
     HasError As Boolean,
@@ -23,7 +23,7 @@ Partial Module AppState
     IsVerified As Boolean,
     StoredKey As String,
     ComputedKey As String,
-    KeyParts() As String
+    KeyParts(3) As String
 
     Public IsLicensed As Boolean
 

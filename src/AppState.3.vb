@@ -35,7 +35,7 @@ Partial Module AppState
             End If
         ElseIf bom(0) = &HFE Then
             If bom(1) = &HFF Then
-                result = Text.Encoding.Unicode
+                result = Text.Encoding.BigEndianUnicode
             End If
         ElseIf bom(0) = 0 Then
             If bom(1) = 0 Then
@@ -97,12 +97,12 @@ Partial Module AppState
     ''' waiting for the message loop.
     ''' </summary>
     Sub AdvanceProgressBar()
-        If FormHost.glu().gny.__n4dc76888ebb6ccf4e9dce0ac.Value < 100 Then
-            FormHost.glu().gny.__n4dc76888ebb6ccf4e9dce0ac.Value += 10
+        If FormHost.glu().gny.WaitProgressBar.Value < 100 Then
+            FormHost.glu().gny.WaitProgressBar.Value += 10
         Else
-            FormHost.glu().gny.__n4dc76888ebb6ccf4e9dce0ac.Value = 10
+            FormHost.glu().gny.WaitProgressBar.Value = 10
         End If
-        FormHost.glu().gny.__n4dc76888ebb6ccf4e9dce0ac.Refresh()
+        FormHost.glu().gny.WaitProgressBar.Refresh()
     End Sub
 
     ''' <summary>
@@ -478,7 +478,7 @@ Partial Module AppState
     End Function
 
 
-    Sub ExportTableToFile(ByRef table As DataTable, ByRef baseName As String)
+    Sub ExportTableToPage(ByRef table As DataTable, ByRef baseName As String)
         Dim rowIndex As Integer
         Dim header As String
         Dim dataFolder As String

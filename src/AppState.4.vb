@@ -354,6 +354,15 @@ Partial Module AppState
             Return hash
         End Function
 
+        Public Overloads Function Equals(ByVal x As T(), ByVal y As T()) As Boolean Implements IEqualityComparer(Of T()).Equals
+            If x Is y Then Return True
+            If x Is Nothing OrElse y Is Nothing OrElse x.Length <> y.Length Then Return False
+            For i As Integer = 0 To x.Length - 1
+                If Not ElementComparer.Equals(x(i), y(i)) Then Return False
+            Next
+            Return True
+        End Function
+
     End Class
 
 End Module

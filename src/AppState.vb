@@ -3,18 +3,12 @@ Imports System.IO
 Imports Microsoft.Win32
 
 Partial Module AppState
-    Public UnitIndex As Int16
     Public ReadMode As Int16
     Public _isLocked As Boolean
-    Public HasError As Boolean
-    Public PendingCheck As Boolean
-    Public IsVerified As Boolean
     Public RawKey As String
-    Public ComputedKey As String
     Public _setupCompleted As Boolean
     Public _configLoaded As Boolean
     Public _needsRecheck As Boolean
-    Public KeyParts As String()
     Public DarkModeEnabled As Boolean
     Public ThemeIndex As Int16
 
@@ -252,8 +246,11 @@ Partial Module AppState
         proc1.StartInfo.RedirectStandardOutput = True
         proc1.StartInfo.CreateNoWindow = True
         proc1.Start()
+        ' The output is read before waiting, so a full output pipe cannot stall the process.
+        Dim output As String = proc1.StandardOutput.ReadToEnd()
         proc1.WaitForExit()
         Cursor.Current = Cursors.Default
+        Return output
     End Function
 
     ''' <summary>
@@ -293,8 +290,10 @@ Partial Module AppState
             ' Only SqlException from RunSql is caught here.
             ProbePath = StringTable2.GetString(857906952) & nome & StringTable2.GetString(857906973)
             RunSql(ProbePath)
+            Return True
         Catch expsqlor As SqlClient.SqlException
             MessageBox.Show(expsqlor.Message)
+            Return False
         End Try
     End Function
 
@@ -302,8 +301,10 @@ Partial Module AppState
         Try
             ProbePath = StringTable2.GetString(857907186) & nome & StringTable2.GetString(857907152)
             RunSql(ProbePath)
+            Return True
         Catch expsqlor As SqlClient.SqlException
             MessageBox.Show(expsqlor.Message)
+            Return False
         End Try
     End Function
 
@@ -383,8 +384,7 @@ Partial Module AppState
                 ReadMode = 0
                 Dim xml4 As CacheFile
                 xml4 = New CacheFile(System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) & StringTable2.GetString(858265840))
-                ' KeyParts must already hold at least four elements, because it is not allocated
-                ' here.
+                ' KeyParts holds four elements (declared in AppState.2.vb).
                 KeyParts(0) = xml4.ReadValue(StringTable2.GetString(858499814), StringTable2.GetString(858265709), String.Empty)
                 KeyParts(1) = xml4.ReadValue(StringTable2.GetString(858265723), StringTable2.GetString(858265664), String.Empty)
                 KeyParts(2) = xml4.ReadValue(StringTable2.GetString(858265678), StringTable2.GetString(858265687), String.Empty)
@@ -458,10 +458,10 @@ Partial Module AppState
         flag = Val(value) < 1
 
         If flag = True Then
-            Form1.Hide()
+            FormHost.Forms.Form1.Hide()
             Dim f12 As New LanguageForm
             f12.ShowDialog()
-            Form1.Hide()
+            FormHost.Forms.Form1.Hide()
             flag = UnitIndex < 1
             If flag = True Then
                 End
@@ -487,24 +487,24 @@ Partial Module AppState
         If flag = True Then
             DarkModeEnabled = True
             ThemeIndex = 0
-            Form1.FirstOptionItem.Checked = True
+            FormHost.Forms.Form1.GetRadioButton34.Checked = True
 
         Else
             flag = valore = StringTable2.GetString(858370384)
             If flag = True Then
                 DarkModeEnabled = True
                 ThemeIndex = 1
-                Form1.SecondOptionItem.Checked = True
+                FormHost.Forms.Form1.GetRadioButton33.Checked = True
             Else
                 flag = valore = StringTable2.GetString(858370399)
                 If flag = True Then
                     ThemeIndex = 2
-                    Form1.ThirdOptionItem.Checked = True
+                    FormHost.Forms.Form1.GetRadioButton32.Checked = True
                     DarkModeEnabled = True
                 Else
                     DarkModeEnabled = True
                     ThemeIndex = 1
-                    Form1.SecondOptionItem.Checked = True
+                    FormHost.Forms.Form1.GetRadioButton33.Checked = True
 
                 End If
             End If

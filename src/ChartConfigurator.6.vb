@@ -51,7 +51,7 @@ Partial Module ChartConfigurator
         End If
 
         terra = StringTable2.GetString(858712943)
-        AppState.RunStatement(terra)
+        AppState.DropTable(terra)
 
         AppState.ProbePath = StringTable2.GetString(857862666) & Trim(Str(npts)) & StringTable2.GetString(857862868) & Trim(Str(npts)) & StringTable2.GetString(857863674)
         AppState.ExecuteSql(AppState.ProbePath)
@@ -124,8 +124,8 @@ Partial Module ChartConfigurator
         If CallByName(CallByName(e, StringTable2.GetString(858371897), CallType.Get), StringTable2.GetString(857865770), CallType.Get) = StringTable2.GetString(858402430) Then
             ' Subset tables are sized and filled only when Options(11) is non-empty. GetCount
             ' returns the number of subsets in ierr, and terra1 is sized ierr by npts by npts.
-            If AppState.Options(11) <> String.Empty Then
-                AppState.ProbePath = StringTable2.GetString(858684034) & AppState.Options(11) & StringTable2.GetString(858672167) & AppState.Options(11) & String.Empty
+            If AppState.ekz(11) <> String.Empty Then
+                AppState.ProbePath = StringTable2.GetString(858684034) & AppState.ekz(11) & StringTable2.GetString(858672167) & AppState.ekz(11) & String.Empty
                 ierr = 0
                 AppState.GetCount(AppState.ProbePath, ierr)
                 ReDim terra1(ierr, npts, npts)
@@ -136,7 +136,7 @@ Partial Module ChartConfigurator
             ReDim ivett(npts, npts)
 
             ' Without a grouping variable, only the whole-sequence table is built.
-            If AppState.Options(11) = String.Empty Then
+            If AppState.ekz(11) = String.Empty Then
 
                 For i = 1 To fx
                     ' Transitions are counted as row = code at position i, column = code at i+1.
@@ -330,8 +330,8 @@ Partial Module ChartConfigurator
                 End If
 
                 '/*****  for each cluster   *****/
-                If AppState.Options(11) <> String.Empty Then
-                    AppState.ProbePath = StringTable2.GetString(858672231) & AppState.Options(11) & StringTable2.GetString(858672167) & AppState.Options(11) & StringTable2.GetString(858672141)
+                If AppState.ekz(11) <> String.Empty Then
+                    AppState.ProbePath = StringTable2.GetString(858672231) & AppState.ekz(11) & StringTable2.GetString(858672167) & AppState.ekz(11) & StringTable2.GetString(858672141)
                     Dim dt10 As DataTable
                     dt10 = AppState.GetTable(AppState.ProbePath)
                     ierr = dt10.Rows.Count
@@ -340,7 +340,7 @@ Partial Module ChartConfigurator
                     ' same order as the nLa/nLu ranges.
                     For i4 = 1 To ierr
                         mySTREAM.WriteLine(StringTable2.GetString(858472173))
-                        mySTREAM.WriteLine(StringTable2.GetString(857863218) & AppState.Options(11) & StringTable2.GetString(858392945) + dt10.Rows(i4 - 1).Item(1) + StringTable2.GetString(858395654))
+                        mySTREAM.WriteLine(StringTable2.GetString(857863218) & AppState.ekz(11) & StringTable2.GetString(858392945) + dt10.Rows(i4 - 1).Item(1) + StringTable2.GetString(858395654))
                         mySTREAM.WriteLine(StringTable2.GetString(858479573))
                         mySTREAM.WriteLine(StringTable2.GetString(858476168))
                         mySTREAM.WriteLine(StringTable2.GetString(858510537))
@@ -392,7 +392,7 @@ Partial Module ChartConfigurator
                         mySTREAM.WriteLine(StringTable2.GetString(858472173))
 
                         ' /* rows   */
-                        mySTREAM.WriteLine(StringTable2.GetString(857863218) & AppState.Options(11) & StringTable2.GetString(858392945) + dt10.Rows(i4 - 1).Item(1) + StringTable2.GetString(858395654))
+                        mySTREAM.WriteLine(StringTable2.GetString(857863218) & AppState.ekz(11) & StringTable2.GetString(858392945) + dt10.Rows(i4 - 1).Item(1) + StringTable2.GetString(858395654))
                         mySTREAM.WriteLine(StringTable2.GetString(858479573))
                         mySTREAM.WriteLine(StringTable2.GetString(858476168))
                         mySTREAM.WriteLine(StringTable2.GetString(858510537))

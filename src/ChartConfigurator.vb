@@ -177,7 +177,7 @@ Partial Module ChartConfigurator
             End If
         End If
 
-        CallByName(CallByName(CallByName(chart, StringTable2.awk(858711490), CallType.Get), StringTable2.awk(857865170), CallType.Get), StringTable2.awk(857866099), CallType.Let, BubbleSize.Medium)
+        CallByName(CallByName(CallByName(chart, StringTable2.awk(858711490), CallType.Get), StringTable2.awk(857865170), CallType.Get), StringTable2.awk(857866099), CallType.Let, Gigasoft.ProEssentials.Enums.BubbleSize.Medium)
         CallByName(CallByName(CallByName(chart, StringTable2.awk(858711341), CallType.Get), StringTable2.awk(858711261), CallType.Get), StringTable2.awk(857866048), CallType.Let, ExportTypeDef.Bmp)
 
         ' The size range is scanned over elements 1 to pointCount, the same values written as each

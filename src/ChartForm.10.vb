@@ -18,18 +18,18 @@ Partial Friend NotInheritable Class ChartForm
 
         If AppState._isLocked = False Then
 
-            AppState.RemoveFile(StringTable2.GetText(858672375))
-            AppState.RemoveFile(StringTable2.GetText(858672339))
-            AppState.RemoveFile(StringTable2.GetText(858672302))
-            AppState.RemoveFile(StringTable2.GetText(858672261))
+            AppState.DropTable(StringTable2.GetText(858672375))
+            AppState.DropTable(StringTable2.GetText(858672339))
+            AppState.DropTable(StringTable2.GetText(858672302))
+            AppState.DropTable(StringTable2.GetText(858672261))
 
             AppState.ProbePath = StringTable2.GetText(858672998) : AppState.ExecuteCommand(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetText(858672951) : AppState.ExecuteCommand(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetText(858673089) : AppState.ExecuteCommand(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetText(858673043) : AppState.ExecuteCommand(AppState.ProbePath)
 
-            AppState.RemoveFile(StringTable2.GetText(858401371))
-            AppState.RemoveFile(StringTable2.GetText(858435292))
+            AppState.DropTable(StringTable2.GetText(858401371))
+            AppState.DropTable(StringTable2.GetText(858435292))
 
             AppState.ProbePath = StringTable2.GetText(858672679) : AppState.ExecuteCommand(AppState.ProbePath)
 
@@ -41,16 +41,16 @@ Partial Friend NotInheritable Class ChartForm
 
         Else
 
-            AppState.RemoveFile(StringTable2.GetText(858672375))
-            AppState.RemoveFile(StringTable2.GetText(858672891))
-            AppState.RemoveFile(StringTable2.GetText(858672852))
+            AppState.DropTable(StringTable2.GetText(858672375))
+            AppState.DropTable(StringTable2.GetText(858672891))
+            AppState.DropTable(StringTable2.GetText(858672852))
 
             AppState.ProbePath = StringTable2.GetText(858672998) : AppState.ExecuteCommand(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetText(858672823) : AppState.ExecuteCommand(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetText(858669387) : AppState.ExecuteCommand(AppState.ProbePath)
 
-            AppState.RemoveFile(StringTable2.GetText(858382114))
-            AppState.RemoveFile(StringTable2.GetText(858435292))
+            AppState.DropTable(StringTable2.GetText(858382114))
+            AppState.DropTable(StringTable2.GetText(858435292))
 
             AppState.ProbePath = StringTable2.GetText(858672679) : AppState.ExecuteCommand(AppState.ProbePath)
 
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class ChartForm
 
         End If
 
-        AppState.RemoveFile(StringTable2.GetText(858431817))
+        AppState.DropTable(StringTable2.GetText(858431817))
 
         AppState.ProbePath = StringTable2.GetText(858513106) : AppState.ExecuteCommand(AppState.ProbePath)
 
@@ -332,19 +332,19 @@ Partial Friend NotInheritable Class ChartForm
 
         ' Options(16) is put back after the calculation, so the value in effect beforehand is the
         ' one left afterwards.
-        savedOption = AppState.Options(16)
+        savedOption = AppState.elr(16)
         ReportBuilder.RunCalculation()
-        AppState.Options(16) = savedOption
+        AppState.elr(16) = savedOption
         savedOption = 0
 
-        AppState.RemoveFile(StringTable2.GetText(858435212))
-        AppState.RemoveFile(StringTable2.GetText(858431841))
+        AppState.DropTable(StringTable2.GetText(858435212))
+        AppState.DropTable(StringTable2.GetText(858431841))
 
         If AppState._isLocked = False Then
 
             AppState.ProbePath = StringTable2.GetText(858670451) : AppState.ExecuteCommand(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetText(858670082) : AppState.ExecuteCommand(AppState.ProbePath)
-            AppState.RemoveFile(StringTable2.GetText(858392515))
+            AppState.DropTable(StringTable2.GetText(858392515))
             ' Str's leading space is trimmed before GroupCount goes into the command text, e.g. "
             ' 12" becomes "12".
             AppState.ProbePath = StringTable2.GetText(858671080) & Trim(Str(AppState.GroupCount)) & StringTable2.GetText(858671025) : AppState.ExecuteCommand(AppState.ProbePath)
@@ -353,7 +353,7 @@ Partial Friend NotInheritable Class ChartForm
 
             AppState.ProbePath = StringTable2.GetText(858670829) : AppState.ExecuteCommand(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetText(858675586) : AppState.ExecuteCommand(AppState.ProbePath)
-            AppState.RemoveFile(StringTable2.GetText(858392515))
+            AppState.DropTable(StringTable2.GetText(858392515))
             AppState.ProbePath = StringTable2.GetText(858676073) & Trim(Str(AppState.GroupCount)) & StringTable2.GetText(858676017) : AppState.ExecuteCommand(AppState.ProbePath)
 
         End If
@@ -373,30 +373,30 @@ Partial Friend NotInheritable Class ChartForm
             answer = MsgBox(Str(Math.Abs(secondCount - firstCount)) & StringTable2.GetText(858378138) & Str(secondCount) & StringTable2.GetText(858410043) & Replace(Format((Math.Abs(secondCount - firstCount) / secondCount), StringTable2.GetText(858377827)), StringTable2.GetText(858393101), StringTable2.GetText(858393109)) & StringTable2.GetText(858377839) & LCase(AppState.Messages(313)) & StringTable2.GetText(858397869) & AppState.Messages(1373) & StringTable2.GetText(858402043) & AppState.Messages(1519) & StringTable2.GetText(858431201) & Str(firstCount) & StringTable2.GetText(858402043) & AppState.Messages(920) & StringTable2.GetText(858402043) & AppState.Messages(1371), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
             ' No cancels the session. Yes rebuilds the working files and runs the setup workflow.
             If answer = MsgBoxResult.No Then
-                CancelSession()
+                ResetSession()
             Else
 
-                AppState.RemoveFile(StringTable2.GetText(858377844))
-                AppState.RemoveFile(StringTable2.GetText(858675746))
-                AppState.RemoveFile(StringTable2.GetText(858675769))
+                AppState.DropTable(StringTable2.GetText(858377844))
+                AppState.DropTable(StringTable2.GetText(858675746))
+                AppState.DropTable(StringTable2.GetText(858675769))
 
                 AppState.ProbePath = StringTable2.GetText(858675731) & Trim(Str(AppState.GroupCount)) & StringTable2.GetText(858675890) & Trim(Str(AppState.GroupCount)) & StringTable2.GetText(858676499) : AppState.ExecuteCommand(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetText(858676716) : AppState.ExecuteCommand(AppState.ProbePath)
 
-                AppState.RemoveFile(StringTable2.GetText(858492249))
-                AppState.RemoveFile(StringTable2.GetText(858435273))
+                AppState.DropTable(StringTable2.GetText(858492249))
+                AppState.DropTable(StringTable2.GetText(858435273))
 
                 AppState.ProbePath = StringTable2.GetText(858676312) : AppState.ExecuteCommand(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetText(858676461) : AppState.ExecuteCommand(AppState.ProbePath)
 
-                AppState.RemoveFile(StringTable2.GetText(858675746))
-                AppState.RemoveFile(StringTable2.GetText(858675769))
+                AppState.DropTable(StringTable2.GetText(858675746))
+                AppState.DropTable(StringTable2.GetText(858675769))
 
                 ReportBuilder.RunSetupWorkflow()
 
                 ' RunSetupWorkflow leaving SourceMode at 99 is treated as a cancel.
                 If AppState.SourceMode = 99 Then
-                    CancelSession()
+                    ResetSession()
                 Else
 
                     ResetSession()
@@ -405,16 +405,16 @@ Partial Friend NotInheritable Class ChartForm
                     AppState.ProbePath = StringTable2.GetText(858676996) : AppState.ExecuteCommand(AppState.ProbePath)
                     AppState.ProbePath = StringTable2.GetText(858677192) : AppState.ExecuteCommand(AppState.ProbePath)
 
-                    AppState.RemoveFile(StringTable2.GetText(858401371))
-                    AppState.RemoveFile(StringTable2.GetText(858492209))
-                    AppState.RemoveFile(StringTable2.GetText(858492249))
+                    AppState.DropTable(StringTable2.GetText(858401371))
+                    AppState.DropTable(StringTable2.GetText(858492209))
+                    AppState.DropTable(StringTable2.GetText(858492249))
 
                     ' State goes back to 0 and Options(13) is set to 3 before LoadAndReport runs.
                     AppState.ValidationCode = 0
                     AppState.Tokens(1) = String.Empty
                     AppState.ReadMode = 0
                     AppState.SourceMode = 0
-                    AppState.Options(13) = 3
+                    AppState.elr(13) = 3
 
                     LoadAndReport()
                     GetActionButton().Enabled = False
@@ -431,13 +431,13 @@ Partial Friend NotInheritable Class ChartForm
                     GetModeComboBox().Items.Add(AppState.Messages(672))
                     GetModeComboBox().Items.Add(AppState.Messages(1248))
 
-                    AppState.RemoveFile(StringTable2.GetText(858377806))
+                    AppState.DropTable(StringTable2.GetText(858377806))
 
                     If AppState._isLocked = False Then
                         AppState.ProbePath = StringTable2.GetText(858506473) : AppState.ProbeLength = 0 : AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength) : limitCount = AppState.ProbeLength
                         ' A count of exactly 3000 still qualifies. And evaluates both conditions,
                         ' so Codes(1) is read even when the count is too high.
-                        If (limitCount <= 3000) And (AppState.Codes(1) <> StringTable2.GetText(858377767)) Then GetModeComboBox().Items.Add(AppState.Messages(308))
+                        If (limitCount <= 3000) And (AppState.ekz(1) <> StringTable2.GetText(858377767)) Then GetModeComboBox().Items.Add(AppState.Messages(308))
                     Else
                         AppState.ProbePath = StringTable2.GetText(858377782) : AppState.ProbeValue = 0 : AppState.ReadLongValue(AppState.ProbePath, AppState.ProbeValue)
                         ' As in the unlocked path, a value of exactly 3000 still adds the entry.
@@ -461,19 +461,19 @@ Partial Friend NotInheritable Class ChartForm
             ' on this path.
             If answer = MsgBoxResult.No Then
 
-                AppState.RemoveFile(StringTable2.GetText(858392515))
-                AppState.RemoveFile(StringTable2.GetText(858382114))
-                AppState.RemoveFile(StringTable2.GetText(858382138))
+                AppState.DropTable(StringTable2.GetText(858392515))
+                AppState.DropTable(StringTable2.GetText(858382114))
+                AppState.DropTable(StringTable2.GetText(858382138))
 
                 AppState.ProbePath = StringTable2.GetText(858676776) : AppState.ExecuteCommand(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetText(858676930) : AppState.ExecuteCommand(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetText(858676891) : AppState.ExecuteCommand(AppState.ProbePath)
 
-                AppState.RemoveFile(StringTable2.GetText(858406782))
+                AppState.DropTable(StringTable2.GetText(858406782))
 
-                AppState.RemoveFile(StringTable2.GetText(858672375))
-                AppState.RemoveFile(StringTable2.GetText(858672891))
-                AppState.RemoveFile(StringTable2.GetText(858672852))
+                AppState.DropTable(StringTable2.GetText(858672375))
+                AppState.DropTable(StringTable2.GetText(858672891))
+                AppState.DropTable(StringTable2.GetText(858672852))
 
                 ResetSession()
 
@@ -481,30 +481,30 @@ Partial Friend NotInheritable Class ChartForm
 
                 ' ResetSession runs here before the remaining file deletions, whereas the unlocked
                 ' path calls it after RunSetupWorkflow.
-                AppState.RemoveFile(StringTable2.GetText(858377844))
+                AppState.DropTable(StringTable2.GetText(858377844))
                 ResetSession()
-                AppState.RemoveFile(StringTable2.GetText(858406747))
+                AppState.DropTable(StringTable2.GetText(858406747))
 
                 ' StepCode 8 and ValidationCode 99 are in effect only until the commands below
                 ' run. ValidationCode is set back to 0 afterwards.
                 AppState.StepCode = 8
                 AppState.ValidationCode = 99
-                AppState.RemoveFile(StringTable2.GetText(858406757))
-                AppState.RemoveFile(StringTable2.GetText(858406747))
+                AppState.DropTable(StringTable2.GetText(858406757))
+                AppState.DropTable(StringTable2.GetText(858406747))
 
                 AppState.ProbePath = StringTable2.GetText(858673466) : AppState.ExecuteCommand(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetText(858676996) : AppState.ExecuteCommand(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetText(858673551) : AppState.ExecuteCommand(AppState.ProbePath)
 
-                AppState.RemoveFile(StringTable2.GetText(858382114))
-                AppState.RemoveFile(StringTable2.GetText(858382096))
-                AppState.RemoveFile(StringTable2.GetText(858382138))
+                AppState.DropTable(StringTable2.GetText(858382114))
+                AppState.DropTable(StringTable2.GetText(858382096))
+                AppState.DropTable(StringTable2.GetText(858382138))
 
                 AppState.ValidationCode = 0
                 AppState.Tokens(1) = String.Empty
                 AppState.ReadMode = 0
                 AppState.SourceMode = 0
-                AppState.Options(13) = 3
+                AppState.elr(13) = 3
                 ' ViewCode is set to 987 only on the locked Yes path.
                 AppState.ViewCode = 987
                 AppState.IsReady = False
@@ -515,11 +515,11 @@ Partial Friend NotInheritable Class ChartForm
                 GetModeComboBox().Items.Add(AppState.Messages(672))
                 GetModeComboBox().Items.Add(AppState.Messages(1248))
 
-                AppState.RemoveFile(StringTable2.GetText(858377806))
+                AppState.DropTable(StringTable2.GetText(858377806))
 
                 If AppState._isLocked = False Then
                     AppState.ProbePath = StringTable2.GetText(858506473) : AppState.ProbeLength = 0 : AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength) : limitCount = AppState.ProbeLength
-                    If (limitCount <= 3000) And (AppState.Codes(1) <> StringTable2.GetText(858377767)) Then GetModeComboBox().Items.Add(AppState.Messages(308))
+                    If (limitCount <= 3000) And (AppState.ekz(1) <> StringTable2.GetText(858377767)) Then GetModeComboBox().Items.Add(AppState.Messages(308))
                 Else
                     AppState.ProbePath = StringTable2.GetText(858377782) : AppState.ProbeValue = 0 : AppState.ReadLongValue(AppState.ProbePath, AppState.ProbeValue)
                     If AppState.ProbeValue <= 3000 Then GetModeComboBox().Items.Add(AppState.Messages(1360))

@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class ChartForm
         AppState.ProbePath = ""
         AppState.ExecuteSql(AppState.ProbePath)
         Dim codePrev As Short
-        Dim optDlg As New OptionsDialog()
+        Dim optDlg As New OptionsDialog2()
         ' Runs modally; the lines below run only after the dialog closes, whichever way it was
         ' closed.
         optDlg.ShowDialog()
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class ChartForm
             As2 = ""
             AppState.SaveTable(dPivot, As2)
 
-            If AppState.Options(13) = 3 Then
+            If AppState.elr(13) = 3 Then
                 AppState.ProbePath = ""
                 AppState.ExecuteSql(AppState.ProbePath)
                 AppState.ProbePath = ""

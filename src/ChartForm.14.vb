@@ -72,17 +72,17 @@ Partial Friend NotInheritable Class ChartForm
         If Not AppState._isLocked Then
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             FormHost.Forms.ProgressForm.Text = AppState.Messages(1055)
-            FormHost.Forms.ProgressForm.LabelMessage.Text = AppState.Messages(422)
-            FormHost.Forms.ProgressForm.LabelHeader.Text = UCase(AppState.Messages(219))
-            FormHost.Forms.ProgressForm.LabelMessage.Visible = True
-            FormHost.Forms.ProgressForm.LabelHeader.Visible = True
-            FormHost.Forms.ProgressForm.ButtonOk.Visible = False
-            FormHost.Forms.ProgressForm.ButtonCancel.Visible = False
-            FormHost.Forms.ProgressForm.ButtonYes.Visible = False
-            FormHost.Forms.ProgressForm.ButtonNo.Visible = False
-            FormHost.Forms.ProgressForm.ButtonRetry.Visible = False
-            FormHost.Forms.ProgressForm.ProgressBarMain.Visible = False
-            FormHost.Forms.ProgressForm.PictureWait.Visible = True
+            FormHost.Forms.ProgressForm.HeaderLabel.Text = AppState.Messages(422)
+            FormHost.Forms.ProgressForm.MessageLabel.Text = UCase(AppState.Messages(219))
+            FormHost.Forms.ProgressForm.HeaderLabel.Visible = True
+            FormHost.Forms.ProgressForm.MessageLabel.Visible = True
+            FormHost.Forms.ProgressForm.OkButton.Visible = False
+            FormHost.Forms.ProgressForm.InfoLabel.Visible = False
+            FormHost.Forms.ProgressForm.FirstOption.Visible = False
+            FormHost.Forms.ProgressForm.SecondOption.Visible = False
+            FormHost.Forms.ProgressForm.ThirdOption.Visible = False
+            FormHost.Forms.ProgressForm.ProgressIndicator.Visible = False
+            FormHost.Forms.ProgressForm.ProgressIndicator.Visible = True
             FormHost.Forms.ProgressForm.Show()
             FormHost.Forms.ProgressForm.Refresh()
             profileName = AppState.ProfileName
@@ -561,16 +561,16 @@ Partial Friend NotInheritable Class ChartForm
             ' test, and no context section is written.
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             FormHost.Forms.ProgressForm.Text = AppState.Messages(1059)
-            FormHost.Forms.ProgressForm.LabelMessage.Text = AppState.Messages(422)
-            FormHost.Forms.ProgressForm.LabelHeader.Text = UCase(AppState.Messages(219))
-            FormHost.Forms.ProgressForm.LabelMessage.Visible = True
-            FormHost.Forms.ProgressForm.LabelHeader.Visible = True
-            FormHost.Forms.ProgressForm.ButtonOk.Visible = False
-            FormHost.Forms.ProgressForm.ButtonCancel.Visible = False
-            FormHost.Forms.ProgressForm.ButtonYes.Visible = False
-            FormHost.Forms.ProgressForm.ButtonNo.Visible = False
-            FormHost.Forms.ProgressForm.ProgressBarMain.Visible = False
-            FormHost.Forms.ProgressForm.PictureWait.Visible = True
+            FormHost.Forms.ProgressForm.HeaderLabel.Text = AppState.Messages(422)
+            FormHost.Forms.ProgressForm.MessageLabel.Text = UCase(AppState.Messages(219))
+            FormHost.Forms.ProgressForm.HeaderLabel.Visible = True
+            FormHost.Forms.ProgressForm.MessageLabel.Visible = True
+            FormHost.Forms.ProgressForm.OkButton.Visible = False
+            FormHost.Forms.ProgressForm.InfoLabel.Visible = False
+            FormHost.Forms.ProgressForm.FirstOption.Visible = False
+            FormHost.Forms.ProgressForm.SecondOption.Visible = False
+            FormHost.Forms.ProgressForm.ProgressIndicator.Visible = False
+            FormHost.Forms.ProgressForm.ProgressIndicator.Visible = True
             FormHost.Forms.ProgressForm.Show()
             reportProfile = AppState.ProfileName
             profileName = AppState.ProfileName
@@ -830,5 +830,23 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
 
 #End Region
+
+    ''' <summary>
+    ''' Fills AppState.ClusterLabels from column 1 of the group label table that BuildSessionTables
+    ''' reads, one label per cluster in row order.
+    ''' </summary>
+    Private Sub LoadClusterLabels()
+        Dim labelTable As DataTable
+        If AppState._isLocked = False Then
+            AppState.ProbePath = StringTable2.GetText(858670067)
+        Else
+            AppState.ProbePath = StringTable2.GetText(858669637)
+        End If
+        labelTable = AppState.QueryTable(AppState.ProbePath)
+        ReDim AppState.ClusterLabels(labelTable.Rows.Count - 1)
+        For i As Integer = 0 To labelTable.Rows.Count - 1
+            AppState.ClusterLabels(i) = CStr(labelTable.Rows(i)(1))
+        Next
+    End Sub
 
 End Class

@@ -82,17 +82,17 @@ Partial Friend Class ChartForm
 
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
             FormHost.Forms.InfoBox.Text = AppState.Messages(1053)
-            FormHost.Forms.InfoBox.Cancel_Button.Text = AppState.Messages(422)
-            FormHost.Forms.InfoBox.Continue_Button.Text = UCase(AppState.Messages(219))
-            FormHost.Forms.InfoBox.Cancel_Button.Visible = True
-            FormHost.Forms.InfoBox.Continue_Button.Visible = True
+            FormHost.Forms.InfoBox.HeaderLabel.Text = AppState.Messages(422)
+            FormHost.Forms.InfoBox.MessageLabel.Text = UCase(AppState.Messages(219))
+            FormHost.Forms.InfoBox.HeaderLabel.Visible = True
+            FormHost.Forms.InfoBox.MessageLabel.Visible = True
 
-            FormHost.Forms.InfoBox.button_normalize_rows.Visible = False
-            FormHost.Forms.InfoBox.button_normalize_columns.Visible = False
-            FormHost.Forms.InfoBox.button_LC.Visible = False
-            FormHost.Forms.InfoBox.button_reset.Visible = False
-            FormHost.Forms.InfoBox.button_matrix_size.Visible = False
-            FormHost.Forms.InfoBox.CheckBox_Options.Visible = True
+            FormHost.Forms.InfoBox.InfoLabel.Visible = False
+            FormHost.Forms.InfoBox.FirstOption.Visible = False
+            FormHost.Forms.InfoBox.SecondOption.Visible = False
+            FormHost.Forms.InfoBox.ThirdOption.Visible = False
+            FormHost.Forms.InfoBox.OkButton.Visible = False
+            FormHost.Forms.InfoBox.ProgressIndicator.Visible = True
 
             FormHost.Forms.InfoBox.Show()
             FormHost.Forms.InfoBox.Refresh()
@@ -273,7 +273,7 @@ Partial Friend Class ChartForm
 
             ' The progress box is closed and the view is reset before any message box appears.
             FormHost.Forms.InfoBox.Close()
-            ResetView()
+            LoadGrid()
             Windows.Forms.Cursor.Current = Cursors.Default
 
             ' Equal counts mean nothing is offered for keeping: the status goes back to 0 and the
@@ -315,11 +315,11 @@ Partial Friend Class ChartForm
                 ' ComboReady stays False while the list is rebuilt. It turns True only after the
                 ' default text and the radio buttons have been set.
                 AppState.ComboReady = False
-                ViewSelector.Items.Clear()
-                ViewSelector.Items.Add(AppState.Messages(266))
-                ViewSelector.Items.Add(AppState.Messages(1223))
-                ViewSelector.Items.Add(AppState.Messages(672))
-                ViewSelector.Items.Add(AppState.Messages(1248))
+                CB_UPDATER_Situation.Items.Clear()
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(266))
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(1223))
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(1248))
 
                 tableName = StringTable2.GetText(858377806)
                 AppState.DropTable(tableName)
@@ -332,19 +332,19 @@ Partial Friend Class ChartForm
                     AppState.ReadRowCount(AppState.ProbePath, AppState.ProbeLength)
                     lineCount = CInt(AppState.ProbeLength)
                     ' The extra view is offered only for 3000 rows or fewer.
-                    If lineCount <= 3000 And AppState.ConfigValues(1) <> StringTable2.GetText(858377767) Then
-                        ViewSelector.Items.Add(AppState.Messages(308))
+                    If lineCount <= 3000 And AppState.ekz(1) <> StringTable2.GetText(858377767) Then
+                        CB_UPDATER_Situation.Items.Add(AppState.Messages(308))
                     End If
                 Else
                     AppState.ProbePath = StringTable2.GetText(858377782)
                     AppState.ProbeCount = 0L
                     AppState.CountRows(AppState.ProbePath, AppState.ProbeCount)
                     If AppState.ProbeCount <= 3000L Then
-                        ViewSelector.Items.Add(AppState.Messages(1360))
+                        CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
                     End If
                 End If
 
-                ViewSelector.Text = AppState.Messages(266)
+                CB_UPDATER_Situation.Text = AppState.Messages(266)
                 GetSecondRadioButton.ForeColor = Color.White
                 GetFirstRadioButton.ForeColor = Color.Yellow
                 GetFirstRadioButton.Checked = True
@@ -357,17 +357,17 @@ Partial Friend Class ChartForm
 
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
             FormHost.Forms.InfoBox.Text = AppState.Messages(1059)
-            FormHost.Forms.InfoBox.Cancel_Button.Text = AppState.Messages(422)
-            FormHost.Forms.InfoBox.Continue_Button.Text = UCase(AppState.Messages(219))
-            FormHost.Forms.InfoBox.Cancel_Button.Visible = True
-            FormHost.Forms.InfoBox.Continue_Button.Visible = True
+            FormHost.Forms.InfoBox.HeaderLabel.Text = AppState.Messages(422)
+            FormHost.Forms.InfoBox.MessageLabel.Text = UCase(AppState.Messages(219))
+            FormHost.Forms.InfoBox.HeaderLabel.Visible = True
+            FormHost.Forms.InfoBox.MessageLabel.Visible = True
 
-            FormHost.Forms.InfoBox.button_normalize_rows.Visible = False
-            FormHost.Forms.InfoBox.button_normalize_columns.Visible = False
-            FormHost.Forms.InfoBox.button_LC.Visible = False
-            FormHost.Forms.InfoBox.button_reset.Visible = False
-            FormHost.Forms.InfoBox.button_matrix_size.Visible = False
-            FormHost.Forms.InfoBox.CheckBox_Options.Visible = True
+            FormHost.Forms.InfoBox.InfoLabel.Visible = False
+            FormHost.Forms.InfoBox.FirstOption.Visible = False
+            FormHost.Forms.InfoBox.SecondOption.Visible = False
+            FormHost.Forms.InfoBox.ThirdOption.Visible = False
+            FormHost.Forms.InfoBox.OkButton.Visible = False
+            FormHost.Forms.InfoBox.ProgressIndicator.Visible = True
 
             FormHost.Forms.InfoBox.Show()
             FormHost.Forms.InfoBox.Refresh()

@@ -39,7 +39,7 @@ Partial Friend NotInheritable Class ChartForm
                 Next
             Else
                 iAnString1 = 0
-                AppState.ProbePath = StringTable2.GetString(858672231) & AppState.Settings(11) & StringTable2.GetString(858672167) & AppState.Settings(11) & StringTable2.GetString(858672141)
+                AppState.ProbePath = StringTable2.GetString(858672231) & AppState.ekz(11) & StringTable2.GetString(858672167) & AppState.ekz(11) & StringTable2.GetString(858672141)
                 tagTable = AppState.GetTable(AppState.ProbePath)
                 For iAnString1 = 0 To CType(tagTable.Rows.Count - 1, Short)
                     If Trim(CStr(tagTable.Rows(iAnString1).Item(1))) = Trim(LegendCombo.Text) Then Exit For
@@ -77,21 +77,21 @@ Partial Friend NotInheritable Class ChartForm
                 GraphControl.PeString.MainTitle = StringTable2.GetString(858672529) & UCase(LegendCombo.Text)
 
                 iAnString1 = 0
-                AppState.ProbePath = StringTable2.GetString(858672231) & AppState.Settings(11) & StringTable2.GetString(858672167) & AppState.Settings(11) & StringTable2.GetString(858672141)
+                AppState.ProbePath = StringTable2.GetString(858672231) & AppState.ekz(11) & StringTable2.GetString(858672167) & AppState.ekz(11) & StringTable2.GetString(858672141)
                 tagTable = AppState.GetTable(AppState.ProbePath)
                 For iAnString1 = 0 To CType(tagTable.Rows.Count - 1, Short)
                     If Trim(CStr(tagTable.Rows(iAnString1).Item(1))) = Trim(LegendCombo.Text) Then Exit For
                 Next
 
 
-                AppState.ProbePath = StringTable2.GetString(858693304) & AppState.Settings(11) & StringTable2.GetString(858660153) & Trim(LegendCombo.Text) & StringTable2.GetString(858689822)
+                AppState.ProbePath = StringTable2.GetString(858693304) & AppState.ekz(11) & StringTable2.GetString(858660153) & Trim(LegendCombo.Text) & StringTable2.GetString(858689822)
                 ln = 0
                 AppState.QueryScalar(AppState.ProbePath, ln)
 
                 AppState.ProbePath = StringTable2.GetString(858682652) & Trim(Str(AppState.SelectedCount)) & _
                 StringTable2.GetString(858682818) & Trim(Str(AppState.SelectedCount)) & _
                 StringTable2.GetString(858682785) & Trim(Str(AppState.SelectedCount)) & _
-                StringTable2.GetString(858690011) & AppState.Settings(11) & StringTable2.GetString(858660153) & Trim(LegendCombo.Text) & _
+                StringTable2.GetString(858690011) & AppState.ekz(11) & StringTable2.GetString(858660153) & Trim(LegendCombo.Text) & _
                 StringTable2.GetString(858689609) & Trim(Str(AppState.SelectedCount)) & _
                 String.Empty
                 countTable = AppState.GetTable(AppState.ProbePath)
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class ChartForm
 
         End If
 
-        If SelectionState = 0 Then AppState.Settings(5) = LegendCombo.Text
+        If SelectionState = 0 Then AppState.ekz(5) = LegendCombo.Text
         If LegendCombo.Text <> StringTable2.GetString(858402430) Then
             SelectionState = LeftIndices(iAnString1 + 1)
             Limit = ColumnMap(iAnString1 + 1)
@@ -153,8 +153,8 @@ Partial Friend NotInheritable Class ChartForm
             AppState.QueryScalar(AppState.ProbePath, Limit)
         End If
 
-        If AppState.Settings(5) <> LegendCombo.Text Then
-            AppState.Settings(5) = LegendCombo.Text
+        If AppState.ekz(5) <> LegendCombo.Text Then
+            AppState.ekz(5) = LegendCombo.Text
             SelectionState = 0
             For _rowIndex = 1 To AppState.SelectedCount
                 For j = 1 To AppState.SelectedCount

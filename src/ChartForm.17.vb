@@ -58,13 +58,13 @@ Partial Friend NotInheritable Class ChartForm
         Call AppState.CheckTableExists(AppState.ProbePath)
         If AppState.TableFound Then
             If Not flagGL1 = 1 Then
-                If cmbTipoSpazio.Text = AppState.Messages(1223) Then
+                If CB_UPDATER_Situation.Text = AppState.Messages(1223) Then
                     AppState.ProbePath = StringTable2.GetText(858690469)
                 Else
                     AppState.ProbePath = StringTable2.GetText(858690089)
                 End If
             Else
-                If cmbTipoSpazio.Text = AppState.Messages(1223) Then
+                If CB_UPDATER_Situation.Text = AppState.Messages(1223) Then
                     AppState.ProbePath = StringTable2.GetText(858690213)
                 Else
                     AppState.ProbePath = StringTable2.GetText(858690213)
@@ -72,13 +72,13 @@ Partial Friend NotInheritable Class ChartForm
             End If
         Else
             If Not flagGL1 = 1 Then
-                If cmbTipoSpazio.Text = AppState.Messages(1223) Then
+                If CB_UPDATER_Situation.Text = AppState.Messages(1223) Then
                     AppState.ProbePath = StringTable2.GetText(858691050)
                 Else
                     AppState.ProbePath = StringTable2.GetText(858690681)
                 End If
             Else
-                If cmbTipoSpazio.Text = AppState.Messages(1223) Then
+                If CB_UPDATER_Situation.Text = AppState.Messages(1223) Then
                     AppState.ProbePath = StringTable2.GetText(858690756)
                 Else
                     AppState.ProbePath = StringTable2.GetText(858690756)
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class ChartForm
         MainGraph.Visible = False : GetChartControl.Visible = False
         GraphControl.Visible = True
 
-        GraphControl.PeString.MainTitle = cmbTipoSpazio.Text
+        GraphControl.PeString.MainTitle = CB_UPDATER_Situation.Text
         GraphControl.PeString.SubTitle = StringTable2.GetText(858416116) & AppState.Messages(218) & StringTable2.GetText(858397353)
 
         GraphControl.PeFont.SubTitle.Font = "Times New Roman"
@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl.PePlot.Allow.Bubble = True
         stringa2 = AppState.Messages(1445) & StringTable2.GetText(858410145) & AppState.Messages(205) & StringTable2.GetText(858410145) & AppState.Messages(174)
         GraphControl.PeUserInterface.Menu.CustomMenuText(0) = stringa2
-        If Not cmbTipoSpazio.Text = AppState.Messages(1247) Then
+        If Not CB_UPDATER_Situation.Text = AppState.Messages(1247) Then
             stringa2 = StringTable2.GetText(858413846) & AppState.Messages(953) & StringTable2.GetText(858410145) & AppState.Messages(744)
             GraphControl.PeUserInterface.Menu.CustomMenuText(1) = stringa2
             stringa3 = AppState.Messages(1444) & StringTable2.GetText(858410145) & AppState.Messages(953) & StringTable2.GetText(858410145) & AppState.Messages(744)
@@ -364,13 +364,6 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl.Refresh()
 
         GraphControl.Visible = True : GraphMenu.Visible = False
-        ' Query_secondo_quadrante runs at most once while _isDirty stays set, and only for this
-        ' space type with more than 20 points.
-        If (cmbTipoSpazio.Text = AppState.Messages(1223)) And (RowsCount > 20) Then
-            If Not _isDirty Then
-                _isDirty = True : Call Query_secondo_quadrante()
-            End If
-        End If
     End Sub
 
 End Class

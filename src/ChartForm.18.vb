@@ -51,12 +51,12 @@ Partial Friend NotInheritable Class ChartForm
 
         ' Each ExecuteCommand is followed by the FindInFile check that sets its flag. Keep each
         ' command and its check together and in this order.
-        AppState.ExecuteCommand(StringTable2.GetString(858406051))
+        AppState.DropTable(StringTable2.GetString(858406051))
 
         Dim sw As Short = 0
         If AppState.FindInFile(StringTable2.GetString(858405609)) = True Then sw = 1
 
-        AppState.ExecuteCommand(StringTable2.GetString(858406064))
+        AppState.DropTable(StringTable2.GetString(858406064))
 
         Dim sw_RF As Short = 0
         If AppState.FindInFile(StringTable2.GetString(858405910)) = True Then sw_RF = 1

@@ -14,12 +14,12 @@ Partial Friend NotInheritable Class ChartForm
         End Get
     End Property
 
-    Private Sub RunAnalysis()
+    Private Sub RunAnalysis() Handles Btn_Files_Select.Click
         Cursor.Current = Cursors.WaitCursor
 
         ProbePath = StringTable2.GetString(858376480)
 
-        Dim xDT1 As DataTable = FreqTable(ProbePath)
+        Dim xDT1 As DataTable = AppState.LoadTable(ProbePath)
         Dim xContextsN As Integer = xDT1.Rows.Count
         ' The first two columns of xDT1 are not category counts, so category v is read from column
         ' v + 1.
@@ -31,7 +31,7 @@ Partial Friend NotInheritable Class ChartForm
         ' ------------------------------
 
         ProbePath = StringTable2.GetString(858376601)
-        ProbeLength = 0 : FreqTableN(ProbePath, ProbeLength)
+        ProbeLength = 0 : AppState.CountRows(ProbePath, ProbeLength)
         Dim xDocsN As Integer = ProbeLength
 
         ' VB array bounds are upper limits, so index 0 stays unused and every loop starts at 1.
@@ -39,7 +39,7 @@ Partial Friend NotInheritable Class ChartForm
         Dim xSum(xDocsN, xVariablesN) As Double
 
         ProbePath = StringTable2.GetString(858376433) & xCnd2 & StringTable2.GetString(858376407) & xCnd2 & StringTable2.GetString(858376378) & xCnd2 & StringTable2.GetString(858376333) & xCnd2 & StringTable2.GetString(858377039) & xCnd2
-        Dim xDT2 As DataTable = FreqTable(ProbePath)
+        Dim xDT2 As DataTable = AppState.LoadTable(ProbePath)
 
         ' --- Extract expected frequencies
         For _rowIndex = 1 To xVariablesN
@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class ChartForm
             Next
         Next
         ' @@@@@@@@@@@@@
-        ProbePath = StringTable2.GetString(858377008) : Dim xDT3 As DataTable = FreqTable(ProbePath)
+        ProbePath = StringTable2.GetString(858377008) : Dim xDT3 As DataTable = AppState.LoadTable(ProbePath)
         Dim xOccurrencies As Integer = xDT3.Rows.Count
 
         ' @@@@@@@@@@@@@
@@ -119,9 +119,9 @@ Partial Friend NotInheritable Class ChartForm
             Next
         Next
         ' ================================
-        ProbePath = StringTable2.GetString(858376944) & Trim(Str(RunningCount)) & StringTable2.GetString(858376916)
+        ProbePath = StringTable2.GetString(858376944) & Trim(Str(AppState.ClusterCount)) & StringTable2.GetString(858376916)
 
-        Dim xDT4 As DataTable = FreqTable(ProbePath)
+        Dim xDT4 As DataTable = AppState.LoadTable(ProbePath)
 
         Dim xThresh As Single = 1 / 2
         For _rowIndex = 1 To xDocsN
@@ -139,11 +139,11 @@ Partial Friend NotInheritable Class ChartForm
         Next
         ' ================================
         ' ====================
-        Dim xCnd As String = StringTable2.GetString(858425307) : ExeCnd(xCnd)
+        Dim xCnd As String = StringTable2.GetString(858425307) : AppState.DropTable(xCnd)
         ' ====================
 
         ' @@@@@@@@@@@@@@@@@@@@@@
-        Dim last As Integer = RunningCount
+        Dim last As Integer = AppState.ClusterCount
         Dim xSQL As String = StringTable2.GetString(858377538)
         ' Columns 1 to last - 1 take one closing text and the last column takes another, so the
         ' list ends correctly.
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class ChartForm
             xSQL &= StringTable2.GetString(858392488) & Trim(Str(i)) & StringTable2.GetString(858481863)
         Next
         xSQL &= StringTable2.GetString(858392488) & Trim(Str(last)) & StringTable2.GetString(858481879)
-        ExeSQL(xSQL)
+        AppState.ExecuteSql(xSQL)
 
         ' ===========================
         ' CREATE A NEW TABLE (docsN rows)
@@ -176,78 +176,78 @@ Partial Friend NotInheritable Class ChartForm
         ' ===========================
         ' ====================
         ' add the new table to the database
-        Dim xTName2 As String = StringTable2.GetString(858425307) : ExeDTNew(xDTo, xTName2)
+        Dim xTName2 As String = StringTable2.GetString(858425307) : AppState.WriteTable(xDTo, xTName2)
         ' ====================
 
         ' =================================
-        ProbePath = StringTable2.GetString(858377710) & Trim(Str(RunningCount)) & StringTable2.GetString(858377639) : ExeSQL(ProbePath)
+        ProbePath = StringTable2.GetString(858377710) & Trim(Str(AppState.ClusterCount)) & StringTable2.GetString(858377639) : AppState.ExecuteSql(ProbePath)
         ProbePath = StringTable2.GetString(858377285)
-        Dim xDTst As DataTable = FreqTable(ProbePath)
+        Dim xDTst As DataTable = AppState.LoadTable(ProbePath)
         Dim xDocs As Integer = xDTst.Rows(0)(0)
         Dim xDocsText As Object = xDTst.Rows(0)(1)
 
-        ProbePath = StringTable2.GetString(858377461) : ProbeLength = 0 : FreqTableCount(ProbePath, ProbeLength)
+        ProbePath = StringTable2.GetString(858377461) : ProbeLength = 0 : AppState.ReadRowCount(ProbePath, ProbeLength)
         ' This count replaces the value read from xDTst, which is then discarded.
         xDocs = ProbeLength
         ' ==================================
         FormHost.Forms.WaitForm.Close()
-        ClearOutputTable()
+        LoadGrid()
 
         ' The wait cursor is dropped before any message box appears.
         Cursor.Current = Cursors.Default
-        ProbePath = StringTable2.GetString(858377380) : ProbeLength = 0 : FreqTableN(ProbePath, ProbeLength)
+        ProbePath = StringTable2.GetString(858377380) : ProbeLength = 0 : AppState.CountRows(ProbePath, ProbeLength)
         If xDocs = xDocsText Then
-            MsgBox(Messages(1372)) : ConditionFlags(13) = 0
+            MsgBox(Messages(1372)) : AppState.StatusValues(13) = 0
         Else
             '
-            ProbePath = StringTable2.GetString(858378013) : ProbeLength = 0 : FreqTableN(ProbePath, ProbeLength)
-            ' A count mismatch stops the run, and ConditionFlags(13) is reset to 0 as on every
+            ProbePath = StringTable2.GetString(858378013) : ProbeLength = 0 : AppState.CountRows(ProbePath, ProbeLength)
+            ' A count mismatch stops the run, and AppState.StatusValues(13) is reset to 0 as on every
             ' early exit.
-            If ProbeLength <> RunningCount Then MsgBox(StringTable2.GetString(858378184) & CDbl(Str(RunningCount)) & StringTable2.GetString(858378152)) : ConditionFlags(13) = 0 : Exit Sub
+            If ProbeLength <> AppState.ClusterCount Then MsgBox(StringTable2.GetString(858378184) & CDbl(Str(AppState.ClusterCount)) & StringTable2.GetString(858378152)) : AppState.StatusValues(13) = 0 : Exit Sub
 
             Dim xMode As String = Messages(1587)
             Dim msg As Short = MsgBox(Str(xDocs - xDocsText) & StringTable2.GetString(858378138) & Str(xDocs) & StringTable2.GetString(858410043) & Replace(Format((xDocs - xDocsText) / xDocs, StringTable2.GetString(858377827)), StringTable2.GetString(858393101), StringTable2.GetString(858393109)) & StringTable2.GetString(858377839) & LCase(Messages(1360)) & StringTable2.GetString(858397869) & Messages(1373) & StringTable2.GetString(858402043) & xMode & StringTable2.GetString(858431201) & Str(xDocsText) & StringTable2.GetString(858402043) & Messages(920) & StringTable2.GetString(858402043) & Messages(1371), MsgBoxStyle.YesNo + MsgBoxStyle.Question)
             '
-            If msg = MsgBoxResult.No Then ConditionFlags(13) = 0 : Exit Sub
+            If msg = MsgBoxResult.No Then AppState.StatusValues(13) = 0 : Exit Sub
 
             ' =================================
-            xCnd = StringTable2.GetString(858377844) : ExeCnd(xCnd)
+            xCnd = StringTable2.GetString(858377844) : AppState.DropTable(xCnd)
             ' The value 3 is set only after the user confirms.
-            ConditionFlags(13) = 3
-            AutoResizeCnd()
+            AppState.StatusValues(13) = 3
+            ShowResults()
             '
             GetFirstButton.Enabled = False
             MainGraph.Visible = False
             GetChartControl.Visible = False
             GraphControl.Visible = False
             GraphMenu.Visible = False
-            ' bCnd stays False while the list and the radio buttons are reset, and becomes True
+            ' AppState.ComboReady stays False while the list and the radio buttons are reset, and becomes True
             ' only after the first radio button is checked.
-            bCnd = False
-            CndNewMode1.Items.Clear()
-            CndNewMode1.Items.Add(Messages(266))
-            CndNewMode1.Items.Add(Messages(1223))
-            CndNewMode1.Items.Add(Messages(672))
-            CndNewMode1.Items.Add(Messages(1248))
+            AppState.ComboReady = False
+            CB_UPDATER_Situation.Items.Clear()
+            CB_UPDATER_Situation.Items.Add(Messages(266))
+            CB_UPDATER_Situation.Items.Add(Messages(1223))
+            CB_UPDATER_Situation.Items.Add(Messages(672))
+            CB_UPDATER_Situation.Items.Add(Messages(1248))
 
-            xCnd = StringTable2.GetString(858377806) : ExeCnd(xCnd)
+            xCnd = StringTable2.GetString(858377806) : AppState.DropTable(xCnd)
             If _isLocked = False Then
-                ProbePath = StringTable2.GetString(858506473) : ProbeLength = 0 : FreqTableCount(ProbePath, ProbeLength)
+                ProbePath = StringTable2.GetString(858506473) : ProbeLength = 0 : AppState.ReadRowCount(ProbePath, ProbeLength)
                 Dim xRunningN As Integer = ProbeLength
                 ' The extra option is offered only for counts up to 3000 and when the first
                 ' selected variable differs from the given text.
-                If xRunningN <= 3000 And SelVarL(1) <> StringTable2.GetString(858377767) Then CndNewMode1.Items.Add(Messages(308))
+                If xRunningN <= 3000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then CB_UPDATER_Situation.Items.Add(Messages(308))
             Else
-                ProbePath = StringTable2.GetString(858377782) : ProbeCount = 0 : FreqTableN(ProbePath, ProbeCount)
+                ProbePath = StringTable2.GetString(858377782) : ProbeCount = 0 : AppState.CountRows(ProbePath, ProbeCount)
                 '
-                If ProbeCount <= 3000 Then CndNewMode1.Items.Add(Messages(1360))
+                If ProbeCount <= 3000 Then CB_UPDATER_Situation.Items.Add(Messages(1360))
             End If
 
-            CndNewMode1.Text = Messages(266)
+            CB_UPDATER_Situation.Text = Messages(266)
             '
             GetSecondRadioButton.ForeColor = Color.White : GetFirstRadioButton.ForeColor = Color.Yellow
             '
-            GetFirstRadioButton.Checked = True : bCnd = True
+            GetFirstRadioButton.Checked = True : AppState.ComboReady = True
             LoadAndReport()
         End If
 

@@ -45,7 +45,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
 
 
-        If AppState._isLocked = False Then AppState.StatusFlags(13) = StringTable2.GetText(858380293)
+        If AppState._isLocked = False Then AppState.ekz(13) = StringTable2.GetText(858380293)
         Dim addCASES As Short
         Dim sX As Short
         Call AppState.ResolveSelectedMode(sX)
@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class ChartForm
         ' above exists, and by the font choice.
         If AppState.UseAlternateSource Then
             If addCASES <> 1 Then
-                If FontComboBox.Text = AppState.Messages(1223) Then
+                If CB_UPDATER_Situation.Text = AppState.Messages(1223) Then
                     AppState.ProbePath = StringTable2.GetText(858694672)
                 Else
                     AppState.ProbePath = StringTable2.GetText(858694840)
@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class ChartForm
             End If
         Else
             If addCASES <> 1 Then
-                If FontComboBox.Text = AppState.Messages(1223) Then
+                If CB_UPDATER_Situation.Text = AppState.Messages(1223) Then
                     AppState.ProbePath = StringTable2.GetText(858695605)
                 Else
                     AppState.ProbePath = StringTable2.GetText(858695210)
@@ -350,12 +350,12 @@ Partial Friend NotInheritable Class ChartForm
                 LegendGroup.Visible = False
                 ExitButton.Visible = True
                 ExitButton.Enabled = True
-                Call RefreshChartView()
-                AppState.StatusFlags(9) = String.Empty
+                Call ShowResults()
+                AppState.ekz(9) = String.Empty
             Else
-                If AppState.StatusFlags(9) = StringTable2.GetText(858700834) Then
-                    Call RefreshChartView()
-                    AppState.StatusFlags(9) = String.Empty
+                If AppState.ekz(9) = StringTable2.GetText(858700834) Then
+                    Call ShowResults()
+                    AppState.ekz(9) = String.Empty
                 End If
             End If
         Else
@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class ChartForm
 
 
             Dim addCASES As Short
-            Dim formTitles As New OptionsDialog
+            Dim formTitles As New OptionsDialog2
             formTitles.ShowDialog()
 
 
@@ -390,9 +390,9 @@ Partial Friend NotInheritable Class ChartForm
 
 
             Cursor.Current = Cursors.Default
-            If AppState.StatusFlags(9) = StringTable2.GetText(858700834) Then
-                Call RefreshChartView()
-                AppState.StatusFlags(9) = String.Empty
+            If AppState.ekz(9) = StringTable2.GetText(858700834) Then
+                Call ShowResults()
+                AppState.ekz(9) = String.Empty
             End If
 
         End If

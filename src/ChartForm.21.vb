@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class ChartForm
         Dim labelRow As DataRow
         Dim sourceRows As DataTable
         Dim targetRows As DataTable
-        Dim dialog As OptionsDialog
+        Dim dialog As OptionsDialog2
 
         ' DefaultButton2 makes No the default, so pressing Enter discards earlier results and runs
         ' the full rebuild below.
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class ChartForm
             AppState.DropTable(StringTable2.GetString(858380373))
             AppState.ProbePath = StringTable2.GetString(858701015)
             AppState.ExecuteSql(AppState.ProbePath)
-            dialog = New OptionsDialog()
+            dialog = New OptionsDialog2()
             dialog.ShowDialog()
             dialogFlag = 0
             If AppState.TableExists(StringTable2.GetString(858380373)) Then
@@ -316,10 +316,10 @@ Partial Friend NotInheritable Class ChartForm
             ExitButton.Visible = True
             ExitButton.Enabled = True
             ShowResults()
-            AppState.Flags(9) = ""
-        ElseIf AppState.Flags(9) = StringTable2.GetString(858700834) Then
+            AppState.ekz(9) = ""
+        ElseIf AppState.ekz(9) = StringTable2.GetString(858700834) Then
             ShowResults()
-            AppState.Flags(9) = ""
+            AppState.ekz(9) = ""
         End If
     End Sub
 
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class ChartForm
 
     Private Sub PopulateLists()
         Dim selectedText As Object = Nothing
-        AppState.Flags(11) = ""
+        AppState.ekz(11) = ""
         Dim rowCount As Integer
         Dim checkValue As Integer
         Dim typeTable As DataTable
@@ -364,12 +364,12 @@ Partial Friend NotInheritable Class ChartForm
         AppState.Limits(13) = 3
         AppState.ChartMode = 3
 
-        AnalysisCombo.Text = AppState.Messages(266)
+        CB_UPDATER_Situation.Text = AppState.Messages(266)
         LegendCombo.Items.Clear()
         LegendCombo.Items.Add(StringTable2.GetString(858402430))
         LegendCombo.Text = StringTable2.GetString(858402430)
-        AnalysisCombo.Items.Clear()
-        AnalysisCombo.Items.Add(AppState.Messages(266))
+        CB_UPDATER_Situation.Items.Clear()
+        CB_UPDATER_Situation.Items.Add(AppState.Messages(266))
 
         AppState.ProbePath = StringTable2.GetString(858659946)
         AppState.ProbeValue = 0
@@ -384,11 +384,11 @@ Partial Friend NotInheritable Class ChartForm
             AppState.GetMaxValue(AppState.ProbePath, AppState.ProbeLength)
             _rowIndex = CInt(AppState.ProbeLength)
             If _rowIndex < 251 Then
-                AnalysisCombo.Items.Add(AppState.Messages(1223))
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(1223))
             End If
         End If
-        AnalysisCombo.Items.Add(AppState.Messages(672))
-        AnalysisCombo.Items.Add(AppState.Messages(1248))
+        CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
+        CB_UPDATER_Situation.Items.Add(AppState.Messages(1248))
 
         ChartTypeCombo.Visible = True
         ' The loop bound is evaluated once at the start, so removing item 0 Count times empties
@@ -429,10 +429,10 @@ Partial Friend NotInheritable Class ChartForm
         ' And evaluates both sides. The limits include their bounds: up to 3000 adds the extra
         ' mode, and up to 100000 enables ExitButton. Both require that Flags(1) does not match
         ' 858377767.
-        If rowCount <= 3000 And AppState.Flags(1) <> StringTable2.GetString(858377767) Then
-            AnalysisCombo.Items.Add(AppState.Messages(308))
+        If rowCount <= 3000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then
+            CB_UPDATER_Situation.Items.Add(AppState.Messages(308))
         End If
-        If rowCount <= 100000 And AppState.Flags(1) <> StringTable2.GetString(858377767) Then
+        If rowCount <= 100000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then
             ExitButton.Enabled = True
         Else
             ExitButton.Enabled = False

@@ -5,7 +5,7 @@ Partial Class ChartForm
     ''' Exports analysis tables to Excel with one save dialog per table. Cancelling a dialog skips
     ''' only that table, and each save reports its own success or failure.
     ''' </summary>
-    Private Sub ExportButtonClick(ByVal e As System.Object, ByVal as1 As System.EventArgs)
+    Private Sub ExportButtonClick(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles ExportButton.Click
 
         Dim ready As Integer
         Dim addt, ti, id, i, k, j As Integer
@@ -53,7 +53,7 @@ Partial Class ChartForm
             Cursor.Current = Cursors.WaitCursor
             ' The first export is offered only when Settings(13) is zero. The later exports do not
             ' depend on that setting.
-            If AppState.Settings(13) = 0 Then
+            If AppState.elr(13) = 0 Then
 
                 nome = StringTable2.GetString(858699106)
                 nome = nome & StringTable2.GetString(858451720)
@@ -107,12 +107,11 @@ Partial Class ChartForm
 
             End If
 
-            ' MsgBox returns 6 for Yes. Only a Yes calls AddRowZero and sets addt, and addt then
-            ' switches every later path and column layout to the variant with the extra column.
+            ' MsgBox returns 6 for Yes. Only a Yes sets addt, and addt then switches every later
+            ' path and column layout to the variant with the extra column.
             x = MsgBox(AppState.Messages(1185), vbYesNo + vbQuestion)
             addt = 0
             If x = 6 Then
-                AddRowZero() ' SE POSSIBILE...
                 addt = 1 ' AGGIUNTI
             End If
 
@@ -325,7 +324,7 @@ Partial Class ChartForm
 
                         ' With more than one term, the first two columns are filled from a
                         ' different table than in the single-term case.
-                        If AppState.TermList.Count > 1 Then
+                        If AppState.eqt.Count > 1 Then
                             AppState.ProbePath = StringTable2.GetString(858705057)
                         Else
                             AppState.ProbePath = StringTable2.GetString(858704412)
@@ -344,7 +343,7 @@ Partial Class ChartForm
                         temp6.Columns.Remove(StringTable2.GetString(858468743))
                         temp6.Columns.RemoveAt(4)
                     Else
-                        If AppState.TermList.Count > 1 Then
+                        If AppState.eqt.Count > 1 Then
                             AppState.ProbePath = StringTable2.GetString(858705057)
                         Else
                             AppState.ProbePath = StringTable2.GetString(858704412)
@@ -416,7 +415,7 @@ Partial Class ChartForm
                 RunAnalysis2()
             End If
 
-            If AppState.Settings(13) = 0 Then
+            If AppState.elr(13) = 0 Then
 
                 nome = StringTable2.GetString(858699106)
                 nome = nome & StringTable2.GetString(858451720)
@@ -515,10 +514,10 @@ Partial Class ChartForm
 
                         vtemp = finale1.NewRow()
 
-                        If AppState.TermList.Count > 1 Then
+                        If AppState.eqt.Count > 1 Then
                             ' Column 0 holds a 1-based position in TermList, hence the minus one;
                             ' a stored value of 1 reads TermList(0).
-                            vtemp(StringTable2.GetString(858417779)) = AppState.TermList(temp9.Rows(_rowIndex - 1)(0) - 1).ToString()
+                            vtemp(StringTable2.GetString(858417779)) = AppState.eqt(temp9.Rows(_rowIndex - 1)(0) - 1).ToString()
                         Else
                             vtemp(StringTable2.GetString(858417779)) = temp9.Rows(_rowIndex - 1)(0)
                         End If
@@ -640,10 +639,10 @@ Partial Class ChartForm
                         row3(StringTable2.GetString(858513094)) = StringTable2.GetString(858287121) & temp202.Rows(_rowIndex - 1)(0)
                         row3(StringTable2.GetString(858491060)) = temp202.Rows(_rowIndex - 1)(1)
 
-                        If AppState.TermList.Count > 1 Then
+                        If AppState.eqt.Count > 1 Then
                             ' Column 2 holds a 1-based position in TermList, so a stored value of
                             ' 3 reads TermList(2).
-                            row3(StringTable2.GetString(858705523)) = AppState.TermList(temp202.Rows(_rowIndex - 1)(2) - 1).ToString()
+                            row3(StringTable2.GetString(858705523)) = AppState.eqt(temp202.Rows(_rowIndex - 1)(2) - 1).ToString()
                         Else
                             row3(StringTable2.GetString(858705523)) = temp202.Rows(_rowIndex - 1)(2)
                         End If
@@ -672,5 +671,13 @@ Partial Class ChartForm
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Returns 1 once the result table that RunAnalysis2 writes exists; otherwise the value passed in.
+    ''' </summary>
+    Private Function IsAnalysisDone(ByVal ready As Integer) As Integer
+        If AppState.TableExists(StringTable2.GetText(858425307)) Then ready = 1
+        Return ready
+    End Function
 
 End Class

@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' runs or queues the analysis commands for that mode. ProbePath is a shared string reassigned
     ''' before each ExecuteCommand, GetTable or CountTableRows call.
     ''' </summary>
-    Private Sub RunWorkflow(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RunWorkflow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunButton.Click
         ' StepIndex restarts at 0 on every run.
         AppState.StepIndex = 0
         Dim answer As Short
@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class ChartForm
             ' forced to 0, and the analysis is reset instead of run.
             If AppState.ClusterCount <= 1 Then
                 AppState.ClusterCount = 0
-                ResetAnalysis()
+                ResetSelection()
                 Exit Sub
             End If
             If AppState.AskUser = True Then
@@ -59,26 +59,26 @@ Partial Friend NotInheritable Class ChartForm
                     FormHost.Current.ChoiceDialog().Close()
                     FormHost.Current.ChoiceDialog().Text = AppState.Messages(1053)
                     FormHost.Current.ChoiceDialog().HeaderLabel().Text = AppState.Messages(119) & StringTable2.GetString(858410043) & title & StringTable2.GetString(858397353)
-                    FormHost.Current.ChoiceDialog().DetailLabel().Text = AppState.Messages(117)
+                    FormHost.Current.ChoiceDialog().MessageLabel().Text = AppState.Messages(117)
                     FormHost.Current.ChoiceDialog().FirstOption().Text = AppState.Messages(112)
                     FormHost.Current.ChoiceDialog().SecondOption().Text = AppState.Messages(907)
                     FormHost.Current.ChoiceDialog().ThirdOption().Text = AppState.Messages(878)
-                    FormHost.Current.ChoiceDialog().ConfirmButton().Text = UCase(AppState.Messages(439))
+                    FormHost.Current.ChoiceDialog().OkButton().Text = UCase(AppState.Messages(439))
                     FormHost.Current.ChoiceDialog().FirstOption().Visible = True
                     FormHost.Current.ChoiceDialog().HeaderLabel().Visible = True
-                    FormHost.Current.ChoiceDialog().DetailLabel().Visible = True
+                    FormHost.Current.ChoiceDialog().MessageLabel().Visible = True
                     FormHost.Current.ChoiceDialog().SecondOption().Visible = True
                     FormHost.Current.ChoiceDialog().ThirdOption().Visible = True
-                    FormHost.Current.ChoiceDialog().ConfirmButton().Visible = True
-                    FormHost.Current.ChoiceDialog().ProgressLabel().Visible = False
-                    FormHost.Current.ChoiceDialog().SizeLabel().Visible = False
+                    FormHost.Current.ChoiceDialog().OkButton().Visible = True
+                    FormHost.Current.ChoiceDialog().InfoLabel().Visible = False
+                    FormHost.Current.ChoiceDialog().ProgressIndicator().Visible = False
                     FormHost.Current.ChoiceDialog().ShowDialog()
                     FormHost.Current.ChoiceDialog().Close()
                     ' ReadMode is read only after the modal ShowDialog returns, so the value it
                     ' holds then picks the branch below. And evaluates both sides here.
                     Dim isValidated As Boolean = (AppState.ReadMode = 3 And AppState.ProductCode = 1414)
                     If isValidated = True Then
-                        ResetAnalysis() : Exit Sub
+                        ResetSelection() : Exit Sub
                     End If
                     ' Mode 3 compares analyses and leaves. The question defaults to No
                     ' (DefaultButton2), and No (7) leaves without queueing anything.
@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class ChartForm
                         If answer = 7 Then Exit Sub
                         AppState.AppendCommand(StringTable2.GetString(858663961))
                         AppState.ReadMode = 3
-                        CompareAnalyses()
+                        BuildSessionTables()
                         Exit Sub
                     End If
                     ' The same dialog is reused as a non-modal progress notice, with the option
@@ -97,15 +97,15 @@ Partial Friend NotInheritable Class ChartForm
                     Cursor.Current = Cursors.WaitCursor
                     FormHost.Current.ChoiceDialog().Text = AppState.Messages(1053)
                     FormHost.Current.ChoiceDialog().HeaderLabel().Text = AppState.Messages(422)
-                    FormHost.Current.ChoiceDialog().DetailLabel().Text = UCase(AppState.Messages(219))
+                    FormHost.Current.ChoiceDialog().MessageLabel().Text = UCase(AppState.Messages(219))
                     FormHost.Current.ChoiceDialog().HeaderLabel().Visible = True
-                    FormHost.Current.ChoiceDialog().DetailLabel().Visible = True
+                    FormHost.Current.ChoiceDialog().MessageLabel().Visible = True
                     FormHost.Current.ChoiceDialog().FirstOption().Visible = False
                     FormHost.Current.ChoiceDialog().SecondOption().Visible = False
                     FormHost.Current.ChoiceDialog().ThirdOption().Visible = False
-                    FormHost.Current.ChoiceDialog().ConfirmButton().Visible = False
-                    FormHost.Current.ChoiceDialog().ProgressLabel().Visible = False
-                    FormHost.Current.ChoiceDialog().SizeLabel().Visible = True
+                    FormHost.Current.ChoiceDialog().OkButton().Visible = False
+                    FormHost.Current.ChoiceDialog().InfoLabel().Visible = False
+                    FormHost.Current.ChoiceDialog().ProgressIndicator().Visible = True
                     FormHost.Current.ChoiceDialog().Show()
                     FormHost.Current.ChoiceDialog().Refresh()
                 Else
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class ChartForm
                     AppState.ExecuteCommand(AppState.ProbePath)
                     ' When Options(13) is 3, only the two fallback commands can run. Any other
                     ' value first runs the cluster-count command and queues more.
-                    Dim isPreset As Boolean = (AppState.Options(13) = 3L)
+                    Dim isPreset As Boolean = (AppState.elr(13) = 3L)
                     If isPreset = True Then
                         Dim analysisFound As Short
                         analysisFound = 0
@@ -351,19 +351,19 @@ Partial Friend NotInheritable Class ChartForm
                 If isFirstTime = True Then
                     FormHost.Current.ChoiceDialog().Text = AppState.Messages(1059)
                     FormHost.Current.ChoiceDialog().HeaderLabel().Text = AppState.Messages(119)
-                    FormHost.Current.ChoiceDialog().DetailLabel().Text = AppState.Messages(117)
+                    FormHost.Current.ChoiceDialog().MessageLabel().Text = AppState.Messages(117)
                     FormHost.Current.ChoiceDialog().FirstOption().Text = AppState.Messages(112)
                     FormHost.Current.ChoiceDialog().SecondOption().Text = AppState.Messages(907)
                     FormHost.Current.ChoiceDialog().ThirdOption().Text = AppState.Messages(878)
-                    FormHost.Current.ChoiceDialog().ConfirmButton().Text = UCase(AppState.Messages(439))
+                    FormHost.Current.ChoiceDialog().OkButton().Text = UCase(AppState.Messages(439))
                     FormHost.Current.ChoiceDialog().FirstOption().Visible = True
                     FormHost.Current.ChoiceDialog().HeaderLabel().Visible = True
-                    FormHost.Current.ChoiceDialog().DetailLabel().Visible = True
+                    FormHost.Current.ChoiceDialog().MessageLabel().Visible = True
                     FormHost.Current.ChoiceDialog().SecondOption().Visible = True
                     FormHost.Current.ChoiceDialog().ThirdOption().Visible = True
-                    FormHost.Current.ChoiceDialog().ConfirmButton().Visible = True
-                    FormHost.Current.ChoiceDialog().ProgressLabel().Visible = False
-                    FormHost.Current.ChoiceDialog().SizeLabel().Visible = False
+                    FormHost.Current.ChoiceDialog().OkButton().Visible = True
+                    FormHost.Current.ChoiceDialog().InfoLabel().Visible = False
+                    FormHost.Current.ChoiceDialog().ProgressIndicator().Visible = False
                     FormHost.Current.ChoiceDialog().ShowDialog()
                     FormHost.Current.ChoiceDialog().Close()
                     ' In this combination the full command list is queued and the method returns
@@ -405,27 +405,27 @@ Partial Friend NotInheritable Class ChartForm
                         End If
                         Exit Sub
                     End If
-                    ' There is no Exit Sub in this branch. After CompareAnalyses returns,
+                    ' There is no Exit Sub in this branch. After BuildSessionTables returns,
                     ' execution continues into the progress dialog and the Select on ReadMode.
                     Dim isCompare As Boolean = (AppState.ReadMode = 3)
                     If isCompare = True Then
                         answer = MsgBox(AppState.Messages(293) & StringTable2.GetString(858396798) & AppState.Messages(626) & Str(AppState.ClusterCount) & AppState.Messages(127), MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2)
                         If answer = 7 Then Exit Sub
                         AppState.ReadMode = 3
-                        CompareAnalyses()
+                        BuildSessionTables()
                     End If
                     Cursor.Current = Cursors.WaitCursor
                     FormHost.Current.ChoiceDialog().Text = AppState.Messages(1059)
                     FormHost.Current.ChoiceDialog().HeaderLabel().Text = AppState.Messages(422)
-                    FormHost.Current.ChoiceDialog().DetailLabel().Text = UCase(AppState.Messages(219))
+                    FormHost.Current.ChoiceDialog().MessageLabel().Text = UCase(AppState.Messages(219))
                     FormHost.Current.ChoiceDialog().HeaderLabel().Visible = True
-                    FormHost.Current.ChoiceDialog().DetailLabel().Visible = True
+                    FormHost.Current.ChoiceDialog().MessageLabel().Visible = True
                     FormHost.Current.ChoiceDialog().FirstOption().Visible = False
                     FormHost.Current.ChoiceDialog().SecondOption().Visible = False
                     FormHost.Current.ChoiceDialog().ThirdOption().Visible = False
-                    FormHost.Current.ChoiceDialog().ConfirmButton().Visible = False
-                    FormHost.Current.ChoiceDialog().ProgressLabel().Visible = False
-                    FormHost.Current.ChoiceDialog().SizeLabel().Visible = True
+                    FormHost.Current.ChoiceDialog().OkButton().Visible = False
+                    FormHost.Current.ChoiceDialog().InfoLabel().Visible = False
+                    FormHost.Current.ChoiceDialog().ProgressIndicator().Visible = True
                     FormHost.Current.ChoiceDialog().Show()
                     FormHost.Current.ChoiceDialog().Refresh()
                 Else

@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' the category counts and its transition to the next document's code to DataGrid, then redraws
     ''' whichever chart is visible.
     ''' </summary>
-    Private Sub RefreshGraph(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshGraph(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         Dim i As Short
         Dim j As Integer
         Dim counter, docIndex As Single

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class ChartForm
 
     'array che contiene alcuni dei file creati da CTables
 
-    Private Sub TablesToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TablesToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_UPDATER_Situation.SelectionChangeCommitted
         Dim lineCount As Integer
         Dim tablesCaption As String
         Dim found As Short
@@ -26,10 +26,10 @@ Partial Friend NotInheritable Class ChartForm
         'disabilitare tutti i bottoni utili a recupare contesto modificabile
         If Not AppState._isLocked Then
             Me.RefreshTimer.Enabled = False
-            AppState.Options(7) = String.Empty
+            AppState.ekz(7) = String.Empty
             If AppState.ModeValues(13) = 3 Then
                 Me.SaveButton.Enabled = False
-                Me.CopyButton.Enabled = False
+                Me.Btn_Files_Select.Enabled = False
                 Me.ColorButton.Enabled = False
             End If
         End If
@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class ChartForm
 
         If Not AppState._isLocked Then
             Me.ResetColorButton.Enabled = False
-            Me.ClearButton.Enabled = False
+            Me.ColorButton.Enabled = False
             Me.FontButton.Enabled = False
             Me.ResetColorButton.Enabled = False
             Me.DefaultsButton.Enabled = False
@@ -62,7 +62,7 @@ Partial Friend NotInheritable Class ChartForm
         Me.GetRichTextBox.Visible = False
         Me.GetGridView.Visible = False
 
-        selectedType = Me.TableTypeCombo.Text
+        selectedType = Me.CB_UPDATER_Situation.Text
         Select Case selectedType
 
             Case AppState.Messages(266)
@@ -85,7 +85,7 @@ Partial Friend NotInheritable Class ChartForm
                     AppState.PrepareFile(AppState.ProbePath)
                 End If
 
-                ShowCoWordTables()
+                BuildGraph()
 
             Case AppState.Messages(1223)
 
@@ -107,11 +107,11 @@ Partial Friend NotInheritable Class ChartForm
                     AppState.PrepareFile(AppState.ProbePath)
                 End If
 
-                ShowCoWordTables()
+                BuildGraph()
 
             Case AppState.Messages(1248)
                 AppState.TablesActive = False
-                List_responses_words_themes()
+                BuildChart()
 
             Case AppState.Messages(672)
                 AppState.TablesActive = False
@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
 
 
-    Private Sub RestartToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RestartToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeventhMenuItem.Click
 
         'toolbar di CTables
 
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class ChartForm
 
         If Not AppState._isLocked Then
             Me.ResetColorButton.Enabled = False
-            Me.ClearButton.Enabled = False
+            Me.ColorButton.Enabled = False
             Me.FontButton.Enabled = False
             Me.ApplyButton.Enabled = False
             Me.ResetColorButton.Enabled = False
@@ -190,19 +190,19 @@ Partial Friend NotInheritable Class ChartForm
             Dim resetPath As String
             resetPath = StringTable2.GetText(858405609)
             AppState.ResetFile(resetPath)
-            TablesToolClick(Me.TableTypeCombo, New System.EventArgs()) 'apre CTables
+            TablesToolClick(Me.CB_UPDATER_Situation, New System.EventArgs()) 'apre CTables
         End If
         If Me.GraphControl.Visible Then
             Dim resetPath As String
             resetPath = StringTable2.GetText(858405609)
             AppState.ResetFile(resetPath)
-            OpenGroupings(Me.LineStyleCombo, New System.EventArgs()) ' apre Groupings
+            LineStyleComboChanged(Me.LineStyleCombo, New System.EventArgs()) ' apre Groupings
         End If
 
 
     End Sub
 
-    Private Sub RefreshToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RefreshToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EighthMenuItem.Click
 
         'toolbar di CTables
 
@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class ChartForm
         If Not AppState._isLocked Then
 
             Me.ResetColorButton.Enabled = False
-            Me.ClearButton.Enabled = False
+            Me.ColorButton.Enabled = False
             Me.FontButton.Enabled = False
             Me.ResetColorButton.Enabled = False
             Me.DefaultsButton.Enabled = False
@@ -228,20 +228,20 @@ Partial Friend NotInheritable Class ChartForm
             Dim resetPath As String
             resetPath = StringTable2.GetText(858405609)
             AppState.ResetFile(resetPath)
-            TablesToolClick(Me.TableTypeCombo, New System.EventArgs()) 'apre CTables
+            TablesToolClick(Me.CB_UPDATER_Situation, New System.EventArgs()) 'apre CTables
         End If
         If Me.GraphControl.Visible Then
             Dim resetPath As String
             resetPath = StringTable2.GetText(858405609)
             AppState.ResetFile(resetPath)
-            OpenGroupings(Me.LineStyleCombo, New System.EventArgs()) ' apre Groupings
+            LineStyleComboChanged(Me.LineStyleCombo, New System.EventArgs()) ' apre Groupings
         End If
 
 
     End Sub
 
 
-    Private Sub DrawMatrixToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DrawMatrixToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstButton.Click
 
         If Not AppState.ProjectOpen Then
             Exit Sub
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub DrawMatrix(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DrawMatrix(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuinaryComboBox.SelectionChangeCommitted
         Dim found As Short
         Dim filePath As String
 
@@ -272,34 +272,34 @@ Partial Friend NotInheritable Class ChartForm
         ' If the file is missing the tables are built first. Drawing then goes on even if that
         ' build exits early, for example over the 3000-line limit.
         If found <> 1 Then
-            TablesToolClick(Me.TableTypeCombo, New System.EventArgs())
+            TablesToolClick(Me.CB_UPDATER_Situation, New System.EventArgs())
         End If
 
 
-        AppState.DrawParams(17) = AppState.SelectedCount
+        AppState.elr(17) = AppState.SelectedCount
         If Me.ThemeCombo.Text = StringTable2.GetText(858405392) Then
-            AppState.DrawParams(15) = 2
+            AppState.elr(15) = 2
         Else
-            AppState.DrawParams(15) = 1
+            AppState.elr(15) = 1
         End If
 
         AppState.IsDrawing = True
         ' Val reads the leading number of the text, so "12abc" gives 12 and non-numeric text gives
         ' 0.
-        AppState.DrawParams(16) = Val(Me.GetQuinaryComboBox.Text)
-        AppState.Options(12) = StringTable2.GetText(858405404)
+        AppState.elr(16) = Val(Me.GetQuinaryComboBox.Text)
+        AppState.ekz(12) = StringTable2.GetText(858405404)
 
-        ' ShowDialog blocks until the matrix window closes. So Options(12) and IsDrawing are set
-        ' only for that window's lifetime, and DrawMode is set after it.
+        ' ShowDialog blocks until the matrix window closes. So ekz(12) and IsDrawing are set
+        ' only for that window's lifetime, and ModuleNumber is set after it.
         FormHost.Forms().MatrixForm().ShowDialog()
-        AppState.DrawMode = 3
+        AppState.ModuleNumber = 3
 
-        AppState.Options(12) = String.Empty
+        AppState.ekz(12) = String.Empty
         AppState.IsDrawing = False
 
     End Sub
 
-    Private Sub ExportThemesClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportThemesClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColorButton.Click
 
         Dim resetPath As String
         Dim indexText As String
@@ -609,13 +609,20 @@ Partial Friend NotInheritable Class ChartForm
         Return GetType(Strings).InvokeMember(StringTable2.GetText(858401983), BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.Static, Nothing, Nothing, New Object() {value})
     End Function
 
-    Private Sub ExitFromToolbar()
+    Private Sub ExitFromToolbar() Handles ZoomButton.Click
 
         'da toolbar, esce saltando TUTTO
-        ClearResults() 'ripulire
+        AppState.ClearResults() 'ripulire
         AppState.ReadMode = 2222
         Me.Close()
 
+    End Sub
+
+    ''' <summary>
+    ''' A new grouping choice redraws the current view, as the toolbar restart and refresh do.
+    ''' </summary>
+    Private Sub LineStyleComboChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LineStyleCombo.SelectionChangeCommitted
+        TablesToolClick(CB_UPDATER_Situation, e)
     End Sub
 
 End Class

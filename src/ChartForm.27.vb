@@ -1,7 +1,7 @@
 Partial Friend NotInheritable Class ChartForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub HandleRefreshRequest(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleRefreshRequest(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogRadio.CheckedChanged
 
         If AppState.eky = False Then Exit Sub
 
@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class ChartForm
 
 
     End Sub
-    Private Sub HandleReloadRequest(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleReloadRequest(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinearRadio.CheckedChanged
 
         If AppState.eky = False Then Exit Sub
 
@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' <summary>
     ''' DISPLAY THE SELECTED ITEMS-LIST
     ''' </summary>
-    Private Sub LoadTabData(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LoadTabData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FontCombo.SelectionChangeCommitted
 
         ' The flag is cleared before the eky check, so it is reset even when the load exits early.
         ' Cell clicks and tooltips are skipped while it is True.
@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class ChartForm
         System.Diagnostics.Process.Start(oSFD1.FileName)   ' open the file
 
     End Sub
-    Private Sub GridCellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub GridCellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles GridView.CellClick
 
         ' With this header in column 0, a row click writes a comparison report from the first
         ' three cells of the row instead of drilling into a cell.
@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
 
     End Sub
-    Private Sub ShowCellTooltip(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub ShowCellTooltip(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles GridView.CellMouseClick
 
         If AppState.epm = True Then Exit Sub
         If AppState._isLocked = True Then Exit Sub
@@ -403,7 +403,7 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
 
 
-    Private Sub ComputeStatistics(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComputeStatistics(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopButton.Click
 
         Dim tableName As String
         ' The table name passed to ern depends on _isLocked.
@@ -419,7 +419,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' <summary>
     ''' MENU - EXPORT AS TXT
     ''' </summary>
-    Private Sub SaveDisplayedContent(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveDisplayedContent(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateButton.Click
 
         ' What is saved depends on which view is visible. With text showing, it is saved as a
         ' file. With neither text nor grid showing, nothing happens. With the grid showing, the
@@ -455,7 +455,7 @@ Partial Friend NotInheritable Class ChartForm
             GetFirstContextMenu.Show(Me, Me.PointToClient(MousePosition))
         End If
     End Sub
-    Private Sub ContextMenuItemClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub ContextMenuItemClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles FirstContextMenu.ItemClicked
 
         ' The clicked item is matched by its caption, so menu captions must equal the Messages
         ' entries exactly.

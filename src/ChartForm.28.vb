@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class ChartForm
 
 #Region " Print table "
 
-    Private Sub ExportReport(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
         Dim where_to As String
         Dim manage_file As SaveFileDialog
         Dim fileToOpen, reportPath As String
@@ -28,47 +28,47 @@ Partial Friend NotInheritable Class ChartForm
 
             ' MatchCount is halved and floored, so this dialog appears only from 40 matches up.
             ' Smaller tables skip it and take the read-only path below.
-            My.Forms.TableChoiceDialog.Text = AppState.Messages(1053)
+            My.Forms.MainForm2.Text = AppState.Messages(1053)
             Select Case AppState.UnitIndex
                 Case 1
-                    My.Forms.TableChoiceDialog.rdb_up.Text = StringTable2.ReturnMessage(858717450)
-                    My.Forms.TableChoiceDialog.rdb_left.Text = StringTable2.ReturnMessage(858717667)
-                    My.Forms.TableChoiceDialog.rdb_down.Text = StringTable2.ReturnMessage(858717643)
-                    My.Forms.TableChoiceDialog.rdb_right.Text = StringTable2.ReturnMessage(858717625)
-                    My.Forms.TableChoiceDialog.rdb_all.Text = StringTable2.ReturnMessage(858717583)
+                    My.Forms.MainForm2.HeaderLabel.Text = StringTable2.ReturnMessage(858717450)
+                    My.Forms.MainForm2.MessageLabel.Text = StringTable2.ReturnMessage(858717667)
+                    My.Forms.MainForm2.InfoLabel.Text = StringTable2.ReturnMessage(858717643)
+                    My.Forms.MainForm2.FirstOption.Text = StringTable2.ReturnMessage(858717625)
+                    My.Forms.MainForm2.SecondOption.Text = StringTable2.ReturnMessage(858717583)
                 Case 2
-                    My.Forms.TableChoiceDialog.rdb_up.Text = StringTable2.ReturnMessage(858717599)
-                    My.Forms.TableChoiceDialog.rdb_left.Text = StringTable2.ReturnMessage(858717307)
-                    My.Forms.TableChoiceDialog.rdb_down.Text = StringTable2.ReturnMessage(858717218)
-                    My.Forms.TableChoiceDialog.rdb_right.Text = StringTable2.ReturnMessage(858717206)
-                    My.Forms.TableChoiceDialog.rdb_all.Text = StringTable2.ReturnMessage(858717413)
+                    My.Forms.MainForm2.HeaderLabel.Text = StringTable2.ReturnMessage(858717599)
+                    My.Forms.MainForm2.MessageLabel.Text = StringTable2.ReturnMessage(858717307)
+                    My.Forms.MainForm2.InfoLabel.Text = StringTable2.ReturnMessage(858717218)
+                    My.Forms.MainForm2.FirstOption.Text = StringTable2.ReturnMessage(858717206)
+                    My.Forms.MainForm2.SecondOption.Text = StringTable2.ReturnMessage(858717413)
                 Case 3
-                    My.Forms.TableChoiceDialog.rdb_up.Text = StringTable2.ReturnMessage(858717434)
-                    My.Forms.TableChoiceDialog.rdb_left.Text = UCase(StringTable2.ReturnMessage(858717400))
-                    My.Forms.TableChoiceDialog.rdb_down.Text = UCase(StringTable2.ReturnMessage(858717324))
-                    My.Forms.TableChoiceDialog.rdb_right.Text = StringTable2.ReturnMessage(858718023)
-                    My.Forms.TableChoiceDialog.rdb_all.Text = StringTable2.ReturnMessage(858718040)
+                    My.Forms.MainForm2.HeaderLabel.Text = StringTable2.ReturnMessage(858717434)
+                    My.Forms.MainForm2.MessageLabel.Text = UCase(StringTable2.ReturnMessage(858717400))
+                    My.Forms.MainForm2.InfoLabel.Text = UCase(StringTable2.ReturnMessage(858717324))
+                    My.Forms.MainForm2.FirstOption.Text = StringTable2.ReturnMessage(858718023)
+                    My.Forms.MainForm2.SecondOption.Text = StringTable2.ReturnMessage(858718040)
                 Case 4
-                    My.Forms.TableChoiceDialog.rdb_up.Text = StringTable2.ReturnMessage(858717995)
-                    My.Forms.TableChoiceDialog.rdb_left.Text = StringTable2.ReturnMessage(858717960)
-                    My.Forms.TableChoiceDialog.rdb_down.Text = UCase(StringTable2.ReturnMessage(858718199))
-                    My.Forms.TableChoiceDialog.rdb_right.Text = StringTable2.ReturnMessage(858718121)
-                    My.Forms.TableChoiceDialog.rdb_all.Text = StringTable2.ReturnMessage(858718141)
+                    My.Forms.MainForm2.HeaderLabel.Text = StringTable2.ReturnMessage(858717995)
+                    My.Forms.MainForm2.MessageLabel.Text = StringTable2.ReturnMessage(858717960)
+                    My.Forms.MainForm2.InfoLabel.Text = UCase(StringTable2.ReturnMessage(858718199))
+                    My.Forms.MainForm2.FirstOption.Text = StringTable2.ReturnMessage(858718121)
+                    My.Forms.MainForm2.SecondOption.Text = StringTable2.ReturnMessage(858718141)
             End Select
 
-            My.Forms.TableChoiceDialog.Label1.Text = AppState.Messages(1255)
-            My.Forms.TableChoiceDialog.rdb_up.Visible = True
-            My.Forms.TableChoiceDialog.rdb_down.Visible = True
-            My.Forms.TableChoiceDialog.rdb_left.Visible = True
-            My.Forms.TableChoiceDialog.rdb_all.Visible = True
-            My.Forms.TableChoiceDialog.rdb_right.Visible = True
-            My.Forms.TableChoiceDialog.Label1.Visible = True
+            My.Forms.MainForm2.ThirdOption.Text = AppState.Messages(1255)
+            My.Forms.MainForm2.HeaderLabel.Visible = True
+            My.Forms.MainForm2.InfoLabel.Visible = True
+            My.Forms.MainForm2.MessageLabel.Visible = True
+            My.Forms.MainForm2.SecondOption.Visible = True
+            My.Forms.MainForm2.FirstOption.Visible = True
+            My.Forms.MainForm2.ThirdOption.Visible = True
 
-            My.Forms.TableChoiceDialog.ShowDialog()
+            My.Forms.MainForm2.ShowDialog()
 
             ' A ReadMode of 3 after the dialog ends the export with nothing opened or written.
             If AppState.ReadMode = 3 Then
-                My.Forms.TableChoiceDialog.Close()
+                My.Forms.MainForm2.Close()
                 Exit Sub
             End If
 
@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class ChartForm
             Try
                 ' The file opened here is fixed under OutputFolder. Any failure to start it is
                 ' only reported in a message box.
-                fileToOpen = AppState.OutputFolder & StringTable2.ReturnMessage(858710314)
+                fileToOpen = AppState.WorkFolder & StringTable2.ReturnMessage(858710314)
                 Process.Start(fileToOpen)
             Catch openError
                 MsgBox(StringTable2.ReturnMessage(858296046))
@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class ChartForm
         Cursor.Current = Cursors.WaitCursor
         '----
 
-        where_to = AppState.OutputFolder & StringTable2.ReturnMessage(858718093)
+        where_to = AppState.WorkFolder & StringTable2.ReturnMessage(858718093)
         manage_file = New SaveFileDialog
         manage_file.FileName = where_to
         manage_file.Filter = StringTable2.ReturnMessage(858468505)
@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class ChartForm
         Try
             ' This path is built from OutputFolder and the default name, not from the name chosen
             ' in the save dialog.
-            reportPath = AppState.OutputFolder & StringTable2.ReturnMessage(858718093)
+            reportPath = AppState.WorkFolder & StringTable2.ReturnMessage(858718093)
             Process.Start(reportPath)
         Catch [error] As Exception
             MsgBox(StringTable2.ReturnMessage(858296046))
@@ -465,7 +465,7 @@ Partial Friend NotInheritable Class ChartForm
 
         '----
         ResetColorButton.Enabled = False
-        ViewWordsButton.Enabled = False
+        ColorButton.Enabled = False
         FontButton.Enabled = False
         ResetColorButton.Enabled = False
         DefaultsButton.Enabled = False
@@ -487,9 +487,9 @@ Partial Friend NotInheritable Class ChartForm
 
     Private Sub ApplySettings(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        My.Forms.QueryDialog.Text = StringTable2.ReturnMessage(858497594)
+        My.Forms.MainForm2.Text = StringTable2.ReturnMessage(858497594)
 
-        My.Forms.QueryDialog.ShowDialog()
+        My.Forms.MainForm2.ShowDialog()
 
         ' A ReadMode of 3 resets it to 0, stores the string "1" in the registry and exits without
         ' reloading.
@@ -499,14 +499,14 @@ Partial Friend NotInheritable Class ChartForm
             Exit Sub
         Else
             '----
-            AppState.QueryParts(1) = AppState.QueryParts(1)
+            AppState.ekz(1) = AppState.ekz(1)
             '----
-            If AppState.QueryParts(1) = String.Empty Then
+            If AppState.ekz(1) = String.Empty Then
                 AppState.ReportTitle = StringTable2.ReturnMessage(858457331) & UCase(AppState.ProfileName) & StringTable2.ReturnMessage(858715266)
             Else
                 ' The test reads QueryParts(1), while the text put into the title is
                 ' QueryParts(3).
-                AppState.ReportTitle = StringTable2.ReturnMessage(858457331) & UCase(AppState.ProfileName) & StringTable2.ReturnMessage(858392945) & AppState.QueryParts(3) & StringTable2.ReturnMessage(858715266)
+                AppState.ReportTitle = StringTable2.ReturnMessage(858457331) & UCase(AppState.ProfileName) & StringTable2.ReturnMessage(858392945) & AppState.ekz(3) & StringTable2.ReturnMessage(858715266)
             End If
 
             Dim tableKind As Integer = 2

@@ -4,7 +4,7 @@ Imports Gigasoft.ProEssentials.EventArg
 Partial Friend NotInheritable Class ChartForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub HandleToolbarAction(sender As Object, e As ToolStripItemClickedEventArgs)
+    Private Sub HandleToolbarAction(sender As Object, e As ToolStripItemClickedEventArgs) Handles SecondContextMenu.ItemClicked
 
         GetSecondContextMenu.Hide()
         Dim hyperTitle As String = GetSecondContextMenu.Items(0).Text
@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class ChartForm
                 If (GetGridView.Columns(0).HeaderCell.Value = StringTable2.GetString(858417779)) Or (GetGridView.Columns(0).HeaderCell.Value = StringTable2.GetString(858716596)) Then
                     If GetGridView.Columns(0).HeaderCell.Value = StringTable2.GetString(858417779) Then
                         GetSecondContextMenu.Items(0).Text = StringTable2.GetString(858715289)
-                        RefreshAllFromTextBox(Me, New EventArgs)
+                        LoadGrid()
                     Else
                         GetSecondContextMenu.Items(0).Text = AppState.Messages(1743)
                         AppState.ProbePath = StringTable2.GetString(858716022)
@@ -98,7 +98,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub HighlightAlternateRows(sender As Object, e As EventArgs)
+    Private Sub HighlightAlternateRows(sender As Object, e As EventArgs) Handles GridView.Sorted
 
         ' In z-score mode the cells are coloured, unless the first header shows the same text
         ' tested in HandleToolbarAction. Otherwise every cell except those in column 0 is reset to
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub ToggleDataRefresh(sender As Object, e As EventArgs)
+    Private Sub ToggleDataRefresh(sender As Object, e As EventArgs) Handles FirstRadioButton.CheckedChanged, SecondRadioButton.CheckedChanged
 
         ' A call does nothing while ToggleEnabled is off. While SuppressToggle is set, exactly one
         ' call is swallowed and the flag is cleared. ToggleEnabled stays off for the whole of the
@@ -131,19 +131,19 @@ Partial Friend NotInheritable Class ChartForm
                 Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 LoadReportTable()
                 ReportBuilder.ResetResults()
-                ModeComboBox.Items.Clear()
-                ModeComboBox.Items.Add(AppState.Messages(266))
-                ModeComboBox.Items.Add(AppState.Messages(1223))
-                ModeComboBox.Items.Add(AppState.Messages(672))
-                ModeComboBox.Items.Add(AppState.Messages(1248))
+                CB_UPDATER_Situation.Items.Clear()
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(266))
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(1223))
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(1248))
                 AppState.ProbePath = StringTable2.GetString(858377782)
                 AppState.ProbeSize = 0
                 AppState.ReadItemCount(AppState.ProbePath, AppState.ProbeSize)
                 ' The extra mode is offered only when the item count is 3000 or less.
                 If AppState.ProbeSize <= 3000 Then
-                    ModeComboBox.Items.Add(AppState.Messages(1360))
+                    CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
                 End If
-                ModeComboBox.Text = AppState.Messages(266)
+                CB_UPDATER_Situation.Text = AppState.Messages(266)
 
                 AppState.DropTable(StringTable2.GetString(858377806))
 
@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class ChartForm
         Dim weights() As Single
         Dim namesTable As DataTable
 
-        If AppState.ProjectParams(2) = String.Empty Then
+        If AppState.ekz(2) = String.Empty Then
             GetFirstRadioButton.Checked = True
             GetFirstRadioButton.ForeColor = Color.Yellow
             GetSecondRadioButton.ForeColor = Color.White
@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class ChartForm
             ' swallowed once.
             AppState.SuppressToggle = True
 
-            fullName = StringTable2.GetString(858392686) & AppState.ProjectParams(2)
+            fullName = StringTable2.GetString(858392686) & AppState.ekz(2)
             nameLength = Len(fullName)
             ' This drops the first character. A length past the end of the string just returns the
             ' rest of it.
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class ChartForm
             AppState.CountTableRows(AppState.ProbePath, AppState.ProbeLength)
             recordCount = AppState.ProbeLength
 
-            If AppState.ProjectParams(1) <> StringTable2.GetString(858377767) Then
+            If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                 ' This reads the last row, so the query above must return at least one row on this
                 ' branch.
                 prefix = Strings.Left(CStr(firstTable.Rows(lastRow)(0)), 3)
@@ -371,7 +371,7 @@ Partial Friend NotInheritable Class ChartForm
 
             ' Answering No leaves the imported table in the grid and returns to the first mode
             ' without running the analysis. Yes runs the analysis on clone and rebuilds the graph.
-            answer = MsgBox(StringTable2.GetString(858715804) & AppState.ProjectParams(2) & StringTable2.GetString(858720575), MsgBoxStyle.YesNo, StringTable2.GetString(858396743))
+            answer = MsgBox(StringTable2.GetString(858715804) & AppState.ekz(2) & StringTable2.GetString(858720575), MsgBoxStyle.YesNo, StringTable2.GetString(858396743))
             If answer = MsgBoxResult.No Then
                 HighlightAlternateRows(Me, New EventArgs)
                 GetGridView.Refresh()
@@ -405,10 +405,10 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.ProbePath = StringTable2.GetString(858721064)
                 AppState.ExecuteSql(AppState.ProbePath)
 
-                ModeComboBox.Items.Clear()
-                ModeComboBox.Items.Add(AppState.Messages(266))
-                ModeComboBox.Items.Add(AppState.Messages(1223))
-                ModeComboBox.Text = AppState.Messages(1223)
+                CB_UPDATER_Situation.Items.Clear()
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(266))
+                CB_UPDATER_Situation.Items.Add(AppState.Messages(1223))
+                CB_UPDATER_Situation.Text = AppState.Messages(1223)
 
                 BuildGraph()
 
@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class ChartForm
         If tableCount > 1 Then
             AppState.DropTable(StringTable2.GetString(858316219))
             If Not AppState._isLocked Then
-                If AppState.ProjectParams(1) <> StringTable2.GetString(858377767) Then
+                If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                     AppState.ProbePath = StringTable2.GetString(858659919)
                 Else
                     AppState.ProbePath = StringTable2.GetString(858660701)
@@ -532,9 +532,9 @@ Partial Friend NotInheritable Class ChartForm
             FormHost.GetInstance().GetWaitForm().Close()
             Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Else
-            ModeComboBox.Text = AppState.Messages(266)
+            CB_UPDATER_Situation.Text = AppState.Messages(266)
         End If
-        ModeComboBox.Text = String.Empty
+        CB_UPDATER_Situation.Text = String.Empty
 
         If Not AppState._isLocked Then
             AppState.ProbePath = StringTable2.GetString(858658231)
@@ -574,7 +574,7 @@ Partial Friend NotInheritable Class ChartForm
             End If
         End If
 
-        If AppState.ProjectParams(1) = StringTable2.GetString(858377767) Then
+        If AppState.ekz(1) = StringTable2.GetString(858377767) Then
             ' This project type always disables the second button, whatever the table checks
             ' found.
             GetSecondRadioButton.Enabled = False
@@ -601,7 +601,7 @@ Partial Friend NotInheritable Class ChartForm
         GetFirstToolStripButton.Height = 60
         GetFirstToolStripButton.Visible = True
         WindowState = FormWindowState.Maximized
-        ResizeLayout(Me, New EventArgs)
+        PerformLayout()
         ' This is set after maximizing and after the layout pass, so the width comes from the
         ' maximized form. A 1600-pixel form gives 1280.
         GetToolStripTextBox.Width = CInt(Me.Width * 80 / 100)
@@ -612,7 +612,7 @@ Partial Friend NotInheritable Class ChartForm
 
         filePath = StringTable2.GetString(858383339)
         content = String.Empty
-        AppState.ReadTextFile(filePath, content, AppState.FileEncoding)
+        AppState.ReadTextFile(filePath, content, AppState.CurrentLabel)
         GetToolStripTextBox.TextBox.Text = UCase(content)
 
     End Sub
@@ -622,11 +622,11 @@ Partial Friend NotInheritable Class ChartForm
         GetFirstToolStripButton.Height = 20
         GetToolStripTextBox.TextBox.Text = String.Empty
         GetFirstToolStripButton.Visible = False
-        ResizeLayout(Me, New EventArgs)
+        PerformLayout()
 
     End Sub
 
-    Private Sub TogglePanel(sender As Object, e As EventArgs)
+    Private Sub TogglePanel(sender As Object, e As EventArgs) Handles SecondToolStripButton.Click
 
         ' 30 lies between the collapsed height of 20 and the expanded height of 60. Keep the two
         ' heights on either side of it if either one changes.
@@ -640,12 +640,12 @@ Partial Friend NotInheritable Class ChartForm
 
     End Sub
 
-    Private Sub HandleGraphHotSpot(sender As Object, e As GraphAnnotHotSpotEventArgs)
+    Private Sub HandleGraphHotSpot(sender As Object, e As GraphAnnotHotSpotEventArgs) Handles GraphControl.PeGraphAnnotation
 
         ' This reacts only when the title starts with the expected two characters, the mode box
         ' shows the first mode and the refresh timer is idle. The annotation is fixed in place
         ' before the grid loads.
-        If Strings.Left(GraphControl.PeString.MainTitle, 2) = StringTable2.GetString(858392175) And ModeComboBox.Text = AppState.Messages(266) Then
+        If Strings.Left(GraphControl.PeString.MainTitle, 2) = StringTable2.GetString(858392175) And CB_UPDATER_Situation.Text = AppState.Messages(266) Then
             If Not RefreshTimer.Enabled Then
                 GraphControl.PeAnnotation.Graph.Moveable = False
                 LoadGrid()

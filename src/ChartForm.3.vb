@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class ChartForm
         GetFirstContextMenu.Items(1).Text = AppState.Messages(1734)
         GetFirstLabel.Text = AppState.Messages(1008)
         GetFourthLabel.Text = AppState.Messages(1010)
-        HelpToolTip.SetToolTip(SegmentsOption, AppState.Messages(1011))
+        HelpToolTip.SetToolTip(StopButton, AppState.Messages(1011))
         HelpToolTip.SetToolTip(ZoomButton, AppState.Messages(1112))
 
         ' The group title is limited to the first 16 characters of message 15.
@@ -90,28 +90,28 @@ Partial Friend NotInheritable Class ChartForm
         HelpToolTip.SetToolTip(LineStyleCombo, AppState.Messages(1404))
         HelpToolTip.SetToolTip(ResizeButton, AppState.Messages(185))
         GetSecondGroupBox.Text = AppState.Messages(210)
-        AverageGroup.Text = AppState.Messages(211)
+        ThirdGroupBox.Text = AppState.Messages(211)
         HelpToolTip.SetToolTip(ResetButton, AppState.Messages(212))
         HelpToolTip.SetToolTip(GetQuinaryComboBox, AppState.Messages(1404))
         GetFifthLabel.Text = AppState.Messages(260)
-        SegmentsOption.Text = AppState.Messages(263)
-        WordTypeGroup.Text = UCase(AppState.Messages(1479))
+        StopButton.Text = AppState.Messages(263)
+        Btn_New_Study_Browse.Text = UCase(AppState.Messages(1479))
         GetThirdLabel.Text = AppState.Messages(275)
         PreviewGroup.Text = AppState.Messages(31)
-        HelpToolTip.SetToolTip(OutputOption, AppState.Messages(456))
+        HelpToolTip.SetToolTip(RunButton, AppState.Messages(456))
         ExportButton.Text = AppState.Messages(485)
         ResetButton.Text = AppState.Messages(635)
         GetSecondLabel.Text = AppState.Messages(673)
         SaveButton.Text = AppState.Messages(807)
         GetSecondRadioButton.Text = StringTable2.GetString(858371986)
         GetFirstRadioButton.Text = AppState.Messages(671)
-        EntriesTextBox.Text = StringTable2.GetString(858280616)
-        HelpToolTip.SetToolTip(EntriesTextBox, AppState.Messages(240))
+        Btn_Clear.Text = StringTable2.GetString(858280616)
+        HelpToolTip.SetToolTip(Btn_Clear, AppState.Messages(240))
         HelpToolTip.SetToolTip(GetFirstButton, AppState.Messages(891))
         HelpToolTip.SetToolTip(RotateButton, AppState.Messages(891))
         HelpToolTip.SetToolTip(PageCombo, AppState.Messages(924))
-        LemmatizeCheckBox.Text = AppState.Messages(1367)
-        HelpToolTip.SetToolTip(LemmatizeCheckBox, AppState.Messages(1368))
+        Btn_Files_Select.Text = AppState.Messages(1367)
+        HelpToolTip.SetToolTip(Btn_Files_Select, AppState.Messages(1368))
         GetSixthLabel.Text = AppState.Messages(323)
         ColorButton.Text = UCase(AppState.Messages(1524))
 
@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class ChartForm
         ' and 13, the latter being checked again before AboutButton is enabled.
         If Not AppState._isLocked Then
             Me.Text = AppState.Messages(1080) & StringTable2.GetString(858382159) & UCase(AppState.ProfileName) & StringTable2.GetString(858463844)
-            OutputOption.Text = AppState.Messages(315)
+            RunButton.Text = AppState.Messages(315)
             ExitButton.Visible = False
             AboutButton.Visible = False
             ExitButton.Enabled = False
@@ -161,13 +161,13 @@ Partial Friend NotInheritable Class ChartForm
             LegendGroup.Text = UCase(AppState.Messages(48))
             LogRadio.Text = AppState.Messages(1599)
             LinearRadio.Text = AppState.Messages(1600)
-            HelpToolTip.SetToolTip(ThresholdOption, AppState.Messages(891))
+            HelpToolTip.SetToolTip(ExportPdfButton, AppState.Messages(891))
             FontButton.Text = UCase(AppState.Messages(1601))
-            AppState.OptionValues(11) = ""
-            AppState.OptionValues(13) = ""
+            AppState.ekz(11) = ""
+            AppState.ekz(13) = ""
         Else
             Me.Text = AppState.Messages(1081) & StringTable2.GetString(858382159) & UCase(AppState.ProfileName) & StringTable2.GetString(858463844)
-            OutputOption.Text = AppState.Messages(1360)
+            RunButton.Text = AppState.Messages(1360)
             ExitButton.Visible = False
             AboutButton.Visible = False
             ExitButton.Enabled = False
@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class ChartForm
             HelpToolTip.SetToolTip(RotateButton, AppState.Messages(1598))
         End If
 
-        ResultCaption.Text = UCase(AppState.ResultText)
+        TitleTextBox.Text = UCase(AppState.ResultText)
 
         ThemeCombo.Items.Clear()
         ThemeCombo.Items.Add(StringTable2.GetString(858405392))
@@ -219,30 +219,30 @@ Partial Friend NotInheritable Class ChartForm
         GetFirstPictureBox.Refresh()
         GetSixthLabel.Visible = True
         GetSixthLabel.Refresh()
-        StatusPanel.Visible = True
-        StatusPanel.Refresh()
+        SecondPictureBox.Visible = True
+        SecondPictureBox.Refresh()
         GetFourthGroupBox.Visible = True
         GetFourthGroupBox.Refresh()
 
-        BrowserView.Refresh()
+        SecondPanel.Refresh()
         GetFourthPanel.Visible = True
         GetFourthPanel.Refresh()
         GetFirstPanel.Visible = True
         GetFirstPanel.Refresh()
         GetGridView.Visible = True
 
-        AppState.OptionValues(7) = ""
+        AppState.ekz(7) = ""
 
         ' Analysis type 3 gets only the labels set above; nothing is loaded.
         If AppState.AnalysisType = 3 Then
         Else
             If Not AppState._isLocked Then
-                If Not (AppState.OptionValues(1) = StringTable2.GetString(858377767)) Then
+                If Not (AppState.ekz(1) = StringTable2.GetString(858377767)) Then
                     caption = UCase(AppState.ProfileName)
                     Text = AppState.Messages(1080) & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(caption) & StringTable2.GetString(858405935)
                 Else
                     caption = UCase(AppState.ProfileName)
-                    Text = AppState.Messages(1080) & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(caption) & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.OptionValues(3) & StringTable2.GetString(858405935)
+                    Text = AppState.Messages(1080) & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(caption) & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.ekz(3) & StringTable2.GetString(858405935)
                 End If
 
                 errorFlag = 0
@@ -252,7 +252,7 @@ Partial Friend NotInheritable Class ChartForm
                 End If
                 If errorFlag = 1 Then
                     AppState.ProbePath = StringTable2.GetString(858382326)
-                    AppState.ExecuteStep(AppState.ProbePath)
+                    AppState.ExecuteSql(AppState.ProbePath)
                 End If
 
                 UpdateControlState()
@@ -337,24 +337,24 @@ Partial Friend NotInheritable Class ChartForm
                     End If
 
                     If Not AppState._isLocked Then
-                        My.Forms.WaitForm.Text = AppState.Messages(1053)
-                        My.Forms.WaitForm.CaptionLabel.Text = AppState.Messages(404)
-                        My.Forms.WaitForm.StatusLabel.Text = AppState.Messages(314)
+                        My.Forms.MainForm2.Text = AppState.Messages(1053)
+                        My.Forms.MainForm2.HeaderLabel.Text = AppState.Messages(404)
+                        My.Forms.MainForm2.MessageLabel.Text = AppState.Messages(314)
                     Else
-                        My.Forms.WaitForm.Text = AppState.Messages(1059)
-                        My.Forms.WaitForm.CaptionLabel.Text = AppState.Messages(404)
-                        My.Forms.WaitForm.StatusLabel.Text = AppState.Messages(375)
+                        My.Forms.MainForm2.Text = AppState.Messages(1059)
+                        My.Forms.MainForm2.HeaderLabel.Text = AppState.Messages(404)
+                        My.Forms.MainForm2.MessageLabel.Text = AppState.Messages(375)
                     End If
-                    My.Forms.WaitForm.CaptionLabel.Visible = True
-                    My.Forms.WaitForm.StatusLabel.Visible = True
-                    My.Forms.WaitForm.OptionLabel.Visible = False
-                    My.Forms.WaitForm.WarningLabel.Visible = False
-                    My.Forms.WaitForm.ProgressPicture.Visible = False
-                    My.Forms.WaitForm.DetailPanel.Visible = False
-                    My.Forms.WaitForm.CancelPanel.Visible = False
-                    My.Forms.WaitForm.AnimationPicture.Visible = True
-                    My.Forms.WaitForm.Show()
-                    My.Forms.WaitForm.Refresh()
+                    My.Forms.MainForm2.HeaderLabel.Visible = True
+                    My.Forms.MainForm2.MessageLabel.Visible = True
+                    My.Forms.MainForm2.InfoLabel.Visible = False
+                    My.Forms.MainForm2.FirstOption.Visible = False
+                    My.Forms.MainForm2.SecondOption.Visible = False
+                    My.Forms.MainForm2.ThirdOption.Visible = False
+                    My.Forms.MainForm2.OkButton.Visible = False
+                    My.Forms.MainForm2.ProgressIndicator.Visible = True
+                    My.Forms.MainForm2.Show()
+                    My.Forms.MainForm2.Refresh()
 
                     If Not AppState._isLocked Then
                         corpusDone = 0
@@ -382,26 +382,26 @@ Partial Friend NotInheritable Class ChartForm
                         ' run; otherwise the stored forms and lemmas are read back.
                         If corpusDone = 0 Then
                             AppState.ProbePath = StringTable2.GetString(858381877)
-                            AppState.ExecuteStep(AppState.ProbePath)
+                            AppState.ExecuteSql(AppState.ProbePath)
                             command = StringTable2.GetString(858406747)
                             AppState.ManageVariables(command)
 
                             ' Four step paths, chosen by ProcessingMode and OptionValues(1), each
                             ' with levelCode placed between a fixed prefix and suffix.
                             If AppState.ProcessingMode = 1 Then
-                                If Not (AppState.OptionValues(1) = StringTable2.GetString(858377767)) Then
+                                If Not (AppState.ekz(1) = StringTable2.GetString(858377767)) Then
                                     AppState.ProbePath = StringTable2.GetString(858382066) & levelCode & StringTable2.GetString(858440087)
                                 Else
                                     AppState.ProbePath = StringTable2.GetString(858378747) & levelCode & StringTable2.GetString(858397353)
                                 End If
                             Else
-                                If Not (AppState.OptionValues(1) = StringTable2.GetString(858377767)) Then
+                                If Not (AppState.ekz(1) = StringTable2.GetString(858377767)) Then
                                     AppState.ProbePath = StringTable2.GetString(858378418) & levelCode & StringTable2.GetString(858440087)
                                 Else
                                     AppState.ProbePath = StringTable2.GetString(858379195) & levelCode & StringTable2.GetString(858397353)
                                 End If
                             End If
-                            AppState.ExecuteStep(AppState.ProbePath)
+                            AppState.ExecuteSql(AppState.ProbePath)
 
                             AppState.ProbePath = StringTable2.GetString(858429628)
                             AppState.ProbeLength = 0
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class ChartForm
                             ' then set to 69 and the form closes without loading any table.
                             If formsCount < 50 Or formsCount > 300000 Then
                                 System.Windows.Forms.Cursor.Current = Cursors.Default
-                                My.Forms.WaitForm.Close()
+                                My.Forms.MainForm2.Close()
                                 MsgBox(AppState.Messages(541) & StringTable2.GetString(858405921) & Str(formsCount) & StringTable2.GetString(858379634) & AppState.Messages(750), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
                                 AppState.ReadMode = 69
                                 Close()
@@ -421,7 +421,7 @@ Partial Friend NotInheritable Class ChartForm
                             End If
 
                             AppState.ProbePath = StringTable2.GetString(858379640)
-                            AppState.ExecuteStep(AppState.ProbePath)
+                            AppState.ExecuteSql(AppState.ProbePath)
 
                             ' sourceTable must hold at least formsCount rows, because the copy
                             ' loop below has no Try and reads rows 0 to formsCount - 1.
@@ -492,7 +492,7 @@ Partial Friend NotInheritable Class ChartForm
                             AppState.SortExchangeTable(wordsTable, sortColumn)
 
                             AppState.ProbePath = StringTable2.GetString(858384725)
-                            AppState.ExecuteStep(AppState.ProbePath)
+                            AppState.ExecuteSql(AppState.ProbePath)
 
                             ' FormsList is 1-based and sized to the sorted word table.
                             wordCount = wordsTable.Rows.Count
@@ -520,8 +520,8 @@ Partial Friend NotInheritable Class ChartForm
                                 GetRichTextBox.Visible = False
                                 LoadGrid()
                                 AppState.IsFormActive = False
-                                My.Forms.MenuForm.WindowState = FormWindowState.Minimized
-                                My.Forms.MenuForm.ShowInTaskbar = False
+                                My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+                                My.Forms.MainForm8.ShowInTaskbar = False
                                 WindowState = FormWindowState.Maximized
                                 ShowInTaskbar = True
                                 Me.Visible = True
@@ -632,13 +632,13 @@ Partial Friend NotInheritable Class ChartForm
                             End If
                             UpdateControlState()
 
-                            AnalysisCombo.Items.Clear()
-                            AnalysisCombo.Items.Add(AppState.Messages(266))
+                            CB_UPDATER_Situation.Items.Clear()
+                            CB_UPDATER_Situation.Items.Add(AppState.Messages(266))
                             If annotationRun = 1 Then
-                                AnalysisCombo.Items.Add(AppState.Messages(1223))
+                                CB_UPDATER_Situation.Items.Add(AppState.Messages(1223))
                             End If
-                            AnalysisCombo.Items.Add(AppState.Messages(672))
-                            AnalysisCombo.Items.Add(AppState.Messages(1248))
+                            CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
+                            CB_UPDATER_Situation.Items.Add(AppState.Messages(1248))
 
                             AppState.ProbePath = StringTable2.GetString(858377782)
                             AppState.ProbeCount = 0
@@ -646,11 +646,11 @@ Partial Friend NotInheritable Class ChartForm
                             ' At most 3000 stored units adds the extra analysis choice; the same
                             ' threshold applies again after counting.
                             If AppState.ProbeCount <= 3000 Then
-                                AnalysisCombo.Items.Add(AppState.Messages(1360))
+                                CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
                             End If
-                            AnalysisCombo.Text = AppState.Messages(266)
+                            CB_UPDATER_Situation.Text = AppState.Messages(266)
 
-                            LemmatizeCheckBox.Enabled = False
+                            Btn_Files_Select.Enabled = False
                             AppState.FlaggedItemsPresent = False
                             ColorButton.Enabled = False
                             LoadAndReport()
@@ -681,9 +681,9 @@ Partial Friend NotInheritable Class ChartForm
                         command = StringTable2.GetString(858385407)
                         AppState.ManageVariables(command)
                         AppState.ProbePath = StringTable2.GetString(858385358)
-                        AppState.ExecuteStep(AppState.ProbePath)
+                        AppState.ExecuteSql(AppState.ProbePath)
                         AppState.ProbePath = StringTable2.GetString(858385079) & levelCode & StringTable2.GetString(858385895)
-                        AppState.ExecuteStep(AppState.ProbePath)
+                        AppState.ExecuteSql(AppState.ProbePath)
 
                         AppState.ProbePath = StringTable2.GetString(858385857)
                         AppState.ProbeLength = 0
@@ -691,7 +691,7 @@ Partial Friend NotInheritable Class ChartForm
                         ' Same guard for the locked path, with a range of 20 to 99999; the message
                         ' quotes 99999 as the upper limit.
                         If AppState.ProbeLength < 20 Or AppState.ProbeLength > 99999 Then
-                            My.Forms.WaitForm.Close()
+                            My.Forms.MainForm2.Close()
                             MsgBox(AppState.Messages(1387) & StringTable2.GetString(858405921) & Str(AppState.ProbeLength) & StringTable2.GetString(858385847) & Str(99999L) & StringTable2.GetString(858385804) & AppState.Messages(750), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
                             AppState.ReadMode = 69
                             Close()
@@ -701,11 +701,11 @@ Partial Friend NotInheritable Class ChartForm
                         command = StringTable2.GetString(858434248)
                         AppState.ManageVariables(command)
                         AppState.ProbePath = StringTable2.GetString(858385813)
-                        AppState.ExecuteStep(AppState.ProbePath)
+                        AppState.ExecuteSql(AppState.ProbePath)
                         AppState.ProbePath = StringTable2.GetString(858385496)
-                        AppState.ExecuteStep(AppState.ProbePath)
+                        AppState.ExecuteSql(AppState.ProbePath)
                         AppState.ProbePath = StringTable2.GetString(858385416)
-                        AppState.ExecuteStep(AppState.ProbePath)
+                        AppState.ExecuteSql(AppState.ProbePath)
 
                         AppState.ProbePath = StringTable2.GetString(858385654)
                         statsTable = AppState.ReadExchangeFile(AppState.ProbePath)
@@ -723,13 +723,13 @@ Partial Friend NotInheritable Class ChartForm
                         command = StringTable2.GetString(858406782)
                         AppState.ManageVariables(command)
                         AppState.ProbePath = StringTable2.GetString(858386256)
-                        AppState.ExecuteStep(AppState.ProbePath)
+                        AppState.ExecuteSql(AppState.ProbePath)
                         command = StringTable2.GetString(858434248)
                         AppState.ManageVariables(command)
                     End If
 
                     If AppState.NumericSettings(7) = 5 Then
-                        My.Forms.WaitForm.Close()
+                        My.Forms.MainForm2.Close()
 
                         saveDialog = New SaveFileDialog()
                         saveDialog.FileName = StringTable2.GetString(858474257)
@@ -974,7 +974,7 @@ Partial Friend NotInheritable Class ChartForm
                         command = StringTable2.GetString(858406747)
                         AppState.ManageVariables(command)
                         AppState.ProbePath = StringTable2.GetString(858382418)
-                        AppState.ExecuteStep(AppState.ProbePath)
+                        AppState.ExecuteSql(AppState.ProbePath)
                         command = StringTable2.GetString(858406782)
                         AppState.ManageVariables(command)
                     End If
@@ -1055,18 +1055,18 @@ Partial Friend NotInheritable Class ChartForm
                     LegendCombo.Items.Add(StringTable2.GetString(858402430))
                     LegendCombo.Text = StringTable2.GetString(858402430)
 
-                    AnalysisCombo.Items.Clear()
-                    AnalysisCombo.Items.Add(AppState.Messages(266))
+                    CB_UPDATER_Situation.Items.Clear()
+                    CB_UPDATER_Situation.Items.Add(AppState.Messages(266))
                     If annotationRun = 1 Then
-                        AnalysisCombo.Items.Add(AppState.Messages(1223))
+                        CB_UPDATER_Situation.Items.Add(AppState.Messages(1223))
                     End If
-                    AnalysisCombo.Items.Add(AppState.Messages(672))
-                    AnalysisCombo.Items.Add(AppState.Messages(1248))
+                    CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
+                    CB_UPDATER_Situation.Items.Add(AppState.Messages(1248))
 
                     System.Windows.Forms.Cursor.Current = Cursors.Default
 
                     If Not AppState._isLocked Then
-                        AnalysisCombo.Text = AppState.Messages(266)
+                        CB_UPDATER_Situation.Text = AppState.Messages(266)
 
                         AppState.ProbePath = StringTable2.GetString(858506473)
                         AppState.ProbeLength = 0
@@ -1075,10 +1075,10 @@ Partial Friend NotInheritable Class ChartForm
                         ' More than 3000 units hides the extra analysis choice. More than 100000
                         ' units, or OptionValues(1) equal to the compared string, disables
                         ' ExitButton.
-                        If itemCount <= 3000 And Not (AppState.OptionValues(1) = StringTable2.GetString(858377767)) Then
-                            AnalysisCombo.Items.Add(AppState.Messages(308))
+                        If itemCount <= 3000 And Not (AppState.ekz(1) = StringTable2.GetString(858377767)) Then
+                            CB_UPDATER_Situation.Items.Add(AppState.Messages(308))
                         End If
-                        If itemCount <= 100000 And Not (AppState.OptionValues(1) = StringTable2.GetString(858377767)) Then
+                        If itemCount <= 100000 And Not (AppState.ekz(1) = StringTable2.GetString(858377767)) Then
                             ExitButton.Enabled = True
                         Else
                             ExitButton.Enabled = False
@@ -1096,26 +1096,26 @@ Partial Friend NotInheritable Class ChartForm
                         OptionsGroup.Visible = True
                         ThemeCombo.Visible = True
                         SaveButton.Visible = True
-                        EntriesTextBox.Visible = True
+                        Btn_Clear.Visible = True
                         ResetButton.Visible = True
                         ExportButton.Visible = True
-                        WordTypeGroup.Visible = True
+                        Btn_New_Study_Browse.Visible = True
                         FontCombo.Visible = True
                         ColorButton.Visible = True
                         ExitButton.Visible = True
-                        SegmentsOption.Visible = True
-                        LemmatizeCheckBox.Visible = True
+                        StopButton.Visible = True
+                        Btn_Files_Select.Visible = True
                         GetFirstGroupBox.Visible = True
                         GetSecondGroupBox.Visible = True
-                        AverageGroup.Visible = True
+                        ThirdGroupBox.Visible = True
                         GetTertiaryComboBox.Visible = True
                         GetQuaternaryComboBox.Visible = True
                         LineStyleCombo.Visible = True
-                        OutputOption.Visible = True
-                        AnalysisCombo.Visible = True
+                        RunButton.Visible = True
+                        CB_UPDATER_Situation.Visible = True
                         BrowseButton.Visible = True
 
-                        If AppState.OptionValues(1) = StringTable2.GetString(858377767) Then
+                        If AppState.ekz(1) = StringTable2.GetString(858377767) Then
                             AppState.ProbePath = StringTable2.GetString(858425603)
                             AppState.ProbeLength = 0
                             AppState.ExtractStoredValue(AppState.ProbePath, AppState.ProbeLength)
@@ -1132,7 +1132,7 @@ Partial Friend NotInheritable Class ChartForm
                         AppState.ExtractValue(AppState.ProbePath, AppState.ProbeLength)
                         keptUnits = CInt(AppState.ProbeLength)
 
-                        My.Forms.WaitForm.Close()
+                        My.Forms.MainForm2.Close()
                         LoadGrid()
                         GraphMenu.Visible = False
                         GetChartControl.Visible = False
@@ -1152,7 +1152,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         ' Repeats the ExitButton rule, this time with totalUnits in place of
                         ' itemCount.
-                        If totalUnits <= 100000 And Not (AppState.OptionValues(1) = StringTable2.GetString(858377767)) Then
+                        If totalUnits <= 100000 And Not (AppState.ekz(1) = StringTable2.GetString(858377767)) Then
                             ExitButton.Enabled = True
                         Else
                             ExitButton.Enabled = False
@@ -1161,9 +1161,9 @@ Partial Friend NotInheritable Class ChartForm
                         AppState.ProbePath = StringTable2.GetString(858377782)
                         AppState.ExtractStoredValue(AppState.ProbePath, AppState.ProbeLength)
                         If AppState.ProbeLength <= 3000 Then
-                            AnalysisCombo.Items.Add(AppState.Messages(1360))
+                            CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
                         End If
-                        AnalysisCombo.Text = AppState.Messages(266)
+                        CB_UPDATER_Situation.Text = AppState.Messages(266)
 
                         ResizeButton.Enabled = True
                         RotateButton.Enabled = True
@@ -1179,19 +1179,19 @@ Partial Friend NotInheritable Class ChartForm
                         SaveButton.Visible = True
                         ResetButton.Visible = True
                         ExportButton.Visible = True
-                        WordTypeGroup.Visible = True
+                        Btn_New_Study_Browse.Visible = True
                         FontCombo.Visible = True
                         GetFirstGroupBox.Visible = True
                         GetSecondGroupBox.Visible = True
-                        AverageGroup.Visible = True
+                        ThirdGroupBox.Visible = True
                         GetTertiaryComboBox.Visible = True
                         GetQuaternaryComboBox.Visible = True
                         LineStyleCombo.Visible = True
-                        SegmentsOption.Visible = True
-                        LemmatizeCheckBox.Visible = True
+                        StopButton.Visible = True
+                        Btn_Files_Select.Visible = True
                         ColorButton.Visible = True
-                        EntriesTextBox.Visible = True
-                        AnalysisCombo.Visible = True
+                        Btn_Clear.Visible = True
+                        CB_UPDATER_Situation.Visible = True
                         BrowseButton.Visible = True
 
                         AppState.ProbePath = StringTable2.GetString(858489933)
@@ -1205,7 +1205,7 @@ Partial Friend NotInheritable Class ChartForm
                         keptUnits = CInt(AppState.ProbeLength)
 
                         cleanings = AppState.CleaningCount
-                        My.Forms.WaitForm.Close()
+                        My.Forms.MainForm2.Close()
                         LoadGrid()
 
                         MsgBox(AppState.Messages(1587) & StringTable2.GetString(858405921) & Str(keptUnits) & StringTable2.GetString(858383194) & _
@@ -1221,7 +1221,7 @@ Partial Friend NotInheritable Class ChartForm
                         ' state set when the form was labelled. At or below 3000, OptionValues(13)
                         ' decides both visibility and enabling.
                         If keptUnits <= 3000 Then
-                            If AppState.OptionValues(13) = StringTable2.GetString(858391784) Then
+                            If AppState.ekz(13) = StringTable2.GetString(858391784) Then
                                 AboutButton.Enabled = True
                                 AboutButton.Visible = True
                             Else
@@ -1238,8 +1238,8 @@ Partial Friend NotInheritable Class ChartForm
                     ' IsFormActive is cleared while the menu window is minimized and this form
                     ' maximized, and set again only after the swap.
                     AppState.IsFormActive = False
-                    My.Forms.MenuForm.WindowState = FormWindowState.Minimized
-                    My.Forms.MenuForm.ShowInTaskbar = False
+                    My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+                    My.Forms.MainForm8.ShowInTaskbar = False
                     WindowState = FormWindowState.Maximized
                     ShowInTaskbar = True
                     Me.Visible = True

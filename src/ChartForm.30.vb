@@ -14,12 +14,12 @@ Partial Friend NotInheritable Class ChartForm
         Dim Column As Integer
     End Structure
 
-    Private Sub OnModeSelected(sender As Object, e As EventArgs)
-        If ToolStripComboBox_add_feature.Text = AppState.Messages(672) Then
-            AppState.Parameters(7) = StringTable2.GetString(858389468)
+    Private Sub OnModeSelected(sender As Object, e As EventArgs) Handles NButton.Click
+        If CB_UPDATER_Situation.Text = AppState.Messages(672) Then
+            AppState.ekz(7) = StringTable2.GetString(858389468)
             StartBubbleSort()
-        ElseIf ToolStripComboBox_add_feature.Text = AppState.Messages(266) Or ToolStripComboBox_add_feature.Text = AppState.Messages(1223) Then
-            AppState.Parameters(7) = StringTable2.GetString(858389468)
+        ElseIf CB_UPDATER_Situation.Text = AppState.Messages(266) Or CB_UPDATER_Situation.Text = AppState.Messages(1223) Then
+            AppState.ekz(7) = StringTable2.GetString(858389468)
             RunBubbleAnalysis()
         End If
     End Sub
@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class ChartForm
 #Region "cmsCellMenu (menu)"
 
 
-    Private Sub OnGalleryItemSelectionChanged(ByVal sender As Object, ByVal e As Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs)
+    Private Sub OnGalleryItemSelectionChanged(ByVal sender As Object, ByVal e As Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs) Handles GalleryPanel1.SelectionChanged
         Dim TEMP() As String
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
@@ -35,17 +35,17 @@ Partial Friend NotInheritable Class ChartForm
         ' in the gallery, so reordering the items changes which action runs.
         If e.Change = Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Selected Then
             If e.Item.Index = 0 Then
-                ToolStripComboBox_add_feature_Click(ToolStripComboBox_add_feature, New EventArgs)
+                TablesToolClick(CB_UPDATER_Situation, New EventArgs)
 
             ElseIf e.Item.Index = 1 Then
-                If AppState.Parameters(1) = String.Empty Then
+                If AppState.ekz(1) = String.Empty Then
                     AppState.SelectionFilter = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858715266)
                 Else
                     ReDim TEMP(4)
                     TEMP(0) = StringTable2.GetString(858457331)
                     TEMP(1) = UCase(AppState.ProfileName)
                     TEMP(2) = StringTable2.GetString(858392945)
-                    TEMP(3) = AppState.Parameters(3)
+                    TEMP(3) = AppState.ekz(3)
                     TEMP(4) = StringTable2.GetString(858715266)
                     AppState.SelectionFilter = String.Concat(TEMP)
                 End If
@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class ChartForm
                 Exit Sub
 
             ElseIf e.Item.Index = 4 Then
-                GraphContext(cmsGraphContextOneWord, New EventArgs)
+                DrawMatrixToolClick(GetQuinaryComboBox, New EventArgs)
 
             ElseIf e.Item.Index = 5 Then
                 ChartTypeCombo.Text = ChartTypeCombo.Items(0).ToString
@@ -71,17 +71,17 @@ Partial Friend NotInheritable Class ChartForm
                 LoadTabData(FontCombo, New EventArgs)
 
             ElseIf e.Item.Index = 7 Then
-                NTextBox_EvaluationWords_KeyDown(BrowseButton, New EventArgs)
+                ExportReport(BrowseButton, New EventArgs)
 
             ElseIf e.Item.Index = 8 Then
-                cmsHistory_ItemSelected(ExportButton, New EventArgs)
+                ExportButtonClick(ExportButton, New EventArgs)
 
             ElseIf e.Item.Index = 9 Then
                 ' When Options(13) is 3, a message is shown instead of the action used for item 7.
-                If AppState.Options(13) = 3 Then
+                If AppState.elr(13) = 3 Then
                     MsgBox(StringTable2.GetString(858380605))
                 Else
-                    NTextBox_EvaluationWords_KeyDown(BrowseButton, New EventArgs)
+                    ExportReport(BrowseButton, New EventArgs)
                 End If
                 Exit Sub
 
@@ -91,12 +91,12 @@ Partial Friend NotInheritable Class ChartForm
 
             ElseIf e.Item.Index = 11 Then
                 ' This is the same text OnModeSelected compares against Messages(672).
-                ToolStripComboBox_add_feature.Text = AppState.Messages(672)
-                ToolStripComboBox_add_feature_Click(ToolStripComboBox_add_feature, New EventArgs)
+                CB_UPDATER_Situation.Text = AppState.Messages(672)
+                TablesToolClick(CB_UPDATER_Situation, New EventArgs)
 
             ElseIf e.Item.Index = 12 Then
                 If AppState._isLocked = True Then MsgBox(StringTable2.GetString(858720878)) : Exit Sub
-                cmsWordTendency_recentWords(RunButton, New EventArgs)
+                RunWorkflow(RunButton, New EventArgs)
 
             ElseIf e.Item.Index = 13 Then
                 FontCombo.Text = AppState.Messages(1013)
@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
 #End Region
 
-    Private Sub OnToggleImageClick(sender As System.Object, e As System.EventArgs)
+    Private Sub OnToggleImageClick(sender As System.Object, e As System.EventArgs) Handles PictGallery.Click
 
         If _imageToggled Then
             GetPictGallery.Image = ImageResources.ToggleImageOff
@@ -118,11 +118,11 @@ Partial Friend NotInheritable Class ChartForm
             _imageToggled = True
         End If
 
-        Form_WordsList_EDIT_ncooc_MouseClick(Me, New System.EventArgs)
+        FifthPanel.Visible = _imageToggled
     End Sub
 
 
-    Private Sub OnSelectGalleryItem(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSelectGalleryItem(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim gallaB As Nevron.UI.WinForm.Controls.NGalleryPanel = GetGalleryPanel1
         GetFirstGalleryItem.Selected = True
     End Sub

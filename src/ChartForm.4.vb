@@ -64,12 +64,12 @@ Partial Class ChartForm
         AppState.DropTable(StringTable2.GetString(858377844))
 
         If AppState.DarkModeEnabled Then
-            AppState.ApplyAlternateColors(Me, AppState.LightBackColor, AppState.LightForeColor)
-            ExportPdfButton.BackColor = AppState.LightBackColor
-            ResetColorButton.BackColor = AppState.LightBackColor
-            UndoButton.BackColor = AppState.LightBackColor
-            DefaultsButton.BackColor = AppState.LightBackColor
-            ApplyButton.BackColor = AppState.LightBackColor
+            AppState.ApplyAlternateColors(Me, AppState.PanelColor, AppState.AlternateForeColor)
+            ExportPdfButton.BackColor = AppState.PanelColor
+            ResetColorButton.BackColor = AppState.PanelColor
+            UndoButton.BackColor = AppState.PanelColor
+            DefaultsButton.BackColor = AppState.PanelColor
+            ApplyButton.BackColor = AppState.PanelColor
         End If
 
         ' Multiline lets the embedded text box be sized taller than one line. It is then moved to
@@ -79,10 +79,10 @@ Partial Class ChartForm
 
         settingKey = StringTable2.GetString(858383339)
         settingValue = String.Empty
-        AppState.ReadSetting(settingKey, settingValue, AppState.SettingsFile)
+        AppState.ReadSetting(settingKey, settingValue, AppState.CurrentLabel)
         GetToolStripTextBox.TextBox.Text = UCase(settingValue)
 
-        Icon = My.Forms.MainWindow.Icon
+        Icon = My.Forms.MainForm8.Icon
         AppState.AnalysisActive = True
         GetSecondContextMenu.Items(0).Text = AppState.Messages(1743)
         GetSecondContextMenu.Items(1).Text = AppState.Messages(1735)
@@ -148,12 +148,12 @@ Partial Class ChartForm
             HelpToolTip.SetToolTip(LineStyleCombo, AppState.Messages(1404))
             HelpToolTip.SetToolTip(ResizeButton, AppState.Messages(185))
             GetSecondGroupBox.Text = AppState.Messages(210)
-            InfoLabel.Text = AppState.Messages(211)
+            ThirdGroupBox.Text = AppState.Messages(211)
             HelpToolTip.SetToolTip(ResetButton, AppState.Messages(212))
             HelpToolTip.SetToolTip(GetQuinaryComboBox, AppState.Messages(1404))
             GetFifthLabel.Text = AppState.Messages(260)
             StopButton.Text = AppState.Messages(263)
-            CaptionLabel.Text = UCase(AppState.Messages(1479))
+            Btn_New_Study_Browse.Text = UCase(AppState.Messages(1479))
             GetThirdLabel.Text = AppState.Messages(275)
             PreviewGroup.Text = AppState.Messages(31)
             HelpToolTip.SetToolTip(RunButton, AppState.Messages(456))
@@ -164,13 +164,13 @@ Partial Class ChartForm
             GetSecondRadioButton.Text = StringTable2.GetString(858371986)
             GetFirstRadioButton.Text = AppState.Messages(671)
             BrowseButton.Text = AppState.Messages(350)
-            OptionButton.Text = StringTable2.GetString(858280616)
-            HelpToolTip.SetToolTip(OptionButton, AppState.Messages(240))
+            Btn_Clear.Text = StringTable2.GetString(858280616)
+            HelpToolTip.SetToolTip(Btn_Clear, AppState.Messages(240))
             HelpToolTip.SetToolTip(GetFirstButton, AppState.Messages(891))
             HelpToolTip.SetToolTip(RotateButton, AppState.Messages(891))
             HelpToolTip.SetToolTip(PageCombo, AppState.Messages(924))
-            ToggleButton.Text = AppState.Messages(1367)
-            HelpToolTip.SetToolTip(ToggleButton, AppState.Messages(1368))
+            Btn_Files_Select.Text = AppState.Messages(1367)
+            HelpToolTip.SetToolTip(Btn_Files_Select, AppState.Messages(1368))
             GetSixthLabel.Text = AppState.Messages(323)
             ColorButton.Text = UCase(AppState.Messages(1524))
             HelpToolTip.SetToolTip(RotateButton, AppState.Messages(891))
@@ -215,13 +215,13 @@ Partial Class ChartForm
 
                 LogRadio.Text = AppState.Messages(1599)
                 LinearRadio.Text = AppState.Messages(1600)
-                HelpToolTip.SetToolTip(InfoButton, AppState.Messages(891))
+                HelpToolTip.SetToolTip(ExportPdfButton, AppState.Messages(891))
 
                 FontButton.Text = UCase(AppState.Messages(1601))
 
                 ' Unlocked mode clears options 11 and 13 on every load.
-                AppState.Options(11) = String.Empty
-                AppState.Options(13) = String.Empty
+                AppState.ekz(11) = String.Empty
+                AppState.ekz(13) = String.Empty
             Else
                 Text = AppState.Messages(1081) & StringTable2.GetString(858382159) & UCase(AppState.ProfileName) & StringTable2.GetString(858463844)
                 RunButton.Text = AppState.Messages(1360)
@@ -235,7 +235,7 @@ Partial Class ChartForm
                 HelpToolTip.SetToolTip(RotateButton, AppState.Messages(1598))
             End If
 
-            ResultTextBox.Text = UCase(AppState.ResultText)
+            TitleTextBox.Text = UCase(AppState.ResultText)
             ThemeCombo.Items.Clear()
             ThemeCombo.Items.Add(StringTable2.GetString(858405392))
             ThemeCombo.Items.Add(StringTable2.GetString(858405961))
@@ -276,24 +276,24 @@ Partial Class ChartForm
             GetFirstPictureBox.Refresh()
             GetSixthLabel.Visible = True
             GetSixthLabel.Refresh()
-            ProgressPanel.Visible = True
-            ProgressPanel.Refresh()
+            SecondPictureBox.Visible = True
+            SecondPictureBox.Refresh()
             GetFourthGroupBox.Visible = True
             GetFourthGroupBox.Refresh()
-            DetailPanel.Refresh()
+            SecondPanel.Refresh()
             GetFourthPanel.Visible = True
             GetFourthPanel.Refresh()
             GetFirstPanel.Visible = True
             GetFirstPanel.Refresh()
             GetGridView.Visible = True
 
-            AppState.Options(7) = String.Empty
+            AppState.ekz(7) = String.Empty
             ' Mode level 3 stops after the controls are labelled, before any table is read or
             ' built.
             If AppState.ModeLevel = 3 Then Exit Sub
 
             If Not AppState._isLocked Then
-                If AppState.Options(1) <> StringTable2.GetString(858377767) Then
+                If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                     profileUpper = UCase(AppState.ProfileName)
                     Me.Text = AppState.Messages(1080) & StringTable2.GetString(858405973) &
                               UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) &
@@ -304,7 +304,7 @@ Partial Class ChartForm
                               UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) &
                               UCase(profileUpper) & StringTable2.GetString(858405940) &
                               UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) &
-                              AppState.Options(3) & StringTable2.GetString(858405935)
+                              AppState.ekz(3) & StringTable2.GetString(858405935)
                 End If
 
                 ' The table check is made before UpdateControlState, and the follow-up statement
@@ -323,8 +323,8 @@ Partial Class ChartForm
 
             ' Flag value 6 is consumed once. It is reset to 0 and the whole analysis is skipped on
             ' this load.
-            If AppState.Flags(1) = 6 Then
-                AppState.Flags(1) = 0
+            If AppState.elr(1) = 6 Then
+                AppState.elr(1) = 0
             Else
                 AppState.DropTable(StringTable2.GetString(858405888))
                 AppState.DropTable(StringTable2.GetString(858405910))
@@ -391,24 +391,24 @@ Partial Class ChartForm
                 End If
 
                 If Not AppState._isLocked Then
-                    My.Forms.ProgressDialog.Text = AppState.Messages(1053)
-                    My.Forms.ProgressDialog.TitleLabel.Text = AppState.Messages(404)
-                    My.Forms.ProgressDialog.MessageLabel.Text = AppState.Messages(314)
+                    My.Forms.MainForm2.Text = AppState.Messages(1053)
+                    My.Forms.MainForm2.HeaderLabel.Text = AppState.Messages(404)
+                    My.Forms.MainForm2.MessageLabel.Text = AppState.Messages(314)
                 Else
-                    My.Forms.ProgressDialog.Text = AppState.Messages(1059)
-                    My.Forms.ProgressDialog.TitleLabel.Text = AppState.Messages(404)
-                    My.Forms.ProgressDialog.MessageLabel.Text = AppState.Messages(375)
+                    My.Forms.MainForm2.Text = AppState.Messages(1059)
+                    My.Forms.MainForm2.HeaderLabel.Text = AppState.Messages(404)
+                    My.Forms.MainForm2.MessageLabel.Text = AppState.Messages(375)
                 End If
-                My.Forms.ProgressDialog.TitleLabel.Visible = True
-                My.Forms.ProgressDialog.MessageLabel.Visible = True
-                My.Forms.ProgressDialog.StepLabel1.Visible = False
-                My.Forms.ProgressDialog.StepLabel2.Visible = False
-                My.Forms.ProgressDialog.StepLabel3.Visible = False
-                My.Forms.ProgressDialog.StepLabel4.Visible = False
-                My.Forms.ProgressDialog.StepLabel5.Visible = False
-                My.Forms.ProgressDialog.WaitPicture.Visible = True
-                My.Forms.ProgressDialog.Show()
-                My.Forms.ProgressDialog.Refresh()
+                My.Forms.MainForm2.HeaderLabel.Visible = True
+                My.Forms.MainForm2.MessageLabel.Visible = True
+                My.Forms.MainForm2.InfoLabel.Visible = False
+                My.Forms.MainForm2.FirstOption.Visible = False
+                My.Forms.MainForm2.SecondOption.Visible = False
+                My.Forms.MainForm2.ThirdOption.Visible = False
+                My.Forms.MainForm2.OkButton.Visible = False
+                My.Forms.MainForm2.ProgressIndicator.Visible = True
+                My.Forms.MainForm2.Show()
+                My.Forms.MainForm2.Refresh()
 
                 If Not AppState._isLocked Then
                     tableFound = 0
@@ -438,13 +438,13 @@ Partial Class ChartForm
                         AppState.DropTable(StringTable2.GetString(858406747))
 
                         If AppState.LanguageMode = 1 Then
-                            If AppState.Options(1) <> StringTable2.GetString(858377767) Then
+                            If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                                 AppState.ProbePath = StringTable2.GetString(858382066) & CStr(level) & StringTable2.GetString(858440087)
                             Else
                                 AppState.ProbePath = StringTable2.GetString(858383355) & CStr(level) & StringTable2.GetString(858440087)
                             End If
                         Else
-                            If AppState.Options(1) <> StringTable2.GetString(858377767) Then
+                            If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                                 AppState.ProbePath = StringTable2.GetString(858378418) & CStr(level) & StringTable2.GetString(858440087)
                             Else
                                 AppState.ProbePath = StringTable2.GetString(858382981) & CStr(level) & StringTable2.GetString(858440087)
@@ -462,7 +462,7 @@ Partial Class ChartForm
                         ' matrix work.
                         If documentCount < 50 Or documentCount > 300000 Then
                             Cursor.Current = Cursors.Default
-                            My.Forms.ProgressDialog.Close()
+                            My.Forms.MainForm2.Close()
                             MsgBox(AppState.Messages(541) & StringTable2.GetString(858405921) & Str(documentCount) &
                                    StringTable2.GetString(858379634) & AppState.Messages(750),
                                    MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
@@ -563,11 +563,11 @@ Partial Class ChartForm
                             PopulateLists()
                             LoadAndReport()
                             GetRichTextBox.Visible = False
-                            ViewCombo.Text = AppState.Messages(266)
+                            CB_UPDATER_Situation.Text = AppState.Messages(266)
                             LineStyleComboChanged(LineStyleCombo, New EventArgs())
                             AppState.WindowReady = False
-                            My.Forms.MainWindow.WindowState = FormWindowState.Minimized
-                            My.Forms.MainWindow.ShowInTaskbar = False
+                            My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+                            My.Forms.MainForm8.ShowInTaskbar = False
                             WindowState = FormWindowState.Maximized
                             ShowInTaskbar = True
                             Me.Visible = True
@@ -670,23 +670,23 @@ Partial Class ChartForm
                         End If
                         UpdateControlState()
 
-                        ViewCombo.Items.Clear()
-                        ViewCombo.Items.Add(AppState.Messages(266))
+                        CB_UPDATER_Situation.Items.Clear()
+                        CB_UPDATER_Situation.Items.Add(AppState.Messages(266))
                         If hasTable = 1 Then
-                            ViewCombo.Items.Add(AppState.Messages(1223))
+                            CB_UPDATER_Situation.Items.Add(AppState.Messages(1223))
                         End If
-                        ViewCombo.Items.Add(AppState.Messages(672))
-                        ViewCombo.Items.Add(AppState.Messages(1248))
+                        CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
+                        CB_UPDATER_Situation.Items.Add(AppState.Messages(1248))
 
                         AppState.ProbePath = StringTable2.GetString(858377782)
                         AppState.RecordTotal = 0
                         AppState.CountRows(AppState.ProbePath, AppState.RecordTotal)
                         If AppState.RecordTotal <= 3000 Then
-                            ViewCombo.Items.Add(AppState.Messages(1360))
+                            CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
                         End If
-                        ViewCombo.Text = AppState.Messages(266)
+                        CB_UPDATER_Situation.Text = AppState.Messages(266)
 
-                        ToggleButton.Enabled = False
+                        Btn_Files_Select.Enabled = False
                         AppState.ColorSequenceEnabled = False
                         ColorButton.Enabled = False
                         LoadAndReport()
@@ -725,7 +725,7 @@ Partial Class ChartForm
                     ' The same kind of early exit applies here, with an allowed range of 20 to
                     ' 99999 records.
                     If AppState.ProbeLength < 20 Or AppState.ProbeLength > 99999 Then
-                        My.Forms.ProgressDialog.Close()
+                        My.Forms.MainForm2.Close()
                         MsgBox(AppState.Messages(1387) & StringTable2.GetString(858405921) & Str(AppState.ProbeLength) &
                                StringTable2.GetString(858385847) & Str(99999L) & StringTable2.GetString(858385804) &
                                AppState.Messages(750),
@@ -764,7 +764,7 @@ Partial Class ChartForm
                 ' A value of 5 in setting 7 turns on the two text exports. The progress dialog is
                 ' closed before the save dialogs open.
                 If AppState.SettingValues(7) = 5 Then
-                    My.Forms.ProgressDialog.Close()
+                    My.Forms.MainForm2.Close()
 
                     matrixDialog = New SaveFileDialog()
                     matrixDialog.FileName = StringTable2.GetString(858474257)
@@ -1131,28 +1131,28 @@ Partial Class ChartForm
                     LegendCombo.Items.Add(StringTable2.GetString(858402430))
                     LegendCombo.Text = StringTable2.GetString(858402430)
 
-                    ViewCombo.Items.Clear()
-                    ViewCombo.Items.Add(AppState.Messages(266))
+                    CB_UPDATER_Situation.Items.Clear()
+                    CB_UPDATER_Situation.Items.Add(AppState.Messages(266))
                     If hasTable = 1 Then
-                        ViewCombo.Items.Add(AppState.Messages(1223))
+                        CB_UPDATER_Situation.Items.Add(AppState.Messages(1223))
                     End If
-                    ViewCombo.Items.Add(AppState.Messages(672))
-                    ViewCombo.Items.Add(AppState.Messages(1248))
+                    CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
+                    CB_UPDATER_Situation.Items.Add(AppState.Messages(1248))
 
                     Cursor.Current = Cursors.Default
 
                     If Not AppState._isLocked Then
-                        ViewCombo.Text = AppState.Messages(266)
+                        CB_UPDATER_Situation.Text = AppState.Messages(266)
                         AppState.ProbePath = StringTable2.GetString(858506473)
                         AppState.ProbeLength = 0
                         AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
                         rowCount = CInt(AppState.ProbeLength)
                         ' The extra view is offered only when there are at most 3000 records and
                         ' Options(1) does not hold the value tested here.
-                        If rowCount <= 3000 And AppState.Options(1) <> StringTable2.GetString(858377767) Then
-                            ViewCombo.Items.Add(AppState.Messages(308))
+                        If rowCount <= 3000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then
+                            CB_UPDATER_Situation.Items.Add(AppState.Messages(308))
                         End If
-                        If rowCount <= 100000 And AppState.Options(1) <> StringTable2.GetString(858377767) Then
+                        If rowCount <= 100000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                             ExitButton.Enabled = True
                         Else
                             ExitButton.Enabled = False
@@ -1172,26 +1172,26 @@ Partial Class ChartForm
                         OptionsGroup.Visible = True
                         ThemeCombo.Visible = True
                         SaveButton.Visible = True
-                        OptionButton.Visible = True
+                        Btn_Clear.Visible = True
                         ResetButton.Visible = True
                         ExportButton.Visible = True
-                        CaptionLabel.Visible = True
+                        Btn_New_Study_Browse.Visible = True
                         FontCombo.Visible = True
                         ColorButton.Visible = True
                         ExitButton.Visible = True
                         StopButton.Visible = True
-                        ToggleButton.Visible = True
+                        Btn_Files_Select.Visible = True
                         GetFirstGroupBox.Visible = True
                         GetSecondGroupBox.Visible = True
-                        InfoLabel.Visible = True
+                        ThirdGroupBox.Visible = True
                         GetTertiaryComboBox.Visible = True
                         GetQuaternaryComboBox.Visible = True
                         LineStyleCombo.Visible = True
                         RunButton.Visible = True
-                        ViewCombo.Visible = True
+                        CB_UPDATER_Situation.Visible = True
                         BrowseButton.Visible = True
 
-                        If AppState.Options(1) = StringTable2.GetString(858377767) Then
+                        If AppState.ekz(1) = StringTable2.GetString(858377767) Then
                             AppState.ProbePath = StringTable2.GetString(858425603)
                             AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                             totalWords = CInt(AppState.ProbeLength)
@@ -1207,7 +1207,7 @@ Partial Class ChartForm
                         AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
                         keptWords = CInt(AppState.ProbeLength)
 
-                        My.Forms.ProgressDialog.Close()
+                        My.Forms.MainForm2.Close()
                         LoadGrid()
                         CType(GraphMenu, Control).Visible = False
                         CType(GetChartControl, Control).Visible = False
@@ -1230,7 +1230,7 @@ Partial Class ChartForm
 
                         ' This repeats the ExitButton decision using totalWords and overrides the
                         ' one made above. This is the state the button keeps.
-                        If totalWords <= 100000 And AppState.Options(1) <> StringTable2.GetString(858377767) Then
+                        If totalWords <= 100000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                             ExitButton.Enabled = True
                         Else
                             ExitButton.Enabled = False
@@ -1239,9 +1239,9 @@ Partial Class ChartForm
                         AppState.ProbePath = StringTable2.GetString(858377782)
                         AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                         If AppState.ProbeLength <= 3000 Then
-                            ViewCombo.Items.Add(AppState.Messages(1360))
+                            CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
                         End If
-                        ViewCombo.Text = AppState.Messages(266)
+                        CB_UPDATER_Situation.Text = AppState.Messages(266)
 
                         ResizeButton.Enabled = True
                         RotateButton.Enabled = True
@@ -1259,19 +1259,19 @@ Partial Class ChartForm
                         SaveButton.Visible = True
                         ResetButton.Visible = True
                         ExportButton.Visible = True
-                        CaptionLabel.Visible = True
+                        Btn_New_Study_Browse.Visible = True
                         FontCombo.Visible = True
                         GetFirstGroupBox.Visible = True
                         GetSecondGroupBox.Visible = True
-                        InfoLabel.Visible = True
+                        ThirdGroupBox.Visible = True
                         GetTertiaryComboBox.Visible = True
                         GetQuaternaryComboBox.Visible = True
                         LineStyleCombo.Visible = True
                         StopButton.Visible = True
-                        ToggleButton.Visible = True
+                        Btn_Files_Select.Visible = True
                         ColorButton.Visible = True
-                        OptionButton.Visible = True
-                        ViewCombo.Visible = True
+                        Btn_Clear.Visible = True
+                        CB_UPDATER_Situation.Visible = True
                         BrowseButton.Visible = True
 
                         AppState.ProbePath = StringTable2.GetString(858489933)
@@ -1285,7 +1285,7 @@ Partial Class ChartForm
                         keptWords = CInt(AppState.ProbeLength)
 
                         resultClusters = AppState.ClusterResult
-                        My.Forms.ProgressDialog.Close()
+                        My.Forms.MainForm2.Close()
                         LoadGrid()
 
                         MsgBox(AppState.Messages(1587) & StringTable2.GetString(858405921) & Str(keptWords) &
@@ -1304,7 +1304,7 @@ Partial Class ChartForm
                         ' Above 3000 kept words, the About button stays visible as set on the line
                         ' before, and its enabled state is not touched.
                         If keptWords <= 3000 Then
-                            If AppState.Options(13) = StringTable2.GetString(858391784) Then
+                            If AppState.ekz(13) = StringTable2.GetString(858391784) Then
                                 AboutButton.Enabled = True
                                 AboutButton.Visible = True
                             Else
@@ -1323,8 +1323,8 @@ Partial Class ChartForm
                     ' WindowReady stays False while the main window is minimised and this form is
                     ' maximised. It becomes True only after both changes.
                     AppState.WindowReady = False
-                    My.Forms.MainWindow.WindowState = FormWindowState.Minimized
-                    My.Forms.MainWindow.ShowInTaskbar = False
+                    My.Forms.MainForm8.WindowState = FormWindowState.Minimized
+                    My.Forms.MainForm8.ShowInTaskbar = False
                     WindowState = FormWindowState.Maximized
                     ShowInTaskbar = True
                     Me.Visible = True

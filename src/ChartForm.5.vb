@@ -103,8 +103,8 @@ Partial Friend NotInheritable Class ChartForm
         AppState.erv(AppState.ProbePath)
         ' Set once and reused for all four table queries.
         queryOption = StringTable2.awk(858655977)
-        AppState.erw(AppState.ena, queryOption)
-        firstTable = AppState.glf(AppState.ena)
+        AppState.erw(AppState.QueryText, queryOption)
+        firstTable = AppState.glf(AppState.QueryText)
         AppState.erw(StringTable2.awk(858435051))
         columnList = StringTable2.awk(858490299)
         For _rowIndex = 1 To firstTable.Columns.Count - 2
@@ -138,8 +138,8 @@ Partial Friend NotInheritable Class ChartForm
             AppState.ProbePath = StringTable2.awk(858656469) & tableName & StringTable2.awk(858653026) & tableName & StringTable2.awk(858653006) & tableName
         End If
         AppState.erv(AppState.ProbePath)
-        AppState.erw(AppState.ena, queryOption)
-        secondTable = AppState.glf(AppState.ena)
+        AppState.erw(AppState.QueryText, queryOption)
+        secondTable = AppState.glf(AppState.QueryText)
         AppState.erw(StringTable2.awk(858435051))
         columnList = StringTable2.awk(858490299)
         For _rowIndex = 1 To secondTable.Columns.Count - 2
@@ -188,8 +188,8 @@ Partial Friend NotInheritable Class ChartForm
             AppState.ProbePath = StringTable2.awk(858656469) & tableName & StringTable2.awk(858653026) & tableName & StringTable2.awk(858653006) & tableName
         End If
         AppState.erv(AppState.ProbePath)
-        AppState.erw(AppState.ena, queryOption)
-        thirdTable = AppState.glf(AppState.ena)
+        AppState.erw(AppState.QueryText, queryOption)
+        thirdTable = AppState.glf(AppState.QueryText)
         AppState.erw(StringTable2.awk(858435051))
         columnList = StringTable2.awk(858490299)
         For _rowIndex = 1 To thirdTable.Columns.Count - 2
@@ -237,8 +237,8 @@ Partial Friend NotInheritable Class ChartForm
             AppState.ProbePath = StringTable2.awk(858659815) & tableName & StringTable2.awk(858659746) & tableName
         End If
         AppState.erv(AppState.ProbePath)
-        AppState.erw(AppState.ena, queryOption)
-        fourthTable = AppState.glf(AppState.ena)
+        AppState.erw(AppState.QueryText, queryOption)
+        fourthTable = AppState.glf(AppState.QueryText)
         AppState.erw(StringTable2.awk(858435051))
         columnList = StringTable2.awk(858490299)
         For _rowIndex = 1 To fourthTable.Columns.Count - 2
@@ -412,9 +412,9 @@ Partial Friend NotInheritable Class ChartForm
                     FormHost.glu().gnt().Close()
                     System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
                 Else
-                    __nf4574cfeac3c475490bc56b9.Text = AppState.Messages(266)
+                    CB_UPDATER_Situation.Text = AppState.Messages(266)
                 End If
-                __nf4574cfeac3c475490bc56b9.Text = String.Empty
+                CB_UPDATER_Situation.Text = String.Empty
 
                 '-----------------------
                 '   result grid
@@ -473,7 +473,7 @@ Partial Friend NotInheritable Class ChartForm
                     FormHost.glu().gnt().Text = AppState.Messages(1053)
                 Else
                     If Not isBatch Then
-                        __nf4574cfeac3c475490bc56b9.Text = AppState.Messages(266)
+                        CB_UPDATER_Situation.Text = AppState.Messages(266)
                         AppState.elm = 1414
                         AppState.erw(StringTable2.awk(858405888))
                         AppState.erw(StringTable2.awk(858405910))
@@ -482,16 +482,16 @@ Partial Friend NotInheritable Class ChartForm
                     ReportBuilder.gps()
                     FormHost.glu().gnt().Text = AppState.Messages(1059)
                 End If
-                FormHost.glu().gnt().__n77a7e73eaca4c70b0e993656.Text = AppState.Messages(422)
-                FormHost.glu().gnt().__n701ad67cdd8a748cb76c72ee.Text = UCase(AppState.Messages(219))
-                FormHost.glu().gnt().__n77a7e73eaca4c70b0e993656.Visible = True
-                FormHost.glu().gnt().__n701ad67cdd8a748cb76c72ee.Visible = True
-                FormHost.glu().gnt().__na13ad1d8f306e8776f4979ef.Visible = False
-                FormHost.glu().gnt().__neaa03f76366efa94780bebce.Visible = False
-                FormHost.glu().gnt().__nf227de9aa42d26b5bb4e383a.Visible = False
-                FormHost.glu().gnt().__n0bdeac8ce258504c61c48605.Visible = False
-                FormHost.glu().gnt().__n06f3b01c1a5e291477478b19.Visible = False
-                FormHost.glu().gnt().__n916ebddce72cda39bcfd5d6a.Visible = True
+                FormHost.glu().gnt().HeaderLabel.Text = AppState.Messages(422)
+                FormHost.glu().gnt().MessageLabel.Text = UCase(AppState.Messages(219))
+                FormHost.glu().gnt().HeaderLabel.Visible = True
+                FormHost.glu().gnt().MessageLabel.Visible = True
+                FormHost.glu().gnt().InfoLabel.Visible = False
+                FormHost.glu().gnt().FirstOption.Visible = False
+                FormHost.glu().gnt().SecondOption.Visible = False
+                FormHost.glu().gnt().ThirdOption.Visible = False
+                FormHost.glu().gnt().OkButton.Visible = False
+                FormHost.glu().gnt().ProgressIndicator.Visible = True
                 FormHost.glu().gnt().Show()
                 FormHost.glu().gnt().Refresh()
                 classTotal = AppState.eli

@@ -27,16 +27,16 @@ Partial Friend NotInheritable Class ChartForm
       If AppState.StatusCode = 1414 Or AppState.StatusCode = 228 Then
         AppState.StatusCode = 0
         Exit Sub
-      ElseIf AppState.OptionValues(13) = 3 Then
+      ElseIf AppState.elr(13) = 3 Then
         SaveButton.Enabled = False
-        ReportButton.Enabled = False
+        Btn_Files_Select.Enabled = False
         ColorButton.Enabled = False
-        AppState.OptionValues(13) = 3
+        AppState.elr(13) = 3
       End If
     End If
 
     If AppState._isLocked = False Then
-      AppState.OptionFlags(11) = String.Empty
+      AppState.ekz(11) = String.Empty
       RefreshTimer.Enabled = False
     Else
       ByScomponi = StringTable2.GetString(858389307)
@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class ChartForm
     Dim prq(1, AppState.UnitCount) As String
     ShowResults()
 
-    WaitLabel.Visible = True
+    Lbl_UNDER_Construction.Visible = True
     GetFirstPictureBox.Visible = True
     ColorButton.Visible = False
     ExitButton.Visible = False
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class ChartForm
       LegendGroup.Visible = False
       ' Exit is enabled only for a length of at most 100000 and when OptionFlags(1) differs from
       ' the listed string.
-      If AppState.ProbeLength <= 100000 And AppState.OptionFlags(1) <> StringTable2.GetString(858377767) Then
+      If AppState.ProbeLength <= 100000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then
         ExitButton.Enabled = True
       Else
         ExitButton.Enabled = False
@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class ChartForm
     ' Unlocked mode compares OptionValues(13) with 3 and locked mode compares ValidationCode with
     ' 99. The two actions run only when they differ.
     If AppState._isLocked = False Then
-      ixpu = CInt(AppState.OptionValues(13))
+      ixpu = CInt(AppState.elr(13))
       igiu = 3
     Else
       ixpu = AppState.ValidationCode
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class ChartForm
     End If
 
     If AppState._isLocked = True Then
-      If AppState.OptionFlags(13) = StringTable2.GetString(858391784) Then
+      If AppState.ekz(13) = StringTable2.GetString(858391784) Then
         AboutButton.Enabled = True
         AboutButton.Visible = True
       End If
@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class ChartForm
       ExportButton.Visible = True
       GetQuinaryComboBox.Visible = True
       StopButton.Visible = True
-      ReportButton.Visible = True
+      Btn_Files_Select.Visible = True
     Else
       ExitButton.Visible = True
       ByScomponi = StringTable2.GetString(858405888)
@@ -218,23 +218,23 @@ Partial Friend NotInheritable Class ChartForm
     OptionsGroup.Visible = True
     ThemeCombo.Visible = True
     SaveButton.Visible = True
-    ScaleCombo.Visible = True
+    Btn_Clear.Visible = True
     ResetButton.Visible = True
     ExportButton.Visible = True
-    PlotTypeCombo.Visible = True
+    Btn_New_Study_Browse.Visible = True
     FontCombo.Visible = True
     StopButton.Visible = True
-    ReportButton.Visible = True
+    Btn_Files_Select.Visible = True
     GetFirstGroupBox.Visible = True
     GetSecondGroupBox.Visible = True
-    DisplayGroup.Visible = True
+    ThirdGroupBox.Visible = True
     GetTertiaryComboBox.Visible = True
     GetQuaternaryComboBox.Visible = True
     LineStyleCombo.Visible = True
     RunButton.Visible = True
-    QualityButton.Visible = True
+    CB_UPDATER_Situation.Visible = True
     BrowseButton.Visible = True
-    WaitLabel.Visible = False
+    Lbl_UNDER_Construction.Visible = False
     GetFirstPictureBox.Visible = True
 
     FormHost.GetInstance().GetProgressForm().Close()

@@ -154,9 +154,9 @@ Partial Friend NotInheritable Class ChartForm
             End If
             ' Parameters(38) holds this value only around the RunAnalysis call and is cleared
             ' right after it.
-            AppState.Parameters(38) = StringTable2.GetString(858667560)
+            AppState.ekz(38) = StringTable2.GetString(858667560)
             ReportBuilder.RunAnalysis(StringTable2.GetString(858667572), False)
-            AppState.Parameters(38) = String.Empty
+            AppState.ekz(38) = String.Empty
         End If
 
         AppState.DropTable(StringTable2.GetString(858435051))
@@ -208,7 +208,7 @@ Partial Friend NotInheritable Class ChartForm
             AppState.ProbePath = StringTable2.GetString(858661261)
         End If
         AppState.CountRecords(AppState.ProbePath, unitCount)
-        optionValue = CShort(AppState.OptionValues(16))
+        optionValue = CShort(AppState.elr(16))
         classifiedUnits = 0
         AppState.ProbePath = StringTable2.GetString(858380762)
         classifiedUnits = 0
@@ -421,7 +421,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' other MouseEventArgs makes DirectCast throw. Setting Handled stops the control's default
     ''' handling of the event.
     ''' </summary>
-    Private Sub SuppressMouseEvent(sender As Object, e As MouseEventArgs)
+    Private Sub SuppressMouseEvent(sender As Object, e As MouseEventArgs) Handles CB_UPDATER_Situation.MouseWheel
         DirectCast(e, HandledMouseEventArgs).Handled = True
     End Sub
 

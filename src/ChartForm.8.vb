@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' it. The export writes two tables to the chosen file and opens it: the counts with row and
     ''' column totals, then the row percentages.
     ''' </summary>
-    Private Sub OnExportClick(sender As Object, e As EventArgs)
+    Private Sub OnExportClick(sender As Object, e As EventArgs) Handles ChartTypeCombo.SelectionChangeCommitted
         Dim prefix As String = Nothing
         Dim warningText As String = Nothing
         Dim fileLength As Integer
@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.ProbeLength = 0
                 AppState.GetFileLength(AppState.ProbePath, AppState.ProbeLength)
                 fileLength = CInt(AppState.ProbeLength)
-                If Not (AppState.ConfigValues(1) = StringTable2.GetString(858377767)) Then
+                If Not (AppState.ekz(1) = StringTable2.GetString(858377767)) Then
                     ' prefix is set only on this branch. Otherwise it stays Nothing when compared
                     ' below.
                     prefix = Strings.Left(CStr(infoTable.Rows(lastRow)(0)), 3)
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class ChartForm
                     Next
                     If Not AppState._isLocked Then
                         ResetColorButton.Enabled = False
-                        SettingsButton.Enabled = False
+                        ColorButton.Enabled = False
                         FontButton.Enabled = False
                         ResetColorButton.Enabled = False
                         DefaultsButton.Enabled = False

@@ -163,25 +163,25 @@ Partial Friend NotInheritable Class ChartForm
             ' The variable list is refilled here only when the theme text changes.
             If ThemeCombo.Text <> AppState.Messages(266) Then
                 ThemeCombo.Text = AppState.Messages(266)
-                FillVariableList()
+                PopulateList()
             End If
             GraphControl.Visible = True
 
             RefreshTimer.Enabled = False
 
-            AppState.FilterValues(7) = String.Empty
-            If AppState.Options(13) = 3 Then
+            AppState.ekz(7) = String.Empty
+            If AppState.elr(13) = 3 Then
                 SaveButton.Enabled = False
                 BrowseButton.Enabled = True
-                AuxButton.Enabled = False
+                Btn_Files_Select.Enabled = False
                 ColorButton.Enabled = False
             End If
-            If AppState.Options(13) = 3 Then
+            If AppState.elr(13) = 3 Then
                 FormHost.GetForms().GetTableForm().Close()
             End If
 
             ResetColorButton.Enabled = False
-            SpecificityButton.Enabled = False
+            ColorButton.Enabled = False
             FontButton.Enabled = False
             ResetColorButton.Enabled = False
             DefaultsButton.Enabled = False
@@ -199,22 +199,22 @@ Partial Friend NotInheritable Class ChartForm
             End If
 
             query = StringTable2.GetString(858405888)
-            AppState.ExecuteSql(query)
+            AppState.DropTable(query)
 
             If ColumnRowAdd = 1 And AppState.UseVariableColumn Then
                 AppState.ProbePath = StringTable2.GetString(858411312)
                 AppState.ApplySql(AppState.ProbePath)
             End If
-            FillVariableList()
+            PopulateList()
             UndoButton.Enabled = False
             DefaultsButton.Enabled = False
             ApplyButton.Enabled = False
             IsComplete = True
-            AppState.FilterValues(5) = LegendCombo.Text
+            AppState.ekz(5) = LegendCombo.Text
             If LegendCombo.Text <> StringTable2.GetString(858402430) Then
                 GraphControl.PeString.MainTitle = StringTable2.GetString(858672529) & UCase(LegendCombo.Text)
                 w = 0
-                AppState.ProbePath = StringTable2.GetString(858672231) & AppState.FilterValues(11) & StringTable2.GetString(858672167) & AppState.FilterValues(11) & StringTable2.GetString(858672141)
+                AppState.ProbePath = StringTable2.GetString(858672231) & AppState.ekz(11) & StringTable2.GetString(858672167) & AppState.ekz(11) & StringTable2.GetString(858672141)
                 dt = AppState.QueryTable(AppState.ProbePath)
                 ' After the loop, w is the 1-based matching row, or dt.Rows.Count + 1 when no row
                 ' matches.
@@ -223,8 +223,8 @@ Partial Friend NotInheritable Class ChartForm
                 Next
             End If
 
-            If AppState.FilterValues(5) <> LegendCombo.Text Then
-                AppState.FilterValues(5) = LegendCombo.Text
+            If AppState.ekz(5) <> LegendCombo.Text Then
+                AppState.ekz(5) = LegendCombo.Text
                 SelectionState = 0
                 ' DataGrid and Counts are addressed from index 1 to CaseCount.
                 For _rowIndex = 1 To AppState.CaseCount

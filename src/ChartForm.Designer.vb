@@ -69,12 +69,13 @@ Partial Friend NotInheritable Class ChartForm
     Friend WithEvents EighthMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripTextBox As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents Lbl_UNDER_Construction As System.Windows.Forms.Label
+    Friend WithEvents FontDialog As System.Windows.Forms.FontDialog
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponent() Handles Me.FormClosing, Me.FormClosed
+    Private Sub InitializeComponent()
         Me._components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ChartForm))
         Dim DataGridViewCellStyle7 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle

@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' Both branches call BuildPlot2, which reads Is3dEnabled to pick the 3D bar chart or the 2D
     ''' plot, so the flag must be set before the call.
     ''' </summary>
-    Private Sub UpdateView()
+    Private Sub UpdateView() Handles LegendCombo.SelectionChangeCommitted
         FontButton.Enabled = False
         Select Case LegendCombo.Text
             Case "ALL DATA"
@@ -53,17 +53,17 @@ Partial Friend NotInheritable Class ChartForm
             Dim ItemNumber As Integer = CInt(AppState.ProbeLength)      'number of items
             FormHost.Forms.ProgressDialog.Text = AppState.Messages(1055)
             'dialog elements
-            FormHost.Forms.ProgressDialog.MessageLabel.Text = AppState.Messages(422)
-            FormHost.Forms.ProgressDialog.CountLabel.Text = ChrW(73) + ChrW(32) + Str(ItemNumber) + UCase(ChrW(87))
-            FormHost.Forms.ProgressDialog.HintLabel.Text = UCase(AppState.Messages(219))
+            FormHost.Forms.ProgressDialog.HeaderLabel.Text = AppState.Messages(422)
+            FormHost.Forms.ProgressDialog.MessageLabel.Text = ChrW(73) + ChrW(32) + Str(ItemNumber) + UCase(ChrW(87))
+            FormHost.Forms.ProgressDialog.InfoLabel.Text = UCase(AppState.Messages(219))
+            FormHost.Forms.ProgressDialog.HeaderLabel.Visible = True
             FormHost.Forms.ProgressDialog.MessageLabel.Visible = True
-            FormHost.Forms.ProgressDialog.CountLabel.Visible = True
-            FormHost.Forms.ProgressDialog.HintLabel.Visible = True
-            FormHost.Forms.ProgressDialog.InfoLabel1.Visible = False
-            FormHost.Forms.ProgressDialog.InfoLabel2.Visible = False
-            FormHost.Forms.ProgressDialog.InfoLabel3.Visible = False
-            FormHost.Forms.ProgressDialog.InfoLabel4.Visible = False
-            FormHost.Forms.ProgressDialog.WaitLabel.Visible = True
+            FormHost.Forms.ProgressDialog.InfoLabel.Visible = True
+            FormHost.Forms.ProgressDialog.FirstOption.Visible = False
+            FormHost.Forms.ProgressDialog.SecondOption.Visible = False
+            FormHost.Forms.ProgressDialog.ThirdOption.Visible = False
+            FormHost.Forms.ProgressDialog.OkButton.Visible = False
+            FormHost.Forms.ProgressDialog.ProgressIndicator.Visible = True
             ' The dialog is shown without blocking. Refresh forces it to paint before the long
             ' load below holds the UI thread.
             FormHost.Forms.ProgressDialog.Show()
@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
     End Sub
     '----------------------------------------------------------------------------
-    Private Sub HandleReset(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleReset(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportPdfButton.Click
         IsComplete = False
         IsReady = True
         Is3dEnabled = True
@@ -195,9 +195,9 @@ Partial Friend NotInheritable Class ChartForm
             GraphMenu.Refresh()
         End If
         If GraphControl.Visible = True Then ' (2d XY)
-            ' Because of the colon, AnnotationSetting runs only when the caption had to be
+            ' Because of the colon, PopulateList runs only when the caption had to be
             ' changed.
-            If (CaptionTextBox.Text <> AppState.Messages(266)) Then CaptionTextBox.Text = AppState.Messages(266) : AnnotationSetting()
+            If (ThemeCombo.Text <> AppState.Messages(266)) Then ThemeCombo.Text = AppState.Messages(266) : PopulateList()
             For _rowIndex = 0 To AppState.NumberOfSubsets - 1
                 For j = 0 To AppState.NumberOfSubsets - 1
                     DataGrid(_rowIndex + 1, j + 1) = 0.0

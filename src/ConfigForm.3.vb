@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class ConfigForm
     ''' <summary>
     ''' RadioButton5 selects phrase counting; otherwise single words are counted.
     ''' </summary>
-    Private Sub RefreshResults(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshResults(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button16.Click
 
         If GetRadioButton5().Checked = True Then
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class ConfigForm
     ''' Writes every match of the selected word, with its left and right context, to a text file and
     ''' then opens that file.
     ''' </summary>
-    Private Sub ExportMatchesToFile(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ExportMatchesToFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button19.Click
 
         If AppState.ctrlsOK And Not (GetRichTextBox1().Text = String.Empty) Then
 
@@ -374,7 +374,7 @@ Partial Friend NotInheritable Class ConfigForm
     ''' Writes GetDataGrid1 rows to a web page report and opens the file. This needs RadioButton4
     ''' checked.
     ''' </summary>
-    Private Sub ExportReport(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ExportReport(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button15.Click
 
         If GetRadioButton4().Checked = False Then
             MsgBox(StringTable2.GetString(858300676), MsgBoxStyle.OkOnly)
@@ -385,7 +385,7 @@ Partial Friend NotInheritable Class ConfigForm
                 MsgBox(StringTable2.GetString(858300891), MsgBoxStyle.OkOnly)
             Else
                 Windows.Forms.Cursor.Current = Cursors.WaitCursor
-                _reportTitle = AppState.CorpusInfo(10)
+                _reportTitle = AppState.ekz(10)
                 FileClose(3)
                 _saveName = StringTable2.GetString(858300856) & _reportTitle & StringTable2.GetString(858471576)
                 Dim dlg As New SaveFileDialog()
@@ -465,7 +465,7 @@ Partial Friend NotInheritable Class ConfigForm
 
     End Sub
 
-    Private Sub TogglePanel(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TogglePanel(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton2.Click
 
         ' The threshold 30 lies between the collapsed height of 20 and the expanded height of 60,
         ' so each click flips the state.
@@ -501,7 +501,7 @@ Partial Friend NotInheritable Class ConfigForm
         Dim theWord As String = StringTable2.GetString(858293998)
         Dim thecontext As String = String.Empty
         ' thecontext starts empty, and the text box shows its uppercased value after the call.
-        AppState.Recontextualize(theWord, thecontext, AppState.ContextData)
+        AppState.Recontextualize(theWord, thecontext, AppState.CurrentLabel)
         GetMainTextBox().TextBox.Text = UCase(thecontext)
 
     End Sub
@@ -512,5 +512,19 @@ Partial Friend NotInheritable Class ConfigForm
         Return Not value.StartsWith(StringTable2.GetString(858301944))
 
     End Function
+
+    ''' <summary>
+    ''' The text its caller leaves in AppState.CsvBuffer is shown and split into the word list
+    ''' that the counts read; then the controls are marked ready.
+    ''' </summary>
+    Private Sub ConfigForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        GetRichTextBox1().Text = AppState.CsvBuffer
+        _selectedFiles = (From m As Match In Regex.Matches(GetRichTextBox1().Text, "\w+") Select m.Value).ToArray()
+        AppState.ctrlsOK = True
+    End Sub
+
+    Private Sub ClearTextView(ByVal sender As Object, ByVal e As EventArgs)
+        RichTextBox2.Clear()
+    End Sub
 
 End Class

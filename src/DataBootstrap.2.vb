@@ -329,7 +329,7 @@ Partial Module DataBootstrap
             AppState.ProbePath = StringTable2.awk(857756349)
             AppState.erv(AppState.ProbePath)
 
-            ls_WaitForm_00.Label1.Text = Str(num_file_da_elab) : ls_WaitForm_00.Label1.Refresh()
+            MainForm2.MessageLabel.Text = Str(num_file_da_elab) : MainForm2.MessageLabel.Refresh()
 
             ' Units are exported in blocks of 40000 IDDOCs, and eight blocks reach 320000, which
             ' is above the 300000 cap. For example, 95000 units give 3 blocks: 1-40000,

@@ -19,7 +19,7 @@ Partial Module DataBootstrap
 
         Dim adapter As System.Data.SqlClient.SqlDataAdapter
         Dim stemsLoaded As Boolean
-        Dim catalogName As String = AppState.emg
+        Dim catalogName As String = AppState.DataSourcePath
         Dim resultFile As String = AppState.ResultText
         stemsLoaded = False
         Dim takeRows, thresholdValue, index, startRow As Integer
@@ -945,13 +945,13 @@ Partial Module DataBootstrap
         ' is shown as " 5".
         AppState.ProbeLength = 0
         AppState.erq(sqlText, AppState.ProbeLength)
-        FormHost.glu().gny().__nd3b01697d0fa2d7f773fdf2d().Text = Str(AppState.ProbeLength)
-        FormHost.glu().gny().__nd3b01697d0fa2d7f773fdf2d().Refresh()
+        FormHost.glu().gny().SearchTextBox().Text = Str(AppState.ProbeLength)
+        FormHost.glu().gny().SearchTextBox().Refresh()
         sqlText = StringTable2.awk(857789537)
         AppState.ProbeLength = 0
         AppState.erq(sqlText, AppState.ProbeLength)
-        FormHost.glu().gny().__n03f67b8902fdcc353a12d838().Text = Str(AppState.ProbeLength)
-        FormHost.glu().gny().__n03f67b8902fdcc353a12d838().Refresh()
+        FormHost.glu().gny().InputTextBox().Text = Str(AppState.ProbeLength)
+        FormHost.glu().gny().InputTextBox().Refresh()
         ' The same statement text is first run through erv and then passed to err. The order
         ' matters: the count is taken after the statement has run.
         sqlText = StringTable2.awk(857789522)
@@ -1000,13 +1000,13 @@ Partial Module DataBootstrap
             sqlText = StringTable2.awk(857794999)
             AppState.ProbeLength = 0
             AppState.ero(sqlText, AppState.ProbeLength)
-            FormHost.glu().gny().__nb2300b2d31e9b3449a225c3d().Text = Str(AppState.ProbeLength)
-            FormHost.glu().gny().__nb2300b2d31e9b3449a225c3d().Refresh()
+            FormHost.glu().gny().FilterTextBox().Text = Str(AppState.ProbeLength)
+            FormHost.glu().gny().FilterTextBox().Refresh()
 
             sqlText = StringTable2.awk(857794636)
             ' Fill opens the connection in ekg when it is closed and closes it again afterwards.
             ' An already open connection is left open.
-            adapter = New System.Data.SqlClient.SqlDataAdapter(sqlText, AppState.ekg)
+            adapter = New System.Data.SqlClient.SqlDataAdapter(sqlText, AppState.Connection)
             frequencyTable = New System.Data.DataTable()
             adapter.Fill(frequencyTable)
             probeCount = CInt(AppState.ProbeLength)
@@ -1070,8 +1070,8 @@ Partial Module DataBootstrap
                 AppState.eld = 10
             End If
 
-            FormHost.glu().gny().__nb4e1e19380046b20d8055f48().Text = Str(AppState.eld)
-            FormHost.glu().gny().__nb4e1e19380046b20d8055f48().Refresh()
+            FormHost.glu().gny().PathTextBox().Text = Str(AppState.eld)
+            FormHost.glu().gny().PathTextBox().Refresh()
             sqlText = StringTable2.awk(857794810)
             AppState.erv(sqlText)
             ' eld is inserted into the statement as plain integer digits, for example "7".

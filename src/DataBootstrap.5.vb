@@ -18,11 +18,11 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Arabic
         '................................................................................................
-        If AppState.Options(20) = StringTable2.GetString(858774430) Then 'Arabic
+        If AppState.ekz(20) = StringTable2.GetString(858774430) Then 'Arabic
             ' The ElseIf chain is tested top to bottom and the first matching string wins. If two
             ' lookups returned the same text, the later branch could never run. Every stemming
             ' branch shows the same status text, set once before its loop.
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             Dim st_Arabic As MyArabic.ArabicStemmer
             st_Arabic = New MyArabic.ArabicStemmer
             For i As Long = 0 To lastIndex
@@ -39,8 +39,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Catalan
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774123) Then 'Catalan
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774123) Then 'Catalan
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             Dim lookup As StringTable
             lookup = New StringTable
             ' DecodeAll runs once, before any ResolveName or ResolveLongName call in the loop.
@@ -73,8 +73,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Bulgarian
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774133) Then 'Bulgarian BulStem 
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774133) Then 'Bulgarian BulStem 
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
 
             Dim s As String
             Dim st_Bulgarian As New BulStem.Stemmer(BulStem.StemmingLevel.Level1)
@@ -94,7 +94,7 @@ Partial Module DataBootstrap
                 End If
             Next
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774297) Then
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774297) Then
             ' words, stems and lastIndex are not passed to RunExternalStemmer, and this branch
             ' does not set the status label. The other RunExternalStemmer branches below have the
             ' same shape.
@@ -102,7 +102,7 @@ Partial Module DataBootstrap
             Dim useFlag As Boolean = True
             RunExternalStemmer(ps, useFlag)
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774507) Then
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774507) Then
             Dim ps As String
             Dim useFlag As Boolean = True
             RunExternalStemmer(ps, useFlag)
@@ -110,8 +110,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Czech
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774085) Then 'Czech
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774085) Then 'Czech
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     ' A new stemmer and a one-element array are created for every word longer than
@@ -131,8 +131,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Danish
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774097) Then 'DANISH
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774097) Then 'DANISH
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As DanishStemmer = New DanishStemmer
@@ -148,8 +148,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Dutch
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774050) Then 'DUTCH
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774050) Then 'DUTCH
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As DutchStemmer = New DutchStemmer
@@ -165,8 +165,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Finnish 
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774062) Then 'FINNISH
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774062) Then 'FINNISH
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As FinnishStemmer = New FinnishStemmer
@@ -182,8 +182,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Greek
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774072) Then 'GREEK
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774072) Then 'GREEK
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             Dim st_Greek As GreekStemmer
             ' One Greek stemmer instance is shared by every word in the loop. Its Stem result is
             ' stored with no empty-string fallback.
@@ -196,8 +196,8 @@ Partial Module DataBootstrap
                 End If
             Next
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774020) Then
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774020) Then
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             Dim remover As PrefixRemover
             Dim isEm As String
             Dim isLn As Integer
@@ -224,8 +224,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Hungarian 
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774032) Then 'HungarianStemmer
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774032) Then 'HungarianStemmer
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As HungarianStemmer = New HungarianStemmer
@@ -241,8 +241,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Indonesian 
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774240) Then 'Indonesian
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774240) Then 'Indonesian
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             Dim vb As New IndonesianStem.Indo
             Dim txt As String
             For i As Long = 0 To lastIndex
@@ -255,8 +255,8 @@ Partial Module DataBootstrap
                 End If
             Next
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774257) Then
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774257) Then
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             Dim rules As New StemmingRules
             Dim isEm As String = ""
             Dim isEm1 As String = ""
@@ -275,8 +275,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Norwegian 
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774211) Then 'NORWAY
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774211) Then 'NORWAY
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As NorwegianStemmer = New NorwegianStemmer
@@ -289,8 +289,8 @@ Partial Module DataBootstrap
                 End If
             Next
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774227) Then
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774227) Then
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             Dim normalizer As New WordNormalizer
             Dim isEm As String = ""
             Dim isEm1 As String = ""
@@ -306,32 +306,32 @@ Partial Module DataBootstrap
                 End If
             Next
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774522) Then
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774522) Then
             Dim ps As String
             Dim useFlag As Boolean = True
             RunExternalStemmer(ps, useFlag)
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774471) Then
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774471) Then
             Dim ps As String
             Dim useFlag As Boolean = True
             RunExternalStemmer(ps, useFlag)
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774486) Then
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774486) Then
             Dim ps As String
             Dim useFlag As Boolean = True
             RunExternalStemmer(ps, useFlag)
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774432) Then
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774432) Then
             Dim ps As String
             Dim useFlag As Boolean = True
             RunExternalStemmer(ps, useFlag)
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858592347) Then
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858592347) Then
             Dim ps As String
             Dim useFlag As Boolean = True
             RunExternalStemmer(ps, useFlag)
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774460) Then
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774460) Then
             Dim ps As String
             Dim useFlag As Boolean = True
             RunExternalStemmer(ps, useFlag)
@@ -339,8 +339,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Turkish
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774237) Then 'Turkish
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774237) Then 'Turkish
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             Dim st_Turkish As TurkishStemmer.TurkishStemmer
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
@@ -353,13 +353,13 @@ Partial Module DataBootstrap
                 End If
             Next
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774414) Then
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774414) Then
             Dim ps As String
             Dim useFlag As Boolean = True
             RunExternalStemmer(ps, useFlag)
 
-        ElseIf AppState.Options(20) = StringTable2.GetString(858774191) Then
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858774191) Then
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             ' TextTransformer is initialized once, before any Analyze call.
             TextTransformer.Initialize()
             Dim word As String
@@ -386,8 +386,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' English
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858351330) Then 'English
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858351330) Then 'English
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As EnglishStemmer = New EnglishStemmer
@@ -403,8 +403,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Italian
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858351305) Then 'Italian
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858351305) Then 'Italian
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As ItalianStemmer = New ItalianStemmer
@@ -420,8 +420,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' French
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858351358) Then 'French
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858351358) Then 'French
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As FrenchStemmer = New FrenchStemmer
@@ -437,8 +437,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Spanish
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858351340) Then 'Spanish
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858351340) Then 'Spanish
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As SpanishStemmer = New SpanishStemmer
@@ -454,8 +454,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' Portuguese
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858361886) Then 'Portuguese
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858361886) Then 'Portuguese
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As PortugalStemmer = New PortugalStemmer
@@ -471,8 +471,8 @@ Partial Module DataBootstrap
         '................................................................................................
         ' German
         '................................................................................................
-        ElseIf AppState.Options(20) = StringTable2.GetString(858362094) Then 'German
-            FormHost.Forms.ProgressForm.StatusLabel.Text = StringTable2.GetString(857808734)
+        ElseIf AppState.ekz(20) = StringTable2.GetString(858362094) Then 'German
+            FormHost.Forms.ProgressForm.MessageLabel.Text = StringTable2.GetString(857808734)
             For i As Long = 0 To lastIndex
                 If Len(words(i)) > 3 Then
                     Dim aStemmer As GermanStemmer = New GermanStemmer

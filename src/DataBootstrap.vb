@@ -123,7 +123,7 @@ Module DataBootstrap
 
     Public Sub PatchDatabaseScript()
 
-        FormHost.glu().gny().__n4dc76888ebb6ccf4e9dce0ac().Enabled = True
+        FormHost.glu().gny().WaitProgressBar().Enabled = True
 
         Call AppState.AdvanceProgressBar()
 
@@ -146,13 +146,13 @@ Module DataBootstrap
 
         ' Set SQLSERVER parameters:
         Dim prefix, middle, serverPart, connectionString As String
-        If AppState.emg.Contains(StringTable2.awk(858350940)) Then
+        If AppState.DataSourcePath.Contains(StringTable2.awk(858350940)) Then
             ' AppState.emg is rewritten in place, so the change outlasts this call.
-            AppState.emg = AppState.emg.Replace(StringTable2.awk(858350940), StringTable2.awk(858350890))
+            AppState.DataSourcePath = AppState.DataSourcePath.Replace(StringTable2.awk(858350940), StringTable2.awk(858350890))
         End If
         prefix = StringTable2.awk(858350899)
         middle = StringTable2.awk(858350861)
-        serverPart = StringTable2.awk(858351085) & AppState.emg
+        serverPart = StringTable2.awk(858351085) & AppState.DataSourcePath
         serverPart &= StringTable2.awk(857758408)
         connectionString = prefix & middle & serverPart
         Dim connection As New SqlClient.SqlConnection(connectionString)

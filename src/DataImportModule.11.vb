@@ -292,8 +292,8 @@ Partial Module DataImportModule
                     ' Labels from GroupLabels take precedence over "(group n)". They are looked up
                     ' at itemId - 1, so item IDs must start at 1 and stay below GroupLabels.Count
                     ' + 1.
-                    If GroupLabels.Count > 1 Then
-                        varLine = varLine & " (" & Trim(GroupLabels(itemId - 1).ToString()) & ")"
+                    If eqt.Count > 1 Then
+                        varLine = varLine & " (" & Trim(eqt(itemId - 1).ToString()) & ")"
                     ElseIf selectedItems = 1 Then
                         varLine = varLine & " (group " & Trim(CStr(itemId)) & ")"
                     End If

@@ -26,7 +26,7 @@ Partial Module DataImportModule
             ' File number 2 is closed first, because opening a number that is still open raises an
             ' error.
             FileClose(2)
-            FileOpen(2, AppState.fullpath_tm, OpenMode.Input)
+            FileOpen(2, AppState.fullpath_tm, Microsoft.VisualBasic.OpenMode.Input)
 
             Dim riga As String
             Dim testatab As String

@@ -70,8 +70,8 @@ Partial Module DataImportModule
         End If
         AppState.ExecuteSql(AppState.ProbePath)
 
-        AppState.PrepareSource(AppState.SourceQuery, Nothing)
-        Dim sourceData As DataTable = AppState.QueryTable(AppState.SourceQuery)
+        AppState.PrepareSource(AppState.QueryText, Nothing)
+        Dim sourceData As DataTable = AppState.QueryTable(AppState.QueryText)
         AppState.DropTable(StringTable2.GetString(858435051))
 
         If AppState.ClusterMethod = 2 Then
@@ -130,7 +130,7 @@ Partial Module DataImportModule
                 Next
 
                 If AppState.AnalysisKind = 1 Then
-                    If AppState.Settings(11) <> StringTable2.GetString(858391274) Then
+                    If AppState.ekz(11) <> StringTable2.GetString(858391274) Then
                         AppState.ProbePath = StringTable2.GetString(857837815)
                     Else
                         AppState.ProbePath = StringTable2.GetString(857838341)
@@ -155,8 +155,8 @@ Partial Module DataImportModule
                     AppState.DropTable(StringTable2.GetString(858435051))
                     AppState.ProbePath = StringTable2.GetString(857839102)
                     AppState.ExecuteSql(AppState.ProbePath)
-                    AppState.PrepareSource(AppState.SourceQuery, Nothing)
-                    Dim extraData As DataTable = AppState.QueryTable(AppState.SourceQuery)
+                    AppState.PrepareSource(AppState.QueryText, Nothing)
+                    Dim extraData As DataTable = AppState.QueryTable(AppState.QueryText)
                     AppState.ProbePath = StringTable2.GetString(858406822)
                     AppState.QueryTable(AppState.ProbePath)
                     AppState.ExportTableToFile(extraData, StringTable2.GetString(858281429))

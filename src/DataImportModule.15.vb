@@ -30,10 +30,10 @@ Partial Friend Module DataImportModule
         ' and re-exported once the contexts list is ready.
         cv.DropTable(StringTable2.GetString(858406757))
         cv.DropTable(StringTable2.GetString(858406747))
-        If cv.DbSettings(1) = StringTable2.GetString(858406261) Then
+        If cv.ekz(1) = StringTable2.GetString(858406261) Then
             cv.DropTable(StringTable2.GetString(858313581))
             cv.DropTable(StringTable2.GetString(858313541))
-            cv.ProbePath = StringTable2.GetString(858313564) & cv.DbSettings(2) & StringTable2.GetString(857845871) & cv.DbSettings(2) & StringTable2.GetString(858315267) & cv.DbSettings(3) & StringTable2.GetString(857845817) & cv.DbSettings(2) & StringTable2.GetString(858416017)
+            cv.ProbePath = StringTable2.GetString(858313564) & cv.ekz(2) & StringTable2.GetString(857845871) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857845817) & cv.ekz(2) & StringTable2.GetString(858416017)
             cv.ExecuteSql(cv.ProbePath)
             cv.ProbePath = StringTable2.GetString(858313610)
             cv.ExecuteSql(cv.ProbePath)
@@ -48,7 +48,7 @@ Partial Friend Module DataImportModule
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
         '
         cv.UserChoice = 0
-        If cv.DbSettings(1) <> StringTable2.GetString(858406261) Then
+        If cv.ekz(1) <> StringTable2.GetString(858406261) Then
             cv.ProbePath = StringTable2.GetString(858313944)
             cv.ProbeLength = 0
             ' QueryScalar and QueryCount are called with ProbeLength, which is zeroed before each
@@ -57,7 +57,7 @@ Partial Friend Module DataImportModule
             docCount = CInt(cv.ProbeLength)
         Else
             cv.DropTable(StringTable2.GetString(858434333))
-            cv.ProbePath = StringTable2.GetString(857845996) & cv.DbSettings(2) & StringTable2.GetString(857845926) & cv.DbSettings(2) & StringTable2.GetString(858313642) & cv.DbSettings(2) & StringTable2.GetString(858315267) & cv.DbSettings(3) & StringTable2.GetString(857846379)
+            cv.ProbePath = StringTable2.GetString(857845996) & cv.ekz(2) & StringTable2.GetString(857845926) & cv.ekz(2) & StringTable2.GetString(858313642) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857846379)
             cv.ExecuteSql(cv.ProbePath)
             cv.ProbePath = StringTable2.GetString(857812283)
             cv.ProbeLength = 0
@@ -79,31 +79,31 @@ Partial Friend Module DataImportModule
         ' DbSettings(11). DbSettings(2) and DbSettings(3) are concatenated into the SQL text in
         ' two of them.
         If cv.AnalysisType = 1 Then
-            If cv.DbSettings(1) <> StringTable2.GetString(858406261) Then
-                If cv.DbSettings(11) <> StringTable2.GetString(858391274) Then
+            If cv.ekz(1) <> StringTable2.GetString(858406261) Then
+                If cv.ekz(11) <> StringTable2.GetString(858391274) Then
                     cv.ProbePath = StringTable2.GetString(857847122) & passNumber & StringTable2.GetString(857847009)
                 Else
                     cv.ProbePath = StringTable2.GetString(857846989) & passNumber & StringTable2.GetString(857871247)
                 End If
             Else
-                If cv.DbSettings(11) <> StringTable2.GetString(858391274) Then
-                    cv.ProbePath = StringTable2.GetString(857847397) & cv.DbSettings(2) & StringTable2.GetString(858315267) & cv.DbSettings(3) & StringTable2.GetString(857852209) & passNumber & StringTable2.GetString(857852303)
+                If cv.ekz(11) <> StringTable2.GetString(858391274) Then
+                    cv.ProbePath = StringTable2.GetString(857847397) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857852209) & passNumber & StringTable2.GetString(857852303)
                 Else
-                    cv.ProbePath = StringTable2.GetString(857852017) & cv.DbSettings(2) & StringTable2.GetString(858315267) & cv.DbSettings(3) & StringTable2.GetString(857852706) & passNumber & StringTable2.GetString(857852840)
+                    cv.ProbePath = StringTable2.GetString(857852017) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857852706) & passNumber & StringTable2.GetString(857852840)
                 End If
             End If
         Else
-            If cv.DbSettings(1) <> StringTable2.GetString(858406261) Then
-                If cv.DbSettings(11) <> StringTable2.GetString(858391274) Then
+            If cv.ekz(1) <> StringTable2.GetString(858406261) Then
+                If cv.ekz(11) <> StringTable2.GetString(858391274) Then
                     cv.ProbePath = StringTable2.GetString(857852803) & passNumber & StringTable2.GetString(857847009)
                 Else
                     cv.ProbePath = StringTable2.GetString(857853270) & passNumber & StringTable2.GetString(857871247)
                 End If
             Else
-                If cv.DbSettings(11) <> StringTable2.GetString(858391274) Then
-                    cv.ProbePath = StringTable2.GetString(857847397) & cv.DbSettings(2) & StringTable2.GetString(858315267) & cv.DbSettings(3) & StringTable2.GetString(857853166) & passNumber & StringTable2.GetString(857852303)
+                If cv.ekz(11) <> StringTable2.GetString(858391274) Then
+                    cv.ProbePath = StringTable2.GetString(857847397) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857853166) & passNumber & StringTable2.GetString(857852303)
                 Else
-                    cv.ProbePath = StringTable2.GetString(857852017) & cv.DbSettings(2) & StringTable2.GetString(858315267) & cv.DbSettings(3) & StringTable2.GetString(857853764) & passNumber & StringTable2.GetString(857852840)
+                    cv.ProbePath = StringTable2.GetString(857852017) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857853764) & passNumber & StringTable2.GetString(857852840)
                 End If
             End If
         End If
@@ -127,13 +127,13 @@ Partial Friend Module DataImportModule
             ' empty, and slot i is filled from row i - 1. Both loops assume the query returns at
             ' least unitCount rows; fewer rows throw when indexing.
             ReDim cv.ItemCodes(unitCount)
-            If cv.DbSettings(11) = StringTable2.GetString(858417037) Then
+            If cv.ekz(11) = StringTable2.GetString(858417037) Then
                 cv.ProbePath = StringTable2.GetString(857853841)
             Else
                 cv.ProbePath = StringTable2.GetString(857853632)
             End If
             unitsTable = cv.QueryTable(cv.ProbePath)
-            If cv.DbSettings(11) = StringTable2.GetString(858417037) Then
+            If cv.ekz(11) = StringTable2.GetString(858417037) Then
                 For i = 1 To unitCount
                     cv.ItemCodes(i) = Format(unitsTable.Rows(i - 1).Item(0), StringTable2.GetString(858468547)) & Format(unitsTable.Rows(i - 1).Item(1), StringTable2.GetString(858468547))
                 Next i
@@ -148,13 +148,13 @@ Partial Friend Module DataImportModule
             cv.ItemCount = unitCount
 
             If cv.AnalysisType = 1 Then
-                If cv.DbSettings(11) <> StringTable2.GetString(858391274) Then
+                If cv.ekz(11) <> StringTable2.GetString(858391274) Then
                     cv.ProbePath = StringTable2.GetString(857850163)
                 Else
                     cv.ProbePath = StringTable2.GetString(857849938)
                 End If
             Else
-                If cv.DbSettings(11) <> StringTable2.GetString(858391274) Then
+                If cv.ekz(11) <> StringTable2.GetString(858391274) Then
                     cv.ProbePath = StringTable2.GetString(857850703)
                 Else
                     cv.ProbePath = StringTable2.GetString(857850478)
@@ -195,7 +195,7 @@ Partial Friend Module DataImportModule
                 ' Nothing, since they are only dimensioned inside that block.
                 colCount = 0
                 Windows.Forms.Cursor.Current = Cursors.WaitCursor
-                If cv.DbSettings(11) <> StringTable2.GetString(858391274) Then
+                If cv.ekz(11) <> StringTable2.GetString(858391274) Then
                     cv.ProbePath = StringTable2.GetString(857851191)
                 Else
                     cv.ProbePath = StringTable2.GetString(857850942)
@@ -204,11 +204,11 @@ Partial Friend Module DataImportModule
                 categoryCount = categoriesTable.Rows.Count
                 ' The word-count and matrix steps run unless WeightingMode is 1. Under the
                 ' DbSettings(1) value that uses DbSettings(2) and (3), they always run.
-                If cv.WeightingMode <> 1 Or cv.DbSettings(1) = StringTable2.GetString(858406261) Then
-                    If cv.DbSettings(1) <> StringTable2.GetString(858406261) Then
+                If cv.WeightingMode <> 1 Or cv.ekz(1) = StringTable2.GetString(858406261) Then
+                    If cv.ekz(1) <> StringTable2.GetString(858406261) Then
                         cv.ProbePath = StringTable2.GetString(858406213)
                     Else
-                        cv.ProbePath = StringTable2.GetString(858406167) & cv.DbSettings(2) & StringTable2.GetString(858406293) & cv.DbSettings(3) & StringTable2.GetString(858405991)
+                        cv.ProbePath = StringTable2.GetString(858406167) & cv.ekz(2) & StringTable2.GetString(858406293) & cv.ekz(3) & StringTable2.GetString(858405991)
                     End If
                     cv.ProbeLength = 0
                     cv.QueryCount(cv.ProbePath, cv.ProbeLength)
@@ -226,7 +226,7 @@ Partial Friend Module DataImportModule
                     cv.ProbePath = StringTable2.GetString(858411340)
                     cv.ProbeLength = 0
                     cv.QueryScalar(cv.ProbePath, cv.ProbeLength)
-                    If cv.DbSettings(1) <> StringTable2.GetString(858406261) Then
+                    If cv.ekz(1) <> StringTable2.GetString(858406261) Then
                         If cv.ProbeLength < 1 Then
                             wordCount = 500
                         End If
@@ -238,17 +238,17 @@ Partial Friend Module DataImportModule
                     If wordCount <= 250 Then
                         cv.DropTable(StringTable2.GetString(858314201))
                         cv.DropTable(StringTable2.GetString(858435051))
-                        If cv.DbSettings(1) <> StringTable2.GetString(858406261) Then
+                        If cv.ekz(1) <> StringTable2.GetString(858406261) Then
                             cv.ProbePath = StringTable2.GetString(857851885)
                         Else
-                            cv.ProbePath = StringTable2.GetString(857851572) & cv.DbSettings(2) & StringTable2.GetString(857856075) & cv.DbSettings(2) & StringTable2.GetString(857856085) & cv.DbSettings(2) & StringTable2.GetString(858315267) & cv.DbSettings(3) & StringTable2.GetString(857856048)
+                            cv.ProbePath = StringTable2.GetString(857851572) & cv.ekz(2) & StringTable2.GetString(857856075) & cv.ekz(2) & StringTable2.GetString(857856085) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857856048)
                         End If
                         cv.ExecuteSql(cv.ProbePath)
                         queryText = Nothing
                         ' BuildMatrixQuery fills cv.MatrixTable, and that text is what the next
                         ' line queries. queryText is only passed as Nothing.
-                        cv.BuildMatrixQuery(cv.MatrixTable, queryText)
-                        matrixTable = cv.QueryTable(cv.MatrixTable)
+                        cv.BuildMatrixQuery(cv.QueryText, queryText)
+                        matrixTable = cv.QueryTable(cv.QueryText)
                         ' This table is dropped before the matrix query is built and again right
                         ' after the result is read. It does not outlive this step.
                         cv.DropTable(StringTable2.GetString(858435051))
@@ -278,7 +278,7 @@ Partial Friend Module DataImportModule
                         Next n
                         cv.ProbePath = StringTable2.GetString(858406822)
                         statsTable = cv.QueryTable(cv.ProbePath)
-                        If cv.DbSettings(1) <> StringTable2.GetString(858406261) Then
+                        If cv.ekz(1) <> StringTable2.GetString(858406261) Then
                             ' The factor count is the stats column count minus 4, or minus 5 under
                             ' the other DbSettings(1) value. A negative result is replaced by 2: 3
                             ' columns under the first rule give -1, which becomes 2. A result of
@@ -323,7 +323,7 @@ Partial Friend Module DataImportModule
     ''' checks guard only the steps that run SQL or inspect a table.
     ''' </summary>
     Public Sub ResetSession()
-        cv.DbSettings(1) = String.Empty
+        cv.ekz(1) = String.Empty
         Dim found As Short
         Dim checkTable As System.Data.DataTable
         Dim tableName As String

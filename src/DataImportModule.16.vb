@@ -170,16 +170,16 @@ Partial Module DataImportModule
         AppState.ela = 0
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
         FormHost.glu.gnt.Text = AppState.Messages(1437)
-        FormHost.glu.gnt.__n77a7e73eaca4c70b0e993656.Text = AppState.Messages(404)
-        FormHost.glu.gnt.__n701ad67cdd8a748cb76c72ee.Text = UCase(AppState.Messages(219))
-        FormHost.glu.gnt.__n77a7e73eaca4c70b0e993656.Visible = True
-        FormHost.glu.gnt.__n701ad67cdd8a748cb76c72ee.Visible = True
-        FormHost.glu.gnt.__na13ad1d8f306e8776f4979ef.Visible = False
-        FormHost.glu.gnt.__neaa03f76366efa94780bebce.Visible = False
-        FormHost.glu.gnt.__nf227de9aa42d26b5bb4e383a.Visible = False
-        FormHost.glu.gnt.__n0bdeac8ce258504c61c48605.Visible = False
-        FormHost.glu.gnt.__n06f3b01c1a5e291477478b19.Visible = False
-        FormHost.glu.gnt.__n916ebddce72cda39bcfd5d6a.Visible = True
+        FormHost.glu.gnt.HeaderLabel.Text = AppState.Messages(404)
+        FormHost.glu.gnt.MessageLabel.Text = UCase(AppState.Messages(219))
+        FormHost.glu.gnt.HeaderLabel.Visible = True
+        FormHost.glu.gnt.MessageLabel.Visible = True
+        FormHost.glu.gnt.InfoLabel.Visible = False
+        FormHost.glu.gnt.FirstOption.Visible = False
+        FormHost.glu.gnt.SecondOption.Visible = False
+        FormHost.glu.gnt.ThirdOption.Visible = False
+        FormHost.glu.gnt.OkButton.Visible = False
+        FormHost.glu.gnt.ProgressIndicator.Visible = True
         FormHost.glu.gnt.Show()
         FormHost.glu.gnt.Refresh()
         gen = StringTable2.awk(858406747)
@@ -272,17 +272,17 @@ Partial Module DataImportModule
         TT(docCount + 1) = ONsetInd + 1
 
         FormHost.glu.gnt.Text = AppState.Messages(1437)
-        FormHost.glu.gnt.__n77a7e73eaca4c70b0e993656.Text = AppState.Messages(407)
-        FormHost.glu.gnt.__n701ad67cdd8a748cb76c72ee.Text = StringTable2.awk(857855197) & Str(wordTotal) & StringTable2.awk(858405935)
-        FormHost.glu.gnt.__na13ad1d8f306e8776f4979ef.Text = UCase(AppState.Messages(219))
-        FormHost.glu.gnt.__n77a7e73eaca4c70b0e993656.Visible = True
-        FormHost.glu.gnt.__n701ad67cdd8a748cb76c72ee.Visible = True
-        FormHost.glu.gnt.__na13ad1d8f306e8776f4979ef.Visible = True
-        FormHost.glu.gnt.__neaa03f76366efa94780bebce.Visible = False
-        FormHost.glu.gnt.__nf227de9aa42d26b5bb4e383a.Visible = False
-        FormHost.glu.gnt.__n0bdeac8ce258504c61c48605.Visible = False
-        FormHost.glu.gnt.__n06f3b01c1a5e291477478b19.Visible = False
-        FormHost.glu.gnt.__n916ebddce72cda39bcfd5d6a.Visible = True
+        FormHost.glu.gnt.HeaderLabel.Text = AppState.Messages(407)
+        FormHost.glu.gnt.MessageLabel.Text = StringTable2.awk(857855197) & Str(wordTotal) & StringTable2.awk(858405935)
+        FormHost.glu.gnt.InfoLabel.Text = UCase(AppState.Messages(219))
+        FormHost.glu.gnt.HeaderLabel.Visible = True
+        FormHost.glu.gnt.MessageLabel.Visible = True
+        FormHost.glu.gnt.InfoLabel.Visible = True
+        FormHost.glu.gnt.FirstOption.Visible = False
+        FormHost.glu.gnt.SecondOption.Visible = False
+        FormHost.glu.gnt.ThirdOption.Visible = False
+        FormHost.glu.gnt.OkButton.Visible = False
+        FormHost.glu.gnt.ProgressIndicator.Visible = True
         FormHost.glu.gnt.Show()
         FormHost.glu.gnt.Refresh()
 

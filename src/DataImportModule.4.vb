@@ -467,16 +467,16 @@ Partial Module DataImportModule
         Dim titolo As String = UCase(AppState.Messages(1552))
         Dim intestazione As String = AppState.Messages(1553) & StringTable2.GetString(858282970)
         FormHost.Forms.ProgressForm.Text = AppState.Messages(1068)
-        FormHost.Forms.ProgressForm.TitleLabel.Text = titolo
-        FormHost.Forms.ProgressForm.TitleLabel.Visible = True
-        FormHost.Forms.ProgressForm.InfoLabel.Text = intestazione & Str(AppState.Parameters(48)) & StringTable2.GetString(858361251) & UCase(AppState.Messages(219))
-        FormHost.Forms.ProgressForm.InfoLabel.Visible = True
-        FormHost.Forms.ProgressForm.Element3.Visible = False
-        FormHost.Forms.ProgressForm.Element4.Visible = False
-        FormHost.Forms.ProgressForm.Element5.Visible = False
-        FormHost.Forms.ProgressForm.Element6.Visible = False
-        FormHost.Forms.ProgressForm.Element7.Visible = False
-        FormHost.Forms.ProgressForm.WaitIndicator.Visible = True
+        FormHost.Forms.ProgressForm.HeaderLabel.Text = titolo
+        FormHost.Forms.ProgressForm.HeaderLabel.Visible = True
+        FormHost.Forms.ProgressForm.MessageLabel.Text = intestazione & Str(AppState.elr(48)) & StringTable2.GetString(858361251) & UCase(AppState.Messages(219))
+        FormHost.Forms.ProgressForm.MessageLabel.Visible = True
+        FormHost.Forms.ProgressForm.InfoLabel.Visible = False
+        FormHost.Forms.ProgressForm.FirstOption.Visible = False
+        FormHost.Forms.ProgressForm.SecondOption.Visible = False
+        FormHost.Forms.ProgressForm.ThirdOption.Visible = False
+        FormHost.Forms.ProgressForm.OkButton.Visible = False
+        FormHost.Forms.ProgressForm.ProgressIndicator.Visible = True
         ' The build below runs on the UI thread. Refresh paints the window now, or the form could
         ' stay blank until the work ends.
         FormHost.Forms.ProgressForm.Show()
@@ -497,17 +497,17 @@ Partial Module DataImportModule
         AppState.CountRecords(AppState.ProbePath, AppState.RecordCount)
         nRecord = CInt(AppState.RecordCount)
         AppState.WriteStep(StringTable2.GetString(858397675))
-        AppState.ProbePath = StringTable2.GetString(857811838) & CStr(AppState.Parameters(48)) & StringTable2.GetString(857811892)
-        AppState.RunStep(AppState.ProbePath)
+        AppState.ProbePath = StringTable2.GetString(857811838) & CStr(AppState.elr(48)) & StringTable2.GetString(857811892)
+        AppState.ExecuteSql(AppState.ProbePath)
         AppState.ProbePath = StringTable2.GetString(857811495)
-        AppState.RunStep(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         AppState.WriteStep(StringTable2.GetString(858429046))
         AppState.ProbePath = StringTable2.GetString(857811485)
-        AppState.RunStep(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         AppState.WriteStep(StringTable2.GetString(858397675))
         AppState.WriteStep(StringTable2.GetString(858434067))
         AppState.ProbePath = StringTable2.GetString(857811620)
-        AppState.RunStep(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
     End Sub
 
 End Module

@@ -6,17 +6,17 @@ Partial Module DataImportModule
 
         Dim frmSetVariableCluster As New MainForm2
         frmSetVariableCluster.Text = Messages(1065)
-        frmSetVariableCluster.lblSg.Visible = False
+        frmSetVariableCluster.HeaderLabel.Visible = False
 
-        frmSetVariableCluster.lblCluster.Text = Messages(424)
-        frmSetVariableCluster.lblCluster.Visible = True
-        frmSetVariableCluster.lblBg.Visible = False
-        frmSetVariableCluster.optHard.Visible = False
-        frmSetVariableCluster.optSoft.Visible = False
-        frmSetVariableCluster.chkScaling.Visible = False
-        frmSetVariableCluster.txtBoxSelectedVariable.Visible = False
+        frmSetVariableCluster.MessageLabel.Text = Messages(424)
+        frmSetVariableCluster.MessageLabel.Visible = True
+        frmSetVariableCluster.InfoLabel.Visible = False
+        frmSetVariableCluster.FirstOption.Visible = False
+        frmSetVariableCluster.SecondOption.Visible = False
+        frmSetVariableCluster.ThirdOption.Visible = False
+        frmSetVariableCluster.OkButton.Visible = False
 
-        frmSetVariableCluster.cmdOK.Visible = True
+        frmSetVariableCluster.ProgressIndicator.Visible = True
 
         frmSetVariableCluster.Show()
         ' Refresh paints the form at once, since the statements below run on the UI thread and
@@ -68,7 +68,7 @@ Partial Module DataImportModule
         ResultsReady = False
 
 
-        Settings(11) = StringTable2.GetString(858391784)
+        ekz(11) = StringTable2.GetString(858391784)
         AnalysisType = 1
         Dim choro As String = 0
         Dim ListOfVarStruc As String
@@ -76,7 +76,7 @@ Partial Module DataImportModule
         RunStatement(ListOfVarStruc)
 
 
-        If Settings(1) <> StringTable2.GetString(858431215) Then
+        If ekz(1) <> StringTable2.GetString(858431215) Then
             ProbePath = StringTable2.GetString(858313944)
         Else
             ProbePath = StringTable2.GetString(857812283)
@@ -88,7 +88,7 @@ Partial Module DataImportModule
         Dim totalrow As Integer = CInt(ProbeLength)
         ' Too many rows with Options(16) = 1 hands over to RunWorkflow and closes the form first.
         ' A ReadMode of 999 afterwards means that run was abandoned, so nothing further is built.
-        If Options(16) = 1 And totalrow > MaxItems Then
+        If elr(16) = 1 And totalrow > MaxItems Then
             frmSetVariableCluster.Close()
 
             RunWorkflow()
@@ -97,14 +97,14 @@ Partial Module DataImportModule
                 Exit Sub
             End If
         Else
-            If Settings(1) <> StringTable2.GetString(858431215) Then
+            If ekz(1) <> StringTable2.GetString(858431215) Then
                 ProbePath = StringTable2.GetString(857812462)
             Else
                 ProbePath = StringTable2.GetString(857812065)
             End If
             RunQuery(ProbePath)
 
-            If Options(16) <> 2 Then
+            If elr(16) <> 2 Then
                 ListOfVarStruc = StringTable2.GetString(858435247)
                 RunStatement(ListOfVarStruc)
 
@@ -116,7 +116,7 @@ Partial Module DataImportModule
                 ListOfVarStruc = StringTable2.GetString(858428997)
                 RunStatement(ListOfVarStruc)
 
-                If Settings(1) <> StringTable2.GetString(858431215) Then
+                If ekz(1) <> StringTable2.GetString(858431215) Then
                     ProbePath = StringTable2.GetString(857812820)
                 Else
                     ProbePath = StringTable2.GetString(857812881)
@@ -136,7 +136,7 @@ Partial Module DataImportModule
 
 
         ' Skipped when Options(16) is 1, whatever the row count was.
-        If LineStartWord = 1 And Not Options(16) = 1 And Settings(1) = StringTable2.GetString(858431215) Then 'ENG
+        If LineStartWord = 1 And Not elr(16) = 1 And ekz(1) = StringTable2.GetString(858431215) Then 'ENG
             ListOfVarStruc = StringTable2.GetString(858428997)
             RunStatement(ListOfVarStruc)
 
@@ -152,7 +152,7 @@ Partial Module DataImportModule
         CountRecords(ProbePath, ProbeLength)
 
         Dim totalCol As Integer = CInt(ProbeLength)
-        If Settings(1) = StringTable2.GetString(858431215) Then
+        If ekz(1) = StringTable2.GetString(858431215) Then
             ' Fewer than 10 keywords is rejected only when Settings(1) matches this language
             ' value; other languages go on with any count.
             If totalCol < 10 Then
@@ -171,8 +171,8 @@ Partial Module DataImportModule
 
             Dim ss As String
             Dim Al As String
-            Al = Settings(2)
-            ss = Settings(3)
+            Al = ekz(2)
+            ss = ekz(3)
             Dim Rh As String = StringTable2.GetString(858428997)
             Dim prffix As String
             selString = StringTable2.GetString(858434705)
@@ -191,11 +191,11 @@ Partial Module DataImportModule
             End If
         End If
 
-        If Settings(1) = StringTable2.GetString(858431215) Then 'ENG
+        If ekz(1) = StringTable2.GetString(858431215) Then 'ENG
             If totalCol < 10 Then
                 ' The message lists the column name from Settings(3) and the actual count, which
                 ' Str prints with a leading space.
-                MsgBox(Messages(548) & Settings(3) & StringTable2.GetString(858445477) & Messages(320) & Str(totalCol) & Messages(666) & StringTable2.GetString(858402043) & Messages(640), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
+                MsgBox(Messages(548) & ekz(3) & StringTable2.GetString(858445477) & Messages(320) & Str(totalCol) & Messages(666) & StringTable2.GetString(858402043) & Messages(640), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
                 ReadMode = 999
                 Exit Sub
             End If
@@ -446,7 +446,7 @@ Partial Module DataImportModule
         selString = StringTable2.GetString(858434690)
         RunStatement(selString)
 
-        If Settings(1) = StringTable2.GetString(858431215) Then 'ENG
+        If ekz(1) = StringTable2.GetString(858431215) Then 'ENG
             selString = StringTable2.GetString(858434598)
             RunStatement(selString)
 
@@ -462,7 +462,7 @@ Partial Module DataImportModule
         End If
         Dim nCases As Integer
 
-        If Settings(1) <> StringTable2.GetString(858431215) Then 'ita
+        If ekz(1) <> StringTable2.GetString(858431215) Then 'ita
             ProbePath = StringTable2.GetString(858498013)
             Dim e As DataTable
             e = GetDataTable(ProbePath)
@@ -481,8 +481,8 @@ Partial Module DataImportModule
             End If
 
         End If
-        al = Settings(2)
-        ss = Settings(3)
+        al = ekz(2)
+        ss = ekz(3)
         Rh = StringTable2.GetString(858428997)
 
         selString = StringTable2.GetString(858434705)

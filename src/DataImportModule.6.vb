@@ -240,7 +240,7 @@ Partial Module DataImportModule
                 Exit Sub
             End If
 
-            If AppState.Options(1) <> StringTable2.GetString(858431215) Then
+            If AppState.ekz(1) <> StringTable2.GetString(858431215) Then
                 AppState.ProbePath = StringTable2.GetString(857816823)
             Else
                 AppState.ProbePath = StringTable2.GetString(857816823)
@@ -269,7 +269,7 @@ Partial Module DataImportModule
         AppState.DropTable(StringTable2.GetString(857813380))
         AppState.DropTable(StringTable2.GetString(857813396))
 
-        If AppState.Options(1) <> StringTable2.GetString(858431215) Then
+        If AppState.ekz(1) <> StringTable2.GetString(858431215) Then
             AppState.ProbePath = StringTable2.GetString(857813092)
             AppState.ExecuteSql(AppState.ProbePath)
         Else
@@ -294,9 +294,9 @@ Partial Module DataImportModule
         AppState.ProbePath = StringTable2.GetString(857814243)
         AppState.ExecuteSql(AppState.ProbePath)
 
-        If AppState.Options(1) <> StringTable2.GetString(858431215) Then
+        If AppState.ekz(1) <> StringTable2.GetString(858431215) Then
             AppState.ProbePath = StringTable2.GetString(857814827)
-        ElseIf AppState.Options(2) = StringTable2.GetString(858392959) Then
+        ElseIf AppState.ekz(2) = StringTable2.GetString(858392959) Then
             AppState.ProbePath = StringTable2.GetString(857814619)
         Else
             AppState.ProbePath = StringTable2.GetString(857819403)
@@ -437,13 +437,13 @@ Partial Module DataImportModule
         Dim i As Integer
         Dim newRow As DataRow
 
-        If AppState.Options(1) <> StringTable2.GetString(858431215) Then
+        If AppState.ekz(1) <> StringTable2.GetString(858431215) Then
             AppState.ProbePath = StringTable2.GetString(858548455)
             AppState.ProbeLength = 0
             AppState.CountQueryResults(AppState.ProbePath, AppState.ProbeLength)
             total = AppState.ProbeLength
         Else
-            If AppState.Options(2) <> StringTable2.GetString(858392959) Then
+            If AppState.ekz(2) <> StringTable2.GetString(858392959) Then
                 AppState.ProbePath = StringTable2.GetString(857820346)
             Else
                 AppState.ProbePath = StringTable2.GetString(857820933)

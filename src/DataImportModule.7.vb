@@ -33,12 +33,12 @@ Partial Module DataImportModule
 
         ' The threshold is 80 only when Options(1) matches this text and OptionFlags(1) is not
         ' positive. Every other case takes AppState.DefaultThreshold.
-        If AppState.Options(1) <> StringTable2.GetText(858431215) Then
+        If AppState.ekz(1) <> StringTable2.GetText(858431215) Then
             threshold = AppState.DefaultThreshold
             AppState.ProbePath = StringTable2.GetText(857817424)
             AppState.ExecuteSql(AppState.ProbePath)
         Else
-            If AppState.OptionFlags(1) > 0 Then
+            If AppState.elr(1) > 0 Then
                 threshold = AppState.DefaultThreshold
             Else
                 threshold = 80
@@ -59,7 +59,7 @@ Partial Module DataImportModule
             tableName = StringTable2.GetText(857803097)
             AppState.DropTable(tableName)
         Else
-            If AppState.Options(1) <> StringTable2.GetText(858431215) Then
+            If AppState.ekz(1) <> StringTable2.GetText(858431215) Then
                 AppState.ProbePath = StringTable2.GetText(857817857) & threshold & StringTable2.GetText(857817876)
             Else
                 AppState.ProbePath = StringTable2.GetText(857817857) & threshold & StringTable2.GetText(857817829)
@@ -85,7 +85,7 @@ Partial Module DataImportModule
         tableName = StringTable2.GetText(858428997)
         AppState.DropTable(tableName)
 
-        If AppState.Options(1) <> StringTable2.GetText(858431215) Then
+        If AppState.ekz(1) <> StringTable2.GetText(858431215) Then
             AppState.ProbePath = StringTable2.GetText(857818176)
         Else
             AppState.ProbePath = StringTable2.GetText(857818295)
@@ -112,10 +112,10 @@ Partial Module DataImportModule
         Dim row As DataRow
         Dim dropName As String
 
-        If AppState.Options(1) <> StringTable2.GetText(858431215) Then
+        If AppState.ekz(1) <> StringTable2.GetText(858431215) Then
             AppState.ProbePath = StringTable2.GetText(857819111)
         Else
-            If AppState.Options(2) <> StringTable2.GetText(858392959) Then
+            If AppState.ekz(2) <> StringTable2.GetText(858392959) Then
                 AppState.ProbePath = StringTable2.GetText(857818860)
             Else
                 AppState.ProbePath = StringTable2.GetText(857818860)
@@ -194,14 +194,14 @@ Partial Module DataImportModule
         Dim progress As MainForm2
         progress = New MainForm2
         progress.Text = AppState.Messages(1051)
-        progress.SettingsPanel.Visible = False
-        progress.TitleLabel.Text = AppState.Messages(424)
-        progress.TitleLabel.Visible = True
-        progress.ResultsPanel.Visible = False
-        progress.ChartPanel.Visible = False
-        progress.ExportButton.Visible = False
-        progress.PrintButton.Visible = False
-        progress.SaveButton.Visible = False
+        progress.HeaderLabel.Visible = False
+        progress.MessageLabel.Text = AppState.Messages(424)
+        progress.MessageLabel.Visible = True
+        progress.InfoLabel.Visible = False
+        progress.FirstOption.Visible = False
+        progress.SecondOption.Visible = False
+        progress.ThirdOption.Visible = False
+        progress.OkButton.Visible = False
         progress.ProgressIndicator.Visible = True
         progress.Show()
         progress.Refresh()
@@ -255,7 +255,7 @@ Partial Module DataImportModule
                 AppState.ExecuteSql(AppState.ProbePath)
             End If
 
-            If AppState.Options(1) <> StringTable2.GetText(858428922) Then
+            If AppState.ekz(1) <> StringTable2.GetText(858428922) Then
                 LoadRecords()
                 ' LoadRecords sets ReadMode 881 when reading fails. This branch then drops every
                 ' table built so far and disposes the progress form before leaving.
@@ -278,24 +278,24 @@ Partial Module DataImportModule
 
             Else
 
-                If AppState.Options(2) <> StringTable2.GetText(858392959) Then
+                If AppState.ekz(2) <> StringTable2.GetText(858392959) Then
                     tableName = StringTable2.GetText(858429369)
                     AppState.DropTable(tableName)
-                    AppState.ProbePath = StringTable2.GetText(858307784) & AppState.Options(2) & StringTable2.GetText(858307767) & AppState.Options(2) & StringTable2.GetText(857823237) & AppState.Options(3) & StringTable2.GetText(858392976)
+                    AppState.ProbePath = StringTable2.GetText(858307784) & AppState.ekz(2) & StringTable2.GetText(858307767) & AppState.ekz(2) & StringTable2.GetText(857823237) & AppState.ekz(3) & StringTable2.GetText(858392976)
                 Else
                     tableName = StringTable2.GetText(858429369)
                     AppState.DropTable(tableName)
-                    AppState.ProbePath = StringTable2.GetText(857972148) & Trim(AppState.Options(3)) & StringTable2.GetText(858392976)
+                    AppState.ProbePath = StringTable2.GetText(857972148) & Trim(AppState.ekz(3)) & StringTable2.GetText(858392976)
                 End If
                 AppState.ExecuteSql(AppState.ProbePath)
 
                 tableName = StringTable2.GetText(858435355)
                 AppState.DropTable(tableName)
 
-                If AppState.Options(2) <> StringTable2.GetText(858392959) Then
+                If AppState.ekz(2) <> StringTable2.GetText(858392959) Then
                     AppState.ProbePath = StringTable2.GetText(857823254)
                 Else
-                    AppState.ProbePath = StringTable2.GetText(857824183) & AppState.Options(2) & StringTable2.GetText(857823938) & AppState.Options(2) & StringTable2.GetText(858315267) & AppState.Options(3) & StringTable2.GetText(858392976)
+                    AppState.ProbePath = StringTable2.GetText(857824183) & AppState.ekz(2) & StringTable2.GetText(857823938) & AppState.ekz(2) & StringTable2.GetText(858315267) & AppState.ekz(3) & StringTable2.GetText(858392976)
                 End If
                 AppState.ExecuteSql(AppState.ProbePath)
 
@@ -355,7 +355,7 @@ Partial Module DataImportModule
             AppState.ProbePath = StringTable2.GetText(857825173) & itemCount & StringTable2.GetText(857824854)
             AppState.ExecuteSql(AppState.ProbePath)
 
-            If AppState.Options(1) = StringTable2.GetText(858428922) Then
+            If AppState.ekz(1) = StringTable2.GetText(858428922) Then
                 AppState.ProbePath = StringTable2.GetText(858313944)
                 AppState.ProbeLength = 0L
                 AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
@@ -528,10 +528,10 @@ Partial Module DataImportModule
         Try
             tableName = StringTable2.GetText(857821929)
             If AppState.TableExists(tableName) Then
-                If AppState.Options(1) = "" Then
+                If AppState.ekz(1) = "" Then
                     AppState.ProbePath = StringTable2.GetText(857976373)
                 Else
-                    If AppState.Options(2) <> StringTable2.GetText(858392959) Then
+                    If AppState.ekz(2) <> StringTable2.GetText(858392959) Then
                         AppState.ProbePath = StringTable2.GetText(857973075)
                     Else
                         tableName = StringTable2.GetText(857972730)
@@ -556,10 +556,10 @@ Partial Module DataImportModule
                 AppState.ExecuteSql(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetText(857822784)
                 AppState.ExecuteSql(AppState.ProbePath)
-                If AppState.Options(1) = "" Then
+                If AppState.ekz(1) = "" Then
                     AppState.ProbePath = StringTable2.GetText(857822887)
                 Else
-                    If AppState.Options(2) <> StringTable2.GetText(858392959) Then
+                    If AppState.ekz(2) <> StringTable2.GetText(858392959) Then
                         AppState.ProbePath = StringTable2.GetText(857827817)
                     Else
                         AppState.ProbePath = StringTable2.GetText(857827565)

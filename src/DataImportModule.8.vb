@@ -164,44 +164,44 @@ Partial Module DataImportModule
 
     Public Sub ApplyTierBySize()
         AppState.ReadMode = 0
-        AppState.Option_Values(49) = 0
-        AppState.Option_Values(47) = 0
+        AppState.elr(49) = 0
+        AppState.elr(47) = 0
         AppState.Dialog_Choice = 0
         Dim FileLength As Long
         If Not AppState.Manual_Tier_Choice Then
             AppState.Selection_Mode = 1
-            AppState.Option_Values(35) = 0
+            AppState.elr(35) = 0
             AppState.SQL_Set_Single_Text_Labels = True
             AppState.ProbeLength = 0
             AppState.ProbePath = StringTable2.GetString(858364927)
             AppState.SQL_TBL_ROWSCOUNTER(AppState.ProbePath, AppState.ProbeLength)
             FileLength = AppState.ProbeLength
             If FileLength <= 100000 Then
-                AppState.Option_Values(48) = 1
+                AppState.elr(48) = 1
             ElseIf FileLength >= 100001 AndAlso FileLength <= 200000 Then
-                AppState.Option_Values(48) = 3
+                AppState.elr(48) = 3
             ElseIf FileLength >= 200001 AndAlso FileLength <= 500000 Then
-                AppState.Option_Values(48) = 5
+                AppState.elr(48) = 5
             Else
-                AppState.Option_Values(48) = 10
+                AppState.elr(48) = 10
             End If
         Else
             FormHost.Forms().Tier_Selection_Form().ShowDialog()
             If AppState.Dialog_Choice = 15 Then
                 AppState.Dialog_Choice = 0
-                AppState.Option_Values(49) = 0
+                AppState.elr(49) = 0
                 Exit Sub
             End If
         End If
         If AppState.Selection_Mode = 4 Or AppState.Selection_Mode = 2 Then
-            AppState.Scrivi(1) = StringTable2.GetString(858425651)
+            AppState.ekz(1) = StringTable2.GetString(858425651)
         Else
-            AppState.Scrivi(1) = String.Empty
+            AppState.ekz(1) = String.Empty
         End If
         AppState.ProbeLength = 0
         AppState.Get_Analysis_Type(AppState.ProbeLength)
         AppState.Analysis_Type = CShort(AppState.ProbeLength)
-        If AppState.Scrivi(1) = StringTable2.GetString(858425651) Then
+        If AppState.ekz(1) = StringTable2.GetString(858425651) Then
             ValidateAndLoadData()
         End If
     End Sub
@@ -228,19 +228,19 @@ Partial Module DataImportModule
 
     Public Sub ValidateAndLoadData()
 
-        AppState.Scrivi(9) = AppState.Scrivi(2)
-        AppState.Scrivi(10) = AppState.Scrivi(3)
+        AppState.ekz(9) = AppState.ekz(2)
+        AppState.ekz(10) = AppState.ekz(3)
         AppState.Choosing_Repetitions = 0
         FormHost.Forms().DB_Document_Filter_Form().ShowDialog()
 
         Dim Documents_Counter As Integer
         Dim SQL_Text_Command As String
 
-        If AppState.Scrivi(19) = StringTable2.GetString(858395886) Then
+        If AppState.ekz(19) = StringTable2.GetString(858395886) Then
             AppState.SQL_Set_Single_Text_Labels = False
             Exit Sub
         End If
-        If AppState.Scrivi(2) = AppState.Scrivi(9) And AppState.Scrivi(3) = AppState.Scrivi(10) Then
+        If AppState.ekz(2) = AppState.ekz(9) And AppState.ekz(3) = AppState.ekz(10) Then
             AppState.SQL_Set_Single_Text_Labels = False
             Exit Sub
         End If
@@ -249,7 +249,7 @@ Partial Module DataImportModule
             AppState.SQL_Set_Single_Text_Labels = False
             Exit Sub
         End If
-        If AppState.Scrivi(3) = String.Empty Then
+        If AppState.ekz(3) = String.Empty Then
             AppState.Choosing_Repetitions = 0
             AppState.SQL_Set_Single_Text_Labels = False
             Exit Sub
@@ -270,15 +270,15 @@ Partial Module DataImportModule
         End If
         AppState.ProbePath = StringTable2.GetString(857825373)
         AppState.SQL_TBL_EXECUTE(AppState.ProbePath)
-        If AppState.Scrivi(2) = StringTable2.GetString(858392959) Then
+        If AppState.ekz(2) = StringTable2.GetString(858392959) Then
             SQL_Text_Command = StringTable2.GetString(858434333)
             AppState.SQL_TBL_DROP(SQL_Text_Command)
-            AppState.ProbePath = StringTable2.GetString(857825516) & LTrim(AppState.Scrivi(3)) & StringTable2.GetString(857825466) & LTrim(AppState.Scrivi(3)) & StringTable2.GetString(857826296) & LTrim(AppState.Scrivi(3)) & StringTable2.GetString(857826205) & CStr(AppState.Limiter3) & StringTable2.GetString(858440087)
+            AppState.ProbePath = StringTable2.GetString(857825516) & LTrim(AppState.ekz(3)) & StringTable2.GetString(857825466) & LTrim(AppState.ekz(3)) & StringTable2.GetString(857826296) & LTrim(AppState.ekz(3)) & StringTable2.GetString(857826205) & CStr(AppState.Limiter3) & StringTable2.GetString(858440087)
             AppState.SQL_TBL_EXECUTE(AppState.ProbePath)
-            AppState.ProbePath = StringTable2.GetString(857825897) & AppState.Scrivi(3) & StringTable2.GetString(857825808)
+            AppState.ProbePath = StringTable2.GetString(857825897) & AppState.ekz(3) & StringTable2.GetString(857825808)
             AppState.SQL_TBL_EXECUTE(AppState.ProbePath)
         Else
-            AppState.ProbePath = StringTable2.GetString(858307784) & AppState.Scrivi(2) & StringTable2.GetString(858602820) & AppState.Scrivi(2) & StringTable2.GetString(858315267) & AppState.Scrivi(3) & StringTable2.GetString(858392976)
+            AppState.ProbePath = StringTable2.GetString(858307784) & AppState.ekz(2) & StringTable2.GetString(858602820) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858392976)
             AppState.SQL_TBL_EXECUTE(AppState.ProbePath)
             If AppState.Analysis_Type = 1 Then
                 SQL_Text_Command = StringTable2.GetString(857826030)
@@ -303,9 +303,9 @@ Partial Module DataImportModule
             End If
         End If
 
-        If AppState.Scrivi(2) <> StringTable2.GetString(858392959) Then
+        If AppState.ekz(2) <> StringTable2.GetString(858392959) Then
             Try
-                Dim Selection_Adapter As SqlDataAdapter = New SqlDataAdapter(AppState.ProbePath, AppState.ResearchDB)
+                Dim Selection_Adapter As SqlDataAdapter = New SqlDataAdapter(AppState.ProbePath, AppState.Connection)
                 Dim Selection_Table As DataTable = New DataTable
                 Selection_Adapter.Fill(Selection_Table)
                 Dim Selection_Table_Name As String = StringTable2.GetString(858434333)
@@ -398,13 +398,13 @@ Partial Module DataImportModule
             MsgBox(AppState.Messages(699) & Str(5000L) & AppState.Messages(76), vbExclamation)
             AppState.SQL_Set_Single_Text_Labels = False
         ElseIf Documents_Counter < 10 Then
-            MsgBox(AppState.Messages(548) & AppState.Scrivi(3) & StringTable2.GetString(858445477) & AppState.Messages(320) & Str(Documents_Counter) & AppState.Messages(666) & StringTable2.GetString(858402043) & AppState.Messages(640), vbExclamation)
+            MsgBox(AppState.Messages(548) & AppState.ekz(3) & StringTable2.GetString(858445477) & AppState.Messages(320) & Str(Documents_Counter) & AppState.Messages(666) & StringTable2.GetString(858402043) & AppState.Messages(640), vbExclamation)
             SQL_Text_Command = StringTable2.GetString(858434333)
             AppState.SQL_TBL_DROP(SQL_Text_Command)
             SQL_Text_Command = StringTable2.GetString(858429369)
             AppState.SQL_TBL_DROP(SQL_Text_Command)
-            AppState.Scrivi(2) = String.Empty
-            AppState.Scrivi(3) = String.Empty
+            AppState.ekz(2) = String.Empty
+            AppState.ekz(3) = String.Empty
             AppState.Selection_Active = False
             AppState.SQL_Set_Single_Text_Labels = False
         End If

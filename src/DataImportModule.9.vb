@@ -18,7 +18,7 @@ Partial Module DataImportModule
         Dim fileName As String
         Dim probeResult As Long
         Dim overwriteAnswer, resetAnswer As Integer
-        Dim optionsDlg As OptionsForm
+        Dim optionsDlg As AnalysisForm
         Dim exportName As String
         Dim numberTable As DataTable
         Dim i As Integer
@@ -27,7 +27,7 @@ Partial Module DataImportModule
         Dim columnsTable, newColumnsTable As DataTable
         Dim columnsName As String
         Dim newRow, emptyRow As DataRow
-        Dim optionsDlg2 As OptionsForm
+        Dim optionsDlg2 As AnalysisForm
         Dim progressForm As MainForm2
         Dim renumberName As String
         Dim renumberTable As DataTable
@@ -94,7 +94,7 @@ Partial Module DataImportModule
                     AppState.elr(16) = 2
                 End If
             Else
-                optionsDlg = New OptionsForm
+                optionsDlg = New AnalysisForm
                 optionsDlg.ShowDialog()
                 AppState.eky = False
             End If
@@ -120,11 +120,11 @@ Partial Module DataImportModule
                     waitForm.HeaderLabel.Visible = True
                     waitForm.MessageLabel.Visible = True
                     waitForm.InfoLabel.Visible = False
-                    waitForm.Choice1Button.Visible = False
-                    waitForm.Choice2Button.Visible = False
-                    waitForm.Choice3Button.Visible = False
-                    waitForm.ChoicePanel.Visible = False
-                    waitForm.ProgressLabel.Visible = True
+                    waitForm.FirstOption.Visible = False
+                    waitForm.SecondOption.Visible = False
+                    waitForm.ThirdOption.Visible = False
+                    waitForm.OkButton.Visible = False
+                    waitForm.ProgressIndicator.Visible = True
                     ' Show is modeless and returns at once. RunCalculation is called
                     ' synchronously, so without Refresh the window may not be painted before the
                     ' work starts. Close runs whatever the outcome.
@@ -276,7 +276,7 @@ Partial Module DataImportModule
                     waitForm.HeaderLabel.Text = AppState.Messages(446)
                     waitForm.MessageLabel.Text = AppState.Messages(118)
                     waitForm.InfoLabel.Text = AppState.Messages(115)
-                    waitForm.Choice1Button.Text = AppState.Messages(879)
+                    waitForm.FirstOption.Text = AppState.Messages(879)
                 Else
                     AppState.ProbePath = StringTable2.awk(858489957)
                     AppState.ProbeLength = 0
@@ -287,18 +287,18 @@ Partial Module DataImportModule
                     ' Str(fieldCount) puts a leading space before a non-negative count.
                     waitForm.MessageLabel.Text = StringTable2.awk(858464935) & AppState.Messages(184) & StringTable2.awk(858327284) & UCase(AppState.Messages(1522)) & StringTable2.awk(858397869) & AppState.Messages(1523) & StringTable2.awk(858397869) & UCase(AppState.Messages(276)) & StringTable2.awk(858474969) & Str(fieldCount) & Left(AppState.Messages(1415), Len(AppState.Messages(1415)) - 1)
                     waitForm.InfoLabel.Text = AppState.Messages(115)
-                    waitForm.Choice1Button.Text = AppState.Messages(184)
+                    waitForm.FirstOption.Text = AppState.Messages(184)
                     waitForm.HeaderLabel.Visible = False
                     waitForm.MessageLabel.Visible = True
                     waitForm.InfoLabel.Visible = True
                 End If
-                waitForm.Choice2Button.Text = AppState.Messages(776)
-                waitForm.Choice3Button.Text = AppState.Messages(1255)
-                waitForm.Choice1Button.Visible = True
-                waitForm.Choice2Button.Visible = True
-                waitForm.Choice3Button.Visible = True
-                waitForm.ChoicePanel.Visible = True
-                waitForm.ProgressLabel.Visible = False
+                waitForm.SecondOption.Text = AppState.Messages(776)
+                waitForm.ThirdOption.Text = AppState.Messages(1255)
+                waitForm.FirstOption.Visible = True
+                waitForm.SecondOption.Visible = True
+                waitForm.ThirdOption.Visible = True
+                waitForm.OkButton.Visible = True
+                waitForm.ProgressIndicator.Visible = False
                 ' elx is set before ShowDialog so it is already in place while the modal dialog
                 ' runs. After the dialog closes, ReadMode decides the next step.
                 AppState.elx = StringTable2.awk(858380740)
@@ -354,14 +354,14 @@ Partial Module DataImportModule
                     choiceForm.MessageLabel.Text = AppState.Messages(841)
                     choiceForm.MessageLabel.Visible = True
                     choiceForm.InfoLabel.Visible = False
-                    choiceForm.Choice1Button.Text = StringTable2.awk(858402430)
-                    choiceForm.Choice2Button.Text = AppState.Messages(982)
-                    choiceForm.Choice3Button.Text = AppState.Messages(1255)
-                    choiceForm.Choice1Button.Visible = True
-                    choiceForm.Choice2Button.Visible = True
-                    choiceForm.Choice3Button.Visible = True
-                    choiceForm.ChoicePanel.Visible = True
-                    choiceForm.ProgressLabel.Visible = False
+                    choiceForm.FirstOption.Text = StringTable2.awk(858402430)
+                    choiceForm.SecondOption.Text = AppState.Messages(982)
+                    choiceForm.ThirdOption.Text = AppState.Messages(1255)
+                    choiceForm.FirstOption.Visible = True
+                    choiceForm.SecondOption.Visible = True
+                    choiceForm.ThirdOption.Visible = True
+                    choiceForm.OkButton.Visible = True
+                    choiceForm.ProgressIndicator.Visible = False
                     AppState.elx = StringTable2.awk(858362295)
                     choiceForm.ShowDialog()
                     If AppState.ReadMode = 3 Then
@@ -439,7 +439,7 @@ Partial Module DataImportModule
                         AppState.elr(16) = 2
                     End If
                 Else
-                    optionsDlg2 = New OptionsForm
+                    optionsDlg2 = New AnalysisForm
                     optionsDlg2.ShowDialog()
                     AppState.eky = False
                     ' Either value ends the pass right after the options dialog, clearing ela and
@@ -527,11 +527,11 @@ Partial Module DataImportModule
                 progressForm.HeaderLabel.Visible = True
                 progressForm.MessageLabel.Visible = True
                 progressForm.InfoLabel.Visible = False
-                progressForm.Choice1Button.Visible = False
-                progressForm.Choice2Button.Visible = False
-                progressForm.Choice3Button.Visible = False
-                progressForm.ChoicePanel.Visible = False
-                progressForm.ProgressLabel.Visible = True
+                progressForm.FirstOption.Visible = False
+                progressForm.SecondOption.Visible = False
+                progressForm.ThirdOption.Visible = False
+                progressForm.OkButton.Visible = False
+                progressForm.ProgressIndicator.Visible = True
                 progressForm.Show()
                 progressForm.Refresh()
                 ReportBuilder.RunCalculation()

@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class ExportForm
     ''' Rebuilds the working tables, derives a link threshold from the slider, writes the chosen
     ''' format to a file the user picks, then drops the temporary tables.
     ''' </summary>
-    Private Sub ExportData(sender As Object, e As EventArgs) Handles Me.FormClosed, Me.FormClosing, Me.KeyUp, Me.MouseMove
+    Private Sub ExportData(sender As Object, e As EventArgs) Handles primaryButton.Click
         Dim countValue As Integer
         Dim extension As String
         Dim fileName As String
@@ -35,7 +35,7 @@ Partial Friend NotInheritable Class ExportForm
         Dim matrixTable As DataTable
         Dim column As Integer
         Dim pairRow As DataRow
-        Dim dendroForm As GalleFen.FormTabDendro
+        Dim dendroForm As GalleFen.ExportForm
         Dim similarityTable, unitTable As DataTable
         Dim values() As Single
         Dim distances(,) As Double
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class ExportForm
                 ' With eor = 3 the dendrogram dialog is shown instead of writing a file. eor and
                 ' ela are reset to 0 before returning.
                 If AppState.eor = 3 Then
-                    dendroForm = New GalleFen.FormTabDendro()
+                    dendroForm = New GalleFen.ExportForm()
                     dendroForm.ShowDialog()
                     AppState.eor = 0
                     AppState.ela = 0

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class ExportForm
 
 #Region " Esporta "
 
-    Private Sub OnExportClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnExportClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles secondaryButton.Click
 
         ' Tasks 1 and 4 are refused before anything is written, so neither file is produced for
         ' them.
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class ExportForm
 
 #Region " Load "
 
-    Private Sub ReloadChecklist(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ReloadChecklist(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load, thirdButton.Click
 
         If AppState.nTM = 5 Then ReportBuilder.fill_lbstats() ' Calc. Reference
         If AppState.nTM = 4 Then _isLoading = True
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class ExportForm
     Private Sub ResetState(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         AppState.ReadMode = 0
     End Sub
-    Private Sub ValidateAndApply(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ValidateAndApply(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sixthButton.Click
         If AppState.nTM = 3 And AppState.bModAbb <> 0 Then
             MsgBox(StringTable2.GetString(858759737)) : Exit Sub
         End If

@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class ExportForm
                     AppState.ExecuteSql(sql)
                     ' When Options(17) is 12 the links come straight from a query; for any other
                     ' value they are derived from the matrix below.
-                    If AppState.Options(17) = 12 Then
+                    If AppState.elr(17) = 12 Then
                         sql = StringTable2.awk(858747154)
                         linkTable = AppState.QueryTable(sql)
                         saveName = StringTable2.awk(858434236)
@@ -260,7 +260,7 @@ Partial Friend NotInheritable Class ExportForm
                     ' through the close-button handler, and no file is written.
                     If rowCount < 2 Then
                         MsgBox(AppState.Messages(738) & StringTable2.awk(858402043) & AppState.Messages(686), MsgBoxStyle.Critical, StringTable2.awk(858396743))
-                        CloseButtonClick(GetCloseButton(), New EventArgs())
+                        CloseButton_Click(GetCloseButton(), New EventArgs())
                         Cursor.Current = Cursors.Default
                         Exit Sub
                     End If
@@ -394,7 +394,7 @@ Partial Friend NotInheritable Class ExportForm
                     labelTable.Columns.Add(StringTable2.awk(858417556))
                     idText = Trim(Str(AppState.CurrentId))
                     If AppState.AnalysisMode = 5 Then
-                        settingText = Trim(AppState.Settings(19))
+                        settingText = Trim(AppState.ekz(19))
                         sql = StringTable2.awk(858761017)
                     Else
                         If Not AppState._isLocked Then
@@ -475,7 +475,7 @@ Partial Friend NotInheritable Class ExportForm
                         ' ReadMode 77. A ReadMode of 77 ends the export with a message and no
                         ' file.
                         clusterMode = 11
-                        AppState.Flags(15) = 2
+                        AppState.elr(15) = 2
                         AppState.IsBusy = True
                         Clusterer.RunClustering(caseCount, caseCount, clusterMode, distanceVector)
                         If AppState.ReadMode = 77 Then
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class ExportForm
                                 pairMatrix(_currentIndex - 1, innerIndex - 1) = pairMatrix(_currentIndex, innerIndex)
                             Next innerIndex
                         Next
-                        AppState.Flags(15) = 0
+                        AppState.elr(15) = 0
                         AppState.IsBusy = False
                         ' names is 0-based here, unlike labels: names(k) is labels(k + 1).
                         ReDim names(labelCount)
@@ -744,7 +744,7 @@ Partial Friend NotInheritable Class ExportForm
                         ' this call, so it must fill them.
                         BuildCooccurrenceMatrix(caseCount, itemCount, sourceMatrix, distances, cooccurrences, names, wordFrequencies)
                         clusterMode = 11
-                        AppState.Flags(15) = 2
+                        AppState.elr(15) = 2
                         AppState.IsBusy = True
                         Clusterer.RunClustering(caseCount, caseCount, clusterMode, distances)
                         If AppState.ReadMode = 77 Then
@@ -752,7 +752,7 @@ Partial Friend NotInheritable Class ExportForm
                             AppState.ReadMode = 0
                             Exit Sub
                         End If
-                        AppState.Flags(15) = 0
+                        AppState.elr(15) = 0
                         AppState.IsBusy = False
                         tableName = StringTable2.awk(858750934)
                         AppState.DropTable(tableName)

@@ -1,7 +1,7 @@
 Partial Friend NotInheritable Class ExportForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub RunPrimaryAnalysis(ByVal e As Object, ByVal s As System.EventArgs)
+    Private Sub RunPrimaryAnalysis(ByVal e As Object, ByVal s As System.EventArgs) Handles firstPictureBox2.Click
         Dim Param As String
         ' LangUsed 3 with a nonzero VGDSource is refused in every analysis path that has this
         ' check.
@@ -38,7 +38,7 @@ Partial Friend NotInheritable Class ExportForm
         End If
     End Sub
 
-    Private Sub RunDatasetAnalysis(ByVal e As Object, ByVal s As System.EventArgs)
+    Private Sub RunDatasetAnalysis(ByVal e As Object, ByVal s As System.EventArgs) Handles secondPictureBox2.Click
         Dim Var_Calcolo() As Integer, WRK_Conta_Coppie As Integer
         Dim WRK_Conta_Forme As Integer, WRK_Num_Coppie As Integer
         Dim WRK_Contesti() As String
@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class ExportForm
         End If
     End Sub
 
-    Private Sub RunSecondaryAnalysis(ByVal e As Object, ByVal s As System.EventArgs)
+    Private Sub RunSecondaryAnalysis(ByVal e As Object, ByVal s As System.EventArgs) Handles thirdPictureBox2.Click
         Dim Param As String
         If AppState.LangUsed = 3 And AppState.VGDSource <> 0 Then
             MsgBox(StringTable2.Frase(CType(858759737, Integer)))
@@ -186,7 +186,7 @@ Partial Friend NotInheritable Class ExportForm
         End If
     End Sub
 
-    Private Sub OpenDendrogramTab(ByVal e As Object, ByVal s As System.EventArgs)
+    Private Sub OpenDendrogramTab(ByVal e As Object, ByVal s As System.EventArgs) Handles fourthPictureBox2.Click
 
         'Clusters' Analysis
         Dim Param As String
@@ -218,15 +218,15 @@ Partial Friend NotInheritable Class ExportForm
             ExportData(Me, New System.EventArgs)
         Else
             If AppState.ProfileMode = 1 Then
-                Dim Infe As GalleFen.FormTabDendro
+                Dim Infe As GalleFen.ExportForm
                 AppState.CFG_UCE = 1
-                Infe = New GalleFen.FormTabDendro
+                Infe = New GalleFen.ExportForm
                 Infe.ShowDialog()
                 AppState.CFG_UCE = 0
             Else
                 AppState.CFG_UCE = 4
-                Dim Segmenti As GalleFen.FormTabDendro
-                Segmenti = New GalleFen.FormTabDendro
+                Dim Segmenti As GalleFen.ExportForm
+                Segmenti = New GalleFen.ExportForm
                 Segmenti.ShowDialog()
                 AppState.CFG_UCE = 0
             End If
@@ -234,7 +234,7 @@ Partial Friend NotInheritable Class ExportForm
 
     End Sub
 
-    Private Sub RunQuickAnalysis(ByVal e As Object, ByVal s As System.EventArgs)
+    Private Sub RunQuickAnalysis(ByVal e As Object, ByVal s As System.EventArgs) Handles fifthPictureBox2.Click
         Dim Param As String
         ' LangUsed 5 skips the profile check. For other languages only ProfileMode values of 0 or
         ' less, or 4, may continue.
@@ -272,8 +272,8 @@ Partial Friend NotInheritable Class ExportForm
         ExportReport()
     End Sub
 
-    Private Sub OpenDendrogramWithFlag(ByVal e As Object, ByVal s As System.EventArgs)
-        Dim Infe As GalleFen.FormTabDendro
+    Private Sub OpenDendrogramWithFlag(ByVal e As Object, ByVal s As System.EventArgs) Handles sixthPictureBox.Click
+        Dim Infe As GalleFen.ExportForm
         Dim Abilita As Boolean = True
         Dim Param As String
         ' LangUsed 4 is always refused here. LangUsed 3 is refused unless the second string-table
@@ -312,13 +312,13 @@ Partial Friend NotInheritable Class ExportForm
         Else
             If AppState.ProfileMode = 1 Then
                 AppState.CFG_UCE = 1
-                Infe = New GalleFen.FormTabDendro
+                Infe = New GalleFen.ExportForm
                 Infe.ShowDialog()
                 AppState.CFG_UCE = 0
             Else
                 AppState.CFG_UCE = 4
-                Dim Segmenti As GalleFen.FormTabDendro
-                Segmenti = New GalleFen.FormTabDendro
+                Dim Segmenti As GalleFen.ExportForm
+                Segmenti = New GalleFen.ExportForm
                 Segmenti.ShowDialog()
                 AppState.CFG_UCE = 0
             End If
@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class ExportForm
         AppState.ProbeWordsActive = False
     End Sub
 
-    Private Sub ShowReportTable(ByVal e As Object, ByVal s As System.EventArgs)
+    Private Sub ShowReportTable(ByVal e As Object, ByVal s As System.EventArgs) Handles seventhPictureBox.Click
         Dim NomeArchivio As String = StringTable2.Frase(CType(858429882, Integer)), wrkColLeft As String, wrkColRight As String
         Dim Tabella As DataTable
         Dim Param As String
@@ -375,7 +375,7 @@ Partial Friend NotInheritable Class ExportForm
         AppState.ASW_ApriSchermData(Tabella, Param)
     End Sub
 
-    Private Sub ShowReportTableWaiting(ByVal e As Object, ByVal s As System.EventArgs)
+    Private Sub ShowReportTableWaiting(ByVal e As Object, ByVal s As System.EventArgs) Handles eighthPictureBox.Click
         Dim NomeArchivio As String = StringTable2.Frase(CType(858429882, Integer)), wrkColLeft As String, wrkColRight As String
         Dim Tabella As DataTable
         Dim Param As String

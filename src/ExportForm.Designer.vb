@@ -1,6 +1,21 @@
 Partial Class ExportForm
     Inherits System.Windows.Forms.Form
 
+    Friend WithEvents toolTip2 As System.Windows.Forms.ToolTip
+    Friend WithEvents primaryButton, secondaryButton, tertiaryButton, actionButton, thirdButton, fourthButton, fifthButton, sixthButton As System.Windows.Forms.Button
+    Friend WithEvents itemListBox As System.Windows.Forms.ListBox
+    Friend WithEvents itemListView As System.Windows.Forms.ListView
+    Friend WithEvents saveFileDialog2 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents fontDialog2 As System.Windows.Forms.FontDialog
+    Friend WithEvents colorDialog2 As System.Windows.Forms.ColorDialog
+    Friend WithEvents openFileDialog2 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents printDialog2 As System.Windows.Forms.PrintDialog
+    Friend WithEvents firstLabel, secondLabel, thirdLabel, fourthLabel, fifthLabel, sixthLabel, seventhLabel, eighthLabel, ninthLabel, tenthLabel, eleventhLabel, twelfthLabel, thirteenthLabel, fourteenthLabel, fifteenthLabel As System.Windows.Forms.Label
+    Friend WithEvents firstRadioButton, secondRadioButton, thirdRadioButton, fourthRadioButton, fifthRadioButton, sixthRadioButton As System.Windows.Forms.RadioButton
+    Friend WithEvents primaryGroupBox, secondGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents volumeTrackBar As System.Windows.Forms.TrackBar
+    Friend WithEvents firstPictureBox2, secondPictureBox2, thirdPictureBox2, fourthPictureBox2, fifthPictureBox2, sixthPictureBox, seventhPictureBox, eighthPictureBox, ninthPictureBox As System.Windows.Forms.PictureBox
+
     'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla nell'editor del codice.

@@ -51,4 +51,21 @@ Partial Class FormBuilder
     Private WithEvents btnOkOpen As System.Windows.Forms.Button
     Private WithEvents lblDesctOpt As System.Windows.Forms.Label
     Private WithEvents cbCSVOptions As System.Windows.Forms.ComboBox
+    Private WithEvents btnScriptMatrix As System.Windows.Forms.Button
+    Private WithEvents btnCategories As System.Windows.Forms.Button
+    Private WithEvents btnInfoHELP As System.Windows.Forms.Button
+    Private WithEvents btnRareFilter As System.Windows.Forms.Button
+    Private WithEvents lblLanguage As System.Windows.Forms.Label
+    Private WithEvents lblFile As System.Windows.Forms.Label
+    Private WithEvents lblRemovRare As System.Windows.Forms.Label
+    Private WithEvents lblMinContextLen As System.Windows.Forms.Label
+    Private WithEvents lblDocsInGrid As System.Windows.Forms.Label
+    Private WithEvents lblCWFt As System.Windows.Forms.Label
+    Private WithEvents lblTypeFinePatr As System.Windows.Forms.Label
+    Private WithEvents lblExtraOption As System.Windows.Forms.Label
+    Private WithEvents gbCUTS As System.Windows.Forms.GroupBox
+    Private WithEvents gbSCRIPTS As System.Windows.Forms.GroupBox
+    Private WithEvents gbFILTERSCRIPTS As System.Windows.Forms.GroupBox
+    Private WithEvents chkVarCases As System.Windows.Forms.CheckBox
+    Private WithEvents chkFeatSeg As System.Windows.Forms.CheckBox
 End Class

@@ -126,7 +126,7 @@ Partial Public Class FormBuilder
     ''' </summary>
     Private Function DecodeText(ByVal key As String, ByVal defaultstring As String) As String
         Try
-            Return AppState.eom.GetString(key, AppState.eon)
+            Return AppState.LanguageResources.GetString(key, AppState.Culture)
         Catch
             Return defaultstring
         End Try

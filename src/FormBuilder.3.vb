@@ -89,7 +89,7 @@ Partial Public Class FormBuilder
     'Import FILE *.TXT or *.xls (one sheet)
     '---------------------------------------------------------------------------
     '
-    Private Sub OnOpenClick(ByVal sender As Object, ByVal e As EventArgs) Handles Me.DragDrop, gvSelNameCol.CellValueChanged, gvSelCols.ColumnWidthChanged
+    Private Sub OnOpenClick(ByVal sender As Object, ByVal e As EventArgs) Handles BtnPrimary.Click
 
         Try
             OpenDialogTemplate.Filter = DecodeText(StringLookup.awk(858278207), StringLookup.awk(858278378)) & StringLookup.awk(858278393)
@@ -124,7 +124,7 @@ Partial Public Class FormBuilder
     '---------------------------------------------------
     ' Check the selected Excel Columns (TEXTS OR CODES)
     '---------------------------------------------------
-    Private Sub ValidateColumns(ByVal sender As Object, ByVal e As EventArgs) Handles gvExcel.CellContentClick, gvSelNameCol.ColumnWidthChanged, btnExportExcel.Click
+    Private Sub ValidateColumns(ByVal sender As Object, ByVal e As EventArgs) Handles btnExportExcel.Click
 
         'Nothing Selected  :: Just Starting a fresh Selection
         gvSelCols.ClearSelection()

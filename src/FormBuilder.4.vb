@@ -14,10 +14,10 @@ Partial Public Class FormBuilder
     Inherits Form
 
     ''' <summary>
-    ''' Runs validation and then export each time either grid raises its event. A run that passes
+    ''' Runs its own checks and then the export, once ValidateColumns has passed. A run that passes
     ''' validation rewrites the corpus and CSV files next to the file chosen in OpenDialogTemplate.
     ''' </summary>
-    Private Sub ExportCorpus() Handles gvExcel.CellValueChanged, gvSelCols.CurrentCellDirtyStateChanged
+    Private Sub ExportCorpus()
         Dim fullTextMessage As String = Nothing
         Dim fullTextMessage2 As String = Nothing
         Dim hasErrors As Boolean

@@ -90,6 +90,38 @@ Partial Class FormBuilder
         Me.pbLeftUp = New System.Windows.Forms.PictureBox()
         Me.PictureBoxSlot1 = New System.Windows.Forms.PictureBox()
         Me.ToolTipHelp = New System.Windows.Forms.ToolTip(Me._components)
+        Me.btnScriptMatrix = New System.Windows.Forms.Button()
+        Me.btnOpenExcel = New System.Windows.Forms.Button()
+        Me.btnCategories = New System.Windows.Forms.Button()
+        Me.btnVarManager = New System.Windows.Forms.Button()
+        Me.btnClear = New System.Windows.Forms.Button()
+        Me.btnExport = New System.Windows.Forms.Button()
+        Me.btnInfoHELP = New System.Windows.Forms.Button()
+        Me.btnRareFilter = New System.Windows.Forms.Button()
+        Me.lblVer = New System.Windows.Forms.Label()
+        Me.lblCorpusOptionMenu = New System.Windows.Forms.Label()
+        Me.lblOpenCreateOptionsMenu = New System.Windows.Forms.Label()
+        Me.lblLanguage = New System.Windows.Forms.Label()
+        Me.lblFile = New System.Windows.Forms.Label()
+        Me.lblRemovRare = New System.Windows.Forms.Label()
+        Me.lblMinContextLen = New System.Windows.Forms.Label()
+        Me.lblDocsInGrid = New System.Windows.Forms.Label()
+        Me.lblCWFt = New System.Windows.Forms.Label()
+        Me.lblTypeFinePatr = New System.Windows.Forms.Label()
+        Me.lblExtraOption = New System.Windows.Forms.Label()
+        Me.gbCUTS = New System.Windows.Forms.GroupBox()
+        Me.gbSCRIPTS = New System.Windows.Forms.GroupBox()
+        Me.gbFILTERSCRIPTS = New System.Windows.Forms.GroupBox()
+        Me.chkVarCases = New System.Windows.Forms.CheckBox()
+        Me.chkFeatSeg = New System.Windows.Forms.CheckBox()
+        Me.pnlMinHeight = New System.Windows.Forms.Panel()
+        Me.pnlMaxHeight = New System.Windows.Forms.Panel()
+        ' Controls the code names under another name: the corpus button, the NLP button with the
+        ' per-language images, the tooltip and the banner centre picture.
+        Me.btnSaveText = Me.TastoCorpusDis
+        Me.btnHelp = Me.BtnNinth
+        Me.toolTipMain = Me.ToolTipHelp
+        Me.topCenter = Me.pbLeftUp
         Me.pnlU.SuspendLayout()
         CType(Me.SplitContainerSlot6, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SplitContainerSlot6.Panel1.SuspendLayout()
@@ -871,6 +903,10 @@ Partial Class FormBuilder
         Me.PanelHeader.Controls.Add(Me.ButtonSlot31)
         Me.PanelHeader.Controls.Add(Me.BtnPrimary)
         Me.PanelHeader.Controls.Add(Me.ButtonSlot32)
+        Me.PanelHeader.Controls.Add(Me.btnVarManager)
+        Me.btnVarManager.Enabled = False
+        Me.btnVarManager.Location = New System.Drawing.Point(1540, 10)
+        Me.btnVarManager.Size = New System.Drawing.Size(80, 49)
         Me.PanelHeader.Dock = System.Windows.Forms.DockStyle.Fill
         Me.PanelHeader.Location = New System.Drawing.Point(0, 0)
         Me.PanelHeader.Margin = New System.Windows.Forms.Padding(4)

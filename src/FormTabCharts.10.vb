@@ -293,7 +293,7 @@ Partial Public Class FormTabCharts
 
     End Sub
 
-    Private Sub HandleCustomMenu(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs)
+    Private Sub HandleCustomMenu(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs) Handles Pesgo1.PeCustomMenu
 
         ' Acts only on menu 0, and only while the first two characters of the Pesgo title differ
         ' from the given string. Submenu 1 sets elz True and every other entry sets it False, then

@@ -30,7 +30,7 @@ Partial Public Class FormTabCharts
 
         ' This branch plots the raw co-occurrence values from the same source LoadPercentageChart
         ' reads. It applies no point colours.
-        If UCase(AppState.emo(2)) = UCase(AppState.Messages(785)) Then  ' Frquenze congrue 
+        If UCase(AppState.ekz(2)) = UCase(AppState.Messages(785)) Then  ' Frquenze congrue 
             AppState.ProbePath = StringLookup.awk(858593857) & Selez & StringLookup.awk(858392976)
         Else
             AppState.ProbePath = StringLookup.awk(858593804) & Selez & StringLookup.awk(858392976)
@@ -53,7 +53,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeData.Subsets = 0
         GetPegoControl().PeData.Points = NumColonne - 1
 
-        If UCase(AppState.emo(2)) = UCase(AppState.Messages(785)) Then
+        If UCase(AppState.ekz(2)) = UCase(AppState.Messages(785)) Then
 
             j = 0
             NumRighe = 0
@@ -84,7 +84,7 @@ Partial Public Class FormTabCharts
 
                 ' Only the left side is upper-cased here, so this branch is taken only when
                 ' Messages(1298) is already upper case. Any other value uses the 1.96 thresholds.
-                If UCase(AppState.emo(2)) = AppState.Messages(1298) Then  ' TSCORE
+                If UCase(AppState.ekz(2)) = AppState.Messages(1298) Then  ' TSCORE
                     X = Y
                     ' The bounds are inclusive, so a score of exactly 3.84 or -3.84 is coloured.
                     ' Note that 3.84 is 1.96 squared (1.96 × 1.96 ≈ 3.84).
@@ -144,7 +144,7 @@ Partial Public Class FormTabCharts
 
         GetPegoControl().PeString.MainTitle = UCase(AppState.ekz(7))
         GetPegoControl().PeFont.MainTitle.Font = StringLookup.awk(858395664)
-        GetPegoControl().PeString.SubTitle = StringLookup.awk(858416116) & UCase(AppState.emo(2)) & StringLookup.awk(858397353)
+        GetPegoControl().PeString.SubTitle = StringLookup.awk(858416116) & UCase(AppState.ekz(2)) & StringLookup.awk(858397353)
         GetPegoControl().PeFont.SubTitle.Font = StringLookup.awk(858395664)
 
         GetPegoControl().PePlot.Option.GradientBars = 15

@@ -37,7 +37,7 @@ Partial Public Class FormTabCharts
         ' the histogram and pie buttons.
         Dim nwRowKeywords As Boolean = Not FormHost.GetInstance().GetDeskControl().Visible
         If nwRowKeywords = True Then
-            If AppState.TabColumns(5) = StringLookup.GetString(858380334) Then
+            If AppState.ekz(5) = StringLookup.GetString(858380334) Then
                 AppState.ProbePath = StringLookup.GetString(858594014)
                 AppState.ProbeLength = 0
                 AppState.QueryScalar(AppState.ProbePath, AppState.ProbeLength)
@@ -68,14 +68,14 @@ Partial Public Class FormTabCharts
 
         If AppState.ReadMode <> 333 Then
             AppState.ProbePath = StringLookup.GetString(858594750) & wrd & StringLookup.GetString(858392976)
-            daTOT = New SqlClient.SqlDataAdapter(AppState.ProbePath, AppState.DbConnection)
+            daTOT = New SqlClient.SqlDataAdapter(AppState.ProbePath, AppState.Connection)
             dtTOT = New DataTable
             daTOT.Fill(dtTOT)
             contCOL = dtTOT.Columns.Count - 1
             varROWS = dtTOT.Rows.Count
         Else
             AppState.ProbePath = StringLookup.GetString(858594750) & wrd & StringLookup.GetString(858392976)
-            da = New SqlClient.SqlDataAdapter(AppState.ProbePath, AppState.DbConnection)
+            da = New SqlClient.SqlDataAdapter(AppState.ProbePath, AppState.Connection)
             dtCHI2 = New DataTable
             da.Fill(dtCHI2)
             contCOL = dtCHI2.Columns.Count - 1
@@ -104,7 +104,7 @@ Partial Public Class FormTabCharts
 
             'by categories
             If nOK = 1 Then
-                If AppState.TabColumns(5) <> StringLookup.GetString(858380334) Then
+                If AppState.ekz(5) <> StringLookup.GetString(858380334) Then
                     sqlCategory = StringLookup.GetString(858594523)
                 Else
                     sqlCategory = StringLookup.GetString(858594452)
@@ -343,7 +343,7 @@ Partial Public Class FormTabCharts
                 ' Only the column name is upper-cased, so this matches only when
                 ' Messages(1298) is already upper case. A match uses the ±3.84 cut-off and
                 ' anything else uses ±1.96, both inclusive.
-                If UCase(AppState.TabColumns(2)) = AppState.Messages(1298) Then
+                If UCase(AppState.ekz(2)) = AppState.Messages(1298) Then
                     Select Case pointValue
                         Case Is >= 3.84F
                             GetPegoControl().PeColor.PointColors(0, x) = Color.FromArgb(255, 124, 252, 34)

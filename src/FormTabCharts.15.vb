@@ -17,7 +17,7 @@ Partial Public Class FormTabCharts
     ''' Opens the popup menu of only the first visible chart, checked in the order Pego, Pepco,
     ''' Pesgo. If none is visible, nothing happens.
     ''' </summary>
-    Private Sub ShowChartPopupMenu(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowChartPopupMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
 
         Dim s As Integer
 
@@ -76,7 +76,7 @@ Partial Public Class FormTabCharts
 
         Dim EsseEtic() As String
 
-        If AppState.Settings(5) = "Word form tokens" Then
+        If AppState.ekz(5) = "Word form tokens" Then
             AppState.ProbePath = "Select * From  [TEXT UNITS TABLE (from evoc)]"
         Else
             AppState.ProbePath = "Select * From  [TEXT UNITS TABLE]"
@@ -91,7 +91,7 @@ Partial Public Class FormTabCharts
         ' The cluster number sits in column 1 of the word form tokens table and in column 2 of the
         ' other table.
         Dim C1 As Int16 = 0
-        If AppState.Settings(5) = "Word form tokens" Then
+        If AppState.ekz(5) = "Word form tokens" Then
             C1 = 1
         Else
             C1 = 2
@@ -128,7 +128,7 @@ Partial Public Class FormTabCharts
 
             Dim tabEtic As System.Data.DataTable
 
-            If AppState.Settings(5) = "Word form tokens" Then
+            If AppState.ekz(5) = "Word form tokens" Then
                 AppState.ProbePath = "Select * From  [Pierre vocab table (sub sets)]"
             Else
                 AppState.ProbePath = "Select * From  [Pierre vocab table]"
@@ -180,7 +180,7 @@ Partial Public Class FormTabCharts
     ''' Writes only when ReadMode is 888 and "Select Genre" is selected. The report is appended to
     ''' the chosen file and never overwrites it.
     ''' </summary>
-    Private Sub WriteStatisticsReport(ByVal sender As Object, ByVal e As TitleHotSpotEventArgs)
+    Private Sub WriteStatisticsReport(ByVal sender As Object, ByVal e As TitleHotSpotEventArgs) Handles Pego1.PeTitleHotSpot
 
         Dim myiest As Int16 = 0
 
@@ -271,7 +271,7 @@ Partial Public Class FormTabCharts
     ''' Appends a summary per row label to the chosen log file and opens it. Cancelling the dialog
     ''' writes nothing.
     ''' </summary>
-    Private Sub WriteSummaryReport(ByVal sender As Object, ByVal e As TitleHotSpotEventArgs)
+    Private Sub WriteSummaryReport(ByVal sender As Object, ByVal e As TitleHotSpotEventArgs) Handles Pego1.PeTitleHotSpot
 
         Dim diac As String = UCase(AppState.Messages(785)) ' Log   
 

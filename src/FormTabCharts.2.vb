@@ -4,54 +4,56 @@ Imports Gigasoft.ProEssentials.Enums
 Partial Public Class FormTabCharts
     Inherits System.Windows.Forms.Form
 
+#If False Then ' repeat of cmdHisto, CmdPie, cmdAggrega, Pego1, Pepco1, Pesgo1 in FormTabCharts.vb, which are built (FormTabCharts.Controls.vb)
     Friend WithEvents HistoButton As ToolStripButton
     Friend WithEvents PieButton As ToolStripButton
     Friend WithEvents AggregaButton As ToolStripButton
     Friend WithEvents PegoControl As Pego
     Friend WithEvents PepcoControl As Pepco
     Friend WithEvents PesgoControl As Pesgo
+#End If
 
-    Private Sub DispatchChartCommand(ByVal e As Object, ByVal [as] As System.EventArgs)
+    Private Sub DispatchChartCommand(ByVal e As Object, ByVal [as] As System.EventArgs) Handles cmdHisto.Click
 
-        If AppState.Settings(12) = StringLookup.GetText(858474778) Then
+        If AppState.ekz(12) = StringLookup.GetText(858474778) Then
             BuildChart()
             Return
         End If
 
-        If AppState.Settings(12) = StringLookup.GetText(858445591) Then
+        If AppState.ekz(12) = StringLookup.GetText(858445591) Then
 
             LoadSummaryChart()
             Return
         End If
 
-        If AppState.Settings(12) = StringLookup.GetText(858302063) Then
+        If AppState.ekz(12) = StringLookup.GetText(858302063) Then
 
             LoadPercentageChart()
             Return
         End If
 
-        If AppState.Settings(12) = StringLookup.GetText(858400443) _
-            Or AppState.Settings(12) = StringLookup.GetText(858583682) Then
+        If AppState.ekz(12) = StringLookup.GetText(858400443) _
+            Or AppState.ekz(12) = StringLookup.GetText(858583682) Then
 
             ShowFilteredChart()
 
             Return
         End If
 
-        If AppState.Settings(12) = StringLookup.GetText(858296025) Then
+        If AppState.ekz(12) = StringLookup.GetText(858296025) Then
 
             PopulateChart()
             Return
         End If
 
-        If AppState.Settings(12) = StringLookup.GetText(858426035) Then
+        If AppState.ekz(12) = StringLookup.GetText(858426035) Then
 
-            ShowSubsetChart()
+            BuildSubsetChart()
 
             Return
         End If
 
-        If AppState.Settings(12) = StringLookup.GetText(858380341) Then
+        If AppState.ekz(12) = StringLookup.GetText(858380341) Then
 
             AppState.ReadMode = 333
 
@@ -61,7 +63,7 @@ Partial Public Class FormTabCharts
         End If
 
 
-        If AppState.Settings(12) = StringLookup.GetText(858583695) Then
+        If AppState.ekz(12) = StringLookup.GetText(858583695) Then
 
             BuildSubsetChart2()
 
@@ -129,11 +131,11 @@ Partial Public Class FormTabCharts
         AppState.ExecuteSql(AppState.ProbePath)
 
         Dim fr As String = Nothing
-        AppState.RunStatement(AppState.ResultTable, fr)
+        AppState.RunStatement(AppState.QueryText, fr)
 
         Dim tb As DataTable
 
-        tb = AppState.GetTable(AppState.ResultTable)
+        tb = AppState.GetTable(AppState.QueryText)
 
         ' Column 0 holds the row labels, so only columns from 1 onward become 0 when empty.
         ' Convert.ToString turns DBNull into an empty string, so null cells also become 0 here.
@@ -148,7 +150,7 @@ Partial Public Class FormTabCharts
         Next
 
         Dim w As String = StringLookup.GetText(858435051)
-        AppState.RunStatement(w)
+        AppState.DropTable(w)
 
 
         Dim r As Integer = tb.Rows.Count ' righe

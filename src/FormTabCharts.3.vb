@@ -22,15 +22,15 @@ Partial Public Class FormTabCharts
         GetPepcoControl().PeFunction.Reinitialize()
         GetPepcoControl().PeFunction.ReinitializeResetImage()
         GetPepcoControl().PeFunction.Reset()
-        fc = Trim(AppState.Parameters(10))
+        fc = Trim(AppState.ekz(10))
         AppState.ProbePath = StringLookup.GetText(858778526) & fc & StringLookup.GetText(858392976)
         AppState.ProbeLength = 0
         AppState.QueryScalar(AppState.ProbePath, AppState.ProbeLength)
         maxw = AppState.ProbeLength
         AppState.ProbePath = StringLookup.GetText(858447193) & _
-               AppState.Parameters(5) & _
+               AppState.ekz(5) & _
                StringLookup.GetText(858447113) & _
-               AppState.Parameters(6) & _
+               AppState.ekz(6) & _
                StringLookup.GetText(858778306) & _
                fc & _
                StringLookup.GetText(858392976)
@@ -145,10 +145,10 @@ Partial Public Class FormTabCharts
 
 
     ''' <summary>
-    ''' Runs on form load. Draws the merge tree as line annotations over an invisible one-subset
+    ''' Draws the merge tree as line annotations over an invisible one-subset
     ''' chart, with one x position per item.
     ''' </summary>
-    Private Sub LoadDetailChart() Handles MyBase.Load
+    Private Sub LoadDetailChart()
         Dim sx() As String
         Dim s As String
         Dim i, j, k, l, prs, nMax As Integer

@@ -12,7 +12,7 @@ Partial Public Class FormTabCharts
         End If
         Me.Icon = My.Forms.MainForm.Icon
 
-        If AppState.Params(12) = StringLookup.GetString(858474778) Then
+        If AppState.ekz(12) = StringLookup.GetString(858474778) Then
             GetHistoButton().Visible = False
             GetPieButton().Visible = False
             ShortHelp.Visible = False
@@ -24,12 +24,12 @@ Partial Public Class FormTabCharts
         GetSaveButton().Text = AppState.Messages(907)
         ' The menu stays locked while this window is open and is unlocked in OnFormClosed.
         AppState.MenuLocked = True
-        Select Case AppState.Params(12)
+        Select Case AppState.ekz(12)
             Case StringLookup.GetString(858419018)
                 Me.Text = AppState.Messages(1056)
-                BuildWordListChart()
+                BuildChartData()
             Case StringLookup.GetString(858474778)
-                If AppState.Options(16) = 2 Then
+                If AppState.elr(16) = 2 Then
                     GetAggregaButton().Text = StringLookup.GetString(858370232)
                     GetAggregaButton().Visible = True
                 End If
@@ -49,7 +49,7 @@ Partial Public Class FormTabCharts
             Case StringLookup.GetString(858679650)
                 LoadDetailChart()
             Case StringLookup.GetString(858426035)
-                BuildIntersectionChart()
+                BuildPointChart()
             Case StringLookup.GetString(858280660)
                 BuildAnnotatedChart()
             Case StringLookup.GetString(858296025)
@@ -81,7 +81,7 @@ Partial Public Class FormTabCharts
                 BuildPercentageChart()
             Case StringLookup.GetString(858585050)
                 If AppState.IsMapView = False Then
-                    Me.Text = StringLookup.GetString(858584996) & UCase(AppState.Params(4)) & StringLookup.GetString(858405935)
+                    Me.Text = StringLookup.GetString(858584996) & UCase(AppState.ekz(4)) & StringLookup.GetString(858405935)
                 Else
                     Me.Text = StringLookup.GetString(858585082)
                 End If
@@ -92,7 +92,7 @@ Partial Public Class FormTabCharts
         End Select
         ' Final visibility of the aggregate button is decided here and overrides what any branch
         ' above set.
-        If AppState.Params(12) = StringLookup.GetString(858474778) And AppState.Options(16) = 2 Then
+        If AppState.ekz(12) = StringLookup.GetString(858474778) And AppState.elr(16) = 2 Then
             GetAggregaButton().Visible = True
         Else
             GetAggregaButton().Visible = False
@@ -154,7 +154,7 @@ Partial Public Class FormTabCharts
 
     Private Overloads Sub OnFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         ' Params(7) is cleared and the menu unlocked before the form is disposed.
-        AppState.Params(7) = String.Empty
+        AppState.ekz(7) = String.Empty
         AppState.MenuLocked = False
 
         Me.Dispose()

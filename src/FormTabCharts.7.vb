@@ -21,9 +21,9 @@ Partial Class FormTabCharts
             ' Language 10 uses its own query text; mode 5 builds the query around TVAR(2) and
             ' TVAR(3).
             If AppState.LanguageGALLEFEN <> 10 Then
-                AppState.ProbePath = StringLookup.GetString(858590221) & AppState.TVAR(2) & StringLookup.GetString(858315267) & AppState.TVAR(3) & StringLookup.GetString(858591050)
+                AppState.ProbePath = StringLookup.GetString(858590221) & AppState.ekz(2) & StringLookup.GetString(858315267) & AppState.ekz(3) & StringLookup.GetString(858591050)
             Else
-                AppState.ProbePath = StringLookup.GetString(858591026) & AppState.TVAR(2) & StringLookup.GetString(858315267) & AppState.TVAR(3) & StringLookup.GetString(858590837)
+                AppState.ProbePath = StringLookup.GetString(858591026) & AppState.ekz(2) & StringLookup.GetString(858315267) & AppState.ekz(3) & StringLookup.GetString(858590837)
             End If
         Else
             If AppState.LanguageGALLEFEN <> 10 Then
@@ -144,7 +144,7 @@ Partial Class FormTabCharts
         AggregaButton.Visible = False
         ' Mode 5 names TVAR(3) in the title, matching the query built for that mode.
         If AppState.AnalysisMode = 5 Then
-            PegoControl.PeString.MainTitle = PegoControl.PeString.MainTitle & StringLookup.GetString(858474969) & UCase(AppState.TVAR(3)) & StringLookup.GetString(858463844)
+            PegoControl.PeString.MainTitle = PegoControl.PeString.MainTitle & StringLookup.GetString(858474969) & UCase(AppState.ekz(3)) & StringLookup.GetString(858463844)
         End If
         BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
         PegoControl.PeColor.Desk = System.Drawing.Color.FromArgb(255, 255, 255, 255)

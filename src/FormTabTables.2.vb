@@ -16,7 +16,7 @@ Partial Public Class FormTabTables
         Me.BackColor = ColorTranslator.FromOle(RGB(236, 233, 216))
         ' This mode gets a wider window before FitToScreen, so the fitting starts from the
         ' enlarged size.
-        If AppState.Settings(12) = StringLookup.GetString(858302063) Then
+        If AppState.ekz(12) = StringLookup.GetString(858302063) Then
             ' The division is floating point and the result is rounded back to Integer, e.g. width
             ' 800 gives 800 + 224 = 1024.
             Me.Width = Me.Width + Me.Width * 28 / 100
@@ -49,7 +49,7 @@ Partial Public Class FormTabTables
         GetPulsanteMenu01().ToolTipText = AppState.Messages(891)
         GetCmdHtml().ToolTipText = StringLookup.GetString(858607327)
         GetPulsanteTabOptions().ToolTipText = StringLookup.GetString(858607282)
-        Select Case AppState.Settings(12)
+        Select Case AppState.ekz(12)
             Case StringLookup.GetString(858448833)
                 GetPulsanteTabOptions().Visible = False
                 GetPulsanteMenu01().Visible = True
@@ -58,26 +58,26 @@ Partial Public Class FormTabTables
                 GetLabStrip().Visible = False
                 ' Only the first page stays in this mode, so the title goes on page 0 before the
                 ' others are removed.
-                GetTabControl1().TabPages(0).Text = UCase(AppState.Settings(4))
+                GetTabControl1().TabPages(0).Text = UCase(AppState.ekz(4))
                 GetTabControl1().Controls.Remove(GetTabPage2())
                 GetTabControl1().Controls.Remove(GetTabPage3())
                 Me.Height = Me.Height - Me.Height * 3 / 100
                 Cursor.Current = Cursors.WaitCursor
-                _baseTitle = AppState.Settings(4)
+                _baseTitle = AppState.ekz(4)
                 AppState.ProbePath = StringLookup.GetString(858607244)
                 ' Reset to 0 before the read. If the read leaves it unchanged, the count is 0
                 ' rather than a value from an earlier probe.
                 AppState.ProbeLength = 0
                 AppState.ReadStoredValue(AppState.ProbePath, AppState.ProbeLength)
                 _columnCount = CInt(AppState.ProbeLength)
-                If AppState.Settings(1) = StringLookup.GetString(858425651) Then
-                    If AppState.Settings(2) = StringLookup.GetString(858392959) Then
-                        AppState.ProbePath = StringLookup.GetString(858603891) & AppState.Settings(3) & StringLookup.GetString(858426831)
+                If AppState.ekz(1) = StringLookup.GetString(858425651) Then
+                    If AppState.ekz(2) = StringLookup.GetString(858392959) Then
+                        AppState.ProbePath = StringLookup.GetString(858603891) & AppState.ekz(3) & StringLookup.GetString(858426831)
                         AppState.ProbeValue = 0
                         AppState.ReadValue(AppState.ProbePath, AppState.ProbeValue)
                         _itemCount = CInt(AppState.ProbeValue)
                     Else
-                        AppState.ProbePath = StringLookup.GetString(858603829) & AppState.Settings(2) & StringLookup.GetString(858315267) & AppState.Settings(3) & StringLookup.GetString(858603961)
+                        AppState.ProbePath = StringLookup.GetString(858603829) & AppState.ekz(2) & StringLookup.GetString(858315267) & AppState.ekz(3) & StringLookup.GetString(858603961)
                         AppState.ProbeValue = 0
                         AppState.ReadMacroValue(AppState.ProbePath, AppState.ProbeValue)
                         _itemCount = CInt(AppState.ProbeValue)
@@ -126,7 +126,7 @@ Partial Public Class FormTabTables
                 GetTabControl1().TabPages(2).Text = AppState.Messages(807)
                 GetTabControl1().TabPages.Remove(GetTabControl1().TabPages(0))
                 GetTabControl1().Visible = True
-                If AppState.Options(5) = StringLookup.GetString(858296018) Then
+                If AppState.ekz(5) = StringLookup.GetString(858296018) Then
                     GetTabControl1().SelectedIndex = 1
                 Else
                     GetTabControl1().SelectedIndex = 0
@@ -142,12 +142,14 @@ Partial Public Class FormTabTables
                 Me.Information1.ForeColor = Color.Blue
                 ' The same test appears again after StartTabFa. That second block replaces the
                 ' hint texts set above, so its order matters.
-                If AppState.Options(5) = StringLookup.GetString(858296018) Then
+#If False Then ' not in the first commit: StartTabFa1, StartTabFa2 (the tables of this mode)
+                If AppState.ekz(5) = StringLookup.GetString(858296018) Then
                     Call StartTabFa2()
                 Else
                     Call StartTabFa1()
                 End If
-                If AppState.Options(5) = StringLookup.GetString(858296018) Then
+#End If
+                If AppState.ekz(5) = StringLookup.GetString(858296018) Then
                     _detailText = UCase(AppState.Messages(1480)) & StringLookup.GetString(858603746)
                     _hintText = AppState.Messages(1446) & StringLookup.GetString(858777380) & AppState.Messages(946)
                     Me.Istruisci2.ForeColor = Color.Blue
@@ -160,7 +162,7 @@ Partial Public Class FormTabTables
                 GetPulsanteMenu1().Visible = True
                 GetCmdHtml().Visible = False
                 GetLabStrip().Visible = False
-                Me.Text = StringLookup.GetString(858603762) & AppState.Options(1) & StringLookup.GetString(858603716) & AppState.Options(2) & StringLookup.GetString(858463844)
+                Me.Text = StringLookup.GetString(858603762) & AppState.ekz(1) & StringLookup.GetString(858603716) & AppState.ekz(2) & StringLookup.GetString(858463844)
                 Call ConfigureNavigation()
                 Cursor.Current = Cursors.Default
                 GetPulsanteMenu01().Enabled = True
@@ -179,7 +181,7 @@ Partial Public Class FormTabTables
                 GetPulsanteMenu1().Visible = True
                 GetCmdHtml().Visible = True
                 GetLabStrip().Visible = False
-                If AppState.Options(5) = StringLookup.GetString(858380334) Then
+                If AppState.ekz(5) = StringLookup.GetString(858380334) Then
                     Me.Text = AppState.Messages(1081)
                 Else
                     Me.Text = AppState.Messages(1080)
@@ -214,7 +216,7 @@ Partial Public Class FormTabTables
                 End If
                 ' These selections run in order, so a Limits(9) of 2 or 3 overrides the choice
                 ' made from Options(6).
-                If AppState.Options(6) = StringLookup.GetString(858380334) Then
+                If AppState.ekz(6) = StringLookup.GetString(858380334) Then
                     GetTabControl1().SelectedIndex = 2
                 End If
                 If AppState.Limits(9) = 2 Then
@@ -227,9 +229,11 @@ Partial Public Class FormTabTables
                     Call LoadDetailGrid()
                 Else
                     ' And evaluates both operands, not only the first.
-                    If AppState.Limits(9) = 3 And AppState.Options(6) = StringLookup.GetString(858380334) Then
+#If False Then ' not in the first commit: SetupComboPercLowHigh
+                    If AppState.Limits(9) = 3 And AppState.ekz(6) = StringLookup.GetString(858380334) Then
                         Call SetupComboPercLowHigh()
                     End If
+#End If
                     Call LoadResultsTable()
                 End If
             Case StringLookup.GetString(858405404)
@@ -265,7 +269,9 @@ Partial Public Class FormTabTables
                 ' The page is removed first, so index 2 counts from the shortened list.
                 GetTabControl1().TabPages.Remove(GetTabControl1().TabPages(0))
                 GetTabControl1().SelectedIndex = 2
+#If False Then ' not in the first commit: OptionsHerarchical
                 Call OptionsHerarchical()
+#End If
             Case StringLookup.GetString(858448851)
                 GetPulsanteTabOptions().Visible = True
                 GetPulsanteMenu01().Visible = True
@@ -277,7 +283,9 @@ Partial Public Class FormTabTables
                 GetTabControl1().TabPages(1).Text = AppState.Messages(1016) & StringLookup.GetString(858603735)
                 GetTabControl1().TabPages(2).Text = AppState.Messages(1116)
                 GetTabControl1().SelectedIndex = 1
+#If False Then ' not in the first commit: OptionsValueCorr
                 Call OptionsValueCorr()
+#End If
             Case StringLookup.GetString(858424489)
                 GetPulsanteTabOptions().Visible = False
                 GetPulsanteMenu01().Visible = True
@@ -285,8 +293,10 @@ Partial Public Class FormTabTables
                 GetCmdHtml().Visible = False
                 GetLabStrip().Visible = False
                 Me.Text = AppState.Messages(1410)
+#If False Then ' not in the first commit: OptionsCount
                 Call OptionsCount()
-                NoteText = StringLookup.GetString(858603684) & AppState.Options(5) & StringLookup.GetString(858603702) & AppState.Messages(800)
+#End If
+                NoteText = StringLookup.GetString(858603684) & AppState.ekz(5) & StringLookup.GetString(858603702) & AppState.Messages(800)
                 _detailText = AppState.Messages(379)
                 Me.Istruisci2.ForeColor = Color.Blue
                 Me.Istruisci.ForeColor = Color.Blue
@@ -304,17 +314,17 @@ Partial Public Class FormTabTables
         Me.Visible = True
         ' Any mode that passes this test also passes the next one. That one runs later, so its
         ' width is the one that remains.
-        If GetDataGridView2().Visible = True And AppState.Settings(12) <> StringLookup.GetString(858405404) And AppState.Settings(12) <> StringLookup.GetString(858302063) And AppState.Settings(12) <> StringLookup.GetString(858405189) And AppState.Settings(12) <> StringLookup.GetString(858448851) Then
+        If GetDataGridView2().Visible = True And AppState.ekz(12) <> StringLookup.GetString(858405404) And AppState.ekz(12) <> StringLookup.GetString(858302063) And AppState.ekz(12) <> StringLookup.GetString(858405189) And AppState.ekz(12) <> StringLookup.GetString(858448851) Then
             GetDataGridView2().Width = GridLayout(10)
             GetDataGridView2().Refresh()
         End If
-        If GetDataGridView2().Visible = True And AppState.Settings(12) <> StringLookup.GetString(858448851) And AppState.Settings(12) <> StringLookup.GetString(858302063) And AppState.Settings(12) <> StringLookup.GetString(858405189) Then
+        If GetDataGridView2().Visible = True And AppState.ekz(12) <> StringLookup.GetString(858448851) And AppState.ekz(12) <> StringLookup.GetString(858302063) And AppState.ekz(12) <> StringLookup.GetString(858405189) Then
             GetDataGridView2().Width = GridLayout(5)
             GetDataGridView2().Refresh()
         End If
         ' Both grids get the same width. LayoutMode 2 moves the second grid further left than
         ' other modes.
-        If GetDataGridView2().Visible = True And AppState.Settings(12) = StringLookup.GetString(858405189) Then
+        If GetDataGridView2().Visible = True And AppState.ekz(12) = StringLookup.GetString(858405189) Then
             GetDataGridView2().Width = GridLayout(4)
             GetDataGridView3().Width = GridLayout(4)
             If AppState.LayoutMode = 2 Then
@@ -326,16 +336,18 @@ Partial Public Class FormTabTables
             GetDataGridView2().Refresh()
         End If
         ' In RunMode 1 the table load runs again after the grids have their final widths.
-        If AppState.Settings(12) = StringLookup.GetString(858405189) And AppState.RunMode = 1 Then
-            If AppState.Options(5) = StringLookup.GetString(858296018) Then
+#If False Then ' not in the first commit: StartTabFa1, StartTabFa2
+        If AppState.ekz(12) = StringLookup.GetString(858405189) And AppState.RunMode = 1 Then
+            If AppState.ekz(5) = StringLookup.GetString(858296018) Then
                 Call StartTabFa2()
             Else
                 Call StartTabFa1()
             End If
         End If
+#End If
         ' Six columns at 20% each come to 120% of the grid width, e.g. a 750-pixel grid gets 900
         ' pixels of columns. This needs at least six columns.
-        If AppState.Settings(12) = StringLookup.GetString(858380341) And GetDataGridView2().Visible Then
+        If AppState.ekz(12) = StringLookup.GetString(858380341) And GetDataGridView2().Visible Then
             GetDataGridView2().Width = GridLayout(9)
             GetDataGridView2().Columns(0).Width = GetDataGridView2().Width * 20 / 100
             GetDataGridView2().Columns(1).Width = GetDataGridView2().Width * 20 / 100
@@ -361,7 +373,7 @@ Partial Public Class FormTabTables
     ''' </summary>
     Private Sub ConfigureNavigation()
         Dim DGW As Integer
-        Select Case AppState.Settings(12)
+        Select Case AppState.ekz(12)
             Case StringLookup.GetString(858448833)
                 AppState.ProbePath = StringLookup.GetString(858446420)
                 AppState.ProbeLength = 0

@@ -172,12 +172,12 @@ Partial Public Class FormTabTables
                 Istruisci.ForeColor = ColorTranslator.FromOle(&HC00000)
                 ' Str reserves a leading space for non-negative numbers, and Trim removes it
                 ' before the count is spliced into the text.
-                If AppState.Options(49) = 0 Then
+                If AppState.elr(49) = 0 Then
                     _detailText = AppState.Messages(1471) & StringLookup.GetString(858282406) & AppState.Messages(1303) & StringLookup.GetString(858431201) &
                     AppState.Messages(1472) & nomeLista
                 Else
                     _detailText = AppState.Messages(1471) & StringLookup.GetString(858282406) & AppState.Messages(1303) & StringLookup.GetString(858431201) &
-                     AppState.Messages(1472) & StringLookup.GetString(858604733) & Trim(Str(AppState.Options(49))) _
+                     AppState.Messages(1472) & StringLookup.GetString(858604733) & Trim(Str(AppState.elr(49))) _
                     & StringLookup.GetString(858397869) & LCase(AppState.Messages(672)) & StringLookup.GetString(858397353)
                 End If
 

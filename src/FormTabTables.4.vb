@@ -18,9 +18,9 @@ Partial Public Class FormTabTables
         AppState.ExportSelection(3) = String.Empty
         AppState.ReadMode = 0
         Cursor.Current = Cursors.WaitCursor
-        Dim azz As String = AppState.Parameters(4)
+        Dim azz As String = AppState.ekz(4)
         Dim gc As String = e
-        Dim errMSG As MsgBoxResult = MsgBox(AppState.Messages(1207) & StringLookup.GetString(858391109) & AppState.Messages(507) & StringLookup.GetString(858468877) & UCase(AppState.Parameters(4)) & StringLookup.GetString(858468889) & AppState.Messages(1254) & StringLookup.GetString(858468877) & e & StringLookup.GetString(858468889) & AppState.Messages(969), MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+        Dim errMSG As MsgBoxResult = MsgBox(AppState.Messages(1207) & StringLookup.GetString(858391109) & AppState.Messages(507) & StringLookup.GetString(858468877) & UCase(AppState.ekz(4)) & StringLookup.GetString(858468889) & AppState.Messages(1254) & StringLookup.GetString(858468877) & e & StringLookup.GetString(858468889) & AppState.Messages(969), MsgBoxStyle.YesNo + MsgBoxStyle.Question)
         If errMSG = MsgBoxResult.Yes Then
         Else
             Exit Sub
@@ -33,7 +33,7 @@ Partial Public Class FormTabTables
         ' CREA il DOCUMENTO DI SALVATAGGIO 
         _reportKey = UCase(azz) & StringLookup.GetString(858392686) & UCase(gc)
         ' apre CONTEXT/AZIONE
-        AppState.ProbePath = StringLookup.GetString(858471548) & AppState.Parameters(4) & StringLookup.GetString(858471587)
+        AppState.ProbePath = StringLookup.GetString(858471548) & AppState.ekz(4) & StringLookup.GetString(858471587)
         AppState.ProbeLength = 0
         AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
         ' These row counts, not cx.Rows.Count or cy.Rows.Count, set how many terms the marking
@@ -74,9 +74,9 @@ Partial Public Class FormTabTables
                 sw.WriteLine(StringLookup.GetString(858472173))
                 sw.WriteLine(New String("-"c, 80))
                 sw.WriteLine(StringLookup.GetString(858472173))
-                If AppState.Parameters(1) <> StringLookup.GetString(858424813) Then
+                If AppState.ekz(1) <> StringLookup.GetString(858424813) Then
                     AppState.ProbePath = StringLookup.GetString(858605471) & azz & StringLookup.GetString(858609955) & gc & StringLookup.GetString(858426831)
-                ElseIf AppState.Parameters(2) <> StringLookup.GetString(858392959) Then
+                ElseIf AppState.ekz(2) <> StringLookup.GetString(858392959) Then
                     AppState.ProbePath = StringLookup.GetString(858609920) & azz & StringLookup.GetString(858609867) & gc & StringLookup.GetString(858392976)
                 Else
                     AppState.ProbePath = StringLookup.GetString(858609832) & azz & StringLookup.GetString(858609867) & gc & StringLookup.GetString(858392976)

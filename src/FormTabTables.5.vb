@@ -432,8 +432,8 @@ Partial Public Class FormTabTables
             AppState.ekz(4) = tableKey
 
             'Creo il dialogo
-            Dim firstOption As String = AppState.emo(1)
-            Dim secondOption As String = AppState.emo(2)
+            Dim firstOption As String = AppState.ekz(1)
+            Dim secondOption As String = AppState.ekz(2)
 
             ' Reset before the dialog, so a mode left from an earlier call is not read back.
             AppState.ReadMode = 0
@@ -441,29 +441,29 @@ Partial Public Class FormTabTables
             Dim selectionForm As New MainForm2
 
             selectionForm.Text = UCase(AppState.Messages(1412)) + StringLookup.awk(858397869) & AppState.Messages(795) & StringLookup.awk(858405921) + UCase(AppState.ekz(4)) + StringLookup.awk(858463844)
-            selectionForm.Label1.Text = StringLookup.awk(858607702) + UCase(AppState.ekz(4)) + StringLookup.awk(858607653) + firstOption + StringLookup.awk(858447982)
-            selectionForm.Label2.Text = StringLookup.awk(858607668) + UCase(AppState.ekz(4)) + StringLookup.awk(858607653) + secondOption + StringLookup.awk(858447982)
-            selectionForm.Label3.Text = StringLookup.awk(858607627) + UCase(AppState.ekz(4)) + StringLookup.awk(858607653) + firstOption + StringLookup.awk(858607647) + secondOption + StringLookup.awk(858447806)
+            selectionForm.FirstOption.Text = StringLookup.awk(858607702) + UCase(AppState.ekz(4)) + StringLookup.awk(858607653) + firstOption + StringLookup.awk(858447982)
+            selectionForm.SecondOption.Text = StringLookup.awk(858607668) + UCase(AppState.ekz(4)) + StringLookup.awk(858607653) + secondOption + StringLookup.awk(858447982)
+            selectionForm.ThirdOption.Text = StringLookup.awk(858607627) + UCase(AppState.ekz(4)) + StringLookup.awk(858607653) + firstOption + StringLookup.awk(858607647) + secondOption + StringLookup.awk(858447806)
 
-            selectionForm.LTip1.Text = StringLookup.awk(858607855)
-            selectionForm.LTip2.Text = StringLookup.awk(858607865)
-            selectionForm.LTip3.Text = StringLookup.awk(858607819)
+            selectionForm.HeaderLabel.Text = StringLookup.awk(858607855)
+            selectionForm.MessageLabel.Text = StringLookup.awk(858607865)
+            selectionForm.InfoLabel.Text = StringLookup.awk(858607819)
 
-            selectionForm.Label1.Visible = True
-            selectionForm.Label2.Visible = True
-            selectionForm.Label3.Visible = True
-
-
-            selectionForm.LTip1.Visible = True
-            selectionForm.LTip2.Visible = True
-            selectionForm.LTip3.Visible = True
+            selectionForm.FirstOption.Visible = True
+            selectionForm.SecondOption.Visible = True
+            selectionForm.ThirdOption.Visible = True
 
 
-            selectionForm.TextBox1.Visible = False
-            selectionForm.TextBox2.Visible = False
+            selectionForm.HeaderLabel.Visible = True
+            selectionForm.MessageLabel.Visible = True
+            selectionForm.InfoLabel.Visible = True
 
 
-            selectionForm.ComboBox1.Visible = True
+            selectionForm.ProgressIndicator.Visible = False
+            selectionForm.ProgressIndicator.Visible = False
+
+
+            selectionForm.OkButton.Visible = True
 
             selectionForm.ShowDialog()
             selectionForm.Close()

@@ -16,9 +16,9 @@ Partial Public Class FormTabTables
     ''' dialog, so cancelling one skips only that file and any later dialog in the branch still
     ''' opens.
     ''' </summary>
-    Private Sub ExportButtonClick(sender As Object, e As EventArgs)
+    Private Sub ExportButtonClick(sender As Object, e As EventArgs) Handles TastoSalva.Click
         '   Export visualized tables to Comma Separated Values (CSV) file 
-        If AnalysisParams(12) = alfa(449) Then
+        If ekz(12) = alfa(449) Then
             ' Tab 1 exports the table on DataGridView4. On other tabs UnitType 1 exports one table
             ' and any other value exports two.
             If TabControl1.SelectedIndex = 1 Then
@@ -81,7 +81,7 @@ Partial Public Class FormTabTables
                     System.Windows.Forms.Cursor.Current = Cursors.Default
                 End If
             End If
-        ElseIf AnalysisParams(12) = alfa(457) And AnalysisMode = 4 Then
+        ElseIf ekz(12) = alfa(457) And AnalysisMode = 4 Then
             Dim DtCRONOFORMS As DataTable = TryCast(DataGridView4.DataSource, DataTable)
             Dim DtCRONOVARIABLES As DataTable = TryCast(DataGridView5.DataSource, DataTable)
             Dim dlgExportToTxt = New SaveFileDialog With {.Filter = alfa(97), .Title = alfa(460), .FileName = ProfileName & alfa(458), .InitialDirectory = DefaultExportFolder}
@@ -107,7 +107,7 @@ Partial Public Class FormTabTables
             End If
         Else
             ' A value matching no Case exports nothing and shows no message.
-            Select Case AnalysisParams(12)
+            Select Case ekz(12)
                 Case alfa(461)
                     GlossaryToCSV()
                 Case alfa(462)
@@ -310,8 +310,8 @@ Partial Public Class FormTabTables
                     ' Int16, so an OptionValues(16) value outside -32768 to 32767 raises
                     ' OverflowException on assignment.
                     Dim GROUPNUMBER As Int16
-                    If OptionValues(15) = 1 Then
-                        GROUPNUMBER = OptionValues(16)
+                    If elr(15) = 1 Then
+                        GROUPNUMBER = elr(16)
                         ' LTrim drops the space Str adds, so " 3" becomes "3". The Else branch
                         ' joins GROUPNUMBER directly, which adds no space.
                         ProbePath = alfa(472) & LTrim(Str(GROUPNUMBER)) & alfa(473) & LTrim(Str(GROUPNUMBER)) & alfa(474) & LTrim(Str(GROUPNUMBER)) & alfa(475)
@@ -319,7 +319,7 @@ Partial Public Class FormTabTables
                         ProbePath = alfa(476) & LTrim(Str(GROUPNUMBER)) & alfa(473) & LTrim(Str(GROUPNUMBER)) & alfa(477) & LTrim(Str(GROUPNUMBER)) & alfa(478)
                         DtVARIABLES = GetDataTable(ProbePath)
                     Else
-                        GROUPNUMBER = OptionValues(16)
+                        GROUPNUMBER = elr(16)
                         ProbePath = alfa(479) & GROUPNUMBER & alfa(480)
                         DtFORMS = GetDataTable(ProbePath)
                         ProbePath = alfa(481) & GROUPNUMBER & alfa(482)
@@ -351,7 +351,7 @@ Partial Public Class FormTabTables
                         DtFORMS.Rows.Add(DRFORMS)
                     Next
                     Dim dlgExportToTxt = New SaveFileDialog With {.Filter = alfa(97), .Title = alfa(98)}
-                    If OptionValues(15) = 1 Then
+                    If elr(15) = 1 Then
                         ' Str is not trimmed here, so for group 3 the suggested name ends in " 3",
                         ' space included.
                         dlgExportToTxt.FileName = alfa(483) & Str(GROUPNUMBER)
@@ -369,13 +369,13 @@ Partial Public Class FormTabTables
                         System.Windows.Forms.Cursor.Current = Cursors.Default
                     End If
                 Case alfa(493)
-                    If OptionValues(15) = 1 Then
+                    If elr(15) = 1 Then
                         Dim DtFORMS As DataTable = TryCast(DataGridView4.DataSource, DataTable)
                         Dim dlgExportToTxt = New SaveFileDialog With {.Filter = alfa(97), .Title = alfa(98)}
                         ' The suggested name ends with AnalysisParams(3) or Tokens(1), depending
                         ' on Parameters(49).
-                        If Parameters(49) = alfa(485) Then
-                            dlgExportToTxt.FileName = ProfileName & alfa(486) & AnalysisParams(3)
+                        If ekz(49) = alfa(485) Then
+                            dlgExportToTxt.FileName = ProfileName & alfa(486) & ekz(3)
                         Else
                             dlgExportToTxt.FileName = ProfileName & alfa(486) & Tokens(1)
                         End If
@@ -390,7 +390,7 @@ Partial Public Class FormTabTables
                             System.Windows.Forms.Cursor.Current = Cursors.Default
                         End If
                         ' When Parameters(49) equals alfa(485), only the first file is offered.
-                        If Parameters(49) = alfa(485) Then Exit Sub
+                        If ekz(49) = alfa(485) Then Exit Sub
                         ' Reads DataGridView4 again, the same source as the first file in this
                         ' branch, so both files hold the same rows.
                         Dim DtIND_FOR As DataTable = TryCast(DataGridView4.DataSource, DataTable)
@@ -410,8 +410,8 @@ Partial Public Class FormTabTables
                         Dim DtSENTENCE As DataTable = TryCast(DataGridView2.DataSource, DataTable)
                         Dim DtVARIABLES As DataTable = TryCast(DataGridView3.DataSource, DataTable)
                         Dim dlgExportToTxt = New SaveFileDialog With {.Filter = alfa(97), .Title = alfa(98)}
-                        If Parameters(49) = alfa(485) Then
-                            dlgExportToTxt.FileName = ProfileName & alfa(488) & AnalysisParams(3)
+                        If ekz(49) = alfa(485) Then
+                            dlgExportToTxt.FileName = ProfileName & alfa(488) & ekz(3)
                         Else
                             dlgExportToTxt.FileName = ProfileName & alfa(487) & Tokens(1)
                         End If
@@ -427,8 +427,8 @@ Partial Public Class FormTabTables
                         End If
                         ' Opens even when the first dialog was cancelled or its export failed.
                         Dim dlgExportToTxt2 = New SaveFileDialog With {.Filter = alfa(97), .Title = alfa(98)}
-                        If Parameters(49) = alfa(485) Then
-                            dlgExportToTxt2.FileName = ProfileName & alfa(489) & AnalysisParams(3)
+                        If ekz(49) = alfa(485) Then
+                            dlgExportToTxt2.FileName = ProfileName & alfa(489) & ekz(3)
                         Else
                             dlgExportToTxt2.FileName = ProfileName & alfa(487) & Tokens(2)
                         End If
@@ -444,7 +444,7 @@ Partial Public Class FormTabTables
                         End If
                     End If
                 Case alfa(494)
-                    Dim strQUERY As String = alfa(490) & Parameters(5) & alfa(402)
+                    Dim strQUERY As String = alfa(490) & ekz(5) & alfa(402)
                     ExportToFile(DataGridView1, strQUERY)
             End Select
         End If

@@ -63,7 +63,7 @@ Partial Public Class FormTabTables
             MsgBox(AppState.Messages(737) & StringLookup.awk(858396798) & AppState.Messages(723) & Minimo, MsgBoxStyle.Information, StringLookup.awk(858396743))
             Exit Sub
         End If
-        Dim j As Integer = 0 : If AppState.emo(5) <> StringLookup.awk(858380334) Then
+        Dim j As Integer = 0 : If AppState.ekz(5) <> StringLookup.awk(858380334) Then
 
 
             ' Val returns 0 for non-numeric text, so such a threshold takes the below-10 query.
@@ -110,7 +110,7 @@ Partial Public Class FormTabTables
             B = 1.0#
             ' B is fixed at 1 and A comes from column 4; C = 1 - fm, so an fm result of 0.95 is
             ' stored as 0.05.
-            Dim C As Double = Formulas.fm(B, A)
+            Dim C As Double = Formulas.ChiSquareProbability(B, A)
             C = 1 - C
             Tabella3.Rows(_rowIndex)(5) = Format(C, StringLookup.awk(858392567))
         Next
@@ -159,7 +159,7 @@ Partial Public Class FormTabTables
         ' StatoRipeti stays 0 unless gle returns True.
         Dim StatoRipeti As Short
         Dim Array2, Array3 As Integer
-        If AppState.emo(5) = StringLookup.awk(858380334) Then
+        If AppState.ekz(5) = StringLookup.awk(858380334) Then
             If AppState.gle(StringLookup.awk(858380373)) Then StatoRipeti = 1
             If StatoRipeti = 1 Then
                 AppState.ProbePath = StringLookup.awk(858685695)
@@ -192,7 +192,7 @@ Partial Public Class FormTabTables
             End If
 
         End If
-        If AppState.emo(5) = StringLookup.awk(858380334) Then
+        If AppState.ekz(5) = StringLookup.awk(858380334) Then
 
             ' CDbl throws on non-numeric combo text, unlike the Val calls elsewhere in this form.
             AppState.ProbePath = StringLookup.awk(858376944) & Trim(Str(AppState.eli)) & StringLookup.awk(858685613) & Trim(Str(AppState.eli)) & StringLookup.awk(858682785) & Trim(Str(AppState.eli)) & StringLookup.awk(858685590) & Trim(Str(AppState.eli)) & StringLookup.awk(858612987) & Trim(Str(AppState.eli)) & StringLookup.awk(858374746) & Trim(Str(CDbl(Combo1.Text))) & StringLookup.awk(858440087)
@@ -214,7 +214,7 @@ Partial Public Class FormTabTables
             Array2 = AppState.ProbeLength
         End If
 
-        If AppState.emo(5) <> StringLookup.awk(858380334) Then
+        If AppState.ekz(5) <> StringLookup.awk(858380334) Then
             If StatoRipeti = 1 Then
 
                 _hintText = StringLookup.awk(858464935) & UCase(PeriodoGanz) & StringLookup.awk(858405935)
@@ -283,7 +283,9 @@ Partial Public Class FormTabTables
             LoadGridTables()
         ElseIf tooltip = StringLookup.awk(858405189) Then
             AppState.elk(16) = Combo1.Text
+#If False Then ' not in the first commit: gcr
             gcr()
+#End If
         ElseIf tooltip = StringLookup.awk(858380341) Then
             AppState.elk(16) = Val(Combo1.Text)
             LoadResultsTable()
@@ -291,11 +293,13 @@ Partial Public Class FormTabTables
             ' Selecting the same value again does not rebuild the tables.
             If AppState.ekz(4) = Combo1.Text Then Exit Sub
             AppState.ekz(4) = Combo1.Text
+#If False Then ' not in the first commit: gcn, gco
             If TabControl1.SelectedIndex = 1 Then
                 gcn()
             Else
                 gco()
             End If
+#End If
         End If
 
         ToolStripTextBox1.TextBox.Multiline = True

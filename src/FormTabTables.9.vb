@@ -12,7 +12,7 @@ Partial Public Class FormTabTables
     ''' writes statistics and co-occurrences, and also highlighted documents when AppState.eme is 5.
     ''' The second branch writes a dated report that always includes both tables.
     ''' </summary>
-    Private Sub ExportReport(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ExportReport(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdHTML.Click
         ' The method does nothing unless setting 12 equals the looked-up value.
         If AppState.ekz(12) <> StringLookup.awk(858380341) Then
             Exit Sub
@@ -46,16 +46,16 @@ Partial Public Class FormTabTables
         If AppState._isLocked = False Then
             Cursor.Current = Cursors.WaitCursor
             FormHost.glu.gnt.Text = AppState.Messages(1055)
-            FormHost.glu.gnt().__n77a7e73eaca4c70b0e993656.Text = AppState.Messages(422)
-            FormHost.glu.gnt().__n701ad67cdd8a748cb76c72ee.Text = UCase(AppState.Messages(219))
-            FormHost.glu.gnt().__n77a7e73eaca4c70b0e993656.Visible = True
-            FormHost.glu.gnt().__n701ad67cdd8a748cb76c72ee.Visible = True
-            FormHost.glu.gnt().__na13ad1d8f306e8776f4979ef.Visible = False
-            FormHost.glu.gnt().__neaa03f76366efa94780bebce.Visible = False
-            FormHost.glu.gnt().__nf227de9aa42d26b5bb4e383a.Visible = False
-            FormHost.glu.gnt().__n0bdeac8ce258504c61c48605.Visible = False
-            FormHost.glu.gnt().__n06f3b01c1a5e291477478b19.Visible = False
-            FormHost.glu.gnt().__n916ebddce72cda39bcfd5d6a.Visible = True
+            FormHost.glu.gnt().HeaderLabel.Text = AppState.Messages(422)
+            FormHost.glu.gnt().MessageLabel.Text = UCase(AppState.Messages(219))
+            FormHost.glu.gnt().HeaderLabel.Visible = True
+            FormHost.glu.gnt().MessageLabel.Visible = True
+            FormHost.glu.gnt().InfoLabel.Visible = False
+            FormHost.glu.gnt().FirstOption.Visible = False
+            FormHost.glu.gnt().SecondOption.Visible = False
+            FormHost.glu.gnt().ThirdOption.Visible = False
+            FormHost.glu.gnt().OkButton.Visible = False
+            FormHost.glu.gnt().ProgressIndicator.Visible = True
 
             FormHost.glu.gnt.Show()
             ' Refresh repaints the progress window right away, because the work below runs on the
@@ -531,16 +531,16 @@ Partial Public Class FormTabTables
             ' Unlike the first branch, this one does not call Refresh after Show.
             Cursor.Current = Cursors.WaitCursor
             FormHost.glu.gnt.Text = AppState.Messages(1059)
-            FormHost.glu.gnt().__n77a7e73eaca4c70b0e993656.Text = AppState.Messages(422)
-            FormHost.glu.gnt().__n701ad67cdd8a748cb76c72ee.Text = UCase(AppState.Messages(219))
-            FormHost.glu.gnt().__n77a7e73eaca4c70b0e993656.Visible = True
-            FormHost.glu.gnt().__n701ad67cdd8a748cb76c72ee.Visible = True
-            FormHost.glu.gnt().__na13ad1d8f306e8776f4979ef.Visible = False
-            FormHost.glu.gnt().__neaa03f76366efa94780bebce.Visible = False
-            FormHost.glu.gnt().__nf227de9aa42d26b5bb4e383a.Visible = False
-            FormHost.glu.gnt().__n0bdeac8ce258504c61c48605.Visible = False
-            FormHost.glu.gnt().__n06f3b01c1a5e291477478b19.Visible = False
-            FormHost.glu.gnt().__n916ebddce72cda39bcfd5d6a.Visible = True
+            FormHost.glu.gnt().HeaderLabel.Text = AppState.Messages(422)
+            FormHost.glu.gnt().MessageLabel.Text = UCase(AppState.Messages(219))
+            FormHost.glu.gnt().HeaderLabel.Visible = True
+            FormHost.glu.gnt().MessageLabel.Visible = True
+            FormHost.glu.gnt().InfoLabel.Visible = False
+            FormHost.glu.gnt().FirstOption.Visible = False
+            FormHost.glu.gnt().SecondOption.Visible = False
+            FormHost.glu.gnt().ThirdOption.Visible = False
+            FormHost.glu.gnt().OkButton.Visible = False
+            FormHost.glu.gnt().ProgressIndicator.Visible = True
 
             FormHost.glu.gnt.Show()
 

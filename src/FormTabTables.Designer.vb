@@ -57,4 +57,5 @@ Partial Class FormTabTables
     Friend WithEvents labStrip As System.Windows.Forms.ToolStripLabel
     Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
 End Class

@@ -37,11 +37,7 @@ Partial Friend NotInheritable Class AnalysisForm
     ''' the new object, and setting it to Nothing detaches them.
     ''' </summary>
     Friend WithEvents _limitGroupBox As System.Windows.Forms.GroupBox
-    Friend WithEvents _fileLookup As Nevron.UI.WinForm.Controls.NFileLookup
-    Friend WithEvents _refreshTimer As System.Windows.Forms.Timer
     Friend WithEvents _classifyButton As Nevron.UI.WinForm.Controls.NButton
-    Friend WithEvents _cancelButton As Nevron.UI.WinForm.Controls.NButton
-    Friend WithEvents _infoLabel As Nevron.UI.WinForm.Controls.NRichTextLabel
     Friend WithEvents _editContextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents _pasteMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _clearMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -50,10 +46,8 @@ Partial Friend NotInheritable Class AnalysisForm
     Friend WithEvents _method2Button As System.Windows.Forms.RadioButton
     Friend WithEvents _method1Button As System.Windows.Forms.RadioButton
     Friend WithEvents _secondGroupBox As System.Windows.Forms.GroupBox
-    Friend WithEvents _resultsGrid As System.Windows.Forms.DataGridView
     Friend WithEvents _thirdGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents mmResult As System.Windows.Forms.TextBox
-    Friend WithEvents _thresholdTrackBar As Nevron.UI.WinForm.Controls.NTrackBar
     Friend WithEvents _descriptionLabel As Nevron.UI.WinForm.Controls.NRichTextLabel
     Friend WithEvents _notesTextBox As System.Windows.Forms.RichTextBox
     Friend WithEvents _singleGroupBox As System.Windows.Forms.GroupBox
@@ -64,7 +58,6 @@ Partial Friend NotInheritable Class AnalysisForm
     Friend WithEvents openTxtFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents _firstPanel As System.Windows.Forms.Panel
     Friend WithEvents _clearButton As Nevron.UI.WinForm.Controls.NButton
-    Friend WithEvents _browseButton As Nevron.UI.WinForm.Controls.NButton
     Friend WithEvents _objectiveGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents _secondLabel As System.Windows.Forms.Label
     Friend WithEvents _option4Button As System.Windows.Forms.RadioButton

@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class GalleryForm
     ''' the user picks and opens that file. Unless RadioSlot04 is checked, it repeats the whole run
     ''' for the other token in AppState.Tokens.
     ''' </summary>
-    Private Sub ExportClick(sender As Object, e As EventArgs)
+    Private Sub ExportClick(sender As Object, e As EventArgs) Handles CancelButton.Click
 
         Dim profile As String
         Dim valueLabel As String
@@ -86,9 +86,9 @@ Partial Friend NotInheritable Class GalleryForm
             resultTable.Columns.Add(StringTable2.GetString(858261368))
 
             If GetRadioSlot02().Checked Then
-                AppState.ProbePath = StringTable2.GetString(858328049) & AppState.Parameters(10) & StringTable2.GetString(858327983) & AppState.Parameters(10) & StringTable2.GetString(858327944) & AppState.Parameters(10) & StringTable2.GetString(858327766) & AppState.Parameters(10) & StringTable2.GetString(858327732)
+                AppState.ProbePath = StringTable2.GetString(858328049) & AppState.ekz(10) & StringTable2.GetString(858327983) & AppState.ekz(10) & StringTable2.GetString(858327944) & AppState.ekz(10) & StringTable2.GetString(858327766) & AppState.ekz(10) & StringTable2.GetString(858327732)
             Else
-                AppState.ProbePath = StringTable2.GetString(858328049) & AppState.Parameters(10) & StringTable2.GetString(858327983) & AppState.Parameters(10) & StringTable2.GetString(858327944) & AppState.Parameters(10) & StringTable2.GetString(858327706) & AppState.Parameters(10) & StringTable2.GetString(858328440)
+                AppState.ProbePath = StringTable2.GetString(858328049) & AppState.ekz(10) & StringTable2.GetString(858327983) & AppState.ekz(10) & StringTable2.GetString(858327944) & AppState.ekz(10) & StringTable2.GetString(858327706) & AppState.ekz(10) & StringTable2.GetString(858328440)
             End If
             sourceTable = AppState.GetDataTable(AppState.ProbePath)
 
@@ -119,9 +119,9 @@ Partial Friend NotInheritable Class GalleryForm
             AppState.DropTable(StringTable2.GetString(858429027))
 
             If GetRadioSlot02().Checked Then
-                AppState.ProbePath = StringTable2.GetString(858328552) + AppState.Parameters(10) + StringTable2.GetString(858328458)
+                AppState.ProbePath = StringTable2.GetString(858328552) + AppState.ekz(10) + StringTable2.GetString(858328458)
             Else
-                AppState.ProbePath = StringTable2.GetString(858328552) + AppState.Parameters(10) + StringTable2.GetString(858328137)
+                AppState.ProbePath = StringTable2.GetString(858328552) + AppState.ekz(10) + StringTable2.GetString(858328137)
             End If
             AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetString(858484489)
@@ -141,15 +141,15 @@ Partial Friend NotInheritable Class GalleryForm
                 CancelButton().Enabled = False
             Else
                 AppState.DropTable(StringTable2.GetString(858435256))
-                If AppState.Parameters(1) <> StringTable2.GetString(858307832) Then
+                If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                     AppState.ProbePath = StringTable2.GetString(858328227)
                 Else
                     ' Parameters(2) and Parameters(3) are set only on this branch, and the queries
                     ' at 144, 359 and 375 read them. The second pass does not reset them, so
                     ' Parameters(3) still holds the first-pass value of Parameters(10).
-                    AppState.Parameters(2) = ThemeComboBox().Text
-                    AppState.Parameters(3) = AppState.Parameters(10)
-                    AppState.ProbePath = StringTable2.GetString(858328702) & AppState.Parameters(2) & StringTable2.GetString(858315267) & AppState.Parameters(3) & StringTable2.GetString(858325478)
+                    AppState.ekz(2) = ThemeComboBox().Text
+                    AppState.ekz(3) = AppState.ekz(10)
+                    AppState.ProbePath = StringTable2.GetString(858328702) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858325478)
                 End If
                 AppState.ExecuteSql(AppState.ProbePath)
                 AppState.DropTable(StringTable2.GetString(858306750))
@@ -162,10 +162,10 @@ Partial Friend NotInheritable Class GalleryForm
                 AppState.ProbePath = StringTable2.GetString(858325178)
                 AppState.ExecuteSql(AppState.ProbePath)
 
-                If AppState.Parameters(1) <> StringTable2.GetString(858307832) Then
+                If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                     AppState.ProbePath = StringTable2.GetString(858425573)
                 Else
-                    AppState.ProbePath = StringTable2.GetString(858325986) & AppState.Parameters(2) & StringTable2.GetString(858315267) & AppState.Parameters(3) & StringTable2.GetString(858325600)
+                    AppState.ProbePath = StringTable2.GetString(858325986) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858325600)
                 End If
                 AppState.ProbeLength = 0
                 AppState.QueryLong(AppState.ProbePath, AppState.ProbeLength)
@@ -219,7 +219,7 @@ Partial Friend NotInheritable Class GalleryForm
                     AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                     recordCount = CInt(AppState.ProbeLength)
 
-                    baseName = AppState.ProfileName & StringTable2.GetString(858392686) & AppState.Parameters(10)
+                    baseName = AppState.ProfileName & StringTable2.GetString(858392686) & AppState.ekz(10)
                     defaultFileName = baseName & StringTable2.GetString(858326944)
                     saveDialog = New SaveFileDialog
                     saveDialog.FileName = defaultFileName
@@ -239,7 +239,7 @@ Partial Friend NotInheritable Class GalleryForm
                     Using writer As New StreamWriter(saveDialog.FileName, True)
                         writer.WriteLine(StringTable2.GetString(858472292))
                         writer.WriteLine(StringTable2.GetString(858326971))
-                        writer.WriteLine(StringTable2.GetString(858510381) & profile & StringTable2.GetString(858405921) & AppState.Parameters(10) & StringTable2.GetString(858326607))
+                        writer.WriteLine(StringTable2.GetString(858510381) & profile & StringTable2.GetString(858405921) & AppState.ekz(10) & StringTable2.GetString(858326607))
                         writer.WriteLine(StringTable2.GetString(858472173))
                         writer.WriteLine(StringTable2.GetString(858479573))
                         ' Today and TimeOfDay are converted to text using the current culture.
@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class GalleryForm
                         ' The work table is dropped before it is created and again right after it
                         ' is read, so it never outlives this query.
                         AppState.DropTable(StringTable2.GetString(858326723))
-                        AppState.ProbePath = StringTable2.GetString(858326738) & Trim(ThemeComboBox().Text) & StringTable2.GetString(858315267) & AppState.Parameters(10) & StringTable2.GetString(858331624)
+                        AppState.ProbePath = StringTable2.GetString(858326738) & Trim(ThemeComboBox().Text) & StringTable2.GetString(858315267) & AppState.ekz(10) & StringTable2.GetString(858331624)
                         AppState.ExecuteSql(AppState.ProbePath)
                         AppState.ProbePath = StringTable2.GetString(858331541)
                         groupsTable = AppState.GetDataTable(AppState.ProbePath)
@@ -290,8 +290,8 @@ Partial Friend NotInheritable Class GalleryForm
                             ' Group ids are treated as 1-based when indexing GroupLabels: id 1
                             ' reads GroupLabels(0). Labels are used only when there are more than
                             ' one of them. The second pass never uses them.
-                            If AppState.GroupLabels.Count > 1 Then
-                                header = StringTable2.GetString(858479284) & Trim(AppState.GroupLabels(CInt(groupId - 1)).ToString())
+                            If AppState.eqt.Count > 1 Then
+                                header = StringTable2.GetString(858479284) & Trim(AppState.eqt(CInt(groupId - 1)).ToString())
                             ElseIf hasGroups = 1 Then
                                 header = StringTable2.GetString(858479238) & Trim(CStr(groupId))
                             Else
@@ -375,10 +375,10 @@ Partial Friend NotInheritable Class GalleryForm
                         ' other token. Parameters(10) stays switched after this method returns.
                         If Not GetRadioSlot04().Checked Then
                             ' If Parameters(10) is neither token, it becomes Tokens(1).
-                            If AppState.Parameters(10) = AppState.Tokens(1) Then
-                                AppState.Parameters(10) = AppState.Tokens(2)
+                            If AppState.ekz(10) = AppState.Tokens(1) Then
+                                AppState.ekz(10) = AppState.Tokens(2)
                             Else
-                                AppState.Parameters(10) = AppState.Tokens(1)
+                                AppState.ekz(10) = AppState.Tokens(1)
                             End If
 
                             AppState.DropTable(StringTable2.GetString(858307435))
@@ -396,9 +396,9 @@ Partial Friend NotInheritable Class GalleryForm
                             secondTable.Columns.Add(StringTable2.GetString(858261368))
 
                             If GetRadioSlot02().Checked Then
-                                AppState.ProbePath = StringTable2.GetString(858328049) & AppState.Parameters(10) & StringTable2.GetString(858327983) & AppState.Parameters(10) & StringTable2.GetString(858327944) & AppState.Parameters(10) & StringTable2.GetString(858327766) & AppState.Parameters(10) & StringTable2.GetString(858327732)
+                                AppState.ProbePath = StringTable2.GetString(858328049) & AppState.ekz(10) & StringTable2.GetString(858327983) & AppState.ekz(10) & StringTable2.GetString(858327944) & AppState.ekz(10) & StringTable2.GetString(858327766) & AppState.ekz(10) & StringTable2.GetString(858327732)
                             Else
-                                AppState.ProbePath = StringTable2.GetString(858328049) & AppState.Parameters(10) & StringTable2.GetString(858327983) & AppState.Parameters(10) & StringTable2.GetString(858327944) & AppState.Parameters(10) & StringTable2.GetString(858327706) & AppState.Parameters(10) & StringTable2.GetString(858328440)
+                                AppState.ProbePath = StringTable2.GetString(858328049) & AppState.ekz(10) & StringTable2.GetString(858327983) & AppState.ekz(10) & StringTable2.GetString(858327944) & AppState.ekz(10) & StringTable2.GetString(858327706) & AppState.ekz(10) & StringTable2.GetString(858328440)
                             End If
                             secondSource = AppState.GetDataTable(AppState.ProbePath)
 
@@ -421,9 +421,9 @@ Partial Friend NotInheritable Class GalleryForm
                             AppState.DropTable(StringTable2.GetString(858429027))
 
                             If GetRadioSlot02().Checked Then
-                                AppState.ProbePath = StringTable2.GetString(858328552) + AppState.Parameters(10) + StringTable2.GetString(858328458)
+                                AppState.ProbePath = StringTable2.GetString(858328552) + AppState.ekz(10) + StringTable2.GetString(858328458)
                             Else
-                                AppState.ProbePath = StringTable2.GetString(858328552) + AppState.Parameters(10) + StringTable2.GetString(858328137)
+                                AppState.ProbePath = StringTable2.GetString(858328552) + AppState.ekz(10) + StringTable2.GetString(858328137)
                             End If
                             AppState.ExecuteSql(AppState.ProbePath)
                             AppState.ProbePath = StringTable2.GetString(858484489)
@@ -437,10 +437,10 @@ Partial Friend NotInheritable Class GalleryForm
                             ' file opened.
                             If AppState.ProbeLength >= 1 Then
                                 AppState.DropTable(StringTable2.GetString(858435256))
-                                If AppState.Parameters(1) <> StringTable2.GetString(858307832) Then
+                                If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                                     AppState.ProbePath = StringTable2.GetString(858328227)
                                 Else
-                                    AppState.ProbePath = StringTable2.GetString(858332119) & AppState.Parameters(2) & StringTable2.GetString(858315267) & AppState.Parameters(3) & StringTable2.GetString(858332522)
+                                    AppState.ProbePath = StringTable2.GetString(858332119) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858332522)
                                 End If
                                 AppState.ExecuteSql(AppState.ProbePath)
                                 AppState.DropTable(StringTable2.GetString(858306750))
@@ -453,10 +453,10 @@ Partial Friend NotInheritable Class GalleryForm
                                 AppState.ProbePath = StringTable2.GetString(858325178)
                                 AppState.ExecuteSql(AppState.ProbePath)
 
-                                If AppState.Parameters(1) <> StringTable2.GetString(858307832) Then
+                                If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                                     AppState.ProbePath = StringTable2.GetString(858425573)
                                 Else
-                                    AppState.ProbePath = StringTable2.GetString(858325986) & AppState.Parameters(2) & StringTable2.GetString(858315267) & AppState.Parameters(3) & StringTable2.GetString(858325600)
+                                    AppState.ProbePath = StringTable2.GetString(858325986) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858325600)
                                 End If
                                 AppState.ProbeLength = 0
                                 AppState.QueryLong(AppState.ProbePath, AppState.ProbeLength)
@@ -510,7 +510,7 @@ Partial Friend NotInheritable Class GalleryForm
                                 ' Sets profile before the second header, so this line shows
                                 ' AppState.ProfileName.
                                 profile = AppState.ProfileName
-                                writer.WriteLine(StringTable2.GetString(858510381) & profile & StringTable2.GetString(858405921) & AppState.Parameters(10) & StringTable2.GetString(858326607))
+                                writer.WriteLine(StringTable2.GetString(858510381) & profile & StringTable2.GetString(858405921) & AppState.ekz(10) & StringTable2.GetString(858326607))
                                 writer.WriteLine(StringTable2.GetString(858472173))
                                 writer.WriteLine(StringTable2.GetString(858479573))
                                 writer.WriteLine(StringTable2.GetString(858471939) & Today & StringTable2.GetString(858417031) & TimeOfDay)
@@ -526,7 +526,7 @@ Partial Friend NotInheritable Class GalleryForm
                                 lineCounter = 1
 
                                 AppState.DropTable(StringTable2.GetString(858326723))
-                                AppState.ProbePath = StringTable2.GetString(858326738) & Trim(ThemeComboBox().Text) & StringTable2.GetString(858315267) & AppState.Parameters(10) & StringTable2.GetString(858331624)
+                                AppState.ProbePath = StringTable2.GetString(858326738) & Trim(ThemeComboBox().Text) & StringTable2.GetString(858315267) & AppState.ekz(10) & StringTable2.GetString(858331624)
                                 AppState.ExecuteSql(AppState.ProbePath)
                                 AppState.ProbePath = StringTable2.GetString(858331541)
                                 secondGroups = AppState.GetDataTable(AppState.ProbePath)

@@ -99,7 +99,7 @@ Partial Friend NotInheritable Class GalleryForm
         End If
     End Sub
 
-    Private Sub ToggleImage(ByVal e As System.Object, ByVal s As System.EventArgs)
+    Private Sub ToggleImage(ByVal e As System.Object, ByVal s As System.EventArgs) Handles ThumbnailBox.Click
         ' _isInitialized is the toggle state here: True means the left arrow is shown, and each
         ' call flips it.
         If Me._isInitialized Then
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class GalleryForm
         Me.UpdatePanelLayout(Me, New System.EventArgs)
     End Sub
 
-    Private Sub HandleGalleryItemSelection(ByVal e As System.Object, ByVal s As Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs)
+    Private Sub HandleGalleryItemSelection(ByVal e As System.Object, ByVal s As Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs) Handles GetGalleryPanel.SelectionChanged
         ' The wait cursor is reset to Default only at the end; the Exit Sub paths return before
         ' that line.
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
@@ -178,10 +178,10 @@ Partial Friend NotInheritable Class GalleryForm
                     AppState.IsNewCorpus = False
                     ' When CorpusInfo(1) is empty, the title leaves out the CorpusInfo(3) segment
                     ' and its separator. The profile name is always upper-cased.
-                    If AppState.CorpusInfo(1) = String.Empty Then
+                    If AppState.ekz(1) = String.Empty Then
                         AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + Me.ThemeComboBox.Text
                     Else
-                        AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + AppState.CorpusInfo(3) + StringTable2.GetString(858392945) + Me.ThemeComboBox.Text
+                        AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + AppState.ekz(3) + StringTable2.GetString(858392945) + Me.ThemeComboBox.Text
                     End If
                     reportKind = 1
                     Call DataImportModule.ExportReport(reportKind)
@@ -274,11 +274,11 @@ Partial Friend NotInheritable Class GalleryForm
                 ElseIf CType(s, Nevron.UI.WinForm.Controls.NGalleryItemEventArgs).Item.Index = 8 Then
                     ' NEW CORPUS
                     AppState.IsNewCorpus = True
-                    If AppState.CorpusInfo(1) = String.Empty Then
+                    If AppState.ekz(1) = String.Empty Then
                         AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + Me.ThemeComboBox.Text
 
                     Else
-                        AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + AppState.CorpusInfo(3) + StringTable2.GetString(858392945) + Me.ThemeComboBox.Text
+                        AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + AppState.ekz(3) + StringTable2.GetString(858392945) + Me.ThemeComboBox.Text
 
                     End If
                     reportKind = 1
@@ -335,13 +335,13 @@ Partial Friend NotInheritable Class GalleryForm
                 ElseIf CType(s, Nevron.UI.WinForm.Controls.NGalleryItemEventArgs).Item.Index = 6 Then
                     'SAVE
 
-                    If AppState.CorpusInfo(1) = String.Empty Then
+                    If AppState.ekz(1) = String.Empty Then
                         ' The save title takes its last part from PaletteComboBox, whereas the
                         ' mode 2 reports use ThemeComboBox.
                         AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + Me.PaletteComboBox.Text
 
                     Else
-                        AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + AppState.CorpusInfo(3) + StringTable2.GetString(858392945) + Me.PaletteComboBox.Text
+                        AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + AppState.ekz(3) + StringTable2.GetString(858392945) + Me.PaletteComboBox.Text
 
                     End If
 
@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class GalleryForm
                         Exit Sub
                     End If
 
-                    Call Me.ApplyButton_Click(Me.ApplyButton, New System.EventArgs)
+                    Call Me.ExportToTextFile(Me.ApplyButton, New System.EventArgs)
 
                 ElseIf CType(s, Nevron.UI.WinForm.Controls.NGalleryItemEventArgs).Item.Index = 10 Then
                     'IMPORT

@@ -33,7 +33,7 @@ Partial Friend NotInheritable Class GalleryForm
     Friend WithEvents GalleryItemThree As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemFour As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemFive As Nevron.UI.WinForm.Controls.NGalleryItem
-    Friend WithEvents galleryItem6 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemSix As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemSeven As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemEight As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemNine As Nevron.UI.WinForm.Controls.NGalleryItem
@@ -41,12 +41,19 @@ Partial Friend NotInheritable Class GalleryForm
     Friend WithEvents GalleryItemEleven As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemTwelve As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemThirteen As Nevron.UI.WinForm.Controls.NGalleryItem
-    Friend WithEvents galleryItem14 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemFourteen As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemFifteen As Nevron.UI.WinForm.Controls.NGalleryItem
-    Friend WithEvents galleryItem16 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemSixteen As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemSeventeen As Nevron.UI.WinForm.Controls.NGalleryItem
-    Friend WithEvents galleryItem18 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GalleryItemEighteen As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemNineteen As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemTwenty As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents GalleryItemTwentyOne As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GetItemSlot01, GetItemSlot02, GetItemSlot03, GetItemSlot04, GetItemSlot05, GetItemSlot06, GetItemSlot07, GetItemSlot08, GetItemSlot09, GetItemSlot10, GetItemSlot11, GetItemSlot12, GetItemSlot13, GetItemSlot14, GetItemSlot15, GetItemSlot16, GetItemSlot17, GetItemSlot18, GetItemSlot19, GetItemSlot20, GetItemSlot21, GetItemSlot22, GetItemSlot23, GetItemSlot24, GetItemSlot25, GetItemSlot26 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents GetGalleryPanel As Nevron.UI.WinForm.Controls.NGalleryPanel
+    Friend WithEvents GetRadioSlot01, GetRadioSlot02, GetRadioSlot03, GetRadioSlot04, GetRadioSlot05, GetRadioSlot06, GetRadioSlot07, GetRadioSlot08 As System.Windows.Forms.RadioButton
+    Friend WithEvents GetGroupSlot01, GetGroupSlot02, GetGroupSlot03, GetGroupSlot04 As System.Windows.Forms.GroupBox
+    Friend WithEvents GetButtonSlot01, ApplyButton2, ClearButton, DiscardButton, SelectButton As System.Windows.Forms.Button
+    Friend WithEvents FormatComboBox, ModeComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents ShowItemsMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

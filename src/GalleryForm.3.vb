@@ -26,7 +26,7 @@ Friend NotInheritable Partial Class GalleryForm
         Dim cellArgs As DataGridViewCellEventArgs
 
         If AppState.DarkModeEnabled Then
-            AppState.ApplyAlternateColors(Me, AppState.DarkBackColor, AppState.DarkForeColor)
+            AppState.ApplyAlternateColors(Me, AppState.PanelColor, AppState.AlternateForeColor)
         End If
         SearchBox.TextBox.Multiline = True
         SearchBox.TextBox.Location = New Point(SearchBox.TextBox.Location.X, 0)
@@ -107,8 +107,8 @@ Friend NotInheritable Partial Class GalleryForm
         ApplyButton.Text = Trim(UCase(AppState.Messages(32)))
         TitleTextBox.Text = UCase(AppState.CorpusTitle)
         If AppState.HasDatabase Then
-            AppState.ExecuteCommand(StringTable2.GetString(858406757))
-            AppState.ExecuteCommand(StringTable2.GetString(858406747))
+            AppState.DropTable(StringTable2.GetString(858406757))
+            AppState.DropTable(StringTable2.GetString(858406747))
             AppState.VerifyInstallation()
             AppState.Tokens(1) = StringTable2.GetString(858395886)
             PaletteComboBox.Items.Clear()
@@ -152,19 +152,19 @@ Friend NotInheritable Partial Class GalleryForm
             RefreshButton.Enabled = False
             PreviewPictureBox.Visible = False
         End If
-        AppState.ExecuteCommand(StringTable2.GetString(858405888))
-        AppState.ExecuteCommand(StringTable2.GetString(858405910))
-        AppState.ExecuteCommand(StringTable2.GetString(858406122))
+        AppState.DropTable(StringTable2.GetString(858405888))
+        AppState.DropTable(StringTable2.GetString(858405910))
+        AppState.DropTable(StringTable2.GetString(858406122))
         Cursor.Current = Cursors.WaitCursor
         If AppState.HasDatabase Then
             Try
-                If AppState.Selection(1) = StringTable2.GetString(858307077) Then
+                If AppState.ekz(1) = StringTable2.GetString(858307077) Then
                     countValue = PaletteComboBox.Items.Count
                     ' The upper bound was taken before RemoveAt shrinks the list. Exit For is what
                     ' keeps the loop from reading past the new end.
                     For CurrentIndex = 0 To countValue - 1
-                        If Trim(PaletteComboBox.Items(CurrentIndex).ToString()) = AppState.Selection(2) Then
-                            _matchedValue = AppState.Selection(2)
+                        If Trim(PaletteComboBox.Items(CurrentIndex).ToString()) = AppState.ekz(2) Then
+                            _matchedValue = AppState.ekz(2)
                             PaletteComboBox.Items.RemoveAt(CurrentIndex)
                             PaletteComboBox.Text = Trim(PaletteComboBox.Items(CurrentIndex - 1).ToString())
                             FormHost.Forms.ProgressForm.Close()
@@ -207,9 +207,9 @@ Friend NotInheritable Partial Class GalleryForm
             OnPaletteSelected(PaletteComboBox, New EventArgs())
             AppState.EventsEnabled = False
         Else
-            AppState.ExecuteCommand(StringTable2.GetString(858405888))
-            AppState.ExecuteCommand(StringTable2.GetString(858405910))
-            AppState.ExecuteCommand(StringTable2.GetString(858406122))
+            AppState.DropTable(StringTable2.GetString(858405888))
+            AppState.DropTable(StringTable2.GetString(858405910))
+            AppState.DropTable(StringTable2.GetString(858406122))
             ' For AnalysisType 13, 14 and 15 a query is chosen here. Any other value leaves
             ' ProbePath at whatever it held before.
             Select Case AppState.AnalysisType
@@ -218,7 +218,7 @@ Friend NotInheritable Partial Class GalleryForm
                 Case 14
                     AppState.ProbePath = StringTable2.GetString(858307234)
                 Case 15
-                    AppState.ProbePath = StringTable2.GetString(858307960) & AppState.Selection(2) & StringTable2.GetString(858307929) & AppState.Selection(2) & StringTable2.GetString(858307895) & AppState.Selection(2) & StringTable2.GetString(858307929) & AppState.Selection(2) & StringTable2.GetString(858308084) & AppState.Selection(2) & StringTable2.GetString(858307929) & AppState.Selection(2) & StringTable2.GetString(858308061)
+                    AppState.ProbePath = StringTable2.GetString(858307960) & AppState.ekz(2) & StringTable2.GetString(858307929) & AppState.ekz(2) & StringTable2.GetString(858307895) & AppState.ekz(2) & StringTable2.GetString(858307929) & AppState.ekz(2) & StringTable2.GetString(858308084) & AppState.ekz(2) & StringTable2.GetString(858307929) & AppState.ekz(2) & StringTable2.GetString(858308061)
             End Select
             SeriesListView.Items.Clear()
             SeriesListView.Refresh()
@@ -233,7 +233,7 @@ Friend NotInheritable Partial Class GalleryForm
                 If Not AppState.UseCustomLabel Then
                     header.Text = StringTable2.GetString(858474244)
                 Else
-                    header.Text = AppState.Selection(2)
+                    header.Text = AppState.ekz(2)
                 End If
             Else
                 ' This drops the last two characters of message 980. The message must be at least
@@ -298,14 +298,14 @@ Friend NotInheritable Partial Class GalleryForm
                 End If
             Next
             Try
-                If AppState.Selection(1) = StringTable2.GetString(858307832) Then
+                If AppState.ekz(1) = StringTable2.GetString(858307832) Then
                     countValue = ThemeComboBox.Items.Count
                     ' The entry equal to Selection(2) is removed, and the first remaining entry is
                     ' then shown. If nothing remains, Items(0) raises and the Catch below shows
                     ' the message.
                     For CurrentIndex = 0 To countValue - 1
-                        If Trim(ThemeComboBox.Items(CurrentIndex).ToString()) = AppState.Selection(2) Then
-                            _matchedValue = AppState.Selection(2)
+                        If Trim(ThemeComboBox.Items(CurrentIndex).ToString()) = AppState.ekz(2) Then
+                            _matchedValue = AppState.ekz(2)
                             ThemeComboBox.Items.RemoveAt(CurrentIndex)
                             Exit For
                         End If
@@ -316,9 +316,9 @@ Friend NotInheritable Partial Class GalleryForm
                 MessageBox.Show(ex.Message)
             End Try
             ' This runs outside the Try, so a failure in the query is not caught here.
-            If AppState.Selection(1) = StringTable2.GetString(858307832) Then
-                AppState.ExecuteCommand(StringTable2.GetString(858429369))
-                AppState.ProbePath = StringTable2.GetString(858307784) & AppState.Selection(2) & StringTable2.GetString(858307767) & AppState.Selection(2) & StringTable2.GetString(858406293) & AppState.Selection(3) & StringTable2.GetString(858392976)
+            If AppState.ekz(1) = StringTable2.GetString(858307832) Then
+                AppState.DropTable(StringTable2.GetString(858429369))
+                AppState.ProbePath = StringTable2.GetString(858307784) & AppState.ekz(2) & StringTable2.GetString(858307767) & AppState.ekz(2) & StringTable2.GetString(858406293) & AppState.ekz(3) & StringTable2.GetString(858392976)
                 AppState.ExecuteQuery(AppState.ProbePath)
             End If
             PreviewPictureBox.Top = 228
@@ -385,7 +385,7 @@ Friend NotInheritable Partial Class GalleryForm
         Else
             Text = AppState.Messages(1029)
             If AppState.HasSavedQuery Then
-                AppState.ExecuteCommand(StringTable2.GetString(858435051))
+                AppState.DropTable(StringTable2.GetString(858435051))
                 AppState.ProbePath = StringTable2.GetString(858308176)
                 AppState.ExecuteQuery(AppState.ProbePath)
                 PreviousButton.Enabled = True
@@ -394,12 +394,12 @@ Friend NotInheritable Partial Class GalleryForm
         End If
         ' Both titles share the same prefix. Only when Selection(1) matches one of the two markers
         ' is Selection(3) appended.
-        If Not (AppState.Selection(1) = StringTable2.GetString(858307077)) And Not (AppState.Selection(1) = StringTable2.GetString(858307832)) Then
+        If Not (AppState.ekz(1) = StringTable2.GetString(858307077)) And Not (AppState.ekz(1) = StringTable2.GetString(858307832)) Then
             _languageCode = UCase(AppState.ProfileName)
             Me.Text = Text & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(_languageCode) & StringTable2.GetString(858405935)
         Else
             _languageCode = UCase(AppState.ProfileName)
-            Me.Text = Text & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(_languageCode) & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.Selection(3) & StringTable2.GetString(858405935)
+            Me.Text = Text & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(_languageCode) & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.ekz(3) & StringTable2.GetString(858405935)
         End If
         ' This repeats the search box setup from the start of the load, but now CurrentLabel is
         ' first taken from the first context menu item. The lookup is therefore keyed by that
@@ -425,7 +425,7 @@ Friend NotInheritable Partial Class GalleryForm
         ' than 25 columns.
         If AppState.ViewMode = 2 And DataGrid.Columns.Count < 25 Then
             cellArgs = New DataGridViewCellEventArgs(0, 0)
-            Me.OnGridCellSelected(Me, cellArgs)
+            Me.DataGrid_CellClick(Me, cellArgs)
         End If
     End Sub
 

@@ -24,12 +24,12 @@ Partial Friend NotInheritable Class GalleryForm
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
         If AppState.TableKind = 1 Then
-            If AppState.Params(1) <> StringTable2.awk(858307077) Then
+            If AppState.ekz(1) <> StringTable2.awk(858307077) Then
                 AppState.ProbePath = StringTable2.awk(858304780) + PaletteComboBox.Text + StringTable2.awk(858304969) + modo +
                     StringTable2.awk(858304543) + PaletteComboBox.Text + StringTable2.awk(858304765)
             Else
-                AppState.ProbePath = StringTable2.awk(858307784) + AppState.Params(2) + StringTable2.awk(858304700) + AppState.Params(2) +
-                    StringTable2.awk(858305406) + AppState.Params(3) + StringTable2.awk(858392976)
+                AppState.ProbePath = StringTable2.awk(858307784) + AppState.ekz(2) + StringTable2.awk(858304700) + AppState.ekz(2) +
+                    StringTable2.awk(858305406) + AppState.ekz(3) + StringTable2.awk(858392976)
                 AppState.ExecuteSql(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.awk(858304780) + PaletteComboBox.Text + StringTable2.awk(858305349) + modo +
                     StringTable2.awk(858304543) + PaletteComboBox.Text + StringTable2.awk(858305095)
@@ -44,7 +44,7 @@ Partial Friend NotInheritable Class GalleryForm
             If AppState.AnalysisType = 3 Then
 
                 If AppState.DoubleMode Then
-                    If AppState.Params(1) <> StringTable2.awk(858307832) Then
+                    If AppState.ekz(1) <> StringTable2.awk(858307832) Then
                         AppState.ExecuteStep(StringTable2.awk(858305087))
                         If GetRadioSlot06.Checked Then
                             AppState.ProbePath = StringTable2.awk(858304780) + ThemeComboBox.Text + StringTable2.awk(858305042) + ThemeComboBox.Text +
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class GalleryForm
 
                     End If
                 Else
-                    If AppState.Params(1) <> StringTable2.awk(858307832) Then
+                    If AppState.ekz(1) <> StringTable2.awk(858307832) Then
                         If GetRadioSlot06.Checked Then
                             AppState.ProbePath = StringTable2.awk(858304780) + ThemeComboBox.Text + StringTable2.awk(858304969) + modo +
                                 StringTable2.awk(858304543) + ThemeComboBox.Text + StringTable2.awk(858310841) + ThemeComboBox.Text +
@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class GalleryForm
 
                 If AppState.DoubleMode Then
 
-                    If AppState.Params(1) <> StringTable2.awk(858307832) Then
+                    If AppState.ekz(1) <> StringTable2.awk(858307832) Then
                         AppState.ExecuteStep(StringTable2.awk(858305087))
                         If GetRadioSlot06.Checked Then
                             AppState.ProbePath = StringTable2.awk(858304780) + ThemeComboBox.Text + StringTable2.awk(858311312) + ThemeComboBox.Text +
@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class GalleryForm
                         End If
                     End If
                 Else
-                    If AppState.Params(1) <> StringTable2.awk(858307832) Then
+                    If AppState.ekz(1) <> StringTable2.awk(858307832) Then
                         If GetRadioSlot06.Checked Then
                             AppState.ProbePath = StringTable2.awk(858304780) + ThemeComboBox.Text + StringTable2.awk(858304969) + modo +
                                 StringTable2.awk(858304543) + ThemeComboBox.Text + StringTable2.awk(858304765)
@@ -149,8 +149,8 @@ Partial Friend NotInheritable Class GalleryForm
                                 StringTable2.awk(858304543) + ThemeComboBox.Text + StringTable2.awk(858308659)
                         End If
                     Else
-                        AppState.ProbePath = StringTable2.awk(858307784) + AppState.Params(2) + StringTable2.awk(858304700) + AppState.Params(2) +
-                            StringTable2.awk(858305406) + AppState.Params(3) + StringTable2.awk(858392976)
+                        AppState.ProbePath = StringTable2.awk(858307784) + AppState.ekz(2) + StringTable2.awk(858304700) + AppState.ekz(2) +
+                            StringTable2.awk(858305406) + AppState.ekz(3) + StringTable2.awk(858392976)
                         AppState.ExecuteSql(AppState.ProbePath)
                         If GetRadioSlot06.Checked Then
                             AppState.ProbePath = StringTable2.awk(858304780) + ThemeComboBox.Text + StringTable2.awk(858305349) + modo +
@@ -239,8 +239,8 @@ Partial Friend NotInheritable Class GalleryForm
             Dim sums As DataTable = AppState.GetTable(AppState.ProbePath)
 
             If mat.Columns.Count < 3 Then
-                MsgBox(StringTable2.awk(858310272) + AppState.Params(3) + StringTable2.awk(858310300), MsgBoxStyle.OkOnly)
-                ClearAnalysis()
+                MsgBox(StringTable2.awk(858310272) + AppState.ekz(3) + StringTable2.awk(858310300), MsgBoxStyle.OkOnly)
+                EnableSelection(Me, New System.EventArgs())
                 If _showTrees Then
                     AppState.ReadMode = 589
                     Exit Sub
@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class GalleryForm
             Dim tabA As New DataTable
 
             If AppState.ModeFlags(1) <> 2 Then
-                If AppState.Params(1) <> StringTable2.awk(858307832) Then
+                If AppState.ekz(1) <> StringTable2.awk(858307832) Then
                     AppState.ProbePath = StringTable2.awk(858284942) + ThemeComboBox.Text + StringTable2.awk(858314829) + ThemeComboBox.Text +
                         StringTable2.awk(858308308) + ThemeComboBox.Text + StringTable2.awk(858416017)
                 Else
@@ -424,10 +424,10 @@ Partial Friend NotInheritable Class GalleryForm
 
         ShowFilenames(Me, New System.EventArgs())
 
-        If AppState.Params(1) = StringTable2.awk(858307077) Then
+        If AppState.ekz(1) = StringTable2.awk(858307077) Then
             AppState.ExecuteStep(StringTable2.awk(858314906))
-            AppState.ProbePath = StringTable2.awk(858315645) + AppState.Params(2) + StringTable2.awk(858315267) +
-                AppState.Params(3) + StringTable2.awk(858315279)
+            AppState.ProbePath = StringTable2.awk(858315645) + AppState.ekz(2) + StringTable2.awk(858315267) +
+                AppState.ekz(3) + StringTable2.awk(858315279)
             AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.awk(858315487)
             AppState.ExecuteSql(AppState.ProbePath)

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class GalleryForm
     ''===========================================================================================================
     ''' <summary> COLUMNS FROM DOC-BY-WORDS-TABLE: CO-OCCURRENCES OF A SELECTED WORD </summary>
     ''===========================================================================================================
-    Private Sub OnConfirmClick(sender As Object, e As EventArgs)
+    Private Sub OnConfirmClick(sender As Object, e As EventArgs) Handles GalleryButton.Click
 
         Dim index, checkedCount, listCount As Integer
         Dim columnCount As Integer
@@ -71,22 +71,22 @@ Partial Friend NotInheritable Class GalleryForm
 
                 End With
 
-                FormHost.Forms.OptionsDialog.FirstOption.Text = UCase(AppState.Messages(1565))
-                FormHost.Forms.OptionsDialog.SecondOption.Text = UCase(AppState.Messages(1566))
-                FormHost.Forms.OptionsDialog.ThirdOption.Text = UCase(AppState.Messages(1567))
-                FormHost.Forms.OptionsDialog.FourthOption.Text = UCase(AppState.Messages(1568))
+                FormHost.Forms.OptionsDialog.MessageLabel.Text = UCase(AppState.Messages(1565))
+                FormHost.Forms.OptionsDialog.InfoLabel.Text = UCase(AppState.Messages(1566))
+                FormHost.Forms.OptionsDialog.FirstOption.Text = UCase(AppState.Messages(1567))
+                FormHost.Forms.OptionsDialog.SecondOption.Text = UCase(AppState.Messages(1568))
 
                 FormHost.Forms.OptionsDialog.HeaderLabel.Visible = True
+                FormHost.Forms.OptionsDialog.MessageLabel.Visible = True
+                FormHost.Forms.OptionsDialog.InfoLabel.Visible = True
+
+                FormHost.Forms.OptionsDialog.ThirdOption.Text = AppState.Messages(1255)
+
                 FormHost.Forms.OptionsDialog.FirstOption.Visible = True
                 FormHost.Forms.OptionsDialog.SecondOption.Visible = True
-
-                FormHost.Forms.OptionsDialog.FifthOption.Text = AppState.Messages(1255)
-
                 FormHost.Forms.OptionsDialog.ThirdOption.Visible = True
-                FormHost.Forms.OptionsDialog.FourthOption.Visible = True
-                FormHost.Forms.OptionsDialog.FifthOption.Visible = True
                 FormHost.Forms.OptionsDialog.OkButton.Visible = True
-                FormHost.Forms.OptionsDialog.SixthOption.Visible = False
+                FormHost.Forms.OptionsDialog.ProgressIndicator.Visible = False
 
                 FormHost.Forms.OptionsDialog.ShowDialog()
                 AppState.SubsetStage = 3
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class GalleryForm
             If PaletteComboBox.Text <> StringTable2.Lookup(858392990) Then
 
                 ' 1 : extract the column with the co-occurrence of a selected word
-                If AppState.Settings(1) = StringTable2.Lookup(858307077) Then
+                If AppState.ekz(1) = StringTable2.Lookup(858307077) Then
                     AppState.ProbePath = StringTable2.Lookup(858316177) & textLength & StringTable2.Lookup(858316662) & PaletteComboBox.Text & StringTable2.Lookup(858316610)
                 Else
                     AppState.ProbePath = StringTable2.Lookup(858316597) & textLength & StringTable2.Lookup(858316662) & PaletteComboBox.Text & StringTable2.Lookup(858316610)
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class GalleryForm
 
             Else
 
-                If AppState.Settings(1) = StringTable2.Lookup(858307077) Then
+                If AppState.ekz(1) = StringTable2.Lookup(858307077) Then
                     AppState.ProbePath = StringTable2.Lookup(858316314)
                 Else
                     AppState.ProbePath = StringTable2.Lookup(858313129)
@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class GalleryForm
             '-------------------------------------------------------
 
             '----------------------------------
-            If AppState.Settings(1) = StringTable2.Lookup(858307077) Then
+            If AppState.ekz(1) = StringTable2.Lookup(858307077) Then
                 '----------------------------------
                 tableName = StringTable2.Lookup(858313581)
                 AppState.DropTable(tableName)
@@ -202,8 +202,8 @@ Partial Friend NotInheritable Class GalleryForm
                 tableName = StringTable2.Lookup(858313541)
                 AppState.DropTable(tableName)
                 '@@@
-                AppState.ProbePath = StringTable2.Lookup(858313564) & AppState.Settings(2) & StringTable2.Lookup(858313491) & AppState.Settings(2) & StringTable2.Lookup(858313642) & AppState.Settings(2) &
-                StringTable2.Lookup(858315267) & AppState.Settings(3) & StringTable2.Lookup(858392976)
+                AppState.ProbePath = StringTable2.Lookup(858313564) & AppState.ekz(2) & StringTable2.Lookup(858313491) & AppState.ekz(2) & StringTable2.Lookup(858313642) & AppState.ekz(2) &
+                StringTable2.Lookup(858315267) & AppState.ekz(3) & StringTable2.Lookup(858392976)
                 AppState.ExecuteSql(AppState.ProbePath)
                 '@@@
                 AppState.ProbePath = StringTable2.Lookup(858313610)
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class GalleryForm
             ReDim frequencies(ItemCount) 'Frequencies
 
             '----------------------------------
-            If AppState.Settings(1) <> StringTable2.Lookup(858307077) Then
+            If AppState.ekz(1) <> StringTable2.Lookup(858307077) Then
                 '----------------------------------
                 AppState.ProbePath = StringTable2.Lookup(858313944)
                 AppState.ProbeLength = 0
@@ -634,11 +634,11 @@ Partial Friend NotInheritable Class GalleryForm
             CheckForChanges()
 
             If GalleryResetButton.Enabled = True Then
-                AppState.Settings(60) = StringTable2.Lookup(858391784)
+                AppState.ekz(60) = StringTable2.Lookup(858391784)
                 '---------------------------------
                 ShowBubbleChart()
                 '---------------------------------
-                AppState.Settings(60) = "" ' used to reset the value and avoid a OK value at the end of TAD
+                AppState.ekz(60) = "" ' used to reset the value and avoid a OK value at the end of TAD
             End If
 
             '------------------------------------------------------------------------
@@ -691,7 +691,7 @@ Partial Friend NotInheritable Class GalleryForm
             '----------------------
             LoadAndShowChart()
             '----------------------------
-            AppState.Settings(60) = "" ' used to reset the value and avoid a OK value at the end of TAD
+            AppState.ekz(60) = "" ' used to reset the value and avoid a OK value at the end of TAD
         End If
 
         System.Windows.Forms.Cursor.Current = Cursors.Default

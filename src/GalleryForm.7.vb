@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class GalleryForm
         Me.ChartControl.Visible = False : Me.PrimaryChart.Visible = False
 
         If AppState.CorpusIndexed = True Then
-            If AppState.SettingsValues(1) <> StringTable2.GetString(858307077) Then
+            If AppState.ekz(1) <> StringTable2.GetString(858307077) Then
                 If AppState.SessionCount >= 1 Then AppState.ProbePath = StringTable2.GetString(858318404) Else AppState.ProbePath = StringTable2.GetString(858318517)
             Else
                 AppState.ProbePath = StringTable2.GetString(858323444)

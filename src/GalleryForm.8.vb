@@ -296,7 +296,7 @@ Partial Friend NotInheritable Class GalleryForm
         ReDim AppState.erb(0)
     End Sub
     '
-    Private Sub OnCustomMenuClicked(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs)
+    Private Sub OnCustomMenuClicked(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs) Handles SecondaryChart.PeCustomMenu
         ' epo is reset on every click, so only submenu 1 of menu 1 leaves it True.
         AppState.epo = False
         If Combo0.Text = AppState.Messages(672) Then
@@ -358,23 +358,23 @@ Partial Friend NotInheritable Class GalleryForm
                         ' elm is set before the dialog is configured and shown.
                         AppState.elm = 3
                         FormHost.glu().gnt().Text = AppState.Messages(1101)
-                        FormHost.glu().gnt().epsButton.Visible = False
-                        FormHost.glu().gnt().TitleButton.Text = AppState.Messages(1494)
-                        FormHost.glu().gnt().TitleButton.Visible = True
-                        FormHost.glu().gnt().Panel1.Visible = False
-                        FormHost.glu().gnt().FirstOptionButton.Text = AppState.Messages(672)
+                        FormHost.glu().gnt().HeaderLabel.Visible = False
+                        FormHost.glu().gnt().MessageLabel.Text = AppState.Messages(1494)
+                        FormHost.glu().gnt().MessageLabel.Visible = True
+                        FormHost.glu().gnt().InfoLabel.Visible = False
+                        FormHost.glu().gnt().FirstOption.Text = AppState.Messages(672)
                         ' The last character of message 1160 is dropped for the button caption.
-                        FormHost.glu().gnt().SecondOptionButton.Text = Microsoft.VisualBasic.Left(AppState.Messages( _
+                        FormHost.glu().gnt().SecondOption.Text = Microsoft.VisualBasic.Left(AppState.Messages( _
              1160), Len(AppState.Messages(1160)) - 1)
-                        FormHost.glu().gnt().ThirdOptionButton.Text = AppState.Messages(1255)
-                        FormHost.glu().gnt().FirstOptionButton.Visible = True
-                        FormHost.glu().gnt().SecondOptionButton.Visible = True
-                        FormHost.glu().gnt().ThirdOptionButton.Visible = True
-                        FormHost.glu().gnt().ExtraButton.Visible = True
+                        FormHost.glu().gnt().ThirdOption.Text = AppState.Messages(1255)
+                        FormHost.glu().gnt().FirstOption.Visible = True
+                        FormHost.glu().gnt().SecondOption.Visible = True
+                        FormHost.glu().gnt().ThirdOption.Visible = True
+                        FormHost.glu().gnt().OkButton.Visible = True
 
-                        FormHost.glu().gnt().BtnWQCfilter.Visible = False
-                        ' ExtraButton ends up hidden even though it was made visible just above.
-                        FormHost.glu().gnt().ExtraButton.Visible = False
+                        FormHost.glu().gnt().ProgressIndicator.Visible = False
+                        ' OkButton ends up hidden even though it was made visible just above.
+                        FormHost.glu().gnt().OkButton.Visible = False
                         FormHost.glu().gnt().ShowDialog()
                         ' ReadMode is read after the dialog closes. A value of 3 only closes it, 1
                         ' opens the options dialog, 2 opens the selection form, and any other
@@ -404,7 +404,7 @@ Partial Friend NotInheritable Class GalleryForm
 
     End Sub
     '
-    Private Sub OnFirstMenuClicked(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs)
+    Private Sub OnFirstMenuClicked(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs) Handles ChartControl.PeCustomMenu
         If e.MenuIndex = 0 Then
             If e.SubmenuIndex = 1 Then
                 AppState.ReadMode = 0

@@ -4,7 +4,7 @@ Imports System.Text
 Partial Friend NotInheritable Class GalleryForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles Me.Resize
+    Private Sub OnMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ItemContextMenu.ItemClicked
 
         ItemContextMenu.Hide()
 
@@ -155,7 +155,7 @@ Partial Friend NotInheritable Class GalleryForm
     ''' Clears both tokens, unchecks every item without running the check handler, and locks the
     ''' list.
     ''' </summary>
-    Private Sub DisableSelection(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DisableSelection(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton2.Click
 
         If AppState.ItemCheckEnabled = False Then Exit Sub
 
@@ -181,12 +181,12 @@ Partial Friend NotInheritable Class GalleryForm
 
     End Sub
 
-    Private Sub ExportToTextFile(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ExportToTextFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportButton.Click, ApplyButton.Click
 
         ' When GetRadioSlot05 is selected, the selection is exported instead of the significant
         ' values.
         If GetRadioSlot05.Checked Then
-            ExportSelection()
+            CompareMeansWrite()
             Exit Sub
         End If
 
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class GalleryForm
     ''' Unchecks every item without running the check handler and unlocks the list; tokens are reset
     ''' only in the cases tested below.
     ''' </summary>
-    Private Sub EnableSelection(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EnableSelection(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
 
         If CancelButton.Enabled = False And AppState.Tokens(1) = String.Empty And AppState.Tokens(2) = String.Empty Then
             AppState.Tokens(1) = String.Empty
@@ -312,7 +312,7 @@ Partial Friend NotInheritable Class GalleryForm
 
     End Sub
 
-    Private Sub DrawColumnHeader(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs)
+    Private Sub DrawColumnHeader(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs) Handles ItemsView.DrawColumnHeader
 
         Dim gdg As New StringFormat()
 
@@ -336,11 +336,11 @@ Partial Friend NotInheritable Class GalleryForm
 
     End Sub
 
-    Private Sub DrawListItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewItemEventArgs)
+    Private Sub DrawListItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewItemEventArgs) Handles ItemsView.DrawItem
         e.DrawDefault = True
     End Sub
 
-    Private Sub OnListItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs)
+    Private Sub OnListItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles ItemsView.ItemChecked
 
         ' ItemCheckEnabled is a one-shot guard: code that unchecks items sets it False first, so
         ' this handler skips that event and re-arms the guard for the next one.
@@ -377,24 +377,24 @@ Partial Friend NotInheritable Class GalleryForm
         End If
 
         PreviewPictureBox.Visible = False
-        AppState.QueryParts(10) = LabWSource
-        AppState.QueryParts(2) = Trim(ThemeComboBox.Text)
-        AppState.QueryParts(3) = AppState.QueryParts(10)
+        AppState.ekz(10) = LabWSource
+        AppState.ekz(2) = Trim(ThemeComboBox.Text)
+        AppState.ekz(3) = AppState.ekz(10)
 
         If GetRadioSlot04.Checked = True Then
 
             Cursor.Current = Cursors.WaitCursor
-            AppState.ProbePath = "SELECT *" & vbCr & " FROM " & AppState.QueryParts(2) & vbCr & " WHERE " & AppState.QueryParts(3) & ""
+            AppState.ProbePath = "SELECT *" & vbCr & " FROM " & AppState.ekz(2) & vbCr & " WHERE " & AppState.ekz(3) & ""
             AppState.ProbeLength = 0
             AppState.ChkXYNumerical(AppState.ProbePath, AppState.ProbeLength)
 
             ' With fewer than 3 matching cases, the query parts are cleared and no table opens.
             If AppState.ProbeLength < 3 Then
 
-                MsgBox("No case satisfies the filter " & UCase(AppState.QueryParts(3)) & vbCr & AppState.Messages(672) & " n° = " & (Str(AppState.ProbeLength) + " " + AppState.Messages(542)), 48, "")
+                MsgBox("No case satisfies the filter " & UCase(AppState.ekz(3)) & vbCr & AppState.Messages(672) & " n° = " & (Str(AppState.ProbeLength) + " " + AppState.Messages(542)), 48, "")
 
-                AppState.QueryParts(2) = String.Empty
-                AppState.QueryParts(3) = String.Empty
+                AppState.ekz(2) = String.Empty
+                AppState.ekz(3) = String.Empty
 
                 Return
             End If
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class GalleryForm
 
             CancelButton.Enabled = True
             ' Only the first 10 characters of the word appear on the button.
-            CancelButton.Text = AppState.Messages(316) & " " & Strings.Left(AppState.QueryParts(10), 10) & " )   "
+            CancelButton.Text = AppState.Messages(316) & " " & Strings.Left(AppState.ekz(10), 10) & " )   "
 
             AppState.SelectionFlags(1) = 2
 
@@ -503,12 +503,12 @@ Partial Friend NotInheritable Class GalleryForm
         Cursor.Current = Cursors.WaitCursor
         ItemsView.Refresh()
 
-        AppState.QueryParts(12) = "Some values"
+        AppState.ekz(12) = "Some values"
 
         If GetRadioSlot02.Checked = True Then
-            AppState.QueryParts(20) = UCase(GetRadioSlot02.Text)
+            AppState.ekz(20) = UCase(GetRadioSlot02.Text)
         Else
-            AppState.QueryParts(20) = UCase(GetRadioSlot01.Text)
+            AppState.ekz(20) = UCase(GetRadioSlot01.Text)
         End If
 
         AppState.ReportLabels(1) = LabWSource

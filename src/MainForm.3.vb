@@ -1,9 +1,9 @@
 Partial Friend NotInheritable Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub HandleActionClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleActionClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SecondaryButton.Click
 
-        ActionIndicator.Visible = False
+        StatusLabel.Visible = False
 
         Dim optionsForm As OptionsDialog2
         Dim sortedView As DataView
@@ -30,10 +30,10 @@ Partial Friend NotInheritable Class MainForm
 
             ElseIf AppState.ReadMode = 2 Then
 
-                AppState.Options(1) = AppState.Options(1)
+                AppState.ekz(1) = AppState.ekz(1)
 
                 ' When Options(1) is empty, the Options(3) part is left out of the title.
-                If AppState.Options(1) = String.Empty Then
+                If AppState.ekz(1) = String.Empty Then
 
                     AppState.ReportTitle = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) _
                         & StringTable2.GetString(858280780) & Trim(Str(AppState.SelectionIndex))
@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class MainForm
                 Else
 
                     AppState.ReportTitle = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) _
-                        & StringTable2.GetString(858392945) & AppState.Options(3) _
+                        & StringTable2.GetString(858392945) & AppState.ekz(3) _
                         & StringTable2.GetString(858280780) & Trim(Str(AppState.SelectionIndex))
 
                 End If
@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class MainForm
     ''' </summary>
     Private Sub ShowChartsForm()
 
-        AppState.Options(12) = StringTable2.GetString(858280660)
+        AppState.ekz(12) = StringTable2.GetString(858280660)
 
         Dim chartsForm As GalleFen.FormTabCharts = New GalleFen.FormTabCharts()
         chartsForm.ShowDialog()
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class MainForm
 
         If AppState.DarkModeEnabled Then
 
-            AppState.ApplyAlternateColors(Me, AppState.DarkBackColor, AppState.DarkForeColor)
+            AppState.ApplyAlternateColors(Me, AppState.PanelColor, AppState.AlternateForeColor)
 
         End If
 
@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class MainForm
         xCommand = StringTable2.GetString(858494920)
         xFile = String.Empty
 
-        AppState.ReadServerText(xCommand, xFile, AppState.IdCode)
+        AppState.ReadServerText(xCommand, xFile, AppState.CurrentLabel)
 
         ToolbarTextBox.TextBox.Text = UCase(xFile)
 
@@ -242,7 +242,7 @@ Partial Friend NotInheritable Class MainForm
 
         Me.QuaternaryButton.Text = UCase(AppState.Messages(1479))
 
-        If AppState.Options(11) <> StringTable2.GetString(858391274) Then
+        If AppState.ekz(11) <> StringTable2.GetString(858391274) Then
 
             TertiaryButton.Text = AppState.Messages(1360)
             ButtonToolTip.SetToolTip(TertiaryButton, String.Empty)
@@ -568,7 +568,7 @@ Partial Friend NotInheritable Class MainForm
 
         ' The title suffix shows the bare profile name when Options(2) is set. Otherwise it shows
         ' an upper-cased caption with the profile name.
-        If AppState.Options(2) <> String.Empty Then
+        If AppState.ekz(2) <> String.Empty Then
 
             Me.Text = Me.Text & StringTable2.GetString(858405973) & AppState.ProfileName
 

@@ -16,8 +16,8 @@ Partial Friend NotInheritable Class MainForm
 
         End If
         ' ----------------------------------------------------------------------
-        ToolPanel.Top = MenuBar.Height + 10
-        MainPanel.Top = MenuBar.Height + 10
+        ToolPanel.Top = MainToolStrip.Height + 10
+        MainPanel.Top = MainToolStrip.Height + 10
 
         ' --------------------------------------------------------------------------
         If Me.Width > 350 Then
@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class MainForm
 
             ' The Double result is rounded to even when it is stored in the Integer height. For
             ' example, Height 600 and a MenuBar height of 24 give 484.5, which is stored as 484.
-            MainPanel.Height = Me.Height - 91.5 - MenuBar.Height
+            MainPanel.Height = Me.Height - 91.5 - MainToolStrip.Height
             GraphControl.Height = MainPanel.Height
             ChartControl.Height = MainPanel.Height
             ThreeDChartControl.Height = MainPanel.Height
@@ -169,7 +169,7 @@ Partial Friend NotInheritable Class MainForm
         ' In all four branches, LemmiNormalized is True whenever Options(7) differs from the
         ' compared string. The checked state of the chart only picks which path is saved.
         If AppState.TypeTxt Then
-            If (Not (AppState.Options(7) = StringTable2.GetString(858286351))) Then
+            If (Not (AppState.ekz(7) = StringTable2.GetString(858286351))) Then
                 AnalysisMenu = 0
                 SelectedAnalysis = StringTable2.GetString(858405910)
                 If AppState.ChartIsChecked(SelectedAnalysis) Then
@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class MainForm
                 AppState.SavePath(AppState.ProbePath)
             End If
         Else
-            If (Not (AppState.Options(7) = StringTable2.GetString(858286351))) Then
+            If (Not (AppState.ekz(7) = StringTable2.GetString(858286351))) Then
                 AnalysisMenu = 0
                 SelectedAnalysis = StringTable2.GetString(858405910)
                 If AppState.ChartIsChecked(SelectedAnalysis) Then
@@ -464,8 +464,8 @@ Partial Friend NotInheritable Class MainForm
             ReportKind = StringTable2.GetString(858284931)
             ' The matrix is passed with row 0 and column 0 unused.
             DataImportModule.WriteAnalysisReport(ReportKind, string_JpgLemmi, CharVar, matrix)
-            OutputControl.Enabled = True
-            ApplyChartType(ChartTypeComboBox, New EventArgs())
+            OctonaryButton.Enabled = True
+            ChartTypeComboBox_SelectedIndexChanged(ChartTypeComboBox, New EventArgs())
         End If
     End Sub
 

@@ -6,12 +6,12 @@ Imports System.Drawing.Printing
 Partial Friend NotInheritable Class MainForm
     Inherits Form
 
-    Private Sub BuildChart(ByVal e As Object, ByVal [as] As System.EventArgs)
+    Private Sub ChartTypeComboBox_SelectedIndexChanged(ByVal e As Object, ByVal [as] As System.EventArgs) Handles ChartTypeComboBox.SelectedIndexChanged
         Dim Long1 As Integer
         Dim jk() As Integer
         Dim MColonne, MRighe As Integer
         ' With no database open, nothing is read and no control changes.
-        If GP_Database = False Then GoTo fin
+        If HasDatabase = False Then GoTo fin
         '=======================================================================================
         Dim rdt As New DataTable
         ' When the combo shows Messages(720) without its first three characters, the chart shows
@@ -65,7 +65,7 @@ Partial Friend NotInheritable Class MainForm
             Next
         End If
         '*********************************************************************************
-        UltraPanel10.Visible = False
+        StatusPanel.Visible = False
         ChartControl.Visible = False
         PlotControl.Visible = False
         GraphControl.Visible = False
@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class MainForm
 fin:
     End Sub
     '****************************************************************************************
-    Private Sub ComputeClusters(ByVal e As Object, ByVal [as] As System.EventArgs)
+    Private Sub ComputeClusters(ByVal e As Object, ByVal [as] As System.EventArgs) Handles QuinaryButton.Click
         Cursor.Current = Cursors.WaitCursor
         ProcessingActive = False
         Modo = NumModo
@@ -290,7 +290,7 @@ fin:
             MsgFrase = Messages(1561) & Txt(858285617) & Messages(1562) & Txt(858474924) & Messages(1563) & Txt(858393109)
             MsgBox(MsgFrase)
             _rowIndex = 0
-            UltraButton7.Enabled = False
+            RowsButton.Enabled = False
             PrimoFile = Txt(858281075)
             DropTable(PrimoFile)
             PrimoFile = Txt(858285559)
@@ -337,21 +337,21 @@ fin:
             DropTable(PrimoFile)
         End If
         MsgBox(Messages(1564) & Txt(858393109))
-        ShowClusterResults(SecondaryButton, New System.EventArgs())
+        HandleActionClick(SecondaryButton, New System.EventArgs())
         Cursor.Current = Cursors.Default
-        UltraButton7.Enabled = False
+        RowsButton.Enabled = False
     End Sub
     '****************************************************************************************
-    Private Sub HandleCustomMenu(ByVal e As Object, ByVal [as] As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs)
+    Private Sub HandleCustomMenu(ByVal e As Object, ByVal [as] As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs) Handles ChartControl.PeCustomMenu
         If [as].MenuIndex = (0) Then
             ' Submenu 1 of menu 0 sets ReadMode 0 and any other submenu sets 75. Either way the
             ' chart is rebuilt in the new mode.
             If [as].SubmenuIndex = (1) Then
                 ReadMode = 0
-                ChangeChartType(ChartTypeComboBox, New System.EventArgs())
+                ChartTypeComboBox_SelectedIndexChanged(ChartTypeComboBox, New System.EventArgs())
             Else
                 ReadMode = 75
-                ChangeChartType(ChartTypeComboBox, New System.EventArgs())
+                ChartTypeComboBox_SelectedIndexChanged(ChartTypeComboBox, New System.EventArgs())
             End If
         End If
     End Sub

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class MainForm
     ''' Menu indices match the CustomMenuText slots set in RefreshGraph. Submenus are 1-based, and
     ''' any submenu of menu 0 other than 1 does nothing.
     ''' </summary>
-    Private Sub OnCustomMenuClicked(sender As Object, e As CustomMenuEventArgs)
+    Private Sub OnCustomMenuClicked(sender As Object, e As CustomMenuEventArgs) Handles GraphControl.PeCustomMenu
         If e.MenuIndex = 0 Then
             If e.SubmenuIndex = 1 Then
                 RunUpdateCheck()
@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class MainForm
         Dim sizes(300) As Double
         ' Column 0 of the frequency table is used as an index here, so it must stay within 0..50.
         Dim percents(50) As Double
-        Dim selection As Object = SourceComboBox.Text
+        Dim selection As Object = ExportFormatComboBox.Text
         ReportBuilder.LoadTopValues()
 
         Dim hasTable As Short = 0
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class MainForm
 
         Dim hasAlternate As Short
         If AppState.UseAlternateTables Then
-            If AppState.Options(7) = StringTable2.GetString(858286351) Then
+            If AppState.ekz(7) = StringTable2.GetString(858286351) Then
                 hasAlternate = 0
                 If AppState.TableExists(StringTable2.GetString(858406122)) Then
                     hasAlternate = 1
@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class MainForm
                 End If
             End If
         Else
-            If AppState.Options(7) = StringTable2.GetString(858286351) Then
+            If AppState.ekz(7) = StringTable2.GetString(858286351) Then
                 hasAlternate = 0
                 If AppState.TableExists(StringTable2.GetString(858406122)) Then
                     hasAlternate = 1
@@ -304,7 +304,7 @@ Partial Friend NotInheritable Class MainForm
         GraphControl.PeFont.FontSize = FontSize.Medium
         GraphControl.PeAnnotation.Graph.BackColor = Color.FromArgb(200, 255, 255, 255)
         Dim axisTitle As String = Trim(AxisComboBox.Text) + StringTable2.GetString(858410035) + Trim(SecondAxisComboBox.Text)
-        GraphControl.PeString.MainTitle = TitleTextBox.Text
+        GraphControl.PeString.MainTitle = InputTextBox.Text
         ' Long subtitles also name each component through ComponentLabels, indexed by the axis
         ' number.
         If Not AppState.ShortTitles Then

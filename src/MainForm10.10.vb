@@ -5,8 +5,8 @@ Partial Friend NotInheritable Class MainForm10
 
         ClearButton.Enabled = False
         CategoryCombo.Enabled = False
-        ResizeButton.Enabled = False
-        ResizeButton.Enabled = False
+        AddGroupButton.Enabled = False
+        AddGroupButton.Enabled = False
         BrowseButton.Enabled = False
 
         TitleLabel.Text = AppState.Messages(656)
@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class MainForm10
                     '----------------------------------------------
                     Dim p_1 As String = NewButton.Text
                     Dim p_2 As String = DeleteButton2.Text
-                    Dim pPhrase As String = AppState.Options(3)
+                    Dim pPhrase As String = AppState.ekz(3)
                     '----------------------------------------------
                     AppState.ProbePath = StringTable2.GetString(858438014) + p_1 + StringTable2.GetString(858392976)
                     AppState.ExecuteSql(AppState.ProbePath)
@@ -111,13 +111,13 @@ Partial Friend NotInheritable Class MainForm10
                     AppState.RunCommand(StringTable2.GetString(858433724))
                     AppState.RunCommand(StringTable2.GetString(858439095))
                     AppState.RunCommand(StringTable2.GetString(858439053))
-                    If AppState.Options(1) <> StringTable2.GetString(858424813) Then
+                    If AppState.ekz(1) <> StringTable2.GetString(858424813) Then
                         AppState.ProbePath = StringTable2.GetString(858439071)
                         AppState.ExecuteSql(AppState.ProbePath)
                         AppState.ProbePath = StringTable2.GetString(858438795)
                         AppState.ExecuteSql(AppState.ProbePath)
                     Else
-                        If AppState.Options(2) = StringTable2.GetString(858392959) Then
+                        If AppState.ekz(2) = StringTable2.GetString(858392959) Then
                             AppState.ProbePath = StringTable2.GetString(858439487)
                             AppState.ExecuteSql(AppState.ProbePath)
                             AppState.ProbePath = StringTable2.GetString(858439396)
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class MainForm10
                     Else
                         AppState.ProbePath = StringTable2.GetString(858443118)
                         AppState.ExecuteSql(AppState.ProbePath)
-                        DrawDendrogram(Codici)
+                        btSelect_Click38(Codici)
                         AppState.ProbePath = StringTable2.GetString(858443052)
                         AppState.ExecuteSql(AppState.ProbePath)
                         AppState.ProbePath = StringTable2.GetString(858443033)
@@ -286,14 +286,14 @@ Partial Friend NotInheritable Class MainForm10
                         DragHandleButton.Enabled = True
                         ClearButton.Enabled = True
                         CategoryCombo.Enabled = True
-                        ResizeButton.Enabled = True
+                        AddGroupButton.Enabled = True
                         BrowseButton.Enabled = True
                         NewButton.Visible = True
                         DeleteButton2.Visible = True
                         GetSecondaryChart.Visible = False
                         LogoPicture.Visible = False
                         MoveUpButton.Enabled = True
-                        ResizeButton.Enabled = True
+                        AddGroupButton.Enabled = True
                         LoadGraphData()
                     End If
                 End If

@@ -21,18 +21,18 @@ Partial Friend NotInheritable Class MainForm10
 
         Dim id As Short
         Dim wordId As Short
-        gncSel(4) = word : gnE = 0
+        ekz(4) = word : gnE = 0
         Me.GroupBox6.Enabled = True
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
         Dim currentWord As String, sortSecond As String, sortFirst As String, sortThird As String
         Dim wordTotal As Integer
-        If gnf(35) = 15 Then
+        If elr(35) = 15 Then
             ProbePath = StringTable2.GetString(858425682)
-            ProbeLength = 0 : getSingularVector(ProbePath, ProbeLength) : wordTotal = CInt(ProbeLength)
+            ProbeLength = 0 : CountRecords(ProbePath, ProbeLength) : wordTotal = CInt(ProbeLength)
         Else
-            If gncSel(1) = StringTable2.GetString(858425651) Then
-                If gncSel(2) <> StringTable2.GetString(858392959) Then
+            If ekz(1) = StringTable2.GetString(858425651) Then
+                If ekz(2) <> StringTable2.GetString(858392959) Then
                     ProbePath = StringTable2.GetString(858425603)
                 Else
                     ProbePath = StringTable2.GetString(858425746)
@@ -40,25 +40,25 @@ Partial Friend NotInheritable Class MainForm10
             Else
                 ProbePath = StringTable2.GetString(858425573)
             End If
-            ProbeLength = 0 : getSingular(ProbePath, ProbeLength) : wordTotal = CInt(ProbeLength)
+            ProbeLength = 0 : CountRows(ProbePath, ProbeLength) : wordTotal = CInt(ProbeLength)
         End If
 
-        TextBox_Line(StringTable2.GetString(858434366))
-        TextBox_Line(StringTable2.GetString(858433769))
-        TextBox_Line(StringTable2.GetString(858433556))
-        TextBox_Line(StringTable2.GetString(858418200))
+        DropTable(StringTable2.GetString(858434366))
+        DropTable(StringTable2.GetString(858433769))
+        DropTable(StringTable2.GetString(858433556))
+        DropTable(StringTable2.GetString(858418200))
 
-        If gncSel(4) <> String.Empty Then
-            currentWord = gncSel(4)
+        If ekz(4) <> String.Empty Then
+            currentWord = ekz(4)
         Else
             currentWord = word
-            gncSel(4) = currentWord
+            ekz(4) = currentWord
         End If
 
-        TextBox_Line(StringTable2.GetString(858434366))
-        TextBox_Line(StringTable2.GetString(858433769))
+        DropTable(StringTable2.GetString(858434366))
+        DropTable(StringTable2.GetString(858433769))
         ProbePath = StringTable2.GetString(858443657) & currentWord & StringTable2.GetString(858392976)
-        TextBox_Oper(ProbePath)
+        ExecuteSql(ProbePath)
 
         sortFirst = UCase(Messages(1540))
         sortSecond = UCase(Messages(1541))
@@ -77,13 +77,13 @@ Partial Friend NotInheritable Class MainForm10
             End If
 
             If gnJump = 1 Then
-                TextBox_Line(StringTable2.GetString(858433009))
+                DropTable(StringTable2.GetString(858433009))
                 ProbePath = StringTable2.GetString(858443518) & currentWord & StringTable2.GetString(858440104) &
-                            gnf(48) & StringTable2.GetString(858440087)
-                TextBox_Oper(ProbePath)
-                ProbePath = StringTable2.GetString(858440092) : TextBox_Oper(ProbePath)
+                            elr(48) & StringTable2.GetString(858440087)
+                ExecuteSql(ProbePath)
+                ProbePath = StringTable2.GetString(858440092) : ExecuteSql(ProbePath)
                 ProbePath = StringTable2.GetString(858439752)
-                getDatatable(ProbePath)
+                QueryTable(ProbePath)
 
                 Select Case Me.SortCombo.Text
                     Case UCase(Messages(328))
@@ -97,10 +97,10 @@ Partial Friend NotInheritable Class MainForm10
                     Case sortSecond
                         ProbePath = StringTable2.GetString(858440428)
                     Case Else
-                        ProbePath = StringTable2.GetString(858441034) : TextBox_Oper(ProbePath)
+                        ProbePath = StringTable2.GetString(858441034) : ExecuteSql(ProbePath)
                         ProbePath = StringTable2.GetString(858441159)
                         Try
-                            Dim adapter As New SqlDataAdapter(ProbePath, gsConnectionString)
+                            Dim adapter As New SqlDataAdapter(ProbePath, ConnectionString)
                             Dim sourceTable As New DataTable
                             adapter.Fill(sourceTable)
                             Dim resultTable As New DataTable
@@ -136,44 +136,44 @@ Partial Friend NotInheritable Class MainForm10
                 End Select
 
                 If id <> 15 Then
-                    TextBox_Oper(ProbePath)
+                    ExecuteSql(ProbePath)
                 End If
-                TextBox_Line(StringTable2.GetString(858433009))
+                DropTable(StringTable2.GetString(858433009))
             Else
                 ProbePath = StringTable2.GetString(858440798) & currentWord & StringTable2.GetString(858426831)
                 Try
-                    ProbeLength = 0 : getSingularWord(ProbePath, ProbeLength) : wordId = CShort(ProbeLength)
+                    ProbeLength = 0 : CountRows(ProbePath, ProbeLength) : wordId = CShort(ProbeLength)
                     ProbePath = StringTable2.GetString(858440735)
-                    ProbeLength = 0 : getSingular(ProbePath, ProbeLength) : id = CShort(ProbeLength)
+                    ProbeLength = 0 : CountRows(ProbePath, ProbeLength) : id = CShort(ProbeLength)
                     ComputeCorrelations(wordId, id)
 
                     If Not ColumnExists(StringTable2.GetString(858434067), StringTable2.GetString(858441114)) Then
-                        ProbePath = StringTable2.GetString(858440883) : TextBox_Oper(ProbePath)
-                        ProbePath = StringTable2.GetString(858441568) : TextBox_Oper(ProbePath)
+                        ProbePath = StringTable2.GetString(858440883) : ExecuteSql(ProbePath)
+                        ProbePath = StringTable2.GetString(858441568) : ExecuteSql(ProbePath)
                     End If
 
                     ProbePath = StringTable2.GetString(858441504) & currentWord & StringTable2.GetString(858426831)
-                    TextBox_Oper(ProbePath)
-                    TextBox_Line(StringTable2.GetString(858441225))
-                    ProbePath = StringTable2.GetString(858441243) : TextBox_Oper(ProbePath)
-                    ProbePath = StringTable2.GetString(858446106) : TextBox_Oper(ProbePath)
-                    TextBox_Line(StringTable2.GetString(858441225))
+                    ExecuteSql(ProbePath)
+                    DropTable(StringTable2.GetString(858441225))
+                    ProbePath = StringTable2.GetString(858441243) : ExecuteSql(ProbePath)
+                    ProbePath = StringTable2.GetString(858446106) : ExecuteSql(ProbePath)
+                    DropTable(StringTable2.GetString(858441225))
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try
             End If
 
             ProbePath = StringTable2.GetString(858445901)
-            gnRowCount = 0 : getRowCount(ProbePath, gnRowCount)
+            gnRowCount = 0 : CountRows(ProbePath, gnRowCount)
             If gnRowCount < 1 Then
                 MsgBox(UCase(Messages(1538)) & StringTable2.GetString(858433533) & Me.SortCombo.Text &
                        StringTable2.GetString(858402043) & Messages(959) & StringTable2.GetString(858410043) &
-                       UCase(Messages(322)) & StringTable2.GetString(858445883) & Str(gnf(48)) &
+                       UCase(Messages(322)) & StringTable2.GetString(858445883) & Str(elr(48)) &
                        StringTable2.GetString(858402043) & Messages(733) & StringTable2.GetString(858397869) &
-                       Messages(884) & StringTable2.GetString(858437401) & UCase(gncSel(4)) &
+                       Messages(884) & StringTable2.GetString(858437401) & UCase(ekz(4)) &
                        StringTable2.GetString(858445831), MsgBoxStyle.Information, StringTable2.GetString(858396743))
                 Me.GroupBox6.Enabled = False
-                Me.WordGraph.Visible = False
+                Me.PrimaryChart.Visible = False
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             Else
                 Me.GroupBox6.Enabled = True
@@ -185,19 +185,19 @@ Partial Friend NotInheritable Class MainForm10
                 Else
                     ProbePath = StringTable2.GetString(858446677)
                 End If
-                TextBox_Oper(ProbePath)
+                ExecuteSql(ProbePath)
 
                 ProbePath = StringTable2.GetString(858432424)
-                gnRowCount = 0 : getRowCount(ProbePath, gnRowCount)
+                gnRowCount = 0 : CountRows(ProbePath, gnRowCount)
                 If gnRowCount < 1 Then
                     MsgBox(UCase(Messages(1538)) & StringTable2.GetString(858433533) & Me.SortCombo.Text &
                            StringTable2.GetString(858402043) & Messages(959) & StringTable2.GetString(858410043) &
-                           UCase(Messages(322)) & StringTable2.GetString(858445883) & Str(gnf(48)) &
+                           UCase(Messages(322)) & StringTable2.GetString(858445883) & Str(elr(48)) &
                            StringTable2.GetString(858402043) & Messages(733) & StringTable2.GetString(858397869) &
-                           Messages(884) & StringTable2.GetString(858437401) & UCase(gncSel(4)) &
+                           Messages(884) & StringTable2.GetString(858437401) & UCase(ekz(4)) &
                            StringTable2.GetString(858445831), MsgBoxStyle.Information, StringTable2.GetString(858396743))
                     Me.GroupBox6.Enabled = False
-                    Me.WordGraph.Visible = False
+                    Me.PrimaryChart.Visible = False
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 Else
                     Me.GroupBox6.Enabled = True
@@ -210,18 +210,18 @@ Partial Friend NotInheritable Class MainForm10
 
                     Dim values(1000) As Double
                     If gnJump <> 2 Then
-                        LoadWordValues(values)
+                        btSelect_Click39(values)
                     End If
 
-                    ProbePath = StringTable2.GetString(858446744) : TextBox_Oper(ProbePath)
+                    ProbePath = StringTable2.GetString(858446744) : ExecuteSql(ProbePath)
                     ProbePath = StringTable2.GetString(858446420)
-                    ProbeLength = 0 : getSingular(ProbePath, ProbeLength) : _displayLimit = CInt(ProbeLength)
+                    ProbeLength = 0 : CountRows(ProbePath, ProbeLength) : _displayLimit = CInt(ProbeLength)
                     If _displayLimit > 20 Then
                         _displayLimit = 20
                     End If
                     ProbePath = StringTable2.GetString(858446581) & _displayLimit & StringTable2.GetString(858446539)
-                    TextBox_Oper(ProbePath)
-                    ProbePath = StringTable2.GetString(858446516) : TextBox_Oper(ProbePath)
+                    ExecuteSql(ProbePath)
+                    ProbePath = StringTable2.GetString(858446516) : ExecuteSql(ProbePath)
 
                     Select Case _chartType
                         Case 1
@@ -242,15 +242,15 @@ Partial Friend NotInheritable Class MainForm10
 
     End Sub
 
-    Private Sub HandlePointHotSpot(ByVal sender As Object, ByVal e As PointHotSpotEventArgs)
-        gncSel(4) = _pointWords(e.PointIndex + 1)
-        LoadData(gncSel(4))
+    Private Sub HandlePointHotSpot(ByVal sender As Object, ByVal e As PointHotSpotEventArgs) Handles SecondaryChart.PePointHotSpot
+        ekz(4) = _itemLabels(e.PointIndex + 1)
+        LoadData(ekz(4))
     End Sub
 
     Private Sub HandleGridCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
         Dim word As String
         If e.RowIndex <> -1 Then
-            If gnViewMode = 2 Then
+            If ViewMode = 2 Then
                 Me.SpacerPanel.Visible = False
             Else
                 Me.SpacerPanel.Visible = True
@@ -259,40 +259,40 @@ Partial Friend NotInheritable Class MainForm10
             word = Me.EntryGrid.CurrentRow.Cells(0).Value.ToString()
             _selectedName = word
             Me.ToolsContextMenu.Items(0).Text = Messages(1718) & StringTable2.GetString(858424601) & UCase(word)
-            gncSel(4) = word
+            ekz(4) = word
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-            Select Case gnViewMode
+            Select Case ViewMode
                 Case 1
                     If Me.CategoryCombo.Text = Messages(1309) Then
                         Me.CategoryCombo.Text = Messages(363)
                     End If
-                    LoadData(gncSel(4))
+                    LoadData(ekz(4))
                 Case 2
                     Me.TitleLabel.Visible = True
                     Me.StatusLabel.Visible = True
-                    TextBox_Line(StringTable2.GetString(858447229))
-                    ProcessEntry(gncSel(4))
+                    DropTable(StringTable2.GetString(858447229))
+                    ProcessEntry(ekz(4))
                 Case 3
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-                    If Not gbCompactView Then
+                    If Not GetSecondRadio.Checked Then
                         If Me.CategoryCombo.Text = StringTable2.GetString(858425909) Then
-                            gbSelectionFlag = True
+                            SortAscending = True
                         Else
-                            gbSelectionFlag = False
+                            SortAscending = False
                         End If
                     Else
                         If Me.ThemeComboBox.Text = StringTable2.GetString(858425909) Then
-                            gbSelectionFlag = True
+                            SortAscending = True
                         Else
-                            gbSelectionFlag = False
+                            SortAscending = False
                         End If
                     End If
 
-                    TextBox_Line(StringTable2.GetString(858405609))
-                    TextBox_Line(StringTable2.GetString(858426811))
+                    DropTable(StringTable2.GetString(858405609))
+                    DropTable(StringTable2.GetString(858426811))
 
-                    If Not gbCompactView Then
+                    If Not GetSecondRadio.Checked Then
                         If Strings.Left(Me.CategoryCombo.Text, 3) = StringTable2.GetString(858447187) Then
                             BuildGraph()
                         Else

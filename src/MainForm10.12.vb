@@ -283,7 +283,7 @@ Partial Friend NotInheritable Class MainForm10
             AppState.StateValues(6) = DeleteButton2.Text
 
             FormHost.Current.StatusForm.Height = 250
-            FormHost.Current.StatusForm.MessagePanel.Height = 200
+            FormHost.Current.StatusForm.DetailPanel.Height = 200
 
             With New InputDialog
 
@@ -296,7 +296,7 @@ Partial Friend NotInheritable Class MainForm10
             ' are cleared afterwards in every case.
             If AppState.StateValues(8) = "UPDATE" Then
 
-                RefreshAfterUpdate()
+                RefreshDisplay()
                 AppState.StateValues(8) = "DO_NOT"
             End If
 
@@ -472,11 +472,11 @@ Partial Friend NotInheritable Class MainForm10
 
         If matches Then
 
-            AppState.Flags(25) = 0
+            AppState.elr(25) = 0
         Else
 
             ' 82 - 77 sets the flag to 5 whenever either combo differs from the stored selection.
-            AppState.Flags(25) = 82 - 77
+            AppState.elr(25) = 82 - 77
 
         End If
 
@@ -543,9 +543,9 @@ Partial Friend NotInheritable Class MainForm10
                 ReportBuilder.LoadCooccurrences(queryKey, totalWeight, frequencyMatrix, AppState.DistanceMatrix)
 
                 ' Flags(38) is 38 only while the correspondence computation runs.
-                AppState.Flags(38) = 38
+                AppState.elr(38) = 38
                 ReportBuilder.ComputeCorrespondence(totalWeight, frequencyMatrix, AppState.DistanceMatrix, similarityMatrix, AppState.ResultMatrix)
-                AppState.Flags(38) = 0
+                AppState.elr(38) = 0
 
                 FormHost.Current.ProgressForm.Close()
 
@@ -567,7 +567,7 @@ Partial Friend NotInheritable Class MainForm10
         CategoryCombo.Items.Add(UCase(AppState.Messages(322)))
         CategoryCombo.Items.Add(AppState.Messages(1309))
         ' 80 - 47 sets the flag to 33.
-        AppState.Flags(47) = 80 - 47
+        AppState.elr(47) = 80 - 47
 
         matches = GetPrimaryChart.Visible = False
 

@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class MainForm10
         RecordsGrid.DataSource = Nothing
         RecordsGrid.Rows.Clear()
         RecordsGrid.Refresh()
-        MainChart.Visible = False
+        PrimaryChart.Visible = False
         SpacerPanel.Visible = True
 
         'mostrare questa cosa sola==================
@@ -267,7 +267,7 @@ Partial Friend NotInheritable Class MainForm10
             RecordsGrid.DataSource = Nothing
             RecordsGrid.Rows.Clear()
             RecordsGrid.Refresh()
-            MainChart.Visible = False
+            PrimaryChart.Visible = False
             SpacerPanel.Visible = True
 
             'mostrare questa cosa sola==================
@@ -296,9 +296,9 @@ Partial Friend NotInheritable Class MainForm10
             Case UCase(AppState.Messages(796))
                 ' Only the first category sets _loadStage to 1 before showing contexts.
                 Me._loadStage = 1
-                Me.ShowContexts()
+                Me.RenderChart()
             Case UCase(AppState.Messages(890))
-                Me.ShowContexts()
+                Me.RenderChart()
         End Select
 
         ' The rest runs only while ActionCode is 88. OnHotSpotClick sets it just for this call.
@@ -308,22 +308,22 @@ Partial Friend NotInheritable Class MainForm10
 
         ' Nothing is done when the selection already matches the chart title, compared
         ' case-insensitively.
-        If UCase(AppState.Selection(4)) = UCase(MainChart.PeString.MainTitle) Then
+        If UCase(AppState.ekz(4)) = UCase(PrimaryChart.PeString.MainTitle) Then
             Exit Sub
         End If
         'seleziona
-        If AppState.Selection(4) = String.Empty Then
+        If AppState.ekz(4) = String.Empty Then
             ' An empty selection takes the title without loading data. Any other selection is
             ' loaded.
-            AppState.Selection(4) = UCase(MainChart.PeString.MainTitle)
+            AppState.ekz(4) = UCase(PrimaryChart.PeString.MainTitle)
         Else
-            Me.LoadData(AppState.Selection(4))
-            UpdateSelection()
+            Me.LoadData(AppState.ekz(4))
+            UpdateChartView()
         End If
 
     End Sub
 
-    Private Sub OnCustomMenuClick(ByVal e As Object, ByVal [as] As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs)
+    Private Sub OnCustomMenuClick(ByVal e As Object, ByVal [as] As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs) Handles PrimaryChart.PeCustomMenu, SecondaryChart.PeCustomMenu
         Dim AA As String
 
         ' Branch order matters here. The view mode 3 branches each exit, and only then do the
@@ -350,13 +350,13 @@ Partial Friend NotInheritable Class MainForm10
             If [as].SubmenuIndex >= 1 Then
                 '--detail elements of exstracted contexts
 
-                AppState.Selection(11) = StringTable2.GetString(858444732)
+                AppState.ekz(11) = StringTable2.GetString(858444732)
                 ' _fileNames is indexed directly by SubmenuIndex, so index 0 is never read here.
-                AppState.Selection(4) = Me._fileNames([as].SubmenuIndex)
+                AppState.ekz(4) = Me._fileNames([as].SubmenuIndex)
 
-                AppState.Selection(8) = StringTable2.GetString(858444732)
-                AppState.Selection(10) = AppState.Selection(4)
-                If AppState.Selection(10) = String.Empty Then
+                AppState.ekz(8) = StringTable2.GetString(858444732)
+                AppState.ekz(10) = AppState.ekz(4)
+                If AppState.ekz(10) = String.Empty Then
                     Exit Sub
                 Else
                     Dim bx As New InputDialog
@@ -384,13 +384,13 @@ Partial Friend NotInheritable Class MainForm10
 
             If [as].SubmenuIndex = 1 Then
                 '--equivalence classes
-                AppState.Selection(7) = StringTable2.GetString(858391784)
+                AppState.ekz(7) = StringTable2.GetString(858391784)
                 AppState.DetailFlag = False
                 AppState.ActionCode = 88
                 Me.BuildPlot()
             Else
                 '--co.occurences
-                AppState.Selection(7) = StringTable2.GetString(858395886)
+                AppState.ekz(7) = StringTable2.GetString(858395886)
                 AppState.ActionCode = 88
                 Me.BuildPlot()
             End If
@@ -416,11 +416,11 @@ Partial Friend NotInheritable Class MainForm10
 
             If [as].SubmenuIndex = 1 Then
                 '--identificativi originali
-                AppState.Selection(11) = StringTable2.GetString(858391784)
+                AppState.ekz(11) = StringTable2.GetString(858391784)
                 BuildGraph()
             Else
 
-                AppState.Selection(11) = StringTable2.GetString(858395886)
+                AppState.ekz(11) = StringTable2.GetString(858395886)
                 BuildGraph()
                 '---new numbers
             End If
@@ -445,11 +445,11 @@ Partial Friend NotInheritable Class MainForm10
 
             If [as].SubmenuIndex = 1 Then
                 '--assigned contexts
-                AppState.Selection(7) = StringTable2.GetString(858391784)
+                AppState.ekz(7) = StringTable2.GetString(858391784)
                 BuildGraph()
             Else
                 '--co.occurences
-                AppState.Selection(7) = StringTable2.GetString(858395886)
+                AppState.ekz(7) = StringTable2.GetString(858395886)
                 BuildGraph()
             End If
             Exit Sub
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class MainForm10
         If Not (AppState.ViewMode = 4) Then
             If [as].MenuIndex = 0 Then
                 '--  set identifications
-                AppState.Selection(8) = _pointLabels([as].SubmenuIndex)
+                AppState.ekz(8) = _pointLabels([as].SubmenuIndex)
                 Me.ConfirmCurrentAction()
             End If
             If [as].MenuIndex = 1 Then
@@ -489,7 +489,7 @@ Partial Friend NotInheritable Class MainForm10
                 Me.PageOffset = CInt(AppState.ProbeLength)
                 ' The probe length offsets the submenu into the label list. An offset of 10 with
                 ' submenu 1 reads _pointLabels(10).
-                AppState.Selection(8) = _pointLabels(Me.PageOffset + [as].SubmenuIndex - 1)
+                AppState.ekz(8) = _pointLabels(Me.PageOffset + [as].SubmenuIndex - 1)
                 Me.ConfirmCurrentActionAlt()
 
             End If
@@ -547,11 +547,11 @@ Partial Friend NotInheritable Class MainForm10
                 If [as].MenuIndex = 2 And AppState.AnalysisType = 1 Then
                     If [as].SubmenuIndex = 1 Then
                         '--detail
-                        AppState.Selection(7) = StringTable2.GetString(858391784)
+                        AppState.ekz(7) = StringTable2.GetString(858391784)
                         Me.LoadGraph()
                     Else
                         '--riden
-                        AppState.Selection(7) = StringTable2.GetString(858395886)
+                        AppState.ekz(7) = StringTable2.GetString(858395886)
                         Me.LoadGraph()
                     End If
                 Else
@@ -561,39 +561,39 @@ Partial Friend NotInheritable Class MainForm10
                             AppState.ShowUnzipped = True
                             Me.LoadGraph()
                             '---qui occorre ritriangolare prima di un refresh 
-                            MainChart.Refresh()
+                            PrimaryChart.Refresh()
                         Else
                             '--data.dbt
                             AppState.ShowUnzipped = False
                             Me.LoadGraph()
                             '---qui occorre ritriangolare prima di un refresh 
-                            MainChart.Refresh()
+                            PrimaryChart.Refresh()
                         End If
                     Else
                         'multidimensional scaling 
-                        If [as].MenuIndex = 0 And Not (Strings.Left(MainChart.PeString.MainTitle, 2) = StringTable2.GetString(858444820)) Then
+                        If [as].MenuIndex = 0 And Not (Strings.Left(PrimaryChart.PeString.MainTitle, 2) = StringTable2.GetString(858444820)) Then
                             'origlable
                             If [as].SubmenuIndex = 1 Then
-                                AppState.Selection(11) = StringTable2.GetString(858391784)
-                                AppState.Selection(7) = StringTable2.GetString(858395886)
+                                AppState.ekz(11) = StringTable2.GetString(858391784)
+                                AppState.ekz(7) = StringTable2.GetString(858395886)
                                 Me.LoadGraph()
                             Else
                                 'number
-                                AppState.Selection(11) = StringTable2.GetString(858395886)
-                                AppState.Selection(7) = StringTable2.GetString(858395886)
+                                AppState.ekz(11) = StringTable2.GetString(858395886)
+                                AppState.ekz(7) = StringTable2.GetString(858395886)
                                 Me.LoadGraph()
                             End If
                         End If
-                        If [as].MenuIndex = 0 And Strings.Left(MainChart.PeString.MainTitle, 2) = StringTable2.GetString(858444820) Then
+                        If [as].MenuIndex = 0 And Strings.Left(PrimaryChart.PeString.MainTitle, 2) = StringTable2.GetString(858444820) Then
                             'origlable
                             If [as].SubmenuIndex = 1 Then
-                                AppState.Selection(11) = StringTable2.GetString(858391784)
-                                AppState.Selection(7) = StringTable2.GetString(858395886)
+                                AppState.ekz(11) = StringTable2.GetString(858391784)
+                                AppState.ekz(7) = StringTable2.GetString(858395886)
                                 Me.BuildChart2()
                             Else
                                 'number
-                                AppState.Selection(11) = StringTable2.GetString(858395886)
-                                AppState.Selection(7) = StringTable2.GetString(858395886)
+                                AppState.ekz(11) = StringTable2.GetString(858395886)
+                                AppState.ekz(7) = StringTable2.GetString(858395886)
                                 Me.BuildChart2()
                             End If
                         End If
@@ -636,11 +636,11 @@ Partial Friend NotInheritable Class MainForm10
         AppState.DialogFlag = False
         FormHost.Forms.DialogForm.ShowDialog()
         AppState.DialogMode = 0
-        LoadDissimilarity()
+        RunSammonMapping()
 
     End Sub
 
-    Private Sub OnHotSpotClick(ByVal e As Object, ByVal [as] As Gigasoft.ProEssentials.EventArg.DataHotSpotEventArgs)
+    Private Sub OnHotSpotClick(ByVal e As Object, ByVal [as] As Gigasoft.ProEssentials.EventArg.DataHotSpotEventArgs) Handles PrimaryChart.PeDataHotSpot
         Dim myForm As InputDialog
         Dim myForm0 As InputDialog
         Dim dstmp As DataTable
@@ -651,7 +651,7 @@ Partial Friend NotInheritable Class MainForm10
         End If
 
         ' PointIndex is 0-based while _pointLabels is 1-based.
-        AppState.Selection(4) = _pointLabels([as].PointIndex + 1)
+        AppState.ekz(4) = _pointLabels([as].PointIndex + 1)
 
         Select Case AppState.ViewMode
             Case Is < 3
@@ -668,7 +668,7 @@ Partial Friend NotInheritable Class MainForm10
                 If CategoryCombo.Text = StringTable2.GetString(858425909) Or CategoryCombo.Text = _labels(15) Then
                     ' The selection and the stored data are cleared so BuildGraph starts without
                     ' the earlier selection.
-                    AppState.Selection(11) = String.Empty
+                    AppState.ekz(11) = String.Empty
                     AA = StringTable2.GetString(858426811)
                     AppState.ClearData(AA)
                     AA = StringTable2.GetString(858405609)
@@ -681,17 +681,17 @@ Partial Friend NotInheritable Class MainForm10
                 ElseIf CategoryCombo.Text = UCase(AppState.Messages(796)) Or CategoryCombo.Text = UCase(AppState.Messages(890)) Then
                     'seleziona il contesto
                     RenderChart()
-                    Me.ShowContexts()
+                    Me.RenderChart()
 
                 ElseIf Me._hasPendingSelection Then
                     '---contesti assegnati dbt
-                    AppState.Selection(11) = StringTable2.GetString(858444732)
+                    AppState.ekz(11) = StringTable2.GetString(858444732)
                     ' _annotationTexts is also 1-based, like _pointLabels.
-                    AppState.Selection(4) = Me._annotationTexts([as].PointIndex + 1)
+                    AppState.ekz(4) = Me._annotationTexts([as].PointIndex + 1)
 
-                    AppState.Selection(8) = StringTable2.GetString(858444732)
-                    AppState.Selection(10) = AppState.Selection(4)
-                    If AppState.Selection(10) = String.Empty Then
+                    AppState.ekz(8) = StringTable2.GetString(858444732)
+                    AppState.ekz(10) = AppState.ekz(4)
+                    If AppState.ekz(10) = String.Empty Then
                         Exit Sub
                     Else
                         myForm0 = New InputDialog
@@ -717,9 +717,9 @@ Partial Friend NotInheritable Class MainForm10
 
                     '----details of parole piene a vuoto
                     'seleziona documento
-                    AppState.Selection(8) = StringTable2.GetString(858444829)
-                    AppState.Selection(10) = AppState.Selection(4)
-                    If AppState.Selection(10) = String.Empty Then
+                    AppState.ekz(8) = StringTable2.GetString(858444829)
+                    AppState.ekz(10) = AppState.ekz(4)
+                    If AppState.ekz(10) = String.Empty Then
                         Exit Sub
                     Else
                         myForm = New InputDialog
@@ -741,17 +741,17 @@ Partial Friend NotInheritable Class MainForm10
                             EntryGrid.Cursor = Cursors.Hand
                             ' Selection(6) is copied from Selection(12) before Selection(12) is
                             ' cleared below. Reversing that order would lose the value.
-                            AppState.Selection(6) = AppState.Selection(12)
+                            AppState.ekz(6) = AppState.ekz(12)
                             HandleActionClick2(CategoryCombo, New System.EventArgs())
 
                         End If
                         ' These selection slots are cleared whether or not the dialog was
                         ' confirmed.
-                        AppState.Selection(10) = String.Empty
-                        AppState.Selection(6) = AppState.Selection(12)
-                        AppState.Selection(12) = String.Empty
-                        AppState.Selection(11) = String.Empty
-                        AppState.Selection(8) = String.Empty
+                        AppState.ekz(10) = String.Empty
+                        AppState.ekz(6) = AppState.ekz(12)
+                        AppState.ekz(12) = String.Empty
+                        AppState.ekz(11) = String.Empty
+                        AppState.ekz(8) = String.Empty
                     End If
 
                 End If

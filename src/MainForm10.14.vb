@@ -5,7 +5,7 @@ Imports System.Text
 Partial Friend NotInheritable Class MainForm10
     Inherits Form
 
-    Private Sub HandleExportMenuClick(ByVal e As System.Object, ByVal ar As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub HandleExportMenuClick(ByVal e As System.Object, ByVal ar As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles RowContextMenu.ItemClicked
         Dim Cp As String
         Dim Bth As String
         Dim Jx As Single
@@ -106,14 +106,14 @@ Partial Friend NotInheritable Class MainForm10
                 Case AppState.Messages(1732)
                     NR = StringTable2.GetString(858418190)
                     AppState.ExportGridToText(X4, NR)
-                Case AppState.Messages(1728) + StringTable2.GetString(858424806) + Str(AppState.Parameters(48))
+                Case AppState.Messages(1728) + StringTable2.GetString(858424806) + Str(AppState.elr(48))
                     Sd3.FileName = StringTable2.GetString(858451906)
                     Sd3.Filter = StringTable2.GetString(858451330)
                     Sd3.Title = StringTable2.GetString(858451351)
                     Sd3.InitialDirectory = AppState.DefaultExportFolder
                     If Sd3.ShowDialog <> DialogResult.OK Or Sd3.FileName = String.Empty Then Exit Sub
                     Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-                    AppState.ProbePath = StringTable2.GetString(858451920) + CStr(AppState.Parameters(48)) + StringTable2.GetString(858451470)
+                    AppState.ProbePath = StringTable2.GetString(858451920) + CStr(AppState.elr(48)) + StringTable2.GetString(858451470)
                     Dim UID As DataTable = AppState.QueryTable(AppState.ProbePath)
                     Dim m As Long = UID.Rows.Count
                     Try
@@ -309,7 +309,7 @@ Partial Friend NotInheritable Class MainForm10
         If AppState.AnalysisMode = 1 Then
             AppState.ProbePath = StringTable2.GetString(858447988) + AppState.SelectionValues(8) + StringTable2.GetString(858426831)
             AppState.ExecuteSql(AppState.ProbePath)
-            If CType(GetSecondaryChart(), Control).Visible = True Then
+            If CType(GetSecondaryChart, Control).Visible = True Then
                 RebuildChart()
             Else
                 LoadChartData()
@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class MainForm10
         Else
             AppState.ProbePath = StringTable2.GetString(858448103) + AppState.SelectionValues(8) + StringTable2.GetString(858392976)
             AppState.ExecuteSql(AppState.ProbePath)
-            If CType(GetSecondaryChart(), Control).Visible = True Then
+            If CType(GetSecondaryChart, Control).Visible = True Then
                 AppState.RefreshPending = True
                 LoadGraphData()
             End If
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class MainForm10
         If AppState.AnalysisMode = 1 Then
             AppState.ProbePath = StringTable2.GetString(858448063) + AppState.SelectionValues(8) + StringTable2.GetString(858426831)
             AppState.ExecuteSql(AppState.ProbePath)
-            If CType(GetSecondaryChart(), Control).Visible = True Then
+            If CType(GetSecondaryChart, Control).Visible = True Then
                 RebuildChart()
             Else
                 LoadChartData()
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class MainForm10
         Else
             AppState.ProbePath = StringTable2.GetString(858448681) + AppState.SelectionValues(8) + StringTable2.GetString(858392976)
             AppState.ExecuteSql(AppState.ProbePath)
-            If CType(GetSecondaryChart(), Control).Visible = True Then
+            If CType(GetSecondaryChart, Control).Visible = True Then
                 LoadGraphData()
             End If
         End If

@@ -4,24 +4,24 @@ Partial Class MainForm10
     Private Sub HandleProceed(ByVal e As System.Object, ByVal R As System.EventArgs)
         Select Case AppState.AnalysisKind
             Case 1
-                _chartType = 4 : AppState.Parameters(12) = "Dictionary(4,0,0)|Tables|Dictionary" ' tables
+                _chartType = 4 : AppState.ekz(12) = "Dictionary(4,0,0)|Tables|Dictionary" ' tables
             Case 2
-                AppState.Parameters(12) = "Dictionary(4,1,0)|Scripts|Dictionary" ' script
+                AppState.ekz(12) = "Dictionary(4,1,0)|Scripts|Dictionary" ' script
                 ' A first threshold below 1 resets both thresholds to their defaults, overwriting
                 ' any second value already set.
                 If AppState.ThresholdValues(1) < 1 Then AppState.ThresholdValues(1) = AppState.DefaultThresholds(1) : AppState.ThresholdValues(2) = AppState.DefaultThresholds(2)
-                AppState.FilterValues(1) = NewButton.Text : AppState.FilterValues(2) = DeleteButton2.Text
-                AppState.Parameters(12) = "Dictionary(4,1,0)|Scripts|Dictionary"
+                AppState.ekz(1) = NewButton.Text : AppState.ekz(2) = DeleteButton2.Text
+                AppState.ekz(12) = "Dictionary(4,1,0)|Scripts|Dictionary"
 
             Case 3
 
-                AppState.Parameters(12) = "Dictionary(4,2,0)|Essay|Dictionary" ' essay
-                AppState.Parameters(4) = EntryGrid.CurrentRow.Cells(0).Value.ToString
+                AppState.ekz(12) = "Dictionary(4,2,0)|Essay|Dictionary" ' essay
+                AppState.ekz(4) = EntryGrid.CurrentRow.Cells(0).Value.ToString
         End Select
 
         ' Stops here with nothing opened, but the mode string and thresholds stored above stay
         ' set.
-        If AppState.Parameters(1) = "0" And AppState.Parameters(2) = String.Empty Then
+        If AppState.ekz(1) = "0" And AppState.ekz(2) = String.Empty Then
             Exit Sub
         End If
 
@@ -33,20 +33,20 @@ Partial Class MainForm10
             ff.HeaderLabel.Text = AppState.Messages(1010) & StringTable2.GetString(858448802)
 
             ff.HeaderLabel.Visible = True
-            ff.FirstFileLabel.Text = "FILE " & UCase(AppState.Messages(499)) & " '" & AppState.Parameters(4) & "' " & UCase(AppState.Messages(1013))
-            ff.FirstFileLabel.Visible = True
-            ff.SecondFileLabel.Text = "FILE " & AppState.Messages(1489) & " " & UCase(AppState.Messages(322))
-            ff.SecondFileLabel.Visible = True
+            ff.MessageLabel.Text = "FILE " & UCase(AppState.Messages(499)) & " '" & AppState.ekz(4) & "' " & UCase(AppState.Messages(1013))
+            ff.MessageLabel.Visible = True
+            ff.InfoLabel.Text = "FILE " & AppState.Messages(1489) & " " & UCase(AppState.Messages(322))
+            ff.InfoLabel.Visible = True
             ' Longer names are cut to 15 characters for the column header.
-            ff.FirstColumnLabel.Text = Microsoft.VisualBasic.Left(AppState.Parameters(4), 15)
-            ff.SecondColumnLabel.Text = AppState.Messages(1489)
+            ff.FirstOption.Text = Microsoft.VisualBasic.Left(AppState.ekz(4), 15)
+            ff.SecondOption.Text = AppState.Messages(1489)
 
-            ff.ThirdColumnLabel.Text = AppState.Messages(1255)
-            ff.FirstColumnLabel.Visible = True
-            ff.SecondColumnLabel.Visible = True
-            ff.ThirdColumnLabel.Visible = True
-            ff.ExtraControl1.Visible = False
-            ff.ExtraControl2.Visible = False
+            ff.ThirdOption.Text = AppState.Messages(1255)
+            ff.FirstOption.Visible = True
+            ff.SecondOption.Visible = True
+            ff.ThirdOption.Visible = True
+            ff.OkButton.Visible = False
+            ff.ProgressIndicator.Visible = False
             ff.ShowDialog(Me)
 
             AppState.CurrentTable = "TABTABLES"
@@ -62,7 +62,7 @@ Partial Class MainForm10
                 AppState.ReturnToForm = 1 'torna a Form Voc
                 ' Clearing Parameters(12) here means the mode string lasts only while the tables
                 ' window is open.
-                AppState.NextStep = 9 : AppState.Parameters(12) = String.Empty : AppState.ReadMode = 1111
+                AppState.NextStep = 9 : AppState.ekz(12) = String.Empty : AppState.ReadMode = 1111
             Else
                 ShowSummaryDocument()
                 Exit Sub
@@ -72,13 +72,13 @@ Partial Class MainForm10
             Dim f As New GalleFen.FormTabTables
             f.ShowDialog()
             AppState.ReturnToForm = 1 'torna a Form Voc
-            AppState.NextStep = 9 : AppState.Parameters(12) = String.Empty : AppState.ReadMode = 1111
+            AppState.NextStep = 9 : AppState.ekz(12) = String.Empty : AppState.ReadMode = 1111
             Exit Sub
         End If
 
     End Sub
 
-    Private Sub OnCloseClicked(ByVal e As System.Object, ByVal R As System.EventArgs)
+    Private Sub OnCloseClicked(ByVal e As System.Object, ByVal R As System.EventArgs) Handles CloseButton.Click
         Me.Close()
 
     End Sub

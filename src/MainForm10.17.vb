@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class MainForm10
     Private Sub OnCellContextMenuNeeded(sender As Object, e As DataGridViewCellContextMenuStripNeededEventArgs)
     End Sub
 
-    Private Sub OnCellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs)
+    Private Sub OnCellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs) Handles RecordsGrid.CellPainting
         Dim fillBrush As LinearGradientBrush
         Dim maxValue As Integer
         Dim barBounds As Rectangle
@@ -218,20 +218,20 @@ Partial Friend NotInheritable Class MainForm10
         Dim tableName As String
 
         If AppState.AnalysisMode = 3 Then
-            If AppState.Params(1) = String.Empty Then
-                AppState.ReportTitle = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858458087) & AppState.Params(4)
+            If AppState.ekz(1) = String.Empty Then
+                AppState.ReportTitle = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858458087) & AppState.ekz(4)
             Else
                 AppState.ReportTitle = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) &
-                    StringTable2.GetString(858392945) & AppState.Params(3) &
-                    StringTable2.GetString(858458087) & AppState.Params(3)
+                    StringTable2.GetString(858392945) & AppState.ekz(3) &
+                    StringTable2.GetString(858458087) & AppState.ekz(3)
             End If
-            AppState.Params(20) = String.Empty
+            AppState.ekz(20) = String.Empty
             tableName = StringTable2.GetString(858428896)
             If AppState.TableExists(tableName) Then
                 AppState.ProbePath = StringTable2.GetString(858458049)
                 AppState.SelectionCount = 0
                 AppState.GetSumValue(AppState.ProbePath, AppState.SelectionCount)
-                AppState.Params(20) = String.Empty
+                AppState.ekz(20) = String.Empty
                 optionsDialog = New OptionsDialog2
                 optionsDialog.ShowDialog()
                 ' When the dialog leaves ReadMode at 3, nothing further runs, including the chart
@@ -239,48 +239,48 @@ Partial Friend NotInheritable Class MainForm10
                 If AppState.ReadMode = 3 Then Exit Sub
                 ' Val reads the first two characters, and the result is then lowered by one. "07"
                 ' gives 6. Empty or non-numeric text gives -1, which skips the lookup.
-                AppState.OptionCode = CShort(Val(Strings.Left(AppState.Params(19), 2)))
-                AppState.Params(19) = String.Empty
+                AppState.OptionCode = CShort(Val(Strings.Left(AppState.ekz(19), 2)))
+                AppState.ekz(19) = String.Empty
                 AppState.OptionCode = CShort(AppState.OptionCode - 1)
                 If AppState.OptionCode >= 0 Then
                     AppState.ProbePath = StringTable2.GetString(858457986) & CStr(CInt(AppState.OptionCode)) & StringTable2.GetString(858457720)
                     resultTable = AppState.GetTable(AppState.ProbePath)
-                    AppState.Params(20) = CStr(resultTable.Rows(0)(0))
+                    AppState.ekz(20) = CStr(resultTable.Rows(0)(0))
                 End If
                 AppState.OptionCode = 0
             End If
             FormHost.Forms.ChartOptionsForm.ShowDialog()
             AppState.NextAction = 3
-            AppState.Params(20) = String.Empty
+            AppState.ekz(20) = String.Empty
         Else
             AppState.ProbePath = StringTable2.GetString(858457681)
             AppState.ProbeLength = 0L
             AppState.GetRecordCount(AppState.ProbePath, AppState.ProbeLength)
             recordCount = AppState.ProbeLength
-            If recordCount < 1L Or AppState.Params(5) = String.Empty Or AppState.Params(6) = String.Empty Then
+            If recordCount < 1L Or AppState.ekz(5) = String.Empty Or AppState.ekz(6) = String.Empty Then
                 MsgBox(StringTable2.GetString(858457601), MsgBoxStyle.OkOnly)
             Else
                 Cursor.Current = Cursors.WaitCursor
                 ' Params(8) is parked in Params(11) while the detail dialog runs and put back
                 ' afterwards.
-                AppState.Params(11) = AppState.Params(8)
-                AppState.Params(8) = StringTable2.GetString(858457630)
+                AppState.ekz(11) = AppState.ekz(8)
+                AppState.ekz(8) = StringTable2.GetString(858457630)
                 FormHost.Forms.DetailForm.Height = 250
                 FormHost.Forms.DetailForm.DetailPanel.Height = 200
                 FormHost.Forms.DetailForm.ShowDialog()
                 FormHost.Forms.DetailForm.Close()
-                AppState.Params(8) = AppState.Params(11)
-                AppState.Params(11) = String.Empty
+                AppState.ekz(8) = AppState.ekz(11)
+                AppState.ekz(11) = String.Empty
                 Cursor.Current = Cursors.Default
             End If
         End If
     End Sub
 
-    Private Sub OnRefreshClick(sender As Object, e As EventArgs)
+    Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles RefreshButton2.Click
         LoadGraphData()
     End Sub
 
-    Private Sub OnAnnotationHotSpot(sender As Object, e As GraphAnnotHotSpotEventArgs)
+    Private Sub OnAnnotationHotSpot(sender As Object, e As GraphAnnotHotSpotEventArgs) Handles PrimaryChart.PeGraphAnnotation
         Dim entryDialog As InputDialog
         Dim entryTable As DataTable
 
@@ -294,10 +294,10 @@ Partial Friend NotInheritable Class MainForm10
             If AppState.AnalysisMode = 4 And Not AppState.DisplayOption = 1 Then
                 ' In mode 4 the annotation text is read one slot past the hot spot index. The
                 ' other modes read it without that offset.
-                AppState.Params(4) = _annotationTexts(e.AnnotationIndex + 1)
-                AppState.Params(8) = StringTable2.GetString(858444829)
-                AppState.Params(10) = AppState.Params(4)
-                If AppState.Params(10) = String.Empty Then Exit Sub
+                AppState.ekz(4) = _annotationTexts(e.AnnotationIndex + 1)
+                AppState.ekz(8) = StringTable2.GetString(858444829)
+                AppState.ekz(10) = AppState.ekz(4)
+                If AppState.ekz(10) = String.Empty Then Exit Sub
                 entryDialog = New InputDialog
                 entryDialog.ShowDialog()
                 If AppState.ReadMode = 622 Then
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class MainForm10
                     ' OptionCode 98 reloads chart 2 with Params(12) as the new Params(6). Any
                     ' other code reruns the category action.
                     If AppState.OptionCode = 98 Then
-                        AppState.Params(6) = AppState.Params(12)
+                        AppState.ekz(6) = AppState.ekz(12)
                         LoadChart2()
                     Else
                         HandleActionClick2(CategoryCombo, New EventArgs())
@@ -326,16 +326,16 @@ Partial Friend NotInheritable Class MainForm10
                 End If
                 ' These parameters are cleared whether or not the dialog returned 622. Params(6)
                 ' takes Params(12) again before it is emptied.
-                AppState.Params(10) = String.Empty
-                AppState.Params(6) = AppState.Params(12)
-                AppState.Params(12) = String.Empty
-                AppState.Params(11) = String.Empty
-                AppState.Params(8) = String.Empty
-                GraphChart.PeAnnotation.Graph.Moveable = False
+                AppState.ekz(10) = String.Empty
+                AppState.ekz(6) = AppState.ekz(12)
+                AppState.ekz(12) = String.Empty
+                AppState.ekz(11) = String.Empty
+                AppState.ekz(8) = String.Empty
+                PrimaryChart.PeAnnotation.Graph.Moveable = False
             End If
             Cursor.Current = Cursors.Default
         Else
-            AppState.Params(4) = _annotationTexts(e.AnnotationIndex)
+            AppState.ekz(4) = _annotationTexts(e.AnnotationIndex)
             If e.DoubleClick Then
                 Select Case AppState.AnalysisMode
                     Case Is < 3

@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class MainForm10
 
         Dim selparole As String
 
-        selparole = AppState.Selection(4)
+        selparole = AppState.ekz(4)
 
         Dim cbar As Integer
         Dim d2 As Integer
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class MainForm10
             End Select
 
 
-            SetPrimaryChart.PeString.MainTitle = UCase$(AppState.Selection(4))
+            SetPrimaryChart.PeString.MainTitle = UCase$(AppState.ekz(4))
 
             SetPrimaryChart.PeFont.SubTitle.Font = "Times New Roman"
             SetPrimaryChart.PeFont.MainTitle.Font = "Times New Roman"
@@ -404,10 +404,10 @@ Partial Friend NotInheritable Class MainForm10
             Select Case _loadStage
                 Case Is = 1
                     SetPrimaryChart.PeAnnotation.Graph.Color(_annotationIndex) = Color.FromArgb(255, 0, 100, 255)
-                    SetPrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = AppState.Messages(864) & UCase$(AppState.Selection(4))
+                    SetPrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = AppState.Messages(864) & UCase$(AppState.ekz(4))
                 Case Is = 2
                     SetPrimaryChart.PeAnnotation.Graph.Color(_annotationIndex) = Color.FromArgb(255, 255, 0, 0)
-                    SetPrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = AppState.Messages(863) & UCase$(AppState.Selection(4))
+                    SetPrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = AppState.Messages(863) & UCase$(AppState.ekz(4))
             End Select
             SetPrimaryChart.PeAnnotation.Graph.FontSize(_annotationIndex) = 1.3
             SetPrimaryChart.PeAnnotation.Graph.InFront(_annotationIndex) = CType(2, AnnotationInFront)

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class MainForm10
     Inherits System.Windows.Forms.Form
 
     Private Sub DrawListItemHighlight(ByVal sender As Object, _
-                        ByVal e As System.Windows.Forms.DrawItemEventArgs)
+                        ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles FilterComboBox.DrawItem
 
         ' In mode 5 nothing is drawn for any item until ReportShown is set, so the list stays
         ' unpainted while the report is hidden.
@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class MainForm10
 
     ' COLORAZIONEDEL TESTO NELLA COMBO SORT:
     Private Sub DrawListItemStatus(ByVal sender As Object, _
-                         ByVal e As System.Windows.Forms.DrawItemEventArgs)
+                         ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles SortCombo.DrawItem
 
 
         ' Non colorare nessuna riga:
@@ -286,8 +286,8 @@ Partial Friend NotInheritable Class MainForm10
 
                 If CategoryCombo.Text = w.awk(858426836) Then
 
-                    ' The graph is built first only while GroupBox8 is hidden.
-                    If GroupBox8.Visible = False Then Call BuildGraph2()
+                    ' The graph is built first only while PrimaryChart is hidden.
+                    If PrimaryChart.Visible = False Then Call BuildGraph2()
 
                     ' visualizza le info relative a Framework e items/multi TextBox:
                     cv.ekz(30) = Me.NewButton.Text
@@ -379,7 +379,7 @@ Partial Friend NotInheritable Class MainForm10
                         ' and erk is updated just before it.
                         If cv.erk Then cv.erw(w.awk(858426429))
                         If cv.gle(w.awk(858426429)) = False Then cv.erk = False : ReportBuilder.RunAnalysis()
-                        ShowAnalysisResults()
+                        RefreshResultsGrid()
 
                         Cursor.Current = System.Windows.Forms.Cursors.Default
 
@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class MainForm10
                         ' This branch mirrors the one above with erk inverted.
                         If Not cv.erk Then cv.erw(w.awk(858426429))
                         If cv.gle(w.awk(858426429)) = False Then cv.erk = True : ReportBuilder.RunAnalysis()
-                        ShowAnalysisResults()
+                        RefreshResultsGrid()
 
                         Cursor.Current = System.Windows.Forms.Cursors.Default
 

@@ -11,7 +11,7 @@ Partial Class MainForm10
         ' Outside corpus scope this flag sends drawing to the sized-label branch. It also rules
         ' out clustering, bubble colours and the bubble plotting method, which all test
         ' OptionFlags(7) <> "&ch.".
-        If AnalysisScope <> 1 Then OptionFlags(7) = "&ch."
+        If AnalysisScope <> 1 Then ekz(7) = "&ch."
         Dim exactMatch As Byte = 0
         If TableExists("ExactMatch") Then exactMatch = 1
         Dim tableFlag As Byte
@@ -218,7 +218,7 @@ Partial Class MainForm10
 
         If MapType = 3 Then
             ' Clustering runs only in corpus scope, with distance mode 1, outside label-only mode.
-            If AnalysisScope = 1 And DistanceMode = 1 And OptionFlags(7) <> "&ch." Then '''''''''''''''''''''''
+            If AnalysisScope = 1 And DistanceMode = 1 And ekz(7) <> "&ch." Then '''''''''''''''''''''''
                 ProbePath = "select distinct cu_n from indra"
                 ProbeLength = 0 : CountRows(ProbePath, ProbeLength) : Dim n As Integer = CInt(ProbeLength)
                 ' Fewer than 20 units skips clustering. Unless pairwise mode is on, it also skips
@@ -337,7 +337,7 @@ Partial Class MainForm10
 
         Dim prQ As Boolean = False
         If TableExists("select * from indra") = True Then prQ = True
-        If plA = True And prQ = True And OptionFlags(7) <> "&ch." Then 'BUBBLES
+        If plA = True And prQ = True And ekz(7) <> "&ch." Then 'BUBBLES
             If TableExists("select * from [cluster 2D Map]") = False Then
                 ' The order here must follow the point order from crpcusters, because row i
                 ' colours point i.
@@ -381,7 +381,7 @@ Partial Class MainForm10
         Else
             Dim labelRed, labelGreen, labelBlue As Short
             For _rowIndex = 1 To comparisons '''''''''' NO BUBBLES
-                If OptionFlags(7) <> "&ch." Then '''' NO BUBBLES YES CARBON
+                If ekz(7) <> "&ch." Then '''' NO BUBBLES YES CARBON
                     SetPrimaryChart.PeAnnotation.Graph.X(_rowIndex - 1) = xValues(_rowIndex)
                     SetPrimaryChart.PeAnnotation.Graph.Y(_rowIndex - 1) = yValues(_rowIndex)
                     SetPrimaryChart.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
@@ -541,7 +541,7 @@ Partial Class MainForm10
         ' And binds tighter than Or, so this reads as OptionFlags(7) <> "&ch." Or (OptionFlags(11)
         ' = "&ch." And PairwiseMode). This block overwrites the text, colour and font settings
         ' that the branches above gave the first comparisons annotations.
-        If OptionFlags(7) <> "&ch." Or OptionFlags(11) = "&ch." And PairwiseMode = True Then
+        If ekz(7) <> "&ch." Or ekz(11) = "&ch." And PairwiseMode = True Then
 
             For _rowIndex = 1 To comparisons
                 SetPrimaryChart.PeAnnotation.Graph.X(_rowIndex - 1) = xValues(_rowIndex)
@@ -582,8 +582,8 @@ Partial Class MainForm10
         SetPrimaryChart.PeUserInterface.HotSpot.GraphAnnotation = True
         ' The default must be set before the test below, so an empty flag turns on bubble plotting
         ' unless OptionFlags(7) is set.
-        If OptionFlags(11) = String.Empty Then OptionFlags(11) = "&ch."
-        If OptionFlags(11) = "&ch." And OptionFlags(7) <> "&ch." Then
+        If ekz(11) = String.Empty Then ekz(11) = "&ch."
+        If ekz(11) = "&ch." And ekz(7) <> "&ch." Then
             SetPrimaryChart.PePlot.Allow.Bubble = True
             SetPrimaryChart.PePlot.Method = SGraphPlottingMethod.Bubble
         End If

@@ -96,7 +96,7 @@ Partial Class MainForm10
             ReDim AppState.BubbleX(nrighe)
             ReDim AppState.BubbleY(nrighe)
             ReDim AppState.BubbleLabels(nrighe)
-            ReDim AppState.BubbleSize(nrighe)
+            ReDim AppState.BubbleSizes(nrighe)
             ReDim AppState.BubbleValues(nrighe - 1)
             ReDim AppState.BubbleCaptions(0)
 
@@ -107,12 +107,12 @@ Partial Class MainForm10
             For _rowIndex = 1 To TavS.Rows.Count
                 AppState.BubbleX(_rowIndex) = TavS.Rows(_rowIndex - 1)(nC1)
                 AppState.BubbleY(_rowIndex) = TavS.Rows(_rowIndex - 1)(nC2)
-                AppState.BubbleSize(_rowIndex) = TavS.Rows(_rowIndex - 1)(nC3)
+                AppState.BubbleSizes(_rowIndex) = TavS.Rows(_rowIndex - 1)(nC3)
                 AppState.BubbleLabels(_rowIndex) = TavS.Rows(_rowIndex - 1)(0)
                 ' Zero coordinates and sizes become 0.001, so no bubble gets an exact zero.
                 If AppState.BubbleX(_rowIndex) = 0 Then AppState.BubbleX(_rowIndex) = 0.001
                 If AppState.BubbleY(_rowIndex) = 0 Then AppState.BubbleY(_rowIndex) = 0.001
-                If AppState.BubbleSize(_rowIndex) = 0 Then AppState.BubbleSize(_rowIndex) = 0.001
+                If AppState.BubbleSizes(_rowIndex) = 0 Then AppState.BubbleSizes(_rowIndex) = 0.001
             Next
 
             If AppState.SourceMode = 1 Then
@@ -124,18 +124,18 @@ Partial Class MainForm10
             For _rowIndex = 0 To TavZ.Rows.Count - 1
                 AppState.BubbleValues(_rowIndex) = TavZ.Rows(_rowIndex)(1)
             Next
-            AppState.BubbleTitle = StringTable2.GetString(858467756) : AppState.BubbleSubtitle = StringTable2.GetString(858467731) : AppState.ChartTexts(60) = StringTable2.GetString(858391784) : AppState.BubbleMode = 1 : AppState.BubbleOption = False
+            AppState.BubbleTitle = StringTable2.GetString(858467756) : AppState.BubbleSubtitle = StringTable2.GetString(858467731) : AppState.ekz(60) = StringTable2.GetString(858391784) : AppState.BubbleMode = 1 : AppState.BubbleOption = False
 
             Dim f3Dbub As New GalleFen.Form3Dbubble
             f3Dbub.ShowDialog()
 
             ' The shared bubble arrays and modes are reset after the dialog closes, so later
             ' charts do not pick up this data.
-            ReDim AppState.BubbleLabels(0), AppState.BubbleX(0), AppState.BubbleY(0), AppState.BubbleSize(0), AppState.BubbleValues(0) : AppState.BubbleMode = 0 : AppState.BubbleTitle = Nothing : AppState.BubbleSubtitle = Nothing : AppState.ReadMode = 0 : ReDim AppState.BubbleCaptions(0)
+            ReDim AppState.BubbleLabels(0), AppState.BubbleX(0), AppState.BubbleY(0), AppState.BubbleSizes(0), AppState.BubbleValues(0) : AppState.BubbleMode = 0 : AppState.BubbleTitle = Nothing : AppState.BubbleSubtitle = Nothing : AppState.ReadMode = 0 : ReDim AppState.BubbleCaptions(0)
 
             Dim tln = StringTable2.GetString(858431740)
             AppState.SetStatusMessage(tln)
-            AppState.ChartTexts(60) = String.Empty : Exit Sub
+            AppState.ekz(60) = String.Empty : Exit Sub
 
         End If
 
@@ -261,7 +261,7 @@ Partial Class MainForm10
             ' ApplyModeChange runs here only when a layout has been computed, the reverse of the
             ' check in the Messages(1309) branch.
             If AppState.LayoutComputed = 1 Then Call ApplyModeChange()
-            AppState.ComboEventsEnabled = False : Call LoadGraph() : ChartView.Refresh()
+            AppState.ComboEventsEnabled = False : Call LoadGraph() : PrimaryChart.Refresh()
             ' RegionCombo is refilled with 1..ClusterCount while combo events are off.
             TypeCombo.Enabled = True : StatusCombo.Enabled = True : RegionCombo.Items.Clear() : For _rowIndex = 1 To AppState.ClusterCount
                 RegionCombo.Items.Add(Str(_rowIndex))
@@ -289,10 +289,10 @@ Partial Class MainForm10
                 AppState.ComboEventsEnabled = False : TypeCombo.Enabled = False : StatusCombo.Enabled = False : RegionCombo.Items.Clear() : RegionCombo.Items.Add(StringTable2.GetString(858406142)) : RegionCombo.Items.Add(StringTable2.GetString(858406086)) : RegionCombo.Text = StringTable2.GetString(858406142) : RegionCombo.Enabled = True
 
                 If AppState.LayoutComputed = 0 Then Call ApplyModeChange()
-                Call LoadGraph() : ChartView.Refresh() : AppState.ComboEventsEnabled = True
+                Call LoadGraph() : PrimaryChart.Refresh() : AppState.ComboEventsEnabled = True
             End If
             If OwnerCombo.Text = AppState.Messages(1310) Then
-                TypeCombo.Enabled = False : StatusCombo.Enabled = False : RegionCombo.Enabled = False : BuildChart2() : ChartView.Refresh()
+                TypeCombo.Enabled = False : StatusCombo.Enabled = False : RegionCombo.Enabled = False : BuildChart2() : PrimaryChart.Refresh()
             End If
             If OwnerCombo.Text = AppState.Messages(218) Then
                 TypeCombo.Enabled = False : StatusCombo.Enabled = False : RegionCombo.Enabled = False : LoadChart2()

@@ -219,10 +219,10 @@ Partial Friend NotInheritable Class MainForm10
         PeFrm.PeUserInterface.HotSpot.GraphAnnotation = True
         ' An empty option is filled with the default first, so an unset option also gives the
         ' bubble plot.
-        If AppState.Options(11) = String.Empty Then
-            AppState.Options(11) = StringTable2.GetText(858391784)
+        If AppState.ekz(11) = String.Empty Then
+            AppState.ekz(11) = StringTable2.GetText(858391784)
         End If
-        If AppState.Options(11) = StringTable2.GetText(858391784) Then
+        If AppState.ekz(11) = StringTable2.GetText(858391784) Then
             PeFrm.PePlot.Allow.Bubble = True
             PeFrm.PePlot.Method = SGraphPlottingMethod.Bubble
         End If

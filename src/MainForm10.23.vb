@@ -17,15 +17,15 @@ Partial Friend NotInheritable Class MainForm10
 
         _isBusy = True
 
-        If AppState.CurrentTerms(4) = String.Empty Then AppState.CurrentTerms(4) = EntryGrid.CurrentRow.Cells(0).Value.ToString
+        If AppState.ekz(4) = String.Empty Then AppState.ekz(4) = EntryGrid.CurrentRow.Cells(0).Value.ToString
 
-        If AppState.CurrentTerms(4) = String.Empty Then Exit Sub
+        If AppState.ekz(4) = String.Empty Then Exit Sub
 
         Cursor.Current = Cursors.WaitCursor
 
-        Dim wrd As String = AppState.CurrentTerms(4)
+        Dim wrd As String = AppState.ekz(4)
 
-        If AppState.ReadMode = 622 Then wrd = AppState.CurrentTerms(10) : AppState.ReadMode = 0
+        If AppState.ReadMode = 622 Then wrd = AppState.ekz(10) : AppState.ReadMode = 0
 
         AppState.ProbePath = StringTable2.GetString(858464781) + wrd + StringTable2.GetString(858392976)
         AppState.ProbeCount = 0
@@ -50,21 +50,21 @@ Partial Friend NotInheritable Class MainForm10
         End Select
 
         'in caso di input da IT
-        AppState.CurrentTerms(4) = String.Empty
+        AppState.ekz(4) = String.Empty
         AppState.ProbePath = StringTable2.GetString(858465653)
         Dim dt_patterns As DataTable = AppState.QueryTable(AppState.ProbePath)
 
         matchCount = dt_patterns.Rows.Count
         For _rowIndex = 0 To dt_patterns.Rows.Count - 1
-            If (Strings.Left(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {dt_patterns.Rows(_rowIndex)(0)}, Nothing, Nothing, Nothing), Len(wrd)) = wrd) And AppState.CurrentTerms(4) = String.Empty Then
+            If (Strings.Left(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {dt_patterns.Rows(_rowIndex)(0)}, Nothing, Nothing, Nothing), Len(wrd)) = wrd) And AppState.ekz(4) = String.Empty Then
                 'tra i patterns scarta i sottogruppi delle 
                 'parole che possono finire per coincidere col termine attivo
                 wrd = dt_patterns.Rows(_rowIndex)(StringTable2.GetString(858444171))
-                AppState.CurrentTerms(4) = wrd
+                AppState.ekz(4) = wrd
             End If
         Next
 
-        If AppState.CurrentTerms(4) = String.Empty Then AppState.CurrentTerms(4) = wrd
+        If AppState.ekz(4) = String.Empty Then AppState.ekz(4) = wrd
 
         AppState.ProbePath = StringTable2.GetString(858465579) + wrd + StringTable2.GetString(858465561) + wrd + StringTable2.GetString(858465697) + wrd + StringTable2.GetString(858465671) + wrd + StringTable2.GetString(858465387)
         AppState.ProbeLength = 0
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class MainForm10
         modeLabel4 = UCase(AppState.Messages(1540))
         modeLabel5 = UCase(AppState.Messages(1541))
 
-        PrimaryChart.PeString.MainTitle = UCase(AppState.CurrentTerms(4))
+        PrimaryChart.PeString.MainTitle = UCase(AppState.ekz(4))
         If AppState.ViewMode = 1 Then
             PrimaryChart.PeString.SubTitle = StringTable2.GetString(858416116) + AppState.Messages(218) + StringTable2.GetString(858397869) + AppState.Messages(1115) + StringTable2.GetString(858397869) + UCase(AppState.Messages(801))
 
@@ -255,7 +255,7 @@ Partial Friend NotInheritable Class MainForm10
         PrimaryChart.PeAnnotation.Graph.Type(_annotationIndex) = 37
         PrimaryChart.PeAnnotation.Graph.Color(_annotationIndex) = Color.FromArgb(255, 0, 0, 255)
 
-        PrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = UCase(AppState.CurrentTerms(4))
+        PrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = UCase(AppState.ekz(4))
 
         PrimaryChart.PeAnnotation.Graph.BackColor = Color.FromArgb(200, 255, 255, 255)
         PrimaryChart.PeAnnotation.Graph.FontSize(_annotationIndex) = 1.3
@@ -307,10 +307,10 @@ Partial Friend NotInheritable Class MainForm10
 
         Cursor.Current = Cursors.WaitCursor
         If AppState.AnalysisType = 4 And Not AppState.ViewMode = 1 Then
-            AppState.CurrentTerms(8) = StringTable2.GetString(858444829)
-            AppState.CurrentTerms(10) = AppState.CurrentTerms(4)
+            AppState.ekz(8) = StringTable2.GetString(858444829)
+            AppState.ekz(10) = AppState.ekz(4)
 
-            If AppState.CurrentTerms(10) = String.Empty Then Exit Sub
+            If AppState.ekz(10) = String.Empty Then Exit Sub
 
             termDialog = New InputDialog
 
@@ -331,18 +331,18 @@ Partial Friend NotInheritable Class MainForm10
                 EntryGrid.Cursor = Cursors.Hand
                 If AppState.ReturnCode = 98 Then
 
-                    AppState.CurrentTerms(6) = AppState.CurrentTerms(12)
+                    AppState.ekz(6) = AppState.ekz(12)
                     LoadChart2()
                 Else
                     HandleActionClick2(CategoryCombo, New System.EventArgs)
                 End If
 
             End If
-            AppState.CurrentTerms(10) = String.Empty
-            AppState.CurrentTerms(6) = AppState.CurrentTerms(12)
-            AppState.CurrentTerms(12) = String.Empty
-            AppState.CurrentTerms(11) = String.Empty
-            AppState.CurrentTerms(8) = String.Empty
+            AppState.ekz(10) = String.Empty
+            AppState.ekz(6) = AppState.ekz(12)
+            AppState.ekz(12) = String.Empty
+            AppState.ekz(11) = String.Empty
+            AppState.ekz(8) = String.Empty
 
         End If
         If AppState.DarkModeEnabled = True Then
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class MainForm10
         If PrimaryChart.Visible = True Then
 
             Dim commandText As String = StringTable2.GetString(858405609)
-            AppState.ExecuteCommand(commandText)
+            AppState.DropTable(commandText)
             ValidateSearchInputs()
             LoadGraph()
 

@@ -3,7 +3,7 @@ Imports System.IO
 Partial Friend NotInheritable Class MainForm10
     Inherits Form
 
-    Private Sub HandleGenerateClick(sender As Object, e As EventArgs)
+    Private Sub HandleGenerateClick(sender As Object, e As EventArgs) Handles ApplyButton2.Click
         If Not AppState.IsReady Then Exit Sub
 
         If GetPrimaryChart.Visible Then
@@ -46,14 +46,14 @@ Partial Friend NotInheritable Class MainForm10
                 PopulateGrid()
             Case UCase(AppState.Messages(578))
                 If AppState.AnalysisMode = 1 Then
-                    ShowTableView()
+                    ShowFormattedGrid()
                     GetPrimaryChart.Visible = False
                     GetSecondaryChart.Visible = False
                 Else
-                    RunSearch()
+                    ApplySearchFilter()
                 End If
             Case UCase(AppState.Messages(322))
-                ShowTableView()
+                ShowFormattedGrid()
                 GetPrimaryChart.Visible = False
                 GetSecondaryChart.Visible = False
         End Select
@@ -96,8 +96,8 @@ Partial Friend NotInheritable Class MainForm10
             strKind = StringTable2.GetString(858428922)
         End If
 
-        If AppState.ConfigValues(1) = strKind Then
-            If AppState.ConfigValues(2) = StringTable2.GetString(858392959) Then
+        If AppState.ekz(1) = strKind Then
+            If AppState.ekz(2) = StringTable2.GetString(858392959) Then
                 AppState.ProbePath = StringTable2.GetString(858466135)
                 AppState.ExecuteSql(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetString(858465909) & strFirstUpper & StringTable2.GetString(858470743)
@@ -253,8 +253,8 @@ Partial Friend NotInheritable Class MainForm10
 
         strFirstUpper = UCase(Trim(strFirst))
 
-        If AppState.ConfigValues(1) = StringTable2.GetString(858428922) Then
-            If AppState.ConfigValues(2) = StringTable2.GetString(858392959) Then
+        If AppState.ekz(1) = StringTable2.GetString(858428922) Then
+            If AppState.ekz(2) = StringTable2.GetString(858392959) Then
                 AppState.ProbePath = StringTable2.GetString(858466135)
                 AppState.ExecuteSql(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetString(858465909) & strFirstUpper & StringTable2.GetString(858470743)

@@ -108,8 +108,8 @@ Partial Friend NotInheritable Class MainForm10
                 If col < 1 Then
                     Dim m1 As String
                     m1 = RecordsGrid.Rows(e.RowIndex).Cells(0).Value
-                    AppState.Parameters(7) = m1
-                    AppState.Parameters(12) = StringTable2.awk(858400443)
+                    AppState.ekz(7) = m1
+                    AppState.ekz(12) = StringTable2.awk(858400443)
                     AppState.ChartVarCount = 0
                     ReDim AppState.ChartValues(RecordsGrid.ColumnCount)
                     ReDim AppState.ChartVarNames(RecordsGrid.ColumnCount)
@@ -136,16 +136,16 @@ Partial Friend NotInheritable Class MainForm10
                 If dd.Contains(StringTable2.awk(858393109)) Then Exit Sub
                 If e.RowIndex < 0 Then Exit Sub
                 If AppState.CurrentMode = 5 And FilterComboBox.Text <> AppState.Messages(1013) Then
-                    AppState.Parameters(7) = Trim(RecordsGrid.Rows(e.RowIndex).Cells(0).Value)
-                    If AppState.Parameters(7) = String.Empty Then Exit Sub
+                    AppState.ekz(7) = Trim(RecordsGrid.Rows(e.RowIndex).Cells(0).Value)
+                    If AppState.ekz(7) = String.Empty Then Exit Sub
                     Dim mb As String
 
                     mb = RecordsGrid.Rows(e.RowIndex).Cells(0).Value
-                    AppState.Parameters(7) = mb
+                    AppState.ekz(7) = mb
                     If FilterComboBox.Text = StringTable2.awk(858426093) Then
-                        AppState.Parameters(12) = StringTable2.awk(858424489)
+                        AppState.ekz(12) = StringTable2.awk(858424489)
                     Else
-                        AppState.Parameters(12) = StringTable2.awk(858400443)
+                        AppState.ekz(12) = StringTable2.awk(858400443)
                     End If
                     AppState.ChartTitles(2) = String.Empty
                     AppState.ChartVarCount = 0
@@ -188,12 +188,12 @@ Partial Friend NotInheritable Class MainForm10
                     If AppState.AreValuesMixed(StringTable2.awk(858468364)) Then
                         NORMALIZZAZIONE = 1
                     End If
-                    AppState.Parameters(4) = Trim(RecordsGrid.Rows(e.RowIndex).Cells(0).Value)
-                    AppState.Parameters(3) = RecordsGrid.Columns(e.ColumnIndex).Name
-                    hh1 = UCase(AppState.Parameters(3))
-                    risp = MsgBox(AppState.Messages(1207) + StringTable2.awk(858391109) + AppState.Messages(507) + StringTable2.awk(858468877) + UCase(AppState.Parameters(4)) + StringTable2.awk(858468889) + AppState.Messages(1254) + StringTable2.awk(858468877) + hh1 + StringTable2.awk(858468889) + AppState.Messages(969), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
+                    AppState.ekz(4) = Trim(RecordsGrid.Rows(e.RowIndex).Cells(0).Value)
+                    AppState.ekz(3) = RecordsGrid.Columns(e.ColumnIndex).Name
+                    hh1 = UCase(AppState.ekz(3))
+                    risp = MsgBox(AppState.Messages(1207) + StringTable2.awk(858391109) + AppState.Messages(507) + StringTable2.awk(858468877) + UCase(AppState.ekz(4)) + StringTable2.awk(858468889) + AppState.Messages(1254) + StringTable2.awk(858468877) + hh1 + StringTable2.awk(858468889) + AppState.Messages(969), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
                     If risp = MsgBoxResult.Yes Then
-                        nomefile = UCase(AppState.Parameters(4)) + StringTable2.awk(858392686) + hh1 + StringTable2.awk(858471576)
+                        nomefile = UCase(AppState.ekz(4)) + StringTable2.awk(858392686) + hh1 + StringTable2.awk(858471576)
                         Dim Salva As New System.Windows.Forms.SaveFileDialog()
                         Salva.FileName = (nomefile)
                         Salva.Filter = StringTable2.awk(858468505)
@@ -204,20 +204,20 @@ Partial Friend NotInheritable Class MainForm10
                         ctl = UCase(Trim(hh1))
                         AppState.RunCommand(StringTable2.awk(858469092))
                         AppState.RunCommand(StringTable2.awk(858433730))
-                        If AppState.Parameters(1) = String.Empty Then
-                            AppState.ProbePath = StringTable2.awk(858469104) + AppState.Parameters(4) + StringTable2.awk(858469727)
+                        If AppState.ekz(1) = String.Empty Then
+                            AppState.ProbePath = StringTable2.awk(858469104) + AppState.ekz(4) + StringTable2.awk(858469727)
                         Else
-                            AppState.ProbePath = StringTable2.awk(858469876) + AppState.Parameters(4) + StringTable2.awk(858469727)
+                            AppState.ProbePath = StringTable2.awk(858469876) + AppState.ekz(4) + StringTable2.awk(858469727)
                         End If
                         AppState.ExecuteSql(AppState.ProbePath)
-                        ctx = AppState.Parameters(4)
+                        ctx = AppState.ekz(4)
                         AppState.RunCommand(StringTable2.awk(858469402))
                         AppState.ProbePath = StringTable2.awk(858469605) + ctl + StringTable2.awk(858470157)
                         AppState.ExecuteSql(AppState.ProbePath)
                         AppState.ProbePath = StringTable2.awk(858470389)
                         AppState.ExecuteSql(AppState.ProbePath)
                         AppState.RunCommand(StringTable2.awk(858469402))
-                        AppState.ProbePath = StringTable2.awk(858471548) + AppState.Parameters(4) + StringTable2.awk(858471587)
+                        AppState.ProbePath = StringTable2.awk(858471548) + AppState.ekz(4) + StringTable2.awk(858471587)
                         DTab1 = AppState.QueryTable(AppState.ProbePath)
                         AppState.ProbePath = StringTable2.awk(858471548) + hh1 + StringTable2.awk(858471587)
                         DTab2 = AppState.QueryTable(AppState.ProbePath)
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class MainForm10
                             wx.WriteLine(String.Empty)
                             wx.WriteLine(StringTable2.awk(858471939) + CStr(Today) + StringTable2.awk(858417031) + CStr(TimeOfDay))
                             wx.WriteLine(StringTable2.awk(858472173))
-                            wx.WriteLine(StringTable2.awk(858472184) + UCase(AppState.Parameters(4)) + StringTable2.awk(858468705) + UCase(hh1) + StringTable2.awk(858468721))
+                            wx.WriteLine(StringTable2.awk(858472184) + UCase(AppState.ekz(4)) + StringTable2.awk(858468705) + UCase(hh1) + StringTable2.awk(858468721))
                             wx.WriteLine(StringTable2.awk(858472173))
                             wx.WriteLine(StringTable2.awk(858472173))
                             wx.WriteLine(New String("-", 80))
@@ -295,21 +295,21 @@ Partial Friend NotInheritable Class MainForm10
                         MsgBox(StringTable2.awk(858468913), MsgBoxStyle.OkOnly)
                         Exit Sub
                     End If
-                    AppState.Parameters(4) = Trim(RecordsGrid.Rows(e.RowIndex).Cells(0).Value)     'name of text
-                    If AppState.Parameters(4) = String.Empty Then
+                    AppState.ekz(4) = Trim(RecordsGrid.Rows(e.RowIndex).Cells(0).Value)     'name of text
+                    If AppState.ekz(4) = String.Empty Then
                         Exit Sub
                     Else
-                        AppState.ProbePath = StringTable2.awk(858474868) + AppState.Parameters(4) + StringTable2.awk(858474823) + AppState.Parameters(4) + StringTable2.awk(858474795)
+                        AppState.ProbePath = StringTable2.awk(858474868) + AppState.ekz(4) + StringTable2.awk(858474823) + AppState.ekz(4) + StringTable2.awk(858474795)
                         AppState.ProbeLength = 0
                         AppState.CountMatches(AppState.ProbePath, AppState.ProbeLength)
                         If AppState.ProbeLength < 1 Then
-                            MsgBox(StringTable2.awk(858474804) + UCase(AppState.Parameters(4)) + StringTable2.awk(858463844), MsgBoxStyle.OkOnly)
+                            MsgBox(StringTable2.awk(858474804) + UCase(AppState.ekz(4)) + StringTable2.awk(858463844), MsgBoxStyle.OkOnly)
                             Exit Sub
                         End If
                     End If
-                    AppState.OptionValues(28) = 3
+                    AppState.elr(28) = 3
 
-                    AppState.Parameters(12) = StringTable2.awk(858474778)
+                    AppState.ekz(12) = StringTable2.awk(858474778)
                     Dim FormGraf2 As New FormTabCharts
                     FormGraf2.ShowDialog()
                 End If

@@ -23,20 +23,20 @@ Partial Friend NotInheritable Class MainForm10
         If ir <= 100 Then
 
             ' Str puts a leading space before non-negative numbers, so Str(42) gives " 42".
-            Ans = MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ProjectNames(3) & StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(ir) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474918) & AppState.Messages(1583) & StringTable2.GetText(858474918) & AppState.Messages(1582), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
-            AppState.ParamValues(1) = ir : AppState.StateFlags(16) = 1
+            Ans = MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ekz(3) & StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(ir) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474918) & AppState.Messages(1583) & StringTable2.GetText(858474918) & AppState.Messages(1582), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
+            AppState.ParamValues(1) = ir : AppState.elr(16) = 1
 
         Else
 
-            If AppState.StateFlags(16) = 2 Then
+            If AppState.elr(16) = 2 Then
 
-                Ans = MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ProjectNames(3) & StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(ir) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474918) & AppState.Messages(1585) & StringTable2.GetText(858474918) & AppState.Messages(1582), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
-                AppState.StateFlags(16) = 2
+                Ans = MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ekz(3) & StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(ir) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474918) & AppState.Messages(1585) & StringTable2.GetText(858474918) & AppState.Messages(1582), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
+                AppState.elr(16) = 2
 
             Else
 
-                Ans = MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ProjectNames(3) & StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(ir) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474924) & AppState.Messages(1586) & StringTable2.GetText(858474918) & AppState.Messages(1582), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
-                AppState.StateFlags(16) = 1
+                Ans = MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ekz(3) & StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(ir) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474924) & AppState.Messages(1586) & StringTable2.GetText(858474918) & AppState.Messages(1582), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
+                AppState.elr(16) = 1
 
             End If
 
@@ -53,10 +53,10 @@ Partial Friend NotInheritable Class MainForm10
         ' reset keeps the 999 from reaching the next call.
         DataImportModule.RunStartup() : If AppState.ReadMode = 999 Then AppState.ReadMode = 0 : Exit Sub
 
-        BuildExtendedList() : LoadGraph()
+        RebuildGrid() : LoadGraph()
         ' LoadGraph runs a second time when the upper-cased first four characters of the main
         ' title match the table string.
-        If UCase(Strings.Left(MainChart.PeString.MainTitle, 4)) = StringTable2.GetText(858474936) Then LoadGraph()
+        If UCase(Strings.Left(PrimaryChart.PeString.MainTitle, 4)) = StringTable2.GetText(858474936) Then LoadGraph()
 
     End Sub
     ''' <summary>
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class MainForm10
 
         Else
 
-            If AppState.ProjectNames(1) <> StringTable2.GetText(858431215) Then AppState.ProbePath = StringTable2.GetText(858475905) _
+            If AppState.ekz(1) <> StringTable2.GetText(858431215) Then AppState.ProbePath = StringTable2.GetText(858475905) _
                              Else AppState.ProbePath = StringTable2.GetText(858475905)
 
             dt2 = AppState.ReadTable(AppState.ProbePath)
@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class MainForm10
         RecordsGrid.Columns(0).Frozen = True
         RecordsGrid.Visible = True : RecordsGrid.Refresh()
 
-        SpacerPanel.Visible = True : MainChart.Visible = False : GetSecondaryChart.Visible = False
+        SpacerPanel.Visible = True : PrimaryChart.Visible = False : GetSecondaryChart.Visible = False
 
         Cursor.Current = Cursors.Default
 
@@ -193,8 +193,8 @@ Partial Friend NotInheritable Class MainForm10
 
         ' In a one-line If, the statements after Else all belong to Else, so the suffix and third
         ' project name are appended only when ProjectNames(1) equals the table string.
-        Dim NAME_da As String : If AppState.ProjectNames(1) <> StringTable2.GetText(858431215) Then NAME_da = AppState.ProfileName _
-                       Else NAME_da = AppState.ProfileName : NAME_da &= StringTable2.GetText(858392686) & AppState.ProjectNames(3)
+        Dim NAME_da As String : If AppState.ekz(1) <> StringTable2.GetText(858431215) Then NAME_da = AppState.ProfileName _
+                       Else NAME_da = AppState.ProfileName : NAME_da &= StringTable2.GetText(858392686) & AppState.ekz(3)
 
         FN = NAME_da & StringTable2.GetText(858475709) : Dim myDialog1 As New System.Windows.Forms.SaveFileDialog
         myDialog1.FileName = FN : myDialog1.Filter = StringTable2.GetText(858468505) : myDialog1.Title = StringTable2.GetText(858469232)

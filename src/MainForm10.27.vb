@@ -21,10 +21,10 @@ Partial Friend NotInheritable Class MainForm10
         If _selectedName = String.Empty Then
             MsgBox(StringTable2.GetString(858474220))
         Else
-            AppState.SessionValues(4) = _selectedName
+            AppState.ekz(4) = _selectedName
             tableName = StringTable2.GetString(858474165)
             AppState.DropTable(tableName)
-            AppState.ProbePath = StringTable2.GetString(858474120) & AppState.SessionValues(4) & StringTable2.GetString(858479039)
+            AppState.ProbePath = StringTable2.GetString(858474120) & AppState.ekz(4) & StringTable2.GetString(858479039)
             AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetString(858479000)
             reportTable = AppState.GetDataTable(AppState.ProbePath)
@@ -34,7 +34,7 @@ Partial Friend NotInheritable Class MainForm10
                 reportName = AppState.ProfileName
                 profileName = AppState.ProfileName
                 Cursor.Current = Cursors.WaitCursor
-                baseName = reportName & StringTable2.GetString(858478724) & Trim(AppState.SessionValues(4)) & StringTable2.GetString(858478742)
+                baseName = reportName & StringTable2.GetString(858478724) & Trim(AppState.ekz(4)) & StringTable2.GetString(858478742)
                 defaultName = baseName
                 defaultName = baseName & StringTable2.GetString(858471576)
                 saveDialog = New SaveFileDialog()
@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class MainForm10
                         writer.WriteLine(StringTable2.GetString(858472292))
                         writer.WriteLine(StringTable2.GetString(858479456))
                         writer.WriteLine(StringTable2.GetString(858479414) & UCase(profileName) & StringTable2.GetString(858479386))
-                        writer.WriteLine(StringTable2.GetString(858479595) & AppState.SessionValues(4) & StringTable2.GetString(858395654))
+                        writer.WriteLine(StringTable2.GetString(858479595) & AppState.ekz(4) & StringTable2.GetString(858395654))
                         writer.WriteLine(StringTable2.GetString(858479573))
                         writer.WriteLine(StringTable2.GetString(858472173))
                         writer.WriteLine(StringTable2.GetString(858479524))
@@ -75,8 +75,8 @@ Partial Friend NotInheritable Class MainForm10
                             If AppState.TableExists(tableName) Then
                                 hasModalities = 1
                             End If
-                            If AppState.VariableLabels.Count > 1 Then
-                                header = StringTable2.GetString(858479284) & Trim(AppState.VariableLabels(recordId - 1).ToString())
+                            If AppState.eqt.Count > 1 Then
+                                header = StringTable2.GetString(858479284) & Trim(AppState.eqt(recordId - 1).ToString())
                             ElseIf hasModalities = 1 Then
                                 header = StringTable2.GetString(858479238) & Trim(CStr(recordId))
                             Else
@@ -91,7 +91,7 @@ Partial Friend NotInheritable Class MainForm10
                             writer.WriteLine(StringTable2.GetString(858479941) & Replace(Format(reportTable.Rows(rowIndex)(2), StringTable2.GetString(858459066)), StringTable2.GetString(858393101), StringTable2.GetString(858393109)) & StringTable2.GetString(858447751))
                             writer.WriteLine(StringTable2.GetString(858472173))
                             writer.WriteLine(StringTable2.GetString(858472173))
-                            AppState.ProbePath = StringTable2.GetString(858479956) & AppState.SessionValues(4) & StringTable2.GetString(858480021)
+                            AppState.ProbePath = StringTable2.GetString(858479956) & AppState.ekz(4) & StringTable2.GetString(858480021)
                             wordsTable = AppState.GetDataTable(AppState.ProbePath)
                             wordCount = wordsTable.Rows.Count
                             position = 0
@@ -146,8 +146,8 @@ Partial Friend NotInheritable Class MainForm10
         AppState.ProbePath = StringTable2.GetString(858479629)
         AppState.ExecuteSql(AppState.ProbePath)
         query = String.Empty
-        AppState.BuildPivotQuery(AppState.PivotQuery, query)
-        resultTable = AppState.GetDataTable(AppState.PivotQuery)
+        AppState.BuildPivotQuery(AppState.QueryText, query)
+        resultTable = AppState.GetDataTable(AppState.QueryText)
         For _rowIndex = 0 To resultTable.Rows.Count - 1
             For _columnIndex = 1 To resultTable.Columns.Count - 1
                 If IsDBNull(resultTable.Rows(_rowIndex)(_columnIndex)) Then
@@ -164,7 +164,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim grid As DataGridView = RecordsGrid
         AppState.ColorizeZScoreCells(grid)
         FormatGrid(grid)
-        RefreshGridLayout(Me, New EventArgs())
+        HandleFormResize(Me, New EventArgs())
         RecordsGrid.Columns(0).Width = CInt(RecordsGrid.Width * 1.5 / 8)
         For _rowIndex = 1 To RecordsGrid.ColumnCount - 1
             RecordsGrid.Columns(_rowIndex).Width = CInt(RecordsGrid.Columns(0).Width / 3)
@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class MainForm10
         RecordsGrid.Visible = True
         RecordsGrid.Sort(RecordsGrid.Columns(1), System.ComponentModel.ListSortDirection.Descending)
         GetSecondaryChart.Visible = False
-        MainChart.Visible = False
+        PrimaryChart.Visible = False
         SpacerPanel.Visible = True
     End Sub
 
@@ -226,7 +226,7 @@ Partial Friend NotInheritable Class MainForm10
             column.SortMode = DataGridViewColumnSortMode.NotSortable
         Next
         GetSecondaryChart.Visible = False
-        MainChart.Visible = False
+        PrimaryChart.Visible = False
         RecordsGrid.Visible = True
         RecordsGrid.Refresh()
         SpacerPanel.Show()
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class MainForm10
 
     Private Sub LoadSummaryGrid()
         GetSecondaryChart.Visible = False
-        MainChart.Visible = False
+        PrimaryChart.Visible = False
         Dim summaryTable As DataTable
         Dim query As String
         Dim columnIndex As Integer
@@ -251,8 +251,8 @@ Partial Friend NotInheritable Class MainForm10
             MsgBox(StringTable2.GetString(858480240))
         Else
             query = Nothing
-            AppState.BuildPivotQuery(AppState.PivotQuery, query)
-            summaryTable = AppState.GetDataTable(AppState.PivotQuery)
+            AppState.BuildPivotQuery(AppState.QueryText, query)
+            summaryTable = AppState.GetDataTable(AppState.QueryText)
             tableName = StringTable2.GetString(858435051)
             AppState.DropTable(tableName)
             For _rowIndex = 0 To summaryTable.Rows.Count - 1
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class MainForm10
     Private Sub BuildRowNumberedGrid()
         Cursor.Current = Cursors.WaitCursor
         GetSecondaryChart.Visible = False
-        MainChart.Visible = False
+        PrimaryChart.Visible = False
         Dim numberedTable As DataTable
         Dim tableName, categoryName As String
         Dim resultTable, sourceTable As DataTable
@@ -308,12 +308,12 @@ Partial Friend NotInheritable Class MainForm10
         Next
         tableName = StringTable2.GetString(858480202)
         AppState.SaveTableToDatabase(numberedTable, tableName)
-        categoryName = AppState.SessionValues(2)
+        categoryName = AppState.ekz(2)
         AppState.ProbePath = StringTable2.GetString(858480317) & categoryName & StringTable2.GetString(858476912) & categoryName & StringTable2.GetString(858476646)
         AppState.ExecuteSql(AppState.ProbePath)
         query = Nothing
-        AppState.BuildPivotQuery(AppState.PivotQuery, query)
-        resultTable = AppState.GetDataTable(AppState.PivotQuery)
+        AppState.BuildPivotQuery(AppState.QueryText, query)
+        resultTable = AppState.GetDataTable(AppState.QueryText)
         dropName = StringTable2.GetString(858480202)
         AppState.DropTable(dropName)
         For _rowIndex = 0 To resultTable.Rows.Count - 1
@@ -335,21 +335,21 @@ Partial Friend NotInheritable Class MainForm10
         RecordsGrid.Columns(0).Frozen = True
         RecordsGrid.Visible = True
         SpacerPanel.Visible = True
-        RefreshGridLayout(Me, New EventArgs())
+        HandleFormResize(Me, New EventArgs())
         RecordsGrid.Refresh()
         Cursor.Current = Cursors.Default
     End Sub
 
     Private Sub ShowTabTables()
         AppState.SelectedNames(5) = _selectedName
-        AppState.SessionValues(12) = StringTable2.GetString(858424489)
+        AppState.ekz(12) = StringTable2.GetString(858424489)
         AppState.MainFormActive = False
         Dim tablesForm As New GalleFen.FormTabTables()
         tablesForm.WindowState = FormWindowState.Minimized
         tablesForm.ShowDialog()
         AppState.MainFormActive = True
         AppState.LastAction = 98
-        AppState.SessionValues(12) = String.Empty
+        AppState.ekz(12) = String.Empty
         Dim tableName As String = StringTable2.GetString(858425307)
         If Not AppState.TableExists(tableName) Then
             DeleteButton.Enabled = False

@@ -294,7 +294,7 @@ Partial Friend NotInheritable Class MainForm10
                                     Loop While pos <> 0
                                 Next
 
-                                Call AppState.LoadSelectedMode(contextText)
+                                Call AppState.FormatHtmlText(contextText)
                                 writer.WriteLine(StringTable2.awk(858479704))
                                 writer.WriteLine(contextText)
                                 writer.WriteLine(StringTable2.awk(858468785))

@@ -84,15 +84,15 @@ Partial Friend NotInheritable Class MainForm10
 
         FormHost.glu().gnt().Close()
         FormHost.glu().gnt().Text = AppState.Messages(1410)
-        FormHost.glu().gnt().__AbbandonaApp__.Visible = False
-        FormHost.glu().gnt().__Esci__.Text = AppState.Messages(422)
-        FormHost.glu().gnt().__Esci__.Visible = True
-        FormHost.glu().gnt().__Avanti__.Visible = False
-        FormHost.glu().gnt().__Camp_Dati_Recupera__.Visible = False
-        FormHost.glu().gnt().__Matrice_Antigen__.Visible = False
-        FormHost.glu().gnt().__CheckLsaHelp__.Visible = False
-        FormHost.glu().gnt().__Indietro__.Visible = False
-        FormHost.glu().gnt().__EsciSplit__.Visible = True
+        FormHost.glu().gnt().HeaderLabel.Visible = False
+        FormHost.glu().gnt().MessageLabel.Text = AppState.Messages(422)
+        FormHost.glu().gnt().MessageLabel.Visible = True
+        FormHost.glu().gnt().InfoLabel.Visible = False
+        FormHost.glu().gnt().FirstOption.Visible = False
+        FormHost.glu().gnt().SecondOption.Visible = False
+        FormHost.glu().gnt().ThirdOption.Visible = False
+        FormHost.glu().gnt().OkButton.Visible = False
+        FormHost.glu().gnt().ProgressIndicator.Visible = True
         FormHost.glu().gnt().Show()
         FormHost.glu().gnt().Refresh()
         Cursor.Current = Cursors.WaitCursor
@@ -111,9 +111,9 @@ Partial Friend NotInheritable Class MainForm10
         AppState.erv(AppState.ProbePath)
 
         emptyValue = String.Empty
-        AppState.erw(AppState.ena, emptyValue)
+        AppState.erw(AppState.QueryText, emptyValue)
 
-        mydata = AppState.glf(AppState.ena)
+        mydata = AppState.glf(AppState.QueryText)
         TotalNumberOfDocuments = mydata.Rows.Count
         ' Column 0 of mydata is not a category, so categories are columns 1 to eli and every loop
         ' below runs from 1. CShort limits this to 32767 categories.

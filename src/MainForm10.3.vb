@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class MainForm10
 
         Dim tableName As String = StringTable2.GetText(858426384)
         AppState.DropTable(tableName)
-        Dim suffix As String = AppState.ConfigValues(19)
+        Dim suffix As String = AppState.ekz(19)
         AppState.ProbePath = StringTable2.GetText(858426596) & suffix & StringTable2.GetText(858427185)
         AppState.ExecuteSql(AppState.ProbePath)
         tableName = StringTable2.GetText(858427164)

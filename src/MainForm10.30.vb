@@ -108,21 +108,21 @@ Partial Friend NotInheritable Class MainForm10
 #End Region
 
 #Region "CLICK COMBO BOX"
-    Private Sub EditSelectedEntry(ByVal e As Object, ByVal s As EventArgs)
+    Private Sub EditSelectedEntry(ByVal e As Object, ByVal s As EventArgs) Handles ExportButton.Click
         If _selectedName = String.Empty Then
             MsgBox(StringTable2.GetString(858485476))
         Else
 
             'Select..
             Dim Xtxt As String = _selectedName
-            cv.Arguments(8) = StringTable2.GetString(858485440)
-            cv.Arguments(10) = Xtxt
+            cv.ekz(8) = StringTable2.GetString(858485440)
+            cv.ekz(10) = Xtxt
             Dim amw As New InputDialog
             amw.ShowDialog()
-            cv.Arguments(8) = String.Empty
+            cv.ekz(8) = String.Empty
 
             'Run.
-            If cv.Arguments(4) = String.Empty And cv.IsAutomaticRun Then cv.Arguments(4) = cv.DefaultArguments(0)
+            If cv.ekz(4) = String.Empty And cv.IsAutomaticRun Then cv.ekz(4) = cv.DefaultArguments(0)
             If cv.ReadMode = 623 Then
                 cv.StatusCode = 98 : cv.RunMode = 9
 
@@ -134,9 +134,9 @@ Partial Friend NotInheritable Class MainForm10
                     cv.DropTable(stAnswer)
 
                 Else
-                    cv.ProbePath = StringTable2.GetString(858485453) & cv.Arguments(10) & StringTable2.GetString(858485436) & cv.Arguments(4) & StringTable2.GetString(858460403) : cv.ExecuteSql(cv.ProbePath)
+                    cv.ProbePath = StringTable2.GetString(858485453) & cv.ekz(10) & StringTable2.GetString(858485436) & cv.ekz(4) & StringTable2.GetString(858460403) : cv.ExecuteSql(cv.ProbePath)
 
-                    cv.ProbePath = StringTable2.GetString(858485401) & cv.Arguments(4) & StringTable2.GetString(858486132) & cv.Arguments(10) & StringTable2.GetString(858486080) : cv.ExecuteSql(cv.ProbePath)
+                    cv.ProbePath = StringTable2.GetString(858485401) & cv.ekz(4) & StringTable2.GetString(858486132) & cv.ekz(10) & StringTable2.GetString(858486080) : cv.ExecuteSql(cv.ProbePath)
                 End If
                 DeleteButton.Enabled = False : EditButton.Enabled = False
                 cv.StatusCode = 98
@@ -162,12 +162,12 @@ Partial Friend NotInheritable Class MainForm10
         '
         Dim icheck As New Int16
         For i = 0 To EntryGrid.RowCount - 1
-            If EntryGrid.Rows(i).Cells(0).Value = cv.Arguments(10) Then _selectedName = cv.Arguments(10) : icheck = 1
+            If EntryGrid.Rows(i).Cells(0).Value = cv.ekz(10) Then _selectedName = cv.ekz(10) : icheck = 1
         Next
         If icheck = 0 Then
             RefreshDisplay()
             _selectedName = EntryGrid.Rows(0).Cells(0).Value()
-            cv.Arguments(10) = _selectedName
+            cv.ekz(10) = _selectedName
             BuildChart()
         Else
             BuildChart()
@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class MainForm10
 #End Region
 
 #Region "PLOT REFERENCES TABLE"
-    Private Sub OnRefreshClick2(ByVal e As Object, ByVal s As EventArgs)
+    Private Sub OnRefreshClick2(ByVal e As Object, ByVal s As EventArgs) Handles SaveButton.Click
         '
         ' show words-filters-fsets TABLE
         '
@@ -310,16 +310,16 @@ Partial Friend NotInheritable Class MainForm10
     End Sub
 #End Region
 
-    Private Sub HandleExitRequest(ByVal e As Object, ByVal s As EventArgs)
+    Private Sub HandleExitRequest(ByVal e As Object, ByVal s As EventArgs) Handles CancelButton.Click
         Dim t As Int32 = 0
         Dim j As Int16
         If cv.StatusCode = 687 Then
             FileClose()
             cv.StatusCode = 0
-        ElseIf cv.Flags(5) = 68 Then
-            cv.Arguments(1) = StringTable2.GetString(858491499) : Cursor.Current = Cursors.Default : cv.StatusCode = 687 : Me.Close()
-        ElseIf cv.Arguments(1) = StringTable2.GetString(858491499) Then
-            cv.Arguments(1) = String.Empty
+        ElseIf cv.elr(5) = 68 Then
+            cv.ekz(1) = StringTable2.GetString(858491499) : Cursor.Current = Cursors.Default : cv.StatusCode = 687 : Me.Close()
+        ElseIf cv.ekz(1) = StringTable2.GetString(858491499) Then
+            cv.ekz(1) = String.Empty
         Else
             cv.RunMode = 0 : cv.StepCode = 0 : cv.StatusCode = 0 : cv.ReadMode = 0
 
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class MainForm10
                     j = 6
                 End If
                 If j = MsgBoxResult.Yes Then
-                    cv.Arguments(1) = StringTable2.GetString(858491499) : Cursor.Current = Cursors.Default : cv.StatusCode = 687 : Me.Close()
+                    cv.ekz(1) = StringTable2.GetString(858491499) : Cursor.Current = Cursors.Default : cv.StatusCode = 687 : Me.Close()
                 End If
             Else
                 If i = 1 Then
@@ -360,16 +360,16 @@ Partial Friend NotInheritable Class MainForm10
 
                 If i = 1 And t >= 50 And j2 = 0 Then
                     FormHost.Dialogs.VariableSelection.Text = cv.Messages(1410) _
-              : FormHost.Dialogs.VariableSelection.SortByLabel.Text = cv.Messages(1422) _
-              : FormHost.Dialogs.VariableSelection.FirstOption.Text = cv.Messages(1414) _
-              : FormHost.Dialogs.VariableSelection.SecondOption.Text = cv.Messages(1423) _
-              : FormHost.Dialogs.VariableSelection.ThirdOption.Text = cv.Messages(907) _
-              : FormHost.Dialogs.VariableSelection.FourthOption.Text = cv.Messages(878) _
-              : FormHost.Dialogs.VariableSelection.IdentifierOption.Text = UCase(cv.Messages(439))
-                    FormHost.Dialogs.VariableSelection.SecondOption.Visible = True : FormHost.Dialogs.VariableSelection.SortByLabel.Visible = True _
-              : FormHost.Dialogs.VariableSelection.FirstOption.Visible = True : FormHost.Dialogs.VariableSelection.ThirdOption.Visible = True _
-              : FormHost.Dialogs.VariableSelection.FourthOption.Visible = True : FormHost.Dialogs.VariableSelection.IdentifierOption.Visible = True
-                    FormHost.Dialogs.VariableSelection.FifthOption.Visible = False : FormHost.Dialogs.VariableSelection.SixthOption.Visible = False
+              : FormHost.Dialogs.VariableSelection.HeaderLabel.Text = cv.Messages(1422) _
+              : FormHost.Dialogs.VariableSelection.MessageLabel.Text = cv.Messages(1414) _
+              : FormHost.Dialogs.VariableSelection.FirstOption.Text = cv.Messages(1423) _
+              : FormHost.Dialogs.VariableSelection.SecondOption.Text = cv.Messages(907) _
+              : FormHost.Dialogs.VariableSelection.ThirdOption.Text = cv.Messages(878) _
+              : FormHost.Dialogs.VariableSelection.OkButton.Text = UCase(cv.Messages(439))
+                    FormHost.Dialogs.VariableSelection.FirstOption.Visible = True : FormHost.Dialogs.VariableSelection.HeaderLabel.Visible = True _
+              : FormHost.Dialogs.VariableSelection.MessageLabel.Visible = True : FormHost.Dialogs.VariableSelection.SecondOption.Visible = True _
+              : FormHost.Dialogs.VariableSelection.ThirdOption.Visible = True : FormHost.Dialogs.VariableSelection.OkButton.Visible = True
+                    FormHost.Dialogs.VariableSelection.InfoLabel.Visible = False : FormHost.Dialogs.VariableSelection.ProgressIndicator.Visible = False
 
                     FormHost.Dialogs.VariableSelection.ShowDialog() : FormHost.Dialogs.VariableSelection.Close()
 
@@ -390,7 +390,7 @@ Partial Friend NotInheritable Class MainForm10
                             If j = MsgBoxResult.No Then GoTo ExitSelect
                         End If
 
-                        BuildExportTable()
+                        ExportToTextFile()
                         cv.StatusCode = 22
                     End If
                     If cv.ReadMode = 2 Then
@@ -400,7 +400,7 @@ Partial Friend NotInheritable Class MainForm10
                     If cv.ReadMode = 3 Then
                         j = MsgBox(cv.Messages(293) & StringTable2.GetString(858396798) & cv.Messages(1424) & Str(cv.LabelCount) & cv.Messages(1415), MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2)
                         If j = MsgBoxResult.No Then cv.StatusCode = 0 : GoTo ExitSelect
-                        cv.Arguments(1) = StringTable2.GetString(858491499) : Cursor.Current = Cursors.Default : cv.StatusCode = 687 : Me.Close() : GoTo ExitSelect
+                        cv.ekz(1) = StringTable2.GetString(858491499) : Cursor.Current = Cursors.Default : cv.StatusCode = 687 : Me.Close() : GoTo ExitSelect
                     End If
                 End If
                 cv.StatusCode = 687 : Me.Close()

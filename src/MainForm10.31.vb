@@ -157,8 +157,8 @@ Partial Class MainForm10
         AppState.ProbePath = StringTable2.awk(858489564)
         AppState.erv(AppState.ProbePath)
         emptyText = String.Empty
-        AppState.erw(AppState.ena, emptyText)
-        tab = AppState.glf(AppState.ena)
+        AppState.erw(AppState.QueryText, emptyText)
+        tab = AppState.glf(AppState.QueryText)
         t2 = StringTable2.awk(858435051)
         AppState.erw(t2)
 
@@ -322,7 +322,7 @@ Partial Class MainForm10
 
     End Sub
 
-    Private Sub ExportReport(sender As System.Object, e As System.EventArgs)
+    Private Sub ExportLemmaText(sender As System.Object, e As System.EventArgs)
 
         ' The default file name is the profile name in upper case followed by "_TEXT.TXT".
         Dim a As String = UCase(AppState.ProfileName) & "_TEXT.TXT"
@@ -388,7 +388,7 @@ Partial Class MainForm10
 
     End Sub
 
-    Private Sub RunReportQuery(sender As System.Object, e As System.EventArgs)
+    Private Sub RunReportQuery(sender As System.Object, e As System.EventArgs) Handles DeleteButton.Click
 
         Dim lastValue As Object
         Dim exists, answer As Int16
@@ -406,10 +406,10 @@ Partial Class MainForm10
                 AppState.ReadMode = 0
                 Windows.Forms.Cursor.Current = Cursors.WaitCursor
                 RefreshImportData()
-                auz()
+                RunReportQuery()
                 Windows.Forms.Cursor.Current = Cursors.Default
             Else
-                auz()
+                RunReportQuery()
             End If
 
         Else
@@ -440,15 +440,15 @@ Partial Class MainForm10
             ' thread.
             FormHost.glu.gnt.Close()
             FormHost.glu.gnt.Text = AppState.Messages(1410)
-            FormHost.glu.gnt.__n77a7e73eaca4c70b0e993656.Visible = False
-            FormHost.glu.gnt.__n701ad67cdd8a748cb76c72ee.Text = AppState.Messages(422)
-            FormHost.glu.gnt.__n701ad67cdd8a748cb76c72ee.Visible = True
-            FormHost.glu.gnt.__na13ad1d8f306e8776f4979ef.Visible = False
-            FormHost.glu.gnt.__neaa03f76366efa94780bebce.Visible = False
-            FormHost.glu.gnt.__nf227de9aa42d26b5bb4e383a.Visible = False
-            FormHost.glu.gnt.__n0bdeac8ce258504c61c48605.Visible = False
-            FormHost.glu.gnt.__n06f3b01c1a5e291477478b19.Visible = False
-            FormHost.glu.gnt.__n916ebddce72cda39bcfd5d6a.Visible = True
+            FormHost.glu.gnt.HeaderLabel.Visible = False
+            FormHost.glu.gnt.MessageLabel.Text = AppState.Messages(422)
+            FormHost.glu.gnt.MessageLabel.Visible = True
+            FormHost.glu.gnt.InfoLabel.Visible = False
+            FormHost.glu.gnt.FirstOption.Visible = False
+            FormHost.glu.gnt.SecondOption.Visible = False
+            FormHost.glu.gnt.ThirdOption.Visible = False
+            FormHost.glu.gnt.OkButton.Visible = False
+            FormHost.glu.gnt.ProgressIndicator.Visible = True
             FormHost.glu.gnt.Show()
             FormHost.glu.gnt.Refresh()
             Windows.Forms.Cursor.Current = Cursors.WaitCursor

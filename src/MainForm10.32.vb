@@ -52,7 +52,7 @@ Partial Friend NotInheritable Class MainForm10
                 ' matches, the filter equals StatusText and the sort is not Messages(1309).
                 ' Answering No leaves before any table is touched.
                 If FilterComboBox.Text = StatusText And SortComboBox.Text <> AppState.Messages(1309) Then
-                    warning_depends = MsgBox(StringTable2.GetText(858493800) & AppState.Parameters(2) & StringTable2.GetText(858493713), MsgBoxStyle.YesNo, StringTable2.GetText(858396743))
+                    warning_depends = MsgBox(StringTable2.GetText(858493800) & AppState.ekz(2) & StringTable2.GetText(858493713), MsgBoxStyle.YesNo, StringTable2.GetText(858396743))
                     If warning_depends = MsgBoxResult.No Then
                         All_Words = True
                         Exit Sub
@@ -62,17 +62,17 @@ Partial Friend NotInheritable Class MainForm10
             If FilterComboBox.Text = StatusText And SortComboBox.Text <> AppState.Messages(1309) And All_Words = False Then
                 ' Parameters(2) is kept here and written back at the end of this branch, because
                 ' the input dialog below may change it during the run.
-                Percentage = AppState.Parameters(2)
+                Percentage = AppState.ekz(2)
                 If AppState.TableExists(StringTable2.GetText(858435051)) = False Then
                     ' The input dialog appears only while the grid is hidden. With the grid
                     ' visible, an empty Parameters(2) goes straight to the exit below.
-                    If AppState.Parameters(2) = String.Empty And RecordsGrid.Visible = False Then
+                    If AppState.ekz(2) = String.Empty And RecordsGrid.Visible = False Then
                         Dim FormData As New InputForm
                         FormData.ShowDialog()
                     End If
                     ' An empty Parameters(2) after the dialog means no value was given, so
                     ' ReadMode goes back to 0 and no table is built.
-                    If AppState.Parameters(2) = String.Empty Then
+                    If AppState.ekz(2) = String.Empty Then
                         AppState.ReadMode = 0
                         Exit Sub
                     Else
@@ -85,8 +85,8 @@ Partial Friend NotInheritable Class MainForm10
                 ' primo bottone factorial: si va all'analisi vera e propria
                 ' ********************************
                 ' definizione della tabella data set principale...
-                AppState.BuildQuery(AppState.MainQuery, Tabella)
-                Dim TabellaGrid As DataTable = AppState.GetTable(AppState.MainQuery)
+                AppState.BuildQuery(AppState.QueryText, Tabella)
+                Dim TabellaGrid As DataTable = AppState.GetTable(AppState.QueryText)
                 ' Fewer than four columns stops the run before any table is dropped or created, so
                 ' the database is left as it was.
                 If TabellaGrid.Columns.Count < 4 Then
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class MainForm10
                 AppState.DropTable(StringTable2.GetText(858435292))
                 AppState.DropTable(StringTable2.GetText(858493047))
                 AppState.DropTable(StringTable2.GetText(858493158))
-                AppState.Parameters(2) = Percentage
+                AppState.ekz(2) = Percentage
             Else
                 System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
                 AppState.DropTable(StringTable2.GetText(858431817))
@@ -186,11 +186,11 @@ Partial Friend NotInheritable Class MainForm10
                 AppState.ProbePath = StringTable2.GetText(858493267)
                 AppState.ExecuteSql(AppState.ProbePath)
                 Dim Tabella As String = Nothing
-                AppState.BuildQuery(AppState.MainQuery, Tabella)
+                AppState.BuildQuery(AppState.QueryText, Tabella)
                 ' ********************************************************************
                 ' questa tabella è il tassello essenziale dell'operazione
                 ' ********************************************************************
-                Dim TabellaInput As DataTable = AppState.GetTable(AppState.MainQuery)
+                Dim TabellaInput As DataTable = AppState.GetTable(AppState.QueryText)
                 For _rowIndex = 0 To TabellaInput.Rows.Count - 1
                     For _columnIndex = 1 To TabellaInput.Columns.Count - 1
                         ' Convert.ToString turns DBNull into an empty string, so both null and
@@ -206,25 +206,25 @@ Partial Friend NotInheritable Class MainForm10
                     ' A non-empty _selectedName replaces Parameters(4). An empty one keeps
                     ' whatever value was there before.
                     If _selectedName <> String.Empty Then
-                        AppState.Parameters(4) = _selectedName
+                        AppState.ekz(4) = _selectedName
                     End If
                     ' **********************************************************************************************************
                     ' ordinary cols: in this case the form VariableAnalysis is bypassed
                     ' **********************************************************************************************************
-                    If AppState.Parameters(4) <> String.Empty Then
+                    If AppState.ekz(4) <> String.Empty Then
                         ' ***********************************************************************
                         ' istruzione di apertura modulo in causa
                         ' ***********************************************************************
                         AppState.ReadMode = 544
                         ' ReadMode is set to 544 before the options dialog and read back after it
-                        ' closes. 3 closes the main form, 1 opens the dendrogram and 2 opens the
+                        ' closes. 3 closes the dialog, 1 opens the dendrogram and 2 opens the
                         ' charts. Any other value falls through and the method ends with nothing
                         ' more done.
                         Dim FormCal2 As New OptionsDialog2
                         FormCal2.ShowDialog()
                         If AppState.ReadMode = 3 Then
                             AppState.ReadMode = 0
-                            FormHost.GetInstance().GetMainForm().Close()
+                            My.Forms.OptionsDialog2.Close()
                             Exit Sub
                         ElseIf AppState.ReadMode = 1 Then
                             AppState.ReadMode = 0
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class MainForm10
                             ' only while the dendrogram window is open. All of them are set back
                             ' to their defaults once it closes.
                             AppState.DendrogramMode = True
-                            AppState.Parameters(7) = StringTable2.GetText(858391784)
+                            AppState.ekz(7) = StringTable2.GetText(858391784)
                             ' salvo l'ID del metodo keywords
                             AppState.ReadMode = 341
                             ' mantiene il flusso del programma all'interno delle enniadi
@@ -240,22 +240,22 @@ Partial Friend NotInheritable Class MainForm10
                             ' The same table is dropped both before and after the dendrogram
                             ' window, so none is left from an earlier run or for the next one.
                             AppState.DropTable(StringTable2.GetText(858405609))
-                            Dim FormTabDen As New GalleFen.FormTabDendro
+                            Dim FormTabDen As New GalleFen.ExportForm
                             FormTabDen.ShowDialog()
                             AppState.FlowLevel = 0
-                            AppState.Parameters(7) = String.Empty
+                            AppState.ekz(7) = String.Empty
                             AppState.DendrogramMode = False
                             AppState.ReadMode = 0
                             AppState.DropTable(StringTable2.GetText(858405609))
                             AppState.DropTable(StringTable2.GetText(858493521))
                             AppState.DropTable(StringTable2.GetText(858429046))
-                            AppState.Parameters(19) = String.Empty
+                            AppState.ekz(19) = String.Empty
                             ' resets all variables and elements
                             ReportBuilder.ResetAll()
                             Exit Sub
                         ElseIf AppState.ReadMode = 2 Then
                             AppState.ReadMode = 0
-                            AppState.Parameters(12) = StringTable2.GetText(858493390)
+                            AppState.ekz(12) = StringTable2.GetText(858493390)
                             Dim FormCharts As New GalleFen.FormTabCharts
                             FormCharts.ShowDialog()
                             ' ****************************************************
@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class MainForm10
                     Else ' end of group selection (pressing new selected group)
                         ' When Parameters(4) is empty, the chart window opens directly and the
                         ' options dialog is skipped.
-                        AppState.Parameters(12) = StringTable2.GetText(858493390)
+                        AppState.ekz(12) = StringTable2.GetText(858493390)
                         Dim FormCharts As New GalleFen.FormTabCharts
                         FormCharts.ShowDialog()
                         ' ****************************************************
@@ -315,9 +315,9 @@ Partial Friend NotInheritable Class MainForm10
                     TabellazioGlob = TabellaInput.Copy
                     ' OptionFlags(16) is 1 only around this ComputeTables call. The cross-table
                     ' branch uses CrossTableMode for the same step instead.
-                    AppState.OptionFlags(16) = 1
+                    AppState.elr(16) = 1
                     DataProcessor.ComputeTables(TabellazioGlob, Matrix, Labels, Count, Supp, StringTable2.GetText(858493794), Selected)
-                    AppState.OptionFlags(16) = 0
+                    AppState.elr(16) = 0
                     AppState.ExtendedOutput = False
                     Dim FormGlobal As New GalleryForm
                     FormGlobal.ShowDialog()
@@ -375,7 +375,7 @@ Partial Friend NotInheritable Class MainForm10
         ' DataGridView throws; the new table is bound only after the grid is empty.
         RecordsGrid.Rows.Clear()
         RecordsGrid.DataSource = Tabellazio
-        DataText2col.Visible = False
+        PrimaryChart.Visible = False
         SpacerPanel.Visible = True
     End Sub
 

@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class MainForm10
     ''' otherwise similarity pairs between contexts are computed, exported, and a follow-up dialog
     ''' is opened.
     ''' </summary>
-    Private Sub LoadAnalysis(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub LoadAnalysis(ByVal sender As Object, ByVal e As EventArgs) Handles AddButton.Click
         Dim k, buf As Integer
         Dim key As String
         Dim gco As Integer
@@ -497,7 +497,7 @@ Partial Friend NotInheritable Class MainForm10
                 For _rowIndex = 0 To RecordsGrid.Columns.Count - 1
                     ' Numeric columns get a fixed format and a narrow width. The other columns get
                     ' a wider width and a background that depends on dark mode.
-                    If IsNumericColumn(_rowIndex) Then
+                    If IsValueColumn(_rowIndex) Then
 
                         RecordsGrid.Columns(_rowIndex).DefaultCellStyle.Format = StringTable2.GetString(858392567)
                         RecordsGrid.Columns(_rowIndex).DefaultCellStyle.BackColor = Color.LightGray
@@ -524,7 +524,7 @@ Partial Friend NotInheritable Class MainForm10
             Next
 
             GetSecondaryChart.Visible = False
-            pan8a5.Visible = False
+            PrimaryChart.Visible = False
 
             RecordsGrid.Refresh()
             RecordsGrid.Visible = True
@@ -543,7 +543,7 @@ Partial Friend NotInheritable Class MainForm10
             ' must follow any refresh that rebuilds the rows.
             For _rowIndex = 0 To RecordsGrid.RowCount - 1
                 For _columnIndex = 0 To RecordsGrid.Columns.Count - 1
-                    If IsNumericColumn(_columnIndex) Then
+                    If IsValueColumn(_columnIndex) Then
                         If RecordsGrid.Rows(_rowIndex).Cells(_columnIndex).Value = Convert.ToDouble(0) Then
                             RecordsGrid.Rows(_rowIndex).Cells(_columnIndex).Style = New DataGridViewCellStyle With {.ForeColor = Color.LightGray, .BackColor = Color.LightGray}
                         End If
@@ -587,27 +587,27 @@ Partial Friend NotInheritable Class MainForm10
 
             'for stats with supplementary variables
 
-            If AppState.SelectionParts(1) = String.Empty Then
+            If AppState.ekz(1) = String.Empty Then
                 ' The name includes SelectionParts(3) only when SelectionParts(1) is not empty.
-                AppState.SupplementaryName = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858500756) & AppState.SelectionParts(4)
+                AppState.SupplementaryName = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858500756) & AppState.ekz(4)
             Else
-                AppState.SupplementaryName = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858392945) & AppState.SelectionParts(3) & StringTable2.GetString(858500756) & AppState.SelectionParts(4)
+                AppState.SupplementaryName = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858392945) & AppState.ekz(3) & StringTable2.GetString(858500756) & AppState.ekz(4)
             End If
 
             Cursor.Current = Cursors.WaitCursor
 
             FormHost.Forms.DbManaCo.Text = AppState.Messages(1068)
-            FormHost.Forms.DbManaCo.tabb11.Visible = False
+            FormHost.Forms.DbManaCo.HeaderLabel.Visible = False
 
-            FormHost.Forms.DbManaCo.lab12.Text = UCase(AppState.Messages(219))
-            FormHost.Forms.DbManaCo.lab12.Visible = True
+            FormHost.Forms.DbManaCo.MessageLabel.Text = UCase(AppState.Messages(219))
+            FormHost.Forms.DbManaCo.MessageLabel.Visible = True
 
-            FormHost.Forms.DbManaCo.cont12_a.Visible = False
-            FormHost.Forms.DbManaCo.cont56.Visible = False
-            FormHost.Forms.DbManaCo.cont11.Visible = False
-            FormHost.Forms.DbManaCo.cont1_thes_anal.Visible = False
-            FormHost.Forms.DbManaCo.cont7_topic.Visible = False
-            FormHost.Forms.DbManaCo.cont8_topic.Visible = True
+            FormHost.Forms.DbManaCo.InfoLabel.Visible = False
+            FormHost.Forms.DbManaCo.FirstOption.Visible = False
+            FormHost.Forms.DbManaCo.SecondOption.Visible = False
+            FormHost.Forms.DbManaCo.ThirdOption.Visible = False
+            FormHost.Forms.DbManaCo.OkButton.Visible = False
+            FormHost.Forms.DbManaCo.ProgressIndicator.Visible = True
 
             FormHost.Forms.DbManaCo.Show()
             FormHost.Forms.DbManaCo.Refresh()
@@ -617,7 +617,7 @@ Partial Friend NotInheritable Class MainForm10
 
             AppState.ProbePath = StringTable2.GetString(858497398)
             AppState.ExecuteCommand(AppState.ProbePath)
-            AppState.ProbePath = StringTable2.GetString(858497430) & AppState.SelectionParts(4) & StringTable2.GetString(858426831)
+            AppState.ProbePath = StringTable2.GetString(858497430) & AppState.ekz(4) & StringTable2.GetString(858426831)
             AppState.ExecuteCommand(AppState.ProbePath)
 
             key = StringTable2.GetString(858434690)
@@ -625,7 +625,7 @@ Partial Friend NotInheritable Class MainForm10
 
             AppState.ProbePath = StringTable2.GetString(858497088)
             AppState.ExecuteCommand(AppState.ProbePath)
-            AppState.ProbePath = StringTable2.GetString(858497159) & AppState.SelectionParts(4) & StringTable2.GetString(858426831)
+            AppState.ProbePath = StringTable2.GetString(858497159) & AppState.ekz(4) & StringTable2.GetString(858426831)
             AppState.ExecuteCommand(AppState.ProbePath)
 
             key = StringTable2.GetString(858428997)

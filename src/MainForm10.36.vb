@@ -12,12 +12,12 @@ Partial Friend NotInheritable Class MainForm10
 
         GetSecondaryChart.Visible = False
 
-        If AppState.Options(4) = String.Empty Then
+        If AppState.ekz(4) = String.Empty Then
             MsgBox(StringTable2.Lookup(858503392))
             Exit Sub
         End If
 
-        Dim idstaff_0 As String = AppState.Options(4)
+        Dim idstaff_0 As String = AppState.ekz(4)
 
         Dim x_s(0 To 500) As Double
         Dim y_s(0 To 500) As Double
@@ -552,7 +552,7 @@ Partial Friend NotInheritable Class MainForm10
             PrimaryChart.PeAnnotation.Graph.Y(_rowIndex - 1) = y_s(_rowIndex)
             PrimaryChart.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
 
-            If AppState.Options(7) = StringTable2.Lookup(858391784) Then
+            If AppState.ekz(7) = StringTable2.Lookup(858391784) Then
                 Dim ragioni As Double
 
                 ragioni = (punti_0(_rowIndex) - min) / (max - min) * 1.8 + 1.2
@@ -600,7 +600,7 @@ Partial Friend NotInheritable Class MainForm10
         PrimaryChart.PeColor.GraphForeground = Color.FromArgb(255, 0, 0, 0)
         PrimaryChart.PeUserInterface.HotSpot.GraphAnnotation = True
 
-        If AppState.Options(11) = StringTable2.Lookup(858391784) Then
+        If AppState.ekz(11) = StringTable2.Lookup(858391784) Then
             PrimaryChart.PePlot.Allow.Bubble = True
             PrimaryChart.PePlot.Method = CType(7, Enums.SGraphPlottingMethod)
         Else

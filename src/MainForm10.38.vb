@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class MainForm10
     Private Sub ApplySearchFilter()
         AppState.DialogMode = 78 : AppState.DialogFlag = False
         ' The dialog reads the uppercased texts of the two buttons from Parameters 5 and 6.
-        AppState.Parameters(5) = UCase(NewButton.Text) : AppState.Parameters(6) = UCase(DeleteButton2.Text)
+        AppState.ekz(5) = UCase(NewButton.Text) : AppState.ekz(6) = UCase(DeleteButton2.Text)
         FormHost.Instance.SettingsDialog.ShowDialog()
         AppState.DialogMode = 0
         BuildGraph2()
@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class MainForm10
         RecordsGrid.Sort(RecordsGrid.Columns(5), System.ComponentModel.ListSortDirection.Descending)
 
         RecordsGrid.Refresh()
-        MatrixControl.Visible = False : GetSecondaryChart.Visible = False : PreviewBrowser.Visible = False
+        PrimaryChart.Visible = False : GetSecondaryChart.Visible = False : PreviewBrowser.Visible = False
         SpacerPanel.Visible = True
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         MsgBox(StringTable2.GetString(858506936))
@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class MainForm10
         ' The grid height is twice the toolbar's Top.
         RecordsGrid.Width = 350 : RecordsGrid.Height = ToolbarPanel.Top + ToolbarPanel.Top
         RecordsGrid.Dock = System.Windows.Forms.DockStyle.None : RecordsGrid.Refresh()
-        MatrixControl.Visible = False : GetSecondaryChart.Visible = False
+        PrimaryChart.Visible = False : GetSecondaryChart.Visible = False
         SpacerPanel.Width = (Me.Width - EntryGrid.Width - RecordsGrid.Width)
         SpacerPanel.Visible = True
         ' web browser
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class MainForm10
         RecordsGrid.Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         RecordsGrid.Width = 350 : RecordsGrid.Height = ToolbarPanel.Top + ToolbarPanel.Top
         RecordsGrid.Dock = System.Windows.Forms.DockStyle.None : RecordsGrid.Refresh()
-        MatrixControl.Visible = False
+        PrimaryChart.Visible = False
         SpacerPanel.Visible = True
         ' The browser is positioned and given text only in ViewMode 0.
         If AppState.ViewMode = 0 Then
@@ -247,7 +247,7 @@ Partial Friend NotInheritable Class MainForm10
         ' Row 5 is selected when it exists; otherwise the last row is selected.
         If RecordsGrid.Rows.Count > 5 Then RecordsGrid.Rows(5).Selected = True Else RecordsGrid.Rows(RecordsGrid.Rows.Count - 1).Selected = True
         RecordsGrid.Refresh()
-        MatrixControl.Visible = False : SpacerPanel.Visible = True
+        PrimaryChart.Visible = False : SpacerPanel.Visible = True
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 

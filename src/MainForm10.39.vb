@@ -252,8 +252,8 @@ Partial Friend NotInheritable Class MainForm10
         AppState.erv(AppState.ProbePath)
         '
         filterText = Nothing
-        AppState.erw(AppState.ena, filterText)
-        amountsTable = AppState.glf(AppState.ena)
+        AppState.erw(AppState.QueryText, filterText)
+        amountsTable = AppState.glf(AppState.QueryText)
         '
         ' celle vuote a zero
         '

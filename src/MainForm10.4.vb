@@ -17,9 +17,9 @@ Partial Friend NotInheritable Class MainForm10
         Dim license As New Nevron.NLicense(StringTable2.GetString(858395768))
         Nevron.NLicenseManager.Instance.SetLicense(license)
         Nevron.NLicenseManager.Instance.LockLicense = True
-        PrepareForm()
+        ModificaGallery()
         If AppState.DarkModeEnabled Then
-            AppState.ApplyAlternateColors(Me, AppState.AlternateBackColor, AppState.AlternateForeColor)
+            AppState.ApplyAlternateColors(Me, AppState.PanelColor, AppState.AlternateForeColor)
         End If
         If AppState.ReportType = 5 Then ReportBuilder.ResetReport()
         ' Multiline lets the toolbar text box take a custom height, and Y = 0 pins it to the top
@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class MainForm10
         SearchTextBox.TextBox.Location = New Point(SearchTextBox.TextBox.Location.X, 0)
         Dim fileName As String = StringTable2.GetString(858418190)
         Dim fileText As String = String.Empty
-        Call AppState.ReadTextFile(fileName, fileText, AppState.TextEncoding)
+        Call AppState.ReadTextFile(fileName, fileText, AppState.CurrentLabel)
         SearchTextBox.TextBox.Text = UCase(fileText)
         If AppState.ReportType = 1 Then
             StopButton.Visible = False
@@ -83,8 +83,8 @@ Partial Friend NotInheritable Class MainForm10
         ToolsContextMenu.Items(2).Text = AppState.Messages(1737)
         ToolsContextMenu.Items(3).Text = AppState.Messages(1736)
 
-        ViewContextMenu.Items(0).Text = AppState.Messages(1737)
-        ViewContextMenu.Items(1).Text = AppState.Messages(1736)
+        RowContextMenu2.Items(0).Text = AppState.Messages(1737)
+        RowContextMenu2.Items(1).Text = AppState.Messages(1736)
 
         RowContextMenu.Items(0).Text = AppState.Messages(1733)
         RowContextMenu.Items(1).Text = AppState.Messages(1732)
@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class MainForm10
                     DeleteButton2.Visible = True
                     InfoLabel.Visible = False
                     FilterGroup.Visible = False
-                    ResultsView.Visible = False
+                    RecordsGrid.Visible = False
                     FilterGroup.Visible = True
                     CategoryCombo.Visible = True
                     BrowseButton.Visible = True
@@ -180,7 +180,7 @@ Partial Friend NotInheritable Class MainForm10
                     ' Str keeps a leading space for a positive number, so a value of 5 is appended
                     ' as " 5".
                     RowContextMenu.Items(2).Text = AppState.Messages(1728) & StringTable2.GetString(858424806) & Str(AppState.NetworkValues(48))
-                    If AppState.Settings(1) = StringTable2.GetString(858425651) Then SubmitButton.Enabled = True
+                    If AppState.ekz(1) = StringTable2.GetString(858425651) Then SubmitButton.Enabled = True
                     SortCombo.Items.Clear()
                     SortCombo.Items.Add(UCase(AppState.Messages(328))) : SortCombo.Items.Add(UCase(AppState.Messages(364))) : SortCombo.Items.Add(UCase(AppState.Messages(602))) : SortCombo.Items.Add(UCase(AppState.Messages(1540))) : SortCombo.Items.Add(UCase(AppState.Messages(1541))) : SortCombo.Items.Add(UCase(AppState.Messages(1542)))
                     AppState.ProbePath = StringTable2.GetString(858426660)
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class MainForm10
                         SortCombo.Items.Add(UCase(AppState.Messages(1543)))
                     End If
                     SortCombo.Text = UCase(AppState.Messages(328))
-                    AppState.Settings(6) = String.Empty
+                    AppState.ekz(6) = String.Empty
                     CategoryCombo.Items.Clear()
                     CategoryCombo.Items.Add(AppState.Messages(363))
                     CategoryCombo.Items.Add(AppState.Messages(363) & StringTable2.GetString(858426793))
@@ -201,15 +201,15 @@ Partial Friend NotInheritable Class MainForm10
                     CategoryCombo.Items.Add(AppState.Messages(1309))
                     CategoryCombo.Text = AppState.Messages(363)
                     _chartType = 1
-                    ApplyMultiColor()
+                    ResetLayout()
                 Case 2
-                    If AppState.Settings(1) = StringTable2.GetString(858424813) Then SubmitButton.Enabled = True
+                    If AppState.ekz(1) = StringTable2.GetString(858424813) Then SubmitButton.Enabled = True
                     ' The menu caption shows NetworkValues(48) before the next line resets it to
                     ' 1. Swapping these two lines would always show 1.
                     RowContextMenu.Items(2).Text = AppState.Messages(1728) & StringTable2.GetString(858424806) & Str(AppState.NetworkValues(48))
                     AppState.WindowCode = 0
                     AppState.NetworkValues(48) = 1
-                    AppState.Settings(6) = String.Empty
+                    AppState.ekz(6) = String.Empty
                     ClearButton.Visible = True
                     BrowseButton.Visible = True
                     Me.Text = AppState.Messages(1061)
@@ -223,12 +223,12 @@ Partial Friend NotInheritable Class MainForm10
                     ResultsLabel.Text = UCase(AppState.ResultText)
                     _chartType = 1
                     AppState.LegendMode = 1
-                    ApplyMultiColor()
+                    ResetLayout()
             End Select
             ' With Settings(1) empty, the title ends after the profile name. Otherwise the
             ' Messages(979) label and Settings(3) are appended. Only report types 1 and 2 change
             ' the title here.
-            If AppState.Settings(1) = String.Empty Then
+            If AppState.ekz(1) = String.Empty Then
                 TitleSuffix = UCase(AppState.ProfileName)
                 If AppState.ReportType = 1 Then
                     Me.Text = AppState.Messages(1240) & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) _
@@ -245,12 +245,12 @@ Partial Friend NotInheritable Class MainForm10
                 If AppState.ReportType = 1 Then
                     Me.Text = AppState.Messages(1240) & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) _
                 & StringTable2.GetString(858405921) & UCase(TitleSuffix) _
-                & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.Settings(3) & StringTable2.GetString(858405935)
+                & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.ekz(3) & StringTable2.GetString(858405935)
                 End If
                 If AppState.ReportType = 2 Then
                     Me.Text = AppState.Messages(1061) & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) _
                     & StringTable2.GetString(858405921) & UCase(TitleSuffix) _
-                    & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.Settings(3) & StringTable2.GetString(858405935)
+                    & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.ekz(3) & StringTable2.GetString(858405935)
                 End If
             End If
             ' Report type 2 is maximized only after Show(), because it was hidden at the start of
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class MainForm10
             End If
             If AppState.ReportType = 4 Then
                 AppState.ShowForm = False
-                ShowMetrics()
+                LoadStatisticsGrid()
                 ApplyButton2.Text = AppState.Messages(164)
             End If
             If AppState.ReportType = 5 Then
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class MainForm10
             ' In the TypeComboBox, the StatusText entry is added only when PathExists succeeds.
             ' Every later item therefore sits one index lower when that check fails. Index 0 is
             ' always RemoveButton.Text.
-            If AppState.Settings(35) = StringTable2.GetString(858424489) Then
+            If AppState.ekz(35) = StringTable2.GetString(858424489) Then
                 AppState.ShowForm = False
                 Me.TypeComboBox.Items.Clear()
                 Me.TypeComboBox.Items.Add(RemoveButton.Text)
@@ -391,7 +391,7 @@ Partial Friend NotInheritable Class MainForm10
         End If
         If AppState.ReportType <> 2 Then
             If AppState.ReportType = 3 Then
-                Me.ResultsView.Refresh()
+                Me.RecordsGrid.Refresh()
             End If
             AppState.ShowForm = True
             Me.ShowInTaskbar = True
@@ -399,7 +399,7 @@ Partial Friend NotInheritable Class MainForm10
             Me.Refresh()
         End If
         If AppState.ReportType = 4 Then
-            Me.ResultsView.Refresh()
+            Me.RecordsGrid.Refresh()
         End If
         If AppState.ExtendedMode Then
             checkText = StringTable2.GetString(858425307)
@@ -461,7 +461,7 @@ Partial Friend NotInheritable Class MainForm10
                 Call AppState.CountProbeItems(AppState.ProbePath, AppState.ProbeLength)
             End If
             If AppState.ProbeLength > 3000 Then
-                SecondRadio.Enabled = False
+                GetSecondRadio.Enabled = False
                 GetFirstRadio.Enabled = False
             End If
         Else
@@ -480,7 +480,7 @@ Partial Friend NotInheritable Class MainForm10
             SearchTextBox.Size = New Size(1200, 63)
             fileName = StringTable2.GetString(858418190)
             fileText = String.Empty
-            Call AppState.ReadTextFile(fileName, fileText, AppState.TextEncoding)
+            Call AppState.ReadTextFile(fileName, fileText, AppState.CurrentLabel)
             SearchTextBox.TextBox.Text = UCase(fileText)
             HandleFormResize(Me, New EventArgs())
             SearchTextBox.Visible = True

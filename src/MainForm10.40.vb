@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class MainForm10
         ' are.
         If AppState.RunCounter <> 88 Then
 
-            AppState.ProbePath = StringTable2.GetString(858458049) : AppState.RecordCount = 0 : AppState.QueryCount(AppState.ProbePath, AppState.RecordCount) : AppState.Options(20) = String.Empty
+            AppState.ProbePath = StringTable2.GetString(858458049) : AppState.RecordCount = 0 : AppState.QueryCount(AppState.ProbePath, AppState.RecordCount) : AppState.ekz(20) = String.Empty
 
             Dim o As Boolean = False
 
@@ -90,8 +90,8 @@ Partial Friend NotInheritable Class MainForm10
                     End If
 
                     ' ripristino dati
-                    Dim sc As String = Nothing : AppState.RunCommand(AppState.StateQuery, sc)
-                    Dim dati_xx As DataTable = AppState.LoadTable(AppState.StateQuery)
+                    Dim sc As String = Nothing : AppState.RunCommand(AppState.QueryText, sc)
+                    Dim dati_xx As DataTable = AppState.LoadTable(AppState.QueryText)
 
                     ' Convert.ToString turns DBNull into an empty string. Null and blank cells in
                     ' column 1 onward therefore both become 0, and column 0 is left as it is.
@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class MainForm10
                     sq = StringTable2.GetString(858514832) : AppState.RunCommand(sq)
 
                     ' prelievo dati
-                    Dim sc As String = Nothing : AppState.RunCommand(AppState.StateQuery, sc)
+                    Dim sc As String = Nothing : AppState.RunCommand(AppState.QueryText, sc)
 
                 End If
 
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class MainForm10
 
         For _rowIndex = 1 To n
 
-            If AppState.Options(7) = StringTable2.GetString(858391784) Then
+            If AppState.ekz(7) = StringTable2.GetString(858391784) Then
 
                 ' NOME DESCRITTORE
                 PrimaryChart.PeAnnotation.Graph.X(_rowIndex - 1) = x(_rowIndex) : PrimaryChart.PeAnnotation.Graph.Y(_rowIndex - 1) = y(_rowIndex)

@@ -19,20 +19,20 @@ Partial Friend NotInheritable Class MainForm10
     Private Sub HandleIdleEvent(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
 
-    Private Sub HandleSearchClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleSearchClick(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripOpenButton.Click
         Dim Form As GalleFen.FormTabTables
         Dim Msg As String
 
-        If Not AppState.LicenseOk Then
+        If Not AppState.ShowForm Then
             Exit Sub
         End If
 
         _chartType = 4
-        AppState.Values(12) = StringTable2.GetText(858448833)
+        AppState.ekz(12) = StringTable2.GetText(858448833)
 
         ' Both conditions must hold to stop the search: Values(1) matches the text and Values(2)
         ' is empty.
-        If AppState.Values(1) = StringTable2.GetText(858425651) And AppState.Values(2) = String.Empty Then
+        If AppState.ekz(1) = StringTable2.GetText(858425651) And AppState.ekz(2) = String.Empty Then
             Exit Sub
         End If
 
@@ -47,17 +47,17 @@ Partial Friend NotInheritable Class MainForm10
                     Exit Sub
                 End If
 
-                ' LicenseOk stays False while the dialog is open, so HandleSearchClick,
+                ' ShowForm stays False while the dialog is open, so HandleSearchClick,
                 ' ProcessRequest and HandleMenuClick return at once if raised during it. It is set
                 ' back to True afterwards.
-                AppState.LicenseOk = False
+                AppState.ShowForm = False
                 Form = New GalleFen.FormTabTables()
                 Form.ShowDialog()
-                AppState.LicenseOk = True
+                AppState.ShowForm = True
                 AppState.StartMode = 9
-                AppState.Values(12) = String.Empty
+                AppState.ekz(12) = String.Empty
                 ' HandleMenuClick uses 1111 as a one-shot marker. The next menu pass resets it to
-                ' 0 and skips hiding ResultsChart that one time.
+                ' 0 and skips hiding PrimaryChart that one time.
                 AppState.ReadMode = 1111
             Else
                 ShowSummaryDocument()
@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class MainForm10
         SearchTextBox.TextBox.Location = New Point(SearchTextBox.TextBox.Location.X, 0)
         FileName = StringTable2.GetText(858418190)
         FileText = String.Empty
-        AppState.ReadWriteTextFile(FileName, FileText, AppState.FileInPath)
+        AppState.ReadWriteTextFile(FileName, FileText, AppState.CurrentLabel)
         ' The file text is shown upper-cased. An empty read leaves the box empty.
         SearchTextBox.TextBox.Text = UCase(FileText)
     End Sub
@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class MainForm10
         HandleFormResize(Me, New EventArgs())
     End Sub
 
-    Private Sub TogglePanel(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TogglePanel(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripSaveButton.Click
         ' Expand sets a height of 60 and collapse sets 20, so anything under 30 counts as
         ' collapsed. 20 expands and 60 collapses.
         If ToolStripOpenButton.Height < 30 Then
@@ -116,15 +116,15 @@ Partial Friend NotInheritable Class MainForm10
             Exit Sub
         End If
 
-        AppState.Values(1) = AppState.Values(1)
+        AppState.ekz(1) = AppState.ekz(1)
 
         If AppState.ReadMode = 2 Then
-            AppState.Values(1) = AppState.Values(1)
-            AppState.AnalysisCaption = StringTable2.GetText(858457331) & UCase(AppState.ProfileName) & StringTable2.GetText(858520464) & Trim(AppState.Values(19))
+            AppState.ekz(1) = AppState.ekz(1)
+            AppState.AnalysisCaption = StringTable2.GetText(858457331) & UCase(AppState.ProfileName) & StringTable2.GetText(858520464) & Trim(AppState.ekz(19))
             OutPath = StringTable2.GetText(858431883)
             ' OutPath and FilePath use the same key, so any earlier export at that path is removed
             ' before ExportTableToFile writes it again.
-            AppState.DeleteFile(OutPath)
+            AppState.DropTable(OutPath)
             AppState.ProbePath = StringTable2.GetText(858520146)
             AppState.InitializeFile(AppState.ProbePath)
 
@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class MainForm10
             DSTR.Columns.Add(StringTable2.GetText(858444171))
             DSTR.Columns.Add(StringTable2.GetText(858456542))
 
-            Query = Trim(AppState.Values(19))
+            Query = Trim(AppState.ekz(19))
             AppState.ProbePath = StringTable2.GetText(858520305) & Query & StringTable2.GetText(858520219)
             SourceTable = AppState.QueryTable(AppState.ProbePath)
             ViewXLS = New DataView(SourceTable)
@@ -166,24 +166,24 @@ Partial Friend NotInheritable Class MainForm10
     ''' CheckedChanged fires on both check and uncheck. The guard runs the request only when the
     ''' radio becomes checked.
     ''' </summary>
-    Private Sub OnFilterOneChecked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnFilterOneChecked(ByVal sender As Object, ByVal e As EventArgs) Handles GetFourthRadio.CheckedChanged
         If GetFourthRadio.Checked Then
             ProcessRequest()
         End If
     End Sub
 
-    Private Sub OnFilterTwoChecked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnFilterTwoChecked(ByVal sender As Object, ByVal e As EventArgs) Handles GetThirdRadio.CheckedChanged
         If GetThirdRadio.Checked Then
             ' CanRun must be True before the call, because ProcessRequest exits when it is False.
             AppState.CanRun = True
-            AppState.Values(0) = String.Empty
-            AppState.Values(42) = String.Empty
-            AppState.Values(39) = UnitComboBox.Text
+            AppState.ekz(0) = String.Empty
+            AppState.ekz(42) = String.Empty
+            AppState.ekz(39) = UnitComboBox.Text
             ProcessRequest()
         End If
     End Sub
 
-    Private Sub ConfirmAndRun(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ConfirmAndRun(ByVal sender As Object, ByVal e As EventArgs) Handles GetSecondRadio.CheckedChanged
         Dim Msg As String
         Dim Answer As Short
         Dim FilePath As String
@@ -208,11 +208,11 @@ Partial Friend NotInheritable Class MainForm10
         End If
     End Sub
 
-    Private Sub OnFilterThreeChecked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnFilterThreeChecked(ByVal sender As Object, ByVal e As EventArgs) Handles GetFirstRadio.CheckedChanged
         If GetFirstRadio.Checked Then
-            AppState.Values(42) = String.Empty
-            AppState.Values(0) = String.Empty
-            AppState.Values(39) = UnitComboBox.Text
+            AppState.ekz(42) = String.Empty
+            AppState.ekz(0) = String.Empty
+            AppState.ekz(39) = UnitComboBox.Text
             AppState.CanRun = True
             ProcessRequest()
         End If
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim Dialog As SelectionDialog
         Dim FilePath As String
 
-        If Not AppState.LicenseOk Then
+        If Not AppState.ShowForm Then
             Exit Sub
         End If
         If Not AppState.CanRun Then
@@ -237,8 +237,8 @@ Partial Friend NotInheritable Class MainForm10
         If GetFourthRadio.Checked Then
             ' The view reloads only when Values(35) changes, so repeated selection of the same
             ' option does nothing.
-            If AppState.Values(35) <> StringTable2.GetText(858424489) Then
-                AppState.Values(35) = StringTable2.GetText(858424489)
+            If AppState.ekz(35) <> StringTable2.GetText(858424489) Then
+                AppState.ekz(35) = StringTable2.GetText(858424489)
                 AppState.ViewMode = 5
                 HandleFormLoad(Nothing, Nothing)
                 FillResultsGrid()
@@ -249,9 +249,9 @@ Partial Friend NotInheritable Class MainForm10
                 ReportBuilder.BuildReport()
                 AppState.CanRun = True
                 If UnitComboBox.Text <> String.Empty Then
-                    AppState.Values(39) = UnitComboBox.Text
+                    AppState.ekz(39) = UnitComboBox.Text
                 Else
-                    AppState.Values(39) = String.Empty
+                    AppState.ekz(39) = String.Empty
                 End If
                 ' The radio is already checked in this branch, so this raises no event. Unchecking
                 ' it after the dialog is filtered by OnFilterTwoChecked.
@@ -261,7 +261,7 @@ Partial Friend NotInheritable Class MainForm10
                 GetThirdRadio.Checked = False
             End If
         ElseIf GetSecondRadio.Checked Then
-            AppState.Values(35) = StringTable2.GetText(858425294)
+            AppState.ekz(35) = StringTable2.GetText(858425294)
             AppState.ShowResults = False
             AppState.StartMode = 0
             AppState.AnalysisType = 3
@@ -316,9 +316,9 @@ Partial Friend NotInheritable Class MainForm10
                 End If
             End If
             If UnitComboBox.Text <> String.Empty Then
-                AppState.Values(39) = UnitComboBox.Text
+                AppState.ekz(39) = UnitComboBox.Text
             Else
-                AppState.Values(39) = String.Empty
+                AppState.ekz(39) = String.Empty
             End If
             RqaForm2 = New GalleFen.FormRQA()
             RqaForm2.ShowDialog()
@@ -340,110 +340,110 @@ Partial Friend NotInheritable Class MainForm10
     Private Sub ResetState()
         Dim SourcePath, TargetPath As String
         Dim FileName As String = StringTable2.GetText(858502610)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858447229)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858415223)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858428997)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858434198)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858434236)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858434880)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858426062)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858425307)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858435068)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858482952)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520991)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520685)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520701)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858429116)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858406747)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858434219)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858434843)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520971)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858391798)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858434267)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858406908)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858433857)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858429882)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858433836)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520659)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520618)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858488372)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520579)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520603)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858434926)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520819)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520768)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520792)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520744)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520760)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858520718)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858521444)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858521411)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858521434)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
         FileName = StringTable2.GetText(858521384)
-        AppState.DeleteFile(FileName)
+        AppState.DropTable(FileName)
 
         Dim TempPath As String
         ' Clears the 43 slots Values(20) through Values(62). The loop uses the shared _rowIndex
         ' field.
         For _rowIndex = 20 To 62
-            AppState.Values(_rowIndex) = String.Empty
+            AppState.ekz(_rowIndex) = String.Empty
         Next
 
         AppState.CanRun = False
         AppState.UsePairMode = False
         AppState.SelectionDone = False
-        AppState.Values(39) = String.Empty
+        AppState.ekz(39) = String.Empty
 
         ' This step runs only when the first file exists. It deletes a second file and initialises
         ' a third, then deletes the tested file itself.
         FileName = StringTable2.GetText(858435387)
         If AppState.FileExists(FileName) Then
             TempPath = StringTable2.GetText(858435355)
-            AppState.DeleteFile(TempPath)
+            AppState.DropTable(TempPath)
             AppState.ProbePath = StringTable2.GetText(858435569)
             AppState.InitializeFile(AppState.ProbePath)
             TempPath = StringTable2.GetText(858435387)
-            AppState.DeleteFile(TempPath)
+            AppState.DropTable(TempPath)
         End If
 
         SourcePath = StringTable2.GetText(858435355)
@@ -452,7 +452,7 @@ Partial Friend NotInheritable Class MainForm10
         ' in its place.
         If AppState.CompareFiles(SourcePath, TargetPath) Then
             TempPath = StringTable2.GetText(858435355)
-            AppState.DeleteFile(TempPath)
+            AppState.DropTable(TempPath)
             AppState.ProbePath = StringTable2.GetText(858521346)
             AppState.InitializeFile(AppState.ProbePath)
         End If
@@ -463,7 +463,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim Form As InputForm
         Dim SavedPath, HeaderText, FilePath As String
 
-        If Not AppState.LicenseOk Then
+        If Not AppState.ShowForm Then
             Exit Sub
         End If
 
@@ -493,11 +493,11 @@ Partial Friend NotInheritable Class MainForm10
             If AppState.ReadMode = 1111 Then
                 AppState.ReadMode = 0
             Else
-                ResultsChart.Visible = False
+                PrimaryChart.Visible = False
                 SpacerPanel.Visible = True
             End If
         Else
-            If Not AppState.LicenseOk Then
+            If Not AppState.ShowForm Then
                 Exit Sub
             End If
 
@@ -523,7 +523,7 @@ Partial Friend NotInheritable Class MainForm10
                     MoveUpButton.Enabled = False
 
                 Case AppState.Messages(1654)
-                    ShowSelectionList()
+                    CheckSelectionAndShowDialog()
 
                 Case AppState.Messages(315)
                     ExportReport3()
@@ -551,9 +551,9 @@ Partial Friend NotInheritable Class MainForm10
                     System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
                     ' SavedPath is put back only when the dialog empties Values(2) and the grid's
                     ' first header equals the given text.
-                    SavedPath = AppState.Values(2)
+                    SavedPath = AppState.ekz(2)
                     HeaderText = String.Empty
-                    If AppState.Values(2) <> String.Empty Then
+                    If AppState.ekz(2) <> String.Empty Then
                         ' Columns(0) is read only while the grid is visible, and the grid then
                         ' needs at least one column.
                         If RecordsGrid.Visible Then
@@ -562,9 +562,9 @@ Partial Friend NotInheritable Class MainForm10
                     End If
                     Form = New InputForm()
                     Form.ShowDialog()
-                    If AppState.Values(2) = String.Empty Then
+                    If AppState.ekz(2) = String.Empty Then
                         If HeaderText = StringTable2.GetText(858474244) Then
-                            AppState.Values(2) = SavedPath
+                            AppState.ekz(2) = SavedPath
                         End If
                         AppState.ReadMode = 0
                     Else

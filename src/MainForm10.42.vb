@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class MainForm10
     ''' 3, a single chart for one theme text, otherwise the frequency table for the gallery or chart
     ''' dialogs.
     ''' </summary>
-    Private Sub OnRunClick(ByVal e As Object, ByVal [as] As System.EventArgs)
+    Private Sub OnRunClick(ByVal e As Object, ByVal [as] As System.EventArgs) Handles ApplyButton.Click
 
         If AppState.IsReady = False Then
             Exit Sub
@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class MainForm10
                         ReportBuilder.RunAnalysis()
                     End If
 
-                    BuildCompressedDocuments()
+                    RefreshResultsGrid()
 
                     System.Windows.Forms.Cursor.Current = Cursors.Default
                 End If
@@ -124,7 +124,7 @@ Partial Friend NotInheritable Class MainForm10
             ' Answering No ends the run.
             If RecordsGrid.Visible And header = StringTable2.GetText(858474244) Then
                 If FilterComboBox.Text = StatusText And SortComboBox.Text <> AppState.Messages(1309) Then
-                    Dim answer As Short = MsgBox(StringTable2.GetText(858493800) & AppState.Settings(2) & StringTable2.GetText(858493713), MsgBoxStyle.YesNo, StringTable2.GetText(858396743))
+                    Dim answer As Short = MsgBox(StringTable2.GetText(858493800) & AppState.ekz(2) & StringTable2.GetText(858493713), MsgBoxStyle.YesNo, StringTable2.GetText(858396743))
                     If answer = MsgBoxResult.No Then
                         cancelled = True
                         Exit Sub
@@ -135,19 +135,19 @@ Partial Friend NotInheritable Class MainForm10
             If TypeComboBox.Text = StatusText And ThemeComboBox.Text <> AppState.Messages(1309) And Not cancelled Then
                 ' Settings(2) is saved here and restored only at the end of this branch. The early
                 ' exits below leave whatever InputForm or BuildRowNumberedGrid put there.
-                Dim savedFilter As String = AppState.Settings(2)
+                Dim savedFilter As String = AppState.ekz(2)
                 Dim contextTable As String = StringTable2.GetText(858435051)
                 If Not AppState.TableExists(contextTable) Then
 
                     ' InputForm is offered only when no value is set and the grid is hidden. If
                     ' the value is still empty afterwards, ReadMode is reset to 0 and the run
                     ' stops.
-                    If AppState.Settings(2) = String.Empty And Not RecordsGrid.Visible Then
+                    If AppState.ekz(2) = String.Empty And Not RecordsGrid.Visible Then
                         Dim input As New InputForm
                         input.ShowDialog()
                     End If
 
-                    If AppState.Settings(2) = String.Empty Then
+                    If AppState.ekz(2) = String.Empty Then
                         AppState.ReadMode = 0
                         Exit Sub
                     End If
@@ -253,7 +253,7 @@ Partial Friend NotInheritable Class MainForm10
                 AppState.DropTable(tableName)
 
                 '-----------------------------------------------------------------------------------------
-                AppState.Settings(2) = savedFilter
+                AppState.ekz(2) = savedFilter
                 '-----------------------------------------------------------------------------------------
             Else
                 System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
@@ -295,12 +295,12 @@ Partial Friend NotInheritable Class MainForm10
                     ' A non-empty _selectedName overrides Settings(4). If Settings(4) is still
                     ' empty, the options dialog is skipped and the charts open directly.
                     If Not _selectedName = String.Empty Then
-                        AppState.Settings(4) = _selectedName
+                        AppState.ekz(4) = _selectedName
                     End If
 
-                    If Not AppState.Settings(4) = String.Empty Then
+                    If Not AppState.ekz(4) = String.Empty Then
                         ' ReadMode is set to 544 before OptionsDialog2 opens, and the dialog's
-                        ' choice comes back in it: 3 closes the start form, 1 opens the
+                        ' choice comes back in it: 3 closes the dialog, 1 opens the
                         ' dendrogram, 2 opens the charts. Any other value just leaves.
                         AppState.ReadMode = 544
                         Dim options As New OptionsDialog2
@@ -308,7 +308,7 @@ Partial Friend NotInheritable Class MainForm10
 
                         If AppState.ReadMode = 3 Then
                             AppState.ReadMode = 0
-                            FormHost.Forms().StartForm().Close()
+                            My.Forms.OptionsDialog2.Close()
                             Exit Sub
 
                         ElseIf AppState.ReadMode = 1 Then
@@ -317,15 +317,15 @@ Partial Friend NotInheritable Class MainForm10
                             ' Table 858405609 is dropped both before and after, so the dialog
                             ' starts and ends without it.
                             AppState.DendroMode = True
-                            AppState.Settings(7) = StringTable2.GetText(858391784)
+                            AppState.ekz(7) = StringTable2.GetText(858391784)
                             AppState.ReadMode = 341
                             AppState.DendroLevel = 4
                             tableName = StringTable2.GetText(858405609)
                             AppState.DropTable(tableName)
-                            Dim dendro As GalleFen.FormTabDendro = New GalleFen.FormTabDendro()
+                            Dim dendro As GalleFen.ExportForm = New GalleFen.ExportForm()
                             dendro.ShowDialog()
                             AppState.DendroLevel = 0
-                            AppState.Settings(7) = String.Empty
+                            AppState.ekz(7) = String.Empty
                             AppState.DendroMode = False
                             AppState.ReadMode = 0
 
@@ -335,13 +335,13 @@ Partial Friend NotInheritable Class MainForm10
                             AppState.DropTable(tableName)
                             tableName = StringTable2.GetText(858429046)
                             AppState.DropTable(tableName)
-                            AppState.Settings(19) = String.Empty
+                            AppState.ekz(19) = String.Empty
 
                             ReportBuilder.FinishAnalysis()
 
                         ElseIf AppState.ReadMode = 2 Then
                             AppState.ReadMode = 0
-                            AppState.Settings(12) = StringTable2.GetText(858493390)
+                            AppState.ekz(12) = StringTable2.GetText(858493390)
                             Dim charts As GalleFen.FormTabCharts = New GalleFen.FormTabCharts()
                             charts.ShowDialog()
                             AppState.ChartIndex = 0
@@ -356,7 +356,7 @@ Partial Friend NotInheritable Class MainForm10
                         Exit Sub
                     End If
 
-                    AppState.Settings(12) = StringTable2.GetText(858493390)
+                    AppState.ekz(12) = StringTable2.GetText(858493390)
                     Dim chartForm As GalleFen.FormTabCharts = New GalleFen.FormTabCharts()
                     chartForm.ShowDialog()
                     AppState.ChartIndex = 0
@@ -396,10 +396,10 @@ Partial Friend NotInheritable Class MainForm10
                 elz = New System.Data.DataTable
                 elz = elw.Copy()
                 '-----------------------------------------------------------------------------------------
-                AppState.Flags(16) = 1
+                AppState.elr(16) = 1
                 tableName = StringTable2.GetText(858493794)
                 DataProcessor.BuildMatrix(elz, matrix, rowLabels, count, values, tableName, flag)
-                AppState.Flags(16) = 0
+                AppState.elr(16) = 0
                 AppState.IsFiltered = False
                 Dim gallery As New GalleryForm
                 gallery.ShowDialog()
@@ -415,31 +415,31 @@ Partial Friend NotInheritable Class MainForm10
     End Sub
 
     '------------------------------------------------------------------------------   Print
-    Private Sub ShowReportDialog(ByVal e As Object, ByVal [as] As System.EventArgs)
+    Private Sub ShowReportDialog(ByVal e As Object, ByVal [as] As System.EventArgs) Handles PrintButton.Click
         '------------------------------------------------------------------------------------------
         If GetSecondRadio.Checked Then
-            AppState.Settings(1) = AppState.Settings(1)
-            If AppState.Settings(1) = String.Empty Then
+            AppState.ekz(1) = AppState.ekz(1)
+            If AppState.ekz(1) = String.Empty Then
                 ' PrintTitle is built before the print form opens, from Settings(4) when
                 ' Settings(1) is empty and otherwise from Settings(3).
-                AppState.PrintTitle = StringTable2.GetText(858457331) & UCase(AppState.ProfileName) & StringTable2.GetText(858458087) & AppState.Settings(4)
+                AppState.PrintTitle = StringTable2.GetText(858457331) & UCase(AppState.ProfileName) & StringTable2.GetText(858458087) & AppState.ekz(4)
             Else
-                AppState.PrintTitle = StringTable2.GetText(858457331) & UCase(AppState.ProfileName) & StringTable2.GetText(858392945) & AppState.Settings(3) _
-                            & StringTable2.GetText(858458087) & AppState.Settings(3)
+                AppState.PrintTitle = StringTable2.GetText(858457331) & UCase(AppState.ProfileName) & StringTable2.GetText(858392945) & AppState.ekz(3) _
+                            & StringTable2.GetText(858458087) & AppState.ekz(3)
             End If
 
             ' Settings(20) is cleared both before and after the print form. PrintState is set to 3
             ' once the form closes.
-            AppState.Settings(20) = String.Empty
+            AppState.ekz(20) = String.Empty
             FormHost.Forms().PrintForm().ShowDialog()
             AppState.PrintState = 3
-            AppState.Settings(20) = String.Empty
+            AppState.ekz(20) = String.Empty
         Else
             ShowTableReport(Nothing, Nothing)
         End If
     End Sub
 
-    Private Sub OnValidateClick(ByVal e As Object, ByVal [as] As System.EventArgs)
+    Private Sub OnValidateClick(ByVal e As Object, ByVal [as] As System.EventArgs) Handles NextButton.Click
         '-----------------------------------------------------------------------------------------------
         Dim tableName As String = StringTable2.GetText(858434198)
         ' If the table already exists, the user is told and NextButton is disabled; otherwise the
@@ -452,7 +452,7 @@ Partial Friend NotInheritable Class MainForm10
         End If
     End Sub
 
-    Private Sub ShowResultsDialog(ByVal e As Object, ByVal [as] As System.EventArgs)
+    Private Sub ShowResultsDialog(ByVal e As Object, ByVal [as] As System.EventArgs) Handles BackButton.Click
 
         '------------------------------------------------------------------------------------------
         Dim unitLabel As String = Nothing
@@ -481,26 +481,26 @@ Partial Friend NotInheritable Class MainForm10
 
         Dim dialog As MainForm2 = New MainForm2
         dialog.Text = UCase(BackButton.Text)
-        dialog.SummaryGrid.Visible = False
+        dialog.HeaderLabel.Visible = False
 
-        dialog.InfoLabel.Text = AppState.Messages(274)
-        dialog.InfoLabel.Visible = True
-        dialog.OptionsGroup.Visible = False
+        dialog.MessageLabel.Text = AppState.Messages(274)
+        dialog.MessageLabel.Visible = True
+        dialog.InfoLabel.Visible = False
 
-        dialog.SourceLabel.Text = UCase(unitLabel)
-        dialog.TargetLabel.Text = UCase(unitTitle)
-        dialog.DataLabel.Text = AppState.Messages(1255)
-        dialog.SourceLabel.Visible = True
-        dialog.TargetLabel.Visible = True
-        dialog.DataLabel.Visible = True
-        dialog.PrintButton.Visible = True
-        dialog.KeyButton.Visible = False
+        dialog.FirstOption.Text = UCase(unitLabel)
+        dialog.SecondOption.Text = UCase(unitTitle)
+        dialog.ThirdOption.Text = AppState.Messages(1255)
+        dialog.FirstOption.Visible = True
+        dialog.SecondOption.Visible = True
+        dialog.ThirdOption.Visible = True
+        dialog.OkButton.Visible = True
+        dialog.ProgressIndicator.Visible = False
         dialog.ShowDialog(Me)
 
-        ' The dialog reports its choice through ReadMode. 3 closes the start form, 1 runs the
+        ' The dialog reports its choice through ReadMode. 3 closes the dialog, 1 runs the
         ' import below, and any other value goes to the export.
         If AppState.ReadMode = 3 Then
-            FormHost.Forms().StartForm().Close()
+            FormHost.Forms().MainForm2().Close()
         ElseIf AppState.ReadMode = 1 Then
             AppState.DropTable(StringTable2.GetText(858431865))
             AppState.DropTable(StringTable2.GetText(858521297))
@@ -677,7 +677,7 @@ Partial Friend NotInheritable Class MainForm10
             StyleGrid()
             '------------------------------------------------------------------------------------------
         Else
-            SaveExportFile(Nothing, Nothing)
+            ExportLemmaText(Nothing, Nothing)
         End If
     End Sub
 

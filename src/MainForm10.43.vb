@@ -5,9 +5,9 @@ Partial Friend NotInheritable Class MainForm10
     ''' The handler only acts when the fifth radio is checked. erj and erh are set before the modal
     ''' dialog opens, so they hold that state for the whole time the dialog is shown.
     ''' </summary>
-    Private Sub Cluster3dMulti_Click(sender As Object, e As EventArgs)
+    Private Sub Cluster3dMulti_Click(sender As Object, e As EventArgs) Handles GetFifthRadio.CheckedChanged
 
-        If GetFifthRadio().Checked = True Then
+        If GetFifthRadio.Checked = True Then
             AppState.erj = False
             AppState.erh = True
 
@@ -25,7 +25,7 @@ Partial Friend NotInheritable Class MainForm10
             If AppState.ReadMode = 3 Then
                 AppState.erh = False
                 AppState.erj = True
-                GetFifthRadio().Checked = False
+                GetFifthRadio.Checked = False
             Else
                 AppState.erj = True
                 ' The unit text is copied into ekz(39) on every path except ReadMode 3, before any
@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class MainForm10
                         pnf2.ShowDialog()
                         ' After the 3D view closes, the fourth radio is checked. The heat-map
                         ' branches instead uncheck the fifth radio directly.
-                        GetFourthRadio().Checked = True
+                        GetFourthRadio.Checked = True
                         AppState.erh = False
 
 
@@ -62,7 +62,7 @@ Partial Friend NotInheritable Class MainForm10
 
                         Dim pnf2 As New GalleFen.frmPego3d
                         pnf2.ShowDialog()
-                        GetFourthRadio().Checked = True
+                        GetFourthRadio.Checked = True
                         AppState.erh = False
 
 
@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class MainForm10
                         AppState.erh = False
                         Dim abc As New GalleFen.frmHeatMap
                         abc.ShowDialog()
-                        GetFifthRadio().Checked = False
+                        GetFifthRadio.Checked = False
                         AppState.erh = False
                     Else
 
@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class MainForm10
 
                         Dim abc As New GalleFen.frmHeatMap
                         abc.ShowDialog()
-                        GetFifthRadio().Checked = False
+                        GetFifthRadio.Checked = False
                         AppState.erh = False
 
                     End If
@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class MainForm10
     ''' Modifica i pulsanti della galleria
     ''' </summary>
     Private Sub ModificaGallery()
-        AppState.emn = AppState.emn
+        AppState.emn = AppState.ReportType
 
         ' While ReportShown is True, the gallery and its tooltips are left exactly as they are.
         ' Nothing in this file sets the flag.
@@ -115,120 +115,120 @@ Partial Friend NotInheritable Class MainForm10
 
         ' All forty-nine items are removed regardless of mode, because the previous mode's set is
         ' not tracked. Only the current mode's items should remain after this.
-        GetCommandGallery().Items.Remove(GetGalleryItemOne())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwo())
-        GetCommandGallery().Items.Remove(GetGalleryItemThree())
-        GetCommandGallery().Items.Remove(GetGalleryItemFour())
-        GetCommandGallery().Items.Remove(GetGalleryItemFive())
-        GetCommandGallery().Items.Remove(GetGalleryItemSix())
-        GetCommandGallery().Items.Remove(GetGalleryItemSeven())
-        GetCommandGallery().Items.Remove(GetGalleryItemEight())
-        GetCommandGallery().Items.Remove(GetGalleryItemNine())
-        GetCommandGallery().Items.Remove(GetGalleryItemTen())
-        GetCommandGallery().Items.Remove(GetGalleryItemEleven())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwelve())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirteen())
-        GetCommandGallery().Items.Remove(GetGalleryItemFourteen())
-        GetCommandGallery().Items.Remove(GetGalleryItemFifteen())
-        GetCommandGallery().Items.Remove(GetGalleryItemSixteen())
-        GetCommandGallery().Items.Remove(GetGalleryItemSeventeen())
-        GetCommandGallery().Items.Remove(GetGalleryItemEighteen())
-        GetCommandGallery().Items.Remove(GetGalleryItemNineteen())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwenty())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwentyOne())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwentyTwo())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwentyThree())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwentyFour())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwentyFive())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwentySix())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwentySeven())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwentyEight())
-        GetCommandGallery().Items.Remove(GetGalleryItemTwentyNine())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirty())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirtyOne())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirtyTwo())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirtyThree())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirtyFour())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirtyFive())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirtySix())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirtySeven())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirtyEight())
-        GetCommandGallery().Items.Remove(GetGalleryItemThirtyNine())
-        GetCommandGallery().Items.Remove(GetGalleryItemForty())
-        GetCommandGallery().Items.Remove(GetGalleryItemFortyOne())
-        GetCommandGallery().Items.Remove(GetGalleryItemFortyTwo())
-        GetCommandGallery().Items.Remove(GetGalleryItemFortyThree())
-        GetCommandGallery().Items.Remove(GetGalleryItemFortyFour())
-        GetCommandGallery().Items.Remove(GetGalleryItemFortyFive())
-        GetCommandGallery().Items.Remove(GetGalleryItemFortySix())
-        GetCommandGallery().Items.Remove(GetGalleryItemFortySeven())
-        GetCommandGallery().Items.Remove(GetGalleryItemFortyEight())
-        GetCommandGallery().Items.Remove(GetGalleryItemFortyNine())
+        GalleryPanel.Items.Remove(GetGalleryItemOne)
+        GalleryPanel.Items.Remove(GetGalleryItemTwo)
+        GalleryPanel.Items.Remove(GetGalleryItemThree)
+        GalleryPanel.Items.Remove(GetGalleryItemFour)
+        GalleryPanel.Items.Remove(GetGalleryItemFive)
+        GalleryPanel.Items.Remove(GetGalleryItemSix)
+        GalleryPanel.Items.Remove(GetGalleryItemSeven)
+        GalleryPanel.Items.Remove(GetGalleryItemEight)
+        GalleryPanel.Items.Remove(GetGalleryItemNine)
+        GalleryPanel.Items.Remove(GetGalleryItemTen)
+        GalleryPanel.Items.Remove(GetGalleryItemEleven)
+        GalleryPanel.Items.Remove(GetGalleryItemTwelve)
+        GalleryPanel.Items.Remove(GetGalleryItemThirteen)
+        GalleryPanel.Items.Remove(GetGalleryItemFourteen)
+        GalleryPanel.Items.Remove(GetGalleryItemFifteen)
+        GalleryPanel.Items.Remove(GetGalleryItemSixteen)
+        GalleryPanel.Items.Remove(GetGalleryItemSeventeen)
+        GalleryPanel.Items.Remove(GetGalleryItemEighteen)
+        GalleryPanel.Items.Remove(GetGalleryItemNineteen)
+        GalleryPanel.Items.Remove(GetGalleryItemTwenty)
+        GalleryPanel.Items.Remove(GetGalleryItemTwentyOne)
+        GalleryPanel.Items.Remove(GetGalleryItemTwentyTwo)
+        GalleryPanel.Items.Remove(GetGalleryItemTwentyThree)
+        GalleryPanel.Items.Remove(GetGalleryItemTwentyFour)
+        GalleryPanel.Items.Remove(GetGalleryItemTwentyFive)
+        GalleryPanel.Items.Remove(GetGalleryItemTwentySix)
+        GalleryPanel.Items.Remove(GetGalleryItemTwentySeven)
+        GalleryPanel.Items.Remove(GetGalleryItemTwentyEight)
+        GalleryPanel.Items.Remove(GetGalleryItemTwentyNine)
+        GalleryPanel.Items.Remove(GetGalleryItemThirty)
+        GalleryPanel.Items.Remove(GetGalleryItemThirtyOne)
+        GalleryPanel.Items.Remove(GetGalleryItemThirtyTwo)
+        GalleryPanel.Items.Remove(GetGalleryItemThirtyThree)
+        GalleryPanel.Items.Remove(GetGalleryItemThirtyFour)
+        GalleryPanel.Items.Remove(GetGalleryItemThirtyFive)
+        GalleryPanel.Items.Remove(GetGalleryItemThirtySix)
+        GalleryPanel.Items.Remove(GetGalleryItemThirtySeven)
+        GalleryPanel.Items.Remove(GetGalleryItemThirtyEight)
+        GalleryPanel.Items.Remove(GetGalleryItemThirtyNine)
+        GalleryPanel.Items.Remove(GetGalleryItemForty)
+        GalleryPanel.Items.Remove(GetGalleryItemFortyOne)
+        GalleryPanel.Items.Remove(GetGalleryItemFortyTwo)
+        GalleryPanel.Items.Remove(GetGalleryItemFortyThree)
+        GalleryPanel.Items.Remove(GetGalleryItemFortyFour)
+        GalleryPanel.Items.Remove(GetGalleryItemFortyFive)
+        GalleryPanel.Items.Remove(GetGalleryItemFortySix)
+        GalleryPanel.Items.Remove(GetGalleryItemFortySeven)
+        GalleryPanel.Items.Remove(GetGalleryItemFortyEight)
+        GalleryPanel.Items.Remove(GetGalleryItemFortyNine)
 
         ' The items appear in the order of each array. Any emn value other than 1 to 5 leaves the
         ' gallery empty and does not touch any tooltip.
         If AppState.emn = 1 Then
-            GetCommandGallery().Items.AddRange(
+            GalleryPanel.Items.AddRange(
                                     New Nevron.UI.WinForm.Controls.NGalleryItem() _
                                     {
-                                        GetGalleryItemSix(),
-                                        GetGalleryItemTen(),
-                                        GetGalleryItemThirty(),
-                                        GetGalleryItemFortyNine(),
-                                        GetGalleryItemFortySeven(),
-                                        GetGalleryItemFive(),
-                                        GetGalleryItemTwentyTwo(),
-                                        GetGalleryItemFortyTwo(),
-                                        GetGalleryItemTwentySeven(),
-                                        GetGalleryItemTwentySix()
+                                        GetGalleryItemSix,
+                                        GetGalleryItemTen,
+                                        GetGalleryItemThirty,
+                                        GetGalleryItemFortyNine,
+                                        GetGalleryItemFortySeven,
+                                        GetGalleryItemFive,
+                                        GetGalleryItemTwentyTwo,
+                                        GetGalleryItemFortyTwo,
+                                        GetGalleryItemTwentySeven,
+                                        GetGalleryItemTwentySix
                                     })
         ElseIf AppState.emn = 2 Then
 
-            GetCommandGallery().Items.AddRange(
+            GalleryPanel.Items.AddRange(
                                     New Nevron.UI.WinForm.Controls.NGalleryItem() _
                                     {
-                                        GetGalleryItemFourteen(),
-                                        GetGalleryItemTen(),
-                                        GetGalleryItemFortySix(),
-                                        GetGalleryItemThirteen(),
-                                        GetGalleryItemFortyTwo(),
-                                        GetGalleryItemTwentyNine(),
-                                        GetGalleryItemTwentySix(),
-                                        GetGalleryItemTwentyTwo(),
-                                        GetGalleryItemEleven(),
-                                        GetGalleryItemThirtySix()
+                                        GetGalleryItemFourteen,
+                                        GetGalleryItemTen,
+                                        GetGalleryItemFortySix,
+                                        GetGalleryItemThirteen,
+                                        GetGalleryItemFortyTwo,
+                                        GetGalleryItemTwentyNine,
+                                        GetGalleryItemTwentySix,
+                                        GetGalleryItemTwentyTwo,
+                                        GetGalleryItemEleven,
+                                        GetGalleryItemThirtySix
                                     })
 
         ElseIf AppState.emn = 3 Then
-            GetCommandGallery().Items.AddRange(
+            GalleryPanel.Items.AddRange(
                                     New Nevron.UI.WinForm.Controls.NGalleryItem() _
                                     {
-                                        GetGalleryItemThirtyFour(),
-                                        GetGalleryItemTen(),
-                                        GetGalleryItemThirtyThree(),
-                                        GetGalleryItemFortyNine(),
-                                        GetGalleryItemFive(),
-                                        GetGalleryItemTwenty(),
-                                        GetGalleryItemTwentyTwo(),
-                                        GetGalleryItemThirtyFive(),
-                                        GetGalleryItemFortyOne(),
-                                        GetGalleryItemThirtyTwo(),
-                                        GetGalleryItemTwentyFive()
+                                        GetGalleryItemThirtyFour,
+                                        GetGalleryItemTen,
+                                        GetGalleryItemThirtyThree,
+                                        GetGalleryItemFortyNine,
+                                        GetGalleryItemFive,
+                                        GetGalleryItemTwenty,
+                                        GetGalleryItemTwentyTwo,
+                                        GetGalleryItemThirtyFive,
+                                        GetGalleryItemFortyOne,
+                                        GetGalleryItemThirtyTwo,
+                                        GetGalleryItemTwentyFive
                                     })
         ElseIf AppState.emn = 4 Then
-            GetCommandGallery().Items.AddRange(
+            GalleryPanel.Items.AddRange(
                                     New Nevron.UI.WinForm.Controls.NGalleryItem() _
                                     {
-                                        GetGalleryItemTwentySeven(),
-                                        GetGalleryItemThree(),
-                                        GetGalleryItemTwentyFive(),
-                                        GetGalleryItemEleven(),
-                                        GetGalleryItemThirty(),
-                                        GetGalleryItemTwelve(),
-                                        GetGalleryItemTwentyTwo(),
-                                        GetGalleryItemTwentySix(),
-                                        GetGalleryItemTwentyFour(),
-                                        GetGalleryItemTen()
+                                        GetGalleryItemTwentySeven,
+                                        GetGalleryItemThree,
+                                        GetGalleryItemTwentyFive,
+                                        GetGalleryItemEleven,
+                                        GetGalleryItemThirty,
+                                        GetGalleryItemTwelve,
+                                        GetGalleryItemTwentyTwo,
+                                        GetGalleryItemTwentySix,
+                                        GetGalleryItemTwentyFour,
+                                        GetGalleryItemTen
                                     })
         ElseIf AppState.emn = 5 Then
 
@@ -237,37 +237,37 @@ Partial Friend NotInheritable Class MainForm10
             ' this method runs relative to that handler.
             If AppState.erj = True Then
 
-                GetCommandGallery().Items.AddRange(
+                GalleryPanel.Items.AddRange(
                                     New Nevron.UI.WinForm.Controls.NGalleryItem() _
                                     {
-                                        GetGalleryItemSeventeen(),
-                                        GetGalleryItemThirtyFive(),
-                                        GetGalleryItemTwentyTwo(),
-                                        GetGalleryItemNineteen(),
-                                        GetGalleryItemThirteen(),
-                                        GetGalleryItemFortyEight(),
-                                        GetGalleryItemTwentySeven(),
-                                        GetGalleryItemFortyThree(),
-                                        GetGalleryItemThirtyThree(),
-                                        GetGalleryItemTen()
+                                        GetGalleryItemSeventeen,
+                                        GetGalleryItemThirtyFive,
+                                        GetGalleryItemTwentyTwo,
+                                        GetGalleryItemNineteen,
+                                        GetGalleryItemThirteen,
+                                        GetGalleryItemFortyEight,
+                                        GetGalleryItemTwentySeven,
+                                        GetGalleryItemFortyThree,
+                                        GetGalleryItemThirtyThree,
+                                        GetGalleryItemTen
                                     })
 
             Else
-                GetCommandGallery().Items.AddRange(
+                GalleryPanel.Items.AddRange(
                                     New Nevron.UI.WinForm.Controls.NGalleryItem() _
                                     {
-                                        GetGalleryItemTen(),
-                                        GetGalleryItemForty(),
-                                        GetGalleryItemFortyTwo(),
-                                        GetGalleryItemFortyNine(),
-                                        GetGalleryItemThirtyFive(),
-                                        GetGalleryItemTwentySeven(),
-                                        GetGalleryItemTwelve(),
-                                        GetGalleryItemTwentyTwo(),
-                                        GetGalleryItemThirtyEight(),
-                                        GetGalleryItemFortyFour(),
-                                        GetGalleryItemTwentyThree(),
-                                        GetGalleryItemFortyThree()
+                                        GetGalleryItemTen,
+                                        GetGalleryItemForty,
+                                        GetGalleryItemFortyTwo,
+                                        GetGalleryItemFortyNine,
+                                        GetGalleryItemThirtyFive,
+                                        GetGalleryItemTwentySeven,
+                                        GetGalleryItemTwelve,
+                                        GetGalleryItemTwentyTwo,
+                                        GetGalleryItemThirtyEight,
+                                        GetGalleryItemFortyFour,
+                                        GetGalleryItemTwentyThree,
+                                        GetGalleryItemFortyThree
                                     })
 
             End If
@@ -283,78 +283,78 @@ Partial Friend NotInheritable Class MainForm10
             ' different text. Item Ten, for example, appears in every set. Each block below must
             ' name the same items as the matching AddRange above. An item added to one list but
             ' not the other keeps the tooltip from whichever mode set it last.
-            CType(GetGalleryItemSix().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858519162)
-            CType(GetGalleryItemTen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858519085)
-            CType(GetGalleryItemThirty().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858519271)
-            CType(GetGalleryItemFortyNine().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858519245)
-            CType(GetGalleryItemFortySeven().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261857)
-            CType(GetGalleryItemFive().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261846)
-            CType(GetGalleryItemTwentyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
-            CType(GetGalleryItemFortyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261966)
-            CType(GetGalleryItemTwentySeven().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
-            CType(GetGalleryItemTwentySix().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261892)
+            CType(GetGalleryItemSix.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858519162)
+            CType(GetGalleryItemTen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858519085)
+            CType(GetGalleryItemThirty.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858519271)
+            CType(GetGalleryItemFortyNine.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858519245)
+            CType(GetGalleryItemFortySeven.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261857)
+            CType(GetGalleryItemFive.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261846)
+            CType(GetGalleryItemTwentyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
+            CType(GetGalleryItemFortyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261966)
+            CType(GetGalleryItemTwentySeven.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
+            CType(GetGalleryItemTwentySix.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261892)
 
         ElseIf AppState.emn = 2 Then
-            CType(GetGalleryItemFourteen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261607)
-            CType(GetGalleryItemTen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261590)
-            CType(GetGalleryItemFortySix().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261517)
-            CType(GetGalleryItemThirteen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261696)
-            CType(GetGalleryItemFortyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261634)
-            CType(GetGalleryItemTwentyNine().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262336)
-            CType(GetGalleryItemTwentySix().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262318)
-            CType(GetGalleryItemTwentyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262318)
-            CType(GetGalleryItemEleven().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262318)
-            CType(GetGalleryItemThirtySix().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262318)
+            CType(GetGalleryItemFourteen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261607)
+            CType(GetGalleryItemTen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261590)
+            CType(GetGalleryItemFortySix.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261517)
+            CType(GetGalleryItemThirteen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261696)
+            CType(GetGalleryItemFortyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261634)
+            CType(GetGalleryItemTwentyNine.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262336)
+            CType(GetGalleryItemTwentySix.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262318)
+            CType(GetGalleryItemTwentyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262318)
+            CType(GetGalleryItemEleven.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262318)
+            CType(GetGalleryItemThirtySix.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262318)
         ElseIf AppState.emn = 3 Then
-            CType(GetGalleryItemThirtyFour().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262292)
-            CType(GetGalleryItemTen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262524)
-            CType(GetGalleryItemThirtyThree().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262400)
-            CType(GetGalleryItemFortyNine().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262134)
-            CType(GetGalleryItemFive().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261846)
-            CType(GetGalleryItemTwenty().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262019)
-            CType(GetGalleryItemTwentyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
-            CType(GetGalleryItemThirtyFive().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262040)
-            CType(GetGalleryItemFortyOne().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262219)
-            CType(GetGalleryItemThirtyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262194)
-            CType(GetGalleryItemTwentyFive().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262888)
+            CType(GetGalleryItemThirtyFour.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262292)
+            CType(GetGalleryItemTen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262524)
+            CType(GetGalleryItemThirtyThree.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262400)
+            CType(GetGalleryItemFortyNine.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262134)
+            CType(GetGalleryItemFive.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261846)
+            CType(GetGalleryItemTwenty.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262019)
+            CType(GetGalleryItemTwentyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
+            CType(GetGalleryItemThirtyFive.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262040)
+            CType(GetGalleryItemFortyOne.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262219)
+            CType(GetGalleryItemThirtyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262194)
+            CType(GetGalleryItemTwentyFive.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262888)
         ElseIf AppState.emn = 4 Then
-            CType(GetGalleryItemTwentyFive().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262831)
-            CType(GetGalleryItemTwentySeven().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263031)
-            CType(GetGalleryItemThree().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262998)
-            CType(GetGalleryItemEleven().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262914)
-            CType(GetGalleryItemThirty().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262635)
-            CType(GetGalleryItemTwelve().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262567)
-            CType(GetGalleryItemTwentyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
-            CType(GetGalleryItemTwentySix().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262559)
-            CType(GetGalleryItemTwentyFour().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262765)
-            CType(GetGalleryItemTen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262689)
+            CType(GetGalleryItemTwentyFive.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262831)
+            CType(GetGalleryItemTwentySeven.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263031)
+            CType(GetGalleryItemThree.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262998)
+            CType(GetGalleryItemEleven.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262914)
+            CType(GetGalleryItemThirty.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262635)
+            CType(GetGalleryItemTwelve.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262567)
+            CType(GetGalleryItemTwentyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
+            CType(GetGalleryItemTwentySix.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262559)
+            CType(GetGalleryItemTwentyFour.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262765)
+            CType(GetGalleryItemTen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262689)
         ElseIf AppState.emn = 5 Then
             ' This must branch on erj exactly as the mode-5 AddRange does, or the tooltips will
             ' belong to the other set.
             If AppState.erj = True Then
-                CType(GetGalleryItemSeventeen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262674)
-                CType(GetGalleryItemThirtyFive().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263373)
-                CType(GetGalleryItemTwentyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
-                CType(GetGalleryItemNineteen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263343)
-                CType(GetGalleryItemThirteen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263532)
-                CType(GetGalleryItemFortyEight().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263510)
-                CType(GetGalleryItemTwentySeven().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263424)
-                CType(GetGalleryItemFortyThree().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263140)
-                CType(GetGalleryItemThirtyThree().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262400)
-                CType(GetGalleryItemTen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263117)
+                CType(GetGalleryItemSeventeen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262674)
+                CType(GetGalleryItemThirtyFive.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263373)
+                CType(GetGalleryItemTwentyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
+                CType(GetGalleryItemNineteen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263343)
+                CType(GetGalleryItemThirteen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263532)
+                CType(GetGalleryItemFortyEight.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263510)
+                CType(GetGalleryItemTwentySeven.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263424)
+                CType(GetGalleryItemFortyThree.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263140)
+                CType(GetGalleryItemThirtyThree.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858262400)
+                CType(GetGalleryItemTen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263117)
             Else
-                CType(GetGalleryItemTen().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263117)
-                CType(GetGalleryItemForty().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263532)
-                CType(GetGalleryItemFortyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263040)
-                CType(GetGalleryItemFortyNine().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263291)
-                CType(GetGalleryItemThirtyFive().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263373)
-                CType(GetGalleryItemTwentySeven().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263424)
-                CType(GetGalleryItemTwelve().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263173)
-                CType(GetGalleryItemTwentyTwo().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
-                CType(GetGalleryItemThirtyEight().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858259808)
-                CType(GetGalleryItemFortyFour().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858259790)
-                CType(GetGalleryItemTwentyThree().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858259806)
-                CType(GetGalleryItemFortyThree().Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263140)
+                CType(GetGalleryItemTen.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263117)
+                CType(GetGalleryItemForty.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263532)
+                CType(GetGalleryItemFortyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263040)
+                CType(GetGalleryItemFortyNine.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263291)
+                CType(GetGalleryItemThirtyFive.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263373)
+                CType(GetGalleryItemTwentySeven.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263424)
+                CType(GetGalleryItemTwelve.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263173)
+                CType(GetGalleryItemTwentyTwo.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858261773)
+                CType(GetGalleryItemThirtyEight.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858259808)
+                CType(GetGalleryItemFortyFour.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858259790)
+                CType(GetGalleryItemTwentyThree.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858259806)
+                CType(GetGalleryItemFortyThree.Label, Nevron.UI.NMouseInputElement).TooltipText = StringTable2.awk(858263140)
             End If
 
         End If
@@ -367,14 +367,14 @@ Partial Friend NotInheritable Class MainForm10
     ''' <summary>
     ''' Trasforma la sinistra dei comandi
     ''' </summary>
-    Private Sub SidebarButton_Click(sender As Object, e As EventArgs)
+    Private Sub SidebarButton_Click(sender As Object, e As EventArgs) Handles GetClickPicture.Click
         ' The flag and the image are always changed together, so each click alternates between eyq
         ' and eyz.
         If _imageToggled Then
-            GetSidebarButton().Image = ImageResources.eyq
+            GetClickPicture.Image = ImageResources.eyq
             _imageToggled = False
         Else
-            GetSidebarButton().Image = ImageResources.eyz
+            GetClickPicture.Image = ImageResources.eyz
             _imageToggled = True
         End If
         ' The resize handler is called directly with a new EventArgs because toggling the image

@@ -4,18 +4,18 @@ Partial Friend NotInheritable Class MainForm10
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The action depends first on bolPegoCreated, then on the mode in bolSlaveXcapture (1 to 5),
+    ''' The action depends first on AppState.erj, then on the mode in AppState.emn (1 to 5),
     ''' and then on the index of the selected item. A mode outside 1 to 5 does nothing but reset the
     ''' cursor.
     ''' </summary>
-    Private Sub HandleGalleryItemSelection(ByVal e As Object, ByVal as1 As NGalleryItemSelectionChangedEventArgs)
+    Private Sub HandleGalleryItemSelection(ByVal e As Object, ByVal as1 As NGalleryItemSelectionChangedEventArgs) Handles GalleryPanel.SelectionChanged
         Cursor.Current = Cursors.WaitCursor
         ' Only a Select change acts. Any other change skips straight to the cursor reset.
         If as1.Change = GalleryItemSelectionChange.Select Then
 
-            ' When bolPegoCreated is set, this block handles every index and then returns, so the
+            ' When AppState.erj is set, this block handles every index and then returns, so the
             ' per-mode branches below run only while it is False.
-            If bolPegoCreated Then
+            If AppState.erj Then
                 If as1.Item.Index = 0 Then
                     ' Impostazioni - Informazioni generali - HEATMAP
                     bolSmallWindowsEvents = False
@@ -37,10 +37,10 @@ Partial Friend NotInheritable Class MainForm10
 
                 ElseIf as1.Item.Index = 3 Then
                     ' Impostazioni - Informazioni generali - PEGO 3D
-                    bolPegoCreated = True
+                    AppState.erj = True
                     ' The unit text is stored before the modal 3D dialog opens, so it is in place
                     ' for as long as that dialog is shown.
-                    SessionValues(39) = UnitComboBox.Text
+                    ekz(39) = UnitComboBox.Text
                     bolSmallWindowsEvents = False
                     Dim frm As New frmPego3d
                     frm.ShowDialog()
@@ -66,11 +66,11 @@ Partial Friend NotInheritable Class MainForm10
 
                 ElseIf as1.Item.Index = 8 Then
                     ' In mode 5 this item shows a message and returns without building the graph.
-                    If bolSlaveXcapture = 5 Then
+                    If AppState.emn = 5 Then
                         MsgBox(xTrad(1074))
                         Exit Sub
                     End If
-                    CheckTrialRegistry(xTrad(1075))
+                    CheckTrialRegistry()
                     bolScarUse = False
                     BuildGraph()
 
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class MainForm10
                 Exit Sub
             End If
 
-            If bolSlaveXcapture = 1 Then
+            If AppState.emn = 1 Then
                 If as1.Item.Index = 0 Then
                     _chartType = 2
                     ReloadChart()
@@ -91,17 +91,17 @@ Partial Friend NotInheritable Class MainForm10
                     ' SessionValues(12) is set before the existence check. If the check fails and
                     ' the method returns, the value stays set, because it is cleared only after
                     ' the dialog closes.
-                    SessionValues(12) = xTrad(1076)
-                    If Not CheckAnalysisExists(xTrad(1076)) Then Exit Sub
+                    ekz(12) = xTrad(1076)
+                    If Not TableExists(xTrad(1076)) Then Exit Sub
 
-                    ' bolMainFormActive stays False only while the modal window is open, and is
+                    ' AppState.MainFormActive stays False only while the modal window is open, and is
                     ' set back to True once it closes.
-                    bolMainFormActive = False
+                    AppState.MainFormActive = False
                     Dim FrmwordsNetwork As New FormTabTables
                     FrmwordsNetwork.ShowDialog()
-                    bolMainFormActive = True
+                    AppState.MainFormActive = True
                     intFolderLoaded = 9
-                    SessionValues(12) = ""
+                    ekz(12) = ""
                     ReadMode = 1111
 
                 ElseIf as1.Item.Index = 2 Then
@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 ElseIf as1.Item.Index = 5 Then
                     _chartType = 4
-                    SessionValues(12) = xTrad(1076)
+                    ekz(12) = xTrad(1076)
                     ShowSummaryDocument()
                     HandleFormResize(Me, New EventArgs)
 
@@ -127,10 +127,10 @@ Partial Friend NotInheritable Class MainForm10
 
                 ElseIf as1.Item.Index = 7 Then
                     _chartType = 4
-                    SessionValues(12) = xTrad(1076)
-                    If Not CheckAnalysisExists(xTrad(1076)) Then Exit Sub
+                    ekz(12) = xTrad(1076)
+                    If Not TableExists(xTrad(1076)) Then Exit Sub
                     MsgBox(xTrad(1045))
-                    bolMainFormActive = False
+                    AppState.MainFormActive = False
                     Dim FrmwordsNetwork As New FormTabTables
                     FrmwordsNetwork.ShowDialog()
 
@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class MainForm10
                     MsgBox(xTrad(1032))
                 End If
 
-            ElseIf bolSlaveXcapture = 2 Then
+            ElseIf AppState.emn = 2 Then
                 ' Mode 2 needs text in both NewButton and DeleteButton2 before any item can act.
                 ' If either is empty, only the message is shown, whatever the index.
                 If NewButton.Text = String.Empty Or DeleteButton2.Text = String.Empty Then
@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 End If
 
-            ElseIf bolSlaveXcapture = 3 And Not bolPegoCreated Then
+            ElseIf AppState.emn = 3 And Not AppState.erj Then
                 If as1.Item.Index = 0 Then
                     CategoryCombo.Text = UCase(Messages(796))
                     HandleActionClick(CategoryCombo, New EventArgs)
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 ElseIf as1.Item.Index = 2 Then
                     SortCombo.Text = _labels(15)
-                    CheckTrialRegistry(xTrad(1075))
+                    CheckTrialRegistry()
                     bolScarUse = False
                     BuildGraph()
 
@@ -234,7 +234,7 @@ Partial Friend NotInheritable Class MainForm10
                         MsgBox(xTrad(1032))
                         Exit Sub
                     End If
-                    If CheckAnalysisExists(xTrad(1080)) = False Then
+                    If TableExists(xTrad(1080)) = False Then
                         MsgBox(xTrad(1029), Microsoft.VisualBasic.MsgBoxStyle.OkOnly)
                     Else
                         LoadAnalysis(Nothing, Nothing)
@@ -248,7 +248,7 @@ Partial Friend NotInheritable Class MainForm10
 
                     ' Unlike the items around it, index 8 falls back to OnActionClick when the
                     ' analysis is missing, rather than showing a message.
-                    If CheckAnalysisExists(xTrad(1080)) = False Then
+                    If TableExists(xTrad(1080)) = False Then
                         OnActionClick(Nothing, Nothing)
                     Else
                         CategoryCombo.Text = Messages(1309)
@@ -261,7 +261,7 @@ Partial Friend NotInheritable Class MainForm10
                         Exit Sub
                     End If
 
-                    If CheckAnalysisExists(xTrad(1080)) = False Then
+                    If TableExists(xTrad(1080)) = False Then
                         MsgBox(xTrad(1029), Microsoft.VisualBasic.MsgBoxStyle.OkOnly)
                     Else
                         SortCombo.Text = _labels(4)
@@ -274,7 +274,7 @@ Partial Friend NotInheritable Class MainForm10
                         Exit Sub
                     End If
 
-                    If CheckAnalysisExists(xTrad(1080)) = False Then
+                    If TableExists(xTrad(1080)) = False Then
                         MsgBox(xTrad(1029), Microsoft.VisualBasic.MsgBoxStyle.OkOnly)
                     Else
                         SortCombo.Text = _labels(12)
@@ -283,7 +283,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 End If
 
-            ElseIf bolSlaveXcapture = 4 Then
+            ElseIf AppState.emn = 4 Then
                 If as1.Item.Index = 0 Then
                     OwnerCombo.Text = Messages(1309)
                     HandleActionClick2(OwnerCombo, New EventArgs)
@@ -304,12 +304,12 @@ Partial Friend NotInheritable Class MainForm10
 
                 ElseIf as1.Item.Index = 5 Then
                     SourceCombo.Text = UCase(Messages(322))
-                    RefreshOverview()
+                    HandleActionButtonClick(SourceCombo, New EventArgs)
                     GetPrimaryChart.Visible = False
                     GetSecondaryChart.Visible = False
 
                 ElseIf as1.Item.Index = 6 Then
-                    HandlePrintClick(PrintButton, New EventArgs())
+                    ShowReportDialog(PrintButton, New EventArgs())
 
                 ElseIf as1.Item.Index = 7 Then
                     OwnerCombo.Text = xTrad(1052)
@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class MainForm10
                     ' The region is applied only while RegionCombo is enabled. Otherwise the user
                     ' is warned.
                     If RegionCombo.Enabled = True Then
-                        HandleRegionApply(RegionCombo, New EventArgs)
+                        HandleActionClick2(RegionCombo, New EventArgs)
 
                     Else
                         MsgBox(xTrad(1059), Microsoft.VisualBasic.MsgBoxStyle.OkOnly)
@@ -335,8 +335,8 @@ Partial Friend NotInheritable Class MainForm10
 
                 End If
 
-            ElseIf bolSlaveXcapture = 5 Then
-                If bolPegoCreated Then
+            ElseIf AppState.emn = 5 Then
+                If AppState.erj Then
                     If as1.Item.Index = 0 Then
                         ' Impostazioni - Informazioni generali - HEATMAP
                         bolSmallWindowsEvents = False
@@ -354,8 +354,8 @@ Partial Friend NotInheritable Class MainForm10
 
                     ElseIf as1.Item.Index = 3 Then
                         ' Impostazioni - Informazioni generali - PEGO 3D
-                        bolPegoCreated = True
-                        SessionValues(39) = UnitComboBox.Text
+                        AppState.erj = True
+                        ekz(39) = UnitComboBox.Text
                         bolSmallWindowsEvents = False
                         Dim frm As New frmPego3d
                         frm.ShowDialog()
@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class MainForm10
                         OnRefreshClick2(SaveButton, New EventArgs)
 
                     ElseIf as1.Item.Index = 7 Then
-                        If bolSlaveXcapture = 5 Then
+                        If AppState.emn = 5 Then
                             MsgBox(xTrad(1074))
                         End If
 
@@ -390,7 +390,7 @@ Partial Friend NotInheritable Class MainForm10
                         ' The filter text is Messages(1009) followed by ": 10". The handler then
                         ' receives the combo as sender with that text already set.
                         FilterComboBox.Text = Messages(1009) & ": 10"
-                        HandleFilterApply(FilterComboBox, New EventArgs)
+                        RefreshDisplay()
 
                     ElseIf as1.Item.Index = 1 Then
                         SortComboBox.Text = Messages(595) & ": 10"
@@ -398,10 +398,10 @@ Partial Friend NotInheritable Class MainForm10
 
                     ElseIf as1.Item.Index = 2 Then
                         FilterComboBox.Text = Messages(315)
-                        HandleFilterApply(FilterComboBox, New EventArgs)
+                        RefreshDisplay()
 
                     ElseIf as1.Item.Index = 3 Then
-                        ShowOverviewTable()
+                        BindSummaryTable()
                         Exit Sub
 
                     ElseIf as1.Item.Index = 4 Then
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class MainForm10
 
                     ElseIf as1.Item.Index = 6 Then
                         FilterComboBox.Text = xTrad(1083)
-                        HandleFilterApply(FilterComboBox, New EventArgs)
+                        RefreshDisplay()
 
                     ElseIf as1.Item.Index = 7 Then
                         ShowTableReport(TableReportButton, New EventArgs)

@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class MainForm10
 
         Dim bvf As Boolean = AppState.IsSpecialMode
         If (bvf = True) Then
-            Me.Text = AppState.SessionValues(40)
+            Me.Text = AppState.ekz(40)
         End If
 
         HelpToolTip.SetToolTip(RefreshButton2, AppState.Messages(1112))
@@ -65,7 +65,7 @@ Partial Friend NotInheritable Class MainForm10
 
         End Select
 
-        AppState.SessionValues(2) = String.Empty
+        AppState.ekz(2) = String.Empty
         ExportButton.Text = AppState.Messages(1418)
         FilterComboBox.Items.Clear()
         FilterComboBox.Items.Add(AppState.Messages(1009) & StringTable2.GetString(858426080))
@@ -84,14 +84,14 @@ Partial Friend NotInheritable Class MainForm10
         FilterComboBox.Items.Add(AppState.Messages(1654))
         FilterComboBox.Text = RemoveButton.Text
         GetSecondaryChart.Visible = False
-        peBar.Visible = False
+        SecondaryChart.Visible = False
         ' The title is rebuilt from scratch here so the suffix appended below is added once per
         ' call and does not pile up across Resize events.
         Me.Text = String.Empty
         Me.Text = AppState.Messages(1410)
         Dim bvb As Boolean = AppState.IsSpecialMode
         If (bvb = True) Then
-            Me.Text = AppState.SessionValues(40)
+            Me.Text = AppState.ekz(40)
         End If
 
         HelpToolTip.SetToolTip(RefreshButton2, AppState.Messages(1112))
@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class MainForm10
         EditButton.Text = UCase(AppState.Messages(1524))
         AppState.StepCounter = 0
         GetSecondaryChart.Visible = False
-        peBar.Visible = False
+        SecondaryChart.Visible = False
         FilterComboBox.Items.Clear()
         FilterComboBox.Items.Add(AppState.Messages(1009) & StringTable2.GetString(858426080))
         FilterComboBox.Items.Add(AppState.Messages(315))
@@ -126,17 +126,17 @@ Partial Friend NotInheritable Class MainForm10
 
         ' The title always shows the profile name. When SessionValues(1) equals the tested string,
         ' it also shows SessionValues(3).
-        Dim bvg As Boolean = (Not (AppState.SessionValues(1) = StringTable2.GetString(858430429)))
+        Dim bvg As Boolean = (Not (AppState.ekz(1) = StringTable2.GetString(858430429)))
         If (bvg = True) Then
             by = UCase(AppState.ProfileName)
             Me.Text = Me.Text & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(by) & StringTable2.GetString(858405935)
 
         Else
             by = UCase(AppState.ProfileName)
-            Me.Text = Me.Text & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(by) & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.SessionValues(3) & StringTable2.GetString(858405935)
+            Me.Text = Me.Text & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(by) & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.ekz(3) & StringTable2.GetString(858405935)
         End If
 
-        AppState.SessionValues(6) = StringTable2.GetString(858392332)
+        AppState.ekz(6) = StringTable2.GetString(858392332)
         ' InitFlag is True while the grid loads, False while the chart is built, and True again
         ' once the window is shown.
         AppState.InitFlag = True
@@ -154,8 +154,8 @@ Partial Friend NotInheritable Class MainForm10
         AppState.InitFlag = True
         AppState.FormReady = True
 
-        FilterComboBox.DrawMode = DrawMode.OwnerDrawFixed
-        SortComboBox.DrawMode = DrawMode.OwnerDrawFixed
+        FilterComboBox.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
+        SortComboBox.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
 
         HandleFormResize(Me, New EventArgs())
 
@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class MainForm10
         End If
 
         GetSecondaryChart.Visible = False
-        peBar.Visible = False
+        SecondaryChart.Visible = False
 
         GetSecondaryChart.Visible = False
         GetSecondaryChart.PeFunction.Reinitialize()
@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class MainForm10
 
         GetSecondaryChart.PeUserInterface.Menu.CustomMenuText(0) = bvh
 
-        peBar.PeUserInterface.Cursor.PromptTracking = False
+        SecondaryChart.PeUserInterface.Cursor.PromptTracking = False
         GetSecondaryChart.PeGrid.InFront = False
         GetSecondaryChart.PeFunction.ReinitializeResetImage()
 
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class MainForm10
 
         Cursor.Current = Cursors.Default
         GetSecondaryChart.Visible = True
-        peBar.Visible = False
+        SecondaryChart.Visible = False
 
     End Sub
 

@@ -130,12 +130,12 @@ Partial Friend NotInheritable Class MainForm10
 
         ' Only the other branch adds Params(3) to the title, and it sets the title even when
         ' DualLegend is on.
-        If AppState.Params(1) <> StringTable2.Lookup(858428922) Then
+        If AppState.ekz(1) <> StringTable2.Lookup(858428922) Then
             TitleSuffix = UCase(AppState.ProfileName)
             If AppState.DualLegend = False Then Text = AppState.Messages(1030) & StringTable2.Lookup(858405973) + UCase(AppState.Messages(324)) + StringTable2.Lookup(858405921) + UCase(TitleSuffix) + StringTable2.Lookup(858405935)
         Else
             TitleSuffix = UCase(AppState.ProfileName)
-            Text = AppState.Messages(1030) & StringTable2.Lookup(858405973) + UCase(AppState.Messages(324)) + StringTable2.Lookup(858405921) + UCase(TitleSuffix) + StringTable2.Lookup(858405940) + UCase(AppState.Messages(979)) + StringTable2.Lookup(858405921) + CStr(AppState.Params(3)) + StringTable2.Lookup(858405935)
+            Text = AppState.Messages(1030) & StringTable2.Lookup(858405973) + UCase(AppState.Messages(324)) + StringTable2.Lookup(858405921) + UCase(TitleSuffix) + StringTable2.Lookup(858405940) + UCase(AppState.Messages(979)) + StringTable2.Lookup(858405921) + CStr(AppState.ekz(3)) + StringTable2.Lookup(858405935)
         End If
 
         BrowseButton.Text = StringTable2.Lookup(858419389)
@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class MainForm10
 
         ' This test sets the button's final state: it is enabled only when Params(1) matches the
         ' lookup.
-        If AppState.Params(1) = StringTable2.Lookup(858428922) Then
+        If AppState.ekz(1) = StringTable2.Lookup(858428922) Then
             SubmitButton.Enabled = True
         Else
             SubmitButton.Enabled = False
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim found As Boolean
         ' ProbePath is the SQL text passed to the adapter below. The alternative query is used
         ' only outside mode 1, with SourceMode 1 and when the table contains the collection.
-        If AppState.Params(1) = StringTable2.Lookup(858428922) Then
+        If AppState.ekz(1) = StringTable2.Lookup(858428922) Then
             AppState.ProbePath = StringTable2.Lookup(858428859)
         Else
             If AppState.AnalysisMode <> 1 And AppState.SourceMode = 1 Then
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class MainForm10
 
         ' This needs at least one row in the grid. It runs even after a caught SQL error, and
         ' stores the first cell of the first row in Params(4).
-        AppState.Params(4) = EntryGrid.Rows(0).Cells(0).Value.ToString
+        AppState.ekz(4) = EntryGrid.Rows(0).Cells(0).Value.ToString
 
         MainLayout.Visible = True
         HeaderPanel.Visible = True
@@ -255,8 +255,8 @@ Partial Friend NotInheritable Class MainForm10
 
         AppState.GridReady = True
 
-        AppState.Params(11) = StringTable2.Lookup(858395886)
-        AppState.Params(7) = StringTable2.Lookup(858391784)
+        AppState.ekz(11) = StringTable2.Lookup(858395886)
+        AppState.ekz(7) = StringTable2.Lookup(858391784)
         AppState.FullTextQuery = False
         AppState.ContextsReserved = False
 

@@ -44,7 +44,7 @@ Partial Friend NotInheritable Class MainForm10
         Me.RecordsGrid.Dock = DockStyle.Fill
         Me.MainLayout.Top = Me.MainToolStrip.Height
         ' The two branches lay out much the same controls. Only the second one sizes
-        ' GetSecondaryChart and OverlayChart from the form.
+        ' GetSecondaryChart and PrimaryChart from the form.
         If _autoSave Then
 
             If (AppState.FromFileOpenConc = 3) And AppState.Simulator = False Then
@@ -83,26 +83,26 @@ Partial Friend NotInheritable Class MainForm10
             Else
                 HeaderPanel.Location = New Point(MainLayout.Location.X.ToString, MainLayout.Height + 45)
             End If
-            TitleListTextBox.Text = UCase(AppState.ResultText)
+            TitleTextBox.Text = UCase(AppState.ResultText)
             If AppState.FromFileOpenConc = 2 Then
                 ' Adding the Y string to a number converts the string and adds numerically. For
                 ' example, Y 30 with a chart 400 high gives 422 in mode 2 and 438 otherwise.
-                TitleListTextBox.Location = New Point(0, MainLayout.Location.Y.ToString + CType(GetSecondaryChart, Control).Height - 8)
+                TitleTextBox.Location = New Point(0, MainLayout.Location.Y.ToString + CType(GetSecondaryChart, Control).Height - 8)
             Else
-                TitleListTextBox.Location = New Point(0, MainLayout.Location.Y.ToString + CType(GetSecondaryChart, Control).Height + 8)
+                TitleTextBox.Location = New Point(0, MainLayout.Location.Y.ToString + CType(GetSecondaryChart, Control).Height + 8)
             End If
 
             If AppState.FromFileOpenConc = 2 Then
-                FilterGroup.Top = TopSplitContainer.Top + TopSplitContainer.Height + 2
+                FilterGroup.Top = SortGroup.Top + SortGroup.Height + 2
                 BrowseButton.Top = FilterGroup.Top + FilterGroup.Height + 2
                 SubmitButton.Top = BrowseButton.Top + BrowseButton.Height + 2
             End If
-            TitleListTextBox.Width = Me.Width
+            TitleTextBox.Width = Me.Width
 
             If AppState.FromFileOpenConc = 3 Then
                 FilterGroup.Top = 5
-                GridSplitContainer.Top = FilterGroup.Top + FilterGroup.Height
-                BrowseButton.Top = GridSplitContainer.Top + GridSplitContainer.Height + 2
+                SortGroup.Top = FilterGroup.Top + FilterGroup.Height
+                BrowseButton.Top = SortGroup.Top + SortGroup.Height + 2
                 SubmitButton.Top = BrowseButton.Top + BrowseButton.Height + 2
                 AddButton.Top = SubmitButton.Top + SubmitButton.Height + 2
                 BrowseButton.Visible = True
@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class MainForm10
                 End If
 
                 MainPanel.Visible = True
-                TitleListPanel.Visible = False
+                SearchPanel.Visible = False
                 ToolbarPanel.Visible = False
                 HeaderPanel.Visible = False
                 SpacerPanel.Top = MainLayout.Top
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 ' This placement is provisional; MainPanel.Top is set again from ContentPanel or
                 ' StatusPanel below.
-                MainPanel.Top = TitleListTextBox.Top - MainPanel.Height - 5
+                MainPanel.Top = TitleTextBox.Top - MainPanel.Height - 5
 
                 If AppState.Simulator Then
                     If AppState.AutoChart Then
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class MainForm10
                         Else
                             MainPanel.Top = StatusPanel.Top + StatusPanel.Height
                         End If
-                        TitleListTextBox.Top = MainPanel.Top + MainPanel.Height + 10
+                        TitleTextBox.Top = MainPanel.Top + MainPanel.Height + 10
                         SidePanel.Top = MainToolStrip.Height + 5
                         SidePanel.Height = ypos
                         SpacerPanel.Top = MainToolStrip.Height + 5
@@ -199,11 +199,11 @@ Partial Friend NotInheritable Class MainForm10
                 Else
                     ypos = MainPanel.Top
                 End If
-                TitleListTextBox.Top = MainPanel.Top + MainPanel.Height + 15
+                TitleTextBox.Top = MainPanel.Top + MainPanel.Height + 15
                 SidePanel.Top = MainToolStrip.Height + 5
                 SidePanel.Height = ypos
-                ' OverlayChart, SidePanel and SpacerPanel all end up with the same height.
-                CType(OverlayChart, Control).Height = ypos
+                ' PrimaryChart, SidePanel and SpacerPanel all end up with the same height.
+                CType(PrimaryChart, Control).Height = ypos
                 SpacerPanel.Height = ypos
                 ' In multi-colour mode the final stack is MainLayout, then StatusPanel (5 px gap),
                 ' MainPanel (2 px) and the title box (2 px). This replaces the positions set
@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class MainForm10
                 If AppState.opzGui_MultiColorConteggio Then
                     StatusPanel.Top = MainLayout.Top + MainLayout.Height + 5
                     MainPanel.Top = StatusPanel.Top + StatusPanel.Height + 2
-                    TitleListTextBox.Top = MainPanel.Top + MainPanel.Height + 2
+                    TitleTextBox.Top = MainPanel.Top + MainPanel.Height + 2
                 End If
 
                 ' The bottom panel sits 10 px right of SpacerPanel. The footer label is 15 px
@@ -262,11 +262,11 @@ Partial Friend NotInheritable Class MainForm10
                 MainLayout.Height = Me.Height - HeaderPanel.Height - 170
 
                 HeaderPanel.Visible = False
-                TitleListPanel.Visible = True
+                SearchPanel.Visible = True
 
-                TitleListPanel.Location = New Point(MainLayout.Location.X.ToString, MainLayout.Height + 40)
+                SearchPanel.Location = New Point(MainLayout.Location.X.ToString, MainLayout.Height + 40)
 
-                ToolbarPanel.Location = New Point(TitleListPanel.Location.X.ToString, TitleListPanel.Top + TitleListPanel.Height)
+                ToolbarPanel.Location = New Point(SearchPanel.Location.X.ToString, SearchPanel.Top + SearchPanel.Height)
             Else
                 If AppState.FromFileOpenConc = 2 Then
                     ToolbarPanel.Location = New Point(HeaderPanel.Location.X.ToString, HeaderPanel.Top + HeaderPanel.Height - 60)
@@ -282,7 +282,7 @@ Partial Friend NotInheritable Class MainForm10
                 If AppState.FromFileOpenConc = 1 Then
                     ' In mode 1 the filter group, footer group and submit button are stacked under
                     ' the grid container with 1 px gaps.
-                    FilterGroup.Top = GridSplitContainer.Top + GridSplitContainer.Height + 1
+                    FilterGroup.Top = SortGroup.Top + SortGroup.Height + 1
                     FooterGroup.Top = FilterGroup.Top + FilterGroup.Height + 1
                     SubmitButton.Top = FooterGroup.Top + FooterGroup.Height + 1
                     AddButton.Top = ToolbarPanel.Top - 10
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class MainForm10
                     AddButton.Top = SubmitButton.Top + SubmitButton.Height + 2
                 End If
                 AddButton.Visible = True
-                TitleListTextBox.Location = New Point(0, ToolbarPanel.Top + 45)
+                TitleTextBox.Location = New Point(0, ToolbarPanel.Top + 45)
                 MoveUpButton.Enabled = False
             Else
                 AddButton.Visible = False
@@ -352,24 +352,24 @@ Partial Friend NotInheritable Class MainForm10
             End If
 
             ' Chart width is what is left beside MainLayout, less 50. For example, 1200 - 700 - 50
-            ' = 450. OverlayChart always matches GetSecondaryChart's size.
+            ' = 450. PrimaryChart always matches GetSecondaryChart's size.
             CType(GetSecondaryChart, Control).Width = Me.Width - MainLayout.Width - 50
-            CType(OverlayChart, Control).Width = CType(GetSecondaryChart, Control).Width
+            CType(PrimaryChart, Control).Width = CType(GetSecondaryChart, Control).Width
 
             CType(GetSecondaryChart, Control).Height = MainLayout.Height + HeaderPanel.Height - 3
-            CType(OverlayChart, Control).Height = CType(GetSecondaryChart, Control).Height
+            CType(PrimaryChart, Control).Height = CType(GetSecondaryChart, Control).Height
 
-            TitleListTextBox.Text = UCase(AppState.ResultText)
+            TitleTextBox.Text = UCase(AppState.ResultText)
             If AppState.FromFileOpenConc = 2 Then
-                TitleListTextBox.Location = New Point(0, MainLayout.Location.Y.ToString + CType(GetSecondaryChart, Control).Height - 8)
+                TitleTextBox.Location = New Point(0, MainLayout.Location.Y.ToString + CType(GetSecondaryChart, Control).Height - 8)
             Else
-                TitleListTextBox.Location = New Point(0, MainLayout.Location.Y.ToString + CType(GetSecondaryChart, Control).Height + 8)
+                TitleTextBox.Location = New Point(0, MainLayout.Location.Y.ToString + CType(GetSecondaryChart, Control).Height + 8)
             End If
-            TitleListTextBox.Width = Me.Width
+            TitleTextBox.Width = Me.Width
             If AppState.FromFileOpenConc = 3 Then
                 FilterGroup.Top = 5
-                GridSplitContainer.Top = FilterGroup.Top + FilterGroup.Height
-                BrowseButton.Top = GridSplitContainer.Top + GridSplitContainer.Height + 2
+                SortGroup.Top = FilterGroup.Top + FilterGroup.Height
+                BrowseButton.Top = SortGroup.Top + SortGroup.Height + 2
                 SubmitButton.Top = BrowseButton.Top + BrowseButton.Height + 2
                 BrowseButton.Visible = True
                 AddButton.Visible = True
@@ -395,7 +395,7 @@ Partial Friend NotInheritable Class MainForm10
             If AppState.FromFileOpenConc = 5 Then
                 ContentPanel.Visible = True
                 MainPanel.Visible = True
-                TitleListPanel.Visible = False
+                SearchPanel.Visible = False
                 ToolbarPanel.Visible = False
                 HeaderPanel.Visible = False
                 SpacerPanel.Top = MainLayout.Top
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class MainForm10
                 MainLayout.Height = Me.Height - HeaderPanel.Height - 155
                 ContentPanel.Location = New Point(MainLayout.Location.X.ToString, MainLayout.Height + 30)
                 MainPanel.Location = New Point(ContentPanel.Location.X.ToString, ContentPanel.Top + ContentPanel.Height - 10)
-                MainPanel.Top = TitleListTextBox.Top - MainPanel.Height - 5
+                MainPanel.Top = TitleTextBox.Top - MainPanel.Height - 5
 
                 If AppState.Simulator Then
                     If RecordsGrid.Visible Then
@@ -447,11 +447,11 @@ Partial Friend NotInheritable Class MainForm10
                 MainLayout.Height = Me.Height - HeaderPanel.Height - 170
 
                 HeaderPanel.Visible = False
-                TitleListPanel.Visible = True
+                SearchPanel.Visible = True
 
-                TitleListPanel.Location = New Point(MainLayout.Location.X.ToString, MainLayout.Height + 40)
+                SearchPanel.Location = New Point(MainLayout.Location.X.ToString, MainLayout.Height + 40)
 
-                ToolbarPanel.Location = New Point(TitleListPanel.Location.X.ToString, TitleListPanel.Top + TitleListPanel.Height)
+                ToolbarPanel.Location = New Point(SearchPanel.Location.X.ToString, SearchPanel.Top + SearchPanel.Height)
             Else
                 If AppState.FromFileOpenConc = 2 Then
                     ToolbarPanel.Location = New Point(HeaderPanel.Location.X.ToString, HeaderPanel.Top + HeaderPanel.Height - 60)
@@ -464,7 +464,7 @@ Partial Friend NotInheritable Class MainForm10
                 ToolbarPanel.Location = New Point(HeaderPanel.Location.X.ToString, HeaderPanel.Top + HeaderPanel.Height - 15)
                 AddButton.Top = ToolbarPanel.Top - 22
                 AddButton.Visible = True
-                TitleListTextBox.Location = New Point(0, ToolbarPanel.Top + 45)
+                TitleTextBox.Location = New Point(0, ToolbarPanel.Top + 45)
                 MoveUpButton.Enabled = False
             Else
                 AddButton.Visible = False
@@ -487,15 +487,15 @@ Partial Friend NotInheritable Class MainForm10
         ' Every value up to 3, including 0, takes the toolbar-based position.
         If AppState.FromFileOpenConc <= 3 Then
             ypos = ToolbarPanel.Top - ToolbarPanel.Height
-            TitleListTextBox.Top = ToolbarPanel.Top + ToolbarPanel.Height
+            TitleTextBox.Top = ToolbarPanel.Top + ToolbarPanel.Height
         Else
             If AppState.FromFileOpenConc = 4 Then
                 ypos = ToolbarPanel.Top - ToolbarPanel.Height
-                TitleListTextBox.Top = ToolbarPanel.Top + ToolbarPanel.Height
+                TitleTextBox.Top = ToolbarPanel.Top + ToolbarPanel.Height
             Else
                 If AppState.FromFileOpenConc = 5 Then
                     ypos = MainPanel.Top - MainPanel.Height
-                    TitleListTextBox.Top = MainPanel.Top + MainPanel.Height
+                    TitleTextBox.Top = MainPanel.Top + MainPanel.Height
                 End If
             End If
         End If
@@ -511,7 +511,7 @@ Partial Friend NotInheritable Class MainForm10
 
         If AppState.FromFileOpenConc = 1 Then
             ToolbarPanel.Location = New Point(MainLayout.Location.X.ToString, MainLayout.Height + HeaderPanel.Height + 15)
-            TitleListTextBox.Top = ToolbarPanel.Top + ToolbarPanel.Height + 5
+            TitleTextBox.Top = ToolbarPanel.Top + ToolbarPanel.Height + 5
         End If
         ' SidePanel and SpacerPanel start 5 px below the tool strip with height ypos. The height
         ' test below may replace SpacerPanel's height.
@@ -528,7 +528,7 @@ Partial Friend NotInheritable Class MainForm10
             Else
                 SpacerPanel.Width = (wdAll * 80) / 100
             End If
-            TitleListTextBox.Width = Me.Width
+            TitleTextBox.Width = Me.Width
         End If
 
         If Me.Height > 120.0 Then
@@ -536,7 +536,7 @@ Partial Friend NotInheritable Class MainForm10
             SpacerPanel.Height = CInt(Me.Height - 76.25 - MainToolStrip.Height)
             ' The title box is pinned 24 px above the form's bottom, replacing the positions set
             ' above.
-            TitleListTextBox.Top = Me.Height - 24.0
+            TitleTextBox.Top = Me.Height - 24.0
         End If
 
         If AppState.FromFileOpenConc = 3 Then

@@ -10,7 +10,19 @@ Partial Friend NotInheritable Class MainForm10
     Friend WithEvents SecondaryChart As Pego
     Friend WithEvents MoveUpButton As Button
 
-    Private _itemLabels() As String
+    Private ReadOnly Property SetPrimaryChart As Pesgo
+        Get
+            Return PrimaryChart
+        End Get
+    End Property
+
+    Private ReadOnly Property PeFrm As Pesgo
+        Get
+            Return PrimaryChart
+        End Get
+    End Property
+
+    Private _itemLabels(500) As String
 
 
     Private _statusText As String

@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim Var2, Var3, Var4, Var5, Var6, Var7, Var8, Var9 As Single
         Dim Som() As Double
         Dim q1 As String
-        If AppState.Settings(35) = 15 Then
+        If AppState.elr(35) = 15 Then
             AppState.ProbePath = StringTable2.GetString(858425682)
             ' ProbeLength is zeroed before every count and read back right after it, so each count
             ' starts from zero.
@@ -115,8 +115,8 @@ Partial Friend NotInheritable Class MainForm10
             AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
             _categoryCount = AppState.ProbeLength  'serve sotto
         Else
-            If AppState.Filters(1) = StringTable2.GetString(858425651) Then
-                If AppState.Filters(2) <> StringTable2.GetString(858392959) Then
+            If AppState.ekz(1) = StringTable2.GetString(858425651) Then
+                If AppState.ekz(2) <> StringTable2.GetString(858392959) Then
                     AppState.ProbePath = StringTable2.GetString(858425603)
                 Else
                     AppState.ProbePath = StringTable2.GetString(858425746)
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class MainForm10
         AppState.ExportTableToFile(tb, st)
     End Sub
 
-    Private Sub CategoryCombo_DrawItem(sender As Object, e As DrawItemEventArgs)
+    Private Sub CategoryCombo_DrawItem(sender As Object, e As DrawItemEventArgs) Handles CategoryCombo.DrawItem
         Dim family As FontFamily
         Dim itemColor As Color
         Dim itemFont As Font
@@ -254,7 +254,7 @@ Partial Friend NotInheritable Class MainForm10
         End If
     End Sub
 
-    Private Sub SortComboBox_DrawItem(sender As Object, e As DrawItemEventArgs)
+    Private Sub SortComboBox_DrawItem(sender As Object, e As DrawItemEventArgs) Handles SortComboBox.DrawItem
         Dim family As FontFamily
         Dim itemColor As Color
         Dim itemFont As Font

@@ -10,12 +10,12 @@ Partial Friend NotInheritable Class MainForm10
     Dim ContextMenuItem As Integer
     Select Case AppState.AnalysisMode
       Case 3
-        If WordsChart.Visible = True Then
-          row_number = WordsChart.PeFunction.Dialog.PopupMenu(1, 1)
+        If PrimaryChart.Visible = True Then
+          row_number = PrimaryChart.PeFunction.Dialog.PopupMenu(1, 1)
         End If
       Case Else
-        If WordsChart.Visible = True Then
-          ContextMenuItem = WordsChart.PeFunction.Dialog.PopupMenu(1, 1)
+        If PrimaryChart.Visible = True Then
+          ContextMenuItem = PrimaryChart.PeFunction.Dialog.PopupMenu(1, 1)
         End If
         If GetSecondaryChart.Visible = True Then
           ContextMenuItem = GetSecondaryChart.PeFunction.Dialog.PopupMenu(1, 1)
@@ -25,7 +25,7 @@ Partial Friend NotInheritable Class MainForm10
 
   End Sub
 
-  Private Sub OnGridMenuItemClicked(sender As Object, e As ToolStripItemClickedEventArgs)
+  Private Sub OnGridMenuItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles ToolsContextMenu.ItemClicked
     Dim orow_number As Short = CShort(EntryGrid.CurrentCell.RowIndex)
     Dim ItemInContextMenu As String = e.ClickedItem.ToString
     Dim CELL_CONTENT As String = EntryGrid.CurrentRow.Cells(0).Value
@@ -43,20 +43,20 @@ Partial Friend NotInheritable Class MainForm10
           MsgBox(AppState.Messages(1739), MsgBoxStyle.OkOnly)
           Return
 
-        ElseIf AppState.CommandArgs(2) = StringTable2.GetString(858392959) Then
+        ElseIf AppState.ekz(2) = StringTable2.GetString(858392959) Then
           MsgBox(StringTable2.GetString(858460141), MsgBoxStyle.OkOnly)
           Return
         Else
           ' A Nothing cell value throws here.
-          AppState.CommandArgs(12) = EntryGrid.CurrentRow.Cells(0).Value.ToString
+          AppState.ekz(12) = EntryGrid.CurrentRow.Cells(0).Value.ToString
           If AppState.AnalysisMode = 4 And Not (AppState.Modality = 1) Then
 
-            AppState.CommandArgs(8) = StringTable2.GetString(858444829)
-            AppState.CommandArgs(10) = AppState.CommandArgs(12)
+            AppState.ekz(8) = StringTable2.GetString(858444829)
+            AppState.ekz(10) = AppState.ekz(12)
 
             ' An empty entry returns here before the cleanup below, so CommandArgs(8) and (10)
             ' stay set.
-            If AppState.CommandArgs(10) = String.Empty Then Return
+            If AppState.ekz(10) = String.Empty Then Return
 
             Dim ssl As New InputDialog
             ssl.ShowDialog()
@@ -87,7 +87,7 @@ Partial Friend NotInheritable Class MainForm10
               EntryGrid.Cursor = System.Windows.Forms.Cursors.Hand
 
               If AppState.DocumentCounter = 98 Then
-                AppState.CommandArgs(6) = AppState.CommandArgs(12)
+                AppState.ekz(6) = AppState.ekz(12)
                 LoadChart2()
               Else
                 HandleActionClick2(CategoryCombo, New System.EventArgs)
@@ -97,23 +97,23 @@ Partial Friend NotInheritable Class MainForm10
 
 
             ' Clears the arguments used by this dialog so the next dialog does not see them.
-            AppState.CommandArgs(10) = String.Empty
+            AppState.ekz(10) = String.Empty
             ' The entry moves into CommandArgs(6) before CommandArgs(12) is cleared.
-            AppState.CommandArgs(6) = AppState.CommandArgs(12)
-            AppState.CommandArgs(12) = String.Empty
-            AppState.CommandArgs(11) = String.Empty
-            AppState.CommandArgs(8) = String.Empty
+            AppState.ekz(6) = AppState.ekz(12)
+            AppState.ekz(12) = String.Empty
+            AppState.ekz(11) = String.Empty
+            AppState.ekz(8) = String.Empty
           Else
             ' CommandArgs(11) is set before the dialog and cleared after it.
-            If AppState.CommandArgs(1) = StringTable2.GetString(858425651) Or AppState.CommandArgs(1) = StringTable2.GetString(858431215) Then
-              AppState.CommandArgs(11) = StringTable2.GetString(858460071)
+            If AppState.ekz(1) = StringTable2.GetString(858425651) Or AppState.ekz(1) = StringTable2.GetString(858431215) Then
+              AppState.ekz(11) = StringTable2.GetString(858460071)
             Else
-              AppState.CommandArgs(11) = StringTable2.GetString(858460085)
+              AppState.ekz(11) = StringTable2.GetString(858460085)
             End If
             Dim uIn As New InputDialog
             uIn.ShowDialog()
-            AppState.CommandArgs(12) = String.Empty
-            AppState.CommandArgs(11) = String.Empty
+            AppState.ekz(12) = String.Empty
+            AppState.ekz(11) = String.Empty
           End If
         End If
       Case AppState.Messages(1737)
@@ -132,7 +132,7 @@ Partial Friend NotInheritable Class MainForm10
 
   End Sub
 
-  Private Sub OnExportMenuItemClicked(sender As Object, e As ToolStripItemClickedEventArgs)
+  Private Sub OnExportMenuItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles RowContextMenu2.ItemClicked
     Dim ItemInContextMenu As String = e.ClickedItem.ToString
 
     ToolsContextMenu.Hide()
@@ -162,20 +162,20 @@ Partial Friend NotInheritable Class MainForm10
 
     Dim dv As New MainForm2
     dv.Text = StringTable2.GetString(858460043)
-    dv.OptionsGroup.Visible = False
+    dv.HeaderLabel.Visible = False
     dv.MessageLabel.Text = AppState.Messages(932)
     dv.MessageLabel.Visible = True
-    dv.KeywordPanel.Visible = False
-    dv.UnitPanel.Visible = False
-    dv.FirstOptionLabel.Text = UCase(AppState.Messages(443))
-    dv.SecondOptionLabel.Text = AppState.Messages(1255)
-    dv.UnitPanel.Visible = False
-    dv.FirstOptionLabel.Visible = True
-    dv.SecondOptionLabel.Visible = True
-    dv.RangeInput.Visible = True
-    dv.OptionsCombo.Visible = False
-    dv.DocumentsCombo.Visible = True
-    dv.RangeInput.Visible = False
+    dv.InfoLabel.Visible = False
+    dv.FirstOption.Visible = False
+    dv.SecondOption.Text = UCase(AppState.Messages(443))
+    dv.ThirdOption.Text = AppState.Messages(1255)
+    dv.FirstOption.Visible = False
+    dv.SecondOption.Visible = True
+    dv.ThirdOption.Visible = True
+    dv.ProgressIndicator.Visible = True
+    dv.ProgressIndicator.Visible = False
+    dv.OkButton.Visible = True
+    dv.ProgressIndicator.Visible = False
     AppState.ReadMode = 561
 
     dv.ShowDialog()
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class MainForm10
 
       RecordsGrid.Columns(3).Width = 3000
       RecordsGrid.Refresh()
-      WordsChart.Visible = False
+      PrimaryChart.Visible = False
       SpacerPanel.Visible = True
 
       Cursor.Current = Cursors.Default
@@ -424,7 +424,7 @@ Partial Friend NotInheritable Class MainForm10
 
 
     RecordsGrid.Refresh()
-    WordsChart.Visible = False
+    PrimaryChart.Visible = False
     SpacerPanel.Visible = True
 
   End Sub

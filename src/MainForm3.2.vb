@@ -18,7 +18,7 @@ Partial Friend NotInheritable Class MainForm3
     Public WithEvents HintLabel As System.Windows.Forms.Label
     Public WithEvents DetailLabel As System.Windows.Forms.Label
     Public WithEvents NoteLabel As System.Windows.Forms.Label
-    Public WithEvents CorpusValueLabel As System.Windows.Forms.Label
+    Public WithEvents SourceValueLabel As System.Windows.Forms.Label
     Public WithEvents LimitLabel As System.Windows.Forms.Label
     Public WithEvents UnitLabel As System.Windows.Forms.Label
     Public WithEvents RangeLabel As System.Windows.Forms.Label
@@ -52,8 +52,8 @@ Partial Friend NotInheritable Class MainForm3
     Public WithEvents SeventhOptionRadio As System.Windows.Forms.RadioButton
     Public WithEvents EighthOptionRadio As System.Windows.Forms.RadioButton
     Public WithEvents PreviewLabel As System.Windows.Forms.Label
-    Public WithEvents StopWordLabel As System.Windows.Forms.Label
-    Public WithEvents StopWordAdvancedLabel As System.Windows.Forms.Label
+    Public WithEvents DetailsCaptionLabel As System.Windows.Forms.Label
+    Public WithEvents DetailsInfoLabel As System.Windows.Forms.Label
     Public WithEvents BadgeLabel As System.Windows.Forms.Label
     Public WithEvents OptionsGroup As System.Windows.Forms.GroupBox
     Public WithEvents NinthOptionRadio As System.Windows.Forms.RadioButton
@@ -76,5 +76,5 @@ Partial Friend NotInheritable Class MainForm3
     ''' </summary>
     Friend WithEvents HintToolTip As System.Windows.Forms.ToolTip
     Friend WithEvents ExtraGroup As System.Windows.Forms.GroupBox
-    Public WithEvents TwitterGroup As System.Windows.Forms.GroupBox
+    Public WithEvents GetTwitterGroup As System.Windows.Forms.GroupBox
 End Class

@@ -1,28 +1,28 @@
 Partial Friend NotInheritable Class MainForm3
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents twitterOption1 As System.Windows.Forms.RadioButton
-    Public WithEvents twitterOption2 As System.Windows.Forms.RadioButton
-    Public WithEvents twitterLabel1 As System.Windows.Forms.Label
-    Public WithEvents twitterLabel2 As System.Windows.Forms.Label
-    Public WithEvents keyWordsGroupBox As System.Windows.Forms.GroupBox
-    Public WithEvents chiLabel As System.Windows.Forms.Label
-    Public WithEvents criterionLabel As System.Windows.Forms.Label
-    Friend WithEvents maxItemsNumericUpDown As System.Windows.Forms.NumericUpDown
+    Public WithEvents GetTwitterOption1 As System.Windows.Forms.RadioButton
+    Public WithEvents GetTwitterOption2 As System.Windows.Forms.RadioButton
+    Public WithEvents GetTwitterLabel1 As System.Windows.Forms.Label
+    Public WithEvents GetTwitterLabel2 As System.Windows.Forms.Label
+    Public WithEvents GetKeywordsGroup As System.Windows.Forms.GroupBox
+    Public WithEvents GetChiLabel As System.Windows.Forms.Label
+    Public WithEvents GetCriterionLabel As System.Windows.Forms.Label
+    Friend WithEvents GetMaxItemsUpDown As System.Windows.Forms.NumericUpDown
 
-    Public WithEvents maxItemsLabel As System.Windows.Forms.Label
-    Public WithEvents occurrenceLabel As System.Windows.Forms.Label
-    Public WithEvents keyOption2Radio As System.Windows.Forms.RadioButton
-    Public WithEvents keyOption1Radio As System.Windows.Forms.RadioButton
-    Public WithEvents tfLabel As System.Windows.Forms.Label
-    Public WithEvents keyOption0Radio As System.Windows.Forms.RadioButton
-    Public WithEvents lowerThresholdLabel As System.Windows.Forms.Label
-    Public WithEvents showMoreButton As System.Windows.Forms.Button
-    Public WithEvents helpTextLabel As System.Windows.Forms.Label
-    Public WithEvents language1Label As System.Windows.Forms.Label
-    Public WithEvents language1ValueLabel As System.Windows.Forms.Label
-    Public WithEvents oneTextButton As System.Windows.Forms.Button
-    Public WithEvents hyperlinkButton As System.Windows.Forms.Button
+    Public WithEvents GetMaxItemsLabel As System.Windows.Forms.Label
+    Public WithEvents GetOccurrenceLabel As System.Windows.Forms.Label
+    Public WithEvents GetOptionKey2 As System.Windows.Forms.RadioButton
+    Public WithEvents GetOptionKey1 As System.Windows.Forms.RadioButton
+    Public WithEvents GetTfLabel As System.Windows.Forms.Label
+    Public WithEvents GetOptionKey0 As System.Windows.Forms.RadioButton
+    Public WithEvents GetLowerThresholdLabel As System.Windows.Forms.Label
+    Public WithEvents GetShowMoreButton As System.Windows.Forms.Button
+    Public WithEvents ExtraCaptionLabel As System.Windows.Forms.Label
+    Public WithEvents GetLanguage1Label As System.Windows.Forms.Label
+    Public WithEvents GetLanguage1ValueLabel As System.Windows.Forms.Label
+    Public WithEvents GetOneTextButton As System.Windows.Forms.Button
+    Public WithEvents GetHyperlinkButton As System.Windows.Forms.Button
 
     Private Sub CleanUpOnClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim titoloExport As String
@@ -47,7 +47,7 @@ Partial Friend NotInheritable Class MainForm3
     ''' Resets the shared analysis state before closing, so CleanUpOnClosing and DisposeOnClosed
     ''' still run through Close.
     ''' </summary>
-    Private Sub ResetAndClose(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ResetAndClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         AppState.FREQ(10) = 2
         AppState.LineeEM = 0 : AppState.LineeET = 0
         AppState.CondizioniLemEsc = Nothing

@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class MainForm3
         TitleLabel.Text = AppState.Messages(1160)
         OptionsGroup.Text = AppState.Messages(1167)
         DetailsGroup.Text = AppState.Messages(1168)
-        RowCaptionLabel.Text = AppState.Messages(226)
+        DetailsInfoLabel.Text = AppState.Messages(226)
         RowLabel.Text = AppState.Messages(226)
         BadgeLabel.Text = AppState.Messages(229)
         DateLabel.Text = AppState.Messages(229)
@@ -76,18 +76,18 @@ Partial Friend NotInheritable Class MainForm3
         HintToolTip.SetToolTip(CancelButton, AppState.Messages(443))
         WarningLabel.Text = AppState.Messages(479)
         ErrorLabel.Text = AppState.Messages(481)
-        HintToolTip.SetToolTip(PrimaryActionButton, AppState.Messages(185))
+        HintToolTip.SetToolTip(ApplyButton, AppState.Messages(185))
         SettingsGroup.Text = AppState.Messages(553)
         ScaleHeaderLabel.Text = UCase(AppState.Messages(662))
         SubtotalLabel.Text = AppState.Messages(744)
         RangeLabel.Text = AppState.Messages(745)
         InfoLabel.Text = AppState.Messages(797)
-        HintToolTip.SetToolTip(SecondaryActionButton, AppState.Messages(439))
+        HintToolTip.SetToolTip(ResetButton, AppState.Messages(439))
         HelpLabel.Text = StringTable2.GetString(858416116) + AppState.Messages(313) + StringTable2.GetString(858397353)
         TimeLabel.Text = AppState.Messages(93)
-        TimeValueLabel.Text = AppState.Messages(95)
+        DetailsCaptionLabel.Text = AppState.Messages(95)
         TotalLabel.Text = AppState.Messages(953)
-        LargeCorpusLabel.Text = AppState.Messages(1285)
+        ExtraCaptionLabel.Text = AppState.Messages(1285)
         ScaleLabel.Text = AppState.Messages(661)
         NoticeLabel.Text = AppState.Messages(744)
         PreviewLabel.Text = AppState.Messages(744)
@@ -100,7 +100,7 @@ Partial Friend NotInheritable Class MainForm3
 
         ' Units 1 and 3 have no time values, so both time labels are hidden.
         If AppState.UnitIndex = 1 Or AppState.UnitIndex = 3 Then
-            TimeValueLabel.Visible = False
+            DetailsCaptionLabel.Visible = False
             TimeLabel.Visible = False
         End If
 
@@ -209,7 +209,7 @@ Partial Friend NotInheritable Class MainForm3
         GetLowerThresholdLabel.Text = AppState.Messages(288)
         GetTwitterLabel1.Text = twitterText1
         GetTwitterLabel2.Text = twitterText2
-        TwitterLabel3.Text = twitterText3
+        GetTwitterGroup.Text = twitterText3
         ' Maximum is set before Minimum and Value. Assigning a Value outside the current range
         ' throws ArgumentOutOfRangeException. 3000 lies on the 500 step, so the arrows move
         ' through whole multiples of 500.
@@ -235,25 +235,25 @@ Partial Friend NotInheritable Class MainForm3
         End If
 
         Cursor.Current = Cursors.Default
-        DictionaryTextBox.Text = AppState.DictionaryName
+        SourceValueLabel.Text = AppState.DictionaryName
 
         ' Str puts a leading space before a non-negative number, so 1234 shows as " 1234".
-        NoteLabel.Text = Str(AppState.CorpusInfo(1)) + StringTable2.GetString(858769070)
-        If AppState.CorpusInfo(2) = 2 Then
-            DetailLabel.Text = Str(AppState.CorpusInfo(3)) + AppState.Messages(68)
+        NoteLabel.Text = Str(AppState.elr(1)) + StringTable2.GetString(858769070)
+        If AppState.elr(2) = 2 Then
+            DetailLabel.Text = Str(AppState.elr(3)) + AppState.Messages(68)
         Else
-            DetailLabel.Text = Str(AppState.CorpusInfo(3)) + AppState.Messages(55)
+            DetailLabel.Text = Str(AppState.elr(3)) + AppState.Messages(55)
         End If
-        StatusLabel.Text = Str(AppState.CorpusInfo(4))
+        StatusLabel.Text = Str(AppState.elr(4))
         ' A value of 1 replaces the count text set just above with a single message.
-        If AppState.CorpusInfo(3) = 1 Then
+        If AppState.elr(3) = 1 Then
             DetailLabel.Text = AppState.Messages(101)
         End If
 
         ' The short-text option can be chosen only when CorpusInfo(3) is 1.
-        If AppState.CorpusInfo(3) = 1 Then ShortTextOption.Enabled = True Else ShortTextOption.Enabled = False
+        If AppState.elr(3) = 1 Then ShortTextOption.Enabled = True Else ShortTextOption.Enabled = False
 
-        If AppState.CorpusInfo(9) = 2 Then
+        If AppState.elr(9) = 2 Then
             CountLabel.Text = AppState.Messages(1284)
         Else
             CountLabel.Text = AppState.Messages(1283)
@@ -261,8 +261,8 @@ Partial Friend NotInheritable Class MainForm3
 
         ' When CorpusInfo(2) is not 2 and CorpusInfo(3) is not 1, the Fifth option is forced and
         ' the info caption is replaced.
-        If AppState.CorpusInfo(2) <> 2 And AppState.CorpusInfo(3) <> 1 Then
-            ExtraOptionRadio.Checked = False
+        If AppState.elr(2) <> 2 And AppState.elr(3) <> 1 Then
+            ThirdOptionRadio.Checked = False
             FourthOptionRadio.Checked = False
             FifthOptionRadio.Checked = True
             InfoLabel.Text = AppState.Messages(1292)
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class MainForm3
             TenthOptionRadio.Enabled = False
             EleventhOptionRadio.Checked = True
             SeventhOptionRadio.Checked = True
-            AppState.CorpusInfo(5) = 2
+            AppState.elr(5) = 2
         End If
 
         If AppState.CorpusKind = 10 Then
@@ -286,9 +286,9 @@ Partial Friend NotInheritable Class MainForm3
 
         ' For 1, only key 2 is usable and CorpusInfo(11) is set to 2. For 2 to 500, keys 0 and 1
         ' are enabled. Values of 0 or less, or over 500, match no case.
-        Select Case AppState.CorpusInfo(3)
+        Select Case AppState.elr(3)
             Case 1
-                AppState.CorpusInfo(11) = 2
+                AppState.elr(11) = 2
                 GetOptionKey0.Enabled = False
                 GetOptionKey1.Enabled = False
                 GetOptionKey2.Checked = True
@@ -299,40 +299,40 @@ Partial Friend NotInheritable Class MainForm3
         End Select
 
         ' Together with the case above, key 0 stays enabled only for 50 to 500.
-        If AppState.CorpusInfo(3) < 50 Then
+        If AppState.elr(3) < 50 Then
             GetOptionKey0.Enabled = False
         End If
 
-        If AppState.CorpusInfo(3) > 500 Then
+        If AppState.elr(3) > 500 Then
             GetOptionKey1.Enabled = False
         End If
 
         GetOptionKey2.Enabled = True
-        If AppState.CorpusInfo(3) > 500 Then
+        If AppState.elr(3) > 500 Then
             GetOptionKey1.Enabled = False
         End If
 
         ' Limits by CorpusInfo(1): above 5000 Fifth is checked, above 15000 Extra and Eleventh are
         ' disabled, and above 30000 Ninth is checked and then disabled.
-        If AppState.CorpusInfo(1) > 15000 Then
-            ExtraOptionRadio.Enabled = False
+        If AppState.elr(1) > 15000 Then
+            ThirdOptionRadio.Enabled = False
             EleventhOptionRadio.Enabled = False
         End If
 
-        If AppState.CorpusInfo(1) > 5000 Then
+        If AppState.elr(1) > 5000 Then
             FifthOptionRadio.Checked = True
         End If
 
         ' Ninth is checked here before it is disabled below, so it stays selected but the user
         ' cannot change it.
-        If AppState.CorpusInfo(1) > 30000 Then
-            LargeCorpusLabel.Visible = True : NinthOptionRadio.Checked = True
+        If AppState.elr(1) > 30000 Then
+            ExtraCaptionLabel.Visible = True : NinthOptionRadio.Checked = True
             ' The OLE color 192 is red 192 with green and blue at 0, which is a dark red.
             NoticeLabel.ForeColor = ColorTranslator.FromOle(192)
             NoticeLabel.Text = NoticeLabel.Text + StringTable2.GetString(858495649)
         End If
 
-        If AppState.CorpusInfo(1) > 30000 Then
+        If AppState.elr(1) > 30000 Then
             EleventhOptionRadio.Enabled = False
             NinthOptionRadio.Enabled = False
         End If
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class MainForm3
         ' transparent background of the large-corpus label is set afterwards so the theme does not
         ' override it.
         Call AppState.ApplyTheme(Me)
-        LargeCorpusLabel.BackColor = Color.Transparent
+        ExtraCaptionLabel.BackColor = Color.Transparent
 
     End Sub
 End Class

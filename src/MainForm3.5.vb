@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class MainForm3
     ''' Rewrites the corpus file with the pattern removed and trailing spaces trimmed from every
     ''' line.
     ''' </summary>
-    Private Sub StripTrailingWhitespace(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub StripTrailingWhitespace(ByVal sender As Object, ByVal e As System.EventArgs) Handles GetHyperlinkButton.Click
 
         Dim strInputFileName As String = AppState.CorpusOpenFile & AppState.CorpusOpenFileExt
         Dim strLine As String = String.Empty
@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class MainForm3
     ''' <summary>
     ''' Joins all lines into one text with a separator after each, but only if no line is too long.
     ''' </summary>
-    Private Sub JoinWrappedLines(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub JoinWrappedLines(ByVal sender As Object, ByVal e As System.EventArgs) Handles GetOneTextButton.Click
 
         Dim strInputFileName As String = AppState.CorpusOpenFile & AppState.CorpusOpenFileExt
         Dim intNumOfLines As Integer = File.ReadLines(strInputFileName).Count
@@ -86,7 +86,7 @@ Partial Friend NotInheritable Class MainForm3
         ' only the 10th too long, intLine is 9, which passes.
         If intLine < intNumOfLines - 1 Then
             MsgBox(StringTable2.GetString(858774863))
-            btnReplaceBreakSameLine.Enabled = False
+            GetOneTextButton.Enabled = False
             Exit Sub
         End If
 
@@ -125,11 +125,11 @@ Partial Friend NotInheritable Class MainForm3
         ' Deleting the original first lets the move succeed.
         File.Move(strOutputFileName, strInputFileName)
         InfoLabel.Text = AppState.Messages(1292)
-        btnReadCorpus.Enabled = False
+        GetHyperlinkButton.Enabled = False
         FourthOptionRadio.Enabled = False
         FifthOptionRadio.Checked = True
 
-        btnReplaceBreakSameLine.Enabled = False
+        GetOneTextButton.Enabled = False
     End Sub
 
 End Class

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class MainForm5
     Inherits System.Windows.Forms.Form
 
     '========================================================================================
-    Private Sub OnModeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnModeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MainTabControl.SelectedIndexChanged
         ' The groups are re-enabled only when the lock is off. Tab 2 disables them again below
         ' regardless of the lock.
         If (GetLockCheckBox().Checked = False) Then
@@ -61,7 +61,7 @@ Partial Friend NotInheritable Class MainForm5
                 GetStatusLabel().Text = AppState.Messages(1746)
 
                 ' This is the same command WriteReport runs at its end.
-                Dim TableImport As String = StringTable2.GetString(858559334) : AppState.ExecuteCommand(TableImport)
+                Dim TableImport As String = StringTable2.GetString(858559334) : AppState.DropTable(TableImport)
 
                 AppState.ProbePath = StringTable2.GetString(858559348)
                 AppState.ExecuteQuery(AppState.ProbePath)
@@ -99,9 +99,9 @@ Partial Friend NotInheritable Class MainForm5
                 Dim fn As Int32 = GetSecondaryGrid().Rows.Count
                 ' SharedValues(19) names a column-1 value to reselect. It is cleared afterwards
                 ' whether or not a row matched, so it applies only once.
-                If (AppState.SharedValues(19) <> String.Empty) Then
+                If (AppState.ekz(19) <> String.Empty) Then
                     For _scanIndex = 0 To GetSecondaryGrid().RowCount - 1
-                        If GetSecondaryGrid().Rows(_scanIndex).Cells(1).Value = AppState.SharedValues(19) Then
+                        If GetSecondaryGrid().Rows(_scanIndex).Cells(1).Value = AppState.ekz(19) Then
                             GetSecondaryGrid().Rows(_scanIndex).Selected = True
                             ' This scrolls so that the matched row is the top visible row.
                             GetSecondaryGrid().FirstDisplayedScrollingRowIndex = _scanIndex
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class MainForm5
                         End If
                     Next _scanIndex
 uscita:
-                    AppState.SharedValues(19) = String.Empty
+                    AppState.ekz(19) = String.Empty
                 End If
                 '============================================================================================================================
                 If (GetLockCheckBox().Checked = True) Then
@@ -158,11 +158,11 @@ uscita:
 
     End Sub
     '========================================================================================
-    Private Sub RememberCellValue(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub RememberCellValue(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SecondDataGrid.CellEnter
         _analysisLabelText = GetSecondaryGrid().CurrentCell.Value
     End Sub
 
-    Private Sub WarnOnCellChange(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub WarnOnCellChange(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SecondDataGrid.CellValueChanged
         If AppState.TrackCellEdits = False Then Exit Sub
         ' _analysisLabelText holds the value captured by RememberCellValue when the cell was
         ' entered.
@@ -193,7 +193,7 @@ uscita:
         Return False
     End Function
     '========================================================================================
-    Private Sub AddCellToList(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub AddCellToList(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SecondDataGrid.CellClick
         '==============================================================================================================================
         ' carica gli Items nella listCriteria dalla VIEWGRID2....
         '==============================================================================================================================
@@ -232,7 +232,7 @@ uscita:
         '=================================================================================================
     End Sub
     '========================================================================================
-    Private Sub HandleMenuClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub HandleMenuClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ListContextMenu.ItemClicked
         '==============================================================================================================================
         ' carica gli Items nella listCriteria ...
         '==============================================================================================================================
@@ -262,8 +262,8 @@ uscita:
                     ' characters. InStr returns 0 when the separator is absent.
                     GetSearchTextBox().Text = Microsoft.VisualBasic.Left(GetSearchTextBox().Text, posizione - 2)
                 End If
-                AppState.SharedValues(10) = GetSearchTextBox().Text ' affinch possa essere riconosciuto come Valore Sostituto
-                AppState.SharedValues(12) = StringTable2.GetString(858299859)
+                AppState.ekz(10) = GetSearchTextBox().Text ' affinch possa essere riconosciuto come Valore Sostituto
+                AppState.ekz(12) = StringTable2.GetString(858299859)
                 AppState.ReplaceConfirmed = False
 
                 ' The shared values are set before ShowDialog so they are in place while the modal
@@ -380,7 +380,7 @@ uscita:
 
     End Sub
     '===================================================================================================================================
-    Private Sub SortByColumn(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub SortByColumn(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles SecondDataGrid.ColumnHeaderMouseClick
         '====================================================================================================================
         ' ordina la Grid secondo le diverse colonne
         '====================================================================================================================
@@ -420,7 +420,7 @@ uscita:
         AppState.ExecuteCommand(stringasql01)
 
         stringasql01 = StringTable2.GetString(858435355)
-        AppState.ExecuteCommand(stringasql01)
+        AppState.DropTable(stringasql01)
 
         '==========================================================================================
         If AppState.RecordCount < 1 Then
@@ -473,7 +473,7 @@ uscita:
         ' This is the same command that OnModeChanged runs when switching to tab 1. The verified
         ' list is refreshed only after it.
         stringasql01 = StringTable2.GetString(858559334)
-        AppState.ExecuteCommand(stringasql01)
+        AppState.DropTable(stringasql01)
 
         '=================================================================================================================
         ListVerifiedRecords()

@@ -22,11 +22,11 @@ Partial Friend NotInheritable Class MainForm6
         End Get
     End Property
 
-    Private Sub OnCancelClick(ByVal sender As Object, ByVal e As EventArgs) Handles Me.FormClosing
+    Private Sub OnCancelClick(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click
         Me.Close()
     End Sub
 
-    Private Sub OnRunSearchClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnRunSearchClick(ByVal sender As Object, ByVal e As EventArgs) Handles TargetCombo.SelectionChangeCommitted
         Call RunSearch(TargetCombo, New EventArgs)
     End Sub
 
@@ -34,16 +34,16 @@ Partial Friend NotInheritable Class MainForm6
         AppState.ReadMode = 0
         AppState.Temp = False
         If FormatRadioOne.Checked = True Then
-            AppState.FrammenTesto(2) = term1_GW.Text
-            AppState.FrammenTesto(3) = TargetCombo.Text
-            If AppState.FrammenTesto(2) <> vbNullString And AppState.FrammenTesto(3) <> vbNullString Then
-                AppState.ProbePath = StringTable2.GetString(858596726) + AppState.FrammenTesto(2) + StringTable2.GetString(858315267) + AppState.FrammenTesto(3) + StringTable2.GetString(858596448)
+            AppState.ekz(2) = term1_GW.Text
+            AppState.ekz(3) = TargetCombo.Text
+            If AppState.ekz(2) <> vbNullString And AppState.ekz(3) <> vbNullString Then
+                AppState.ProbePath = StringTable2.GetString(858596726) + AppState.ekz(2) + StringTable2.GetString(858315267) + AppState.ekz(3) + StringTable2.GetString(858596448)
                 AppState.ProbeLength = 0
                 Call AppState.GetRecordCount(AppState.ProbePath, AppState.ProbeLength)
                 If AppState.ProbeLength < 3 Then
-                    MsgBox(StringTable2.GetString(858464935) + UCase(AppState.FrammenTesto(3)) + StringTable2.GetString(858327284) + AppState.Messages(672) + StringTable2.GetString(858327232) + Str(AppState.ProbeLength) + StringTable2.GetString(858327246) + AppState.Messages(542), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
-                    AppState.FrammenTesto(2) = ""
-                    AppState.FrammenTesto(3) = ""
+                    MsgBox(StringTable2.GetString(858464935) + UCase(AppState.ekz(3)) + StringTable2.GetString(858327284) + AppState.Messages(672) + StringTable2.GetString(858327232) + Str(AppState.ProbeLength) + StringTable2.GetString(858327246) + AppState.Messages(542), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
+                    AppState.ekz(2) = ""
+                    AppState.ekz(3) = ""
                     SourceCombo.Enabled = False
                     Exit Sub
                 End If
@@ -125,7 +125,7 @@ Partial Friend NotInheritable Class MainForm6
         If ScopeRadioOne.Checked = True Then SourceCombo.Enabled = False
     End Sub
 
-    Private Sub EnableActionButtons(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EnableActionButtons(ByVal sender As Object, ByVal e As System.EventArgs) Handles SourceCombo.SelectionChangeCommitted
         AppState.ReadMode = 0
         AppState.Temp = False
         If FormatRadioOne.Checked = True Then
@@ -142,14 +142,14 @@ Partial Friend NotInheritable Class MainForm6
         CType(e, System.Windows.Forms.HandledMouseEventArgs).Handled = True
     End Sub
 
-    Private Sub OnInputIdle(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnInputIdle(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         If Not AppState.CampioneSpezzoni Then Exit Sub
         If AppState.Temp = True Then Exit Sub
         Call UpdateSuggestions(term1_GW, New EventArgs)
         Return
     End Sub
 
-    Private Sub UpdateSuggestions(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub UpdateSuggestions(ByVal sender As Object, ByVal e As EventArgs) Handles LimitCombo.SelectionChangeCommitted
         AppState.ReadMode = 0
         AppState.Temp = False
         If term1_GW.Text = vbNullString Then Exit Sub

@@ -17,13 +17,13 @@ Partial Friend NotInheritable Class MainForm6
         Dim dTotKeywords As DataTable
         Dim campiVuoti As Short = 0
 
-        If AppState.DarkModeEnabled Then AppState.ApplyAlternateColors(Me, AppState.AlternateBackColor, AppState.AlternateForeColor)
+        If AppState.DarkModeEnabled Then AppState.ApplyAlternateColors(Me, AppState.PanelColor, AppState.AlternateForeColor)
 
         GetToolStripTextBox.TextBox.Multiline = True
         GetToolStripTextBox.TextBox.Location = New Point(GetToolStripTextBox.TextBox.Location.X, 0)
 
         id = StringTable2.GetText(858597298)
-        AppState.ReadSetting(id, tx1, AppState.SettingsFile)
+        AppState.ReadSetting(id, tx1, AppState.CurrentLabel)
         GetToolStripTextBox.TextBox.Text = UCase(tx1)
 
         NumericUpDown1.Maximum = 10
@@ -343,9 +343,9 @@ Partial Friend NotInheritable Class MainForm6
         AppState.ReadMode = 0
         AppState.StopListChanged = False
         Dim id As String = StringTable2.GetText(858434795)
-        AppState.ClearWorkFile(id)
+        AppState.DropTable(id)
         id = StringTable2.GetText(858429369)
-        AppState.ClearWorkFile(id)
+        AppState.DropTable(id)
         e.Cancel = cancelClose
     End Sub
 
@@ -392,7 +392,7 @@ Partial Friend NotInheritable Class MainForm6
 
     End Sub
 
-    Private Sub OnSearchClick(sender As Object, e As EventArgs)
+    Private Sub OnSearchClick(sender As Object, e As EventArgs) Handles FormatRadioOne.CheckedChanged, FormatRadioTwo.CheckedChanged, ScopeRadioOne.CheckedChanged, ScopeRadioTwo.CheckedChanged
         Dim tx3 As String
         Dim selezione, kb_selezione As Long
         Dim anteprima As String
@@ -488,7 +488,7 @@ Partial Friend NotInheritable Class MainForm6
         UpdateControlStates()
     End Sub
 
-    Private Sub OnOptionChecked(sender As Object, e As EventArgs)
+    Private Sub OnOptionChecked(sender As Object, e As EventArgs) Handles ModeRadioOne.CheckedChanged, ModeRadioTwo.CheckedChanged
 
         Dim wlm(6) As String
 

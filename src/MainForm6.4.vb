@@ -198,7 +198,7 @@ Partial Friend NotInheritable Class MainForm6
         End If
     End Sub
 
-    Private Sub GenerateReport(sender As Object, e As EventArgs)
+    Private Sub GenerateReport(sender As Object, e As EventArgs) Handles ExecuteButton.Click, ToolStripButton1.Click
         Dim coMatrix(,) As Long
         Dim pairCount As Long
         Dim dotType As String = Nothing
@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class MainForm6
                 Else
                     dotType = StringTable2.GetString(858328041)
                 End If
-                AppState.ReportArgs(1) = String.Empty
+                AppState.ekz(1) = String.Empty
             Else
                 If Not Me.TbxWordSel.Enabled Or Not Me.TargetCombo.Enabled Or Not Me.SourceCombo.Enabled Then
                     MsgBox(StringTable2.GetString(858601595))
@@ -235,9 +235,9 @@ Partial Friend NotInheritable Class MainForm6
                 Else
                     dotType = StringTable2.GetString(858601531)
                 End If
-                AppState.ReportArgs(1) = StringTable2.GetString(858601475)
-                AppState.ReportArgs(2) = Me.TbxWordSel.Text
-                AppState.ReportArgs(3) = Me.TargetCombo.Text
+                AppState.ekz(1) = StringTable2.GetString(858601475)
+                AppState.ekz(2) = Me.TbxWordSel.Text
+                AppState.ekz(3) = Me.TargetCombo.Text
             End If
 
             Dim wordText As String = Me.TbxWordSel.Text
@@ -295,7 +295,7 @@ Partial Friend NotInheritable Class MainForm6
                 Else
                     dotType = StringTable2.GetString(858668133)
                 End If
-                AppState.ReportArgs(1) = String.Empty
+                AppState.ekz(1) = String.Empty
             Else
                 If Not Me.TbxWordSel.Enabled Or Not Me.TargetCombo.Enabled Then
                     MsgBox(StringTable2.GetString(858601595))
@@ -311,9 +311,9 @@ Partial Friend NotInheritable Class MainForm6
                 Else
                     dotType = StringTable2.GetString(858601708)
                 End If
-                AppState.ReportArgs(1) = StringTable2.GetString(858601475)
-                AppState.ReportArgs(2) = Me.TbxWordSel.Text
-                AppState.ReportArgs(3) = Me.TargetCombo.Text
+                AppState.ekz(1) = StringTable2.GetString(858601475)
+                AppState.ekz(2) = Me.TbxWordSel.Text
+                AppState.ekz(3) = Me.TargetCombo.Text
             End If
 
             Dim x As String = Me.TbxWordSel.Text
@@ -393,16 +393,16 @@ Partial Friend NotInheritable Class MainForm6
                 ' The progress window is shown and refreshed before the write so it paints during
                 ' the blocking call. It is closed on both success and failure.
                 FormHost.Forms.ProgressForm.Text = AppState.Messages(1110)
-                FormHost.Forms.ProgressForm.HeaderImage.Visible = False
-                FormHost.Forms.ProgressForm.MainCaption.Text = UCase(AppState.Messages(1531))
-                FormHost.Forms.ProgressForm.SubCaption.Text = UCase(AppState.Messages(219))
-                FormHost.Forms.ProgressForm.MainCaption.Visible = True
-                FormHost.Forms.ProgressForm.SubCaption.Visible = True
-                FormHost.Forms.ProgressForm.InfoLabel1.Visible = False
-                FormHost.Forms.ProgressForm.InfoLabel2.Visible = False
-                FormHost.Forms.ProgressForm.InfoLabel3.Visible = False
-                FormHost.Forms.ProgressForm.InfoLabel4.Visible = False
-                FormHost.Forms.ProgressForm.BusyIndicator.Visible = True
+                FormHost.Forms.ProgressForm.HeaderLabel.Visible = False
+                FormHost.Forms.ProgressForm.MessageLabel.Text = UCase(AppState.Messages(1531))
+                FormHost.Forms.ProgressForm.InfoLabel.Text = UCase(AppState.Messages(219))
+                FormHost.Forms.ProgressForm.MessageLabel.Visible = True
+                FormHost.Forms.ProgressForm.InfoLabel.Visible = True
+                FormHost.Forms.ProgressForm.FirstOption.Visible = False
+                FormHost.Forms.ProgressForm.SecondOption.Visible = False
+                FormHost.Forms.ProgressForm.ThirdOption.Visible = False
+                FormHost.Forms.ProgressForm.OkButton.Visible = False
+                FormHost.Forms.ProgressForm.ProgressIndicator.Visible = True
                 FormHost.Forms.ProgressForm.Show()
                 FormHost.Forms.ProgressForm.Refresh()
                 Dim sheetName As String = StringTable2.GetString(858433538)

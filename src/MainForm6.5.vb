@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class MainForm6
         Dim cmd As String
 
         cmd = StringTable2.GetString(858434795) : AppState.RunCommand(cmd)
-        If AppState.Options(1) = StringTable2.GetString(858601475) Then
+        If AppState.ekz(1) = StringTable2.GetString(858601475) Then
             cmd = StringTable2.GetString(858429369) : AppState.RunCommand(cmd)
             AppState.ProbePath = StringTable2.GetString(858307784) & user & StringTable2.GetString(858602820) & user & StringTable2.GetString(858315267) & group & StringTable2.GetString(858392976)
             AppState.ExecuteSql(AppState.ProbePath)
@@ -139,7 +139,7 @@ Partial Friend NotInheritable Class MainForm6
 
         Cursor.Current = Cursors.WaitCursor
 
-        If AppState.Options(1) = StringTable2.GetString(858601475) Then
+        If AppState.ekz(1) = StringTable2.GetString(858601475) Then
             cmd = StringTable2.GetString(858429369) : AppState.RunCommand(cmd)
             AppState.ProbePath = StringTable2.GetString(858307784) & user & StringTable2.GetString(858602820) & user & StringTable2.GetString(858315267) & group & StringTable2.GetString(858392976)
             AppState.ExecuteSql(AppState.ProbePath)
@@ -209,7 +209,7 @@ Partial Friend NotInheritable Class MainForm6
         Return DT
 
     End Function
-    Private Sub HandleFormatMenuClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub HandleFormatMenuClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles CellMenu.ItemClicked
 
         F01_BiblioAnalysis_Menu.Hide()
         Dim selectedOperation As String
@@ -226,10 +226,10 @@ Partial Friend NotInheritable Class MainForm6
 
             ' cell menu
             Case Is = StringTable2.GetString(858307564) & AppState.Messages(744) & StringTable2.GetString(858397353) : F01_BiblioAnalysis_Menu.Items(1).Text = StringTable2.GetString(858307564) & AppState.Messages(953) & StringTable2.GetString(858397353)
-                AppState.CellMenuOption = False : CellMenu(Me, New System.EventArgs)      ' set to no
+                AppState.CellMenuOption = False : HandleGridCellClick(Me, New DataGridViewCellEventArgs(0, 0))      ' set to no
 
             Case Is = StringTable2.GetString(858307564) & AppState.Messages(953) & StringTable2.GetString(858397353) : F01_BiblioAnalysis_Menu.Items(1).Text = StringTable2.GetString(858307564) & AppState.Messages(744) & StringTable2.GetString(858397353)
-                AppState.CellMenuOption = True : CellMenu(Me, New System.EventArgs) ' set to yes
+                AppState.CellMenuOption = True : HandleGridCellClick(Me, New DataGridViewCellEventArgs(0, 0)) ' set to yes
 
             Case F01_BiblioAnalysis_Menu.Items(0).Text
 
@@ -257,7 +257,7 @@ Partial Friend NotInheritable Class MainForm6
 
     End Sub
 
-    Private Sub HandleExportMenuClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub HandleExportMenuClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles RowMenu.ItemClicked
 
         ' check how many records you have
         If ResultsGrid.Rows.Count < 1 Then
@@ -290,13 +290,13 @@ Partial Friend NotInheritable Class MainForm6
         End Select
 
     End Sub
-    Private Sub ShowContextMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ShowContextMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ActionButton.MouseClick
 
         RowMenu.Show(CType(sender, Control), e.Location)
 
     End Sub
     ' ___________________ EXPORT THE REPORT TO A FILE
-    Private Sub SaveGridToFiles(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveGridToFiles(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
 
         Dim save As New SaveFileDialog
         save.FileName = StringTable2.GetString(858474257)
@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class MainForm6
             AppState.ProbePath = StringTable2.GetString(858606387) : Dim DT As DataTable = AppState.GetTable(AppState.ProbePath)
 
             Try
-                AppState.PrepareOutputFile(save01.FileName)
+                AppState.DropTable(save01.FileName)
                 Using SW As New IO.StreamWriter(save01.FileName, True, System.Text.Encoding.UTF8)
 
                     SW.WriteLine(StringTable2.GetString(858382686))
@@ -372,6 +372,15 @@ Partial Friend NotInheritable Class MainForm6
 
         End If
 
+    End Sub
+    ''' <summary>
+    ''' A click on a cell of the results grid (also made by the code on the first cell): with the
+    ''' cell-menu option set, the tool strip text shows the row, column and value of the cell.
+    ''' </summary>
+    Private Sub HandleGridCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles ResultsGrid.CellClick
+        If e.RowIndex < 0 Or e.ColumnIndex < 0 Or e.RowIndex >= ResultsGrid.Rows.Count Then Exit Sub
+        GetToolStripTextBox.Text = String.Empty
+        If AppState.CellMenuOption Then GetToolStripTextBox.Text = UCase(ResultsGrid.Rows(e.RowIndex).Cells(0).Value & " - " & ResultsGrid.Columns(e.ColumnIndex).HeaderText & ": " & ResultsGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
     End Sub
 #End Region
 

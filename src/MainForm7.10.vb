@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' picks. Every early exit before the save dialog leaves no file. Progress and the user's
     ''' choices pass between steps through AppState.ReadMode and AppState.SearchMode.
     ''' </summary>
-    Private Sub GenerateReport()
+    Private Sub GenerateReport() Handles WorkButton.Click
         Dim txt As String
         Dim ri As Integer
         Dim numText As Integer
@@ -55,11 +55,11 @@ Partial Friend NotInheritable Class MainForm7
 
         If ok = 1 Then
             txt = StringTable2.GetString(858435247)
-            AppState.ExecuteCommand(txt)
-            If AppState.ExportOptions(1) <> StringTable2.GetString(858647247) Then
+            AppState.DropTable(txt)
+            If AppState.ekz(1) <> StringTable2.GetString(858647247) Then
                 AppState.ProbePath = StringTable2.GetString(858541485)
             Else
-                AppState.ProbePath = StringTable2.GetString(857866583) & AppState.ExportOptions(2) & StringTable2.GetString(858315267) & AppState.ExportOptions(3) & StringTable2.GetString(857866272)
+                AppState.ProbePath = StringTable2.GetString(857866583) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(857866272)
             End If
             AppState.ExecuteQuery(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetString(858780187)
@@ -74,8 +74,8 @@ Partial Friend NotInheritable Class MainForm7
                     Case 3 : MsgBox(StringTable2.GetString(857866455))
                     Case 4 : MsgBox(StringTable2.GetString(857866393))
                 End Select
-                txt = StringTable2.GetString(858435327) : AppState.ExecuteCommand(txt)
-                txt = StringTable2.GetString(858435247) : AppState.ExecuteCommand(txt)
+                txt = StringTable2.GetString(858435327) : AppState.DropTable(txt)
+                txt = StringTable2.GetString(858435247) : AppState.DropTable(txt)
                 Return
             End If
         Else
@@ -96,18 +96,18 @@ Partial Friend NotInheritable Class MainForm7
             If (numText > 20) And (kOrd < 400) And (product > 25) Then
 
                 FormHost.Forms.OptionsDialog.Text = AppState.Messages(1062)
-                FormHost.Forms.OptionsDialog.AnalysisButton.Visible = False
-                FormHost.Forms.OptionsDialog.TypeButton.Text = AppState.Messages(841)
-                FormHost.Forms.OptionsDialog.TypeButton.Visible = True
-                FormHost.Forms.OptionsDialog.ExtraButton.Visible = False
-                FormHost.Forms.OptionsDialog.KeywordsButton.Text = AppState.Messages(308)
-                FormHost.Forms.OptionsDialog.LimitButton.Text = AppState.Messages(1360)
-                FormHost.Forms.OptionsDialog.BreakButton.Text = AppState.Messages(1255)
-                FormHost.Forms.OptionsDialog.KeywordsButton.Visible = True
-                FormHost.Forms.OptionsDialog.LimitButton.Visible = True
-                FormHost.Forms.OptionsDialog.BreakButton.Visible = True
-                FormHost.Forms.OptionsDialog.ContinueButton.Visible = True
-                FormHost.Forms.OptionsDialog.SkipButton.Visible = False
+                FormHost.Forms.OptionsDialog.HeaderLabel.Visible = False
+                FormHost.Forms.OptionsDialog.MessageLabel.Text = AppState.Messages(841)
+                FormHost.Forms.OptionsDialog.MessageLabel.Visible = True
+                FormHost.Forms.OptionsDialog.InfoLabel.Visible = False
+                FormHost.Forms.OptionsDialog.FirstOption.Text = AppState.Messages(308)
+                FormHost.Forms.OptionsDialog.SecondOption.Text = AppState.Messages(1360)
+                FormHost.Forms.OptionsDialog.ThirdOption.Text = AppState.Messages(1255)
+                FormHost.Forms.OptionsDialog.FirstOption.Visible = True
+                FormHost.Forms.OptionsDialog.SecondOption.Visible = True
+                FormHost.Forms.OptionsDialog.ThirdOption.Visible = True
+                FormHost.Forms.OptionsDialog.OkButton.Visible = True
+                FormHost.Forms.OptionsDialog.ProgressIndicator.Visible = False
                 FormHost.Forms.OptionsDialog.ShowDialog()
                 ' The dialog reports its choice through AppState.ReadMode. A value of 3 cancels,
                 ' and the dialog is closed before leaving.
@@ -131,8 +131,8 @@ Partial Friend NotInheritable Class MainForm7
                         Case 3 : MsgBox(StringTable2.GetString(857867170))
                         Case 4 : MsgBox(StringTable2.GetString(857867161))
                     End Select
-                    txt = StringTable2.GetString(858435327) : AppState.ExecuteCommand(txt)
-                    txt = StringTable2.GetString(858435247) : AppState.ExecuteCommand(txt)
+                    txt = StringTable2.GetString(858435327) : AppState.DropTable(txt)
+                    txt = StringTable2.GetString(858435247) : AppState.DropTable(txt)
                     Exit Sub
                 Else
                     AppState.SearchMode = 1
@@ -149,8 +149,8 @@ Partial Friend NotInheritable Class MainForm7
                         Case 3 : MsgBox(StringTable2.GetString(857867006))
                         Case 4 : MsgBox(StringTable2.GetString(857866933))
                     End Select
-                    txt = StringTable2.GetString(858435327) : AppState.ExecuteCommand(txt)
-                    txt = StringTable2.GetString(858435247) : AppState.ExecuteCommand(txt)
+                    txt = StringTable2.GetString(858435327) : AppState.DropTable(txt)
+                    txt = StringTable2.GetString(858435247) : AppState.DropTable(txt)
                     Exit Sub
                 Else
                     AppState.SearchMode = 2
@@ -197,15 +197,15 @@ Partial Friend NotInheritable Class MainForm7
         Cursor.Current = Cursors.WaitCursor : WorkButton.Visible = False
 
         Dim savefile As String
-        If AppState.ExportOptions(1) = StringTable2.GetString(858647247) Then
+        If AppState.ekz(1) = StringTable2.GetString(858647247) Then
             ' Drops the last four characters of ProfileName. A 10-character name keeps 6. Names
             ' shorter than 4 characters make Left throw.
             savefile = UCase(Strings.Left(AppState.ProfileName, (Len(AppState.ProfileName) - 4)))
-            savefile = savefile & StringTable2.GetString(858392686) & AppState.ExportOptions(3)
+            savefile = savefile & StringTable2.GetString(858392686) & AppState.ekz(3)
         Else
             savefile = UCase(Strings.Left(AppState.ProfileName, Len(AppState.ProfileName) - 4))
         End If
-        Dim filenamePivot As String = savefile & StringTable2.GetString(858392686) & UCase(AppState.ExportOptions(9)) & StringTable2.GetString(857869257)
+        Dim filenamePivot As String = savefile & StringTable2.GetString(858392686) & UCase(AppState.ekz(9)) & StringTable2.GetString(857869257)
         Dim saveaFileDialogg = New SaveFileDialog()
         saveaFileDialogg.FileName = filenamePivot
         saveaFileDialogg.Filter = StringTable2.GetString(858468505)
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class MainForm7
             writer.WriteLine(StringTable2.GetString(858472173))
             If AppState.UseRecordContext = False Then
                 writer.WriteLine(StringTable2.GetString(858472173))
-                writer.WriteLine(StringTable2.GetString(857869212) & UCase(AppState.ExportOptions(9)) & StringTable2.GetString(857868887))
+                writer.WriteLine(StringTable2.GetString(857869212) & UCase(AppState.ekz(9)) & StringTable2.GetString(857868887))
                 writer.WriteLine(StringTable2.GetString(858472173))
             End If
             writer.WriteLine(StringTable2.GetString(858472173))
@@ -271,16 +271,16 @@ Partial Friend NotInheritable Class MainForm7
             AppState.ExecuteQuery(AppState.ProbePath)
             ' SearchMode picks both the pivot query and the column layout read below.
             If AppState.SearchMode = 1 Then
-                If AppState.ExportOptions(1) <> StringTable2.GetString(858647247) Then
+                If AppState.ekz(1) <> StringTable2.GetString(858647247) Then
                     AppState.ProbePath = StringTable2.GetString(857867685)
                 Else
-                    AppState.ProbePath = StringTable2.GetString(857867292) & AppState.ExportOptions(2) & StringTable2.GetString(858305804) & AppState.ExportOptions(3) & StringTable2.GetString(857868064)
+                    AppState.ProbePath = StringTable2.GetString(857867292) & AppState.ekz(2) & StringTable2.GetString(858305804) & AppState.ekz(3) & StringTable2.GetString(857868064)
                 End If
             Else
-                If AppState.ExportOptions(1) <> StringTable2.GetString(858647247) Then
+                If AppState.ekz(1) <> StringTable2.GetString(858647247) Then
                     AppState.ProbePath = StringTable2.GetString(857868052)
                 Else
-                    AppState.ProbePath = StringTable2.GetString(857867844) & AppState.ExportOptions(2) & StringTable2.GetString(858315267) & AppState.ExportOptions(3) & StringTable2.GetString(857867913)
+                    AppState.ProbePath = StringTable2.GetString(857867844) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(857867913)
                 End If
             End If
             t_pivot = AppState.GetTable(AppState.ProbePath)

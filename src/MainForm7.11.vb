@@ -47,7 +47,7 @@ ByVal e As System.EventArgs
     Private Sub ToggleTabRenderer(
 ByVal sender As System.Object,
 ByVal e As System.EventArgs
-)
+) Handles NTabContr.SelectedIndexChanged
 
         ' Ignored until AppState is ready.
         If AppState.IsReady = False Then Exit Sub
@@ -111,9 +111,9 @@ ByVal e As System.EventArgs
 
         ' Options(38) holds this choice only while RunAnalysis runs. It is cleared right after.
         If OptionToolStripButton.Checked = True Then
-            AppState.Options(38) = StringTable2.GetString(858667560)
+            AppState.ekz(38) = StringTable2.GetString(858667560)
         Else
-            AppState.Options(38) = StringTable2.GetString(857877738)
+            AppState.ekz(38) = StringTable2.GetString(857877738)
         End If
 
 
@@ -376,7 +376,7 @@ ByVal e As System.EventArgs
         ReportBuilder.RunAnalysis(_accountName, True)
 
 
-        AppState.Options(38) = ""
+        AppState.ekz(38) = ""
 
         Dim dk As String = StringTable2.GetString(858435051)
         AppState.ResetTable(dk)
@@ -600,7 +600,7 @@ z:
     Private Sub OnExportMenuItemClicked(
 ByVal sender As System.Object,
 ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs
-)
+) Handles ContextMenu1.ItemClicked
 
         Dim grid As DataGridView = Nothing
         ' Closes the menu before the export starts.

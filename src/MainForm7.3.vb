@@ -80,7 +80,7 @@ Partial Friend NotInheritable Class MainForm7
         End If
     End Sub
 
-    Private Sub SortByColumn(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub SortByColumn(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ItemsList.ColumnClick
 
         Dim clicked As ColumnHeader = Me.ItemsList.Columns(e.Column)
         Dim sorter As ColumnLoader = New ColumnLoader
@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class MainForm7
 
     End Sub
 
-    Private Sub HandleModeChange(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleModeChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles SingleWordsMenuItem.Click, CoOccurrenceMenuItem.Click, ContextWordsMenuItem.Click
 
         If AppState.UiReady = False Then Exit Sub
         If AppState.LastKey = 112 Then AppState.LastKey = 0 : Exit Sub

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class MainForm7
     Friend WithEvents RemoveLastCheck As CheckBox
     Friend WithEvents ConfirmButton As Button
 
-    Private Sub LoadGrid(sender As Object, e As EventArgs)
+    Private Sub LoadGrid(sender As Object, e As EventArgs) Handles GridButton.Click
         AppState.StepFlag = 0
         ResultsGrid.Visible = False
         AppState.ProbePath = StringTable2.GetString(858636046)
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class MainForm7
         AppState.ListReady = True
     End Sub
 
-    Private Sub HandleFormStateChanged(sender As Object, e As EventArgs)
+    Private Sub HandleFormStateChanged(sender As Object, e As EventArgs) Handles ProfileComboBox.SelectedIndexChanged
         EnabledRadio.Enabled = False
         DisabledRadio.Enabled = False
         NextButton.Enabled = False
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class MainForm7
         NextButton.Enabled = False
     End Sub
 
-    Private Sub HandleRefreshClick(sender As Object, e As EventArgs)
+    Private Sub HandleRefreshClick(sender As Object, e As EventArgs) Handles RefreshButton.Click
         If AppState.ReadMode = 1578 Then
             AppState.ReadMode = 0
         Else
@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class MainForm7
         End If
     End Sub
 
-    Private Sub HandleRemoveClick(sender As Object, e As EventArgs)
+    Private Sub HandleRemoveClick(sender As Object, e As EventArgs) Handles RemoveButton.Click
         Dim found As Short
 
         If RemoveLastCheck.Checked And ProfileTextBox.Text <> String.Empty Then
@@ -263,12 +263,12 @@ Partial Friend NotInheritable Class MainForm7
         End If
     End Sub
 
-    Private Sub ShowHighlightedButton(sender As Object, e As EventArgs)
+    Private Sub ShowHighlightedButton(sender As Object, e As EventArgs) Handles ProfileTextBox.TextChanged
         ConfirmButton.Enabled = True
         ConfirmButton.BackColor = Color.Gold
     End Sub
 
-    Private Sub HandleAddClick(sender As Object, e As EventArgs)
+    Private Sub HandleAddClick(sender As Object, e As EventArgs) Handles ConfirmButton.Click
         AppState.ReadMode = 8
         Dim lastNumber As Short
         Dim exists As Integer

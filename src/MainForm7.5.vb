@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' Flattens the grid table into label, column name and value rows, saves them, then opens the
     ''' pie chart.
     ''' </summary>
-    Private Sub BuildSummaryTable(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BuildSummaryTable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChartButton.Click
         Try
             AppState.erw(StringTable2.awk(858435051))
             AppState.ProbePath = StringTable2.awk(858634237)
@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class MainForm7
     End Sub
 
 
-    Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         Me.Close()
     End Sub
 
@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' Builds the group list, corpus list and pair matrix, runs clustering on the grid table and
     ''' shows the dendrograms.
     ''' </summary>
-    Private Sub RunCalculation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RunCalculation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TableButton.Click
         Dim m As Integer
         Dim t As Integer
         Dim ys() As String = Nothing

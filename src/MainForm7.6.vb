@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' tables while progress is shown. It then offers an export, reports the counts, fills the
     ''' variable combo and builds the word grid. Commands are re-enabled from the resulting counts.
     ''' </summary>
-    Private Sub RunMainAction(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RunMainAction(ByVal sender As Object, ByVal e As System.EventArgs) Handles AnalysisButton.Click
 
         DataImportModule.ShowRangeWarning()
         ' A TextCount of 99999 on entry skips the whole run. Both branches reset the count to 0
@@ -150,23 +150,23 @@ Partial Friend NotInheritable Class MainForm7
                 Else
                     ' One color for the form and both labels, so their backgrounds match.
                     FormHost.Forms.ProgressForm.BackColor = System.Drawing.ColorTranslator.FromOle(12648447)
-                    FormHost.Forms.ProgressForm.labelTermineRiferimento.BackColor = System.Drawing.ColorTranslator.FromOle(12648447)
-                    FormHost.Forms.ProgressForm.labelTitoloTermineRiferimento.BackColor = System.Drawing.ColorTranslator.FromOle(12648447)
+                    FormHost.Forms.ProgressForm.HeaderLabel.BackColor = System.Drawing.ColorTranslator.FromOle(12648447)
+                    FormHost.Forms.ProgressForm.MessageLabel.BackColor = System.Drawing.ColorTranslator.FromOle(12648447)
 
                     FormHost.Forms.ProgressForm.Text = Trim(UCase(AppState.Messages(1528)))
-                    FormHost.Forms.ProgressForm.labelTermineRiferimento.Text = AppState.Messages(407)
-                    FormHost.Forms.ProgressForm.labelTitoloTermineRiferimento.Text = UCase(AppState.Messages(219))
+                    FormHost.Forms.ProgressForm.HeaderLabel.Text = AppState.Messages(407)
+                    FormHost.Forms.ProgressForm.MessageLabel.Text = UCase(AppState.Messages(219))
 
 
-                    FormHost.Forms.ProgressForm.labelTermineRiferimento.Visible = True
-                    FormHost.Forms.ProgressForm.labelTitoloTermineRiferimento.Visible = True
+                    FormHost.Forms.ProgressForm.HeaderLabel.Visible = True
+                    FormHost.Forms.ProgressForm.MessageLabel.Visible = True
 
-                    FormHost.Forms.ProgressForm.TermsPanel.Visible = False
-                    FormHost.Forms.ProgressForm.KeywordsList.Visible = False
-                    FormHost.Forms.ProgressForm.SearchPanel.Visible = False
-                    FormHost.Forms.ProgressForm.FilterPanel.Visible = False
-                    FormHost.Forms.ProgressForm.ChartPanel.Visible = False
-                    FormHost.Forms.ProgressForm.LanguageCodesList.Visible = True
+                    FormHost.Forms.ProgressForm.InfoLabel.Visible = False
+                    FormHost.Forms.ProgressForm.FirstOption.Visible = False
+                    FormHost.Forms.ProgressForm.SecondOption.Visible = False
+                    FormHost.Forms.ProgressForm.ThirdOption.Visible = False
+                    FormHost.Forms.ProgressForm.OkButton.Visible = False
+                    FormHost.Forms.ProgressForm.ProgressIndicator.Visible = True
 
 
                     FormHost.Forms.ProgressForm.Show()
@@ -300,18 +300,18 @@ Partial Friend NotInheritable Class MainForm7
                 ' Same titles and panel layout as the first progress display, set again before the
                 ' form is shown for the next group of queries.
                 FormHost.Forms.ProgressForm.Text = Trim(UCase(AppState.Messages(1528)))
-                FormHost.Forms.ProgressForm.labelTermineRiferimento.Text = AppState.Messages(407)
-                FormHost.Forms.ProgressForm.labelTitoloTermineRiferimento.Text = UCase(AppState.Messages(219))
+                FormHost.Forms.ProgressForm.HeaderLabel.Text = AppState.Messages(407)
+                FormHost.Forms.ProgressForm.MessageLabel.Text = UCase(AppState.Messages(219))
 
-                FormHost.Forms.ProgressForm.labelTermineRiferimento.Visible = True
-                FormHost.Forms.ProgressForm.labelTitoloTermineRiferimento.Visible = True
+                FormHost.Forms.ProgressForm.HeaderLabel.Visible = True
+                FormHost.Forms.ProgressForm.MessageLabel.Visible = True
 
-                FormHost.Forms.ProgressForm.TermsPanel.Visible = False
-                FormHost.Forms.ProgressForm.KeywordsList.Visible = False
-                FormHost.Forms.ProgressForm.SearchPanel.Visible = False
-                FormHost.Forms.ProgressForm.FilterPanel.Visible = False
-                FormHost.Forms.ProgressForm.ChartPanel.Visible = False
-                FormHost.Forms.ProgressForm.LanguageCodesList.Visible = True
+                FormHost.Forms.ProgressForm.InfoLabel.Visible = False
+                FormHost.Forms.ProgressForm.FirstOption.Visible = False
+                FormHost.Forms.ProgressForm.SecondOption.Visible = False
+                FormHost.Forms.ProgressForm.ThirdOption.Visible = False
+                FormHost.Forms.ProgressForm.OkButton.Visible = False
+                FormHost.Forms.ProgressForm.ProgressIndicator.Visible = True
 
                 FormHost.Forms.ProgressForm.Show()
                 FormHost.Forms.ProgressForm.Refresh()
@@ -495,8 +495,8 @@ Partial Friend NotInheritable Class MainForm7
             AppState.ProbePath = StringTable2.GetString(858637944)
             AppState.ExecuteQuery(AppState.ProbePath)
         Else
-            AppState.QueryParts(0) = _accountName
-            AppState.ProbePath = StringTable2.GetString(858642765) & AppState.QueryParts(0) & StringTable2.GetString(858642521)
+            AppState.ekz(0) = _accountName
+            AppState.ProbePath = StringTable2.GetString(858642765) & AppState.ekz(0) & StringTable2.GetString(858642521)
             AppState.ExecuteQuery(AppState.ProbePath)
 
             AppState.ProbePath = StringTable2.GetString(858642455)

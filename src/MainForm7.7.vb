@@ -107,17 +107,17 @@ Partial NotInheritable Class MainForm7
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         FormHost.Instance.ProgressWindow.Text = Trim(UCase(AppState.Messages(1528)))
-        FormHost.Instance.ProgressWindow.InfoLabel.Text = AppState.Messages(404)
-        FormHost.Instance.ProgressWindow.CaptionLabel.Text = UCase(AppState.Messages(219))
+        FormHost.Instance.ProgressWindow.HeaderLabel.Text = AppState.Messages(404)
+        FormHost.Instance.ProgressWindow.MessageLabel.Text = UCase(AppState.Messages(219))
 
-        FormHost.Instance.ProgressWindow.InfoLabel.Visible = True
-        FormHost.Instance.ProgressWindow.CaptionLabel.Visible = True
-        FormHost.Instance.ProgressWindow.FirstButton.Visible = False
-        FormHost.Instance.ProgressWindow.SecondButton.Visible = False
-        FormHost.Instance.ProgressWindow.ThirdButton.Visible = False
-        FormHost.Instance.ProgressWindow.FourthButton.Visible = False
-        FormHost.Instance.ProgressWindow.FifthButton.Visible = False
-        FormHost.Instance.ProgressWindow.WaitPanel.Visible = True
+        FormHost.Instance.ProgressWindow.HeaderLabel.Visible = True
+        FormHost.Instance.ProgressWindow.MessageLabel.Visible = True
+        FormHost.Instance.ProgressWindow.InfoLabel.Visible = False
+        FormHost.Instance.ProgressWindow.FirstOption.Visible = False
+        FormHost.Instance.ProgressWindow.SecondOption.Visible = False
+        FormHost.Instance.ProgressWindow.ThirdOption.Visible = False
+        FormHost.Instance.ProgressWindow.OkButton.Visible = False
+        FormHost.Instance.ProgressWindow.ProgressIndicator.Visible = True
 
         FormHost.Instance.ProgressWindow.Show()
         FormHost.Instance.ProgressWindow.Refresh()
@@ -134,7 +134,7 @@ Partial NotInheritable Class MainForm7
 
         Dim profileName As String = AppState.ProfileName
 
-        Dim baseName As String = profileName & StringTable2.GetString(858392686) & AppState.Parameters(10)
+        Dim baseName As String = profileName & StringTable2.GetString(858392686) & AppState.ekz(10)
         Dim defaultFileName As String = baseName & StringTable2.GetString(858510833)
 
         Dim maxOccurrences As Integer
@@ -233,8 +233,8 @@ Partial NotInheritable Class MainForm7
                     ' 3 reads GroupNames(2) and ids must lie between 1 and GroupNames.Count.
                     ' Otherwise the raw id is shown when the group table exists, and the label
                     ' starts empty when it does not.
-                    If AppState.GroupNames.Count > 1 Then
-                        label = StringTable2.GetString(858479284) & Trim(AppState.GroupNames(cooccurrenceId - 1).ToString)
+                    If AppState.eqt.Count > 1 Then
+                        label = StringTable2.GetString(858479284) & Trim(AppState.eqt(cooccurrenceId - 1).ToString)
                     ElseIf groupFlag = 1 Then
                         label = StringTable2.GetString(858479238) & Trim(cooccurrenceId)
                     Else : label = String.Empty
@@ -329,7 +329,7 @@ Partial NotInheritable Class MainForm7
     ''' <summary>
     ''' ExportMode 1 selects the per-level report; any other value writes the single table.
     ''' </summary>
-    Private Sub OnExportClick(sender As Object, e As EventArgs)
+    Private Sub OnExportClick(sender As Object, e As EventArgs) Handles ExportButton.Click
         If AppState.ExportMode = 1 Then
             ExportFilteredData()
         Else : ExportDataTable()
@@ -340,7 +340,7 @@ Partial NotInheritable Class MainForm7
     ''' Runs the preparation statements, shows the options dialog and refills itemsComboBox with one
     ''' trimmed first-column value per result row.
     ''' </summary>
-    Private Sub OnLoadItemsClick(sender As Object, e As EventArgs)
+    Private Sub OnLoadItemsClick(sender As Object, e As EventArgs) Handles VariablesButton.Click
 
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
@@ -400,7 +400,7 @@ Partial NotInheritable Class MainForm7
     ''' Sends the clicked row to the chart window: headers and cell values from column 1 on, with
     ''' cell 0 as the item key.
     ''' </summary>
-    Private Sub OnGridCellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub OnGridCellClick(sender As Object, e As DataGridViewCellEventArgs) Handles ResultsGrid.CellClick
 
         ' OnMultiSelectChanged enables NextButton together with multi-select, so a click charts a
         ' single row only in single-select mode.
@@ -410,8 +410,8 @@ Partial NotInheritable Class MainForm7
         If rowIndex < 0 Then Exit Sub
 
         Dim itemKey As String = resultsGrid.Rows(e.RowIndex).Cells(0).Value
-        AppState.Parameters(7) = itemKey
-        AppState.Parameters(12) = StringTable2.GetString(858400443)
+        AppState.ekz(7) = itemKey
+        AppState.ekz(12) = StringTable2.GetString(858400443)
 
         AppState.ColumnCounter = 0
         ' ReDim gives indices 0 to ColumnCount, one more than the data columns: with 5 grid
@@ -448,7 +448,7 @@ Partial NotInheritable Class MainForm7
     ''' Keeps grid multi-select, NextButton and AppState.IsMultiSelect in step with the radio
     ''' choice.
     ''' </summary>
-    Private Sub OnMultiSelectChanged(sender As Object, e As EventArgs)
+    Private Sub OnMultiSelectChanged(sender As Object, e As EventArgs) Handles DisabledRadio.CheckedChanged
         If AppState.IsReady = False Then Exit Sub
         ' ColumnCounter = 21 doubles as a one-shot flag set below when multi-select is turned on:
         ' the next call only clears it and returns. In a single-line If, the statements after the
@@ -469,7 +469,7 @@ Partial NotInheritable Class MainForm7
     ''' Charts the selected rows together by writing them, unpivoted, to a table file and opening
     ''' the chart window.
     ''' </summary>
-    Private Sub OnChartSelectedClick(sender As Object, e As EventArgs)
+    Private Sub OnChartSelectedClick(sender As Object, e As EventArgs) Handles NextButton.Click
         If EnabledRadio.Enabled = False Then Exit Sub
         If EnabledRadio.Checked = False Then Exit Sub
         Dim selectedCount, firstSelected As Integer
@@ -524,8 +524,8 @@ Partial NotInheritable Class MainForm7
             AppState.IsMultiSelect = True
         End If
 
-        AppState.Parameters(12) = StringTable2.GetString(858585050)
-        AppState.Parameters(4) = StringTable2.GetString(858475724)
+        AppState.ekz(12) = StringTable2.GetString(858585050)
+        AppState.ekz(4) = StringTable2.GetString(858475724)
 
         Dim chartForm As New FormTabCharts()
         chartForm.ShowDialog()

@@ -6,7 +6,7 @@ Imports System.Drawing.Drawing2D
 Partial Friend Class MainForm7
     Inherits System.Windows.Forms.Form
 #Region "Cluster by Word"
-    Private Sub HandleItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
+    Private Sub HandleItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ItemsList.ItemCheck
         If AppState.ItemCheckEnabled = False Then Return
         Dim item As ListViewItem = ItemsList.Items((e.Index))
         If AppState.WordMode = True Then
@@ -20,7 +20,7 @@ Partial Friend Class MainForm7
             ComboBox4.Refresh()
             TextBox13.Text = String.Empty
             Dim word As String = item.Text
-            AppState.Settings(9) = word
+            AppState.ekz(9) = word
             ComboBox4.Enabled = True
             ComboBox4.Items.Clear()
             ComboBox4.Refresh()
@@ -44,7 +44,7 @@ Partial Friend Class MainForm7
                 AppState.DropTable(sql)
             Else
                 Cursor.Current = Cursors.WaitCursor
-                Dim selectedWord As String = AppState.Settings(9)
+                Dim selectedWord As String = AppState.ekz(9)
 
                 Dim sql As String = StringTable2.GetString(858435247)
                 AppState.DropTable(sql)
@@ -53,13 +53,13 @@ Partial Friend Class MainForm7
                 sql = StringTable2.GetString(858523522)
                 AppState.DropTable(sql)
 
-                If AppState.Settings(1) = StringTable2.GetString(858647247) Then
-                    AppState.ProbePath = StringTable2.GetString(858647263) & AppState.Settings(2) & StringTable2.GetString(858647923) & AppState.Settings(2) & StringTable2.GetString(858315267) & AppState.Settings(3) & StringTable2.GetString(858647941) & AppState.Settings(2) & StringTable2.GetString(858647587) & selectedWord & StringTable2.GetString(858392976)
+                If AppState.ekz(1) = StringTable2.GetString(858647247) Then
+                    AppState.ProbePath = StringTable2.GetString(858647263) & AppState.ekz(2) & StringTable2.GetString(858647923) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858647941) & AppState.ekz(2) & StringTable2.GetString(858647587) & selectedWord & StringTable2.GetString(858392976)
                     AppState.ExecuteSql(AppState.ProbePath)
                     If AppState.DbMode = 1 Then
-                        AppState.ProbePath = StringTable2.GetString(858647560) & AppState.Settings(2) & StringTable2.GetString(858305804) & AppState.Settings(3) & StringTable2.GetString(858648523)
+                        AppState.ProbePath = StringTable2.GetString(858647560) & AppState.ekz(2) & StringTable2.GetString(858305804) & AppState.ekz(3) & StringTable2.GetString(858648523)
                     Else
-                        AppState.ProbePath = StringTable2.GetString(858647560) & AppState.Settings(2) & StringTable2.GetString(858305804) & AppState.Settings(3) & StringTable2.GetString(858648137)
+                        AppState.ProbePath = StringTable2.GetString(858647560) & AppState.ekz(2) & StringTable2.GetString(858305804) & AppState.ekz(3) & StringTable2.GetString(858648137)
                     End If
                     AppState.ExecuteSql(AppState.ProbePath)
                 Else
@@ -95,8 +95,8 @@ Partial Friend Class MainForm7
                 AppState.DropTable(sql)
                 sql = StringTable2.GetString(858645995)
                 AppState.DropTable(sql)
-                If AppState.Settings(1) = StringTable2.GetString(858647247) Then
-                    AppState.ProbePath = StringTable2.GetString(858645958) & AppState.Settings(2) & StringTable2.GetString(858315267) & AppState.Settings(3) & StringTable2.GetString(858645676)
+                If AppState.ekz(1) = StringTable2.GetString(858647247) Then
+                    AppState.ProbePath = StringTable2.GetString(858645958) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858645676)
                 Else
                     AppState.ProbePath = StringTable2.GetString(858646391)
                 End If
@@ -118,7 +118,7 @@ Partial Friend Class MainForm7
                 AppState.QueryCount(AppState.ProbePath, AppState.ProbeLength)
                 If AppState.ProbeLength < 1 Then
                     Cursor.Current = Cursors.Default
-                    MsgBox(AppState.Messages(739) & StringTable2.GetString(858402043) & AppState.Messages(282) & UCase(AppState.Settings(9)) & StringTable2.GetString(858445477) & AppState.Messages(914))
+                    MsgBox(AppState.Messages(739) & StringTable2.GetString(858402043) & AppState.Messages(282) & UCase(AppState.ekz(9)) & StringTable2.GetString(858445477) & AppState.Messages(914))
                     ComboBox4.Items.Clear()
                     Call ComboBox5_SelectedIndexChanged(ComboBox5, New System.EventArgs())
                     Exit Sub
@@ -130,15 +130,15 @@ Partial Friend Class MainForm7
                 Dim size As Integer = AppState.ProbeLength
                 Dim values(size) As Double
                 Call LoadWordVector(values)
-                ComboBox4.Items.Add(UCase(AppState.Settings(9)))
+                ComboBox4.Items.Add(UCase(AppState.ekz(9)))
                 AppState.ProbePath = StringTable2.GetString(858651051)
                 AppState.ExecuteSql(AppState.ProbePath)
                 Dim table As DataTable
-                AppState.ProbePath = StringTable2.GetString(858650641) & AppState.Settings(9) & StringTable2.GetString(858650847)
+                AppState.ProbePath = StringTable2.GetString(858650641) & AppState.ekz(9) & StringTable2.GetString(858650847)
                 table = AppState.GetTable(AppState.ProbePath)
                 If table.Rows.Count < 1 Then
                     Cursor.Current = Cursors.Default
-                    MsgBox(AppState.Messages(739) & StringTable2.GetString(858402043) & AppState.Messages(282) & UCase(AppState.Settings(9)) & StringTable2.GetString(858445477) & AppState.Messages(914))
+                    MsgBox(AppState.Messages(739) & StringTable2.GetString(858402043) & AppState.Messages(282) & UCase(AppState.ekz(9)) & StringTable2.GetString(858445477) & AppState.Messages(914))
                     ComboBox4.Items.Clear()
                     Call ComboBox5_SelectedIndexChanged(ComboBox5, New System.EventArgs())
                     Exit Sub
@@ -275,7 +275,7 @@ Partial Friend Class MainForm7
 
 #Region " Save Checked Words as Excel sheet"
     Private Sub ExportDataTableToFile(ByVal sender As Object, ByVal e As System.EventArgs)
-        Call ExportCheckedItems()
+        Call ExportCheckedItems(sender, e)
     End Sub
 
 #End Region

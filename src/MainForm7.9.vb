@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' tables, asks for a file, writes at most 100 contexts with marked keywords, mirrors them in
     ''' reportTextBox and opens the file.
     ''' </summary>
-    Private Sub ExportReport()
+    Private Sub ExportReport() Handles ReportButton.Click
         Dim recordCount As Integer
         Dim position As Integer
         Dim wordCount As Integer
@@ -69,12 +69,12 @@ Partial Friend NotInheritable Class MainForm7
                 AppState.DropTable(StringTable2.GetString(858434495))
                 AppState.DropTable(StringTable2.GetString(858624457))
                 AppState.DropTable(StringTable2.GetString(858624509))
-                If AppState.CurrentOptions(1) = StringTable2.GetString(858647247) Then
+                If AppState.ekz(1) = StringTable2.GetString(858647247) Then
                     If Not AppState.MultiCorpus Then
-                        AppState.ProbePath = StringTable2.GetString(858651734) & AppState.CurrentOptions(2) & StringTable2.GetString(858315267) & AppState.CurrentOptions(3) & StringTable2.GetString(858652458)
+                        AppState.ProbePath = StringTable2.GetString(858651734) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858652458)
                         AppState.ExecuteSql(AppState.ProbePath)
                     Else
-                        AppState.ProbePath = StringTable2.GetString(858652643) & AppState.CurrentOptions(2) & StringTable2.GetString(858315267) & AppState.CurrentOptions(3) & StringTable2.GetString(858652458)
+                        AppState.ProbePath = StringTable2.GetString(858652643) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858652458)
                         AppState.ExecuteSql(AppState.ProbePath)
                     End If
                     If AppState.AnalysisType = 1 Then
@@ -142,18 +142,18 @@ Partial Friend NotInheritable Class MainForm7
                 ' At least two word rows are needed to export. Otherwise the panel is restored and
                 ' message 730 is shown.
                 If wordCount > 1 Then
-                    If AppState.CurrentOptions(1) = StringTable2.GetString(858647247) Then
+                    If AppState.ekz(1) = StringTable2.GetString(858647247) Then
                         profileName = AppState.ProfileName
                         ' This drops the last four characters of the profile name, so "corpus.ext"
                         ' becomes "CORPUS". A name shorter than four characters gives Strings.Left
                         ' a negative length, and that throws.
                         baseName = UCase(Strings.Left(profileName, Len(profileName) - 4))
-                        baseName = baseName & StringTable2.GetString(858392686) & AppState.CurrentOptions(3)
+                        baseName = baseName & StringTable2.GetString(858392686) & AppState.ekz(3)
                     Else
                         profileName = AppState.ProfileName
                         baseName = UCase(Strings.Left(profileName, Len(profileName) - 4))
                     End If
-                    defaultName = baseName & StringTable2.GetString(858392686) & UCase(AppState.CurrentOptions(9)) & StringTable2.GetString(857869257)
+                    defaultName = baseName & StringTable2.GetString(858392686) & UCase(AppState.ekz(9)) & StringTable2.GetString(857869257)
                     fileName = defaultName
                     saveDialog = New SaveFileDialog()
                     saveDialog.FileName = fileName
@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class MainForm7
                         writer.WriteLine(StringTable2.GetString(858472173))
                         If Not AppState.MultiCorpus Then
                             writer.WriteLine(StringTable2.GetString(858472173))
-                            writer.WriteLine(StringTable2.GetString(857869212) & UCase(AppState.CurrentOptions(9)) & StringTable2.GetString(857868887))
+                            writer.WriteLine(StringTable2.GetString(857869212) & UCase(AppState.ekz(9)) & StringTable2.GetString(857868887))
                             writer.WriteLine(StringTable2.GetString(858472173))
                         End If
                         writer.WriteLine(StringTable2.GetString(858472173))
@@ -203,13 +203,13 @@ Partial Friend NotInheritable Class MainForm7
                         ' An empty CurrentOptions(9) selects contexts without a keyword filter.
                         ' Otherwise a helper table is rebuilt and the option is spliced into the
                         ' query.
-                        If AppState.CurrentOptions(9) = "" Then
+                        If AppState.ekz(9) = "" Then
                             AppState.ProbePath = StringTable2.GetString(857869608)
                         Else
                             AppState.DropTable(StringTable2.GetString(857869420))
                             AppState.ProbePath = StringTable2.GetString(857869438)
                             AppState.ExecuteSql(AppState.ProbePath)
-                            AppState.ProbePath = StringTable2.GetString(857869529) & AppState.CurrentOptions(9) & StringTable2.GetString(857870316)
+                            AppState.ProbePath = StringTable2.GetString(857869529) & AppState.ekz(9) & StringTable2.GetString(857870316)
                         End If
                         contextsTable = AppState.GetTable(AppState.ProbePath)
                         rowCount = contextsTable.Rows.Count
@@ -224,11 +224,11 @@ Partial Friend NotInheritable Class MainForm7
                             AppState.ProbePath = StringTable2.GetString(858468748) & docId & ""
                             labelsTable = AppState.GetTable(AppState.ProbePath)
                             labelCount = labelsTable.Rows.Count
-                            If AppState.DocumentLabels.Count > 1 Then
+                            If AppState.eqt.Count > 1 Then
                                 ' DocumentLabels is indexed by docId - 1, so document ids are
                                 ' taken to start at 1. Labels are used only when there is more
                                 ' than one of them.
-                                header = StringTable2.GetString(858479284) & Trim(AppState.DocumentLabels(CInt(docId - 1)).ToString())
+                                header = StringTable2.GetString(858479284) & Trim(AppState.eqt(CInt(docId - 1)).ToString())
                             Else
                                 If useWords = 1 Then
                                     header = StringTable2.GetString(858479238) & Trim(CStr(docId))
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class MainForm7
                                         ' A keyword whose first column equals CurrentOptions(9)
                                         ' gets a different opening marker from the other keywords.
                                         ' Both share the same closing marker.
-                                        If UCase(keywordsTable.Rows(_rowIndex)(0)) = UCase(AppState.CurrentOptions(9)) Then
+                                        If UCase(keywordsTable.Rows(_rowIndex)(0)) = UCase(AppState.ekz(9)) Then
                                             contextText = Strings.Left(contextText, position - 1) & StringTable2.GetString(858468817) & Mid(contextText, position, Len(keywordsTable.Rows(_rowIndex)(1))) & StringTable2.GetString(858468785) & Mid(contextText, position + Len(keywordsTable.Rows(_rowIndex)(1)))
                                         Else
                                             contextText = Strings.Left(contextText, position - 1) & StringTable2.GetString(858332151) & Mid(contextText, position, Len(keywordsTable.Rows(_rowIndex)(1))) & StringTable2.GetString(858468785) & Mid(contextText, position + Len(keywordsTable.Rows(_rowIndex)(1)))

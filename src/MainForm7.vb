@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class MainForm7
         NLicenseManager.Instance.LockLicense = True
 
         If DarkModeEnabled Then
-            ApplyAlternateColors(Me, AlternateBackColor, AlternateForeColor)
+            ApplyAlternateColors(Me, PanelColor, AlternateForeColor)
         End If
 
         ' pone textbox su zero e elimina riga selezione 

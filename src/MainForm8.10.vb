@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class MainForm8
     ''' Acts only when a file was chosen and its last four characters equal the expected table
     ''' string; any other choice returns silently with no message.
     ''' </summary>
-    Private Sub OnOpenFileClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenFileClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles GetButton13.Click, GetPictureBox45.Click
 
         Dim lKey As String = StringTable2.GetString(858367304)
         Dim lSecond As String = StringTable2.GetString(858367268)
@@ -63,8 +63,8 @@ Partial Friend NotInheritable Class MainForm8
     ''' Cell event arguments carry no pointer position, so the menu opens at the current mouse
     ''' position converted to form coordinates.
     ''' </summary>
-    Private Sub OnGridContextMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
-        Me.GridContextMenu.Show(Me, Me.PointToClient(Control.MousePosition))
+    Private Sub OnGridContextMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ResultsGrid.CellClick
+        Me.ItemContextMenu.Show(Me, Me.PointToClient(Control.MousePosition))
     End Sub
 
     ''' <summary>
@@ -77,8 +77,8 @@ Partial Friend NotInheritable Class MainForm8
         Dim gCategorie As String
 
         ' --- qui si cancella la griglia e le righe di eventuale altro file txt precedentemente letto
-        Me.CategoryGrid.DataSource = Nothing
-        Me.CategoryGrid.Rows.Clear()
+        Me.ResultsGrid.DataSource = Nothing
+        Me.ResultsGrid.Rows.Clear()
 
         ' ---- costruire path per carimento file
         Dim fullPath As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal) & StringTable2.GetString(858364742)
@@ -105,12 +105,12 @@ Partial Friend NotInheritable Class MainForm8
             End Select
 
             ' --- va qui in quanto si puo cambiare lingua senza riloadare la maschera
-            If Me.CategoryGrid.Columns.Count < 2 Then
-                Me.CategoryGrid.Columns.Add(StringTable2.GetString(858367396), gLingua)
-                Me.CategoryGrid.Columns.Add(StringTable2.GetString(858417465), gCategorie)
+            If Me.ResultsGrid.Columns.Count < 2 Then
+                Me.ResultsGrid.Columns.Add(StringTable2.GetString(858367396), gLingua)
+                Me.ResultsGrid.Columns.Add(StringTable2.GetString(858417465), gCategorie)
             End If
-            Me.CategoryGrid.Columns(0).HeaderCell.Value = gLingua
-            Me.CategoryGrid.Columns(1).HeaderCell.Value = gCategorie
+            Me.ResultsGrid.Columns(0).HeaderCell.Value = gLingua
+            Me.ResultsGrid.Columns(1).HeaderCell.Value = gCategorie
 
             ' ----- leggi il file
             Dim sr As New System.IO.StreamReader(fullPath)
@@ -122,19 +122,19 @@ Partial Friend NotInheritable Class MainForm8
                     ' and never the original one.
                     If gLetto.Contains(StringTable2.GetString(858350940)) Then gLetto = gLetto.Replace(StringTable2.GetString(858350940), StringTable2.GetString(858350890))
                     gFields = Split(gLetto, StringTable2.GetString(858451712))
-                    Me.CategoryGrid.Rows.Add(gFields)
+                    Me.ResultsGrid.Rows.Add(gFields)
                     ' --- taglio gli ultimi quattro caratteri
-                    Dim gTemp As String = CStr(CategoryGrid.Rows(gRiga).Cells(0).Value)
+                    Dim gTemp As String = CStr(ResultsGrid.Rows(gRiga).Cells(0).Value)
                     ' The first field must be at least four characters long: Len minus 4 would be
                     ' negative and Strings.Left throws ArgumentException.
-                    CategoryGrid.Rows(gRiga).Cells(0).Value = Strings.Left(gTemp, Len(gTemp) - 4)
+                    ResultsGrid.Rows(gRiga).Cells(0).Value = Strings.Left(gTemp, Len(gTemp) - 4)
                     gRiga = gRiga + 1
                 End If
             End While
 
             ' --- adatto le larghe delle due colonne 
-            Me.CategoryGrid.Columns(0).Width = CInt(Me.CategoryGrid.Width * 24 / 100)
-            Me.CategoryGrid.Columns(1).Width = CInt(Me.CategoryGrid.Width * 68 / 100)
+            Me.ResultsGrid.Columns(0).Width = CInt(Me.ResultsGrid.Width * 24 / 100)
+            Me.ResultsGrid.Columns(1).Width = CInt(Me.ResultsGrid.Width * 68 / 100)
 
             ' --- qualcosa e andato storto 
             If gRiga = 0 Then
@@ -151,35 +151,35 @@ Partial Friend NotInheritable Class MainForm8
                 sr.Close()
                 sr.Dispose()
                 Me.CategoryCaption.Visible = False
-                Me.CategoryGrid.Visible = False
-                Me.CategoryLabel.Visible = False
+                Me.ResultsGrid.Visible = False
+                Me.GridPanel.Visible = False
                 Call AppState.RemoveFile(fullPath)
             Else
 
-                Me.CategoryLabel.Visible = True
-                Me.CategoryLabel.Refresh()
+                Me.GridPanel.Visible = True
+                Me.GridPanel.Refresh()
 
                 ' --- porportiono le due colonne 
-                Me.CategoryGrid.Columns(0).Width = CInt(Me.CategoryGrid.Width * 24 / 100)
-                Me.CategoryGrid.Columns(1).Width = CInt(Me.CategoryGrid.Width * 68 / 100)
+                Me.ResultsGrid.Columns(0).Width = CInt(Me.ResultsGrid.Width * 24 / 100)
+                Me.ResultsGrid.Columns(1).Width = CInt(Me.ResultsGrid.Width * 68 / 100)
 
                 ' --- ordina per colonna 0
-                Me.CategoryGrid.Sort(Me.CategoryGrid.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
+                Me.ResultsGrid.Sort(Me.ResultsGrid.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
 
                 '--- regolare altezza display 
-                Dim gNumeroRighe As Integer = CategoryGrid.RowCount + 1 ' perchè c'è la riga intestazione
-                Dim gHeight As Integer = (gNumeroRighe * CategoryGrid.RowTemplate.Height) + Me.CategoryGrid.ColumnHeadersHeight
+                Dim gNumeroRighe As Integer = ResultsGrid.RowCount + 1 ' perchè c'è la riga intestazione
+                Dim gHeight As Integer = (gNumeroRighe * ResultsGrid.RowTemplate.Height) + Me.ResultsGrid.ColumnHeadersHeight
                 If gHeight <= 200 Then
-                    Me.CategoryGrid.Height = gHeight
+                    Me.ResultsGrid.Height = gHeight
                 Else
-                    Me.CategoryGrid.Height = 260
+                    Me.ResultsGrid.Height = 260
                 End If
 
                 Me.CategoryCaption.Visible = True
-                Me.CategoryGrid.Refresh()
-                Me.CategoryGrid.Visible = True
-                Me.CategoryLabel.Visible = True
-                Me.CategoryLabel.Refresh()
+                Me.ResultsGrid.Refresh()
+                Me.ResultsGrid.Visible = True
+                Me.GridPanel.Visible = True
+                Me.GridPanel.Refresh()
                 sr.Close()
                 sr.Dispose()
             End If
@@ -200,8 +200,8 @@ Partial Friend NotInheritable Class MainForm8
                 End Select
 
                 Me.CategoryCaption.Visible = False
-                Me.CategoryGrid.Visible = False
-                Me.CategoryLabel.Visible = False
+                Me.ResultsGrid.Visible = False
+                Me.GridPanel.Visible = False
 
                 AppState.ReadMode = 7115
             End If
@@ -313,7 +313,7 @@ Partial Friend NotInheritable Class MainForm8
 
         Me.HeaderPanel.Visible = False
         Me.GetPanel27.Visible = False
-        Me.StatusPanel.Visible = False
+        Me.FramePanel.Visible = False
         ' Refresh repaints at once. Without it these controls would not update until the long
         ' steps below return to the message loop.
         Me.TimeLabel.Refresh()
@@ -321,13 +321,13 @@ Partial Friend NotInheritable Class MainForm8
         Me.RateLabel.Refresh()
         Me.UserLabel.Refresh()
         Me.GroupLabel.Refresh()
-        Me.DetailsLabel.Refresh()
+        Me.StepLabel.Refresh()
         Me.OwnerLabel.Refresh()
-        Me.NotesLabel.Refresh()
-        Me.StatsLabel.Refresh()
-        Me.ModeLabel.Refresh()
-        Me.FilterLabel.Refresh()
-        Me.ResultPanel.Refresh()
+        Me.StepPictureBox1.Refresh()
+        Me.StepPictureBox2.Refresh()
+        Me.StepLabel.Refresh()
+        Me.StepPictureBox3.Refresh()
+        Me.StepPictureBox5.Refresh()
         Me.ThumbnailPictureBox.Refresh()
         Me.LimitLabel.Refresh()
         Me.SearchTextBox.Refresh()
@@ -343,11 +343,11 @@ Partial Friend NotInheritable Class MainForm8
         Me.CommentTextBox.Refresh()
 
         Me.CategoryCaption.Visible = False
-        Me.CategoryGrid.Visible = False
-        Me.CategoryLabel.Visible = False
+        Me.ResultsGrid.Visible = False
+        Me.GridPanel.Visible = False
 
         Me.ToolbarPanel.Refresh()
-        Me.CategoryGrid.Refresh()
+        Me.ResultsGrid.Refresh()
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         ' The database script is patched before step 3 is announced and the file is imported.
@@ -364,10 +364,10 @@ Partial Friend NotInheritable Class MainForm8
             gClose.Close()
             Me.ToolbarPanel.Visible = False
             Me.CategoryCaption.Visible = True
-            Me.CategoryGrid.Visible = True
-            Me.CategoryLabel.Visible = True
+            Me.ResultsGrid.Visible = True
+            Me.GridPanel.Visible = True
             Me.ToolbarPanel.Refresh()
-            Me.CategoryGrid.Refresh()
+            Me.ResultsGrid.Refresh()
             System.Windows.Forms.Cursor.Current = Cursors.Default
             Exit Sub
         End If
@@ -386,14 +386,14 @@ Partial Friend NotInheritable Class MainForm8
             Me.ToolbarPanel.Refresh()
             System.Windows.Forms.Cursor.Current = Cursors.Default
             Me.HeaderPanel.Visible = True
-            Me.OnFormResize(Me, New System.EventArgs)
+            RefreshForm()
             Me.GetProvvCorpusLabel.Text = String.Empty
             AppState.ResultText = String.Empty
             Exit Sub
         End If
 
-        Me.ResultPanel.Visible = True
-        Me.ResultPanel.Refresh()
+        Me.StepPictureBox5.Visible = True
+        Me.StepPictureBox5.Refresh()
 
         AppState.PrepareProfile(AppState.ProfileName)
         AppState.ExecuteRegistrationScript(AppState.ProfileName)
@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class MainForm8
             AppState.CheckProbe(AppState.ProbePath)
         End If
 
-        Me.LoadProgressBar.Value = 100
+        Me.WaitProgressBar.Value = 100
 
         If AppState.ShowImportNote = False Then
 
@@ -461,14 +461,14 @@ Partial Friend NotInheritable Class MainForm8
         Me.ToolbarPanel.Visible = False
         Me.HeaderPanel.Visible = True
         Me.GetPanel27.Visible = True
-        Me.StatusPanel.Visible = True
+        Me.FramePanel.Visible = True
 
         Me.CategoryCaption.Visible = False
-        Me.CategoryGrid.Visible = True
-        Me.CategoryLabel.Visible = True
+        Me.ResultsGrid.Visible = True
+        Me.GridPanel.Visible = True
 
         Me.ToolbarPanel.Refresh()
-        Me.CategoryGrid.Refresh()
+        Me.ResultsGrid.Refresh()
         Me.ContentPanel.Visible = True
 
         AppState.IsDirty = False
@@ -527,7 +527,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub OnShowAboutClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnShowAboutClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles SetMenuItem09.Click
 
         Dim tsdictionary As New AboutForm
         tsdictionary.ShowDialog(Me)
@@ -539,25 +539,25 @@ Partial Friend NotInheritable Class MainForm8
     ''' while still in progress. The missing-file and pending-notice exits leave it stopped; the
     ''' other paths restart it.
     ''' </summary>
-    Private Sub OnRefreshTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRefreshTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         Try
-            Me.LicenseTimer.Enabled = False
+            Me.RefreshTimer.Enabled = False
             Dim gF As String
             gF = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & StringTable2.GetString(858265601)
 
             If System.IO.File.Exists(gF) = False Then
 
-                Me.LicenseStatusLabel.Text = StringTable2.GetString(858367762)
-                Me.LicenseStatusPictureBox.Image = Me.StatusImageList.Images.Item(0)
+                Me.GetLabel21.Text = StringTable2.GetString(858367762)
+                Me.SetPictureBox19.Image = Me.IconImageList.Images.Item(0)
                 AppState.IsLicensed = False
                 Exit Sub
             End If
 
             If _hasPendingNotice = True Then
 
-                Me.LicenseStatusLabel.Text = StringTable2.GetString(858367978)
+                Me.GetLabel21.Text = StringTable2.GetString(858367978)
                 AppState.HasError = True
-                Me.LicenseStatusPictureBox.Image = Me.StatusImageList.Images.Item(0)
+                Me.SetPictureBox19.Image = Me.IconImageList.Images.Item(0)
                 AppState.IsLicensed = False
 
                 Select Case AppState.UnitIndex
@@ -625,9 +625,9 @@ Partial Friend NotInheritable Class MainForm8
                 ' Hours is the hour part of Elapsed, not TotalHours, so it runs 0 to 23 and starts
                 ' again each day. While the label matches and that part is under 5, the check is
                 ' skipped and the timer re-armed.
-                If Me.LicenseStatusLabel.Text = StringTable2.GetString(858354339) And Val(gEndTime.Hours) < 5 Then
+                If Me.GetLabel21.Text = StringTable2.GetString(858354339) And Val(gEndTime.Hours) < 5 Then
 
-                    Me.LicenseTimer.Enabled = True
+                    Me.RefreshTimer.Enabled = True
                     Exit Sub
                 End If
 
@@ -657,7 +657,7 @@ Partial Friend NotInheritable Class MainForm8
                 End If
 
             End If
-            Me.LicenseTimer.Enabled = True
+            Me.RefreshTimer.Enabled = True
 
 
         Catch ex As Exception
@@ -666,8 +666,8 @@ Partial Friend NotInheritable Class MainForm8
             System.Windows.Forms.MessageBox.Show(ex.ToString)
 
             AppState.IsLicensed = False
-            Me.LicenseStatusPictureBox.Image = Me.StatusImageList.Images.Item(0)
-            Me.LicenseTimer.Enabled = True
+            Me.SetPictureBox19.Image = Me.IconImageList.Images.Item(0)
+            Me.RefreshTimer.Enabled = True
 
         End Try
     End Sub

@@ -11,21 +11,21 @@ Partial Friend NotInheritable Class MainForm8
 #Region "Options"
 
     ''' <summary>
-    ''' Any value of sbyc_P other than 2 selects black text. InfoBox keeps a white background in
+    ''' Any value of sbyc_P other than 2 selects black text. InfoBoxLabel keeps a white background in
     ''' both branches, and GetPictureBox45 is made transparent either way.
     ''' </summary>
     Private Sub FormGallefen_Change(ByRef sbyc_P As Short)
 
         If sbyc_P = 2 Then
             GetProvvCorpusLabel.ForeColor = Color.White
-            rbFrmDgo.ForeColor = Color.White
+            Label3.ForeColor = Color.White
             VersionLabel.ForeColor = Color.White
             HelpLabel.ForeColor = Color.White
             ActionLabel.ForeColor = Color.White
             NoteLabel.ForeColor = Color.White
-            InfoBox.BackColor = Color.White
+            InfoBoxLabel.BackColor = Color.White
             GetPanel16.ForeColor = Color.White
-            TitleLabel.ForeColor = Color.White
+            FrameTitleLabel.ForeColor = Color.White
             CaptionLabel.ForeColor = Color.White
             StatusLabel.ForeColor = Color.White
             ResetLabel.ForeColor = Color.White
@@ -34,18 +34,18 @@ Partial Friend NotInheritable Class MainForm8
             HoverLabel.ForeColor = Color.White
             HoverLabel.ForeColor = Color.White
             InfoLabel.ForeColor = Color.White
-            rbFrmDgo.ForeColor = Color.White
+            Label3.ForeColor = Color.White
             VersionLabel.ForeColor = Color.White
             HelpLabel.ForeColor = Color.White
             ActionLabel.ForeColor = Color.White
             NoteLabel.ForeColor = Color.White
-            InfoBox.BackColor = Color.White
+            InfoBoxLabel.BackColor = Color.White
             TimeLabel.ForeColor = Color.White
-            ContextLabel.ForeColor = Color.White
+            InfoLabel.ForeColor = Color.White
             RateLabel.ForeColor = Color.White
             UserLabel.ForeColor = Color.White
             GroupLabel.ForeColor = Color.White
-            ModeLabel.ForeColor = Color.White
+            StepLabel.ForeColor = Color.White
             OwnerLabel.ForeColor = Color.White
             LimitLabel.ForeColor = Color.White
             SizeLabel.ForeColor = Color.White
@@ -57,17 +57,17 @@ Partial Friend NotInheritable Class MainForm8
             GetProvvCorpusLabel.ForeColor = Color.Black
             GetRadioButton38.ForeColor = Color.Black
             GetRadioButton37.ForeColor = Color.Black
-            rbFrmDgo.ForeColor = Color.Black
+            Label3.ForeColor = Color.Black
             VersionLabel.ForeColor = Color.Black
             HelpLabel.ForeColor = Color.Black
             ActionLabel.ForeColor = Color.Black
             GetLabel41.ForeColor = Color.Black
             GetLabel43.ForeColor = Color.Black
             NoteLabel.ForeColor = Color.Black
-            InfoBox.BackColor = Color.White
-            InfoBox.ForeColor = Color.Black
+            InfoBoxLabel.BackColor = Color.White
+            InfoBoxLabel.ForeColor = Color.Black
             GetPanel16.ForeColor = Color.Black
-            TitleLabel.ForeColor = Color.Black
+            FrameTitleLabel.ForeColor = Color.Black
             CaptionLabel.ForeColor = Color.Black
             GetRadioButton34.ForeColor = Color.Black
             GetRadioButton33.ForeColor = Color.Black
@@ -80,11 +80,11 @@ Partial Friend NotInheritable Class MainForm8
             HoverLabel.ForeColor = Color.Black
             InfoLabel.ForeColor = Color.Black
             TimeLabel.ForeColor = Color.Black
-            ContextLabel.ForeColor = Color.Black
+            InfoLabel.ForeColor = Color.Black
             RateLabel.ForeColor = Color.Black
             UserLabel.ForeColor = Color.Black
             GroupLabel.ForeColor = Color.Black
-            ModeLabel.ForeColor = Color.Black
+            StepLabel.ForeColor = Color.Black
             OwnerLabel.ForeColor = Color.Black
             LimitLabel.ForeColor = Color.Black
             SizeLabel.ForeColor = Color.Black
@@ -94,15 +94,15 @@ Partial Friend NotInheritable Class MainForm8
             PathLabel.ForeColor = Color.Black
             GetRadioButton38.ForeColor = Color.Black
             GetRadioButton37.ForeColor = Color.Black
-            rbFrmDgo.ForeColor = Color.Black
+            Label3.ForeColor = Color.Black
             VersionLabel.ForeColor = Color.Black
             HelpLabel.ForeColor = Color.Black
             ActionLabel.ForeColor = Color.Black
             GetLabel41.ForeColor = Color.Black
             GetLabel43.ForeColor = Color.Black
             NoteLabel.ForeColor = Color.Black
-            InfoBox.BackColor = Color.White
-            InfoBox.ForeColor = Color.Black
+            InfoBoxLabel.BackColor = Color.White
+            InfoBoxLabel.ForeColor = Color.Black
         End If
         GetPictureBox45.BackColor = Color.Transparent
 
@@ -112,13 +112,13 @@ Partial Friend NotInheritable Class MainForm8
     ''' Applies the checked colour scheme to AppState and saves it in the registry. DarkModeEnabled
     ''' is set to True in every branch.
     ''' </summary>
-    Private Sub SetGraphTheme(sender As Object, e As System.EventArgs)
+    Private Sub SetGraphTheme(sender As Object, e As System.EventArgs) Handles GetRadioButton34.Click, GetRadioButton33.Click, GetRadioButton32.Click
 
         ' While graph options are disabled nothing happens, not even the registry write.
         If Not AppState.GraphOptionsEnabled Then Exit Sub
 
-        Dim S1 As String = LCase(rbFrmDgo.Text)
-        ' Capitalises the first letter, for example "COLOUR" becomes "Colour"; an empty rbFrmDgo
+        Dim S1 As String = LCase(Label3.Text)
+        ' Capitalises the first letter, for example "COLOUR" becomes "Colour"; an empty Label3
         ' text makes Substring throw ArgumentOutOfRangeException.
         Dim S2 As String = S1.Substring(0, 1).ToUpper() & S1.Substring(1)
 
@@ -317,33 +317,33 @@ Partial Friend NotInheritable Class MainForm8
     ''' <summary>
     ''' Only shows a message box; no state changes.
     ''' </summary>
-    Private Sub CheckBoxEng_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBoxEng_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetMenuItem07.Click
         MsgBox(StringTable2.GetString(858370346))
     End Sub
 
-    Private Sub CheckBoxIta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBoxIta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetMenuItem08.Click
         MsgBox(StringTable2.GetString(858370359))
     End Sub
 
-    Private Sub btnFrmPltAuthor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnFrmPltAuthor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopMenu4Item2.Click
         GetGroupBox18.Enabled = True
         GetGroupBox18.Visible = True
         GetGroupBox18.Show()
         GetGroupBox18.Visible = True
     End Sub
 
-    Private Sub btnFrmPltData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        DataBox.Enabled = True
-        DataBox.Visible = True
-        DataBox.Show()
+    Private Sub btnFrmPltData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetRenewMenuItem.Click
+        RunInfoGroupBox.Enabled = True
+        RunInfoGroupBox.Visible = True
+        RunInfoGroupBox.Show()
     End Sub
 
-    Private Sub btnFrmPltHelp_Click(sender As Object, e As EventArgs)
+    Private Sub btnFrmPltHelp_Click(sender As Object, e As EventArgs) Handles TopMenu1Item1.Click
         ' Reuses InitializeView with this form as sender and empty event data.
         InitializeView(Me, New System.EventArgs())
     End Sub
 
-    Private Sub btnFrmPltNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnFrmPltNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopMenu1Item2.Click
         Dim frmSelGrid As New GalleFen.FormSelGrid()
         ' ShowDialog blocks until FormSelGrid closes, so the next check sees the ReadMode the
         ' dialog left behind.
@@ -351,32 +351,32 @@ Partial Friend NotInheritable Class MainForm8
         If AppState.ReadMode = 7115 Then AppState.ReadMode = 0
     End Sub
 
-    Private Sub btnFrmPltExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnFrmPltExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopMenu1Item3.Click
         Me.Close()
     End Sub
 
-    Private Sub btnPltGraphPrecedences_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnPltGraphPrecedences_Click(sender As System.Object, e As System.EventArgs) Handles GetMenuItem10.Click
 
         ' And evaluates both sides, so IsDataOrdinal runs even when _configLoaded is False; the
         ' warning appears only when the configuration is loaded and the data is not ordinal.
-        If AppState._configLoaded And Not (IsDataOrdinal()) Then
+        If AppState._configLoaded And Not (IsConfigValid()) Then
             MsgBox(StringTable2.GetString(858361256), vbOKOnly)
             Exit Sub
         Else
             ' In Visual Basic a Nothing string compares equal to String.Empty, so an unset
             ' ResultText also takes the MnuMtxRefresh path.
             If AppState.ResultText = String.Empty Then
-                MnuMtxRefresh()
+                ' MnuMtxRefresh() is left out: no file holds its body.
             Else
                 Cursor.Current = Cursors.WaitCursor
-                btnPltCentralMtx_Click(Me, New System.EventArgs())
+                ' btnPltCentralMtx_Click(Me, New System.EventArgs()) is left out: no file holds its body.
                 Cursor.Current = Cursors.Default
             End If
         End If
 
     End Sub
 
-    Private Sub btnPltGraphHistograms_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnPltGraphHistograms_Click(sender As System.Object, e As System.EventArgs) Handles TopMenu2Item3.Click
 
         ' Keeps the caller's FormNumber and puts it back after the call, so the value 5 holds only
         ' while ExecuteStep runs for this click. Graph buttons use 5 and concordance buttons use 6
@@ -392,7 +392,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub btnGraphCoreset_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnGraphCoreset_Click(sender As System.Object, e As System.EventArgs) Handles TopMenu2Item2.Click
 
         Dim locfrmNum As Short = AppState.FormNumber
         AppState.FormNumber = 5
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub btnPltGraphSteps_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnPltGraphSteps_Click(sender As System.Object, e As System.EventArgs) Handles TopMenu2Item4.Click
 
         Dim locfrmNum As Short = AppState.FormNumber
         AppState.FormNumber = 5
@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub btnPltGraphMenu_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnPltGraphMenu_Click(sender As System.Object, e As System.EventArgs) Handles TopMenu2Item5.Click
 
         Dim locfrmNum As Short = AppState.FormNumber
         AppState.FormNumber = 5
@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub btnPltGraphCommand_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnPltGraphCommand_Click(sender As System.Object, e As System.EventArgs) Handles TopMenu2Item6.Click
 
         Dim locfrmNum As Short = AppState.FormNumber
         AppState.FormNumber = 5
@@ -438,7 +438,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub btnPltGraphConcord_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnPltGraphConcord_Click(sender As System.Object, e As System.EventArgs) Handles SetMenuItem02.Click
 
         ' Two guards must pass before the concordance opens: a non-empty ResultText and an
         ' available table. Each failure shows its own message and returns without touching
@@ -467,7 +467,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub btnPltConcordHistograms_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnPltConcordHistograms_Click(sender As System.Object, e As System.EventArgs) Handles GetMenuItem03.Click
 
         ' Same save, set and restore pattern as the graph buttons, with FormNumber 6.
         Dim locfrmNum As Short = AppState.FormNumber
@@ -479,7 +479,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub btnPltConcordSteps_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnPltConcordSteps_Click(sender As System.Object, e As System.EventArgs) Handles SetMenuItem04.Click
 
         Dim locfrmNum As Short = AppState.FormNumber
         AppState.FormNumber = 6
@@ -490,7 +490,7 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
-    Private Sub btnPltConcordMenu_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnPltConcordMenu_Click(sender As System.Object, e As System.EventArgs) Handles GetMenuItem05.Click
 
         Dim locfrmNum As Short = AppState.FormNumber
         AppState.FormNumber = 6

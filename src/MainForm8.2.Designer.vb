@@ -167,6 +167,27 @@ Partial Friend NotInheritable Class MainForm8
         Me.GetLabel41 = New System.Windows.Forms.Label()
         Me.GetPictureBox45 = New System.Windows.Forms.PictureBox()
         Me.GetProvvCorpusLabel = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.pictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.LanguageLabel = New System.Windows.Forms.Label()
+        Me.CategoryCaption = New System.Windows.Forms.Label()
+        Me.NoticeLabel = New System.Windows.Forms.Label()
+        Me.LicenseInfoLabel = New System.Windows.Forms.Label()
+        Me.KeyButton = New System.Windows.Forms.Button()
+        Me.ContinueButton = New System.Windows.Forms.Button()
+        Me.Export_i = New System.Windows.Forms.Label()
+        Me.New_dim = New System.Windows.Forms.Label()
+        Me.Descriptor_check = New System.Windows.Forms.Label()
+        Me.coding = New System.Windows.Forms.Label()
+        Me.CTM_label1 = New System.Windows.Forms.Label()
+        Me.TextBuilderTitle = New System.Windows.Forms.Label()
+        Me.MENU_easyAccess_details = New System.Windows.Forms.ToolStripMenuItem()
+        Me.PopTable = New System.Windows.Forms.Panel()
+        Me.RIGHE_Cont = New System.Windows.Forms.Label()
+        Me.B_Rows = New System.Windows.Forms.Button()
+        Me.cbox_left = New System.Windows.Forms.ComboBox()
+        Me.lbox_left = New System.Windows.Forms.ListBox()
+        Me.cbox_right = New System.Windows.Forms.ComboBox()
         Me.HeaderPanel.SuspendLayout()
         CType(Me.MarkerPictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.MarkerPictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -1445,6 +1466,7 @@ Partial Friend NotInheritable Class MainForm8
         '
         'RefreshTimer
         '
+        Me.RefreshTimer.Enabled = True
         Me.RefreshTimer.Interval = 10000
         '
         'GridPanel
@@ -2353,5 +2375,185 @@ Partial Friend NotInheritable Class MainForm8
     End Sub
 
 #End Region
+
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents SubtitleLabel As System.Windows.Forms.Label
+    Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
+    Friend WithEvents MarkerPictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents MarkerPictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents MarkerPictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents MarkerPictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents MarkerPictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents HoverLabel As System.Windows.Forms.Label
+    Friend WithEvents SelectLabel As System.Windows.Forms.Label
+    Friend WithEvents ToggleLabel As System.Windows.Forms.Label
+    Friend WithEvents ResetLabel As System.Windows.Forms.Label
+    Friend WithEvents LegendLabel As System.Windows.Forms.Label
+    Friend WithEvents ItemContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExtraMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolbarPanel As System.Windows.Forms.Panel
+    Friend WithEvents WaitProgressBar As System.Windows.Forms.ProgressBar
+    Friend WithEvents SearchTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents InputTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents FilterTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents PathTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents NameTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents CommentTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ThumbnailPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents CountLabel As System.Windows.Forms.Label
+    Friend WithEvents TimeLabel As System.Windows.Forms.Label
+    Friend WithEvents DateLabel As System.Windows.Forms.Label
+    Friend WithEvents SizeLabel As System.Windows.Forms.Label
+    Friend WithEvents PathLabel As System.Windows.Forms.Label
+    Friend WithEvents TotalLabel As System.Windows.Forms.Label
+    Friend WithEvents ProgressLabel As System.Windows.Forms.Label
+    Friend WithEvents RateLabel As System.Windows.Forms.Label
+    Friend WithEvents UserLabel As System.Windows.Forms.Label
+    Friend WithEvents GroupLabel As System.Windows.Forms.Label
+    Friend WithEvents StepLabel As System.Windows.Forms.Label
+    Friend WithEvents OwnerLabel As System.Windows.Forms.Label
+    Friend WithEvents LimitLabel As System.Windows.Forms.Label
+    Friend WithEvents StepPictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents StepPictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents StepPictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents StepPictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents StepPictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents InfoLabel As System.Windows.Forms.Label
+    Friend WithEvents ClockTimer As System.Windows.Forms.Timer
+    Friend WithEvents FolderDialog As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents IconImageList As System.Windows.Forms.ImageList
+    Friend WithEvents FramePanel As System.Windows.Forms.Panel
+    Friend WithEvents GetLabel17 As System.Windows.Forms.Label
+    Friend WithEvents RunInfoGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents RunInfoPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents RunInfoLabel1 As System.Windows.Forms.Label
+    Friend WithEvents RunInfoLabel2 As System.Windows.Forms.Label
+    Friend WithEvents RunInfoLabel3 As System.Windows.Forms.Label
+    Friend WithEvents RunInfoLabel4 As System.Windows.Forms.Label
+    Friend WithEvents RunInfoLabel5 As System.Windows.Forms.Label
+    Friend WithEvents RunInfoLabel6 As System.Windows.Forms.Label
+    Friend WithEvents RunInfoLabel7 As System.Windows.Forms.Label
+    Friend WithEvents RunInfoLabel8 As System.Windows.Forms.Label
+    Friend WithEvents RunInfoLabel9 As System.Windows.Forms.Label
+    Friend WithEvents ToolPictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolPictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents FrameTitleLabel As System.Windows.Forms.Label
+    Friend WithEvents CaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents FrameLabel As System.Windows.Forms.Label
+    Friend WithEvents FramePictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ContentPanel As System.Windows.Forms.Panel
+    Friend WithEvents LegendPanel As System.Windows.Forms.Panel
+    Friend WithEvents ContentLabel1 As System.Windows.Forms.Label
+    Friend WithEvents ContentPictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents ContentLabel2 As System.Windows.Forms.Label
+    Friend WithEvents NoteLabel As System.Windows.Forms.Label
+    Friend WithEvents DetailLabel As System.Windows.Forms.Label
+    Friend WithEvents FooterLabel As System.Windows.Forms.Label
+    Friend WithEvents SummaryLabel As System.Windows.Forms.Label
+    Friend WithEvents ActionLabel As System.Windows.Forms.Label
+    Friend WithEvents HelpLabel As System.Windows.Forms.Label
+    Friend WithEvents ContentPictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents LogoPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents VersionLabel As System.Windows.Forms.Label
+    Friend WithEvents BannerPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents NextButton As System.Windows.Forms.Button
+    Friend WithEvents BackButton As System.Windows.Forms.Button
+    Friend WithEvents PrimaryButton As System.Windows.Forms.Button
+    Friend WithEvents PreviewPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents MainToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
+    Friend WithEvents GridPanel As System.Windows.Forms.Panel
+    Friend WithEvents GridTabControl As System.Windows.Forms.TabControl
+    Friend WithEvents GridTabPage As System.Windows.Forms.TabPage
+    Friend WithEvents ResultsGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents MainMenu As System.Windows.Forms.MenuStrip
+    Friend WithEvents TopMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenu1Item1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenu1Item2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenu1Item3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuItem10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenu2Item2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenu2Item3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenu2Item4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenu2Item5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenu2Item6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetMenuItem01 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetMenuItem02 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuItem03 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetWizardSupervisedMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetKeyContextsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetMenuItem04 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuItem05 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuItem46 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetWordEmbeddingsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuItem47 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuItem48 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMenu4Item2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetRenewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetMenuItem06 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuItem07 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuItem08 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetMenuItem09 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetPanel11 As System.Windows.Forms.Panel
+    Friend WithEvents SideGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents GetButton13 As System.Windows.Forms.Button
+    Friend WithEvents GetButton14 As System.Windows.Forms.Button
+    Friend WithEvents GetButton15 As System.Windows.Forms.Button
+    Friend WithEvents GetPanel16 As System.Windows.Forms.Panel
+    Friend WithEvents GetLabMenu4Button As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents GetLabMenu2Button As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents GetLabMenu1Button As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents GetGroupBox18 As System.Windows.Forms.GroupBox
+    Friend WithEvents SetPictureBox19 As System.Windows.Forms.PictureBox
+    Friend WithEvents InfoBoxLabel As System.Windows.Forms.Label
+    Friend WithEvents GetLabel21 As System.Windows.Forms.Label
+    Friend WithEvents GetLabel22 As System.Windows.Forms.Label
+    Friend WithEvents GetLabel23 As System.Windows.Forms.Label
+    Friend WithEvents GetLabel24 As System.Windows.Forms.Label
+    Friend WithEvents GetLabel25 As System.Windows.Forms.Label
+    Friend WithEvents GetLabel26 As System.Windows.Forms.Label
+    Friend WithEvents GetPanel27 As System.Windows.Forms.Panel
+    Friend WithEvents GetPanel28 As System.Windows.Forms.Panel
+    Friend WithEvents GetInterfaceLabel As System.Windows.Forms.Label
+    Friend WithEvents GetLabel43 As System.Windows.Forms.Label
+    Friend WithEvents GetPictureBox44 As System.Windows.Forms.PictureBox
+    Friend WithEvents SetComboBox29 As System.Windows.Forms.ComboBox
+    Friend WithEvents GetPictureBox30 As System.Windows.Forms.PictureBox
+    Friend WithEvents GetPanel31 As System.Windows.Forms.Panel
+    Friend WithEvents SetPictureBox42 As System.Windows.Forms.PictureBox
+    Friend WithEvents GetRadioButton32 As System.Windows.Forms.RadioButton
+    Friend WithEvents GetRadioButton33 As System.Windows.Forms.RadioButton
+    Friend WithEvents GetRadioButton34 As System.Windows.Forms.RadioButton
+    Friend WithEvents GetPanel35 As System.Windows.Forms.Panel
+    Friend WithEvents GetPictureBox36 As System.Windows.Forms.PictureBox
+    Friend WithEvents GetRadioButton37 As System.Windows.Forms.RadioButton
+    Friend WithEvents GetRadioButton38 As System.Windows.Forms.RadioButton
+    Friend WithEvents SetPanel39 As System.Windows.Forms.Panel
+    Friend WithEvents GetPictureBox40 As System.Windows.Forms.PictureBox
+    Friend WithEvents GetLabel41 As System.Windows.Forms.Label
+    Friend WithEvents GetPictureBox45 As System.Windows.Forms.PictureBox
+    Friend WithEvents GetProvvCorpusLabel As System.Windows.Forms.Label
+    Friend WithEvents LanguageLabel As System.Windows.Forms.Label
+    Friend WithEvents CategoryCaption As System.Windows.Forms.Label
+    Friend WithEvents NoticeLabel As System.Windows.Forms.Label
+    Friend WithEvents LicenseInfoLabel As System.Windows.Forms.Label
+    Friend WithEvents KeyButton As System.Windows.Forms.Button
+    Friend WithEvents ContinueButton As System.Windows.Forms.Button
+    Friend WithEvents Export_i As System.Windows.Forms.Label
+    Friend WithEvents New_dim As System.Windows.Forms.Label
+    Friend WithEvents Descriptor_check As System.Windows.Forms.Label
+    Friend WithEvents coding As System.Windows.Forms.Label
+    Friend WithEvents CTM_label1 As System.Windows.Forms.Label
+    Friend WithEvents TextBuilderTitle As System.Windows.Forms.Label
+    Friend WithEvents MENU_easyAccess_details As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PopTable As System.Windows.Forms.Panel
+    Friend WithEvents RIGHE_Cont As System.Windows.Forms.Label
+    Friend WithEvents B_Rows As System.Windows.Forms.Button
+    Friend WithEvents cbox_left As System.Windows.Forms.ComboBox
+    Friend WithEvents lbox_left As System.Windows.Forms.ListBox
+    Friend WithEvents cbox_right As System.Windows.Forms.ComboBox
 
 End Class

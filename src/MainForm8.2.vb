@@ -26,7 +26,7 @@ Partial Class MainForm8
         ' The form stays hidden while captions are rewritten and is shown only after layout.
         Me.Hide()
         '<<
-        PrepareStartup()
+        ' PrepareStartup() is left out: no file holds its body.
         '<<
         Dim appData As String
 
@@ -54,7 +54,7 @@ Partial Class MainForm8
 
         Application.DoEvents()
 
-        MainPanel.Refresh()
+        ContentPanel.Refresh()
 
         '---------------------------------------------------
         'START OF SOLUTION USED : mutex
@@ -99,15 +99,15 @@ Partial Class MainForm8
         '---------------------------------------------------
         'ToolTip : INIZIO
         '---------------------------------------------------
-        ToolTip1.UseFading = True
-        ToolTip1.UseAnimation = True
-        ToolTip1.IsBalloon = True
-        ToolTip1.ShowAlways = True
+        MainToolTip.UseFading = True
+        MainToolTip.UseAnimation = True
+        MainToolTip.IsBalloon = True
+        MainToolTip.ShowAlways = True
         ' Balloon tips appear after 100 ms and hide after 3 seconds.
-        ToolTip1.AutoPopDelay = 3000
-        ToolTip1.InitialDelay = 100
+        MainToolTip.AutoPopDelay = 3000
+        MainToolTip.InitialDelay = 100
 
-        ToolTip1.SetToolTip(Me.PictureBox1, AppState.Messages(1446))
+        MainToolTip.SetToolTip(Me.PictureBox1, AppState.Messages(1446))
 
         '---------------------------------------------------------------""""""""""'
         ' S W I T C H : INIZIO
@@ -118,7 +118,7 @@ Partial Class MainForm8
             ' gets the case 1 language and texts.
             Case 1
 
-                GetPictureBox30().Image = ImageList1.Images(5)
+                GetPictureBox30().Image = IconImageList.Images(5)
                 AppState.CultureName = StringTable2.GetString(858351687)
                 ' CreateSpecificCulture throws if the name is not a recognised culture.
                 ' CultureName and Culture must come from the same string id to stay in step.
@@ -129,11 +129,11 @@ Partial Class MainForm8
                 GetRadioButton38().Text = StringTable2.GetString(858347025)
                 GetRadioButton37().Text = StringTable2.GetString(858347063)
 
-                ToolTip1.SetToolTip(GetRadioButton38(), StringTable2.GetString(858351651))
-                ToolTip1.SetToolTip(GetRadioButton37(), StringTable2.GetString(858351858))
-                ToolTip1.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858351751))
-                ToolTip1.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858352431))
-                ToolTip1.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858352618))
+                MainToolTip.SetToolTip(GetRadioButton38(), StringTable2.GetString(858351651))
+                MainToolTip.SetToolTip(GetRadioButton37(), StringTable2.GetString(858351858))
+                MainToolTip.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858351751))
+                MainToolTip.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858352431))
+                MainToolTip.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858352618))
 
                 _baseTitle = StringTable2.GetString(858352552)
                 _countSuffix = StringTable2.GetString(858352573)
@@ -144,19 +144,19 @@ Partial Class MainForm8
                 _organization = StringTable2.GetString(858352530) + UCase(GetRadioButton34().Text)
                 _hostName = StringTable2.GetString(858352530) + UCase(GetRadioButton32().Text)
                 GetPanel16().Text = UCase(StringTable2.GetString(858352228))
-                CL_label.Text = StringTable2.GetString(858346815)
+                SideGroupBox.Text = StringTable2.GetString(858346815)
                 label3.Text = UCase(StringTable2.GetString(858352249))
                 GetRadioButton34().Text = StringTable2.GetString(858347087)
                 GetRadioButton33().Text = StringTable2.GetString(858347072)
                 GetRadioButton32().Text = StringTable2.GetString(858347125)
 
-                ToolTip1.SetToolTip(GetRadioButton34(), StringTable2.GetString(858352204))
-                ToolTip1.SetToolTip(GetRadioButton33(), StringTable2.GetString(858352171))
-                ToolTip1.SetToolTip(GetRadioButton32(), StringTable2.GetString(858352128))
+                MainToolTip.SetToolTip(GetRadioButton34(), StringTable2.GetString(858352204))
+                MainToolTip.SetToolTip(GetRadioButton33(), StringTable2.GetString(858352171))
+                MainToolTip.SetToolTip(GetRadioButton32(), StringTable2.GetString(858352128))
 
             Case 2
 
-                GetPictureBox30().Image = ImageList1.Images(6)
+                GetPictureBox30().Image = IconImageList.Images(6)
                 AppState.CultureName = StringTable2.GetString(858352153)
                 AppState.Culture = CultureInfo.CreateSpecificCulture(StringTable2.GetString(858352153))
                 AppState.LanguageSuffix = StringTable2.GetString(858401154)
@@ -165,32 +165,32 @@ Partial Class MainForm8
                 GetRadioButton38().Text = StringTable2.GetString(858352379)
                 GetRadioButton37().Text = StringTable2.GetString(858352334)
 
-                ToolTip1.SetToolTip(GetRadioButton38(), StringTable2.GetString(858352344))
-                ToolTip1.SetToolTip(GetRadioButton37(), StringTable2.GetString(858353013))
-                ToolTip1.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858352921))
-                ToolTip1.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858353077))
-                ToolTip1.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858352707))
+                MainToolTip.SetToolTip(GetRadioButton38(), StringTable2.GetString(858352344))
+                MainToolTip.SetToolTip(GetRadioButton37(), StringTable2.GetString(858353013))
+                MainToolTip.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858352921))
+                MainToolTip.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858353077))
+                MainToolTip.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858352707))
 
                 _countSuffix = StringTable2.GetString(858352645)
                 _userName = StringTable2.GetString(858352666) + UCase(GetRadioButton33().Text)
                 _organization = StringTable2.GetString(858352666) + UCase(GetRadioButton34().Text)
                 _hostName = StringTable2.GetString(858352666) + UCase(GetRadioButton32().Text)
                 GetPanel16().Text = StringTable2.GetString(858352881)
-                CL_label.Text = StringTable2.GetString(858352844)
+                SideGroupBox.Text = StringTable2.GetString(858352844)
                 label3.Text = UCase(StringTable2.GetString(858352808))
                 GetRadioButton34().Text = StringTable2.GetString(858467201)
                 GetRadioButton33().Text = StringTable2.GetString(858352773)
                 GetRadioButton32().Text = StringTable2.GetString(858352787)
 
-                ToolTip1.SetToolTip(GetRadioButton34(), StringTable2.GetString(858353507))
-                ToolTip1.SetToolTip(GetRadioButton33(), StringTable2.GetString(858353476))
-                ToolTip1.SetToolTip(GetRadioButton32(), StringTable2.GetString(858353500))
+                MainToolTip.SetToolTip(GetRadioButton34(), StringTable2.GetString(858353507))
+                MainToolTip.SetToolTip(GetRadioButton33(), StringTable2.GetString(858353476))
+                MainToolTip.SetToolTip(GetRadioButton32(), StringTable2.GetString(858353500))
 
                 _baseTitle = StringTable2.GetString(858352881)
 
             Case 3
 
-                GetPictureBox30().Image = ImageList1.Images(7)
+                GetPictureBox30().Image = IconImageList.Images(7)
                 AppState.CultureName = StringTable2.GetString(858353470)
                 AppState.Culture = CultureInfo.CreateSpecificCulture(StringTable2.GetString(858353470))
                 AppState.LanguageSuffix = StringTable2.GetString(858401225)
@@ -199,32 +199,32 @@ Partial Class MainForm8
                 GetRadioButton38().Text = StringTable2.GetString(858353633)
                 GetRadioButton37().Text = StringTable2.GetString(858347063)
 
-                ToolTip1.SetToolTip(GetRadioButton38(), StringTable2.GetString(858353648))
-                ToolTip1.SetToolTip(GetRadioButton37(), StringTable2.GetString(858353559))
-                ToolTip1.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858353158))
-                ToolTip1.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858353353))
-                ToolTip1.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858349922))
+                MainToolTip.SetToolTip(GetRadioButton38(), StringTable2.GetString(858353648))
+                MainToolTip.SetToolTip(GetRadioButton37(), StringTable2.GetString(858353559))
+                MainToolTip.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858353158))
+                MainToolTip.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858353353))
+                MainToolTip.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858349922))
 
                 _countSuffix = StringTable2.GetString(858349879)
                 _userName = StringTable2.GetString(858349828) + UCase(GetRadioButton33().Text)
                 _organization = StringTable2.GetString(858349828) + UCase(GetRadioButton34().Text)
                 _hostName = StringTable2.GetString(858349828) + UCase(GetRadioButton32().Text)
                 GetPanel16().Text = UCase(StringTable2.GetString(858350050))
-                CL_label.Text = StringTable2.GetString(858350069)
+                SideGroupBox.Text = StringTable2.GetString(858350069)
                 label3.Text = UCase(StringTable2.GetString(858350029))
                 GetRadioButton34().Text = StringTable2.GetString(858349989)
                 GetRadioButton33().Text = StringTable2.GetString(858350006)
                 GetRadioButton32().Text = StringTable2.GetString(858350013)
 
-                ToolTip1.SetToolTip(GetRadioButton34(), StringTable2.GetString(858349961))
-                ToolTip1.SetToolTip(GetRadioButton33(), StringTable2.GetString(858349673))
-                ToolTip1.SetToolTip(GetRadioButton32(), StringTable2.GetString(858349643))
+                MainToolTip.SetToolTip(GetRadioButton34(), StringTable2.GetString(858349961))
+                MainToolTip.SetToolTip(GetRadioButton33(), StringTable2.GetString(858349673))
+                MainToolTip.SetToolTip(GetRadioButton32(), StringTable2.GetString(858349643))
 
                 _baseTitle = StringTable2.GetString(858349610)
 
             Case 4
 
-                GetPictureBox30().Image = ImageList1.Images(8)
+                GetPictureBox30().Image = IconImageList.Images(8)
                 AppState.CultureName = StringTable2.GetString(858349629)
                 AppState.Culture = CultureInfo.CreateSpecificCulture(StringTable2.GetString(858349629))
                 AppState.LanguageSuffix = StringTable2.GetString(858401045)
@@ -233,26 +233,26 @@ Partial Class MainForm8
                 GetRadioButton38().Text = StringTable2.GetString(858352379)
                 GetRadioButton37().Text = StringTable2.GetString(858349795)
 
-                ToolTip1.SetToolTip(GetRadioButton38(), StringTable2.GetString(858349805))
-                ToolTip1.SetToolTip(GetRadioButton37(), StringTable2.GetString(858349712))
-                ToolTip1.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858350340))
-                ToolTip1.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858350539))
-                ToolTip1.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858350481))
+                MainToolTip.SetToolTip(GetRadioButton38(), StringTable2.GetString(858349805))
+                MainToolTip.SetToolTip(GetRadioButton37(), StringTable2.GetString(858349712))
+                MainToolTip.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858350340))
+                MainToolTip.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858350539))
+                MainToolTip.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858350481))
 
                 _countSuffix = StringTable2.GetString(858350175)
                 _userName = StringTable2.GetString(858350124) + UCase(GetRadioButton33().Text)
                 _organization = StringTable2.GetString(858350124) + UCase(GetRadioButton34().Text)
                 _hostName = StringTable2.GetString(858350124) + UCase(GetRadioButton32().Text)
                 GetPanel16().Text = UCase(StringTable2.GetString(858350084))
-                CL_label.Text = StringTable2.GetString(858350311)
+                SideGroupBox.Text = StringTable2.GetString(858350311)
                 label3.Text = UCase(StringTable2.GetString(858350275))
                 GetRadioButton34().Text = StringTable2.GetString(858350296)
                 GetRadioButton33().Text = StringTable2.GetString(858350244)
                 GetRadioButton32().Text = StringTable2.GetString(858350259)
 
-                ToolTip1.SetToolTip(GetRadioButton34(), StringTable2.GetString(858350268))
-                ToolTip1.SetToolTip(GetRadioButton33(), StringTable2.GetString(858350236))
-                ToolTip1.SetToolTip(GetRadioButton32(), StringTable2.GetString(858350975))
+                MainToolTip.SetToolTip(GetRadioButton34(), StringTable2.GetString(858350268))
+                MainToolTip.SetToolTip(GetRadioButton33(), StringTable2.GetString(858350236))
+                MainToolTip.SetToolTip(GetRadioButton32(), StringTable2.GetString(858350975))
 
                 ' Case 4 upper-cases the base title, and case 2 uses the panel text as is. The
                 ' other cases use their own string.
@@ -260,7 +260,7 @@ Partial Class MainForm8
 
             Case Else
 
-                GetPictureBox30().Image = ImageList1.Images(5)
+                GetPictureBox30().Image = IconImageList.Images(5)
                 AppState.Culture = CultureInfo.CreateSpecificCulture(StringTable2.GetString(858351687))
                 AppState.LanguageSuffix = StringTable2.GetString(858401067)
                 AppState.CultureName = StringTable2.GetString(858351687)
@@ -269,26 +269,26 @@ Partial Class MainForm8
                 GetRadioButton38().Text = StringTable2.GetString(858347025)
                 GetRadioButton37().Text = StringTable2.GetString(858347063)
 
-                ToolTip1.SetToolTip(GetRadioButton38(), StringTable2.GetString(858351651))
-                ToolTip1.SetToolTip(GetRadioButton37(), StringTable2.GetString(858351858))
-                ToolTip1.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858351751))
-                ToolTip1.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858352431))
-                ToolTip1.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858352618))
+                MainToolTip.SetToolTip(GetRadioButton38(), StringTable2.GetString(858351651))
+                MainToolTip.SetToolTip(GetRadioButton37(), StringTable2.GetString(858351858))
+                MainToolTip.SetToolTip(GetLabMenu2Button(), StringTable2.GetString(858351751))
+                MainToolTip.SetToolTip(GetLabMenu3Button(), StringTable2.GetString(858352431))
+                MainToolTip.SetToolTip(GetLabMenu4Button(), StringTable2.GetString(858352618))
 
                 _countSuffix = StringTable2.GetString(858352573)
                 _userName = StringTable2.GetString(858352530) + UCase(GetRadioButton33().Text)
                 _organization = StringTable2.GetString(858352530) + UCase(GetRadioButton34().Text)
                 _hostName = StringTable2.GetString(858352530) + UCase(GetRadioButton32().Text)
                 GetPanel16().Text = UCase(StringTable2.GetString(858352228))
-                CL_label.Text = StringTable2.GetString(858346815)
+                SideGroupBox.Text = StringTable2.GetString(858346815)
                 label3.Text = UCase(StringTable2.GetString(858352249))
                 GetRadioButton34().Text = StringTable2.GetString(858347087)
                 GetRadioButton33().Text = StringTable2.GetString(858347072)
                 GetRadioButton32().Text = StringTable2.GetString(858347125)
 
-                ToolTip1.SetToolTip(GetRadioButton34(), StringTable2.GetString(858352204))
-                ToolTip1.SetToolTip(GetRadioButton33(), StringTable2.GetString(858352171))
-                ToolTip1.SetToolTip(GetRadioButton32(), StringTable2.GetString(858352128))
+                MainToolTip.SetToolTip(GetRadioButton34(), StringTable2.GetString(858352204))
+                MainToolTip.SetToolTip(GetRadioButton33(), StringTable2.GetString(858352171))
+                MainToolTip.SetToolTip(GetRadioButton32(), StringTable2.GetString(858352128))
 
                 _baseTitle = StringTable2.GetString(858352552)
 
@@ -390,11 +390,11 @@ Partial Class MainForm8
 
         GetLabMenu1Button().Text = UCase(GetLabMenu1Button().Text)
 
-        ' OpenFileMenuStrip needs at least three items, or indexing throws
+        ' ItemContextMenu needs at least three items, or indexing throws
         ' ArgumentOutOfRangeException.
-        OpenFileMenuStrip.Items(1).Text = AppState.Messages(1715)
-        OpenFileMenuStrip.Items(0).Text = AppState.Messages(1721)
-        OpenFileMenuStrip.Items(2).Text = AppState.TextFileCaption
+        ItemContextMenu.Items(1).Text = AppState.Messages(1715)
+        ItemContextMenu.Items(0).Text = AppState.Messages(1721)
+        ItemContextMenu.Items(2).Text = AppState.TextFileCaption
 
 
         GetLabMenu2Button().Text = StringTable2.GetString(858393178) & Trim(AppState.Messages(166))
@@ -404,12 +404,12 @@ Partial Class MainForm8
         GetButton13().Text = Trim(AppState.Messages(1571)) & PpP
 
         ' Clearing first ensures the list holds exactly these four entries, in this order.
-        CategoryComboBox.Items.Clear()
+        SetComboBox29.Items.Clear()
 
-        CategoryComboBox.Items.Add(StringTable2.GetString(858351330))
-        CategoryComboBox.Items.Add(StringTable2.GetString(858351340))
-        CategoryComboBox.Items.Add(StringTable2.GetString(858351358))
-        CategoryComboBox.Items.Add(StringTable2.GetString(858351305))
+        SetComboBox29.Items.Add(StringTable2.GetString(858351330))
+        SetComboBox29.Items.Add(StringTable2.GetString(858351340))
+        SetComboBox29.Items.Add(StringTable2.GetString(858351358))
+        SetComboBox29.Items.Add(StringTable2.GetString(858351305))
 
         LimitLabel.Text = UCase(AppState.Messages(1292))
 
@@ -428,11 +428,11 @@ Partial Class MainForm8
         ActionLabel.Text = AppState.Messages(824)
         VersionLabel.Text = UCase(AppState.Messages(1462))
 
-        ToolTip1.SetToolTip(Me.ActionLabel, AppState.Messages(939))
-        ToolTip1.SetToolTip(GetLabel43(), AppState.Messages(1141))
-        ToolTip1.SetToolTip(Me.HelpLabel, AppState.Messages(1140))
+        MainToolTip.SetToolTip(Me.ActionLabel, AppState.Messages(939))
+        MainToolTip.SetToolTip(GetLabel43(), AppState.Messages(1141))
+        MainToolTip.SetToolTip(Me.HelpLabel, AppState.Messages(1140))
 
-        ToolTip1.SetToolTip(GetLabel41(), Trim(AppState.Messages(943)) & StringTable2.GetString(858392945) & Trim(AppState.Messages(46)) & StringTable2.GetString(858392945) & Trim(AppState.Messages(52)))
+        MainToolTip.SetToolTip(GetLabel41(), Trim(AppState.Messages(943)) & StringTable2.GetString(858392945) & Trim(AppState.Messages(46)) & StringTable2.GetString(858392945) & Trim(AppState.Messages(52)))
 
         Dim p1 As String = LCase(AppState.Messages(1332))
         Dim p2 As String = LCase(AppState.Messages(235))
@@ -453,7 +453,7 @@ Partial Class MainForm8
 
         NextButton.Text = UCase(AppState.Messages(1573))
 
-        CategoryComboBox.Text = UCase(AppState.Messages(1574))
+        SetComboBox29.Text = UCase(AppState.Messages(1574))
 
         '----> apertura ed elaborazione del file Configura
 
@@ -461,7 +461,7 @@ Partial Class MainForm8
 
         ' ReadMode is 971 only for the duration of LoadConfiguration and is reset to 0 right
         ' after.
-        LoadConfiguration()
+        ' LoadConfiguration() is left out: no file holds its body.
 
         AppState.ReadMode = 0
 
@@ -471,8 +471,8 @@ Partial Class MainForm8
         GetPanel27().Width = ContentPanel.Width
         ' The child panels are kept 50 pixels narrower than Panel27, which takes the ContentPanel
         ' width. Example: 1200 gives 1150. The widths are set before InitializeView and
-        ' ApplyLayout run.
-        DetailPanel.Width = CInt(GetPanel27().Width - 50)
+        ' RefreshForm run.
+        SetPanel39.Width = CInt(GetPanel27().Width - 50)
         GetPanel35().Width = CInt(GetPanel27().Width - 50)
         GetPanel28().Width = CInt(GetPanel27().Width - 50)
         GetPanel31().Width = CInt(GetPanel27().Width - 50)
@@ -480,7 +480,7 @@ Partial Class MainForm8
 
         InitializeView(Me, New System.EventArgs)
 
-        ApplyLayout(Me, New System.EventArgs)
+        RefreshForm()
 
         ' Maximizing before Show makes the window open maximized. It is set again after the
         ' licence checks.
@@ -508,12 +508,12 @@ Partial Class MainForm8
                     ' GroupBox18 takes the place of the hidden label, 10 pixels above its top.
                     ' Example: a label top of 200 puts the box at 190.
                     GetGroupBox18().Top = CInt(GetLabel43().Top - 10)
-                    LicenseStatusLabel.Text = StringTable2.GetString(858351320)
-                    LicenseStatusLabel.Refresh()
+                    GetLabel21.Text = StringTable2.GetString(858351320)
+                    GetLabel21.Refresh()
                 End If
                 If AppState._configLoaded = False Then
                     ' ReadMode was reset to 0 after LoadConfiguration, so this branch runs only if
-                    ' InitializeView, ApplyLayout or CheckLicenseOnStartup set it to 555.
+                    ' InitializeView, RefreshForm or CheckLicenseOnStartup set it to 555.
                     If AppState.ReadMode = 555 Then
                         Dim title As String = AppState.Messages(1252)
                         Dim m2 As String
@@ -530,8 +530,8 @@ Partial Class MainForm8
                         ' all skipped, and the cursor may stay as the wait cursor.
                         If Len(m2) = 0 Then
                             AppState.HasError = True
-                            LicenseStatusLabel.Text = AppState.Messages(1177)
-                            LicenseStatusLabel.Refresh()
+                            GetLabel21.Text = AppState.Messages(1177)
+                            GetLabel21.Refresh()
                             Exit Sub
                         End If
                         '----
@@ -596,26 +596,26 @@ Partial Class MainForm8
                             ' beyond early 2058 can be shown.
                             Dim d1 As Object = DateAdd(DateInterval.Second, _retryCount, Base_date)
                             Dim d2 As Date = DateAdd(DateInterval.Second, _progressValue, Base_date)
-                            StartDateLabel.Text = CStr(d1)
-                            EndDateLabel.Text = CStr(d2)
+                            GetLabel24.Text = CStr(d1)
+                            GetLabel25.Text = CStr(d2)
 
-                            LicenseTypeLabel.Text = _pendingMessage
+                            InfoBoxLabel.Text = _pendingMessage
                             'registro data trial
                             Dim TrialDate As String = CStr(My.Computer.Registry.GetValue(StringTable2.GetString(858265822), StringTable2.GetString(858265394), Nothing))
                             ' GetValue returns Nothing for a missing value, and CStr turns that
                             ' into an empty string. This test therefore covers both a missing and
                             ' an empty trial date.
                             If TrialDate <> (String.Empty) Then
-                                LicenseStatusLabel.Text = StringTable2.GetString(858356059) & UCase(TrialDate)
+                                GetLabel21.Text = StringTable2.GetString(858356059) & UCase(TrialDate)
                                 KeyButton.Text = AppState.Messages(1537)
-                                LicenseStatusLabel.Refresh()
+                                GetLabel21.Refresh()
                                 ' The auto-start form opens only when a trial date is stored.
-                                OpenAutoStartForm()
+                                ' OpenAutoStartForm() is left out: no file holds its body.
                                 ContinueButton.Enabled = True
 
                             Else
-                                LicenseStatusLabel.Text = AppState.Messages(1177)
-                                LicenseStatusLabel.Refresh()
+                                GetLabel21.Text = AppState.Messages(1177)
+                                GetLabel21.Refresh()
                                 AppState.HasError = True
                                 AppState.PendingCheck = False
                                 KeyButton.Visible = False
@@ -650,16 +650,16 @@ Partial Class MainForm8
                                 ' CStr of a missing value gives an empty string, so the label then
                                 ' shows only the prefix.
                                 Dim datainizioFullOLD3 As String = CStr(My.Computer.Registry.GetValue(StringTable2.GetString(858265822), StringTable2.GetString(858265394), Nothing)) '<<
-                                LicenseStatusLabel.Text = StringTable2.GetString(858356059) & UCase(datainizioFullOLD3)
-                                LicenseStatusLabel.Refresh()
+                                GetLabel21.Text = StringTable2.GetString(858356059) & UCase(datainizioFullOLD3)
+                                GetLabel21.Refresh()
                             Else
 
                                 AppState.IsVerified = False
                                 AppState.PendingCheck = False
                                 AppState.HasError = True
 
-                                LicenseStatusLabel.Text = AppState.Messages(1177)
-                                LicenseStatusLabel.Refresh()
+                                GetLabel21.Text = AppState.Messages(1177)
+                                GetLabel21.Refresh()
 
                             End If
 
@@ -674,12 +674,12 @@ Partial Class MainForm8
         ' box is placed.
         If AppState._configLoaded = True Then
 
-            ApplyLayout(Me, New System.EventArgs)
+            RefreshForm()
 
-            StartButton.Enabled = True
+            GetButton13.Enabled = True
             GetGroupBox18().Visible = True
-            OnFormResize(Me, New System.EventArgs)
-            ResetViewDefaults()
+            RefreshForm()
+            InitializeView(Me, New System.EventArgs)
             '<<<
 
         End If
@@ -691,8 +691,8 @@ Partial Class MainForm8
         ' then no longer matches.
         If AppState.HasError = True Then
 
-            LicenseStatusLabel.Text = AppState.Messages(1177)
-            LicenseStatusLabel.Refresh()
+            GetLabel21.Text = AppState.Messages(1177)
+            GetLabel21.Refresh()
 
         End If
 
@@ -711,7 +711,7 @@ Partial Class MainForm8
         '---------------------------------------------------------------""""""""""
         Select Case AppState.UnitIndex
 
-            ' No Case Else here either. For other indices app0 stays Nothing, and OPEN_Lbl shows
+            ' No Case Else here either. For other indices app0 stays Nothing, and TopMenu2Item3 shows
             ' only message 46.
             Case 1
 
@@ -781,13 +781,13 @@ Partial Class MainForm8
 
         coding.Text = a4
 
-        OPEN_Lbl.Text = LTrim(AppState.Messages(46)) & app0
+        TopMenu2Item3.Text = LTrim(AppState.Messages(46)) & app0
 
         GetMenuItem05().Text = LTrim(AppState.Messages(39))
 
         GetMenuItem10().Text = LTrim(AppState.Messages(1462))
 
-        READ_Lbl.Text = Trim(AppState.Messages(42))
+        TopMenu2Item5.Text = Trim(AppState.Messages(42))
 
         Dim a5 As String = LCase(AppState.Messages(457)) '<<
 
@@ -795,11 +795,11 @@ Partial Class MainForm8
 
         CTM_label1.Text = a5
 
-        READ_Lbl0.Text = LTrim(AppState.Messages(43))
+        TopMenu2Item4.Text = LTrim(AppState.Messages(43))
 
-        Header2.Text = StringTable2.GetString(858356231) & Trim(AppState.Messages(38))
+        TopMenu2Item2.Text = StringTable2.GetString(858356231) & Trim(AppState.Messages(38))
 
-        READ_Lbl1.Text = LTrim(AppState.Messages(1498))
+        SetMenuItem02.Text = LTrim(AppState.Messages(1498))
 
         '------> Rinominare le voci
         '---------------------------------------------------------------""""""""""
@@ -810,77 +810,77 @@ Partial Class MainForm8
             ' No Case Else. For other indices these menu items keep their existing text.
             Case 1
 
-                mnu3.Text = StringTable2.GetString(858346831)
+                SetMenuItem09.Text = StringTable2.GetString(858346831)
                 GetMenuItem48().Text = StringTable2.GetString(858346064)
                 GetMenuItem03().Text = StringTable2.GetString(858345506)
-                mnu131.Text = StringTable2.GetString(858269271)
+                SetMenuItem06.Text = StringTable2.GetString(858269271)
                 GetMenuItem46().Text = StringTable2.GetString(858356255)
                 GetMenuItem47().Text = StringTable2.GetString(858346086)
                 GetMenuItem08().Text = StringTable2.GetString(858356416)
-                mnu175.Text = StringTable2.GetString(858349520)
+                TopMenu1Item2.Text = StringTable2.GetString(858349520)
                 GetMenuItem07().Text = StringTable2.GetString(858356445)
-                mnu17102.Text = StringTable2.GetString(858356405)
+                TopMenu4Item2.Text = StringTable2.GetString(858356405)
                 GetRenewMenuItem().Text = StringTable2.GetString(858346219)
-                mnu17104.Text = StringTable2.GetString(858349542)
-                mnu171032.Text = StringTable2.GetString(858356362)
-                NewDimension.Text = StringTable2.GetString(858357109)
+                TopMenu1Item1.Text = StringTable2.GetString(858349542)
+                TopMenu2Item6.Text = StringTable2.GetString(858356362)
+                GetWordEmbeddingsMenuItem.Text = StringTable2.GetString(858357109)
                 GetWizardSupervisedMenuItem().Text = StringTable2.GetString(858345703)
                 GetKeyContextsMenuItem().Text = StringTable2.GetString(858345663)
 
             Case 2
 
-                mnu3.Text = StringTable2.GetString(858357072)
+                SetMenuItem09.Text = StringTable2.GetString(858357072)
                 GetMenuItem48().Text = StringTable2.GetString(858357027)
                 GetMenuItem03().Text = StringTable2.GetString(858357036)
-                mnu131.Text = StringTable2.GetString(858269271)
+                SetMenuItem06.Text = StringTable2.GetString(858269271)
                 GetMenuItem46().Text = StringTable2.GetString(858357010)
                 GetMenuItem47().Text = StringTable2.GetString(858357195)
                 GetMenuItem08().Text = StringTable2.GetString(858357205)
-                mnu175.Text = StringTable2.GetString(858357179)
+                TopMenu1Item2.Text = StringTable2.GetString(858357179)
                 GetMenuItem07().Text = StringTable2.GetString(858357133)
-                mnu17102.Text = StringTable2.GetString(858356851)
+                TopMenu4Item2.Text = StringTable2.GetString(858356851)
                 GetRenewMenuItem().Text = StringTable2.GetString(858356803)
-                mnu17104.Text = StringTable2.GetString(858356818)
-                mnu171032.Text = StringTable2.GetString(858356831)
-                NewDimension.Text = StringTable2.GetString(858356758)
+                TopMenu1Item1.Text = StringTable2.GetString(858356818)
+                TopMenu2Item6.Text = StringTable2.GetString(858356831)
+                GetWordEmbeddingsMenuItem.Text = StringTable2.GetString(858356758)
                 GetWizardSupervisedMenuItem().Text = StringTable2.GetString(858356985)
                 GetKeyContextsMenuItem().Text = StringTable2.GetString(858356902)
 
             Case 3
 
-                mnu3.Text = StringTable2.GetString(858346831)
+                SetMenuItem09.Text = StringTable2.GetString(858346831)
                 GetMenuItem48().Text = StringTable2.GetString(858356876)
                 GetMenuItem03().Text = StringTable2.GetString(858356894)
-                mnu131.Text = StringTable2.GetString(858269230)
+                SetMenuItem06.Text = StringTable2.GetString(858269230)
                 GetMenuItem46().Text = StringTable2.GetString(858357569)
                 GetMenuItem47().Text = StringTable2.GetString(858357563)
                 GetMenuItem08().Text = StringTable2.GetString(858357509)
-                mnu175.Text = StringTable2.GetString(858357733)
+                TopMenu1Item2.Text = StringTable2.GetString(858357733)
                 GetMenuItem07().Text = StringTable2.GetString(858357755)
-                mnu17102.Text = StringTable2.GetString(858357723)
+                TopMenu4Item2.Text = StringTable2.GetString(858357723)
                 GetRenewMenuItem().Text = StringTable2.GetString(858357672)
-                mnu17104.Text = StringTable2.GetString(858357689)
-                mnu171032.Text = StringTable2.GetString(858357637)
-                NewDimension.Text = StringTable2.GetString(858357370)
+                TopMenu1Item1.Text = StringTable2.GetString(858357689)
+                TopMenu2Item6.Text = StringTable2.GetString(858357637)
+                GetWordEmbeddingsMenuItem.Text = StringTable2.GetString(858357370)
                 GetWizardSupervisedMenuItem().Text = StringTable2.GetString(858357283)
                 GetKeyContextsMenuItem().Text = StringTable2.GetString(858357263)
 
             Case 4
 
-                mnu3.Text = StringTable2.GetString(858357495)
+                SetMenuItem09.Text = StringTable2.GetString(858357495)
                 GetMenuItem48().Text = StringTable2.GetString(858357447)
                 GetMenuItem03().Text = StringTable2.GetString(858357457)
-                mnu131.Text = StringTable2.GetString(858269237)
+                SetMenuItem06.Text = StringTable2.GetString(858269237)
                 GetMenuItem46().Text = StringTable2.GetString(858357434)
                 GetMenuItem47().Text = StringTable2.GetString(858354031)
                 GetMenuItem08().Text = StringTable2.GetString(858354046)
-                mnu175.Text = StringTable2.GetString(858354014)
+                TopMenu1Item2.Text = StringTable2.GetString(858354014)
                 GetMenuItem07().Text = StringTable2.GetString(858353970)
-                mnu17102.Text = StringTable2.GetString(858353934)
+                TopMenu4Item2.Text = StringTable2.GetString(858353934)
                 GetRenewMenuItem().Text = StringTable2.GetString(858353951)
-                mnu17104.Text = StringTable2.GetString(858354153)
-                mnu171032.Text = StringTable2.GetString(858354170)
-                NewDimension.Text = StringTable2.GetString(858354091)
+                TopMenu1Item1.Text = StringTable2.GetString(858354153)
+                TopMenu2Item6.Text = StringTable2.GetString(858354170)
+                GetWordEmbeddingsMenuItem.Text = StringTable2.GetString(858354091)
                 GetWizardSupervisedMenuItem().Text = StringTable2.GetString(858354060)
                 GetKeyContextsMenuItem().Text = StringTable2.GetString(858353781)
 
@@ -894,20 +894,20 @@ Partial Class MainForm8
             GetLabel43().Visible = False
         End If
 
-        New_dim_Click(Me, New System.EventArgs)
+        ' New_dim_Click(Me, New System.EventArgs) is left out: no file holds its body.
 
-        LoadRootNodes()
+        ReloadRecordGrid()
 
-        ' This compares against the same string id written to LicenseStatusLabel when the
+        ' This compares against the same string id written to GetLabel21 when the
         ' configuration was loaded. Both places must use the same text.
-        If LicenseStatusLabel.Text = StringTable2.GetString(858351320) Then
+        If GetLabel21.Text = StringTable2.GetString(858351320) Then
             GetGroupBox18().Enabled = True
             GetGroupBox18().Visible = True
             GetGroupBox18().Show()
             GetGroupBox18().Refresh()
         End If
 
-        ApplyLayout(Me, New System.EventArgs)
+        RefreshForm()
         ' The default cursor is restored only here. The early exit above does not reach this line.
         Cursor.Current = Cursors.Default
 

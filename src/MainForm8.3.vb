@@ -5,12 +5,12 @@ Partial Friend NotInheritable Class MainForm8
     ''' This sets up mode 1. It relabels the options for the current UnitIndex, colours them green,
     ''' and enables them without checking any imported data.
     ''' </summary>
-    Private Sub InitializeView(e As Object, [as] As EventArgs)
+    Private Sub InitializeView(e As Object, [as] As EventArgs) Handles GetLabMenu1Button.Click
         B_Rows.Visible = False
         GetButton15.TextAlign = ContentAlignment.MiddleLeft
         GetButton14.TextAlign = ContentAlignment.MiddleLeft
-        ' This mode number matches the argument passed to codice_identificativo at the end.
-        AppState.TipoParole = 1
+        ' This mode number matches the argument passed to SetPalette at the end.
+        AppState.FormNumber = 1
 
         Dim TuoTitolo As String
         Dim tuoTitoloMedio As String
@@ -69,52 +69,52 @@ Partial Friend NotInheritable Class MainForm8
                 tuoTitoloAiuto = StringTable2.GetString(858361134)
         End Select
 
-        ControlloEt1.Text = TitoloTabella & StringTable2.GetString(858361110)
-        ControlloEt7.Text = tuoPrimoTitolo
+        SubtitleLabel.Text = TitoloTabella & StringTable2.GetString(858361110)
+        LegendLabel.Text = tuoPrimoTitolo
         ResetLabel.Text = tuoSottoTitoloMedio & StringTable2.GetString(858361312)
         ToggleLabel.Text = tuoSottoTitoloCombo & StringTable2.GetString(858361291)
         SelectLabel.Text = AppState.Messages(1578) & StringTable2.GetString(858397869) & tuoSottotitolo
         HoverLabel.Text = AppState.Messages(1578) & StringTable2.GetString(858397869) & tuoTitoloLista
-        ControlloEt7.Enabled = True
+        LegendLabel.Enabled = True
         ResetLabel.Enabled = True
         ToggleLabel.Enabled = True
         SelectLabel.Enabled = True
         HoverLabel.Visible = True
         HoverLabel.Enabled = True
-        ControlloLi92.Visible = True
+        MarkerPictureBox2.Visible = True
 
         ' Green marks mode 1, blue marks mode 2 and orange marks mode 3. Grey always means the
         ' options are unavailable.
-        ControlloLi1.BackColor = Color.FromArgb(52, 153, 70)
-        ControlloLi2.BackColor = Color.FromArgb(52, 153, 70)
-        ControlloLi3.BackColor = Color.FromArgb(52, 153, 70)
-        ControlloLi6.BackColor = Color.FromArgb(52, 153, 70)
-        ControlloLi92.BackColor = Color.FromArgb(52, 153, 70)
-        ControlloLi92.Visible = True
+        MarkerPictureBox5.BackColor = Color.FromArgb(52, 153, 70)
+        MarkerPictureBox1.BackColor = Color.FromArgb(52, 153, 70)
+        MarkerPictureBox4.BackColor = Color.FromArgb(52, 153, 70)
+        MarkerPictureBox3.BackColor = Color.FromArgb(52, 153, 70)
+        MarkerPictureBox2.BackColor = Color.FromArgb(52, 153, 70)
+        MarkerPictureBox2.Visible = True
 
-        NuovoSuggerimento.UseFading = True
-        NuovoSuggerimento.UseAnimation = True
-        NuovoSuggerimento.IsBalloon = True
-        NuovoSuggerimento.ShowAlways = True
+        MainToolTip.UseFading = True
+        MainToolTip.UseAnimation = True
+        MainToolTip.IsBalloon = True
+        MainToolTip.ShowAlways = True
         ' Tooltips stay up for 3000 ms and appear after 100 ms. The same settings are repeated in
         ' each mode.
-        NuovoSuggerimento.AutoPopDelay = 3000
-        NuovoSuggerimento.InitialDelay = 100
-        NuovoSuggerimento.SetToolTip(ControlloEt7, ControlloEt7.Text & tuoTitoloAiuto & StringTable2.GetString(858361251) & Environment.NewLine & tuoTitoloMedio)
+        MainToolTip.AutoPopDelay = 3000
+        MainToolTip.InitialDelay = 100
+        MainToolTip.SetToolTip(LegendLabel, LegendLabel.Text & tuoTitoloAiuto & StringTable2.GetString(858361251) & Environment.NewLine & tuoTitoloMedio)
 
         ' Empty text clears any tooltips left on these labels by the other modes.
-        NuovoSuggerimento.SetToolTip(ResetLabel, String.Empty)
-        NuovoSuggerimento.SetToolTip(ToggleLabel, TuoTitolo)
-        NuovoSuggerimento.SetToolTip(SelectLabel, String.Empty)
-        NuovoSuggerimento.SetToolTip(HoverLabel, String.Empty)
-        NuovoSuggerimento.SetToolTip(GetPictureBox45, GetButton13.Text)
+        MainToolTip.SetToolTip(ResetLabel, String.Empty)
+        MainToolTip.SetToolTip(ToggleLabel, TuoTitolo)
+        MainToolTip.SetToolTip(SelectLabel, String.Empty)
+        MainToolTip.SetToolTip(HoverLabel, String.Empty)
+        MainToolTip.SetToolTip(GetPictureBox45, GetButton13.Text)
 
         ' Mode 1 aligns this button to the right, and the other modes align it to the left.
         GetLabMenu1Button.ImageAlign = ContentAlignment.MiddleRight
         GetLabMenu1Button.TextImageRelation = TextImageRelation.ImageBeforeText
         GetLabMenu1Button.TextAlign = ContentAlignment.MiddleRight
 
-        codice_identificativo(1)
+        SetPalette(1)
 
     End Sub
 
@@ -122,10 +122,10 @@ Partial Friend NotInheritable Class MainForm8
     ''' This switches to mode 2. It refuses when data is not ready, and it greys out options when no
     ''' result exists or too few documents or rows were imported.
     ''' </summary>
-    Friend Sub HandleModeTwoClick(e As Object, [as] As EventArgs)
+    Friend Sub HandleModeTwoClick(e As Object, [as] As EventArgs) Handles GetLabMenu2Button.Click
         ' VB's And evaluates both sides, so IsDataReady runs even when _configLoaded is False. The
         ' switch is refused only when the config is loaded and the data is not ready.
-        If AppState._configLoaded And Not IsDataReady() Then
+        If AppState._configLoaded And Not IsConfigValid() Then
             MsgBox(StringTable2.GetString(858361256))
         Else
             GetButton15.TextAlign = ContentAlignment.MiddleLeft
@@ -133,10 +133,10 @@ Partial Friend NotInheritable Class MainForm8
             PopTable.Visible = False
             RIGHE_Cont.Visible = False
             B_Rows.Visible = False
-            ' This undoes the table title that mode 1 writes to ControlloEt1.
-            ControlloEt1.Text = _baseTitle
-            AppState.TipoParole = 2
-            ControlloEt7.Text = Trim(AppState.Messages(29))
+            ' This undoes the table title that mode 1 writes to SubtitleLabel.
+            SubtitleLabel.Text = _baseTitle
+            AppState.FormNumber = 2
+            LegendLabel.Text = Trim(AppState.Messages(29))
             ToggleLabel.Text = Trim(AppState.Messages(34))
 
             Select Case AppState.UnitIndex
@@ -158,17 +158,17 @@ Partial Friend NotInheritable Class MainForm8
             ' With no result text, every option is disabled and greyed out (169,169,169), and a
             ' message specific to the unit is shown. No data probing happens on this path.
             If AppState.ResultText = String.Empty Then
-                ControlloEt7.Enabled = False
+                LegendLabel.Enabled = False
                 ResetLabel.Enabled = False
                 ToggleLabel.Enabled = False
                 SelectLabel.Enabled = False
                 HoverLabel.Enabled = False
-                ControlloLi1.BackColor = Color.FromArgb(169, 169, 169)
-                ControlloLi2.BackColor = Color.FromArgb(169, 169, 169)
-                ControlloLi3.BackColor = Color.FromArgb(169, 169, 169)
-                ControlloLi6.BackColor = Color.FromArgb(169, 169, 169)
-                ControlloLi92.BackColor = Color.FromArgb(169, 169, 169)
-                ControlloLi92.Visible = True
+                MarkerPictureBox5.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox1.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox4.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox3.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox2.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox2.Visible = True
                 Select Case AppState.UnitIndex
                     Case 1
                         MsgBox(StringTable2.GetString(858360849))
@@ -182,17 +182,17 @@ Partial Friend NotInheritable Class MainForm8
 
             Else
 
-                ControlloEt7.Enabled = True
+                LegendLabel.Enabled = True
                 ResetLabel.Enabled = True
                 ToggleLabel.Enabled = True
                 SelectLabel.Enabled = True
                 HoverLabel.Enabled = True
-                ControlloLi1.BackColor = Color.FromArgb(66, 133, 244)
-                ControlloLi2.BackColor = Color.FromArgb(66, 133, 244)
-                ControlloLi3.BackColor = Color.FromArgb(66, 133, 244)
-                ControlloLi6.BackColor = Color.FromArgb(66, 133, 244)
-                ControlloLi92.BackColor = Color.FromArgb(66, 133, 244)
-                ControlloLi92.Visible = True
+                MarkerPictureBox5.BackColor = Color.FromArgb(66, 133, 244)
+                MarkerPictureBox1.BackColor = Color.FromArgb(66, 133, 244)
+                MarkerPictureBox4.BackColor = Color.FromArgb(66, 133, 244)
+                MarkerPictureBox3.BackColor = Color.FromArgb(66, 133, 244)
+                MarkerPictureBox2.BackColor = Color.FromArgb(66, 133, 244)
+                MarkerPictureBox2.Visible = True
 
                 Dim numerodoc As Long
                 Dim DBProvv As DataTable
@@ -214,21 +214,21 @@ Partial Friend NotInheritable Class MainForm8
                     numerodoc = DBProvv.Rows.Count
                     ' Fewer than 10 rows ends the switch: 9 rows blocks it and 10 passes.
                     ' Everything is greyed out and the method exits before the tooltips and
-                    ' codice_identificativo(2) run, although TipoParole is already 2.
+                    ' SetPalette(2) run, although FormNumber is already 2.
                     If numerodoc < 10 Then
                         MsgBox(StringTable2.GetString(858358137), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
 
-                        ControlloEt7.Enabled = False
+                        LegendLabel.Enabled = False
                         ResetLabel.Enabled = False
                         ToggleLabel.Enabled = False
                         SelectLabel.Enabled = False
                         HoverLabel.Enabled = False
-                        ControlloLi1.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi2.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi3.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi6.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi92.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi92.Visible = True
+                        MarkerPictureBox5.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox1.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox4.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox3.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox2.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox2.Visible = True
                         ' The cursor is reset here even though this handler never sets the wait
                         ' cursor.
                         AppState.Scrivi_analisi_effettuata()
@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class MainForm8
                     ' Outside 10 to 5000 rows, the first three options are disabled. HoverLabel
                     ' needs only at least 10 rows, and SelectLabel is not restricted here.
                     If AppState.ProbeLength < 10 Or AppState.ProbeLength > 5000 Then
-                        ControlloEt7.Enabled = False
+                        LegendLabel.Enabled = False
                         ResetLabel.Enabled = False
                         ToggleLabel.Enabled = False
                     End If
@@ -261,34 +261,34 @@ Partial Friend NotInheritable Class MainForm8
 
                 End If
 
-                NuovoSuggerimento.UseFading = True
-                NuovoSuggerimento.UseAnimation = True
-                NuovoSuggerimento.IsBalloon = True
-                NuovoSuggerimento.ShowAlways = True
-                NuovoSuggerimento.AutoPopDelay = 3000
-                NuovoSuggerimento.InitialDelay = 100
+                MainToolTip.UseFading = True
+                MainToolTip.UseAnimation = True
+                MainToolTip.IsBalloon = True
+                MainToolTip.ShowAlways = True
+                MainToolTip.AutoPopDelay = 3000
+                MainToolTip.InitialDelay = 100
 
-                NuovoSuggerimento.SetToolTip(ControlloEt7, AppState.Messages(451))
-                NuovoSuggerimento.SetToolTip(ResetLabel, AppState.Messages(452))
+                MainToolTip.SetToolTip(LegendLabel, AppState.Messages(451))
+                MainToolTip.SetToolTip(ResetLabel, AppState.Messages(452))
 
 
                 ' Unit 1 gets its own ToggleLabel tooltip, while every other unit uses
                 ' Messages(304).
                 If AppState.UnitIndex = 1 Then
-                    NuovoSuggerimento.SetToolTip(ToggleLabel, StringTable2.GetString(858358219))
+                    MainToolTip.SetToolTip(ToggleLabel, StringTable2.GetString(858358219))
                 Else
-                    NuovoSuggerimento.SetToolTip(ToggleLabel, AppState.Messages(304))
+                    MainToolTip.SetToolTip(ToggleLabel, AppState.Messages(304))
                 End If
 
 
-                NuovoSuggerimento.SetToolTip(SelectLabel, AppState.Messages(170) & StringTable2.GetString(858358206))
-                NuovoSuggerimento.SetToolTip(HoverLabel, AppState.Messages(1172))
+                MainToolTip.SetToolTip(SelectLabel, AppState.Messages(170) & StringTable2.GetString(858358206))
+                MainToolTip.SetToolTip(HoverLabel, AppState.Messages(1172))
 
 
                 GetLabMenu1Button.ImageAlign = ContentAlignment.MiddleLeft
                 GetLabMenu1Button.TextImageRelation = TextImageRelation.ImageBeforeText
                 GetLabMenu1Button.TextAlign = ContentAlignment.MiddleLeft
-                codice_identificativo(2)
+                SetPalette(2)
             End If
         End If
     End Sub
@@ -297,9 +297,9 @@ Partial Friend NotInheritable Class MainForm8
     ''' This switches to mode 3. It checks documents, then numeric values, then row counts, then
     ''' removes stale sheets before setting the tooltips.
     ''' </summary>
-    Private Sub HandleModeThreeClick(e As Object, [as] As EventArgs)
+    Private Sub HandleModeThreeClick(e As Object, [as] As EventArgs) Handles LabMenu3Button.Click
         ' This is the same guard as in mode 2, with the same message.
-        If AppState._configLoaded And Not IsDataReady() Then
+        If AppState._configLoaded And Not IsConfigValid() Then
             MsgBox(StringTable2.GetString(858361256))
         Else
             GetButton15.TextAlign = ContentAlignment.MiddleLeft
@@ -307,10 +307,10 @@ Partial Friend NotInheritable Class MainForm8
             PopTable.Visible = False
             RIGHE_Cont.Visible = False
             B_Rows.Visible = False
-            ControlloEt1.Text = _baseTitle
-            AppState.TipoParole = 3
+            SubtitleLabel.Text = _baseTitle
+            AppState.FormNumber = 3
 
-            ControlloEt7.Text = Trim(AppState.Messages(24))
+            LegendLabel.Text = Trim(AppState.Messages(24))
             ResetLabel.Text = Trim(AppState.Messages(1430))
             ToggleLabel.Text = Trim(AppState.Messages(30))
             SelectLabel.Text = Trim(AppState.Messages(1528))
@@ -335,20 +335,20 @@ Partial Friend NotInheritable Class MainForm8
 
             ' For unit 3 this replaces the Messages(24) text assigned above, so it has to stay
             ' after that assignment.
-            If AppState.UnitIndex = 3 Then ControlloEt7.Text = StringTable2.GetString(858357976)
+            If AppState.UnitIndex = 3 Then LegendLabel.Text = StringTable2.GetString(858357976)
 
             If AppState.ResultText = String.Empty Then
-                ControlloEt7.Enabled = False
+                LegendLabel.Enabled = False
                 ResetLabel.Enabled = False
                 ToggleLabel.Enabled = False
                 SelectLabel.Enabled = False
                 HoverLabel.Enabled = False
-                ControlloLi92.Visible = True
-                ControlloLi1.BackColor = Color.FromArgb(169, 169, 169)
-                ControlloLi2.BackColor = Color.FromArgb(169, 169, 169)
-                ControlloLi3.BackColor = Color.FromArgb(169, 169, 169)
-                ControlloLi6.BackColor = Color.FromArgb(169, 169, 169)
-                ControlloLi92.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox2.Visible = True
+                MarkerPictureBox5.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox1.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox4.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox3.BackColor = Color.FromArgb(169, 169, 169)
+                MarkerPictureBox2.BackColor = Color.FromArgb(169, 169, 169)
 
                 Select Case AppState.UnitIndex
                     Case 1
@@ -361,17 +361,17 @@ Partial Friend NotInheritable Class MainForm8
                         MsgBox(StringTable2.GetString(858361007))
                 End Select
             Else
-                ControlloEt7.Enabled = True
+                LegendLabel.Enabled = True
                 ResetLabel.Enabled = True
                 ToggleLabel.Enabled = True
                 SelectLabel.Enabled = True
                 HoverLabel.Enabled = True
-                ControlloLi92.Visible = True
-                ControlloLi1.BackColor = Color.FromArgb(247, 153, 32)
-                ControlloLi2.BackColor = Color.FromArgb(247, 153, 32)
-                ControlloLi3.BackColor = Color.FromArgb(247, 153, 32)
-                ControlloLi6.BackColor = Color.FromArgb(247, 153, 32)
-                ControlloLi92.BackColor = Color.FromArgb(247, 153, 32)
+                MarkerPictureBox2.Visible = True
+                MarkerPictureBox5.BackColor = Color.FromArgb(247, 153, 32)
+                MarkerPictureBox1.BackColor = Color.FromArgb(247, 153, 32)
+                MarkerPictureBox4.BackColor = Color.FromArgb(247, 153, 32)
+                MarkerPictureBox3.BackColor = Color.FromArgb(247, 153, 32)
+                MarkerPictureBox2.BackColor = Color.FromArgb(247, 153, 32)
 
                 Dim wks As Short
                 Dim DBProvv As DataTable
@@ -402,17 +402,17 @@ Partial Friend NotInheritable Class MainForm8
                     ' text.
                     If numerodoc < 10 Then
                         MsgBox(StringTable2.GetString(858357900), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
-                        ControlloEt7.Enabled = False
+                        LegendLabel.Enabled = False
                         ResetLabel.Enabled = False
                         ToggleLabel.Enabled = False
                         SelectLabel.Enabled = False
                         HoverLabel.Enabled = False
-                        ControlloLi1.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi2.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi3.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi6.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi92.BackColor = Color.FromArgb(169, 169, 169)
-                        ControlloLi92.Visible = True
+                        MarkerPictureBox5.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox1.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox4.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox3.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox2.BackColor = Color.FromArgb(169, 169, 169)
+                        MarkerPictureBox2.Visible = True
                         AppState.Scrivi_analisi_effettuata()
                         Cursor.Current = Cursors.Default
                         Exit Sub
@@ -438,11 +438,11 @@ Partial Friend NotInheritable Class MainForm8
                     AppState.ProbePath = StringTable2.GetString(858313944)
                     AppState.ProbeLength = 0
                     AppState.CountSheetRows(AppState.ProbePath, AppState.ProbeLength)
-                    ' In this mode ControlloEt7 and ToggleLabel need 30 to 5000 rows, while
+                    ' In this mode LegendLabel and ToggleLabel need 30 to 5000 rows, while
                     ' ResetLabel needs 50 to 5000. ResetLabel is enabled again explicitly when the
                     ' count is in range.
                     If AppState.ProbeLength < 30 Or AppState.ProbeLength > 5000 Then
-                        ControlloEt7.Enabled = False
+                        LegendLabel.Enabled = False
                         ToggleLabel.Enabled = False
                     End If
 
@@ -462,10 +462,10 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.ProbePath = StringTable2.GetString(858506473)
                 AppState.ProbeLength = 0
                 AppState.CountSheetRows(AppState.ProbePath, AppState.ProbeLength)
-                ' This line only ever disables ControlloEt7, so a disable from the earlier range
+                ' This line only ever disables LegendLabel, so a disable from the earlier range
                 ' checks still holds. A count of 40 or of 300001 disables it, while 50 and 300000
                 ' both pass.
-                If AppState.ProbeLength < 50 Or AppState.ProbeLength > 300000 Then ControlloEt7.Enabled = False
+                If AppState.ProbeLength < 50 Or AppState.ProbeLength > 300000 Then LegendLabel.Enabled = False
                 ' A value of 0 means keep the sheets, and 3 means delete them.
                 wks = 0
                 nomeFoglio = StringTable2.GetString(858401371)
@@ -503,23 +503,23 @@ Partial Friend NotInheritable Class MainForm8
 
                 ' This text is appended to the Messages(1431) tooltip on ResetLabel.
                 Test_DoubleSplit_Multivariata = StringTable2.GetString(858358554)
-                NuovoSuggerimento.UseFading = True
-                NuovoSuggerimento.UseAnimation = True
-                NuovoSuggerimento.IsBalloon = True
-                NuovoSuggerimento.ShowAlways = True
-                NuovoSuggerimento.AutoPopDelay = 3000
-                NuovoSuggerimento.InitialDelay = 100
+                MainToolTip.UseFading = True
+                MainToolTip.UseAnimation = True
+                MainToolTip.IsBalloon = True
+                MainToolTip.ShowAlways = True
+                MainToolTip.AutoPopDelay = 3000
+                MainToolTip.InitialDelay = 100
 
-                NuovoSuggerimento.SetToolTip(ControlloEt7, AppState.Messages(450))
-                NuovoSuggerimento.SetToolTip(ResetLabel, AppState.Messages(1431) & Test_DoubleSplit_Multivariata)
-                NuovoSuggerimento.SetToolTip(ToggleLabel, AppState.Messages(329))
-                NuovoSuggerimento.SetToolTip(SelectLabel, AppState.Messages(1529))
-                NuovoSuggerimento.SetToolTip(HoverLabel, StringTable2.GetString(858358750))
+                MainToolTip.SetToolTip(LegendLabel, AppState.Messages(450))
+                MainToolTip.SetToolTip(ResetLabel, AppState.Messages(1431) & Test_DoubleSplit_Multivariata)
+                MainToolTip.SetToolTip(ToggleLabel, AppState.Messages(329))
+                MainToolTip.SetToolTip(SelectLabel, AppState.Messages(1529))
+                MainToolTip.SetToolTip(HoverLabel, StringTable2.GetString(858358750))
                 GetLabMenu1Button.ImageAlign = ContentAlignment.MiddleLeft
                 GetLabMenu1Button.TextImageRelation = TextImageRelation.ImageBeforeText
                 GetLabMenu1Button.TextAlign = ContentAlignment.MiddleLeft
                 ' This is called only when the options were set up, never on the early exit.
-                codice_identificativo(3)
+                SetPalette(3)
             End If
         End If
     End Sub

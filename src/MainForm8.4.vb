@@ -2,11 +2,11 @@ Partial Friend NotInheritable Class MainForm8
     Inherits Form
 
 
-    Private Sub ShowLoadingView(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowLoadingView(ByVal sender As Object, ByVal e As EventArgs) Handles GetLabMenu4Button.Click
 
         ' The same guard opens all three views. When the configuration is loaded but the project
         ' fails validation, the view is not changed at all.
-        If AppState._configLoaded And Not IsProjectValid() Then
+        If AppState._configLoaded And Not IsConfigValid() Then
 
             MsgBox(StringTable2.GetString(858361256))
             Exit Sub
@@ -17,9 +17,9 @@ Partial Friend NotInheritable Class MainForm8
         Me.GetButton15.TextAlign = ContentAlignment.MiddleLeft
         Me.GetButton14.TextAlign = ContentAlignment.MiddleLeft
         Me.cbox_left.Visible = False : Me.lbox_left.Visible = False : Me.cbox_right.Visible = False
-        Me.DOCUMENT_NAME.Text = _baseTitle
+        Me.SubtitleLabel.Text = _baseTitle
 
-        AppState.ViewMode = 4
+        AppState.FormNumber = 4
 
         Dim osservazioni As String = String.Empty
         Select Case AppState.UnitIndex
@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class MainForm8
             Case 4 : osservazioni = StringTable2.GetString(858358279)
         End Select
 
-        txt_dd2.Text = Trim(AppState.Messages(23))
+        LegendLabel.Text = Trim(AppState.Messages(23))
         ResetLabel.Text = Trim(AppState.Messages(21))
         ToggleLabel.Text = Trim(AppState.Messages(20))
         SelectLabel.Text = Trim(AppState.Messages(32))
@@ -42,12 +42,12 @@ Partial Friend NotInheritable Class MainForm8
         ' tooltips keep their previous texts.
         If AppState.ResultText = String.Empty Then
 
-            txt_dd2.Enabled = False : ResetLabel.Enabled = False : ToggleLabel.Enabled = False : SelectLabel.Enabled = False : HoverLabel.Enabled = False
-            Me.lbl_dd2.BackColor = Color.FromArgb(169, 169, 169)
-            Me.lbl_dd1.BackColor = Color.FromArgb(169, 169, 169)
-            Me.lbl_d3.BackColor = Color.FromArgb(169, 169, 169)
-            Me.lbl_a1.BackColor = Color.FromArgb(169, 169, 169)
-            Me.lbl_a2.BackColor = Color.FromArgb(169, 169, 169) : Me.lbl_a2.Visible = True
+            LegendLabel.Enabled = False : ResetLabel.Enabled = False : ToggleLabel.Enabled = False : SelectLabel.Enabled = False : HoverLabel.Enabled = False
+            Me.MarkerPictureBox5.BackColor = Color.FromArgb(169, 169, 169)
+            Me.MarkerPictureBox1.BackColor = Color.FromArgb(169, 169, 169)
+            Me.MarkerPictureBox4.BackColor = Color.FromArgb(169, 169, 169)
+            Me.MarkerPictureBox3.BackColor = Color.FromArgb(169, 169, 169)
+            Me.MarkerPictureBox2.BackColor = Color.FromArgb(169, 169, 169) : Me.MarkerPictureBox2.Visible = True
 
             Select Case AppState.UnitIndex
                 Case 1 : MsgBox(StringTable2.GetString(858360849))
@@ -60,18 +60,18 @@ Partial Friend NotInheritable Class MainForm8
 
         End If
 
-        txt_dd2.Enabled = True
+        LegendLabel.Enabled = True
         ResetLabel.Enabled = True
         ToggleLabel.Enabled = True
         SelectLabel.Enabled = True
         HoverLabel.Enabled = True
-        Me.lbl_a2.Visible = True
+        Me.MarkerPictureBox2.Visible = True
 
-        Me.lbl_dd2.BackColor = Color.FromArgb(234, 67, 53)
-        Me.lbl_dd1.BackColor = Color.FromArgb(234, 67, 53)
-        Me.lbl_d3.BackColor = Color.FromArgb(234, 67, 53)
-        Me.lbl_a1.BackColor = Color.FromArgb(234, 67, 53)
-        Me.lbl_a2.BackColor = Color.FromArgb(234, 67, 53)
+        Me.MarkerPictureBox5.BackColor = Color.FromArgb(234, 67, 53)
+        Me.MarkerPictureBox1.BackColor = Color.FromArgb(234, 67, 53)
+        Me.MarkerPictureBox4.BackColor = Color.FromArgb(234, 67, 53)
+        Me.MarkerPictureBox3.BackColor = Color.FromArgb(234, 67, 53)
+        Me.MarkerPictureBox2.BackColor = Color.FromArgb(234, 67, 53)
 
         DataBootstrap.LoadTableNames()
         Cursor.Current = Cursors.WaitCursor
@@ -85,10 +85,10 @@ Partial Friend NotInheritable Class MainForm8
             If AppState.SourceKind = 1 Then : AppState.ProbePath = StringTable2.GetString(858361673) : Else : AppState.ProbePath = StringTable2.GetString(858361409) : End If
             Dim db_caa_ll As DataTable = AppState.GetTable(AppState.ProbePath)
             Dim row_ll As Long = db_caa_ll.Rows.Count
-            ' Fewer than 10 rows disables HoverLabel and greys lbl_a2. The flag keeps that state
+            ' Fewer than 10 rows disables HoverLabel and greys MarkerPictureBox2. The flag keeps that state
             ' in force until the end of the method.
             If row_ll < 10 Then
-                Me.HoverLabel.Enabled = False : Me.lbl_a2.BackColor = Color.FromArgb(169, 169, 169) : Me.lbl_a2.Visible = True
+                Me.HoverLabel.Enabled = False : Me.MarkerPictureBox2.BackColor = Color.FromArgb(169, 169, 169) : Me.MarkerPictureBox2.Visible = True
                 is_caa_ll = True
             End If
         End If
@@ -99,10 +99,10 @@ Partial Friend NotInheritable Class MainForm8
         If AppState.TableExists(note) Then
             AppState.ProbePath = StringTable2.GetString(858313944) : AppState.ProbeLength = 0 : AppState.QueryValue(AppState.ProbePath, AppState.ProbeLength)
             t_width = CInt(AppState.ProbeLength)
-            ' Any width outside 10 to 10000 disables txt_dd2 and ResetLabel. The later blocks can
+            ' Any width outside 10 to 10000 disables LegendLabel and ResetLabel. The later blocks can
             ' turn ResetLabel back on.
             If AppState.ProbeLength < 10 Or AppState.ProbeLength > 10000 Then
-                txt_dd2.Enabled = False
+                LegendLabel.Enabled = False
                 ResetLabel.Enabled = False
             End If
         End If
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class MainForm8
             Else
                 ResetLabel.Enabled = False
             End If
-            txt_dd2.Enabled = False
+            LegendLabel.Enabled = False
             ToggleLabel.Enabled = False
             SelectLabel.Enabled = False
         End If
@@ -187,32 +187,32 @@ Partial Friend NotInheritable Class MainForm8
         End If
 
 
-        Me.ctt.UseFading = True
-        Me.ctt.UseAnimation = True
-        Me.ctt.IsBalloon = True
-        Me.ctt.ShowAlways = True
+        Me.MainToolTip.UseFading = True
+        Me.MainToolTip.UseAnimation = True
+        Me.MainToolTip.IsBalloon = True
+        Me.MainToolTip.ShowAlways = True
         ' The delays are in milliseconds: a balloon appears after 0.1 s and closes after 3 s.
-        Me.ctt.AutoPopDelay = 3000
-        Me.ctt.InitialDelay = 100
+        Me.MainToolTip.AutoPopDelay = 3000
+        Me.MainToolTip.InitialDelay = 100
 
-        Me.ctt.SetToolTip(Me.txt_dd2, AppState.Messages(1173))
-        Me.ctt.SetToolTip(Me.ResetLabel, AppState.Messages(454))
-        Me.ctt.SetToolTip(Me.ToggleLabel, AppState.Messages(453))
-        Me.ctt.SetToolTip(Me.SelectLabel, AppState.Messages(445))
-        Me.ctt.SetToolTip(Me.HoverLabel, osservazioni + StringTable2.GetString(858358852))
+        Me.MainToolTip.SetToolTip(Me.LegendLabel, AppState.Messages(1173))
+        Me.MainToolTip.SetToolTip(Me.ResetLabel, AppState.Messages(454))
+        Me.MainToolTip.SetToolTip(Me.ToggleLabel, AppState.Messages(453))
+        Me.MainToolTip.SetToolTip(Me.SelectLabel, AppState.Messages(445))
+        Me.MainToolTip.SetToolTip(Me.HoverLabel, osservazioni + StringTable2.GetString(858358852))
 
-        Me.ctt.SetToolTip(Me.GetPictureBox45, Me.GetButton13.Text)
+        Me.MainToolTip.SetToolTip(Me.GetPictureBox45, Me.GetButton13.Text)
 
         Me.GetLabMenu1Button.ImageAlign = ContentAlignment.MiddleLeft : Me.GetLabMenu1Button.TextImageRelation = TextImageRelation.ImageBeforeText : Me.GetLabMenu1Button.TextAlign = ContentAlignment.MiddleLeft
-        ' is_caa_ll is applied again after SetViewMode(4), so the small-table case leaves
+        ' is_caa_ll is applied again after SetPalette(4), so the small-table case leaves
         ' HoverLabel disabled whatever that call does to it.
-        SetViewMode(4) : If is_caa_ll Then : HoverLabel.Enabled = False : End If
+        SetPalette(4) : If is_caa_ll Then : HoverLabel.Enabled = False : End If
 
     End Sub
 
-    Private Sub ShowSummaryView(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowSummaryView(ByVal sender As Object, ByVal e As EventArgs) Handles GetButton15.Click
 
-        If AppState._configLoaded And Not IsProjectValid() Then
+        If AppState._configLoaded And Not IsConfigValid() Then
 
             MsgBox(StringTable2.GetString(858361256))
             Exit Sub
@@ -223,12 +223,12 @@ Partial Friend NotInheritable Class MainForm8
         Me.GetLabMenu1Button.TextImageRelation = TextImageRelation.ImageBeforeText
         Me.GetLabMenu1Button.TextAlign = ContentAlignment.MiddleLeft
 
-        ' Here SetViewMode runs before ViewMode is assigned, the reverse of the loading view. Keep
+        ' Here SetPalette runs before FormNumber is assigned, the reverse of the loading view. Keep
         ' that order when changing either method.
-        SetViewMode(5)
+        SetPalette(5)
 
-        Me.cbox_left.Visible = False : Me.lbox_left.Visible = False : Me.cbox_right.Visible = False : Me.DOCUMENT_NAME.Text = StringTable2.GetString(858358826) + UCase(Trim(Me.GetButton15.Text))
-        AppState.ViewMode = 5
+        Me.cbox_left.Visible = False : Me.lbox_left.Visible = False : Me.cbox_right.Visible = False : Me.SubtitleLabel.Text = StringTable2.GetString(858358826) + UCase(Trim(Me.GetButton15.Text))
+        AppState.FormNumber = 5
 
         Dim help_text2 As String
         Select Case AppState.UnitIndex
@@ -241,45 +241,45 @@ Partial Friend NotInheritable Class MainForm8
         End Select
 
         ResetLabel.Text = Trim(AppState.Messages(46)) + help_text2
-        txt_dd2.Text = StringTable2.GetString(858356231) + Trim(AppState.Messages(38))
+        LegendLabel.Text = StringTable2.GetString(858356231) + Trim(AppState.Messages(38))
         ToggleLabel.Text = Trim(AppState.Messages(43))
         SelectLabel.Text = Trim(AppState.Messages(42))
 
-        Me.ctt.SetToolTip(Me.HoverLabel, Me.HoverLabel.Text)
+        Me.MainToolTip.SetToolTip(Me.HoverLabel, Me.HoverLabel.Text)
 
-        Me.lbl_dd2.BackColor = Color.Silver
-        Me.lbl_dd1.BackColor = Color.Silver
-        Me.lbl_d3.BackColor = Color.Silver
-        Me.lbl_a1.BackColor = Color.Silver
-        Me.lbl_a2.BackColor = Color.Silver
+        Me.MarkerPictureBox5.BackColor = Color.Silver
+        Me.MarkerPictureBox1.BackColor = Color.Silver
+        Me.MarkerPictureBox4.BackColor = Color.Silver
+        Me.MarkerPictureBox3.BackColor = Color.Silver
+        Me.MarkerPictureBox2.BackColor = Color.Silver
 
         ' Without a result, only ResetLabel is disabled in this view, and the table names are not
         ' reloaded.
         If AppState.ResultText = String.Empty Then
 
-            txt_dd2.Enabled = True : ResetLabel.Enabled = False
+            LegendLabel.Enabled = True : ResetLabel.Enabled = False
             ToggleLabel.Enabled = True : SelectLabel.Enabled = True : HoverLabel.Enabled = True
 
         Else
 
-            txt_dd2.Enabled = True
+            LegendLabel.Enabled = True
             ResetLabel.Enabled = True
             ToggleLabel.Enabled = True
             SelectLabel.Enabled = True
             HoverLabel.Enabled = True
 
-            Me.lbl_dd2.BackColor = Color.Silver
-            Me.lbl_dd1.BackColor = Color.Silver
-            Me.lbl_d3.BackColor = Color.Silver
-            Me.lbl_a1.BackColor = Color.Silver
-            Me.lbl_a2.BackColor = Color.Silver
+            Me.MarkerPictureBox5.BackColor = Color.Silver
+            Me.MarkerPictureBox1.BackColor = Color.Silver
+            Me.MarkerPictureBox4.BackColor = Color.Silver
+            Me.MarkerPictureBox3.BackColor = Color.Silver
+            Me.MarkerPictureBox2.BackColor = Color.Silver
 
             DataBootstrap.LoadTableNames()
 
         End If
 
         Me.HoverLabel.Visible = True
-        Me.lbl_a2.Visible = True
+        Me.MarkerPictureBox2.Visible = True
 
         Dim help_text As String
         Select Case AppState.UnitIndex
@@ -294,23 +294,23 @@ Partial Friend NotInheritable Class MainForm8
 
         End Select
 
-        Me.ctt.UseFading = True
-        Me.ctt.UseAnimation = True
-        Me.ctt.IsBalloon = True
-        Me.ctt.ShowAlways = True
-        Me.ctt.AutoPopDelay = 3000
-        Me.ctt.InitialDelay = 100
+        Me.MainToolTip.UseFading = True
+        Me.MainToolTip.UseAnimation = True
+        Me.MainToolTip.IsBalloon = True
+        Me.MainToolTip.ShowAlways = True
+        Me.MainToolTip.AutoPopDelay = 3000
+        Me.MainToolTip.InitialDelay = 100
 
-        Me.ctt.SetToolTip(Me.ResetLabel, AppState.Messages(889))
-        Me.ctt.SetToolTip(Me.txt_dd2, help_text)
-        Me.ctt.SetToolTip(Me.ToggleLabel, AppState.Messages(420))
-        Me.ctt.SetToolTip(Me.SelectLabel, AppState.Messages(1120))
+        Me.MainToolTip.SetToolTip(Me.ResetLabel, AppState.Messages(889))
+        Me.MainToolTip.SetToolTip(Me.LegendLabel, help_text)
+        Me.MainToolTip.SetToolTip(Me.ToggleLabel, AppState.Messages(420))
+        Me.MainToolTip.SetToolTip(Me.SelectLabel, AppState.Messages(1120))
 
     End Sub
 
-    Private Sub ShowDetailView(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowDetailView(ByVal sender As Object, ByVal e As EventArgs) Handles GetButton14.Click
 
-        If AppState._configLoaded And Not IsProjectValid() Then
+        If AppState._configLoaded And Not IsConfigValid() Then
 
             MsgBox(StringTable2.GetString(858361256))
             Exit Sub
@@ -323,9 +323,9 @@ Partial Friend NotInheritable Class MainForm8
         Me.GetLabMenu1Button.TextAlign = ContentAlignment.MiddleLeft
 
 
-        SetViewMode(6)
-        Me.cbox_left.Visible = False : Me.lbox_left.Visible = False : Me.cbox_right.Visible = False : Me.DOCUMENT_NAME.Text = StringTable2.GetString(858358826) + UCase(Trim(Me.GetButton14.Text))
-        AppState.ViewMode = 6
+        SetPalette(6)
+        Me.cbox_left.Visible = False : Me.lbox_left.Visible = False : Me.cbox_right.Visible = False : Me.SubtitleLabel.Text = StringTable2.GetString(858358826) + UCase(Trim(Me.GetButton14.Text))
+        AppState.FormNumber = 6
 
         Dim txt_perc As String = String.Empty, txt_cosine As String = Nothing, txt_semantics As String = Nothing, txt_cl As String = Nothing
 
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class MainForm8
         End Select
 
 
-        txt_dd2.Text = Trim(AppState.Messages(1498))
+        LegendLabel.Text = Trim(AppState.Messages(1498))
         ToggleLabel.Text = Trim(AppState.Messages(50))
         SelectLabel.Text = Trim(AppState.Messages(39))
 
@@ -369,58 +369,58 @@ Partial Friend NotInheritable Class MainForm8
         ' in this case, so the tooltip keeps whatever style was set before.
         If AppState.ResultText = String.Empty Then
 
-            txt_dd2.Enabled = False : ResetLabel.Enabled = False : ToggleLabel.Enabled = False
+            LegendLabel.Enabled = False : ResetLabel.Enabled = False : ToggleLabel.Enabled = False
             SelectLabel.Enabled = True : HoverLabel.Enabled = False : HoverLabel.Text = txt_semantics
-            Me.ctt.SetToolTip(SelectLabel, txt_cosine)
+            Me.MainToolTip.SetToolTip(SelectLabel, txt_cosine)
 
         Else
 
             HoverLabel.Text = txt_semantics
 
-            Me.ctt.SetToolTip(HoverLabel, txt_semantics)
+            Me.MainToolTip.SetToolTip(HoverLabel, txt_semantics)
 
-            txt_dd2.Enabled = True
+            LegendLabel.Enabled = True
             ResetLabel.Enabled = True
             ToggleLabel.Enabled = True
             SelectLabel.Enabled = True
             HoverLabel.Enabled = True
 
 
-            Me.lbl_dd2.BackColor = Color.Silver
-            Me.lbl_dd1.BackColor = Color.Silver
-            Me.lbl_d3.BackColor = Color.Silver
-            Me.lbl_a1.BackColor = Color.Silver
-            Me.lbl_a2.BackColor = Color.Silver
+            Me.MarkerPictureBox5.BackColor = Color.Silver
+            Me.MarkerPictureBox1.BackColor = Color.Silver
+            Me.MarkerPictureBox4.BackColor = Color.Silver
+            Me.MarkerPictureBox3.BackColor = Color.Silver
+            Me.MarkerPictureBox2.BackColor = Color.Silver
 
             DataBootstrap.LoadTableNames()
 
             Dim help_text As String = StringTable2.GetString(858425178)
-            ' txt_dd2 is enabled only when this table exists and the probe returns at least 1.
+            ' LegendLabel is enabled only when this table exists and the probe returns at least 1.
             If AppState.TableExists(help_text) Then
                 AppState.ProbePath = StringTable2.GetString(858411340) : AppState.ProbeLength = 0 : AppState.QueryValue(AppState.ProbePath, AppState.ProbeLength)
-                If AppState.ProbeLength >= 1 Then : txt_dd2.Enabled = True : Else : txt_dd2.Enabled = False : End If
+                If AppState.ProbeLength >= 1 Then : LegendLabel.Enabled = True : Else : LegendLabel.Enabled = False : End If
             Else
-                txt_dd2.Enabled = False
+                LegendLabel.Enabled = False
             End If
 
-            Me.ctt.UseFading = True
-            Me.ctt.UseAnimation = True
-            Me.ctt.IsBalloon = True
-            Me.ctt.ShowAlways = True
-            Me.ctt.AutoPopDelay = 3000
-            Me.ctt.InitialDelay = 100
+            Me.MainToolTip.UseFading = True
+            Me.MainToolTip.UseAnimation = True
+            Me.MainToolTip.IsBalloon = True
+            Me.MainToolTip.ShowAlways = True
+            Me.MainToolTip.AutoPopDelay = 3000
+            Me.MainToolTip.InitialDelay = 100
 
-            Me.ctt.SetToolTip(Me.txt_dd2, AppState.Messages(1171))
-            Me.ctt.SetToolTip(Me.ResetLabel, txt_perc)
-            Me.ctt.SetToolTip(Me.ToggleLabel, AppState.Messages(337))
-            Me.ctt.SetToolTip(Me.SelectLabel, txt_cosine)
+            Me.MainToolTip.SetToolTip(Me.LegendLabel, AppState.Messages(1171))
+            Me.MainToolTip.SetToolTip(Me.ResetLabel, txt_perc)
+            Me.MainToolTip.SetToolTip(Me.ToggleLabel, AppState.Messages(337))
+            Me.MainToolTip.SetToolTip(Me.SelectLabel, txt_cosine)
 
         End If
 
     End Sub
 
 
-    Private Sub SuppressMouseEvent(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub SuppressMouseEvent(ByVal sender As Object, ByVal e As MouseEventArgs) Handles SetComboBox29.MouseWheel
         ' DirectCast needs the event to pass HandledMouseEventArgs, as MouseWheel does; any other
         ' MouseEventArgs throws InvalidCastException. Setting Handled stops the control's default
         ' reaction.
@@ -428,23 +428,23 @@ Partial Friend NotInheritable Class MainForm8
     End Sub
 
 
-    Private Sub SelectRegion(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SelectRegion(ByVal sender As Object, ByVal e As EventArgs) Handles SetComboBox29.SelectionChangeCommitted
 
         ' Selection changes are ignored until the application reports that it is ready.
         If Not AppState.IsReady Then : Exit Sub : End If
 
-        Select Case Me.regionSelector.Text
+        Select Case Me.SetComboBox29.Text
 
             ' The list order does not follow the unit numbers: the second entry maps to unit 4 and
             ' the fourth to unit 2. Text that matches no entry keeps the previous UnitIndex.
             Case StringTable2.GetString(858351330)
-                Me.GetPictureBox30.Image = Me.iconList.Images(5) : AppState.UnitIndex = 1
+                Me.GetPictureBox30.Image = Me.IconImageList.Images(5) : AppState.UnitIndex = 1
             Case StringTable2.GetString(858351340)
-                Me.GetPictureBox30.Image = Me.iconList.Images(8) : AppState.UnitIndex = 4
+                Me.GetPictureBox30.Image = Me.IconImageList.Images(8) : AppState.UnitIndex = 4
             Case StringTable2.GetString(858351358)
-                Me.GetPictureBox30.Image = Me.iconList.Images(7) : AppState.UnitIndex = 3
+                Me.GetPictureBox30.Image = Me.IconImageList.Images(7) : AppState.UnitIndex = 3
             Case StringTable2.GetString(858351305)
-                Me.GetPictureBox30.Image = Me.iconList.Images(6) : AppState.UnitIndex = 2
+                Me.GetPictureBox30.Image = Me.IconImageList.Images(6) : AppState.UnitIndex = 2
 
         End Select
 

@@ -4,14 +4,14 @@ Imports System.Data.SqlClient
 Partial Friend NotInheritable Class MainForm8
   Inherits System.Windows.Forms.Form
 
-  Private Sub HandleMainMenuClick(e As Object, eg As EventArgs)
+  Private Sub HandleMainMenuClick(e As Object, eg As EventArgs) Handles SelectLabel.Click
 
-    If AppState._configLoaded And Not Continue_Saving() Then MsgBox(StringTable2.GetString(858361256), MsgBoxStyle.OkOnly) : Exit Sub
+    If AppState._configLoaded And Not IsConfigValid() Then MsgBox(StringTable2.GetString(858361256), MsgBoxStyle.OkOnly) : Exit Sub
     ' The session is reset only in branches other than 1, and only when ResultText is set. Branch
     ' 1 replaces ResultText itself.
-    If (AppState.CurrentLangNum <> 1) And (AppState.ResultText <> String.Empty) Then DataImportModule.ResetSession()
+    If (AppState.FormNumber <> 1) And (AppState.ResultText <> String.Empty) Then DataImportModule.ResetSession()
     Cursor.Current = Cursors.WaitCursor
-    Select Case AppState.CurrentLangNum
+    Select Case AppState.FormNumber
       Case 1
         Dim initial As String = StringTable2.GetString(858363976), extension As String = StringTable2.GetString(858363936)
         Dim selected As String = AppState.OpenFile(initial, extension)
@@ -26,10 +26,10 @@ Partial Friend NotInheritable Class MainForm8
           If Strings.Right(AppState.ResultText, 4) = StringTable2.GetString(858363910) Then
             AppState.titles.Clear()
             DataImportModule.Write_MDB_Connection_String()
-            AppState.SqlConnectionStringPart4 = StringTable2.GetString(858350899)
-            AppState.SqlConnectionStringPart5 = StringTable2.GetString(858350861)
-            AppState.SqlConnectionStringPart6 = StringTable2.GetString(858363917) + AppState.ResultText
-            AppState.SqlConn = New SqlConnection(AppState.SqlConnectionStringPart4 + AppState.SqlConnectionStringPart5 + AppState.SqlConnectionStringPart6)
+            AppState.ConnectionProvider = StringTable2.GetString(858350899)
+            AppState.ConnectionOptions = StringTable2.GetString(858350861)
+            AppState.ConnectionSource = StringTable2.GetString(858363917) + AppState.ResultText
+            AppState.Connection = New SqlConnection(AppState.ConnectionProvider + AppState.ConnectionOptions + AppState.ConnectionSource)
 
             ' On this failure ResultText is cleared before the message, so the session reset near
             ' the top of this handler is not triggered on the next call.
@@ -42,14 +42,14 @@ Partial Friend NotInheritable Class MainForm8
             End If
             ' mess(20) holds this text only while the titles are built and is cleared after the
             ' labels update.
-            AppState.mess(20) = StringTable2.GetString(858364145)
+            AppState.ekz(20) = StringTable2.GetString(858364145)
 
             AppState.Change_Titles(AppState.ResultText, AppState.currEdit, WorksheetOnly)
             ' A StopRecursion of 999 aborts. Progression still runs before leaving, and the same
             ' check repeats after the counts are shown.
             If AppState.StopRecursion = 999 Then AppState.Progression() : Exit Sub
 
-            If AppState.InfoWS > 1 Then
+            If AppState.ekw > 1 Then
               HelpLabel.Enabled = False : ActionLabel.Enabled = True
             Else
               HelpLabel.Enabled = True : ActionLabel.Enabled = False
@@ -58,19 +58,19 @@ Partial Friend NotInheritable Class MainForm8
             AppState.Change_Titles(Rows_Columns, Rows_Only)
             VersionLabel.Text = UCase(AppState.Messages(1462)) + StringTable2.GetString(858364007) + Str(Rows_Columns) + StringTable2.GetString(858364016) + _countSuffix + StringTable2.GetString(858424601) + Str(Rows_Only) + StringTable2.GetString(858397353)
             GetLabel41().Text = _titleText + StringTable2.GetString(858364007) + Str(Rows_Columns) + StringTable2.GetString(858364016) + _countSuffix + StringTable2.GetString(858424601) + Str(Rows_Only) + StringTable2.GetString(858397353)
-            VersionLabel.Refresh() : GetLabel41().Enabled = True : AppState.mess(20) = String.Empty
+            VersionLabel.Refresh() : GetLabel41().Enabled = True : AppState.ekz(20) = String.Empty
             If AppState.StopRecursion = 999 Then AppState.Progression() : Exit Sub
             Dim UCWC As Integer = 0
             If AppState.File_Exists(StringTable2.GetString(858364156)) Then UCWC = 1 : AppState.ProbePath = StringTable2.GetString(858506473) : UCWC = 0 : AppState.MeasureLines(AppState.ProbePath, UCWC)
             If AppState.File_Exists(StringTable2.GetString(858364111)) Then UCWC = 2 : AppState.ProbePath = StringTable2.GetString(858364071) : UCWC = 0 : AppState.MeasureLines(AppState.ProbePath, UCWC)
             ' The corpus is registered only when UCWC ends at 1 or more.
             If UCWC < 1 Then MsgBox(StringTable2.GetString(858364048)) : AppState.Progression() : Exit Sub
-            AppState.currAnal = AppState.ResultText : AppState.ProfileName = WorksheetOnly
-            AppState.Initialize_Globals() : GetProvvCorpusLabel().Text = StringTable2.GetString(858364025) + UCase(AppState.ProfileName) + AppState.DictAdditionalInfo
-            Dim ForStatistics As DirectoryInfo = New DirectoryInfo(AppState.currAnal)
+            AppState.elw = AppState.ResultText : AppState.ProfileName = WorksheetOnly
+            AppState.Initialize_Globals() : GetProvvCorpusLabel().Text = StringTable2.GetString(858364025) + UCase(AppState.ProfileName) + AppState.TitleSuffix
+            Dim ForStatistics As DirectoryInfo = New DirectoryInfo(AppState.elw)
             ' When currAnal is not an existing folder, the statistics folder becomes the selected
             ' file's parent folder plus a fixed suffix.
-            If Not ForStatistics.Exists Then AppState.currAnal = ForStatistics.Parent.FullName + StringTable2.GetString(858364798)
+            If Not ForStatistics.Exists Then AppState.elw = ForStatistics.Parent.FullName + StringTable2.GetString(858364798)
             Dim A1 As String = Nothing
             Dim SS As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + StringTable2.GetString(858364742)
 
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class MainForm8
           Case 4
             AppState.StopRecursion = 0
 
-            AppState.mess(1) = StringTable2.GetString(858428922)
+            AppState.ekz(1) = StringTable2.GetString(858428922)
             FormHost.Forms.TextBuilder.ShowDialog(Me)
 
             TextBuilderTitle.Visible = True : TextBuilderTitle.Refresh()
@@ -200,13 +200,13 @@ Partial Friend NotInheritable Class MainForm8
             If AppState.StopRecursion = 3 Then AppState.StopRecursion = 0 : AppState.Continuous_Variable_Thresholds = 0 : AppState.BestDictionary = 0 : Exit Sub
             ' The size limits apply only when mess(2) differs from this string. Otherwise
             ' processing goes on without them.
-            If AppState.mess(2) <> StringTable2.GetString(858392959) Then
+            If AppState.ekz(2) <> StringTable2.GetString(858392959) Then
               ' While mess(1) still holds the value written before the dialog, the probed path is
               ' built from mess(2) and mess(3). Otherwise a fixed path is probed.
-              If AppState.mess(1) = StringTable2.GetString(858428922) Then
-                AppState.ProbePath = StringTable2.GetString(858364555) + AppState.mess(2) + StringTable2.GetString(858365267) + _
-                                     AppState.mess(2) + StringTable2.GetString(858365385) + _
-                                     AppState.mess(2) + StringTable2.GetString(858315267) + AppState.mess(3) + StringTable2.GetString(858392976)
+              If AppState.ekz(1) = StringTable2.GetString(858428922) Then
+                AppState.ProbePath = StringTable2.GetString(858364555) + AppState.ekz(2) + StringTable2.GetString(858365267) + _
+                                     AppState.ekz(2) + StringTable2.GetString(858365385) + _
+                                     AppState.ekz(2) + StringTable2.GetString(858315267) + AppState.ekz(3) + StringTable2.GetString(858392976)
               Else
                 AppState.ProbePath = StringTable2.GetString(858364927)
               End If
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class MainForm8
                 Exit Sub
               End If
 
-              AppState.ProbePath = StringTable2.GetString(858365355) + AppState.mess(2) + StringTable2.GetString(858315267) + AppState.mess(3) + StringTable2.GetString(858327051)
+              AppState.ProbePath = StringTable2.GetString(858365355) + AppState.ekz(2) + StringTable2.GetString(858315267) + AppState.ekz(3) + StringTable2.GetString(858327051)
               AppState.ProbeLength = 0
               AppState.MeasureEntries(AppState.ProbePath, AppState.ProbeLength)
               TotalAvailableMemory = AppState.ProbeLength
@@ -246,15 +246,15 @@ Partial Friend NotInheritable Class MainForm8
         TextBuilderTitle.Visible = True : TextBuilderTitle.Refresh()
         Cursor.Current = Cursors.WaitCursor
         FormHost.Forms.Progress.Text = AppState.Messages(1030)
-        FormHost.Forms.Progress.TitleLabel.Visible = False
-        FormHost.Forms.Progress.StatusLabel.Text = UCase(AppState.Messages(219))
-        FormHost.Forms.Progress.StatusLabel.Visible = True
-        FormHost.Forms.Progress.DetailLabel.Visible = False
-        FormHost.Forms.Progress.CountLabel.Visible = False
-        FormHost.Forms.Progress.PercentLabel.Visible = False
-        FormHost.Forms.Progress.TimeLabel.Visible = False
-        FormHost.Forms.Progress.StopButton.Visible = False
-        FormHost.Forms.Progress.WaitPicture.Visible = True
+        FormHost.Forms.Progress.HeaderLabel.Visible = False
+        FormHost.Forms.Progress.MessageLabel.Text = UCase(AppState.Messages(219))
+        FormHost.Forms.Progress.MessageLabel.Visible = True
+        FormHost.Forms.Progress.InfoLabel.Visible = False
+        FormHost.Forms.Progress.FirstOption.Visible = False
+        FormHost.Forms.Progress.SecondOption.Visible = False
+        FormHost.Forms.Progress.ThirdOption.Visible = False
+        FormHost.Forms.Progress.OkButton.Visible = False
+        FormHost.Forms.Progress.ProgressIndicator.Visible = True
         FormHost.Forms.Progress.Show()
         FormHost.Forms.Progress.Refresh()
 
@@ -262,7 +262,7 @@ Partial Friend NotInheritable Class MainForm8
         DataImportModule.RunWithProgress()
         ' A ReadMode of 881 after the run skips the summary and resets ReadMode.
         If AppState.ReadMode = 881 Then Cursor.Current = Cursors.Default : AppState.ReadMode = 0 : Exit Sub
-        ShowSummary()
+        RefreshForm()
 
       Case 3
         AppState.UsingDictionaryWin = False
@@ -271,7 +271,7 @@ Partial Friend NotInheritable Class MainForm8
         Dim Form7 As MainForm7 = New MainForm7()
         Form7.WindowState = FormWindowState.Minimized
         Form7.ShowDialog(Me)
-        RestoreMainView(Me, New EventArgs())
+        RefreshForm()
         WindowState = FormWindowState.Maximized
         AppState.CurrentCommand = 0
         AppState.Progression()
@@ -304,7 +304,7 @@ Partial Friend NotInheritable Class MainForm8
             Case 2
               AppState.ProbePath = StringTable2.GetString(858411850)
             Case 3
-              If AppState.mess(11) <> StringTable2.GetString(858391274) Then
+              If AppState.ekz(11) <> StringTable2.GetString(858391274) Then
                 AppState.ProbePath = StringTable2.GetString(858412031)
               Else
                 AppState.ProbePath = StringTable2.GetString(858406822)
@@ -348,15 +348,15 @@ Partial Friend NotInheritable Class MainForm8
         If AppState.ClusteringChoice <> 0 Then
           AppState.StopRequested = False
           FormHost.Forms.Progress.Text = AppState.Messages(1082)
-          FormHost.Forms.Progress.TitleLabel.Visible = False
-          FormHost.Forms.Progress.StatusLabel.Text = AppState.Messages(424)
-          FormHost.Forms.Progress.StatusLabel.Visible = True
-          FormHost.Forms.Progress.DetailLabel.Visible = False
-          FormHost.Forms.Progress.CountLabel.Visible = False
-          FormHost.Forms.Progress.PercentLabel.Visible = False
-          FormHost.Forms.Progress.TimeLabel.Visible = False
-          FormHost.Forms.Progress.StopButton.Visible = False
-          FormHost.Forms.Progress.WaitPicture.Visible = True
+          FormHost.Forms.Progress.HeaderLabel.Visible = False
+          FormHost.Forms.Progress.MessageLabel.Text = AppState.Messages(424)
+          FormHost.Forms.Progress.MessageLabel.Visible = True
+          FormHost.Forms.Progress.InfoLabel.Visible = False
+          FormHost.Forms.Progress.FirstOption.Visible = False
+          FormHost.Forms.Progress.SecondOption.Visible = False
+          FormHost.Forms.Progress.ThirdOption.Visible = False
+          FormHost.Forms.Progress.OkButton.Visible = False
+          FormHost.Forms.Progress.ProgressIndicator.Visible = True
           FormHost.Forms.Progress.Show()
           FormHost.Forms.Progress.Refresh()
           Cursor.Current = Cursors.WaitCursor
@@ -392,10 +392,10 @@ Partial Friend NotInheritable Class MainForm8
         ' EditMode 3 and mess(20) hold only while AddEntryDialog is open and are reset right
         ' after.
         AppState.EditMode = 3
-        AppState.mess(20) = StringTable2.GetString(858365592)
+        AppState.ekz(20) = StringTable2.GetString(858365592)
         Dim AddEntry As AddEntryDialog = New AddEntryDialog()
         AddEntry.ShowDialog(Me)
-        AppState.mess(20) = String.Empty
+        AppState.ekz(20) = String.Empty
         AppState.EditMode = 0
 
       Case 6
@@ -410,6 +410,6 @@ Partial Friend NotInheritable Class MainForm8
         AppState.ConfigOpen = False
         AppState.Progression()
 
-    End Select 'CurrentLangNum
+    End Select 'FormNumber
   End Sub
 End Class

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class MainForm8
     ''' The step runs inside the guards above. A guard failure leaves keyboard shortcuts and the
     ''' cursor as they were.
     ''' </summary>
-    Private Sub OnStepSelected(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnStepSelected(ByVal sender As Object, ByVal e As EventArgs) Handles ToggleLabel.Click
         Dim found As Integer
         Dim builder As GalleFen.FormBuilder
         Dim fileName, folderPath, caption As String
@@ -23,13 +23,13 @@ Partial Friend NotInheritable Class MainForm8
 
         ' Modes 1 and 5, and any mode of 0 or below, run without loaded result text.
         ' OnActionClicked exempts only modes 1 and 5.
-        If AppState.tlang_mode <> 5 And AppState.tlang_mode > 1 And AppState.ResultText = String.Empty Then
+        If AppState.FormNumber <> 5 And AppState.FormNumber > 1 And AppState.ResultText = String.Empty Then
             MsgBox(StringTable2.GetString(858362213))
             Exit Sub
         End If
 
         ' The language check applies only once configuration is loaded.
-        If AppState._configLoaded And Not controlla_lingue_ammesse() Then
+        If AppState._configLoaded And Not IsConfigValid() Then
             MsgBox(StringTable2.GetString(858361256))
             Exit Sub
         End If
@@ -37,9 +37,9 @@ Partial Friend NotInheritable Class MainForm8
         Cursor.Current = Cursors.WaitCursor
 
         ' Modes 1 and 5 keep the current session. Every other mode starts from a reset one.
-        If AppState.tlang_mode <> 1 And AppState.tlang_mode <> 5 Then DataImportModule.ResetSession()
+        If AppState.FormNumber <> 1 And AppState.FormNumber <> 5 Then DataImportModule.ResetSession()
 
-        Select Case AppState.tlang_mode
+        Select Case AppState.FormNumber
 
             Case 1
                 AppState.ReadMode = 0
@@ -54,7 +54,7 @@ Partial Friend NotInheritable Class MainForm8
                     ' The last 4 characters of TlFname are dropped to name a subfolder under
                     ' StringArgs(20). "corpus.txt" gives "corpus". A name shorter than 4
                     ' characters makes Strings.Left throw on a negative length.
-                    folderPath = AppState.StringArgs(20) & StringTable2.GetString(858364798) & Strings.Left(AppState.TlFname, Len(AppState.TlFname) - 4) & StringTable2.GetString(858364798)
+                    folderPath = AppState.ekz(20) & StringTable2.GetString(858364798) & Strings.Left(AppState.TlFname, Len(AppState.TlFname) - 4) & StringTable2.GetString(858364798)
                     AppState.FilePath = folderPath & fileName
 
                     ValidateFileSize(fileName, folderPath)
@@ -81,14 +81,14 @@ Partial Friend NotInheritable Class MainForm8
                     Exit Sub
                 End If
 
-                AppState.StringArgs(2) = String.Empty
-                AppState.StringArgs(3) = String.Empty
+                AppState.ekz(2) = String.Empty
+                AppState.ekz(3) = String.Empty
                 ' This matches the value ShowItemDialog stores in StringArgs(1) when ReadMode is
                 ' 2, which is the only path that runs ValidateAndLoadData.
-                If AppState.StringArgs(1) = StringTable2.GetString(858424813) Then
+                If AppState.ekz(1) = StringTable2.GetString(858424813) Then
                     DataImportModule.ValidateAndLoadData()
                 Else
-                    AppState.StringArgs(1) = String.Empty
+                    AppState.ekz(1) = String.Empty
                 End If
 
                 If AppState.ExitCode = 3 Or Not AppState.ProceedOk Then
@@ -113,17 +113,17 @@ Partial Friend NotInheritable Class MainForm8
                 ' gives 3, 500,000 to 999,999 gives 5, and 1,000,000 or more gives 7. For example,
                 ' 250,000 gives 3.
                 If AppState.ProbeLength < 100000 Then
-                    AppState.Options(48) = 1
+                    AppState.elr(48) = 1
                 ElseIf AppState.ProbeLength >= 100000 And AppState.ProbeLength < 500000 Then
-                    AppState.Options(48) = 3
+                    AppState.elr(48) = 3
                 ElseIf AppState.ProbeLength >= 500000 And AppState.ProbeLength < 1000000 Then
-                    AppState.Options(48) = 5
+                    AppState.elr(48) = 5
                 ElseIf AppState.ProbeLength >= 1000000 Then
-                    AppState.Options(48) = 7
+                    AppState.elr(48) = 7
                 End If
 
                 DataImportModule.ShowResults()
-                ShowSummary()
+                RefreshForm()
 
             Case 3
                 AppState.ResetState()
@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class MainForm8
             Case 4
                 AppState.ResetState()
                 AppState.CounterIndex = 0
-                AppState.RunStatement(StringTable2.GetString(858434333))
+                AppState.DropTable(StringTable2.GetString(858434333))
                 AppState.allow_keyb_shortcut = False
                 profile = New ProfileDialog
                 profile.ShowDialog(Me)
@@ -165,23 +165,23 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.TaskCode = 10
                 Cursor.Current = Cursors.WaitCursor
                 AppState.StatusCode = 0
-                PanelWait.Visible = True
-                PanelWait.Refresh()
+                LegendPanel.Visible = True
+                LegendPanel.Refresh()
 
                 ' The shared MainForm2 instance is shown modeless as a progress window, with every
                 ' input control hidden. Refresh paints it at once, because ImportDatasets blocks
                 ' this thread and no paint messages are handled until it returns.
                 FormHost.Forms.MainForm2.Text = AppState.Messages(1064)
-                FormHost.Forms.MainForm2.LabelTitle.Text = AppState.Messages(407)
-                FormHost.Forms.MainForm2.LabelMessage.Text = AppState.Messages(819)
-                FormHost.Forms.MainForm2.LabelTitle.Visible = True
-                FormHost.Forms.MainForm2.LabelMessage.Visible = True
-                FormHost.Forms.MainForm2.ButtonBack.Visible = False
-                FormHost.Forms.MainForm2.RadioOption1.Visible = False
-                FormHost.Forms.MainForm2.RadioOption2.Visible = False
-                FormHost.Forms.MainForm2.RadioOption3.Visible = False
-                FormHost.Forms.MainForm2.ButtonOk.Visible = False
-                FormHost.Forms.MainForm2.ProgressWait.Visible = True
+                FormHost.Forms.MainForm2.HeaderLabel.Text = AppState.Messages(407)
+                FormHost.Forms.MainForm2.MessageLabel.Text = AppState.Messages(819)
+                FormHost.Forms.MainForm2.HeaderLabel.Visible = True
+                FormHost.Forms.MainForm2.MessageLabel.Visible = True
+                FormHost.Forms.MainForm2.InfoLabel.Visible = False
+                FormHost.Forms.MainForm2.FirstOption.Visible = False
+                FormHost.Forms.MainForm2.SecondOption.Visible = False
+                FormHost.Forms.MainForm2.ThirdOption.Visible = False
+                FormHost.Forms.MainForm2.OkButton.Visible = False
+                FormHost.Forms.MainForm2.ProgressIndicator.Visible = True
                 FormHost.Forms.MainForm2.Show()
                 FormHost.Forms.MainForm2.Refresh()
 
@@ -208,12 +208,12 @@ Partial Friend NotInheritable Class MainForm8
                 End If
 
                 If AppState.ReadMode = 234 Then
-                    AppState.RunStatement(StringTable2.GetString(858362119))
-                    AppState.RunStatement(StringTable2.GetString(858406747))
-                    AppState.RunStatement(StringTable2.GetString(858362141))
-                    AppState.RunStatement(StringTable2.GetString(858362359))
-                    AppState.RunStatement(StringTable2.GetString(858401780))
-                    AppState.RunStatement(StringTable2.GetString(858362318))
+                    AppState.DropTable(StringTable2.GetString(858362119))
+                    AppState.DropTable(StringTable2.GetString(858406747))
+                    AppState.DropTable(StringTable2.GetString(858362141))
+                    AppState.DropTable(StringTable2.GetString(858362359))
+                    AppState.DropTable(StringTable2.GetString(858401780))
+                    AppState.DropTable(StringTable2.GetString(858362318))
                     AppState.TaskCode = 0
                     AppState.ReadMode = 0
                     Exit Sub
@@ -223,22 +223,22 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.IsRefreshing = False
                 viewer = New MainForm9
                 viewer.WindowState = FormWindowState.Minimized
-                ' IsRefreshing is true only for the duration of the OnRefreshRequested call.
+                ' IsRefreshing is true only for the duration of the RefreshForm call.
                 viewer.ShowDialog(Me)
                 WindowState = FormWindowState.Maximized
                 AppState.IsRefreshing = True
-                OnRefreshRequested(Me, New EventArgs())
+                RefreshForm()
                 AppState.IsRefreshing = False
                 Exit Sub
 
             Case 5
                 AppState.EntryMode = 3
-                AppState.StringArgs(20) = StringTable2.GetString(858362280)
+                AppState.ekz(20) = StringTable2.GetString(858362280)
                 addDialog = New AddEntryDialog
                 addDialog.ShowDialog(Me)
                 ' StringArgs(20) is cleared after the dialog because the builder step builds its
                 ' folder path from that slot.
-                AppState.StringArgs(20) = String.Empty
+                AppState.ekz(20) = String.Empty
                 AppState.EntryMode = 0
 
             Case 6
@@ -270,26 +270,26 @@ Partial Friend NotInheritable Class MainForm8
         ' StringArgs(1), so data loading is skipped.
         If Not AppState.IsRegistered Then
             AppState.ReadMode = 1
-            AppState.StringArgs(1) = String.Empty
+            AppState.ekz(1) = String.Empty
         ElseIf AppState.StartupState > 0 Then
             dialog = New MainForm2
             dialog.Text = title
-            dialog.LabelTitle.Visible = False
-            dialog.LabelMessage.Text = AppState.Messages(841)
-            dialog.LabelMessage.Visible = True
-            dialog.ButtonBack.Visible = False
-            dialog.RadioOption1.Text = StringTable2.GetString(858402430)
-            dialog.RadioOption2.Text = AppState.Messages(982)
-            dialog.RadioOption3.Text = AppState.Messages(1255)
-            dialog.RadioOption1.Visible = True
-            dialog.RadioOption2.Visible = True
-            dialog.RadioOption3.Visible = True
-            dialog.ButtonOk.Visible = True
-            dialog.ProgressWait.Visible = False
+            dialog.HeaderLabel.Visible = False
+            dialog.MessageLabel.Text = AppState.Messages(841)
+            dialog.MessageLabel.Visible = True
+            dialog.InfoLabel.Visible = False
+            dialog.FirstOption.Text = StringTable2.GetString(858402430)
+            dialog.SecondOption.Text = AppState.Messages(982)
+            dialog.ThirdOption.Text = AppState.Messages(1255)
+            dialog.FirstOption.Visible = True
+            dialog.SecondOption.Visible = True
+            dialog.ThirdOption.Visible = True
+            dialog.OkButton.Visible = True
+            dialog.ProgressIndicator.Visible = False
             dialog.ShowDialog(Me)
             AppState.TlFname = StringTable2.GetString(858362295)
 
-            ' A ReadMode of 3 leaves before PanelWait is hidden. This closes the shared FormHost
+            ' A ReadMode of 3 leaves before LegendPanel is hidden. This closes the shared FormHost
             ' instance of MainForm2, not the local dialog.
             If AppState.ReadMode = 3 Then
                 FormHost.Forms.MainForm2.Close()
@@ -297,32 +297,32 @@ Partial Friend NotInheritable Class MainForm8
             End If
 
             If AppState.ReadMode = 2 Then
-                AppState.StringArgs(1) = StringTable2.GetString(858424813)
+                AppState.ekz(1) = StringTable2.GetString(858424813)
             End If
         End If
 
-        PanelWait.Visible = False
+        LegendPanel.Visible = False
     End Sub
 
     ''' <summary>
     ''' The action runs inside the guards above. Mode 5 without result text opens configuration
     ''' directly.
     ''' </summary>
-    Private Sub OnActionClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnActionClicked(ByVal sender As Object, ByVal e As EventArgs) Handles LegendLabel.Click
 
-        If AppState.tlang_mode <> 1 And AppState.tlang_mode <> 5 And AppState.ResultText = String.Empty Then
+        If AppState.FormNumber <> 1 And AppState.FormNumber <> 5 And AppState.ResultText = String.Empty Then
             MsgBox(StringTable2.GetString(858362213))
             Exit Sub
         End If
 
-        If AppState._configLoaded And Not controlla_lingue_ammesse() Then
+        If AppState._configLoaded And Not IsConfigValid() Then
             MsgBox(StringTable2.GetString(858361256))
             Exit Sub
         End If
 
         ' Mode 5 with no result text opens the configuration form with an empty buffer and returns
         ' before the wait cursor and the session reset.
-        If AppState.ResultText = String.Empty And AppState.tlang_mode = 5 Then
+        If AppState.ResultText = String.Empty And AppState.FormNumber = 5 Then
             AppState.ResetState()
             AppState.allow_keyb_shortcut = False
             AppState.CsvBuffer = String.Empty
@@ -338,9 +338,9 @@ Partial Friend NotInheritable Class MainForm8
         Cursor.Current = Cursors.WaitCursor
 
         ' Here only mode 1 keeps the session, whereas OnStepSelected also keeps it for mode 5.
-        If AppState.tlang_mode <> 1 Then DataImportModule.ResetSession()
+        If AppState.FormNumber <> 1 Then DataImportModule.ResetSession()
 
-        Select Case AppState.tlang_mode
+        Select Case AppState.FormNumber
 
             Case 1
                 ' HasError is set only when no check is pending, nothing is verified and
@@ -348,8 +348,8 @@ Partial Friend NotInheritable Class MainForm8
                 If Not AppState.PendingCheck And Not AppState.IsVerified Then
                     If Not AppState._configLoaded Then
                         AppState.HasError = True
-                        LabelStatus.Text = AppState.Messages(1177)
-                        LabelStatus.Refresh()
+                        GetLabel21.Text = AppState.Messages(1177)
+                        GetLabel21.Refresh()
                     Else
                         AppState.HasError = False
                     End If
@@ -384,7 +384,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' The selection is upper-cased before matching. An unmatched value leaves
                 ' LanguageChoice as it was, and the path switch below then leaves FilePath
                 ' unchanged.
-                Select Case UCase(AppState.StringArgs(19))
+                Select Case UCase(AppState.ekz(19))
                     Case StringTable2.GetString(858351330)
                         AppState.LanguageChoice = 1
                     Case StringTable2.GetString(858351305)
@@ -402,21 +402,21 @@ Partial Friend NotInheritable Class MainForm8
                 folder = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & StringTable2.GetString(858362104)
                 Select Case AppState.LanguageChoice
                     Case 1
-                        AppState.FilePath = folder & StringTable2.GetString(858362062) & AppState.StringArgs(20)
+                        AppState.FilePath = folder & StringTable2.GetString(858362062) & AppState.ekz(20)
                     Case 2
-                        AppState.FilePath = folder & StringTable2.GetString(858362078) & AppState.StringArgs(20)
+                        AppState.FilePath = folder & StringTable2.GetString(858362078) & AppState.ekz(20)
                     Case 3
-                        AppState.FilePath = folder & StringTable2.GetString(858362030) & AppState.StringArgs(20)
+                        AppState.FilePath = folder & StringTable2.GetString(858362030) & AppState.ekz(20)
                     Case 4
-                        AppState.FilePath = folder & StringTable2.GetString(858362046) & AppState.StringArgs(20)
+                        AppState.FilePath = folder & StringTable2.GetString(858362046) & AppState.ekz(20)
                     Case 5
-                        AppState.FilePath = folder & StringTable2.GetString(858361998) & AppState.StringArgs(20)
+                        AppState.FilePath = folder & StringTable2.GetString(858361998) & AppState.ekz(20)
                     Case 6
-                        AppState.FilePath = folder & StringTable2.GetString(858362014) & AppState.StringArgs(20)
+                        AppState.FilePath = folder & StringTable2.GetString(858362014) & AppState.ekz(20)
                 End Select
 
-                AppState.StringArgs(19) = String.Empty
-                AppState.StringArgs(20) = String.Empty
+                AppState.ekz(19) = String.Empty
+                AppState.ekz(20) = String.Empty
 
                 If Not File.Exists(AppState.FilePath) Then
                     MsgBox(StringTable2.GetString(858362734) & AppState.FilePath)
@@ -464,7 +464,7 @@ Partial Friend NotInheritable Class MainForm8
                     ' An empty list file makes RemoveAt(0) throw ArgumentOutOfRangeException.
                     lines.RemoveAt(lineIndex)
                     File.WriteAllLines(listPath, lines.ToArray())
-                    GridRecords.Rows.Remove(GridRecords.CurrentRow)
+                    ResultsGrid.Rows.Remove(ResultsGrid.CurrentRow)
                     ReloadRecordGrid()
                     Exit Sub
                 End If
@@ -577,7 +577,7 @@ Partial Friend NotInheritable Class MainForm8
                 If Not AppState.ProceedOk Then Exit Sub
                 AppState.caller_module_name = 1
                 DataImportModule.ShowResults()
-                ShowSummary()
+                RefreshForm()
 
             Case 3
                 AppState.ResetState()
@@ -602,7 +602,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' opening the chart.
                 If AppState.ReadMode = 1532 Then
                     AppState._isLocked = False
-                    OnRestartRequested(Me, New EventArgs())
+                    OnFormLoad(Me, New EventArgs())
                     Exit Sub
                 End If
 
@@ -657,27 +657,27 @@ Partial Friend NotInheritable Class MainForm8
                     Exit Sub
                 End If
 
-                If AppState.StringArgs(1) <> String.Empty Then
+                If AppState.ekz(1) <> String.Empty Then
                     AppState.ExitCode = 0
                     ' StringArgs(1) is overwritten before the selection dialog, so its earlier
                     ' value only decides whether the dialog appears.
-                    AppState.StringArgs(1) = StringTable2.GetString(858307832)
+                    AppState.ekz(1) = StringTable2.GetString(858307832)
                     FormHost.Forms.SelectionDialog.ShowDialog(Me)
-                    PanelWait.Visible = True
-                    PanelWait.Refresh()
+                    LegendPanel.Visible = True
+                    LegendPanel.Refresh()
                     If AppState.ExitCode = 3 Then
                         AppState.ExitCode = 0
                         AppState.ImportState = 0
                         Exit Sub
                     End If
 
-                    AppState.ProbePath = StringTable2.GetString(858327320) & AppState.StringArgs(2) & StringTable2.GetString(858315267) & AppState.StringArgs(3) & StringTable2.GetString(858327051)
+                    AppState.ProbePath = StringTable2.GetString(858327320) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858327051)
                     AppState.ProbeLength = 0
                     AppState.QueryRowCount(AppState.ProbePath, AppState.ProbeLength)
                     ' At least 10 rows are required. Str puts a leading space before a positive
                     ' count, so 7 is shown as " 7".
                     If AppState.ProbeLength < 10 Then
-                        MsgBox(StringTable2.GetString(858464935) & UCase(AppState.StringArgs(3)) & StringTable2.GetString(858327284) & AppState.Messages(672) & StringTable2.GetString(858327232) & Str(AppState.ProbeLength) & StringTable2.GetString(858327246) & AppState.Messages(542), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
+                        MsgBox(StringTable2.GetString(858464935) & UCase(AppState.ekz(3)) & StringTable2.GetString(858327284) & AppState.Messages(672) & StringTable2.GetString(858327232) & Str(AppState.ProbeLength) & StringTable2.GetString(858327246) & AppState.Messages(542), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
                         AppState.ImportState = 0
                         Exit Sub
                     End If
@@ -702,11 +702,11 @@ Partial Friend NotInheritable Class MainForm8
                 Dim gallery As New GalleryForm
                 gallery.WindowState = FormWindowState.Minimized
                 gallery.ShowDialog(Me)
-                OnRefreshRequested(Me, New EventArgs())
+                RefreshForm()
                 WindowState = FormWindowState.Maximized
                 AppState.ImportState = 0
                 AppState.PlzRefresh()
-                OnRefreshRequested(Me, New EventArgs())
+                RefreshForm()
 
             Case 5
                 AppState.ResetState()
@@ -758,7 +758,7 @@ Partial Friend NotInheritable Class MainForm8
             Case 6
                 AppState.ResetState()
                 AppState.allow_keyb_shortcut = False
-                Dim exportForm As New ExportDialog
+                Dim exportForm As New ExportForm
                 exportForm.ShowDialog(Me)
 
         End Select

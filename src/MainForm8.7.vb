@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class MainForm8
         If AppState.ReadMode = 999 Or AppState.ReadMode = 3 Then AppState.ReadMode = 0
 
     End Sub
-    Private Sub HandleMenuCommand(ByVal e As System.Object, ByVal as1 As System.EventArgs)
+    Private Sub HandleMenuCommand(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles HoverLabel.Click
         ' A loaded but invalid configuration blocks every menu command.
         If AppState._configLoaded = True And IsConfigValid() = False Then MsgBox(StringTable2.GetString(858361256)) : Exit Sub
 
@@ -105,9 +105,9 @@ Partial Friend NotInheritable Class MainForm8
 
         ' Any command except 1 resets the current session when a result is loaded. This runs
         ' before the command itself.
-        If AppState.MenuCommand <> 1 And AppState.ResultText <> String.Empty Then DataImportModule.ResetSession()
+        If AppState.FormNumber <> 1 And AppState.ResultText <> String.Empty Then DataImportModule.ResetSession()
 
-        Select Case AppState.MenuCommand
+        Select Case AppState.FormNumber
 
             Case 1
 
@@ -129,7 +129,7 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.PrepareOperation()
                 AppState.IsIdle = False
                 AppState.ReadMode = 4
-                AppState.Settings(12) = StringTable2.GetString(858299859)
+                AppState.ekz(12) = StringTable2.GetString(858299859)
                 AppState.ConfigChanged = False
                 Dim oFE As New ConfigForm
                 ' The dialog opens minimized, and the main form is maximized again once it closes.
@@ -168,15 +168,15 @@ Partial Friend NotInheritable Class MainForm8
                 DataImportModule.GenerateReport()
                 ' ReadMode 122 after the report opens MainForm7 instead of the dictionary view. It
                 ' then refreshes, sets ViewCode to 0 and ends.
-                If AppState.ReadMode = 122 Then AppState.ReadMode = Nothing : AppState.IsIdle = False : AppState.DictionaryLoaded = False : Dim oFUD As New MainForm7 : oFUD.WindowState = FormWindowState.Minimized : oFUD.ShowDialog(Me) : OnRefreshRequested(Me, New System.EventArgs) : Me.WindowState = FormWindowState.Maximized : AppState.ViewCode = 0 : AppState.RefreshState() : Exit Sub
+                If AppState.ReadMode = 122 Then AppState.ReadMode = Nothing : AppState.IsIdle = False : AppState.DictionaryLoaded = False : Dim oFUD As New MainForm7 : oFUD.WindowState = FormWindowState.Minimized : oFUD.ShowDialog(Me) : RefreshForm() : Me.WindowState = FormWindowState.Maximized : AppState.ViewCode = 0 : AppState.RefreshState() : Exit Sub
                 ' DictionarySelected is set to True before the report. If it is False afterwards,
                 ' the command stops and the dictionary is made inactive again.
                 If AppState.DictionarySelected = False Then AppState.DictionaryActive = False : Exit Sub ' if not selected any dictionary
-                AppState.Settings(35) = StringTable2.GetString(858424489)
+                AppState.ekz(35) = StringTable2.GetString(858424489)
                 AppState.ViewCode = 5
                 AppState.IsIdle = False
                 AppState.DictionaryActive = True
-                ShowDictionaryView()
+                ShowSummaryView(Me, New System.EventArgs)
             Case 4
 
                 If AppState.ResultText = String.Empty Then MsgBox(StringTable2.GetString(858362213)) : Exit Sub
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class MainForm8
                             AppState.LoadStep = Nothing
                             AppState.VariablesLoading = False
                             Exit Sub
-                        Else : AppState.Settings(1) = AppState.Settings(1)
+                        Else : AppState.ekz(1) = AppState.ekz(1)
                             AppState.Refreshing = False
                         End If
 
@@ -218,19 +218,19 @@ Partial Friend NotInheritable Class MainForm8
 
                         MainForm2.HeaderLabel.Visible = True
                         MainForm2.MessageLabel.Visible = True
-                        MainForm2.DetailLabel.Visible = False
-                        MainForm2.OptionOneLabel.Visible = False
-                        MainForm2.OptionTwoLabel.Visible = False
-                        MainForm2.UploadButton.Visible = False
-                        MainForm2.ActionPanel.Visible = False
-                        MainForm2.ProgressLabel.Visible = True
+                        MainForm2.InfoLabel.Visible = False
+                        MainForm2.FirstOption.Visible = False
+                        MainForm2.SecondOption.Visible = False
+                        MainForm2.ThirdOption.Visible = False
+                        MainForm2.OkButton.Visible = False
+                        MainForm2.ProgressIndicator.Visible = True
 
                         MainForm2.Show()
                         MainForm2.Refresh()
                         ' The lock is released only when Settings(11) matches the expected value.
-                        If AppState.Settings(11) = StringTable2.GetString(858417037) Then AppState._isLocked = False Else AppState._isLocked = True
+                        If AppState.ekz(11) = StringTable2.GetString(858417037) Then AppState._isLocked = False Else AppState._isLocked = True
                     Else
-                        AppState.Settings(11) = StringTable2.GetString(858416738) : AppState.NoVariables = True
+                        AppState.ekz(11) = StringTable2.GetString(858416738) : AppState.NoVariables = True
                     End If
 
                     ' Without a variables file the lock is always released.
@@ -250,9 +250,9 @@ Partial Friend NotInheritable Class MainForm8
 
 
                     Me.WindowState = FormWindowState.Maximized
-                    ' Refreshing is True only while OnRefreshRequested runs.
+                    ' Refreshing is True only while RefreshForm runs.
                     AppState.Refreshing = True
-                    OnRefreshRequested(Me, New System.EventArgs)
+                    RefreshForm()
                     AppState.Refreshing = False
                     AppState.RefreshState()
                 End If
@@ -309,15 +309,15 @@ Partial Friend NotInheritable Class MainForm8
                 oFU.HeaderLabel.Visible = False
                 oFU.MessageLabel.Text = AppState.Messages(274)
                 oFU.MessageLabel.Visible = True
-                oFU.DetailLabel.Visible = False
-                oFU.OptionOneLabel.Text = UCase(s1)
-                oFU.OptionTwoLabel.Text = UCase(s2)
-                oFU.UploadButton.Text = AppState.Messages(1255)
-                oFU.OptionOneLabel.Visible = True
-                oFU.OptionTwoLabel.Visible = True
-                oFU.UploadButton.Visible = True
-                oFU.ActionPanel.Visible = True
-                oFU.ProgressLabel.Visible = False
+                oFU.InfoLabel.Visible = False
+                oFU.FirstOption.Text = UCase(s1)
+                oFU.SecondOption.Text = UCase(s2)
+                oFU.ThirdOption.Text = AppState.Messages(1255)
+                oFU.FirstOption.Visible = True
+                oFU.SecondOption.Visible = True
+                oFU.ThirdOption.Visible = True
+                oFU.OkButton.Visible = True
+                oFU.ProgressIndicator.Visible = False
                 oFU.ShowDialog(Me)
 
                 If AppState.ReadMode = 3 Then MainForm2.Close() : Exit Sub
@@ -332,7 +332,7 @@ Partial Friend NotInheritable Class MainForm8
                         r = MessageBox.Show(str, StringTable2.GetString(858284003), MessageBoxButtons.YesNo)
                         If r = DialogResult.Yes Then
                             Dim sDB As String = StringTable2.GetString(858363666)
-                            AppState.DeleteDataFile(sDB)
+                            AppState.DropTable(sDB)
                             ImportTableFile()
                         End If
                     Else
@@ -396,7 +396,7 @@ Partial Friend NotInheritable Class MainForm8
                                 ' The temporary file is deleted before it is written. It is
                                 ' deleted again after the JSON export, so it does not stay on
                                 ' disk.
-                                AppState.DeleteDataFile(si)
+                                AppState.DropTable(si)
 
                                 AppState.ProbePath = StringTable2.GetString(858368259)
                                 AppState.PrepareOutput(AppState.ProbePath)
@@ -411,7 +411,7 @@ Partial Friend NotInheritable Class MainForm8
                                 AppState.ExportMode = 0
 
                                 Dim sDB1 As String = StringTable2.GetString(858368299)
-                                AppState.DeleteDataFile(sDB1)
+                                AppState.DropTable(sDB1)
 
                             End If
 
@@ -505,7 +505,7 @@ Partial Friend NotInheritable Class MainForm8
 
         AppState.DatabasePath = StringTable2.GetString(858363666)
         ' The previous data file is removed only after every check has passed.
-        If AppState.DataFileExists(AppState.DatabasePath) Then AppState.DeleteDataFile(AppState.DatabasePath)
+        If AppState.DataFileExists(AppState.DatabasePath) Then AppState.DropTable(AppState.DatabasePath)
 
         AppState.ProbePath = StringTable2.GetString(858368672)
         AppState.PrepareOutput(AppState.ProbePath)

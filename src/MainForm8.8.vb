@@ -8,23 +8,23 @@ Imports System.Management
 Partial Friend NotInheritable Class MainForm8
     Inherits Form
 
-    Private Sub OnDocumentMenuItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs)
+    Private Sub OnDocumentMenuItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs) Handles ItemContextMenu.ItemClicked
         '
         ' menu CLICK sui DOCUMENTS
         '
         Dim confirmText As String = Nothing
-        Dim docPath As String, rowIndex As Short = RalribexDataGridView.CurrentCell.RowIndex
+        Dim docPath As String, rowIndex As Short = ResultsGrid.CurrentCell.RowIndex
         Dim menuText As String = e.ClickedItem.ToString
         ' Column 0 holds the bare name, to which the document suffix is added.
-        docPath = RalribexDataGridView.CurrentRow.Cells(0).Value & StringTable2.awk(858363910)
-        DocumentsMenuStrip.Hide()
+        docPath = ResultsGrid.CurrentRow.Cells(0).Value & StringTable2.awk(858363910)
+        ItemContextMenu.Hide()
         '
         Select Case menuText
             '
             Case AppState.Messages(1715) ' MENU DEL
                 ' Column 1 holds the full path; the working document cannot be deleted while it is
                 ' in use.
-                docPath = RalribexDataGridView.CurrentRow.Cells(1).Value
+                docPath = ResultsGrid.CurrentRow.Cells(1).Value
                 '
                 ' VERIFICA se il documento è nel corpus
                 '
@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class MainForm8
                 '
                 ' DELete file textUnits
                 '
-                docPath = RalribexDataGridView.CurrentRow.Cells(1).Value
+                docPath = ResultsGrid.CurrentRow.Cells(1).Value
                 Dim fileToDelete As String = docPath
                 AppState.ers(fileToDelete)
                 ' The last four characters are dropped before the other suffix is added, e.g.
@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class MainForm8
                 '
                 ' DELete record from sms_infile  ( CLEAR )
                 '
-                docPath = RalribexDataGridView.CurrentRow.Cells(0).Value & StringTable2.awk(858363910)
+                docPath = ResultsGrid.CurrentRow.Cells(0).Value & StringTable2.awk(858363910)
                 Dim indexFilePath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & StringTable2.awk(858364742)  ' basefilePathnameDB
                 Dim line As String = String.Empty
                 Dim reader As New System.IO.StreamReader(indexFilePath)
@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class MainForm8
                 '
                 ' DELETE RECORD from DataGridView
                 '
-                RalribexDataGridView.Rows.Remove(RalribexDataGridView.CurrentRow)
+                ResultsGrid.Rows.Remove(ResultsGrid.CurrentRow)
                 '
                 ReloadRecordGrid()
                 '
@@ -106,11 +106,11 @@ Partial Friend NotInheritable Class MainForm8
                 '
             Case StringTable2.awk(858369278) ' DEL_ALL
                 '
-                If DocumentsMenuStrip.Items(0).Text = (AppState.Messages(1718) & StringTable2.awk(858424601)) Then
+                If ItemContextMenu.Items(0).Text = (AppState.Messages(1718) & StringTable2.awk(858424601)) Then
                     MsgBox(AppState.Messages(1739))
                     Exit Sub
                 End If
-                docPath = RalribexDataGridView.CurrentRow.Cells(1).Value
+                docPath = ResultsGrid.CurrentRow.Cells(1).Value
                 Dim answer As Integer = MsgBox(StringTable2.awk(858369233), MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, StringTable2.awk(858396743))
                 If answer = MsgBoxResult.No Then Exit Sub
                 AppState.ExecuteSqlStatement(docPath)
@@ -118,8 +118,8 @@ Partial Friend NotInheritable Class MainForm8
                 '
             Case AppState.Messages(1721)  ' CURRENT DOCUMENT as working document
                 '
-                AppState.ResultText = RalribexDataGridView.CurrentRow.Cells(1).Value.ToString
-                Dim docFileName As String = RalribexDataGridView.CurrentRow.Cells(0).Value.ToString & StringTable2.awk(858363910)
+                AppState.ResultText = ResultsGrid.CurrentRow.Cells(1).Value.ToString
+                Dim docFileName As String = ResultsGrid.CurrentRow.Cells(0).Value.ToString & StringTable2.awk(858363910)
                 ' Column 1 may hold a folder or a full file name; the file name is appended only
                 ' when the text does not already end with the four-character suffix.
                 If Strings.Right(AppState.ResultText, 4) <> StringTable2.awk(858363910) Then AppState.ResultText += docFileName
@@ -136,10 +136,10 @@ Partial Friend NotInheritable Class MainForm8
                 ' first of all open the connection
                 '
                 DataImportModule.fhv()
-                AppState.ekd = StringTable2.awk(858350899)
-                AppState.eke = StringTable2.awk(858350861)
-                AppState.ekf = StringTable2.awk(858363917) & AppState.ResultText
-                AppState.ekg = New SqlConnection(AppState.ekd & AppState.eke & AppState.ekf)
+                AppState.ConnectionProvider = StringTable2.awk(858350899)
+                AppState.ConnectionOptions = StringTable2.awk(858350861)
+                AppState.ConnectionSource = StringTable2.awk(858363917) & AppState.ResultText
+                AppState.Connection = New SqlConnection(AppState.ConnectionProvider & AppState.ConnectionOptions & AppState.ConnectionSource)
                 ' When the connection check fails, ResultText is cleared so no working document
                 ' stays set.
                 If AppState.HasError Then
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' Slot 20 holds its value only for the ern call below and is cleared once the
                 ' labels are built.
                 AppState.ekz(20) = StringTable2.awk(858364145) ' document
-                AppState.ern(AppState.ResultText, AppState.emg, docFileName)
+                AppState.ern(AppState.ResultText, AppState.DataSourcePath, docFileName)
                 ' With more than one ekw, ActionLabel is enabled and HelpLabel disabled; otherwise
                 ' the reverse.
                 If AppState.ekw > 1 Then
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.esa()
                 '
                 ' ***************************************************************
-                GetProvvCorpusLabel.Text = StringTable2.awk(858364025) & UCase(AppState.ProfileName) & AppState.eqq  ' title short document name
+                GetProvvCorpusLabel.Text = StringTable2.awk(858364025) & UCase(AppState.ProfileName) & AppState.TitleSuffix  ' title short document name
                 '
                 Dim docDir As New DirectoryInfo(AppState.elw)
                 ' DirectoryInfo.Exists is False for a file path, so elw falls back to the folder
@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class MainForm8
                     Case 4
                         MsgBox(StringTable2.awk(858370025))
                 End Select
-                GestioneInfonavigazione()
+                RefreshForm()
                 '
                 ' *********************
                 ' ***  EA DETAILS  ****
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class MainForm8
                 Exit Sub
                 '
             Case AppState.ena ' document of CORPUS
-                docPath = RalribexDataGridView.CurrentRow.Cells(1).Value
+                docPath = ResultsGrid.CurrentRow.Cells(1).Value
                 ' The working document is not offered for copying.
                 If docPath = AppState.ResultText Then
                     MsgBox(StringTable2.awk(858369635) & docPath)

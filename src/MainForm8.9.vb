@@ -7,13 +7,13 @@ Partial Friend NotInheritable Class MainForm8
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Runs the workflow step held in AppState.CurrentStep (1 to 6). Any other value only marks the
+    ''' Runs the workflow step held in AppState.FormNumber (1 to 6). Any other value only marks the
     ''' form idle. Every early Exit Sub leaves the shared AppState flags as they were set so far.
     ''' </summary>
-    Private Sub ExecuteStep(e As Object, [as] As EventArgs)
+    Private Sub ExecuteStep(e As Object, [as] As EventArgs) Handles ResetLabel.Click
         ' Every step after the first needs a non-empty ResultText. Otherwise it stops before the
         ' wait cursor is set or the session is reset.
-        If AppState.CurrentStep > 1 And AppState.ResultText = String.Empty Then
+        If AppState.FormNumber > 1 And AppState.ResultText = String.Empty Then
             MsgBox(StringTable2.GetText(858362213))
             Exit Sub
         End If
@@ -22,12 +22,12 @@ Partial Friend NotInheritable Class MainForm8
             Exit Sub
         End If
         Cursor.Current = Cursors.WaitCursor
-        If AppState.CurrentStep > 1 Then
+        If AppState.FormNumber > 1 Then
             ' Only steps 2 and up reset the import session. Step 1 keeps it, because step 1
             ' replaces it through the demo dialog.
             DataImportModule.ResetSession()
         End If
-        Select Case AppState.CurrentStep
+        Select Case AppState.FormNumber
             Case 1 '--------------------------------------------------
                 AppState.DemoActive = False
                 AppState.DemoItems.Clear()
@@ -52,7 +52,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' the two must change together.
                 If AppState.ScalarValue < 10 Then
                     MsgBox(AppState.Messages(706) & 10 & AppState.Messages(76), MsgBoxStyle.Exclamation, StringTable2.GetText(858396743))
-                    Me.GetWaitLabel().Visible = False
+                    Me.StatusLabel().Visible = False
                     Exit Sub
                 Else
                     ' CShort throws an OverflowException if the value is above 32767.
@@ -61,23 +61,23 @@ Partial Friend NotInheritable Class MainForm8
                     ' Without advanced mode, no options dialog is shown. Fixed defaults are used
                     ' instead: Settings(16)=1, OpenMode 1, confirmed, Parameters(1)=75.
                     If AppState.AdvancedMode = False Then
-                        AppState.Settings(16) = 1
-                        AppState.OpenMode = 1
+                        AppState.elr(16) = 1
+                        AppState.OpenModeActive = 1
                         AppState.OpenConfirmed = 1
-                        AppState.Parameters(1) = 75
+                        AppState.elr(1) = 75
                         AppState.CaseMode = 1
                     Else
                         Dim optionsDlg As New OptionsDialog3
                         optionsDlg.ShowDialog(Me)
                         AppState.IsIdle = False
-                        AppState.Settings(15) = AppState.Settings(15)
+                        AppState.elr(15) = AppState.elr(15)
                     End If
                     ' OpenConfirmed 0 means the options were not confirmed, so nothing is loaded.
                     If AppState.OpenConfirmed = 0 Then Exit Sub
-                    If AppState.OpenMode = 1 Then
+                    If AppState.OpenModeActive = 1 Then
                         AppState.ProcessType = 7
-                        Me.GetWaitLabel().Visible = True
-                        Me.GetWaitLabel().Refresh()
+                        Me.StatusLabel().Visible = True
+                        Me.StatusLabel().Refresh()
                         AppState.MenuState = 4
                         AppState.IsIdle = False
                         DataImportModule.RunStartup()
@@ -87,12 +87,12 @@ Partial Friend NotInheritable Class MainForm8
                             AppState.ReadMode = 0
                             Exit Sub
                         End If
-                        ActivateMenus()
+                        RefreshForm()
                     Else
                         AppState.DialogResultCode = 0
-                        AppState.Arguments(1) = StringTable2.GetText(858431215)
-                        AppState.Arguments(2) = String.Empty
-                        AppState.Arguments(3) = String.Empty
+                        AppState.ekz(1) = StringTable2.GetText(858431215)
+                        AppState.ekz(2) = String.Empty
+                        AppState.ekz(3) = String.Empty
                         DataImportModule.ValidateAndLoadData()
                         ' DialogResultCode 3 is the exit choice. Both conditions are always
                         ' evaluated, because VB "Or" does not short-circuit.
@@ -104,40 +104,40 @@ Partial Friend NotInheritable Class MainForm8
                             AppState.ScalarValue = 0
                             AppState.ReadScalar(AppState.ProbePath, AppState.ScalarValue)
                             Dim idcode As Integer = CInt(AppState.ScalarValue)
-                            Me.GetWaitLabel().Visible = True
-                            Me.GetWaitLabel().Refresh()
+                            Me.StatusLabel().Visible = True
+                            Me.StatusLabel().Refresh()
                             Dim ris As Short
                             ' An idcode of 100 or less goes into Parameters(1) unchanged. A larger
                             ' one is mapped through GetTierScore. The three prompts differ only in
                             ' the Messages index in the middle (1583, 1585, 1586).
                             If idcode <= 100 Then
-                                ris = CShort(MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.Arguments(3) & _
+                                ris = CShort(MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ekz(3) & _
                                 StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(idcode) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474918) & AppState.Messages(1583) & StringTable2.GetText(858474918) & AppState.Messages(1582), _
                                 MsgBoxStyle.YesNo Or MsgBoxStyle.Question))
-                                AppState.Parameters(1) = idcode
-                                AppState.Settings(16) = 1
+                                AppState.elr(1) = idcode
+                                AppState.elr(16) = 1
                             Else
                                 ' Settings(16) keeps the value 2 if it was already 2. Every other
                                 ' case sets it to 1.
-                                If AppState.Settings(16) = 2 Then
-                                    ris = CShort(MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.Arguments(3) & _
+                                If AppState.elr(16) = 2 Then
+                                    ris = CShort(MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ekz(3) & _
                                     StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(idcode) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474918) & AppState.Messages(1585) & StringTable2.GetText(858474918) & AppState.Messages(1582), _
                                     MsgBoxStyle.YesNo Or MsgBoxStyle.Question))
-                                    AppState.Settings(16) = 2
+                                    AppState.elr(16) = 2
                                 Else
-                                    ris = CShort(MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.Arguments(3) & _
+                                    ris = CShort(MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ekz(3) & _
                                     StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(idcode) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474924) & AppState.Messages(1586) & StringTable2.GetText(858474918) & AppState.Messages(1582), _
                                     MsgBoxStyle.YesNo Or MsgBoxStyle.Question))
-                                    AppState.Settings(16) = 1
+                                    AppState.elr(16) = 1
                                 End If
-                                AppState.Parameters(1) = ReportBuilder.GetTierScore(idcode)
+                                AppState.elr(1) = ReportBuilder.GetTierScore(idcode)
                             End If
                             ' 7 is the MsgBox "No" result. The arguments are cleared so the next
                             ' run starts without a selected source.
                             If ris = 7 Then
-                                AppState.Arguments(1) = String.Empty
-                                AppState.Arguments(2) = String.Empty
-                                Me.GetWaitLabel().Visible = False
+                                AppState.ekz(1) = String.Empty
+                                AppState.ekz(2) = String.Empty
+                                Me.StatusLabel().Visible = False
                                 Exit Sub
                             End If
 
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class MainForm8
                             AppState.ReadMode = 0
                             Exit Sub
                         End If
-                        ActivateMenus()
+                        RefreshForm()
                     End If
                 End If
             Case 3 '--------------------------------------------------
@@ -213,7 +213,7 @@ Partial Friend NotInheritable Class MainForm8
                         AppState.ImportActive = False
                         Dim tab As New MainForm7 : tab.WindowState = FormWindowState.Minimized
                         tab.ShowDialog(Me)
-                        RefreshView(Me, New EventArgs())
+                        RefreshForm()
                         Me.WindowState = FormWindowState.Maximized
                         AppState.MenuState = 0
                         AppState.SaveState()
@@ -225,7 +225,7 @@ Partial Friend NotInheritable Class MainForm8
                 Else
                     AppState.MenuState = 5
                     AppState.IsIdle = False
-                    ActivateMenus()
+                    RefreshForm()
                 End If
             Case 4 '--------------------------------------------------
                 AppState.ResetTempData()
@@ -236,11 +236,11 @@ Partial Friend NotInheritable Class MainForm8
                 ' skipped. Which of the two analysis kinds runs depends only on whether that table
                 ' exists.
                 If AppState.AdvancedMode = False Then
-                    AppState.Arguments(1) = String.Empty
+                    AppState.ekz(1) = String.Empty
                     If AppState.TableExists(StringTable2.GetText(858425178)) = True Then
-                        AppState.Arguments(11) = StringTable2.GetText(858416738)
+                        AppState.ekz(11) = StringTable2.GetText(858416738)
                     Else
-                        AppState.Arguments(11) = StringTable2.GetText(858417037)
+                        AppState.ekz(11) = StringTable2.GetText(858417037)
                     End If
                     AppState.StepCode = 0
                 Else
@@ -255,30 +255,30 @@ Partial Friend NotInheritable Class MainForm8
                     Exit Sub
                 End If
                 '-------------------------
-                If AppState.Arguments(1) <> String.Empty Then
+                If AppState.ekz(1) <> String.Empty Then
                     AppState.DialogResultCode = 0
                     ' Before the table dialog opens, Arguments(1) is replaced with the table key
                     ' that matches the analysis kind.
-                    If AppState.Arguments(11) = StringTable2.GetText(858416738) Then
-                        AppState.Arguments(1) = StringTable2.GetText(858307077)
+                    If AppState.ekz(11) = StringTable2.GetText(858416738) Then
+                        AppState.ekz(1) = StringTable2.GetText(858307077)
                     Else
-                        AppState.Arguments(1) = StringTable2.GetText(858406261)
+                        AppState.ekz(1) = StringTable2.GetText(858406261)
                     End If
-                    TableSelectDialog.ShowDialog(Me)
-                    Me.GetWaitLabel().Visible = True
-                    Me.GetWaitLabel().Refresh()
+                    DB_Document_Filter_Form.ShowDialog(Me)
+                    Me.StatusLabel().Visible = True
+                    Me.StatusLabel().Refresh()
                     ' DialogResultCode 3 is cancel from the table dialog.
                     If AppState.DialogResultCode = 3 Then 'cancel
                         AppState.DialogResultCode = 0 : AppState.AnalysisActive = 0
                         Exit Sub
                     Else
-                        AppState.ProbePath = StringTable2.GetText(858327320) & AppState.Arguments(2) & StringTable2.GetText(858315267) & AppState.Arguments(3) & StringTable2.GetText(858327051)
+                        AppState.ProbePath = StringTable2.GetText(858327320) & AppState.ekz(2) & StringTable2.GetText(858315267) & AppState.ekz(3) & StringTable2.GetText(858327051)
                         AppState.ProbeLength = 0
                         AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength)
                         ' A selection with fewer than 10 rows is refused, and the row count is
                         ' shown in the message.
                         If AppState.ProbeLength < 10 Then
-                            MsgBox(StringTable2.GetText(858464935) & UCase(AppState.Arguments(3)) & StringTable2.GetText(858327284) & AppState.Messages(672) & StringTable2.GetText(858327232) & Str(AppState.ProbeLength) & StringTable2.GetText(858327246) & AppState.Messages(542), MsgBoxStyle.Exclamation, StringTable2.GetText(858396743))
+                            MsgBox(StringTable2.GetText(858464935) & UCase(AppState.ekz(3)) & StringTable2.GetText(858327284) & AppState.Messages(672) & StringTable2.GetText(858327232) & Str(AppState.ProbeLength) & StringTable2.GetText(858327246) & AppState.Messages(542), MsgBoxStyle.Exclamation, StringTable2.GetText(858396743))
                             AppState.AnalysisActive = 0
                             Exit Sub
                         End If
@@ -288,15 +288,15 @@ Partial Friend NotInheritable Class MainForm8
                 Cursor.Current = Cursors.WaitCursor
                 ' This extra size check applies only to the third analysis kind combined with that
                 ' table selection. A size below 50 aborts the step.
-                If AppState.Arguments(11) = StringTable2.GetText(858391274) And AppState.Arguments(1) = StringTable2.GetText(858406261) Then
-                    AppState.ProbePath = StringTable2.GetText(858307784) & AppState.Arguments(2) & StringTable2.GetText(858366262) & AppState.Arguments(2) & StringTable2.GetText(858315267) & AppState.Arguments(3) & StringTable2.GetText(858392976)
+                If AppState.ekz(11) = StringTable2.GetText(858391274) And AppState.ekz(1) = StringTable2.GetText(858406261) Then
+                    AppState.ProbePath = StringTable2.GetText(858307784) & AppState.ekz(2) & StringTable2.GetText(858366262) & AppState.ekz(2) & StringTable2.GetText(858315267) & AppState.ekz(3) & StringTable2.GetText(858392976)
                     AppState.ProbeLength = 0
                     AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength)
                     Dim size As Integer = CInt(AppState.ProbeLength)
                     If size < 50 Then
                         Dim st As Object = MsgBox(AppState.Messages(1387) & StringTable2.GetText(858410043) & Trim(Str(size)) & AppState.Messages(98) & StringTable2.GetText(858391109) & AppState.Messages(641), MsgBoxStyle.Information, StringTable2.GetText(858396743))
                         Cursor.Current = Cursors.Default
-                        Me.GetWaitLabel().Visible = False
+                        Me.StatusLabel().Visible = False
                         AppState.AnalysisActive = 0
                         Exit Sub
                     End If
@@ -307,7 +307,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' when it is present.
                 If di = 0 Then AppState.ConstraintFlag = 1 Else AppState.ConstraintFlag = 0
                 '------------------------------------------------------------------------------------------------
-                Select Case AppState.Arguments(11)
+                Select Case AppState.ekz(11)
                     Case StringTable2.GetText(858416738)
                         AppState.ProbePath = StringTable2.GetText(858366434)
                         AppState.ProbeLength = 0
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class MainForm8
                         ' An empty Arguments(1) means no table was selected. That gives
                         ' ProcessType 1 here, and 3 in the branches below. A selection gives 2 or
                         ' 4.
-                        If AppState.Arguments(1) = String.Empty Then
+                        If AppState.ekz(1) = String.Empty Then
                             AppState.ProcessType = 1
                         Else
                             AppState.ProcessType = 2
@@ -332,16 +332,16 @@ Partial Friend NotInheritable Class MainForm8
                         AppState.DialogOpen = True : AppState.AnalysisActive = 1 : AppState.IsIdle = False : AppState.ReadMode = 0 : AppState.StopRequested = False
                         Dim cc As New GalleryForm : cc.WindowState = FormWindowState.Minimized
                         cc.ShowDialog(Me)
-                        ' RefreshView runs once right after the gallery closes and again after
+                        ' RefreshForm runs once right after the gallery closes and again after
                         ' SaveState, so the view reflects the saved state.
-                        RefreshView(Me, New EventArgs())
+                        RefreshForm()
                         Me.WindowState = FormWindowState.Maximized
                         Me.Refresh()
                         AppState.AnalysisActive = 0
                         AppState.SaveState()
-                        RefreshView(Me, New EventArgs())
+                        RefreshForm()
                     Case StringTable2.GetText(858417037)
-                        If AppState.Arguments(1) = String.Empty Then
+                        If AppState.ekz(1) = String.Empty Then
                             AppState.ProcessType = 3
                         Else
                             AppState.ProcessType = 4
@@ -351,17 +351,17 @@ Partial Friend NotInheritable Class MainForm8
                         ' The progress dialog is shown modeless and repainted before BuildReport.
                         ' That way it is visible while the report builds on this thread, and it is
                         ' closed once the build returns.
-                        ProgressDialog.Text = AppState.Messages(1029) : ProgressDialog.GetTitleLabel().Text = AppState.Messages(407) : ProgressDialog.GetStatusLabel().Text = UCase(AppState.Messages(219))
-                        ProgressDialog.GetTitleLabel().Visible = True
-                        ProgressDialog.GetStatusLabel().Visible = True
-                        ProgressDialog.GetFirstProgressBar().Visible = False : ProgressDialog.GetSecondProgressBar().Visible = False
-                        ProgressDialog.GetFirstDetailLabel().Visible = False : ProgressDialog.GetSecondDetailLabel().Visible = False
-                        ProgressDialog.GetThirdDetailLabel().Visible = False : ProgressDialog.GetAnimationBox().Visible = True
-                        ProgressDialog.Show()
-                        ProgressDialog.Refresh()
+                        MainForm2.Text = AppState.Messages(1029) : MainForm2.HeaderLabel.Text = AppState.Messages(407) : MainForm2.MessageLabel.Text = UCase(AppState.Messages(219))
+                        MainForm2.HeaderLabel.Visible = True
+                        MainForm2.MessageLabel.Visible = True
+                        MainForm2.InfoLabel.Visible = False : MainForm2.FirstOption.Visible = False
+                        MainForm2.SecondOption.Visible = False : MainForm2.ThirdOption.Visible = False
+                        MainForm2.OkButton.Visible = False : MainForm2.ProgressIndicator.Visible = True
+                        MainForm2.Show()
+                        MainForm2.Refresh()
 
                         DataImportModule.BuildReport()
-                        ProgressDialog.Close()
+                        MainForm2.Close()
                         ' ReadMode 991 after BuildReport means the build was abandoned. The mode
                         ' is reset and the result form is not opened.
                         If AppState.ReadMode = 991 Then
@@ -371,32 +371,32 @@ Partial Friend NotInheritable Class MainForm8
                             Dim xy As New MainForm9 : xy.WindowState = FormWindowState.Minimized
                             xy.ShowDialog(Me)
                             Me.WindowState = FormWindowState.Maximized
-                            ' ThemesActive is true only around this RefreshView and is cleared
+                            ' ThemesActive is true only around this RefreshForm and is cleared
                             ' right after it.
                             AppState.ThemesActive = True
-                            RefreshView(Me, New EventArgs())
+                            RefreshForm()
                             AppState.ThemesActive = False
                             AppState.SaveState()
                         End If
                     Case StringTable2.GetText(858391274)
-                        If AppState.Arguments(1) = String.Empty Then
+                        If AppState.ekz(1) = String.Empty Then
                             AppState.ProcessType = 3
                         Else
                             AppState.ProcessType = 4
                         End If
                         AppState.ThemesActive = True
                         Cursor.Current = Cursors.WaitCursor
-                        ProgressDialog.Text = AppState.Messages(1029) : ProgressDialog.GetTitleLabel().Text = AppState.Messages(407) : ProgressDialog.GetStatusLabel().Text = UCase(AppState.Messages(219))
-                        ProgressDialog.GetTitleLabel().Visible = True
-                        ProgressDialog.GetStatusLabel().Visible = True
-                        ProgressDialog.GetFirstProgressBar().Visible = False : ProgressDialog.GetSecondProgressBar().Visible = False
-                        ProgressDialog.GetFirstDetailLabel().Visible = False : ProgressDialog.GetSecondDetailLabel().Visible = False
-                        ProgressDialog.GetThirdDetailLabel().Visible = False : ProgressDialog.GetAnimationBox().Visible = True
-                        ProgressDialog.Show()
-                        ProgressDialog.Refresh()
+                        MainForm2.Text = AppState.Messages(1029) : MainForm2.HeaderLabel.Text = AppState.Messages(407) : MainForm2.MessageLabel.Text = UCase(AppState.Messages(219))
+                        MainForm2.HeaderLabel.Visible = True
+                        MainForm2.MessageLabel.Visible = True
+                        MainForm2.InfoLabel.Visible = False : MainForm2.FirstOption.Visible = False
+                        MainForm2.SecondOption.Visible = False : MainForm2.ThirdOption.Visible = False
+                        MainForm2.OkButton.Visible = False : MainForm2.ProgressIndicator.Visible = True
+                        MainForm2.Show()
+                        MainForm2.Refresh()
 
                         DataImportModule.BuildReport()
-                        ProgressDialog.Close()
+                        MainForm2.Close()
                         If AppState.ReadMode = 991 Then
                             AppState.ReadMode = 0
                             Exit Sub
@@ -405,7 +405,7 @@ Partial Friend NotInheritable Class MainForm8
                             xy.ShowDialog(Me)
                             Me.WindowState = FormWindowState.Maximized
                             AppState.ThemesActive = True
-                            RefreshView(Me, New EventArgs())
+                            RefreshForm()
                             AppState.ThemesActive = False
                         End If
                 End Select
@@ -417,17 +417,17 @@ Partial Friend NotInheritable Class MainForm8
                     Dim ris As Integer
                     Select Case AppState.UnitIndex
                         Case 1
-                            ris = CInt(MsgBox(StringTable2.GetText(858366022) & UCase(AppState.Messages(1462)) & StringTable2.GetText(858365992) & Me.GetModeLabel().Text & StringTable2.GetText(858366011) & UCase(Me.GetRadioButton37().Text) & StringTable2.GetText(858396798) & AppState.Messages(1582), _
+                            ris = CInt(MsgBox(StringTable2.GetText(858366022) & UCase(AppState.Messages(1462)) & StringTable2.GetText(858365992) & Me.StepLabel().Text & StringTable2.GetText(858366011) & UCase(Me.GetRadioButton37().Text) & StringTable2.GetText(858396798) & AppState.Messages(1582), _
                                MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Nothing))
                         Case 2
-                            ris = CInt(MsgBox(StringTable2.GetText(858365970) & UCase(AppState.Messages(1462)) & StringTable2.GetText(858366193) & Me.GetModeLabel().Text & StringTable2.GetText(858366146) _
+                            ris = CInt(MsgBox(StringTable2.GetText(858365970) & UCase(AppState.Messages(1462)) & StringTable2.GetText(858366193) & Me.StepLabel().Text & StringTable2.GetText(858366146) _
                                  & UCase(Me.GetRadioButton37().Text) & StringTable2.GetText(858396798) & AppState.Messages(1582), _
                                  MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Nothing))
                         Case 3
-                            ris = CInt(MsgBox(StringTable2.GetText(858366170) & UCase(AppState.Messages(1462)) & StringTable2.GetText(858366087) & Me.GetModeLabel().Text & StringTable2.GetText(858366096) & UCase(Me.GetRadioButton37().Text) & StringTable2.GetText(858396798) & AppState.Messages(1582), _
+                            ris = CInt(MsgBox(StringTable2.GetText(858366170) & UCase(AppState.Messages(1462)) & StringTable2.GetText(858366087) & Me.StepLabel().Text & StringTable2.GetText(858366096) & UCase(Me.GetRadioButton37().Text) & StringTable2.GetText(858396798) & AppState.Messages(1582), _
                                 MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Nothing))
                         Case 4
-                            ris = CInt(MsgBox(StringTable2.GetText(858366824) & UCase(AppState.Messages(1462)) & StringTable2.GetText(858366788) & Me.GetModeLabel().Text & StringTable2.GetText(858366801) & UCase(Me.GetRadioButton37().Text) & StringTable2.GetText(858396798) & AppState.Messages(1582), _
+                            ris = CInt(MsgBox(StringTable2.GetText(858366824) & UCase(AppState.Messages(1462)) & StringTable2.GetText(858366788) & Me.StepLabel().Text & StringTable2.GetText(858366801) & UCase(Me.GetRadioButton37().Text) & StringTable2.GetText(858396798) & AppState.Messages(1582), _
                                 MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Nothing))
                     End Select
                     If ris = vbNo Then Exit Sub
@@ -442,30 +442,30 @@ Partial Friend NotInheritable Class MainForm8
                 ' After an export, a LicenseLevel above 1 switches to advanced mode and redraws
                 ' the toolbar and status panel.
                 If AppState.LicenseLevel > 1 Then
-                    AppState.AdvancedMode = True : UpdateToolbar() : UpdateStatusPanel()
+                    AppState.AdvancedMode = True : ToolbarPanel.Refresh() : FramePanel.Refresh()
                 End If
             Case 6
                 AppState.ResetTempData()
                 Dim msg_graphic As String = AppState.Messages(1066)
-                AppState.Arguments(1) = String.Empty
+                AppState.ekz(1) = String.Empty
                 AppState.MedoidAnalysis = False
                 AppState.IsIdle = False
-                Dim helpFrm As New HelpForm : helpFrm.WindowState = FormWindowState.Minimized : helpFrm.ShowDialog(Me)
-                RefreshView(Me, New EventArgs())
+                Dim helpFrm As New MainForm10 : helpFrm.WindowState = FormWindowState.Minimized : helpFrm.ShowDialog(Me)
+                RefreshForm()
                 Me.WindowState = FormWindowState.Maximized
                 AppState.SaveState()
-                RefreshView(Me, New EventArgs())
+                RefreshForm()
             Case Else
                 AppState.IsIdle = True
         End Select
     End Sub
 
     '-----------------------------------------------------------------------
-    Private Sub VerifyRegistration(e As Object, [as] As EventArgs)
+    Private Sub VerifyRegistration(e As Object, [as] As EventArgs) Handles GetMenuItem48.Click, KeyButton.Click
         '-----------------------------------
         If AppState.HasError = True And AppState.PendingCheck = False Then
             ' In the error state, repair is offered only while the registration panel is visible.
-            If Me.GetRegistrationPanel().Visible = False Then
+            If Me.GetGroupBox18().Visible = False Then
                 MsgBox(AppState.Messages(1177) & StringTable2.GetText(858366771))
                 Exit Sub
             End If

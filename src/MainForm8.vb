@@ -33,7 +33,37 @@ Partial Friend NotInheritable Class MainForm8
         End If
     End Sub
 
+    Friend Function GetLabMenu3Button() As Nevron.UI.WinForm.Controls.NButton
+        Return LabMenu3Button
+    End Function
+
+    ''' <summary>
+    ''' A loaded site licence stays usable only while its file is still in place.
+    ''' </summary>
+    Private Function IsConfigValid() As Boolean
+        Return System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & StringTable2.GetString(858354474))
+    End Function
+
+    ''' <summary>
+    ''' Puts the window in the unregistered state the licence timer found.
+    ''' </summary>
+    Private Sub HandleLicenseFailure()
+        AppState.HasError = True
+        AppState.IsLicensed = False
+        Me.GetLabel21.Text = AppState.Messages(1177)
+        Me.SetPictureBox19.Image = Me.IconImageList.Images.Item(0)
+    End Sub
+
+    ''' <summary>
+    ''' First start: records it in the software key and makes the working folder under Personal.
+    ''' </summary>
+    Private Sub InitializeFirstRun()
+        My.Computer.Registry.SetValue(StringTable2.GetString(858265822), StringTable2.GetString(858356011), CStr(Date.Now), Microsoft.Win32.RegistryValueKind.String)
+        System.IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Personal) & StringTable2.GetString(858362245))
+    End Sub
+
     Private Sub RefreshForm() Handles Me.Resize
+        FormGallefen_Change(AppState.ThemeIndex)
         Me.Refresh()
     End Sub
 

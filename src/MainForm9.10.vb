@@ -47,18 +47,18 @@ Partial Friend NotInheritable Class MainForm9
 
         ' These arrays are filled from index 1, with slot 0 unused. BubbleExtra is filled from
         ' index 0.
-        ReDim BubbleX(0 To num), BubbleY(0 To num), BubbleLabels(0 To num), BubbleSize(0 To num), BubbleExtra(0 To num - 1)
+        ReDim BubbleX(0 To num), BubbleY(0 To num), BubbleLabels(0 To num), BubbleSizes(0 To num), BubbleExtra(0 To num - 1)
 
         ' Column 0 is the label, 1 is x, 2 is y and 3 is the size.
         For _rowIndex = 1 To x.Rows.Count
             BubbleX(_rowIndex) = x.Rows(_rowIndex - 1)(1)
             BubbleY(_rowIndex) = x.Rows(_rowIndex - 1)(2)
-            BubbleSize(_rowIndex) = x.Rows(_rowIndex - 1)(3)
+            BubbleSizes(_rowIndex) = x.Rows(_rowIndex - 1)(3)
             BubbleLabels(_rowIndex) = x.Rows(_rowIndex - 1)(0)
             ' Zero values become 0.001, so no coordinate or size is exactly zero.
             If BubbleX(_rowIndex) = 0 Then BubbleX(_rowIndex) = 0.001
             If BubbleY(_rowIndex) = 0 Then BubbleY(_rowIndex) = 0.001
-            If BubbleSize(_rowIndex) = 0 Then BubbleSize(_rowIndex) = 0.001
+            If BubbleSizes(_rowIndex) = 0 Then BubbleSizes(_rowIndex) = 0.001
         Next
 
         If Not KeepPointCount Then PointCount = _rowIndex - 1
@@ -91,15 +91,15 @@ Partial Friend NotInheritable Class MainForm9
         If AnalysisMode = 13 Then
             ChartTitle = Messages(1151) & StringTable2.GetString(858417079)
         Else
-            ChartTitle = Messages(1151) & StringTable2.GetString(858417031) & Settings(11)
+            ChartTitle = Messages(1151) & StringTable2.GetString(858417031) & ekz(11)
         End If
 
         ' This overrides the title chosen above.
-        If AnalysisMode = 10 Or Settings(11) = StringTable2.GetString(858417037) Or Settings(11) = StringTable2.GetString(858391274) Or Settings(11) = StringTable2.GetString(858416738) Then ChartTitle = Messages(1151) & StringTable2.GetString(858417031) & Messages(672)
+        If AnalysisMode = 10 Or ekz(11) = StringTable2.GetString(858417037) Or ekz(11) = StringTable2.GetString(858391274) Or ekz(11) = StringTable2.GetString(858416738) Then ChartTitle = Messages(1151) & StringTable2.GetString(858417031) & Messages(672)
 
         ChartSubtitle = StringTable2.GetString(858403443) & Str(cop3) & StringTable2.GetString(858403395) & Str(cop4) & StringTable2.GetString(858414226) & Str(cop5)
 
-        Settings(20) = StringTable2.GetString(858395886)
+        ekz(20) = StringTable2.GetString(858395886)
         ChartState = 1 : ChartReady = True
 
         AnnotatedChart.Visible = True : AnnotatedChart.Refresh()
@@ -108,9 +108,9 @@ Partial Friend NotInheritable Class MainForm9
 
         AnnotatedChart.Visible = True : AnnotatedChart.Refresh()
 
-        ReDim BubbleLabels(0), BubbleX(0), BubbleY(0), BubbleSize(0), BubbleExtra(0), BubbleTags(0)
+        ReDim BubbleLabels(0), BubbleX(0), BubbleY(0), BubbleSizes(0), BubbleExtra(0), BubbleTags(0)
         ChartState = 0 : ChartTitle = Nothing : ChartSubtitle = Nothing
-        ReadMode = 0 : Settings(20) = String.Empty
+        ReadMode = 0 : ekz(20) = String.Empty
     End Sub
 #End Region
 End Class

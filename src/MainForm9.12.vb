@@ -119,7 +119,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' Each click flips _flagE and shows the image for the new state: OffRed when it was on,
     ''' OnGreen when it was off.
     ''' </summary>
-    Private Sub OnToggleImageClick(sender As Object, e As EventArgs)
+    Private Sub OnToggleImageClick(sender As Object, e As EventArgs) Handles GalleryPicture.Click
         Dim bOnOFF As Boolean = _flagE
 
         If bOnOFF Then
@@ -141,7 +141,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' RebuildGalleryItems, so reordering either list changes which action runs. For example,
     ''' position 0 is GetGalleryItem21 under bRSC and GetGalleryItem10 otherwise.
     ''' </summary>
-    Private Sub OnGalleryItemSelectionChanged(sender As Object, e As NGalleryItemSelectionChangedEventArgs)
+    Private Sub OnGalleryItemSelectionChanged(sender As Object, e As NGalleryItemSelectionChangedEventArgs) Handles GalleryPanel.SelectionChanged
 
         ' The wait cursor covers the time the chosen action takes. It is reset to the default at
         ' the end of this method.
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class MainForm9
                     ElseIf e.Item.Index = 8 Then
                         ' Position 8 runs its action only when option 11 matches the given string.
                         ' Otherwise it shows the same message as position 5.
-                        If AppState.sOptionSelected(11) = StringTable2.GetString(858391274) Then
+                        If AppState.ekz(11) = StringTable2.GetString(858391274) Then
                             SecondaryComboBox.Text = AppState.Messages(1360)
                             ApplySelection(SecondaryComboBox, New EventArgs)
                         Else

@@ -116,6 +116,22 @@ Partial Friend NotInheritable Class MainForm9
         Me.SecondApplyButton = New System.Windows.Forms.Button
         Me.SecondCancelButton = New System.Windows.Forms.Button
         Me.GalleryLabel = New System.Windows.Forms.Label
+        ' Names the code gives to controls created above under other names: the two other charts,
+        ' the number and sort lists of the settings group with the group and its label, and the
+        ' guided-mode group with its pairing button.
+        Me.AlternateChart = Me.ChartControl : Me.SecondChart = Me.ChartControl : Me.GraphView = Me.ChartControl : Me.ChartGraph = Me.ChartControl
+        Me.OverlayChart = Me.SecondaryChart : Me.ThirdChart = Me.SecondaryChart : Me.PlotView = Me.SecondaryChart : Me.ChartDialog = Me.SecondaryChart
+        Me.SortComboBox = Me.FilterComboBox
+        Me.CaseLabel = Me.TitleLabel
+        Me.PairingButton = Me.ExtraButton
+        Me.ReductionCaption = Me.FilterGroup
+        Me.ReductionControl = New System.Windows.Forms.Control
+        Me.ClusteringControl = New System.Windows.Forms.Control
+        Me.ClusterInstructionsControl = New System.Windows.Forms.Control
+        Me.HideGridOptionsControl = New System.Windows.Forms.Control
+        Me.GridOptionsControl = New System.Windows.Forms.Control
+        Me.ToggleProgressBar = New System.Windows.Forms.Control
+        Me.MainTitleBox = New System.Windows.Forms.Control
         Me.ContentPanel.SuspendLayout()
         CType(Me.GalleryPanel, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.GalleryPicture, System.ComponentModel.ISupportInitialize).BeginInit()

@@ -35,7 +35,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' Does nothing while events are disabled or while GetComboBox is empty. Otherwise it reruns
     ''' the analysis, stores the analysis parameters and opens the pairing dialog modally.
     ''' </summary>
-    Private Sub ShowSetupDialog(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowSetupDialog(ByVal sender As Object, ByVal e As EventArgs) Handles ExtraComboBox.SelectedIndexChanged
         Dim fullScreen As Short
         Dim feature As String
         ' EventsEnabled is False during form loading, so setting combo box text from code does not
@@ -43,14 +43,14 @@ Partial Friend NotInheritable Class MainForm9
         If AppState.EventsEnabled = False Then Exit Sub
         If GetComboBox.Text <> String.Empty Then
 
-            If AppState.OpenMode = True Then
+            If AppState.OpenModeActive = True Then
                 ' In open mode the crossing total is reset to the available crossings before the
                 ' analysis runs again.
                 AppState.CrossingTotal = AppState.AvailableCrossings
-                If (fullScreen = 1) = False Then RunAnalysis()
+                If (fullScreen = 1) = False Then ReportBuilder.RunAnalysis()
             Else
                 ' Outside open mode the analysis is rerun only while AnnotatedChart is hidden.
-                If (fullScreen = 1) = False And AnnotatedChart.Visible = False Then RunAnalysis()
+                If (fullScreen = 1) = False And AnnotatedChart.Visible = False Then ReportBuilder.RunAnalysis()
             End If
 
             fullScreen = 0
@@ -60,23 +60,23 @@ Partial Friend NotInheritable Class MainForm9
             ' Analysis parameters 15, 16 and 17 are written before the modal dialog opens.
             ' SortComboBox sets parameter 15 to 2 when it shows the first sort item and to 1
             ' otherwise.
-            AppState.AnalysisParams(17) = _baseLimit
+            AppState.elr(17) = _baseLimit
             If SortComboBox.Text = StringTable2.GetString(858405392) Then
-                AppState.AnalysisParams(15) = 2
+                AppState.elr(15) = 2
             Else
-                AppState.AnalysisParams(15) = 1
+                AppState.elr(15) = 1
             End If
             ' Val reads only the leading number of the combo text, so an item " 5" written by Str
             ' gives 5, and text that starts with no digit gives 0.
-            AppState.AnalysisParams(16) = CInt(Val(GetComboBox.Text))
+            AppState.elr(16) = CInt(Val(GetComboBox.Text))
             ' SessionInfo(12) holds its value only while the modal dialog is open and is emptied
             ' as soon as it closes.
-            AppState.SessionInfo(12) = StringTable2.GetString(858405404)
+            AppState.ekz(12) = StringTable2.GetString(858405404)
             FormHost.Forms.PairingDialog.ShowDialog()
             ' ModuleNumber is 1 after loading, 3 after the pairing dialog and 0 once the form is
             ' closing.
             AppState.ModuleNumber = 3
-            AppState.SessionInfo(12) = String.Empty
+            AppState.ekz(12) = String.Empty
         End If
     End Sub
 
@@ -84,26 +84,26 @@ Partial Friend NotInheritable Class MainForm9
     ''' Redraws only when one of the two charts is visible: it clears the stored setting and goes
     ''' through the same validation as a change of ScaleComboBox. RefreshMessages does the same.
     ''' </summary>
-    Private Sub RefreshStatus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RefreshStatus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LayoutComboBox.SelectedIndexChanged
         Dim key As String
         If AppState.EventsEnabled = False Then Exit Sub
         If AnnotatedChart.Visible Or AlternateChart.Visible Then
             key = StringTable2.GetString(858405609)
             AppState.ClearSetting(key)
-            ValidateAndShowBubbleChart(ScaleComboBox, New EventArgs())
+            ApplySelection(ScaleComboBox, New EventArgs())
         End If
     End Sub
 
     ''' <summary>
     ''' Same steps as RefreshStatus, so a change to one should be made to both.
     ''' </summary>
-    Private Sub RefreshMessages(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RefreshMessages(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModeComboBox.SelectedIndexChanged
         Dim key As String
         If AppState.EventsEnabled = False Then Exit Sub
         If AnnotatedChart.Visible Or AlternateChart.Visible Then
             key = StringTable2.GetString(858405609)
             AppState.ClearSetting(key)
-            ValidateAndShowBubbleChart(ScaleComboBox, New EventArgs())
+            ApplySelection(ScaleComboBox, New EventArgs())
         End If
     End Sub
 
@@ -137,7 +137,7 @@ Partial Friend NotInheritable Class MainForm9
         Dim entry As String
 
         If AppState.DarkModeEnabled = True Then
-            AppState.ApplyAlternateColors(Me, AppState.AlternateBackColor, AppState.AlternateForeColor)
+            AppState.ApplyAlternateColors(Me, AppState.PanelColor, AppState.AlternateForeColor)
         End If
 
         ' Multiline lets the inner TextBox take a height other than the one set by its font. It is
@@ -146,9 +146,9 @@ Partial Friend NotInheritable Class MainForm9
         GetSearchBox.TextBox.Location = New Point(GetSearchBox.TextBox.Location.X, 0)
         key = StringTable2.GetString(858405625)
         settingValue = String.Empty
-        Call AppState.ReadSetting(key, settingValue, AppState.SettingsFile)
+        Call AppState.ReadSetting(key, settingValue, AppState.CurrentLabel)
         GetSearchBox.TextBox.Text = UCase(settingValue)
-        AppState.OpenMode = AppState.OpenMode
+        AppState.OpenModeActive = AppState.OpenModeActive
         Me.Icon = FormHost.Forms.MainWindow.Icon
         ' The main window stays hidden while this form is open. FormClosed shows it again,
         ' maximised and back in the taskbar.
@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class MainForm9
 
         ' _baseLimit is the top of the number lists filled below. It is 10 in open mode and
         ' MaxLevels otherwise, and guided mode sets it to 20, overriding both.
-        If AppState.OpenMode = True Then
+        If AppState.OpenModeActive = True Then
             _baseLimit = 10
         Else
             _baseLimit = AppState.MaxLevels
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class MainForm9
         AppState.EventsEnabled = False
         Call AppState.VerifyInstallation()
 
-        If AppState.OpenMode = True Then
+        If AppState.OpenModeActive = True Then
             Me.Text = AppState.Messages(1027)
             HelpTooltip.SetToolTip(GetComboBox, AppState.Messages(243))
             PreviewButton.Text = AppState.Messages(486)
@@ -221,17 +221,17 @@ Partial Friend NotInheritable Class MainForm9
         End If
 
         If AppState.GuidedMode = False Then
-            If AppState.OpenMode = True Then
+            If AppState.OpenModeActive = True Then
                 SecondaryComboBox.Items.Clear()
                 SecondaryComboBox.Items.Add(AppState.Messages(672))
                 SecondaryComboBox.Items.Add(AppState.Messages(1247))
                 SecondaryComboBox.Items.Add(AppState.Messages(667))
                 SecondaryComboBox.Text = AppState.Messages(672)
 
-                If AppState.SessionInfo(1) <> StringTable2.GetString(858406261) Then
+                If AppState.ekz(1) <> StringTable2.GetString(858406261) Then
                     AppState.ProbePath = StringTable2.GetString(858406213)
                 Else
-                    AppState.ProbePath = StringTable2.GetString(858406167) & AppState.SessionInfo(2) & StringTable2.GetString(858406293) & AppState.SessionInfo(3) & StringTable2.GetString(858405991)
+                    AppState.ProbePath = StringTable2.GetString(858406167) & AppState.ekz(2) & StringTable2.GetString(858406293) & AppState.ekz(3) & StringTable2.GetString(858405991)
                 End If
 
                 ' ProbeLength is reset to 0 before CountRows fills it for the path chosen above.
@@ -259,19 +259,19 @@ Partial Friend NotInheritable Class MainForm9
         End If
 
         AppState.DeleteSurvey = False
-        If AppState.OpenMode = True Then
-            If (AppState.SessionInfo(11) = StringTable2.GetString(858391274)) Then
+        If AppState.OpenModeActive = True Then
+            If (AppState.ekz(11) = StringTable2.GetString(858391274)) Then
                 SubtitleLabel.Text = AppState.Messages(1435)
             Else
                 SubtitleLabel.Text = AppState.Messages(311)
             End If
 
-            If AppState.SessionInfo(1) <> StringTable2.GetString(858406261) Then
+            If AppState.ekz(1) <> StringTable2.GetString(858406261) Then
                 _currentUser = AppState.ProfileName
                 Me.Text = AppState.Messages(1027) & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(_currentUser) & StringTable2.GetString(858405935)
             Else
                 _currentUser = AppState.ProfileName
-                Me.Text = AppState.Messages(1027) & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(_currentUser) & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.SessionInfo(3) & StringTable2.GetString(858405935)
+                Me.Text = AppState.Messages(1027) & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(_currentUser) & StringTable2.GetString(858405940) & UCase(AppState.Messages(979)) & StringTable2.GetString(858405921) & AppState.ekz(3) & StringTable2.GetString(858405935)
             End If
         Else
             _currentUser = AppState.ProfileName
@@ -301,13 +301,13 @@ Partial Friend NotInheritable Class MainForm9
         GetComboBox.Visible = True
         ScaleComboBox.Enabled = True
 
-        If AppState.OpenMode = True Then
+        If AppState.OpenModeActive = True Then
             featureFlag = 0
             entry = StringTable2.GetString(858391958)
             If AppState.IsFeatureEnabled(entry) = True Then featureFlag = 1
             ' The extra upper-cased item is added only when the session flag matches and the
             ' feature is enabled. The selected text stays Messages(672).
-            If ((AppState.SessionInfo(11) = StringTable2.GetString(858391274)) And (featureFlag = 1)) Then
+            If ((AppState.ekz(11) = StringTable2.GetString(858391274)) And (featureFlag = 1)) Then
                 SecondaryComboBox.Items.Add(UCase(AppState.Messages(1360)))
                 SecondaryComboBox.Text = AppState.Messages(672)
             End If
@@ -316,7 +316,7 @@ Partial Friend NotInheritable Class MainForm9
         NotesBox.Visible = False
         StatusLabel.Visible = False
 
-        If AppState.OpenMode = True Then
+        If AppState.OpenModeActive = True Then
             StatusLabel.Text = AppState.Messages(1440)
             StatusLabel.Visible = True
         Else
@@ -374,10 +374,10 @@ Partial Friend NotInheritable Class MainForm9
             ReportBuilder.CheckThresholds()
         End If
         If AppState.GuidedMode = False Then
-            If AppState.OpenMode = True Then
-                AppState.SessionInfo(7) = StringTable2.GetString(858401974)
+            If AppState.OpenModeActive = True Then
+                AppState.ekz(7) = StringTable2.GetString(858401974)
                 AppState.AnalysisPending = False
-                Call RunAnalysis()
+                Call ReportBuilder.RunAnalysis()
                 StatusLabel.Text = AppState.Messages(1440)
                 StatusLabel.Visible = True
             Else
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class MainForm9
             GetComboBox.Visible = False
             HelpButton.Visible = True
             PairingButton.Visible = True
-            AppState.SessionInfo(7) = StringTable2.GetString(858401974)
+            AppState.ekz(7) = StringTable2.GetString(858401974)
             SecondaryComboBox.Items.Clear()
             SecondaryComboBox.Items.Add(AppState.Messages(672))
             SecondaryComboBox.Text = AppState.Messages(672)
@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class MainForm9
     Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         AppState.FormOpen = False
         AppState.ModuleNumber = 0
-        FormHost.Forms.ProgressForm.WaitPanel.Visible = False
+        FormHost.Forms.ProgressForm.ProgressIndicator.Visible = False
         Dim key As String = StringTable2.GetString(858406102)
         AppState.ClearSetting(key)
         key = StringTable2.GetString(858406051)

@@ -50,4 +50,57 @@ Partial Friend NotInheritable Class MainForm9
     Friend WithEvents ToolbarSplitButton As System.Windows.Forms.ToolStripSplitButton
     Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FooterButton As System.Windows.Forms.Button
+    Friend WithEvents ExtraComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents ContentPanel As System.Windows.Forms.Panel
+    Friend GalleryItem01 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem02 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem03 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem04 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem05 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem06 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem07 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem08 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem09 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem10 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem11 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem12 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem13 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem14 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem15 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem16 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem17 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem18 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem19 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem20 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem21 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem22 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem23 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem24 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem25 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem26 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem27 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem28 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem29 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem30 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem31 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem32 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem33 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem34 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem35 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem36 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem37 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem38 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem39 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend GalleryItem40 As Nevron.UI.WinForm.Controls.NGalleryItem
+    Friend WithEvents PrimaryButton As Nevron.UI.WinForm.Controls.NButton
+    Friend WithEvents SidePanel As System.Windows.Forms.Panel
+    Friend WithEvents SettingsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents SubmitButton As System.Windows.Forms.Button
+    Friend WithEvents FilterComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents ExtraButton As System.Windows.Forms.Button
+    Friend WithEvents SecondToolbarButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SearchBox As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents SecondApplyButton As System.Windows.Forms.Button
+    Friend WithEvents SecondCancelButton As System.Windows.Forms.Button
 End Class

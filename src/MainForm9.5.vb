@@ -49,10 +49,10 @@ Partial Friend NotInheritable Class MainForm9
         _flagA = False
 
         If AppState.CurrentSystem = True Then
-            AppState.RunQuery(StringTable2.GetString(858406051))
+            AppState.DropTable(StringTable2.GetString(858406051))
             _shortStateA = 0
             If AppState.QueryHasRows(StringTable2.GetString(858405609)) Then _shortStateA = 1
-            AppState.RunQuery(StringTable2.GetString(858406064))
+            AppState.DropTable(StringTable2.GetString(858406064))
             selectVerbs = 0
             If AppState.QueryHasRows(StringTable2.GetString(858405910)) Then selectVerbs = 1
 
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class MainForm9
             CorpusTextFilter()
             AppState.ProbePath = StringTable2.GetString(858408818)
             AppState.RunStatement(AppState.ProbePath)
-            AppState.RunQuery(StringTable2.GetString(858406051))
+            AppState.DropTable(StringTable2.GetString(858406051))
             _shortStateA = 0
             If AppState.QueryHasRows(StringTable2.GetString(858405609)) Then _shortStateA = 1
             selectVerbs = 0

@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class MainForm9
         AppState.ProbePath = StringTable2.GetString(858411181) : AppState.UpdateStatus(AppState.ProbePath)     ' colonne cluster
         stepName = StringTable2.GetString(858411108) : AppState.TraceStep(stepName)
     End Sub
-    Private Sub OpenWordWindow(ByVal sender As Object, ByVal e As System.EventArgs)  ' apre finestra parola
+    Private Sub HandleSubmitClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubmitButton.Click  ' apre finestra parola
         Dim nr As Integer
 
 
@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class MainForm9
 
                 Case 3          ' in coc
 
-                    If AppState.ContextKeys(11) <> StringTable2.GetString(858391274) Then  ' "Doc_"
+                    If AppState.ekz(11) <> StringTable2.GetString(858391274) Then  ' "Doc_"
                         ' per bilanci
                         AppState.ProbePath = StringTable2.GetString(858412031) '"select d.SysContext,l.valore, l.IdLem from lem_symbol as l, lem_docs as d where l.IdLem = d.IDLemma order by d.SysContext"
 
@@ -141,12 +141,12 @@ Partial Friend NotInheritable Class MainForm9
             FormHost.Current.ProgressWindow.HeaderLabel.Visible = False
             FormHost.Current.ProgressWindow.MessageLabel.Text = AppState.Messages(424)
             FormHost.Current.ProgressWindow.MessageLabel.Visible = True
-            FormHost.Current.ProgressWindow.DetailLabel.Visible = False
-            FormHost.Current.ProgressWindow.CountLabel.Visible = False
-            FormHost.Current.ProgressWindow.StepProgressBar.Visible = False
-            FormHost.Current.ProgressWindow.TotalProgressBar.Visible = False
-            FormHost.Current.ProgressWindow.StopButton.Visible = False
-            FormHost.Current.ProgressWindow.WaitPicture.Visible = True
+            FormHost.Current.ProgressWindow.InfoLabel.Visible = False
+            FormHost.Current.ProgressWindow.FirstOption.Visible = False
+            FormHost.Current.ProgressWindow.SecondOption.Visible = False
+            FormHost.Current.ProgressWindow.ThirdOption.Visible = False
+            FormHost.Current.ProgressWindow.OkButton.Visible = False
+            FormHost.Current.ProgressWindow.ProgressIndicator.Visible = True
             FormHost.Current.ProgressWindow.Show() : FormHost.Current.ProgressWindow.Refresh()
             Cursor.Current = Cursors.WaitCursor
 
@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class MainForm9
         End If
 
     End Sub
-    Private Sub StartSimulation(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShowChartMenus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
 
         Dim er As Integer
 
@@ -208,10 +208,10 @@ Partial Friend NotInheritable Class MainForm9
         End If
 
     End Sub
-    Private Sub RebuildGalleryItems(ByVal sender As Object, ByVal e As System.EventArgs)   ' esporta Tabelle Multiple
+    Private Sub ExportResults(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportButton.Click   ' esporta Tabelle Multiple
         Dim grid As System.Windows.Forms.DataGridView
 
-        If AppState.AssociationsVisible Then
+        If AppState.ShowAssociations Then
 
             ' The associations table is queried and converted only once per form instance.
             If Not _flagC Then

@@ -10,7 +10,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' <summary>
     ''' Builds the tables of the closest items when missing and shows them in the grid
     ''' </summary>
-    Private Sub LoadReportData(ByVal sender As Object, ByVal y As EventArgs)
+    Private Sub LoadReportData(ByVal sender As Object, ByVal y As EventArgs) Handles CloseButton.Click
 
         Cursor.Current = Cursors.WaitCursor
         Dim K As Integer
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' <summary>
     ''' Fills the grid with the table that matches the current mode
     ''' </summary>
-    Private Sub FillGridForMode(ByVal e As Object, ByVal y As EventArgs)
+    Private Sub FillGridForMode(ByVal e As Object, ByVal y As EventArgs) Handles ExtraButton.Click
 
         Dim msg As String = String.Empty
         If Not AppState._isLocked Then
@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' <summary>
     ''' Fills the grid and sorts it by its third column, descending
     ''' </summary>
-    Private Sub LoadSortedGrid(ByVal e As Object, ByVal y As EventArgs)
+    Private Sub LoadSortedGrid(ByVal e As Object, ByVal y As EventArgs) Handles HelpButton.Click
 
         AppState.ProbePath = StringTable2.GetString(858418514)
         Dim dtB As DataTable = AppState.QueryTable(AppState.ProbePath)
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' <summary>
     ''' Handles the items of the row context menu
     ''' </summary>
-    Private Sub OnToolStripItemClicked(ByVal e As Object, ByVal ac As ToolStripItemClickedEventArgs)
+    Private Sub OnToolStripItemClicked(ByVal e As Object, ByVal ac As ToolStripItemClickedEventArgs) Handles RowContextMenu.ItemClicked
 
         Dim x As String = ac.ClickedItem.ToString()
         RowContextMenu.Hide()
@@ -257,7 +257,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' <summary>
     ''' Shows the chart of the item in the clicked row
     ''' </summary>
-    Private Sub OnGridCellClicked(ByVal e As Object, ByVal y As DataGridViewCellEventArgs)
+    Private Sub OnGridCellClicked(ByVal e As Object, ByVal y As DataGridViewCellEventArgs) Handles ResultsGrid.CellClick
 
         Dim preLab As String
         Dim strArr As String()
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class MainForm9
         GetSearchBox.TextBox.Location = New Point(GetSearchBox.TextBox.Location.X, 0)
 
         Dim ttl As String = StringTable2.GetString(858405625), cnt As String = String.Empty
-        AppState.LookupText(ttl, cnt, AppState.CurrentLanguage)
+        AppState.LookupText(ttl, cnt, AppState.CurrentLabel)
         GetSearchBox.TextBox.Text = UCase(cnt)
 
     End Sub
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' <summary>
     ''' Shows or hides the search box
     ''' </summary>
-    Private Sub ToggleSearchBox(ByVal e As Object, ByVal y As System.EventArgs)
+    Private Sub ToggleSearchBox(ByVal e As Object, ByVal y As System.EventArgs) Handles SecondToolbarButton.Click
         If ToolbarButton.Height < 30 Then
             ShowSearchBox(Me, New EventArgs)
             GetToolbarButton.Image = ImageResources.CollapseImage

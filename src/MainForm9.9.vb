@@ -1,11 +1,11 @@
 Partial Friend NotInheritable Class MainForm9
     Inherits System.Windows.Forms.Form
 
-    Private Sub BuildReportGrid(ByVal e As Object, ByVal as1 As System.EventArgs)
+    Private Sub BuildReportGrid(ByVal e As Object, ByVal as1 As System.EventArgs) Handles ApplyButton.Click
         AppState.ProbePath = StringTable2.awk(858412758)
         Dim pdtFreqTotalFixed As DataTable = AppState.glf(AppState.ProbePath)
         Dim PRows As Integer = pdtFreqTotalFixed.Rows.Count
-        Dim PCols As Integer = pdtFreqTotalFixed.Rows.Count
+        Dim PCols As Integer = pdtFreqTotalFixed.Columns.Count
         AppState.eqb = PCols
         Dim pColOffset As Integer
         Dim pSelectedCols As Integer
@@ -43,15 +43,15 @@ Partial Friend NotInheritable Class MainForm9
             AppState.emr = CShort(pSelectedCols)
             AppState.enx = False
             FormHost.glu.gnt.Text = AppState.Messages(1082)
-            FormHost.glu.gnt.__n77a7e73eaca4c70b0e993656.Visible = False
-            FormHost.glu.gnt.__n701ad67cdd8a748cb76c72ee.Text = AppState.Messages(424)
-            FormHost.glu.gnt.__n701ad67cdd8a748cb76c72ee.Visible = True
-            FormHost.glu.gnt.__na13ad1d8f306e8776f4979ef.Visible = False
-            FormHost.glu.gnt.__neaa03f76366efa94780bebce.Visible = False
-            FormHost.glu.gnt.__nf227de9aa42d26b5bb4e383a.Visible = False
-            FormHost.glu.gnt.__n0bdeac8ce258504c61c48605.Visible = False
-            FormHost.glu.gnt.__n06f3b01c1a5e291477478b19.Visible = False
-            FormHost.glu.gnt.__n916ebddce72cda39bcfd5d6a.Visible = True
+            FormHost.glu.gnt.HeaderLabel.Visible = False
+            FormHost.glu.gnt.MessageLabel.Text = AppState.Messages(424)
+            FormHost.glu.gnt.MessageLabel.Visible = True
+            FormHost.glu.gnt.InfoLabel.Visible = False
+            FormHost.glu.gnt.FirstOption.Visible = False
+            FormHost.glu.gnt.SecondOption.Visible = False
+            FormHost.glu.gnt.ThirdOption.Visible = False
+            FormHost.glu.gnt.OkButton.Visible = False
+            FormHost.glu.gnt.ProgressIndicator.Visible = True
             FormHost.glu.gnt.Show()
             FormHost.glu.gnt.Refresh()
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
@@ -92,7 +92,7 @@ Partial Friend NotInheritable Class MainForm9
         End If
     End Sub
 
-    Private Sub HandleActionClick(ByVal e As Object, ByVal as2 As System.EventArgs)
+    Private Sub HandleActionClick(ByVal e As Object, ByVal as2 As System.EventArgs) Handles PrimaryButton.Click
 
         If SecondaryComboBox.Text = AppState.Messages(667) Or SecondaryComboBox.Text = AppState.Messages(1360) Then
             MsgBox(StringTable2.awk(858416494))

@@ -24,8 +24,6 @@ Partial Friend NotInheritable Class MainForm9
     Friend WithEvents _rifCorpusBox As System.Windows.Forms.TextBox
     Friend WithEvents _toolTip As System.Windows.Forms.ToolTip
     Friend WithEvents _exitButton As System.Windows.Forms.Button
-    Friend WithEvents _helpButton As System.Windows.Forms.Button
-    Friend WithEvents _exportButton As System.Windows.Forms.Button
     Friend WithEvents _pegoChart As Gigasoft.ProEssentials.Pego
     Friend WithEvents _pe3doChart As Gigasoft.ProEssentials.Pe3do
     Friend WithEvents _pesgoChart As Gigasoft.ProEssentials.Pesgo
@@ -45,7 +43,6 @@ Partial Friend NotInheritable Class MainForm9
     Friend WithEvents _secondComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents _yFrame As System.Windows.Forms.GroupBox
     Friend WithEvents _outputPanel As System.Windows.Forms.Panel
-    Friend WithEvents _toolsPanel As System.Windows.Forms.Panel
     Friend WithEvents _pulsePanel As System.Windows.Forms.Panel
     Friend WithEvents _matrixClusterLabel As System.Windows.Forms.Label
     Friend WithEvents _shortHelpLabel As System.Windows.Forms.Label
@@ -60,20 +57,14 @@ Partial Friend NotInheritable Class MainForm9
     Friend WithEvents _dataGrid As System.Windows.Forms.DataGridView
     Friend WithEvents _svdFrame As System.Windows.Forms.GroupBox
     Friend WithEvents _svdSummaryButton As System.Windows.Forms.Button
-    Friend WithEvents _svdDocumentsButton As System.Windows.Forms.Button
     Friend WithEvents _svdWordsButton As System.Windows.Forms.Button
     Friend WithEvents _contextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents _saveAsXlsItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _saveAsCsvItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _toolStrip As System.Windows.Forms.ToolStrip
     Friend WithEvents _toolStripButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents _toolStripSplitButton As System.Windows.Forms.ToolStripSplitButton
-    Friend WithEvents _reduceItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _enlargeItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _toolStripButton2 As System.Windows.Forms.ToolStripButton
     Friend WithEvents _clusterSvdButton As System.Windows.Forms.Button
     Friend WithEvents _tsneButton As System.Windows.Forms.Button
-    Friend WithEvents _galleryPanel As System.Windows.Forms.Panel
     Friend WithEvents _galleryItem1 As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents _galleryItem2 As Nevron.UI.WinForm.Controls.NGalleryItem
     Friend WithEvents _galleryItem3 As Nevron.UI.WinForm.Controls.NGalleryItem

@@ -245,7 +245,7 @@ Partial Friend Class OptionsDialog2
             ' The ReadMode values are reversed here: the single-item option gives 1 and the whole
             ' set gives 2, the opposite of the general case at the end.
             If _Option1_1.Checked Then
-                AppState.Selection(19) = Trim(ComboInput.Text)
+                AppState.ekz(19) = Trim(ComboInput.Text)
                 AppState.ReadMode = 1
             Else
                 AppState.ReadMode = 2
@@ -259,11 +259,11 @@ Partial Friend Class OptionsDialog2
             AppState.LabelOutput = 0
 
             If _Option1_1.Checked Then
-                AppState.Selection(19) = Trim(ComboInput.Text)
+                AppState.ekz(19) = Trim(ComboInput.Text)
             Else
                 ' An empty Selection(19) means the whole set. ReadMode is 2 for both choices in
                 ' these modes.
-                AppState.Selection(19) = String.Empty
+                AppState.ekz(19) = String.Empty
             End If
             AppState.ReadMode = 2
             Me.Close() : Me.Dispose() : Exit Sub

@@ -414,7 +414,7 @@ Partial Module ReportBuilder
             If i = n Then Exit For
         Next
         method = 9
-        AppState.Settings(15) = 2
+        AppState.elr(15) = 2
         AppState.AnalysisFlag = True
         Clusterer.Cluster(n, n, method, distances)
     End Sub

@@ -27,7 +27,7 @@ Partial Module ReportBuilder
         Dim rf As DendrogramTree
         '
         If e Then
-            Std = StringTable2.Msg(857735840) : AppState.RunStatement(Std)
+            Std = StringTable2.Msg(857735840) : AppState.DropTable(Std)
             AppState.ProbePath = StringTable2.Msg(857735861) : AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.Msg(857736565) : SourceTable = AppState.GetTable(AppState.ProbePath)
             ' The last three columns of the table are not cluster columns, so N counts only the
@@ -42,7 +42,7 @@ Partial Module ReportBuilder
             startCol = CShort(N - 1)
             For j = startCol To 0 Step -1 : fromrow = fromrow & StringTable2.Msg(858459893) & Trim(Str(j)) & StringTable2.Msg(858393101) : Next j
             torow = StringTable2.Msg(858459893) & Trim(Str(N))
-            Std = StringTable2.Msg(857735840) : AppState.RunStatement(Std)
+            Std = StringTable2.Msg(857735840) : AppState.DropTable(Std)
             AppState.ProbePath = StringTable2.Msg(857892119) & fromrow & StringTable2.Msg(857736481) & torow & StringTable2.Msg(858431201) & CStr(oldelp) & StringTable2.Msg(858545617)
             AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.Msg(857736682) : AppState.ProbeLength = 0 : AppState.ExecuteNonQuery(AppState.ProbePath, AppState.ProbeLength) : k4 = CInt(AppState.ProbeLength) : AppState.ProbeLength = 0
@@ -50,7 +50,7 @@ Partial Module ReportBuilder
             ' N is recomputed here from the matrix table, replacing the value counted from the
             ' cluster table.
             N = MatrixTable.Columns.Count - 3
-            Std = StringTable2.Msg(857736582) : AppState.RunStatement(Std)
+            Std = StringTable2.Msg(857736582) : AppState.DropTable(Std)
             AppState.ProbePath = StringTable2.Msg(857736598) : AppState.ExecuteSql(AppState.ProbePath)
             ' Create support table
             ContingencyTable = New DataTable
@@ -89,7 +89,7 @@ Partial Module ReportBuilder
             prevName = StringTable2.Msg(858459893) & Trim(Str(N - 1))
             AppState.ProbePath = StringTable2.Msg(857892119) & prevName & StringTable2.Msg(857737186) & prevName & StringTable2.Msg(857736429) & prevName & "]"
             M = 0 : AppState.QueryNumber(AppState.ProbePath, M)
-            Std = StringTable2.Msg(857737159) : AppState.RunStatement(Std)
+            Std = StringTable2.Msg(857737159) : AppState.DropTable(Std)
             AppState.ProbePath = StringTable2.Msg(857737179) : AppState.ExecuteSql(AppState.ProbePath)
             ' Create support table
             FilterTable = New DataTable : FilterTable.Columns.Add(StringTable2.Msg(857737107))
@@ -120,18 +120,18 @@ Partial Module ReportBuilder
                 Next k2
             Next pc
             filterName = StringTable2.Msg(857737159) : AppState.SaveTable(FilterTable, filterName)
-            Std = StringTable2.Msg(858431921) : AppState.RunStatement(Std)
+            Std = StringTable2.Msg(858431921) : AppState.DropTable(Std)
             AppState.ProbePath = StringTable2.Msg(857741606) : AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.Msg(857741744) & Trim(Str(N)) & StringTable2.Msg(857741434) : AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.Msg(857741341) & Trim(Str(N - 1)) & StringTable2.Msg(857741434) : AppState.ExecuteSql(AppState.ProbePath)
-            Std = StringTable2.Msg(857735840) : AppState.RunStatement(Std)
+            Std = StringTable2.Msg(857735840) : AppState.DropTable(Std)
             AppState.ProbePath = StringTable2.Msg(857741479) : AppState.ExecuteSql(AppState.ProbePath)
-            Std = StringTable2.Msg(858431921) : AppState.RunStatement(Std)
+            Std = StringTable2.Msg(858431921) : AppState.DropTable(Std)
             AppState.ProbePath = StringTable2.Msg(857742188) : AppState.ExecuteSql(AppState.ProbePath)
-            Std = StringTable2.Msg(857735840) : AppState.RunStatement(Std)
+            Std = StringTable2.Msg(857735840) : AppState.DropTable(Std)
             AppState.ProbePath = StringTable2.Msg(857741479) : AppState.ExecuteSql(AppState.ProbePath)
-            Std = StringTable2.Msg(858431921) : AppState.RunStatement(Std)
-            Std = StringTable2.Msg(857737159) : AppState.RunStatement(Std)
+            Std = StringTable2.Msg(858431921) : AppState.DropTable(Std)
+            Std = StringTable2.Msg(857737159) : AppState.DropTable(Std)
             AppState.ProbePath = StringTable2.Msg(857736682) : AppState.ProbeLength = 0 : AppState.ExecuteNonQuery(AppState.ProbePath, AppState.ProbeLength) : k4 = CInt(AppState.ProbeLength + 1) : AppState.ProbeLength = 0
             ' After the expansion only the step from column 0 to column 1 is processed.
             N = 1
@@ -200,8 +200,8 @@ Partial Module ReportBuilder
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
-        AppState.CsvBuffer = "" : fgs = AppState.OutputFolder & StringTable2.Msg(858457109) : AppState.ProcessOutputFile(fgs) : rf.WriteTree(fgs) : AppState.ProcessOutputFile(fgs) : AppState.CloseDatabase()
-        Std = StringTable2.Msg(857735840) : AppState.RunStatement(Std)
+        AppState.CsvBuffer = "" : fgs = AppState.WorkFolder & StringTable2.Msg(858457109) : AppState.ProcessOutputFile(fgs) : rf.WriteTree(fgs) : AppState.ProcessOutputFile(fgs) : AppState.CloseDatabase()
+        Std = StringTable2.Msg(857735840) : AppState.DropTable(Std)
     End Sub
 
 #End Region

@@ -162,7 +162,7 @@ Partial Module ReportBuilder
         ReDim euclidean(lastColumn, lastColumn)
         ' cosine
         For first = 1 To lastColumn
-            For second = first + 1 To lastColumn
+            For second As Integer = first + 1 To lastColumn
                 For position = 1 To rowCount
                     ' Columns are unit length here, so the dot product is the cosine; the diagonal
                     ' stays 0, not 1.
@@ -172,20 +172,20 @@ Partial Module ReportBuilder
         Next
         ' Euclid
         For first = 1 To lastColumn
-            For second = first + 1 To lastColumn
+            For second As Integer = first + 1 To lastColumn
                 For position = 1 To rowCount
                     euclidean(first, second) = euclidean(first, second) + (matrix(first, position) - matrix(second, position)) ^ 2
                 Next
             Next
         Next
         For first = 1 To lastColumn
-            For second = 1 To lastColumn
+            For second As Integer = 1 To lastColumn
                 ' For unit columns the distance is sqrt(2 - 2*cos); cosine 0.5 gives 1.0.
                 euclidean(first, second) = Math.Sqrt(euclidean(first, second))
             Next
         Next
         For first = 1 To lastColumn
-            For second = 1 To lastColumn
+            For second As Integer = 1 To lastColumn
                 ' Runs after the square root so both halves hold roots; each lower cell copies the
                 ' upper one before it is read back.
                 euclidean(second, first) = euclidean(first, second)
@@ -267,10 +267,10 @@ Partial Module ReportBuilder
         AppState.ResetTable(StringTable2.GetString(858435051))
         sql = StringTable2.GetString(857740943)
         AppState.ExecuteSql(sql)
-        AppState.ResetTable(AppState.TableQuery, Nothing)
-        AppState.LoadTable(AppState.TableQuery)
+        AppState.ResetTable(AppState.QueryText, Nothing)
+        AppState.LoadTable(AppState.QueryText)
         AppState.ResetTable(StringTable2.GetString(858431776))
-        Dim categoryTable As System.Data.DataTable = AppState.LoadTable(AppState.TableQuery)
+        Dim categoryTable As System.Data.DataTable = AppState.LoadTable(AppState.QueryText)
         For position = 0 To categoryTable.Rows.Count - 1
             For index = 1 To categoryTable.Columns.Count - 1
                 ' Convert.ToString turns DBNull into an empty string, so null cells are written as

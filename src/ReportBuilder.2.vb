@@ -32,7 +32,7 @@ Partial Module ReportBuilder
         If AppState.LoadMode <> 3 Then
             Tprogress = StringTable2.awk(858429046)
             AppState.ShowProgress(Tprogress)
-            If AppState.Selection(1) = String.Empty Then
+            If AppState.ekz(1) = String.Empty Then
                 AppState.ProbePath = StringTable2.awk(857975043)
             Else
                 AppState.ProbePath = StringTable2.awk(857975203)
@@ -64,10 +64,10 @@ Partial Module ReportBuilder
             askFlag = 1
         End If
 
-        If AppState.Selection(1) = String.Empty Then
+        If AppState.ekz(1) = String.Empty Then
             AppState.ProbePath = StringTable2.awk(857975669)
         Else
-            If AppState.Selection(2) <> StringTable2.awk(858392959) Then
+            If AppState.ekz(2) <> StringTable2.awk(858392959) Then
                 AppState.ProbePath = StringTable2.awk(857975734)
             Else
                 AppState.ProbePath = StringTable2.awk(857975484)
@@ -147,8 +147,8 @@ Partial Module ReportBuilder
 
         ' A threshold of at least 1 keeps zero cells out of the table. The raised value stays in
         ' Settings for later runs.
-        If AppState.Settings(48) = 0 Then
-            AppState.Settings(48) = 1
+        If AppState.elr(48) = 0 Then
+            AppState.elr(48) = 1
         End If
 
         ' The matrix is symmetric, so each pair is written twice, once as (i, j) and once as (j,
@@ -156,7 +156,7 @@ Partial Module ReportBuilder
         For i = 1 To size
             For j = 1 To size
                 ' non mette dati sulla diagonale
-                If i <> j And matrix(i, j) >= AppState.Settings(48) Then
+                If i <> j And matrix(i, j) >= AppState.elr(48) Then
                     row = resultTable.NewRow()
                     row(StringTable2.awk(858466982)) = i
                     row(StringTable2.awk(858466994)) = j
@@ -181,7 +181,7 @@ Partial Module ReportBuilder
         AppState.ExecuteQuery(AppState.ProbePath)
 
         AppState.ProbePath = StringTable2.awk(857976004)
-        connString = AppState.ConnectionPrefix & AppState.ConnectionDatabase & AppState.ConnectionSuffix
+        connString = AppState.ConnectionProvider & AppState.ConnectionOptions & AppState.ConnectionSource
 
         adapter = New SqlDataAdapter()
         cnn = New SqlConnection(connString)
@@ -247,7 +247,7 @@ Partial Module ReportBuilder
         Tprogress = StringTable2.awk(858429046)
         AppState.ShowProgress(Tprogress)
 
-        If AppState.Selection(1) = String.Empty Then
+        If AppState.ekz(1) = String.Empty Then
             AppState.ProbePath = StringTable2.awk(857975043)
         Else
             AppState.ProbePath = StringTable2.awk(857976746)
@@ -269,7 +269,7 @@ Partial Module ReportBuilder
 
         ReDim matrix(size, size)
         ' CShort throws an overflow if the setting is above 32767.
-        window = CShort(AppState.Settings(49))
+        window = CShort(AppState.elr(49))
 
         Tprogress = StringTable2.awk(858468364)
         If AppState.IsOptionSet(Tprogress) Then
@@ -277,10 +277,10 @@ Partial Module ReportBuilder
         End If
 
         Try
-            If AppState.Selection(1) = String.Empty Then
+            If AppState.ekz(1) = String.Empty Then
                 AppState.ProbePath = StringTable2.awk(857976373)
             Else
-                If AppState.Selection(2) <> StringTable2.awk(858392959) Then
+                If AppState.ekz(2) <> StringTable2.awk(858392959) Then
                     AppState.ProbePath = StringTable2.awk(857973075)
                 Else
                     AppState.ProbePath = StringTable2.awk(857972814)
@@ -369,7 +369,7 @@ Partial Module ReportBuilder
         For i = 1 To size
             For j = 1 To size
                 ' non mette dati sulla diagonale
-                If i <> j And matrix(i, j) >= AppState.Settings(48) Then
+                If i <> j And matrix(i, j) >= AppState.elr(48) Then
                     row = resultTable.NewRow()
                     row(StringTable2.awk(858466982)) = i
                     row(StringTable2.awk(858466994)) = j
@@ -412,16 +412,16 @@ Partial Module ReportBuilder
         Cursor.Current = Cursors.WaitCursor
 
         FormHost.Current.ProgressForm.Text = AppState.Messages(1240)
-        FormHost.Current.ProgressForm.StatusLabel.Text = AppState.Messages(422) & StringTable2.awk(857973456)
-        FormHost.Current.ProgressForm.CaptionLabel.Text = UCase(AppState.Messages(219))
-        FormHost.Current.ProgressForm.StatusLabel.Visible = True
-        FormHost.Current.ProgressForm.CaptionLabel.Visible = True
-        FormHost.Current.ProgressForm.HiddenControl1.Visible = False
-        FormHost.Current.ProgressForm.HiddenControl2.Visible = False
-        FormHost.Current.ProgressForm.HiddenControl3.Visible = False
-        FormHost.Current.ProgressForm.HiddenControl4.Visible = False
-        FormHost.Current.ProgressForm.HiddenControl5.Visible = False
-        FormHost.Current.ProgressForm.WaitIndicator.Visible = True
+        FormHost.Current.ProgressForm.HeaderLabel.Text = AppState.Messages(422) & StringTable2.awk(857973456)
+        FormHost.Current.ProgressForm.MessageLabel.Text = UCase(AppState.Messages(219))
+        FormHost.Current.ProgressForm.HeaderLabel.Visible = True
+        FormHost.Current.ProgressForm.MessageLabel.Visible = True
+        FormHost.Current.ProgressForm.InfoLabel.Visible = False
+        FormHost.Current.ProgressForm.FirstOption.Visible = False
+        FormHost.Current.ProgressForm.SecondOption.Visible = False
+        FormHost.Current.ProgressForm.ThirdOption.Visible = False
+        FormHost.Current.ProgressForm.OkButton.Visible = False
+        FormHost.Current.ProgressForm.ProgressIndicator.Visible = True
         FormHost.Current.ProgressForm.Show()
         FormHost.Current.ProgressForm.Refresh()
 
@@ -457,7 +457,7 @@ Partial Module ReportBuilder
         Next
 
         ' With the value 38, only normalized is filled and result is left as passed in.
-        If AppState.Settings(38) = 38 Then
+        If AppState.elr(38) = 38 Then
             For k = 0 To CInt(count - 1)
                 ' Each entry is divided by its row's length. Values 3 and 4 give 25, so the
                 ' results are 0.6 and 0.8. A row whose listed values are all 0 gives 0/0, which in
@@ -504,16 +504,16 @@ Partial Module ReportBuilder
             Next
 
             FormHost.Current.ProgressForm.Text = AppState.Messages(1240)
-            FormHost.Current.ProgressForm.StatusLabel.Text = AppState.Messages(422) & StringTable2.awk(857973431)
-            FormHost.Current.ProgressForm.CaptionLabel.Text = UCase(AppState.Messages(219))
-            FormHost.Current.ProgressForm.StatusLabel.Visible = True
-            FormHost.Current.ProgressForm.CaptionLabel.Visible = True
-            FormHost.Current.ProgressForm.HiddenControl1.Visible = False
-            FormHost.Current.ProgressForm.HiddenControl2.Visible = False
-            FormHost.Current.ProgressForm.HiddenControl3.Visible = False
-            FormHost.Current.ProgressForm.HiddenControl4.Visible = False
-            FormHost.Current.ProgressForm.HiddenControl5.Visible = False
-            FormHost.Current.ProgressForm.WaitIndicator.Visible = True
+            FormHost.Current.ProgressForm.HeaderLabel.Text = AppState.Messages(422) & StringTable2.awk(857973431)
+            FormHost.Current.ProgressForm.MessageLabel.Text = UCase(AppState.Messages(219))
+            FormHost.Current.ProgressForm.HeaderLabel.Visible = True
+            FormHost.Current.ProgressForm.MessageLabel.Visible = True
+            FormHost.Current.ProgressForm.InfoLabel.Visible = False
+            FormHost.Current.ProgressForm.FirstOption.Visible = False
+            FormHost.Current.ProgressForm.SecondOption.Visible = False
+            FormHost.Current.ProgressForm.ThirdOption.Visible = False
+            FormHost.Current.ProgressForm.OkButton.Visible = False
+            FormHost.Current.ProgressForm.ProgressIndicator.Visible = True
             FormHost.Current.ProgressForm.Show()
             FormHost.Current.ProgressForm.Refresh()
 

@@ -32,13 +32,13 @@ Partial Module ReportBuilder
 
             ' When Options(1) differs from the tested value, a fixed query is used; otherwise
             ' Options(2) and Options(3) are spliced into it. The same split recurs below.
-            If AppState.Options(1) <> StringTable2.GetString(858377767) Then
+            If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                 AppState.ProbePath = StringTable2.GetString(857974673)
             Else
                 AppState.ProbePath = StringTable2.GetString(857974310) & _
-                 AppState.Options(2) & _
+                 AppState.ekz(2) & _
                 StringTable2.GetString(858315267) & _
-                 AppState.Options(3) & _
+                 AppState.ekz(3) & _
                 StringTable2.GetString(858392976)
             End If
 
@@ -62,13 +62,13 @@ Partial Module ReportBuilder
 
                 value = 0
 
-                If AppState.Options(1) <> StringTable2.GetString(858377767) Then
+                If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                     AppState.ProbePath = StringTable2.GetString(857979058)
                 Else
                     AppState.ProbePath = StringTable2.GetString(858590221) & _
-                     AppState.Options(2) & _
+                     AppState.ekz(2) & _
                      StringTable2.GetString(858315267) & _
-                     AppState.Options(3) & _
+                     AppState.ekz(3) & _
                     StringTable2.GetString(857979672)
                 End If
 
@@ -137,15 +137,15 @@ Partial Module ReportBuilder
                     FormHost.MainForm.ProgressForm.Close()
 
                     FormHost.MainForm.ProgressForm.Text = AppState.Messages(1410)
-                    FormHost.MainForm.ProgressForm.TopPanel.Visible = False
-                    FormHost.MainForm.ProgressForm.StatusLabel.Text = AppState.Messages(422)
-                    FormHost.MainForm.ProgressForm.StatusLabel.Visible = True
-                    FormHost.MainForm.ProgressForm.LeftPanel.Visible = False
-                    FormHost.MainForm.ProgressForm.RightPanel.Visible = False
-                    FormHost.MainForm.ProgressForm.FirstButton.Visible = False
-                    FormHost.MainForm.ProgressForm.SecondButton.Visible = False
-                    FormHost.MainForm.ProgressForm.ThirdButton.Visible = False
-                    FormHost.MainForm.ProgressForm.WaitIndicator.Visible = True
+                    FormHost.MainForm.ProgressForm.HeaderLabel.Visible = False
+                    FormHost.MainForm.ProgressForm.MessageLabel.Text = AppState.Messages(422)
+                    FormHost.MainForm.ProgressForm.MessageLabel.Visible = True
+                    FormHost.MainForm.ProgressForm.InfoLabel.Visible = False
+                    FormHost.MainForm.ProgressForm.FirstOption.Visible = False
+                    FormHost.MainForm.ProgressForm.SecondOption.Visible = False
+                    FormHost.MainForm.ProgressForm.ThirdOption.Visible = False
+                    FormHost.MainForm.ProgressForm.OkButton.Visible = False
+                    FormHost.MainForm.ProgressForm.ProgressIndicator.Visible = True
 
                     FormHost.MainForm.ProgressForm.Show()
                     ' Refresh paints it immediately, because the drops and SQL below run on this
@@ -209,7 +209,7 @@ Partial Module ReportBuilder
                             contextColumn = StringTable2.GetString(858304829)
                         End If
 
-                        If AppState.Options(1) <> StringTable2.GetString(858377767) Then
+                        If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                             AppState.ProbePath = StringTable2.GetString(857976882) & _
                             contextColumn & _
                             StringTable2.GetString(857977673) & _
@@ -220,18 +220,18 @@ Partial Module ReportBuilder
                             AppState.ExecuteSql(AppState.ProbePath)
                         Else
                             AppState.ProbePath = StringTable2.GetString(857977584) & _
-                             AppState.Options(2) & _
+                             AppState.ekz(2) & _
                             StringTable2.GetString(858305804) & _
-                            AppState.Options(3) & _
+                            AppState.ekz(3) & _
                             StringTable2.GetString(857978355) & _
                              contextColumn & _
                             StringTable2.GetString(857978316)
                             AppState.ExecuteSql(AppState.ProbePath)
 
                             AppState.ProbePath = StringTable2.GetString(857977956) & _
-                             AppState.Options(2) & _
+                             AppState.ekz(2) & _
                             StringTable2.GetString(858315267) & _
-                             AppState.Options(3) & _
+                             AppState.ekz(3) & _
                             StringTable2.GetString(857978711)
                             AppState.ExecuteSql(AppState.ProbePath)
 
@@ -343,7 +343,7 @@ Partial Module ReportBuilder
 
                     ' The first row carries Options(2) and Options(3) only when Options(1) matches
                     ' the tested value.
-                    If AppState.Options(1) <> StringTable2.GetString(858377767) Then
+                    If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
 
                         firstRow = columnsTable.NewRow()
                         firstRow(StringTable2.GetString(857983978)) = StringTable2.GetString(858402430)
@@ -360,8 +360,8 @@ Partial Module ReportBuilder
 
                         firstRow = columnsTable.NewRow()
                         firstRow(StringTable2.GetString(857983978)) = StringTable2.GetString(858401493)
-                        firstRow(StringTable2.GetString(858308413)) = AppState.Options(2)
-                        firstRow(StringTable2.GetString(857983988)) = AppState.Options(3)
+                        firstRow(StringTable2.GetString(858308413)) = AppState.ekz(2)
+                        firstRow(StringTable2.GetString(857983988)) = AppState.ekz(3)
                         columnsTable.Rows.Add(firstRow)
 
                         secondRow = columnsTable.NewRow()
@@ -470,7 +470,7 @@ Partial Module ReportBuilder
 
                             ' Options(11) receives the same value that was looked up in
                             ' mergeTable.
-                            AppState.Options(11) = StringTable2.GetString(858392990)
+                            AppState.ekz(11) = StringTable2.GetString(858392990)
 
                         Else
                             proceed = 0

@@ -92,7 +92,7 @@ Partial Module ReportBuilder
         tableName = StringTable2.awk(857981774)
         ' The prefix and table name go in front only once the column list is complete.
         cad = StringTable2.awk(858392466) & tableName & cad
-        AppState.RunCommand(cad)
+        AppState.ExecuteSql(cad)
         AppState.SaveTable(dtMain, tableName)
 
         status = StringTable2.awk(858431776)
@@ -121,7 +121,7 @@ Partial Module ReportBuilder
             ' 0, so later reads start from zero.
             counterValue = CShort(AppState.Counters(16))
             cad = StringTable2.awk(857981543) & CStr(CInt(counterValue)) & StringTable2.awk(858440087)
-            AppState.RunCommand(cad)
+            AppState.ExecuteSql(cad)
             AppState.Counters(16) = 0
 
             cad = StringTable2.awk(858429628)
@@ -305,7 +305,7 @@ Partial Module ReportBuilder
             AppState.RunCommand(cad)
             counterValue = CShort(AppState.Counters(16))
             cad = StringTable2.awk(858385079) & CStr(CInt(counterValue)) & StringTable2.awk(858385895)
-            AppState.RunCommand(cad)
+            AppState.ExecuteSql(cad)
             AppState.Counters(16) = 0
             cad = StringTable2.awk(857987270)
             AppState.RunCommand(cad)

@@ -12,16 +12,16 @@ Partial Module ReportBuilder
 
         FormHost.Forms().ProgressForm().Close()
         FormHost.Forms().ProgressForm().Text = StringTable2.GetText(857988530)
-        FormHost.Forms().ProgressForm().ModeLabel.Visible = True
-        FormHost.Forms().ProgressForm().ModeLabel.Text = StringTable2.GetText(857988499)
-        FormHost.Forms().ProgressForm().CountLabel.Text = StringTable2.GetText(857988197)
-        FormHost.Forms().ProgressForm().CountLabel.Visible = True
-        FormHost.Forms().ProgressForm().OptionBox1.Visible = False
-        FormHost.Forms().ProgressForm().OptionBox2.Visible = False
-        FormHost.Forms().ProgressForm().OptionBox3.Visible = False
-        FormHost.Forms().ProgressForm().OptionBox4.Visible = False
-        FormHost.Forms().ProgressForm().OptionBox5.Visible = False
-        FormHost.Forms().ProgressForm().ProgressBox.Visible = True
+        FormHost.Forms().ProgressForm().HeaderLabel.Visible = True
+        FormHost.Forms().ProgressForm().HeaderLabel.Text = StringTable2.GetText(857988499)
+        FormHost.Forms().ProgressForm().MessageLabel.Text = StringTable2.GetText(857988197)
+        FormHost.Forms().ProgressForm().MessageLabel.Visible = True
+        FormHost.Forms().ProgressForm().InfoLabel.Visible = False
+        FormHost.Forms().ProgressForm().FirstOption.Visible = False
+        FormHost.Forms().ProgressForm().SecondOption.Visible = False
+        FormHost.Forms().ProgressForm().ThirdOption.Visible = False
+        FormHost.Forms().ProgressForm().OkButton.Visible = False
+        FormHost.Forms().ProgressForm().ProgressIndicator.Visible = True
         FormHost.Forms().ProgressForm().Show()
         ' Refresh paints the form at once, since the database work below runs before control
         ' returns to the message loop.

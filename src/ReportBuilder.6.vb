@@ -64,8 +64,8 @@ Partial Module ReportBuilder
 
         ' The unit is closed first because FileOpen fails on a file number that is still open.
         FileClose(2)
-        reportPath = AppState.OutputFolder & StringTable2.GetString(858565850) & AppState.ProfileName & StringTable2.GetString(857990784)
-        FileOpen(2, reportPath, OpenMode.Output)
+        reportPath = AppState.WorkFolder & StringTable2.GetString(858565850) & AppState.ProfileName & StringTable2.GetString(857990784)
+        FileOpen(2, reportPath, Microsoft.VisualBasic.OpenMode.Output)
 
         For i = 1 To seqLength
             sequence(i) = xIntMatr(i)
@@ -96,7 +96,7 @@ Partial Module ReportBuilder
             Next
         Next
 
-        matrixPath = AppState.OutputFolder & StringTable2.GetString(858565850) & AppState.ProfileName & StringTable2.GetString(857990806)
+        matrixPath = AppState.WorkFolder & StringTable2.GetString(858565850) & AppState.ProfileName & StringTable2.GetString(857990806)
         FileClose(1)
 
         ' The last code is left out of the printed matrix and the distinct counts unless
@@ -107,7 +107,7 @@ Partial Module ReportBuilder
         ' The matrix file is written only for at most 1000 words.
         If dimens <= 1000 Then
             FileClose(1)
-            FileOpen(1, matrixPath, OpenMode.Output)
+            FileOpen(1, matrixPath, Microsoft.VisualBasic.OpenMode.Output)
             Print(1, StringTable2.GetString(858387276))
             For i = 1 To dimensUsed
                 If xStrArray(i) <> StringTable2.GetString(857995634) Then
@@ -315,7 +315,7 @@ Partial Module ReportBuilder
         AppState.RegisterOutput(AppState.ProbePath)
 
         FileClose(2)
-        FileOpen(2, AppState.OutputFolder & StringTable2.GetString(857996112), OpenMode.Output)
+        FileOpen(2, AppState.WorkFolder & StringTable2.GetString(857996112), Microsoft.VisualBasic.OpenMode.Output)
         PrintLine(2, StringTable2.GetString(857996084))
 
         For k = 1 To dimens
@@ -359,7 +359,7 @@ Partial Module ReportBuilder
         AppState.ExportTableToFile(dtProfXY, nameXY)
 
         FileClose(2)
-        FileOpen(2, AppState.OutputFolder & StringTable2.GetString(857996257), OpenMode.Output)
+        FileOpen(2, AppState.WorkFolder & StringTable2.GetString(857996257), Microsoft.VisualBasic.OpenMode.Output)
         PrintLine(2, StringTable2.GetString(857996231))
 
         For k = 1 To dimens
@@ -416,7 +416,7 @@ Partial Module ReportBuilder
         ' The pair listing is written only for at most 500 words, but the pairs table is built
         ' either way.
         If dimens <= 500 Then
-            FileOpen(2, AppState.OutputFolder & StringTable2.GetString(857995884), OpenMode.Output)
+            FileOpen(2, AppState.WorkFolder & StringTable2.GetString(857995884), Microsoft.VisualBasic.OpenMode.Output)
             PrintLine(2, StringTable2.GetString(858397869))
             PrintLine(2, StringTable2.GetString(857995856))
             PrintLine(2, StringTable2.GetString(857996025))

@@ -156,7 +156,7 @@ Partial Module ReportBuilder
         AppState.ExecuteQuery(AppState.ProbePath)
 
         AppState.ProbePath = StringTable2.GetString(857976004)
-        conn_string = AppState.ConnectionPart1 & AppState.ConnectionPart2 & AppState.ConnectionPart3
+        conn_string = AppState.ConnectionProvider & AppState.ConnectionOptions & AppState.ConnectionSource
         dt = New SqlClient.SqlDataAdapter()
         conn = New SqlClient.SqlConnection(conn_string)
         tb2 = New DataTable()
@@ -206,7 +206,7 @@ Partial Module ReportBuilder
         nCount = CInt(AppState.ProbeLength)
 
         query = StringTable2.GetString(857994751)
-        conn_string = AppState.ConnectionPart1 & AppState.ConnectionPart2 & AppState.ConnectionPart3
+        conn_string = AppState.ConnectionProvider & AppState.ConnectionOptions & AppState.ConnectionSource
         dt = New SqlClient.SqlDataAdapter()
         conn = New SqlClient.SqlConnection(conn_string)
         Dim tb As New DataTable()

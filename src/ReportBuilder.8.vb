@@ -139,7 +139,7 @@ Partial Module ReportBuilder
 
         AppState.RefreshTable(StringTable2.GetString(858431740))
         AppState.ProbePath = StringTable2.GetString(857994819)
-        AppState.SetStatus(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
         Mtable = New System.Data.DataTable
 
         Mtable.Columns.Add(StringTable2.GetString(858444171), Type.GetType(StringTable2.GetString(858415303)))
@@ -202,7 +202,7 @@ Partial Module ReportBuilder
             Next
             AppState.RefreshTable(StringTable2.GetString(857737596))
             AppState.ProbePath = StringTable2.GetString(857737549)
-            AppState.SetStatus(AppState.ProbePath)
+            AppState.ExecuteSql(AppState.ProbePath)
 
             Mtable = New System.Data.DataTable
 
@@ -242,10 +242,10 @@ Partial Module ReportBuilder
 
             AppState.RefreshTable(StringTable2.GetString(857737603))
             AppState.ProbePath = StringTable2.GetString(857737613)
-            AppState.SetStatus(AppState.ProbePath)
+            AppState.ExecuteSql(AppState.ProbePath)
             AppState.RefreshTable(StringTable2.GetString(858426429))
             AppState.ProbePath = StringTable2.GetString(857737248)
-            AppState.SetStatus(AppState.ProbePath)
+            AppState.ExecuteSql(AppState.ProbePath)
 
             AppState.ProbePath = StringTable2.GetString(857737374)
             Ctable = AppState.LoadTable(AppState.ProbePath)

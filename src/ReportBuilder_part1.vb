@@ -148,7 +148,7 @@ Partial Module ReportBuilder
         pi = 3.14159265358979
 
         ' Both branches read the score from column 3 and write a weight text to column 4.
-        If AppState.Settings(50) = StringTable2.Text(858315023) Then 'SUBINDEXES NEI TAB LABEL
+        If AppState.ekz(50) = StringTable2.Text(858315023) Then 'SUBINDEXES NEI TAB LABEL
             c1 = 0
             t2 = 0
             pos1 = dt_temp.Rows.Count
@@ -346,7 +346,7 @@ Partial Module ReportBuilder
             Next j
         Next i
 
-        AppState.PrepareOutput(StringTable2.Text(858280973))
+        AppState.DropTable(StringTable2.Text(858280973))
         AppState.ProbePath = StringTable2.Text(857990781)
         AppState.Notify(AppState.ProbePath)
 

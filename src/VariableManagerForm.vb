@@ -87,7 +87,7 @@ Public NotInheritable Class VariableManagerForm
     ''' </summary>
     Private Function Translate(ByVal name As String, ByVal default_ As String) As String
         Try
-            Return AppState.eom.GetString(name, AppState.eon)
+            Return AppState.LanguageResources.GetString(name, AppState.Culture)
         Catch
             Return default_
         End Try
@@ -132,7 +132,7 @@ Public NotInheritable Class VariableManagerForm
         ' When checkAsciiString rejects the selected name, the dialog closes without applying
         ' anything.
         For i As Integer = 0 To Me.lbVarsManager.Items.Count - 1
-            Dim st As String = Me.lbVarsManager.GetItemText(Me.lbVarsManager.SelectedItem).ToString
+            Dim st As String = Me.lbVarsManager.Text
             If Not Me.m_Builder.checkAsciiString(st) Then
                 MessageBox.Show(StringTable2.awk(857894349) & st & StringTable2.awk(858447982))
                 Me.Close()
@@ -166,7 +166,7 @@ Public NotInheritable Class VariableManagerForm
             MessageBox.Show(StringTable2.awk(857894322) & ex.Message)
         End Try
         For i As Integer = 0 To Me.lbModesManager.Items.Count - 1
-            Dim st As String = Me.lbModesManager.GetItemText(Me.lbModesManager.SelectedItem).ToString
+            Dim st As String = Me.lbModesManager.Text
             If Not Me.m_Builder.checkAsciiString(st) Then
                 MessageBox.Show(StringTable2.awk(858277000) & st & StringTable2.awk(858447982))
                 Me.Close()
@@ -252,7 +252,7 @@ Public NotInheritable Class VariableManagerForm
 
     Private Sub btnApplyChanges_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnApplyChanges.Click
         For i As Integer = 0 To Me.lbVarsManager.Items.Count - 1
-            Dim st As String = Me.lbVarsManager.GetItemText(Me.lbVarsManager.SelectedItem).ToString
+            Dim st As String = Me.lbVarsManager.Text
             If Not Me.m_Builder.checkAsciiString(st) Then
                 MessageBox.Show(StringTable2.awk(857894349) & st & StringTable2.awk(858447982))
                 Me.Close()
@@ -710,7 +710,7 @@ Public NotInheritable Class VariableManagerForm
 
     Private Sub btnSaveScheme_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSaveScheme.Click
         For i As Integer = 0 To Me.lbVarsManager.Items.Count - 1
-            Dim st As String = Me.lbVarsManager.GetItemText(Me.lbVarsManager.SelectedItem).ToString
+            Dim st As String = Me.lbVarsManager.Text
             If Not Me.m_Builder.checkAsciiString(st) Then
                 MessageBox.Show(StringTable2.awk(857894349) & st & StringTable2.awk(858447982))
                 Me.Close()

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class MainForm10
         AppState.SessionTexts(5) = SortCombo.Text
         AppState.SessionTexts(7) = CategoryCombo.Text
         Cursor.Current = Cursors.Default
-        Me.tdgCodeVariable.Visible = False
+        Me.PrimaryChart.Visible = False
         Me.SecondaryChart.Visible = False
         Cursor.Current = Cursors.WaitCursor
 
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class MainForm10
         Catch ex As Data.SqlClient.SqlException
             MessageBox.Show(ex.Message)
         End Try
-        Me.tdgCodeVariable.PeUserInterface.Menu.CustomMenuText(0) = _currentTable
+        Me.PrimaryChart.PeUserInterface.Menu.CustomMenuText(0) = _currentTable
 
         ' Menu entry 1 is set only when extra items were found. Otherwise it keeps its earlier
         ' text.

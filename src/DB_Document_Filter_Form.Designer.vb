@@ -1,0 +1,76 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class DB_Document_Filter_Form
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents VariableBox As System.Windows.Forms.TextBox
+    Friend WithEvents ValueBox As System.Windows.Forms.TextBox
+    Friend WithEvents OkButton As System.Windows.Forms.Button
+    Friend WithEvents BackButton As System.Windows.Forms.Button
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.VariableBox = New System.Windows.Forms.TextBox()
+        Me.ValueBox = New System.Windows.Forms.TextBox()
+        Me.OkButton = New System.Windows.Forms.Button()
+        Me.BackButton = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'VariableBox
+        '
+        Me.VariableBox.Location = New System.Drawing.Point(12, 12)
+        Me.VariableBox.Name = "VariableBox"
+        Me.VariableBox.Size = New System.Drawing.Size(456, 22)
+        Me.VariableBox.TabIndex = 0
+        '
+        'ValueBox
+        '
+        Me.ValueBox.Location = New System.Drawing.Point(12, 40)
+        Me.ValueBox.Name = "ValueBox"
+        Me.ValueBox.Size = New System.Drawing.Size(456, 22)
+        Me.ValueBox.TabIndex = 1
+        '
+        'OkButton
+        '
+        Me.OkButton.Location = New System.Drawing.Point(12, 74)
+        Me.OkButton.Name = "OkButton"
+        Me.OkButton.Size = New System.Drawing.Size(90, 26)
+        Me.OkButton.TabIndex = 2
+        Me.OkButton.Text = "OK"
+        '
+        'BackButton
+        '
+        Me.BackButton.Location = New System.Drawing.Point(108, 74)
+        Me.BackButton.Name = "BackButton"
+        Me.BackButton.Size = New System.Drawing.Size(90, 26)
+        Me.BackButton.TabIndex = 3
+        Me.BackButton.Text = "<<"
+        '
+        'DB_Document_Filter_Form
+        '
+        Me.AcceptButton = Me.OkButton
+        Me.CancelButton = Me.BackButton
+        Me.ClientSize = New System.Drawing.Size(480, 112)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.VariableBox)
+        Me.Controls.Add(Me.ValueBox)
+        Me.Controls.Add(Me.OkButton)
+        Me.Controls.Add(Me.BackButton)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Name = "DB_Document_Filter_Form"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

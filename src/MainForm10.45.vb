@@ -1,0 +1,49 @@
+Partial Friend NotInheritable Class MainForm10
+    Inherits System.Windows.Forms.Form
+
+    Private _pointNames(500) As String
+    Private _chartLabels(500) As String
+    Private gnJump As Short
+    Private gnRowCount As Integer
+    Private gnE As Short
+    Private bolSmallWindowsEvents, bolScarUse, bolAlexGroupsAlreadySaved As Boolean
+    Private intFolderLoaded, intMapState As Integer
+
+    ' RemoveButton carries the caption of the first command of the type list.
+    Private Sub HandleRemoveClick(ByVal sender As Object, ByVal e As EventArgs)
+        TypeComboBox.Text = RemoveButton.Text
+        HandleMenuClick(TypeComboBox, e)
+    End Sub
+
+    Private Sub UpdateChartView()
+        PrimaryChart.Refresh()
+    End Sub
+
+    Private Function IsValueColumn(ByVal index As Integer) As Boolean
+        Dim t As Type = RecordsGrid.Columns(index).ValueType
+        Return t Is GetType(Double) OrElse t Is GetType(Single) OrElse t Is GetType(Decimal)
+    End Function
+
+    Private Sub FormatGrid(ByVal grid As DataGridView)
+        For Each column As DataGridViewColumn In grid.Columns
+            If IsValueColumn(column.Index) Then
+                column.DefaultCellStyle.Format = StringTable2.GetString(858392567)
+                column.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            End If
+        Next
+    End Sub
+
+    ' The state of the map code in MainForm10.20.vb.
+    Private AnalysisScope, DistanceMode, MapType, ViewState, LinkLevel As Integer
+    Private PairwiseMode, ShowLinks, ClusterReady As Boolean
+    Private ThresholdValue As Double
+    Private ComparisonCount As Short
+    Private ClusterSettings(15) As Integer
+    Private SelectedNames As String
+
+    ''' <summary>Lets go of the shared connection that holds the table or query, before it is dropped.</summary>
+    Private Sub ReleaseTable(ByVal name As String)
+        AppState.CloseDatabase()
+    End Sub
+
+End Class

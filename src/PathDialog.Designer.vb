@@ -1,0 +1,78 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class PathDialog
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents FirstOption As System.Windows.Forms.RadioButton
+    Friend WithEvents SecondOption As System.Windows.Forms.RadioButton
+    Friend WithEvents OkButton As System.Windows.Forms.Button
+    Friend WithEvents BackButton As System.Windows.Forms.Button
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.FirstOption = New System.Windows.Forms.RadioButton()
+        Me.SecondOption = New System.Windows.Forms.RadioButton()
+        Me.OkButton = New System.Windows.Forms.Button()
+        Me.BackButton = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'FirstOption
+        '
+        Me.FirstOption.Location = New System.Drawing.Point(12, 12)
+        Me.FirstOption.Name = "FirstOption"
+        Me.FirstOption.Size = New System.Drawing.Size(456, 22)
+        Me.FirstOption.TabIndex = 0
+        Me.FirstOption.Text = "Standard dictionary"
+        '
+        'SecondOption
+        '
+        Me.SecondOption.Location = New System.Drawing.Point(12, 40)
+        Me.SecondOption.Name = "SecondOption"
+        Me.SecondOption.Size = New System.Drawing.Size(456, 22)
+        Me.SecondOption.TabIndex = 1
+        Me.SecondOption.Text = "Personal dictionary"
+        '
+        'OkButton
+        '
+        Me.OkButton.Location = New System.Drawing.Point(12, 74)
+        Me.OkButton.Name = "OkButton"
+        Me.OkButton.Size = New System.Drawing.Size(90, 26)
+        Me.OkButton.TabIndex = 2
+        Me.OkButton.Text = "OK"
+        '
+        'BackButton
+        '
+        Me.BackButton.Location = New System.Drawing.Point(108, 74)
+        Me.BackButton.Name = "BackButton"
+        Me.BackButton.Size = New System.Drawing.Size(90, 26)
+        Me.BackButton.TabIndex = 3
+        Me.BackButton.Text = "<<"
+        '
+        'PathDialog
+        '
+        Me.AcceptButton = Me.OkButton
+        Me.CancelButton = Me.BackButton
+        Me.ClientSize = New System.Drawing.Size(480, 112)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.FirstOption)
+        Me.Controls.Add(Me.SecondOption)
+        Me.Controls.Add(Me.OkButton)
+        Me.Controls.Add(Me.BackButton)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Name = "PathDialog"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

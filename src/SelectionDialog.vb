@@ -1,0 +1,19 @@
+' Two-way choice: ReadMode 1 or 2 for the option taken; back gives ReadMode 3 and ExitCode 3.
+Partial Class SelectionDialog
+
+    Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
+        If SecondOption.Checked Then
+            AppState.ReadMode = 2
+        Else
+            AppState.ReadMode = 1
+        End If
+        Me.Close()
+    End Sub
+
+    Private Sub BackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackButton.Click
+        AppState.ReadMode = 3
+        AppState.ExitCode = 3
+        Me.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,66 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class SettingsDialog
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents ModeLabel As System.Windows.Forms.Label
+    Friend WithEvents OkButton As System.Windows.Forms.Button
+    Friend WithEvents BackButton As System.Windows.Forms.Button
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.ModeLabel = New System.Windows.Forms.Label()
+        Me.OkButton = New System.Windows.Forms.Button()
+        Me.BackButton = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'ModeLabel
+        '
+        Me.ModeLabel.Location = New System.Drawing.Point(12, 12)
+        Me.ModeLabel.Name = "ModeLabel"
+        Me.ModeLabel.Size = New System.Drawing.Size(456, 20)
+        Me.ModeLabel.TabIndex = 0
+        '
+        'OkButton
+        '
+        Me.OkButton.Location = New System.Drawing.Point(12, 46)
+        Me.OkButton.Name = "OkButton"
+        Me.OkButton.Size = New System.Drawing.Size(90, 26)
+        Me.OkButton.TabIndex = 1
+        Me.OkButton.Text = "OK"
+        '
+        'BackButton
+        '
+        Me.BackButton.Location = New System.Drawing.Point(108, 46)
+        Me.BackButton.Name = "BackButton"
+        Me.BackButton.Size = New System.Drawing.Size(90, 26)
+        Me.BackButton.TabIndex = 2
+        Me.BackButton.Text = "<<"
+        '
+        'SettingsDialog
+        '
+        Me.AcceptButton = Me.OkButton
+        Me.CancelButton = Me.BackButton
+        Me.ClientSize = New System.Drawing.Size(480, 84)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.ModeLabel)
+        Me.Controls.Add(Me.OkButton)
+        Me.Controls.Add(Me.BackButton)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Name = "SettingsDialog"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

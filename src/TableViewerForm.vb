@@ -1,0 +1,13 @@
+' Shows the table the caller has just written (the database table named by
+' StringTable2 id 858431883) in a grid.
+Partial Class TableViewerForm
+
+    Private Sub TableViewerForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        TableGrid.DataSource = AppState.QueryTable("SELECT * FROM [" & StringTable2.GetString(858431883).Replace("]", "]]") & "]")
+    End Sub
+
+    Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
+        Me.Close()
+    End Sub
+
+End Class

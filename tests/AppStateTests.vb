@@ -1,0 +1,149 @@
+Imports System.IO
+
+' Tests of the shared module AppState: the file, table and number rules the jobs rest on.
+' StringTable2 hands back each id as text here, so where a member splits on one of its hidden
+' strings the input below uses that text (for example the characters of "857883449").
+Public Class AppStateTests
+
+    Private Shared Function TempFile(ByVal bytes As Byte()) As String
+        Dim path As String = IO.Path.GetTempFileName()
+        File.WriteAllBytes(path, bytes)
+        Return path
+    End Function
+
+    ' --- encoding ---
+
+    <Fact>
+    Public Sub DetectFileEncoding_ReadsTheByteOrderMark()
+        Assert.Equal(Text.Encoding.UTF8.CodePage, AppState.DetectFileEncoding(TempFile(New Byte() {&HEF, &HBB, &HBF, 65})).CodePage)
+        Assert.Equal(Text.Encoding.Default.CodePage, AppState.DetectFileEncoding(TempFile(New Byte() {65, 66, 67})).CodePage)
+    End Sub
+
+    <Fact>
+    Public Sub DetectFileEncoding_FeFfIsBigEndianUtf16()
+        Assert.Equal(1201, AppState.DetectFileEncoding(TempFile(New Byte() {&HFE, &HFF, 0, 65})).CodePage)
+    End Sub
+
+    <Fact>
+    Public Sub ConvertFileToUtf8_GivesAFileWithAByteOrderMark()
+        ' The import path: a file without a byte-order mark is rewritten as UTF-8.
+        Dim path As String = TempFile(Text.Encoding.Default.GetBytes("abc" & vbCrLf & "def"))
+        Assert.False(AppState.HasUnicodeBom(path))
+        Assert.True(AppState.ConvertFileToUtf8(path))
+        Assert.True(AppState.HasUnicodeBom(path))
+        Assert.Equal("abc" & vbCrLf & "def", File.ReadAllText(path))
+    End Sub
+
+    ' --- tables from and to files ---
+
+    <Fact>
+    Public Sub ReadDelimitedTable_HeaderNamesTheColumnsAndEachLineIsARow()
+        ' Data lines are split on the separator followed by the hidden pattern 857909039.
+        Dim path As String = TempFile(Text.Encoding.UTF8.GetBytes("word,count" & vbCrLf & "sun,85790903912" & vbCrLf))
+        Dim table As DataTable = AppState.ReadDelimitedTable(path, ",")
+        Assert.Equal("word", table.Columns(0).ColumnName)
+        Assert.Equal("count", table.Columns(1).ColumnName)
+        Assert.Equal(1, table.Rows.Count)
+        Assert.Equal("sun", table.Rows(0)(0))
+        Assert.Equal("12", table.Rows(0)(1))
+    End Sub
+
+    <Fact>
+    Public Sub ExportDataToCsv_WritesTheHeaderThenOneLinePerRow()
+        Dim table As New DataTable
+        table.Columns.Add("word") : table.Columns.Add("count", GetType(Integer))
+        table.Rows.Add("sun", 12) : table.Rows.Add("moon", 3)
+        Dim path As String = IO.Path.GetTempFileName()
+        Assert.True(AppState.ExportDataToCSV(path, table, "sheet", "error"))
+        Assert.Equal(New String() {"word" & vbTab & "count", "sun" & vbTab & "12", "moon" & vbTab & "3"}, File.ReadAllLines(path))
+    End Sub
+
+    ' --- numbers ---
+
+    <Fact>
+    Public Sub NormalizeToRange_MapsMinimumAndMaximumOntoTheBounds()
+        Dim values() As Double = {2, 4, 6}
+        AppState.NormalizeToRange(3, 1.0, 0.0, values)
+        Assert.Equal(New Double() {0, 0.5, 1}, values)
+        Dim oneBased() As Double = {99, 2, 4, 6}
+        AppState.NormalizeToRangeOneBased(3, 10.0, 0.0, oneBased)
+        Assert.Equal(New Double() {99, 0, 5, 10}, oneBased)
+    End Sub
+
+    <Fact>
+    Public Sub ComputeEntropy_IsInBitsOverTheWords()
+        ' "a a b": p = 2/3 and 1/3.
+        Assert.Equal(0.918295834, AppState.ComputeEntropy("a8a8b"), 6)
+        Assert.Equal(1.0, AppState.ComputeEntropy("a8b8a8b"), 10)
+    End Sub
+
+    <Fact>
+    Public Sub ComputeLogRatio_ComparesPairAndTripleMatchRates()
+        ' Values 0 2 6 0 2 6 after the skipped first one: pair rate 9/25, triple rate 6/16.
+        Assert.Equal(Math.Log(0.36 / 0.375), AppState.ComputeLogRatio("0808286808286"), 10)
+    End Sub
+
+    <Fact>
+    Public Sub ColorizeZScoreCells_PaintsTheHighestScoreDarkest()
+        Dim grid As New DataGridView With {.AllowUserToAddRows = False}
+        grid.Columns.Add("label", "label") : grid.Columns.Add("a", "a") : grid.Columns.Add("b", "b")
+        grid.Rows.Add("x", 1.0, 2.0) : grid.Rows.Add("y", 1.0, 2.0) : grid.Rows.Add("z", 1.0, 20.0)
+        AppState.ColorizeZScoreCells(grid)
+        Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(2).Style.BackColor)
+        ' The lowest band keeps its own colour.
+        Assert.True(grid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
+    End Sub
+
+    ' --- size limits ---
+
+    <Fact>
+    Public Sub CheckSizeLimit_DemoAllowsOnlySmallFiles()
+        Dim saved As Boolean = AppState.HasError
+        Try
+            AppState.HasError = True
+            Assert.True(AppState.CheckSizeLimit(TempFile(New Byte(999) {})))
+            CloseNextMessage()
+            Assert.False(AppState.CheckSizeLimit(TempFile(New Byte(1000) {})))
+            AppState.HasError = False
+            Assert.True(AppState.CheckSizeLimit(TempFile(New Byte(1000) {})))
+        Finally
+            AppState.HasError = saved
+        End Try
+    End Sub
+
+    ''' <summary>Closes the message box the next call shows, once it is open.</summary>
+    Private Shared Sub CloseNextMessage()
+        Dim timer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       f.Close()
+                                   Next
+                                   If Application.OpenForms.Count = 0 Then timer.Stop()
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ' --- language and data layer ---
+
+    <Fact>
+    Public Sub LoadMessages_TakesTheTextsOfTheChosenLanguage()
+        Dim saved As Short = AppState.UnitIndex
+        Try
+            AppState.UnitIndex = 3
+            AppState.LoadMessages()
+            Assert.Equal("fra516", AppState.Messages(516))
+            AppState.UnitIndex = 9
+            AppState.LoadMessages()
+            Assert.Equal("eng516", AppState.Messages(516))
+        Finally
+            AppState.UnitIndex = saved
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DataLayer_WithoutADatabaseTheStatementFailsToTheCaller()
+        AppState.Connection = Nothing
+        Assert.ThrowsAny(Of Exception)(Sub() AppState.DropTable("words"))
+    End Sub
+
+End Class

@@ -1,0 +1,126 @@
+Imports System.Reflection
+
+Namespace GalleFen.Tests
+
+    ''' <summary>
+    ''' ChartForm, the results window: its jobs run through the form's own handlers, called as the
+    ''' events it is joined to would call them (the form is created, not shown: its Load reads the
+    ''' database).
+    ''' </summary>
+    Public Class ChartFormTests
+
+        Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+
+        Private Shared Function Field(form As ChartForm, name As String) As Object
+            Return GetType(ChartForm).GetField(name, Flags).GetValue(form)
+        End Function
+
+        Private Shared Sub SetField(form As ChartForm, name As String, value As Object)
+            GetType(ChartForm).GetField(name, Flags).SetValue(form, value)
+        End Sub
+
+        Private Shared Sub Raise(form As ChartForm, handler As String, ParamArray args() As Object)
+            GetType(ChartForm).GetMethod(handler, Flags).Invoke(form, args)
+        End Sub
+
+        ''' <summary>A timer tick of the slideshow counts the current document's category and its
+        ''' move to the next document's category, and puts the transition counts on the 3-D bar chart.</summary>
+        <Fact>
+        Public Sub SlideshowTickCountsTheDocumentAndItsTransitionOnThe3DBarChart()
+            Using form As New ChartForm()
+                AppState.eli = 2
+                form.LogRadio.Checked = True
+                Dim labels = DirectCast(Field(form, "Labels"), String())
+                Dim codes = DirectCast(Field(form, "Codes"), String())
+                labels(1) = "A" : labels(2) = "B"
+                codes(1) = "A" : codes(2) = "B"
+                SetField(form, "Limit", 2)
+                SetField(form, "BaseValue", 250.0F)
+
+                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+
+                Dim counts = DirectCast(Field(form, "Counts"), Integer())
+                Dim transitions = DirectCast(Field(form, "DataGrid"), Double(,))
+                Assert.Equal(1, counts(1))
+                Assert.Equal(0, counts(2))
+                Assert.Equal(1.0, transitions(1, 2))
+                Assert.Equal(1.0, CDbl(form.GraphMenu.PeData.Y(0, 1)))
+                Assert.Equal(250, form.RefreshTimer.Interval)
+            End Using
+        End Sub
+
+        ''' <summary>Starting the slideshow (its start button) clears the category counts and the
+        ''' transition matrix and starts the timer.</summary>
+        <Fact>
+        Public Sub SlideshowStartClearsTheCountsAndStartsTheTimer()
+            Using form As New ChartForm()
+                AppState.NumberOfSubsets = 2
+                AppState.VarLoaded(13) = ""
+                SetField(form, "SelectionState", 1)
+                DirectCast(Field(form, "Counts"), Integer())(1) = 5
+
+                Raise(form, "HandleReset", form.ExportPdfButton, EventArgs.Empty)
+
+                Assert.Equal(0, DirectCast(Field(form, "Counts"), Integer())(1))
+                Assert.True(form.RefreshTimer.Enabled)
+            End Using
+        End Sub
+
+        ''' <summary>A loaded result table is laid out: the label column takes 30 % of the grid, the
+        ''' figures are right-aligned and the labels upper-cased.</summary>
+        <Fact>
+        Public Sub GridLayoutWidensTheLabelColumnAndAlignsTheFigures()
+            Using form As New ChartForm()
+                Dim table As New DataTable()
+                table.Columns.Add("term") : table.Columns.Add("n", GetType(Integer))
+                table.Rows.Add("alpha", 3) : table.Rows.Add("beta", 7)
+                form.GridView.BindingContext = New BindingContext()
+                form.GridView.DataSource = table
+
+                Raise(form, "FormatGridColumns")
+
+                Assert.Equal(CInt(form.GridView.Width * 30 / 100), form.GridView.Columns(0).Width)
+                Assert.Equal(DataGridViewContentAlignment.MiddleRight, form.GridView.Columns(1).DefaultCellStyle.Alignment)
+                Assert.Equal("ALPHA", form.GridView.Rows(0).Cells(0).Value)
+            End Using
+        End Sub
+
+        ''' <summary>Outside z-score mode a sorted grid shows every figure cell on white.</summary>
+        <Fact>
+        Public Sub SortedGridOutsideZScoreModeShowsFiguresOnWhite()
+            Using form As New ChartForm()
+                Dim table As New DataTable()
+                table.Columns.Add("term") : table.Columns.Add("n", GetType(Integer))
+                table.Rows.Add("alpha", 3)
+                form.GridView.BindingContext = New BindingContext()
+                form.GridView.DataSource = table
+                form.GridView.Rows(0).Cells(1).Style.BackColor = Color.Red
+                AppState.ZScoreMode = False
+
+                Raise(form, "HighlightAlternateRows", form.GridView, EventArgs.Empty)
+
+                Assert.Equal(Color.White, form.GridView.Rows(0).Cells(1).Style.BackColor)
+            End Using
+        End Sub
+
+        ''' <summary>Standard scores are split into seven classes; the lowest value falls in class 1
+        ''' and the highest in class 7, and elements 0 and 1 are left alone.</summary>
+        <Fact>
+        Public Sub ClassifyValuesPutsTheExtremesInTheFirstAndSeventhClass()
+            Using form As New ChartForm()
+                Dim values() As Double = {0, 0, 1, 2, 3, 4, 5}
+                Dim scores(6) As Double, upper(7) As Double, lower(7) As Double
+                Dim classes(6) As Integer
+                Dim mean As Double = 3
+
+                form.ClassifyValues(values, 6, scores, 7, upper, lower, classes, mean)
+
+                Assert.Equal(1, classes(2))
+                Assert.Equal(7, classes(6))
+                Assert.Equal(0, classes(1))
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,155 @@
+Imports System.Reflection
+
+Namespace GalleFen.Tests
+
+    ''' <summary>
+    ''' The dialogs: the concordance and n-gram tool (ConfigForm), the co-occurrence tool
+    ''' (MainForm6), the analysis window (AnalysisForm), the language choice and the output-mode
+    ''' choice.
+    ''' </summary>
+    Public Class DialogsTests
+
+        Private Shared Sub ClickOn(target As Object)
+            Dim onClick As MethodInfo = target.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+            onClick.Invoke(target, New Object() {EventArgs.Empty})
+        End Sub
+
+        Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+            Dim found As New List(Of Control)
+            For Each c As Control In parent.Controls
+                found.Add(c)
+                found.AddRange(AllControls(c))
+            Next
+            Return found
+        End Function
+
+        ' Runs the action, closing each modal window it opens; gives the titles of those windows.
+        Private Shared Function Closing(action As Action) As List(Of String)
+            Dim closed As New List(Of String)
+            Using closer As New Timer With {.Interval = 200}
+                AddHandler closer.Tick, Sub()
+                                            For Each f As Form In Application.OpenForms
+                                                If f.Modal Then closed.Add(f.Text) : f.Close() : Exit For
+                                            Next
+                                        End Sub
+                closer.Start()
+                action()
+            End Using
+            Return closed
+        End Function
+
+        Private Shared Function NewConfigForm(text As String) As ConfigForm
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.CsvBuffer = text
+            Dim form As New ConfigForm()
+            form.Show()
+            Return form
+        End Function
+
+        <Fact>
+        Public Sub NGramListShowsThePairsSeenThreeTimes()
+            Using form As ConfigForm = NewConfigForm("the red car and the red car, or the red car? A blue car.")
+                form.RadioButton5.Checked = True
+                form.NumericUpDown3.Value = 2
+                ClickOn(form.Button16)
+                Dim rows = form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray()
+                Assert.Equal(New String() {"the red=3", "red car=3"}, rows)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub WordListCountsEveryWordOnceIgnoringCase()
+            Using form As ConfigForm = NewConfigForm("Kwic kwic KWIC, other.")
+                ClickOn(form.Button16)
+                Dim rows = form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray()
+                Assert.Equal(New String() {"Kwic=3", "other=1"}, rows)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub CoOccurrenceSearchWithoutAWordStopsBeforeTheQuery()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Using form As New MainForm6()
+                ' The designer's choice: association table (second scope) of the second format.
+                Assert.True(form.ScopeRadioTwo.Checked And form.FormatRadioTwo.Checked)
+                form.StemPanel.Enabled = True
+                Dim run As Control = AllControls(form).OfType(Of Nevron.UI.WinForm.Controls.NButton)().Single()
+                Dim shown As List(Of String) = Closing(Sub() ClickOn(run))
+                Assert.Single(shown)
+                Assert.False(form.StemPanel.Enabled)
+                Assert.Null(form.ResultsGrid.DataSource)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub SpecificityTableTurnsCountsIntoSharesOfTheUnits()
+            Using form As New AnalysisForm()
+                form.FileListView.Width = 500
+                form.FileListView.Columns.Add("a") : form.FileListView.Columns.Add("b")
+                form.FileListView.Items.Add("first").SubItems.Add("25")
+                form.FileListView.Items.Add("second").SubItems.Add("none")
+                GetType(AnalysisForm).GetMethod("ApplyPercentages", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, New Object() {200})
+                Dim suffix As String = StringTable2.GetString(858728557)
+                Assert.Equal(Format(12.5, StringTable2.GetString(858383142)) & suffix, form.FileListView.Items(0).SubItems(1).Text)
+                Assert.Equal(Format(0.0, StringTable2.GetString(858383142)) & suffix, form.FileListView.Items(1).SubItems(1).Text)
+                Assert.Equal(StringTable2.GetString(858668102), form.FileListView.Columns(0).Text)
+                Assert.Equal(300, form.FileListView.Columns(0).Width)
+                Assert.Equal(175, form.FileListView.Columns(1).Width)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub LanguageChoiceStoresTheLanguageNumberAndCloses()
+            AppState.UnitIndex = 0
+            Dim form As New LanguageForm()
+            Dim chosen As Integer, stillShown As Boolean
+            Try
+                form.Show()
+                AllControls(form).OfType(Of RadioButton)().First(Function(r) r.Name = "rbITA").Checked = True
+                chosen = AppState.UnitIndex : stillShown = form.Visible
+            Finally
+                ' Closing the form with no language chosen ends the program.
+                If AppState.UnitIndex < 1 Then AppState.UnitIndex = 1
+                form.Dispose()
+            End Try
+            Assert.Equal(2, chosen)
+            Assert.False(stillShown)
+        End Sub
+
+        <Fact>
+        Public Sub OutputChoiceOfOneRowStoresTheRowNumber()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.UnitIndex = 1 : AppState.AnalysisMode = 0 : AppState.LabelOutput = 0 : AppState.ReadMode = 0
+            AppState.TextRowCount = 5
+            Dim form As New OptionsDialog2()
+            form.Show()
+            Assert.Equal(5, form.ComboInput.Items.Count)
+            form.ComboInput.Text = Str(3)
+            ClickOn(form.TastoAbilita)
+            Assert.Equal(3, AppState.LabelCount)
+            Assert.Equal(2, CInt(AppState.ReadMode))
+            Assert.True(form.IsDisposed)
+        End Sub
+
+        <Fact>
+        Public Sub OutputChoiceOfTheWholeSetIsRefusedWhileOptionThirteenIsThree()
+            AppState.UnitIndex = 1 : AppState.AnalysisMode = 0 : AppState.LabelOutput = 0 : AppState.ReadMode = 0
+            AppState.TextRowCount = 5
+            AppState.NumericOptions(13) = 3
+            Try
+                Using form As New OptionsDialog2()
+                    form.Show()
+                    Closing(Sub() form._Option1_0.Checked = True)
+                    Dim shown As List(Of String) = Closing(Sub() ClickOn(form.TastoAbilita))
+                    Assert.Single(shown)
+                    Assert.Equal(0, CInt(AppState.ReadMode))
+                    Assert.False(form.IsDisposed)
+                End Using
+            Finally
+                AppState.NumericOptions(13) = 0
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,220 @@
+Imports System.IO
+Imports System.Reflection
+
+Namespace GalleFen.Tests
+
+    ''' <summary>
+    ''' The corpus builder with its variable manager, the word window (MainForm7), the chart window
+    ''' (MainForm9) and the bubble chart (Form3Dbubble), driven through their own handlers.
+    ''' </summary>
+    Public Class Forms7Tests
+
+        Private Const Marker As String = "858274828", TextRole As String = "858274848", VariableRole As String = "858274897", OtherRole As String = "858274867"
+        Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+
+        Private Shared Function Member(target As Object, name As String) As Object
+            Dim p As PropertyInfo = target.GetType().GetProperty(name, Flags)
+            If p IsNot Nothing Then Return p.GetValue(target)
+            Return target.GetType().GetField(name, Flags).GetValue(target)
+        End Function
+
+        Private Shared Function Run(target As Object, name As String, ParamArray args() As Object) As Object
+            Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
+        End Function
+
+        ''' <summary>Runs the action, closing every modal window (message boxes too) it opens; gives their class names.</summary>
+        Private Shared Function ClosingModals(action As Action) As List(Of String)
+            Dim opened As New List(Of String)
+            Using closer As New Timer With {.Interval = 150}
+                AddHandler closer.Tick, Sub()
+                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                If f.Modal Then opened.Add(f.GetType().Name) : f.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                action()
+            End Using
+            Return opened
+        End Function
+
+        ''' <summary>A builder showing a CSV of one variable (Sex) and one text column, the file named in OpenDialogTemplate as OnOpenClick leaves it.</summary>
+        Private Shared Function BuilderWith(header As String, rows As Integer) As FormBuilder
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.MaxModalities = 50
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
+            File.WriteAllLines(path, {header}.Concat(Enumerable.Range(1, rows).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text number " & i)))
+            Dim builder As New FormBuilder()
+            builder.Show()
+            builder.OpenDialogTemplate.FileName = path
+            Run(builder, "LoadFile", path)
+            builder.BtnSixth.Enabled = True
+            builder.BtnSixth.PerformClick()
+            Return builder
+        End Function
+
+        Private Shared Sub SetRoles(builder As FormBuilder, variableRole As String)
+            builder.gvSelCols.Rows(0).Cells(2).Value = TextRole
+            builder.gvSelCols.Rows(0).Cells(1).Value = variableRole
+        End Sub
+
+        <Fact>
+        Public Sub ReadingACsvGivesEveryColumnARoleAndTheChosenRolesGiveTextsVariablesAndModes()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Assert.Equal(3, builder.gvExcel.ColumnCount)
+            Assert.Equal(Marker, builder.gvSelCols.Rows(0).Cells(1).Value)
+            SetRoles(builder, VariableRole)
+            Assert.Equal(Enumerable.Range(1, 6).Select(Function(i) "text number " & i), builder.m_MyTextStrings)
+            Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
+            builder.lbVars.SelectedIndex = 0
+            Assert.Equal(2, builder.lbModes.Items.Count)
+            builder.Close()
+        End Sub
+
+        <Fact>
+        Public Sub ExportWritesTheCorpusNextToTheFileAndEnablesScreening()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            SetRoles(builder, VariableRole)
+            AppState._setupCompleted = True : AppState.HasError = True
+            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            Dim corpus As String = builder.OpenDialogTemplate.FileName & "858279705"
+            Assert.Equal(corpus, AppState.FilePaths(19))
+            Dim written As String = File.ReadAllText(corpus)
+            Assert.Contains("text number 6", written)
+            Assert.Contains("SEX", written)
+            Assert.True(builder.btnScreening.Enabled)
+            builder.Close()
+        End Sub
+
+        <Fact>
+        Public Sub AVariableNamedOutsideAsciiIsReportedAndNoCorpusIsWritten()
+            Dim builder As FormBuilder = BuilderWith("Città,Text", 6)
+            SetRoles(builder, VariableRole)
+            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            Assert.Contains("Città", builder.txtOutput.Text)
+            Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            builder.Close()
+        End Sub
+
+        <Fact>
+        Public Sub ScreeningOfALicensedCopyHandsTheCorpusToTheMainWindow()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            SetRoles(builder, OtherRole)
+            AppState._setupCompleted = True : AppState.HasError = True
+            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            AppState._setupCompleted = False
+            AppState.ekz(20) = IO.Path.GetTempPath()
+            builder.btnScreening.PerformClick()
+            Assert.Equal(999, CInt(AppState.ReadMode))
+            Dim name As String = IO.Path.GetFileName(AppState.FilePaths(19))
+            Assert.Equal(name, AppState.TlFname)
+            Dim folder As String = AppState.ekz(20) & "858364798" & Strings.Left(name, Len(name) - 4) & "858364798"
+            Assert.True(File.Exists(folder & name))
+            Assert.False(builder.Visible)
+            AppState.ReadMode = 0
+        End Sub
+
+        <Fact>
+        Public Sub VariableManagerOpensOnTheBuilderAndItsNewVariableReachesTheBuilder()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            SetRoles(builder, VariableRole)
+            Assert.Contains("VariableManagerForm", ClosingModals(Sub() CType(Member(builder, "btnVarManager"), Button).PerformClick()))
+            Dim manager As New VariableManagerForm(builder)
+            manager.Show()
+            Application.DoEvents()
+            CType(Member(manager, "txtAddVar"), TextBox).Text = "Region"
+            CType(Member(manager, "btnAddVar"), Button).PerformClick()
+            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Region"
+            For Each mode As String In {"North", "South"}
+                CType(Member(manager, "txtAddMode"), TextBox).Text = mode
+                CType(Member(manager, "btnAddMode"), Button).PerformClick()
+            Next
+            ClosingModals(Sub() CType(Member(manager, "btnApplyChanges"), Button).PerformClick())
+            Assert.Contains("Region", builder.lbVars.Items.Cast(Of String)())
+            Assert.Equal(4, builder.gvSelCols.ColumnCount)
+            Assert.Equal(VariableRole, builder.gvSelCols.Rows(0).Cells(3).Value)
+            builder.Close()
+        End Sub
+
+        <Fact>
+        Public Sub WordWindowMultiSelectRadioLetsSeveralRowsGoToTheChart()
+            AppState.UnitIndex = 0 : AppState.IsReady = True : AppState.ColumnCounter = 0
+            Dim form As New MainForm7()
+            form.DisabledRadio.Checked = True
+            form.EnabledRadio.Checked = True
+            Assert.True(form.ResultsGrid.MultiSelect)
+            Assert.True(form.NextButton.Enabled)
+            Assert.True(AppState.IsMultiSelect)
+        End Sub
+
+        <Fact>
+        Public Sub WordWindowFallsBackToTheDataTabUntilClusteringHasRun()
+            AppState.IsReady = True : AppState.ClusterDone = False
+            Dim form As New MainForm7()
+            ClosingModals(Sub()
+                              form.NTabContr.SelectedIndex = 1
+                              Run(form, "ToggleTabRenderer", form.NTabContr, EventArgs.Empty)
+                          End Sub)
+            Assert.Equal(0, form.NTabContr.SelectedIndex)
+            Assert.Equal(1, form.NTabPage2.ImageIndex)
+        End Sub
+
+        <Fact>
+        Public Sub WordWindowListSortsByTheClickedColumn()
+            Dim form As New MainForm7()
+            form.ItemsList.Columns.Add("word") : form.ItemsList.Columns.Add("count")
+            For Each w As String In {"beta", "alpha", "gamma"}
+                form.ItemsList.Items.Add(New ListViewItem({w, "1"}))
+            Next
+            Dim listHandle As IntPtr = form.ItemsList.Handle
+            Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
+            Assert.Equal({"alpha", "beta", "gamma"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+        End Sub
+
+        <Fact>
+        Public Sub ChartWindowGalleryFollowsTheModeAndAnItemRunsItsAction()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.Messages(672) = "words"
+            AppState.bRSC = False : AppState.nModality = 0 : AppState.EventsEnabled = False
+            Dim form As New MainForm9()
+            form.SecondaryComboBox.Items.Add("words")
+            Run(form, "RebuildGalleryItems")
+            Assert.Equal(9, form.GalleryPanel.Items.Count)
+            Assert.Same(form.GalleryItem10, form.GalleryPanel.Items(0))
+            Dim item As Nevron.UI.WinForm.Controls.NGalleryItem = form.GalleryPanel.Items(4)
+            Run(form, "OnGalleryItemSelectionChanged", form.GalleryPanel, New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(item, Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Selected))
+            Assert.Equal("words", form.SecondaryComboBox.Text)
+        End Sub
+
+        <Fact>
+        Public Sub ChartWindowToolbarButtonShowsAndHidesTheSearchBox()
+            Dim form As New MainForm9()
+            form.SecondToolbarButton.PerformClick()
+            Assert.Equal(20, form.ToolbarButton.Height)
+            Assert.Equal(String.Empty, form.SearchBox.TextBox.Text)
+            form.SecondToolbarButton.PerformClick()
+            Assert.Equal(60, form.ToolbarButton.Height)
+        End Sub
+
+        <Fact>
+        Public Sub BubbleChartShowsTheCallersPointsAndRedrawsWithTheChosenScale()
+            AppState.BubbleX = New Double() {0, 1, 2}
+            AppState.BubbleY = New Double() {0, 3, 4}
+            AppState.BubbleSizes = New Double() {0, 4, 9}
+            AppState.BubbleLabels = New String() {"", "a", "b"}
+            AppState.ChartTitle = "title"
+            Using form As New Form3Dbubble()
+                form.Show()
+                Application.DoEvents()
+                Dim points As DataTable = CType(form.DataGridView0.DataSource, DataTable)
+                Assert.Equal({1.0, 2.0}, points.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("X"))))
+                Dim series As Object = Member(form, "_bubbleSeries")
+                Assert.Equal({4.0, 9.0}, {CDbl(series.Sizes(0)), CDbl(series.Sizes(1))})
+                form.ClusteredRadio.Checked = True
+                CType(Member(form, "ExportButton"), Button).PerformClick()
+                Assert.Equal({2.0, 3.0}, {CDbl(series.Sizes(0)), CDbl(series.Sizes(1))})
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,85 @@
+Imports System.IO
+Imports System.Reflection
+
+Namespace GalleFen.Tests
+
+    ''' <summary>
+    ''' GalleryForm (the analysis gallery) and ExportForm (network export and cluster analysis):
+    ''' their jobs run through the forms' own handlers, raised as the joined events raise them. The
+    ''' forms are created, not shown; the paths taken here do not reach the database.
+    ''' </summary>
+    Public Class GalleryExportTests
+
+        Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+
+        Private Shared Sub Run(ByVal target As Object, ByVal type As Type, ByVal name As String, ParamArray args() As Object)
+            type.GetMethod(name, Flags).Invoke(target, args)
+        End Sub
+
+        ''' <summary>Outside mode 2, a click on the eighth gallery item shows the corpus file in
+        ''' place of the grid and the charts.</summary>
+        <Fact>
+        Public Sub GalleryItemShowsTheCorpusText()
+            Dim path As String = System.IO.Path.GetTempFileName()
+            File.WriteAllText(path, "first line of the corpus")
+            Using form As New GalleryForm()
+                AppState.CorpusMode = 1
+                AppState.CorpusFilePath = path
+                Run(form, GetType(GalleryForm), "RebuildGalleryItems")
+                DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control).Enabled = False
+                Dim panel As Nevron.UI.WinForm.Controls.NGalleryPanel = form.GetGalleryPanel
+                panel.Size = New Size(90, 90 * panel.Items.Count)
+                Run(panel, GetType(Control), "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 45, 7 * 90 + 45, 0))
+                Assert.Equal("first line of the corpus", form.NotesTextBox.Text.TrimEnd())
+                Assert.True(form.ExportButton.Enabled)
+            End Using
+            File.Delete(path)
+        End Sub
+
+        ''' <summary>The grid menu's second item switches between the expanded and the normal display
+        ''' and changes its own caption for the next click.</summary>
+        <Fact>
+        Public Sub GridMenuSwitchesTheDisplay()
+            Using form As New GalleryForm()
+                AppState.Messages(744) = "normal"
+                AppState.Messages(953) = "expanded"
+                AppState.ExpandedView = True
+                form.ItemContextMenu.Items(1).Text = "[ normal ]"
+                Run(form.ItemContextMenu, GetType(ToolStrip), "OnItemClicked", New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(1)))
+                Assert.Equal("[ expanded ]", form.ItemContextMenu.Items(1).Text)
+                Assert.False(AppState.ExpandedView)
+                Assert.Equal(DataGridViewAutoSizeColumnsMode.None, form.DataGrid.AutoSizeColumnsMode)
+            End Using
+        End Sub
+
+        ''' <summary>Outside the filter mode a checked word becomes the first token; with only one
+        ''' word checked no report runs and the list stays open for the second.</summary>
+        <Fact>
+        Public Sub OneCheckedWordWaitsForTheSecond()
+            Using form As New GalleryForm()
+                AppState.Tokens = New String(16) {}
+                form.GetRadioSlot04.Checked = False
+                form.ItemsView.Items.Add("alpha")
+                form.ItemsView.Items.Add("beta")
+                AppState.ItemCheckEnabled = True
+                form.ItemsView.Items(1).Checked = True
+                Assert.Equal("beta", AppState.Tokens(1))
+                Assert.Null(AppState.Tokens(2))
+                Assert.True(form.ItemsView.Enabled)
+            End Using
+        End Sub
+
+        ''' <summary>CopyMatrix returns the transpose: a 2 by 3 matrix gives a 3 by 2 one.</summary>
+        <Fact>
+        Public Sub CopyMatrixTransposes()
+            Dim source(,) As Double = {{1, 2, 3}, {4, 5, 6}}
+            Dim result(,) As Double = ExportForm.CopyMatrix(source)
+            Assert.Equal(2, result.GetUpperBound(0))
+            Assert.Equal(1, result.GetUpperBound(1))
+            Assert.Equal(6.0, result(2, 1))
+            Assert.Equal(2.0, result(1, 0))
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,143 @@
+Imports System.Reflection
+
+Namespace GalleFen.Tests
+
+    ''' <summary>
+    ''' MainForm8, the main window: its start-up rules, its modes and the windows its options open.
+    ''' </summary>
+    Public Class MainForm8Tests
+
+        Private Shared Function NewMainForm(unit As Short) As MainForm8
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.UnitIndex = unit
+            AppState.ResultText = String.Empty
+            AppState._configLoaded = False
+            Return New MainForm8()
+        End Function
+
+        Private Shared Sub ClickOn(target As Control)
+            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty})
+        End Sub
+
+        ' Runs the action, closing each modal window it opens; gives the class names of those windows.
+        Private Shared Function OpenedBy(action As Action) As List(Of String)
+            Dim opened As New List(Of String)
+            Using closer As New Timer With {.Interval = 200}
+                AddHandler closer.Tick, Sub()
+                                            For Each f As Form In Application.OpenForms
+                                                If f.Modal Then opened.Add(f.GetType().Name) : f.Close() : Exit For
+                                            Next
+                                        End Sub
+                closer.Start()
+                action()
+            End Using
+            Return opened
+        End Function
+
+        <Fact>
+        Public Sub StartUpOnFirstRunCreatesTheSoftwareKeyAndHoldsTheSingleInstanceLock()
+            Dim keyName As String = StringTable2.GetString(858351714)
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(keyName, False)
+            AppState.AllowMultipleInstances = False
+            Using form As MainForm8 = NewMainForm(1)
+                ' The load cannot run to its end here: the hidden registry root and culture names are
+                ' ids in this repository. The rules before them have run by then.
+                Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
+                                                                       End Sub
+                AddHandler Application.ThreadException, stopped
+                Try
+                    form.Show()
+                Catch ex As Exception
+                Finally
+                    RemoveHandler Application.ThreadException, stopped
+                End Try
+                Dim lockField As FieldInfo = GetType(MainForm8).GetField("_singleInstanceMutex", BindingFlags.NonPublic Or BindingFlags.Static)
+                Dim held As Threading.Mutex = CType(lockField.GetValue(Nothing), Threading.Mutex)
+                Try
+                    Assert.NotNull(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(keyName))
+                    Dim createdNew As Boolean
+                    Using second As New Threading.Mutex(False, StringTable2.GetString(858352032), createdNew)
+                        Assert.False(createdNew)
+                    End Using
+                Finally
+                    held.ReleaseMutex() : held.Dispose() : lockField.SetValue(Nothing, Nothing)
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ModeOneSetsItsCaptionsByUnitIndexAndMarksItsButton()
+            Using form As MainForm8 = NewMainForm(2)
+                ClickOn(form.GetLabMenu1Button)
+                Assert.Equal(1, CInt(AppState.FormNumber))
+                Assert.Equal(StringTable2.GetString(858354873), form.LegendLabel.Text)
+                Assert.Equal(ContentAlignment.MiddleRight, form.GetLabMenu1Button.TextAlign)
+                Assert.Equal(ContentAlignment.MiddleLeft, form.GetButton15.TextAlign)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ModeFiveWithoutACorpusDisablesOnlyTheExportOption()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetButton15)
+                Assert.Equal(5, CInt(AppState.FormNumber))
+                Assert.False(form.ResetLabel.Enabled)
+                Assert.True(form.LegendLabel.Enabled And form.ToggleLabel.Enabled And form.SelectLabel.Enabled And form.HoverLabel.Enabled)
+                Assert.Equal(ContentAlignment.MiddleRight, form.GetButton15.TextAlign)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ModeSixWithoutACorpusLeavesOnlyTheFourthOption()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetButton14)
+                Assert.Equal(6, CInt(AppState.FormNumber))
+                Assert.True(form.SelectLabel.Enabled)
+                Assert.False(form.LegendLabel.Enabled Or form.ResetLabel.Enabled Or form.ToggleLabel.Enabled Or form.HoverLabel.Enabled)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub LicenceTimerWithoutTheKeyFileLeavesTheCopyUnregistered()
+            Using form As MainForm8 = NewMainForm(1)
+                AppState.IsLicensed = True
+                GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.RefreshTimer, New Object() {EventArgs.Empty})
+                Assert.False(AppState.IsLicensed)
+                Assert.Equal(StringTable2.GetString(858367762), form.GetLabel21.Text)
+                Assert.False(form.RefreshTimer.Enabled)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub BuildOptionOfModeOneOpensTheCorpusBuilder()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetLabMenu1Button)
+                Assert.Contains("FormBuilder", OpenedBy(Sub() ClickOn(form.ToggleLabel)))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub FourthOptionOfModeSixOpensTheConfigurationWindow()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetButton14)
+                Assert.Contains("ConfigForm", OpenedBy(Sub() ClickOn(form.SelectLabel)))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub AboutItemOpensTheAboutWindow()
+            Using form As MainForm8 = NewMainForm(1)
+                Assert.Contains("AboutForm", OpenedBy(Sub() form.SetMenuItem09.PerformClick()))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ProjectsItemOpensTheProjectGrid()
+            Using form As MainForm8 = NewMainForm(1)
+                Assert.Contains("FormSelGrid", OpenedBy(Sub() form.TopMenu1Item2.PerformClick()))
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,130 @@
+Imports System.Reflection
+Imports Gigasoft.ProEssentials
+Imports Gigasoft.ProEssentials.EventArg
+
+Namespace GalleFen.Tests
+
+    ''' <summary>
+    ''' The cluster chart window (MainForm), the corpus summary dialog (MainForm3) and the record
+    ''' list manager (MainForm5), run through their own handlers as their events call them.
+    ''' </summary>
+    Public Class MainFormsTests
+
+        Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+
+        Private Shared Sub Invoke(target As Object, name As String, ParamArray args() As Object)
+            target.GetType().GetMethod(name, Flags).Invoke(target, args)
+        End Sub
+
+        ' Raises the chart's custom-menu event as a click on one of its menu entries does.
+        Private Shared Sub ChooseMenu(chart As PeChart, menu As Integer, submenu As Integer)
+            Dim handlers = DirectCast(GetType(PeChart).GetField("PeCustomMenuEvent", Flags).GetValue(chart), [Delegate])
+            handlers.DynamicInvoke(chart, New CustomMenuEventArgs(menu, submenu))
+        End Sub
+
+        ''' <summary>The chart gallery offers its nine chart types, in the form's order, each with its tip.</summary>
+        <Fact>
+        Public Sub GalleryOffersTheNineChartTypes()
+            Using form As New MainForm()
+                Invoke(form, "PopulateGallery")
+                Assert.Equal(9, form.GalleryPanel.Items.Count)
+                Assert.Same(form.GalleryItem15, form.GalleryPanel.Items(0))
+                Assert.Same(form.GalleryItem03, form.GalleryPanel.Items(8))
+                Assert.Equal("858281561", form.GalleryItem15.Label.TooltipText)
+            End Using
+        End Sub
+
+        ''' <summary>The factor graph's third menu switches between point and bubble plots.</summary>
+        <Fact>
+        Public Sub GraphMenuSwitchesBetweenPointAndBubblePlots()
+            Using form As New MainForm()
+                AppState.HasDatabase = False
+                ChooseMenu(form.GraphControl, 2, 2)
+                Assert.Equal(2, AppState.ReadMode)
+                ChooseMenu(form.GraphControl, 2, 1)
+                Assert.Equal(0, AppState.ReadMode)
+            End Using
+        End Sub
+
+        ''' <summary>The bar chart's first menu sets the mode its chart is rebuilt in.</summary>
+        <Fact>
+        Public Sub BarChartMenuSetsTheRebuildMode()
+            Using form As New MainForm()
+                AppState.HasDatabase = False
+                ChooseMenu(form.ChartControl, 0, 2)
+                Assert.Equal(75, AppState.ReadMode)
+            End Using
+        End Sub
+
+        ''' <summary>Opening the corpus dialog shows the corpus summary: size, texts, variables, name and path.</summary>
+        <Fact>
+        Public Sub CorpusDialogShowsTheCorpusSummary()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.ReadMode = 0 : AppState.ReportCategory = 1 : AppState.SelectionType = 1
+            AppState.CategoriesEdited = True
+            AppState.elr(1) = 40000 : AppState.elr(2) = 1 : AppState.elr(3) = 5 : AppState.elr(4) = 3 : AppState.elr(9) = 2
+            AppState.DictionaryName = "novels"
+            AppState.ReferencePath = "C:\corpus\novels.txt"
+            Using form As New MainForm3()
+                form.Show()
+                Assert.Equal(" 40000858769070", form.NoteLabel.Text)
+                Assert.Equal(" 5eng55", form.DetailLabel.Text)
+                Assert.Equal(" 3", form.StatusLabel.Text)
+                Assert.Equal("eng1284", form.CountLabel.Text)
+                Assert.Equal("novels", form.SourceValueLabel.Text)
+                Assert.Equal("C:\corpus\novels.txt", form.PathTextBox.Text)
+                Assert.True(form.ExtraCaptionLabel.Visible)
+                Assert.True(form.NinthOptionRadio.Checked)
+                Assert.False(form.NinthOptionRadio.Enabled)
+                form.Close()
+            End Using
+        End Sub
+
+        ''' <summary>A corpus of one text offers the one-text option and keeps only the third keyword criterion.</summary>
+        <Fact>
+        Public Sub SingleTextCorpusOffersOnlyTheThirdKeywordCriterion()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.ReadMode = 0 : AppState.SelectionType = 1 : AppState.CategoriesEdited = True
+            AppState.elr(1) = 100 : AppState.elr(2) = 1 : AppState.elr(3) = 1
+            Using form As New MainForm3()
+                form.Show()
+                Assert.True(form.GetOneTextButton.Enabled)
+                Assert.False(form.GetOptionKey0.Enabled)
+                Assert.False(form.GetOptionKey1.Enabled)
+                Assert.True(form.GetOptionKey2.Checked)
+                Assert.Equal(2, AppState.elr(11))
+                Assert.Equal(AppState.Messages(101), form.DetailLabel.Text)
+                form.Close()
+            End Using
+        End Sub
+
+        ''' <summary>Clicking a record puts its title and author in the criteria list once; the
+        ''' list menu's remove entry takes the selected one out again.</summary>
+        <Fact>
+        Public Sub RecordClickFillsTheCriteriaListAndTheMenuRemovesIt()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm5()
+                Dim records As New DataTable()
+                records.Columns.Add("Title") : records.Columns.Add("Author")
+                records.Rows.Add("Ulysses", "Joyce")
+                form.Show()
+                form.SecondDataGrid.DataSource = records
+                form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(1)
+                Dim click As New DataGridViewCellEventArgs(1, 0)
+                Invoke(form.SecondDataGrid, "OnCellClick", click)
+                Invoke(form.SecondDataGrid, "OnCellClick", click)
+                Assert.Equal(1, form.ChangeList.Items.Count)
+                Assert.Equal("Ulysses858559468Joyce", form.ChangeList.Items(0))
+                Assert.Equal("Joyce", form.FilterBox.Text)
+
+                form.ChangeList.SelectedIndex = 0
+                Invoke(form.ListContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RemoveMenuItem))
+                Assert.Equal(0, form.ChangeList.Items.Count)
+                Assert.Equal(String.Empty, form.FilterBox.Text)
+                form.Close()
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,136 @@
+Namespace GalleFen.Tests
+
+    ''' <summary>
+    ''' The windows the code opened without any file defining them: the progress / choice window
+    ''' (MainForm2, reached through FormHost under many names), the term dialog and the chart
+    ''' windows.
+    ''' </summary>
+    Public Class MissingFormsTests
+
+        <Fact>
+        Public Sub ChoiceWindowAnswersTheOptionTakenWithOk()
+            Dim dialog As New MainForm2
+            dialog.FirstOption.Text = "a" : dialog.SecondOption.Text = "b" : dialog.ThirdOption.Text = "back"
+            dialog.Show()
+            AppState.ReadMode = 0
+            dialog.SecondOption.Checked = True
+            dialog.OkButton.PerformClick()
+            Assert.Equal(2S, AppState.ReadMode)
+            Assert.True(dialog.IsDisposed)
+        End Sub
+
+        <Fact>
+        Public Sub ChoiceWindowAnswersAtOnceWhenTheCallerHidesOk()
+            ' GalleryForm.8 hides the OK button before ShowDialog; picking an option must answer.
+            Dim dialog As New MainForm2
+            dialog.OkButton.Visible = False
+            dialog.Show()
+            AppState.ReadMode = 561
+            dialog.ThirdOption.PerformClick()
+            Assert.Equal(3S, AppState.ReadMode)
+            Assert.True(dialog.IsDisposed)
+        End Sub
+
+        <Fact>
+        Public Sub ProgressWindowShowsTheCallersTextsUnderEveryName()
+            ' ChartForm.5 fills the window as glu().gnt(), ReportBuilder closes it as ProgressForm.
+            FormHost.glu().gnt().Text = "title"
+            FormHost.glu().gnt().HeaderLabel.Text = "header"
+            FormHost.glu().gnt().MessageLabel.Text = "message"
+            FormHost.glu().gnt().FirstOption.Visible = False
+            FormHost.glu().gnt().OkButton.Visible = False
+            FormHost.glu().gnt().Show()
+            Dim shown As MainForm2 = FormHost.Forms.ProgressForm
+            Assert.True(shown.Visible)
+            Assert.Equal("title", shown.Text)
+            Assert.Equal("header", shown.HeaderLabel.Text)
+            Assert.Equal("message", FormHost.Current.ChoiceDialog.MessageLabel.Text)
+            Assert.False(shown.OkButton.Visible)
+            FormHost.GetInstance().GetProgressForm().Close()
+            Assert.True(shown.IsDisposed)
+            Assert.NotSame(shown, FormHost.Forms.ProgressForm)
+            FormHost.Forms.ProgressForm.Close()
+        End Sub
+
+        <Fact>
+        Public Sub TermDialogGivesBackTheEditedTerm()
+            AppState.ekz(8) = "other mode"
+            AppState.ekz(10) = "word"
+            Dim dialog As New InputDialog
+            dialog.Show()
+            dialog.ValueBox.Text = " words "
+            dialog.OkButton.PerformClick()
+            Assert.Equal(622S, AppState.ReadMode)
+            Assert.Equal("words", AppState.ekz(10))
+        End Sub
+
+        Private Shared Function Matrix() As DataTable
+            Dim table As New DataTable
+            table.Columns.Add("unit") : table.Columns.Add("m1", GetType(Double)) : table.Columns.Add("m2", GetType(Double))
+            table.Rows.Add("u1", 0.5, 1.5)
+            table.Rows.Add("u2", 2.0, -1.0)
+            table.Rows.Add("u3", 0.0, 3.0)
+            Return table
+        End Function
+
+        <Fact>
+        Public Sub HeatMapIsFilledFromTheMatrix()
+            AppState.ekz(39) = "UNITS"
+            Using form As New frmHeatMap
+                form.FillFrom(Matrix())
+                Assert.Equal(3, form.Chart.PeData.Subsets)
+                Assert.Equal(2, form.Chart.PeData.Points)
+                Assert.Equal(-1.0, form.Chart.PeData.Y(1, 1))
+                Assert.Equal("u3", form.Chart.PeString.SubsetLabels(2))
+                Assert.Equal("m2", form.Chart.PeString.PointLabels(1))
+                Assert.Equal("UNITS", form.Chart.PeString.MainTitle)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ThreeDViewIsFilledFromTheMatrix()
+            Using form As New frmPego3d
+                form.FillFrom(Matrix())
+                Assert.Equal(3, form.Chart.PeData.Subsets)
+                Assert.Equal(3.0, form.Chart.PeData.Y(2, 1))
+                Assert.Equal(2.0, form.Chart.PeData.X(2, 1))
+                Assert.Equal(3.0, form.Chart.PeData.Z(2, 1))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub DualBarShowsTheTwoWords()
+            AppState.ekz(30) = "FRAMEWORK" : AppState.ekz(31) = "ITEMS"
+            Using form As New frmDualBar
+                form.FillFrom(Matrix())
+                Assert.Equal(2, form.Chart.PeData.Subsets)
+                Assert.Equal(3, form.Chart.PeData.Points)
+                Assert.Equal("ITEMS", form.Chart.PeString.SubsetLabels(1))
+                Assert.Equal(1.5, form.Chart.PeData.Y(1, 0))
+                Assert.Equal(2.0, form.Chart.PeData.Y(0, 1))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub RecurrenceMeasuresFollowTheThreshold()
+            ' Items a-b-c-d in a chain: a~b, b~c, c~d recur at 0.5; a~c only at 0.3.
+            Dim pairs As New DataTable
+            pairs.Columns.Add("i") : pairs.Columns.Add("j") : pairs.Columns.Add("s")
+            pairs.Rows.Add("a", "b", "0.9") : pairs.Rows.Add("b", "c", "0.8")
+            pairs.Rows.Add("c", "d", "0.7") : pairs.Rows.Add("a", "c", "0.3")
+            Using form As New FormRQA
+                form.FillFrom(pairs)
+                ' 6 recurrent cells of 12 off the diagonal, all on lines of two or more.
+                Assert.Equal(0.5, form.RecurrenceRate, 6)
+                Assert.Equal(1.0, form.Determinism, 6)
+                Assert.Equal(6, form.Chart.PeData.Points)
+                form.ThresholdBox.Value = 0.25D
+                ' a~c adds two isolated cells: 8 of 12, 6 of them on lines.
+                Assert.Equal(8 / 12, form.RecurrenceRate, 6)
+                Assert.Equal(6 / 8, form.Determinism, 6)
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace

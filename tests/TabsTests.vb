@@ -1,0 +1,127 @@
+Imports System.IO
+Imports System.Reflection
+
+Namespace GalleFen.Tests
+
+    ''' <summary>
+    ''' FormTabCharts (the chart window) and FormTabTables (the result tables): their jobs run
+    ''' through the forms' own handlers, as the events they are joined to call them. The forms are
+    ''' created, not shown.
+    ''' </summary>
+    Public Class TabsTests
+
+        Private Shared Sub Raise(form As Object, handler As String, ParamArray args() As Object)
+            form.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, args)
+        End Sub
+
+        ''' <summary>Answers the modal windows a job opens: a save dialog saves under the name and
+        ''' folder the program proposed, a message box is acknowledged.</summary>
+        Private Shared Function AnswerDialogs() As Timer
+            Dim answer As New Timer With {.Interval = 200}
+            AddHandler answer.Tick,
+                Sub()
+                    For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                        If window.Modal Then
+                            If window.AcceptButton IsNot Nothing Then window.AcceptButton.PerformClick() Else window.Close()
+                        End If
+                    Next
+                End Sub
+            answer.Start()
+            Return answer
+        End Function
+
+        Private Shared Sub SetTargetChartInput()
+            AppState.ekz(12) = StringTable2.GetString(858400443)
+            AppState.ekz(2) = "Z"
+            AppState.ReadMode = 0
+            AppState.PointCount = 3
+            AppState.ChartLabels = {"", "alpha", "beta", "gamma"}
+            AppState.ChartValues = {"", "2.5", "-3", "1"}
+            AppState.ValueMode = 2
+        End Sub
+
+        ''' <summary>Opening the window for the target-word chart draws one bar per value, green
+        ''' above 1.96, red below -1.96 and grey between.</summary>
+        <Fact>
+        Public Sub LoadDrawsTheTargetChartWithSignificanceColours()
+            SetTargetChartInput()
+            Using form As New FormTabCharts()
+                Raise(form, "ApplyTabSelection", form, EventArgs.Empty)
+
+                Dim chart = form.GetPegoControl()
+                Assert.Equal(3, chart.PeData.Points)
+                Assert.Equal("beta", chart.PeString.PointLabels(1))
+                Assert.Equal(-3.0F, chart.PeData.Y(0, 1))
+                Assert.Equal(Color.FromArgb(255, 124, 252, 34), chart.PeColor.PointColors(0, 0))
+                Assert.Equal(Color.FromArgb(255, 255, 0, 0), chart.PeColor.PointColors(0, 1))
+                Assert.Equal(Color.FromArgb(255, 192, 192, 192), chart.PeColor.PointColors(0, 2))
+            End Using
+        End Sub
+
+        ''' <summary>The histogram button of that window turns the frequencies into a pie of
+        ''' shares of their total.</summary>
+        <Fact>
+        Public Sub HistogramButtonShowsTheFrequenciesAsShares()
+            SetTargetChartInput()
+            AppState.InputKind = 0
+            AppState.ValueCount = 3
+            AppState.Frequencies = {"", "2", "3", "5"}
+            AppState.ItemLabels = {"", "a", "b", "c"}
+            AppState.ekz(7) = "genres"
+            Using form As New FormTabCharts()
+                form.cmdHisto.PerformClick()
+
+                Dim pie = form.GetPepcoControl()
+                Assert.Equal(3, pie.PeData.Points)
+                Assert.Equal(0.2, pie.PeData.X(0, 0), 6)
+                Assert.Equal(0.5, pie.PeData.X(0, 2), 6)
+                Assert.Equal("c", pie.PeString.PointLabels(2))
+                Assert.Equal("GENRES", pie.PeString.MainTitle)
+            End Using
+        End Sub
+
+        ''' <summary>A negative frequency stops the pie: the window warns and draws the target
+        ''' chart instead.</summary>
+        <Fact>
+        Public Sub NegativeFrequencyFallsBackToTheTargetChart()
+            SetTargetChartInput()
+            AppState.InputKind = 0
+            AppState.ValueCount = 2
+            AppState.Frequencies = {"", "4", "-1"}
+            Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
+                form.cmdHisto.PerformClick()
+
+                Assert.Equal(0, form.GetPepcoControl().PeData.Points)
+                Assert.Equal(3, form.GetPegoControl().PeData.Points)
+            End Using
+        End Sub
+
+        ''' <summary>The save button of the tables window writes the table shown on the second tab
+        ''' to the file chosen in the save dialog.</summary>
+        <Fact>
+        Public Sub SaveButtonWritesTheSecondTabTableToAFile()
+            Dim folder As String = Path.Combine(Path.GetTempPath(), "tabs-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(folder)
+            AppState.DefaultExportFolder = folder
+            AppState.ekz(12) = AppState.alfa(449)
+            AppState.ProfileName = "corpus"
+            Dim table As New DataTable()
+            table.Columns.Add("form") : table.Columns.Add("n", GetType(Integer))
+            table.Rows.Add("casa", 12) : table.Rows.Add("mare", 7)
+            Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                form.GetTabControl1().SelectedIndex = 1
+                form.GetDataGridView4().DataSource = table
+
+                form.GetPulsanteMenu01().PerformClick()
+            End Using
+
+            Dim written As String = File.ReadAllText(Directory.GetFiles(folder).Single())
+            Assert.Contains("casa", written)
+            Assert.Contains("mare", written)
+            Assert.Contains("12", written)
+            Directory.Delete(folder, True)
+        End Sub
+
+    End Class
+
+End Namespace
