@@ -14,14 +14,14 @@ Namespace GalleFen.Tests
             form.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, args)
         End Sub
 
-        ''' <summary>Answers the modal windows a job opens: a save dialog saves under the name and
-        ''' folder the program proposed, a message box is acknowledged.</summary>
+        ''' <summary>Answers the modal windows a job opens on this thread: a save dialog saves under
+        ''' the name and folder the program proposed, a message box is acknowledged.</summary>
         Private Shared Function AnswerDialogs() As Timer
             Dim answer As New Timer With {.Interval = 200}
             AddHandler answer.Tick,
                 Sub()
                     For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                        If window.Modal Then
+                        If window.Modal AndAlso Not window.InvokeRequired Then
                             If window.AcceptButton IsNot Nothing Then window.AcceptButton.PerformClick() Else window.Close()
                         End If
                     Next
