@@ -7,7 +7,8 @@ Partial Module AppState
 
     ''' <summary>
     ''' Shared state for the checks: FilePath and Tokens(3) are read by VerifyFileFormat, while
-    ''' HasError, PendingCheck, IsVerified and ValidationCode carry results between calls.
+    ''' HasError, PendingCheck, IsVerified and ValidationCode carry results between calls; HasError
+    ''' starts True (the unregistered state) until a licence check passes.
     ''' </summary>
     Public ProbePath As String,
     ProbeLength As Long,
@@ -18,7 +19,7 @@ Partial Module AppState
     Tokens(945) As String,
     ProfileName As String,
     ValidationCode As Short,
-    HasError As Boolean,
+    HasError As Boolean = True,
     PendingCheck As Boolean,
     IsVerified As Boolean,
     StoredKey As String,
