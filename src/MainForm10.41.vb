@@ -240,6 +240,7 @@ Partial Friend NotInheritable Class MainForm10
             If AppState.ekz(35) <> StringTable2.GetText(858424489) Then
                 AppState.ekz(35) = StringTable2.GetText(858424489)
                 AppState.ViewMode = 5
+                AppState.ReportType = 5
                 HandleFormLoad(Nothing, Nothing)
                 FillResultsGrid()
             End If
@@ -275,6 +276,7 @@ Partial Friend NotInheritable Class MainForm10
                 AppState.LabelCount = 3
             End If
             AppState.ViewMode = 3
+            AppState.ReportType = 3
             DataImportModule.RunWithProgress()
             RefreshView()
             HandleFormLoad(Nothing, Nothing)

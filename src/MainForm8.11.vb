@@ -357,8 +357,8 @@ Partial Friend NotInheritable Class MainForm8
 
     Private Sub btnPltGraphPrecedences_Click(sender As System.Object, e As System.EventArgs) Handles GetMenuItem10.Click
 
-        ' And evaluates both sides, so IsDataOrdinal runs even when _configLoaded is False; the
-        ' warning appears only when the configuration is loaded and the data is not ordinal.
+        ' And evaluates both sides, so IsConfigValid runs even when _configLoaded is False; the
+        ' warning appears only when the configuration is loaded and its site-licence file is gone.
         If AppState._configLoaded And Not (IsConfigValid()) Then
             MsgBox(StringTable2.GetString(858361256), vbOKOnly)
             Exit Sub
