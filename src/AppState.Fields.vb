@@ -395,7 +395,6 @@ Partial Module AppState
     Public GalleryOpen As Boolean
     Public Graphic3D As Boolean
     Public GraphMode As Integer
-    Public GraphOptionsEnabled As Boolean
     Public GraphSettings(7) As String
     Public GraphType As Integer
     Public GridCode As Integer

@@ -408,7 +408,7 @@ Partial Friend NotInheritable Class GalleryForm
         Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub SelectDefaultItem(ByVal e As System.Object, ByVal s As System.EventArgs)
+    Private Sub SelectDefaultItem(ByVal e As System.Object, ByVal s As System.EventArgs) Handles Me.Shown
         Dim panel As Nevron.UI.WinForm.Controls.NGalleryPanel = Me.GetGalleryPanel
         ' GalleryItemOne is index 0 only in the list built outside mode 2.
         Me.GalleryItemOne.Selected = True

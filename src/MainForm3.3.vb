@@ -26,9 +26,9 @@ Partial Friend NotInheritable Class MainForm3
 
     Private Sub CleanUpOnClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim titoloExport As String
-        ' ReadMode 999 is cleared to 0 and FREQ(10) left as is; any other mode restores FREQ(10)
+        ' ReadMode 999 is cleared to 0 and Counters(10) left as is; any other mode restores Counters(10)
         ' to 2.
-        If AppState.ReadMode <> 999 Then AppState.FREQ(10) = 2 Else AppState.ReadMode = 0
+        If AppState.ReadMode <> 999 Then AppState.Counters(10) = 2 Else AppState.ReadMode = 0
         _pendingFilePath = AppState.ResultText
         If titoloExport <> System.String.Empty Then Kill(_pendingFilePath)
     End Sub
@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class MainForm3
     ''' still run through Close.
     ''' </summary>
     Private Sub ResetAndClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetButton.Click
-        AppState.FREQ(10) = 2
+        AppState.Counters(10) = 2
         AppState.LineeEM = 0 : AppState.LineeET = 0
         AppState.CondizioniLemEsc = Nothing
         _pendingFilePath = AppState.ResultText
@@ -60,5 +60,13 @@ Partial Friend NotInheritable Class MainForm3
         ' These lines run after Close, by which time the form may already be closed and disposed
         ' by DisposeOnClosed, so only shared AppState is touched here.
         AppState.test = False : AppState.FiltroAvanzato.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' OK: ReadMode 999 makes CleanUpOnClosing leave Counters(10) as is, so the import goes on.
+    ''' </summary>
+    Private Sub AcceptAndClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+        AppState.ReadMode = 999
+        Me.Close()
     End Sub
 End Class

@@ -274,7 +274,7 @@ Partial Friend Class MainForm7
 #End Region
 
 #Region " Save Checked Words as Excel sheet"
-    Private Sub ExportDataTableToFile(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ExportDataTableToFile(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         Call ExportCheckedItems(sender, e)
     End Sub
 

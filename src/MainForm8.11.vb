@@ -115,7 +115,7 @@ Partial Friend NotInheritable Class MainForm8
     Private Sub SetGraphTheme(sender As Object, e As System.EventArgs) Handles GetRadioButton34.Click, GetRadioButton33.Click, GetRadioButton32.Click
 
         ' While graph options are disabled nothing happens, not even the registry write.
-        If Not AppState.GraphOptionsEnabled Then Exit Sub
+        If Not AppState.EventsEnabled Then Exit Sub
 
         Dim S1 As String = LCase(Label3.Text)
         ' Capitalises the first letter, for example "COLOUR" becomes "Colour"; an empty Label3

@@ -260,7 +260,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' <summary>
     ''' Selects GalleryItem01 by setting its Selected property directly, not through the panel.
     ''' </summary>
-    Private Sub SelectFirstGalleryItem(sender As Object, e As EventArgs)
+    Private Sub SelectFirstGalleryItem(sender As Object, e As EventArgs) Handles Me.Shown
         Dim GP As NGalleryPanel = GalleryPanel
         GalleryItem01.Selected = True
     End Sub

@@ -66,6 +66,28 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The slideshow's stop and continue buttons turn its timer off and on; faster and
+        ''' slower shorten and lengthen the step each tick takes.</summary>
+        <Fact>
+        Public Sub SlideshowButtonsStopContinueAndChangeTheSpeed()
+            Using form As New ChartForm()
+                Dim click = Sub(b As Button) GetType(Button).GetMethod("OnClick", Flags).Invoke(b, {EventArgs.Empty})
+                SetField(form, "BaseValue", 200.0F)
+                form.RefreshTimer.Enabled = True
+
+                click(form.ApplyButton)
+                Assert.False(form.RefreshTimer.Enabled)
+                click(form.ResetColorButton)
+                Assert.True(form.RefreshTimer.Enabled)
+                click(form.DefaultsButton)
+                Assert.Equal(150.0F, CSng(Field(form, "BaseValue")))
+                click(form.UndoButton)
+                click(form.UndoButton)
+                Assert.Equal(250.0F, CSng(Field(form, "BaseValue")))
+                form.RefreshTimer.Enabled = False
+            End Using
+        End Sub
+
         ''' <summary>A loaded result table is laid out: the label column takes 30 % of the grid, the
         ''' figures are right-aligned and the labels upper-cased.</summary>
         <Fact>

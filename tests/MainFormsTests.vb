@@ -98,6 +98,24 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The dialog's OK lets the import go on (Counters(10) not 2); closing it otherwise stops it.</summary>
+        <Fact>
+        Public Sub CorpusDialogOkGoesOnAndCloseStopsTheImport()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.ReadMode = 0 : AppState.SelectionType = 1 : AppState.CategoriesEdited = True
+            AppState.Counters(10) = 0
+            Dim form As New MainForm3()
+            form.Show()
+            form.CancelButton.PerformClick()
+            Assert.True(form.IsDisposed)
+            Assert.Equal(0, AppState.Counters(10))
+            Assert.Equal(0, AppState.ReadMode)
+            form = New MainForm3()
+            form.Show()
+            form.Close()
+            Assert.Equal(2, AppState.Counters(10))
+        End Sub
+
         ''' <summary>Clicking a record puts its title and author in the criteria list once; the
         ''' list menu's remove entry takes the selected one out again.</summary>
         <Fact>
