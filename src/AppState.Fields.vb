@@ -80,7 +80,15 @@ Partial Module AppState
     Public CategoryName As String
     Public CellMenuOption As Boolean
     Public CentroidsLoaded As Boolean
-    Public CFG_UCE As Integer
+    ' The export kind (1 to 5) each ExportForm entry point sets before ExportReport, which reads it as ChartType.
+    Public Property CFG_UCE As Integer
+        Get
+            Return ChartType
+        End Get
+        Set(value As Integer)
+            ChartType = value
+        End Set
+    End Property
     Public ChangeRadius As Integer
     Public ChartCompleted As Boolean
     Public ChartCount As Integer
@@ -541,7 +549,12 @@ Partial Module AppState
     Public ModeCode As Integer
     Public ModeFlags(1) As Integer
     Public ModeLevel As Integer
-    Public ModeValues(13) As Integer
+    ' The elr slots: ChartForm.25 reads slot 13 as its twin ChartForm.6 reads elr(13).
+    Public ReadOnly Property ModeValues As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public ModuleActive As Boolean
     Public ModuleNumber As Integer
     Public ModuleVisited As Boolean
@@ -564,7 +577,12 @@ Partial Module AppState
     Public Number_Elements As Integer
     Public NumberOfCases As Integer
     Public NumberOfSubsets As Integer
-    Public NumericOptions(13) As Integer
+    ' The elr slots: OptionsDialog2 reads slot 13, which ChartForm sets as elr(13) and StatusValues(13).
+    Public ReadOnly Property NumericOptions As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public NumericSettings(16) As Integer
     Public oggetti_chiave As Integer
     Public OpenCaption As String
@@ -722,7 +740,12 @@ Partial Module AppState
     Public SelectionIndex As Integer
     Public SelectionLevel As Integer
     Public SelectionMode As Integer
-    Public Selections(7) As String
+    ' The ekz slots: MainForm10.9 clears slots 1 to 50 and reads the chosen item ekz(4).
+    Public ReadOnly Property Selections As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public SelectionStep As Integer
     Public SelectionType As Integer
     Public SelectionValues(8) As String
@@ -734,7 +757,12 @@ Partial Module AppState
     Public SessionCount As Integer
     Public SessionCounter As Integer
     Public SessionState As Integer
-    Public SessionTexts(7) As String
+    ' The ekz slots, as Selections in the twin code of MainForm10.9.
+    Public ReadOnly Property SessionTexts As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public SettingValues(16) As Integer
     Public ShortLabels As Boolean
     Public ShortTitles As Boolean
@@ -768,13 +796,23 @@ Partial Module AppState
     Public StartMode As Integer
     Public StartupState As Integer
     Public StartupValues(20) As String
-    Public StateValues(10) As String
+    ' The ekz slots: InputDialog edits ekz(10) that MainForm10.12 leaves here; slot 4 is the item.
+    Public ReadOnly Property StateValues As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public StatisticMode As Integer
     Public StatisticOptions(0) As String
     Public StatusCode As Integer
     Public StatusStep As Integer
     Public StatusText As String
-    Public StatusValues(13) As Integer
+    ' The elr slots: ChartForm.2 and .15 set slot 13 that ChartForm reads as elr(13).
+    Public ReadOnly Property StatusValues As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public StepCode As Integer
     Public StepCounter As Integer
     Public StepFlag As Integer

@@ -75,7 +75,7 @@ Partial Module DataImportModule
         AppState.DropTable(StringTable2.GetString(858435051))
 
         If AppState.ClusterMethod = 2 Then
-            AppState.ClusterCount = AppState.RequestedClusters
+            AppState.ClusterCount = AppState.ClusterLevels
         End If
 
         AppState.DropTable(StringTable2.GetString(858281429))
@@ -209,7 +209,7 @@ Partial Module DataImportModule
 
                 If Not AppState.CentroidsLoaded Then
                     If AppState.ClusterMethod = 2 Then
-                        groupCount = CStr(AppState.RequestedClusters)
+                        groupCount = CStr(AppState.ClusterLevels)
                     End If
                     AppState.ProbePath = StringTable2.GetString(858281943)
                     AppState.ExecuteSql(AppState.ProbePath)

@@ -365,7 +365,7 @@ Partial Friend NotInheritable Class ExportForm
                 MsgBox(StringTable2.GetString(858759877))
                 Exit Sub
             Else
-                AppState.immUte = 5
+                AppState.ChartType = 5
                 ExportReport()
             End If
         End If

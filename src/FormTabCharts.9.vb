@@ -39,7 +39,7 @@ Partial Public Class FormTabCharts
         t = AppState.GetADOtable(AppState.ProbePath)
         Dim numRecCount As Integer = t.Rows.Count
         ' CShort throws OverflowException when the table has more than 32767 rows.
-        AppState.tot_cases = CShort(numRecCount)
+        AppState.NumberOfCases = CShort(numRecCount)
         GetPegoControl().Visible = False
 
         ' tempString starts with 51 slots, indices 0 to 50, and grows only when more rows are

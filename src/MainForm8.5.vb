@@ -323,7 +323,7 @@ Partial Friend NotInheritable Class MainForm8
           ' and 2 otherwise. Types 10 and above use method 1 with 3 levels.
           If AppState.AnalysisType < 10 Then
             AppState.ClusteringChoice = 1
-            AppState.ClusteringMethod = 2
+            AppState.ClusterMethod = 2
             AppState.ProbePath = StringTable2.GetString(858332612)
             AppState.ProbeLength = 0
             AppState.MeasureLines(AppState.ProbePath, AppState.ProbeLength)
@@ -333,7 +333,7 @@ Partial Friend NotInheritable Class MainForm8
               AppState.ClusterLevels = 2
             End If
           Else
-            AppState.ClusteringChoice = 1 : AppState.ClusteringMethod = 1 : AppState.ClusterLevels = 3
+            AppState.ClusteringChoice = 1 : AppState.ClusterMethod = 1 : AppState.ClusterLevels = 3
           End If
         Else
           AppState.UsingDictionaryWin = False

@@ -108,17 +108,17 @@ Partial Friend NotInheritable Class MainForm9
         End If
 
 
-        ' Without the options dialog, defaults are used. Modes 10 and up get level 1, and lower
-        ' modes get level 2.
+        ' Without the options dialog, defaults are used. Modes 10 and up get method 1, and lower
+        ' modes get method 2.
         If Not AppState.ShowOptionsDialog Then
             If AppState.AnalysisMode < 10 Then
                 AppState.SelectedOption = 1
-                AppState.SelectedLevel = 2
-                AppState.SelectedMethod = 3
+                AppState.ClusterMethod = 2
+                AppState.ClusterLevels = 3
             Else
                 AppState.SelectedOption = 1
-                AppState.SelectedLevel = 1
-                AppState.SelectedMethod = 3
+                AppState.ClusterMethod = 1
+                AppState.ClusterLevels = 3
             End If
         Else
             ' Dialogs stay disabled only while the confirm dialog is modal.
