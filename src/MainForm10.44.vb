@@ -443,7 +443,7 @@ Partial Friend NotInheritable Class MainForm10
 
     End Sub
 
-    Private Sub SelectGalleryPanel(ByVal e As Object, ByVal as1 As System.EventArgs)
+    Private Sub SelectGalleryPanel(ByVal e As Object, ByVal as1 As System.EventArgs) Handles Me.Shown
         Dim aa As NGalleryPanel = CType(Me.GalleryPanel, Nevron.UI.WinForm.Controls.NGalleryPanel)
         ' CType throws InvalidCastException if GetGalleryItemOne is not an NGalleryItem.
         CType(Me.GetGalleryItemOne, Global.Nevron.UI.WinForm.Controls.NGalleryItem).Selected = True
