@@ -849,12 +849,6 @@ Partial Module AppState
     Public Sub EraseFile(ByVal path As String)
         DeleteFile(path)
     End Sub
-    Public Sub DeleteDataFile(ByVal path As String)
-        DeleteFile(path)
-    End Sub
-    Public Sub ClearWorkFile(ByVal path As String)
-        DeleteFile(path)
-    End Sub
 
     ' ---- overloads that take other arguments ------------------------------------------------
 
