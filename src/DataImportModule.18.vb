@@ -20,9 +20,15 @@ Partial Module DataImportModule
     End Sub
     Public Sub Write_MDB_Connection_String()
     End Sub
+
+    ''' <summary>MainForm8.8's name for Write_MDB_Connection_String: both precede the same connection set-up.</summary>
     Public Sub fhv()
+        Write_MDB_Connection_String()
     End Sub
+
+    ''' <summary>MainForm10.31's name for ReportBuilder.ExportReport: both pass the same report text.</summary>
     Public Sub fgw(ByRef e As String)
+        ReportBuilder.ExportReport(e)
     End Sub
 
     ' DataImportModule.11.vb's own names for the shared state and the data layer.

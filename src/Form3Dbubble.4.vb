@@ -3,7 +3,8 @@ Partial Public Class Form3Dbubble
     ''' <summary>
     ''' Reads the bubble data the caller left in AppState (points 1 to n of BubbleX, BubbleY,
     ''' BubbleSizes and BubbleLabels), lists the points in the grid, titles the chart with
-    ''' ChartTitle and ChartSubtitle and draws the series with the option controls applied.
+    ''' ChartTitle and ChartSubtitle (else BubbleTitle and BubbleSubtitle) and draws the series
+    ''' with the option controls applied.
     ''' </summary>
     Private Sub Form3Dbubble_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Dim points As New DataTable
@@ -11,16 +12,18 @@ Partial Public Class Form3Dbubble
         points.Columns.Add("X", GetType(Double))
         points.Columns.Add("Y", GetType(Double))
         points.Columns.Add("Size", GetType(Double))
+        ' MainForm9's case chart (BubbleStep 1) fills labels and sizes from index 0.
+        Dim first As Integer = AppState.BubbleStep
         For i As Integer = 1 To UBound(AppState.BubbleX)
-            points.Rows.Add(AppState.BubbleLabels(i), AppState.BubbleX(i), AppState.BubbleY(i), AppState.BubbleSizes(i))
+            points.Rows.Add(AppState.BubbleLabels(i - first), AppState.BubbleX(i), AppState.BubbleY(i), AppState.BubbleSizes(i - first))
         Next
         DataGridView0.DataSource = points
         _chart = WinFormChartControl.Charts(0)
         _chart.Series.Clear()
         _chart.Series.Add(_bubbleSeries)
         WinFormChartControl.Labels.Clear()
-        WinFormChartControl.Labels.AddHeader(AppState.ChartTitle)
-        WinFormChartControl.Labels.AddHeader(AppState.ChartSubtitle)
+        WinFormChartControl.Labels.AddHeader(If(AppState.ChartTitle, AppState.BubbleTitle))
+        WinFormChartControl.Labels.AddHeader(If(AppState.ChartSubtitle, AppState.BubbleSubtitle))
         ApplyOptions()
     End Sub
 

@@ -125,6 +125,7 @@ Partial Class MainForm10
         Me.SpacerPanel = New System.Windows.Forms.Panel()
         Me.GetPrimaryChart = New Gigasoft.ProEssentials.Pesgo()
         Me.GetSecondaryChart = New Gigasoft.ProEssentials.Pego()
+        Me.PrimaryChart = Me.GetPrimaryChart : Me.SecondaryChart = Me.GetSecondaryChart
         Me.PreviewBrowser = New System.Windows.Forms.WebBrowser()
         Me.RecordsGrid = New System.Windows.Forms.DataGridView()
         Me.RowContextMenu2 = New System.Windows.Forms.ContextMenuStrip(Me._components)

@@ -217,7 +217,6 @@ Partial Friend NotInheritable Class MainForm10
 
     Public Sub New()
         InitializeComponent()
-        PrimaryChart = GetPrimaryChart : SecondaryChart = GetSecondaryChart
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()> _

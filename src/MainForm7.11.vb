@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class MainForm7
     Private Sub OnExportClick2(
 ByVal sender As System.Object,
 ByVal e As System.EventArgs
-)
+) Handles ToolStripButton1.Click
 
         ' The same InterfaceMode test below picks both the query and the export name.
         Dim interfaccia As String
@@ -96,7 +96,7 @@ v:
     Private Sub OnRunReportClick(
 ByVal sender As System.Object,
 ByVal e As System.EventArgs
-)
+) Handles btRun.Click
 
         AppState.ProbePath = StringTable2.GetString(858659946)
 

@@ -184,7 +184,10 @@ Partial Module ReportBuilder
     End Sub
     Public Sub ResetReport()
     End Sub
+
+    ''' <summary>ChartForm.5's name for ResetResults: both follow DataProcessor.Process of the same table.</summary>
     Public Sub gps()
+        ResetResults()
     End Sub
     Public Sub fill_lbstats()
     End Sub

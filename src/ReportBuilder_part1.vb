@@ -97,8 +97,8 @@ Partial Module ReportBuilder
         Next i
 
 
-        v = b + Math.Abs(a)
-        ' Bands start at b and step by h; band 7 ends at a instead of b + 7h.
+        v = Math.Abs(b) + Math.Abs(a)
+        ' Bands start at b and step by h; band 7 ends at a.
         h = v / k
         min(1) = b
 

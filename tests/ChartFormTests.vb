@@ -23,6 +23,34 @@ Namespace GalleFen.Tests
             GetType(ChartForm).GetMethod(handler, Flags).Invoke(form, args)
         End Sub
 
+        ''' <summary>The form shown as the user sees it, without its Load and Shown handlers: they read
+        ''' the work tables, and there is no database here.</summary>
+        Private Shared Function ShownWithoutLoad() As ChartForm
+            Dim form As New ChartForm()
+            RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "HandleFormLoad"), EventHandler)
+            RemoveHandler form.Shown, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "OnSelectGalleryItem"), EventHandler)
+            form.Show()
+            Return form
+        End Function
+
+        Private Shared Function Controls(Of T As Control)(parent As Control) As IEnumerable(Of T)
+            Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) Controls(Of T)(c).Concat(If(TypeOf c Is T, {CType(c, T)}, {})))
+        End Function
+
+        ''' <summary>Runs the action, answering the save dialog it opens with path.</summary>
+        Private Shared Sub SavingTo(path As String, action As Action)
+            Using answer As New Timer With {.Interval = 150}
+                AddHandler answer.Tick, Sub()
+                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                                Controls(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                                                Controls(Of Button)(f).First(Function(b) b.Text = "Save").PerformClick()
+                                            Next
+                                        End Sub
+                answer.Start()
+                action()
+            End Using
+        End Sub
+
         ''' <summary>A timer tick of the slideshow counts the current document's category and its
         ''' move to the next document's category, and puts the transition counts on the 3-D bar chart.</summary>
         <Fact>
@@ -123,6 +151,51 @@ Namespace GalleFen.Tests
 
                 Assert.Equal(Color.White, form.GridView.Rows(0).Cells(1).Style.BackColor)
             End Using
+        End Sub
+
+        ''' <summary>With the linear view chosen, a slideshow step shows each category's share of the
+        ''' documents counted so far on the 2-D chart, in place of the 3-D bars.</summary>
+        <Fact>
+        Public Sub SlideshowTickInTheLinearViewShowsEachCategorysShareOnThe2DChart()
+            Using form As ChartForm = ShownWithoutLoad()
+                AppState.eli = 2
+                form.LinearRadio.Checked = True
+                Dim labels = DirectCast(Field(form, "Labels"), String())
+                Dim codes = DirectCast(Field(form, "Codes"), String())
+                labels(1) = "A" : labels(2) = "B"
+                codes(1) = "A" : codes(2) = "B"
+                SetField(form, "Limit", 2)
+                SetField(form, "BaseValue", 250.0F)
+
+                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+
+                Assert.True(form.GraphControl.Visible)
+                Assert.False(form.GraphMenu.Visible)
+                Assert.Equal(1.0, CDbl(form.GraphControl.PeData.Z(0, 0)))
+                Assert.Equal(0.0, CDbl(form.GraphControl.PeData.Z(0, 1)))
+                Assert.Equal("A: 100.00%", form.GraphControl.PeAnnotation.Graph.Text(0))
+            End Using
+        End Sub
+
+        ''' <summary>The export item of the grid menu (the save button opens it over the result grid)
+        ''' saves the grid, header first, as tab-separated text.</summary>
+        <Fact>
+        Public Sub GridMenuExportSavesTheResultGridAsText()
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+            Using form As New ChartForm()
+                Dim table As New DataTable()
+                table.Columns.Add("term") : table.Columns.Add("n", GetType(Integer))
+                table.Rows.Add("alpha", 3) : table.Rows.Add("beta", 7)
+                form.GridView.BindingContext = New BindingContext()
+                form.GridView.DataSource = table
+                AppState.Messages(1735) = "export table"
+                form.FirstContextMenu.Items(0).Text = "export table"
+
+                SavingTo(path, Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(form.FirstContextMenu, {New ToolStripItemClickedEventArgs(form.FirstContextMenu.Items(0))}))
+
+                Assert.Equal({"term" & vbTab & "n", "alpha" & vbTab & "3", "beta" & vbTab & "7"}, IO.File.ReadAllLines(path))
+            End Using
+            IO.File.Delete(path)
         End Sub
 
         ''' <summary>Standard scores are split into seven classes; the lowest value falls in class 1

@@ -24,7 +24,7 @@ Namespace GalleFen.Tests
         End Function
 
         ' Runs the action, closing each modal window it opens; gives the titles of those windows.
-        Private Shared Function Closing(action As Action) As List(Of String)
+        Friend Shared Function Closing(action As Action) As List(Of String)
             Dim closed As New List(Of String)
             Using closer As New Timer With {.Interval = 200}
                 AddHandler closer.Tick, Sub()
@@ -63,6 +63,17 @@ Namespace GalleFen.Tests
                 ClickOn(form.Button16)
                 Dim rows = form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray()
                 Assert.Equal(New String() {"Kwic=3", "other=1"}, rows)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ConcordanceOfAPhraseIsRefused()
+            Using form As ConfigForm = NewConfigForm("the red car and the red car, or the red car.")
+                form.RadioButton5.Checked = True
+                form.NumericUpDown3.Value = 2
+                ClickOn(form.Button16)
+                Dim shown As List(Of String) = Closing(Sub() ClickOn(form.Button19))
+                Assert.Single(shown)
             End Using
         End Sub
 

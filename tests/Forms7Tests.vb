@@ -37,6 +37,25 @@ Namespace GalleFen.Tests
             Return opened
         End Function
 
+        ''' <summary>Runs the action, saving under the proposed name and folder in every save dialog it opens and acknowledging message boxes.</summary>
+        Private Shared Sub AnsweringDialogs(action As Action)
+            Using answer As New Timer With {.Interval = 200}
+                AddHandler answer.Tick, Sub()
+                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                If f.Modal Then If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.Close()
+                                            Next
+                                        End Sub
+                answer.Start()
+                action()
+            End Using
+        End Sub
+
+        ''' <summary>A fresh folder the export dialogs open in.</summary>
+        Private Shared Function ExportFolder() As String
+            AppState.DefaultExportFolder = Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+            Return AppState.DefaultExportFolder
+        End Function
+
         ''' <summary>A builder showing a CSV of one variable (Sex) and one text column, the file named in OpenDialogTemplate as OnOpenClick leaves it.</summary>
         Private Shared Function BuilderWith(header As String, rows As Integer) As FormBuilder
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -213,6 +232,66 @@ Namespace GalleFen.Tests
                 CType(Member(form, "ExportButton"), Button).PerformClick()
                 Assert.Equal({2.0, 3.0}, {CDbl(series.Sizes(0)), CDbl(series.Sizes(1))})
             End Using
+        End Sub
+
+        <Fact>
+        Public Sub ReadingATxtFileGivesOneTextPerNonEmptyLineUnderTheFileName()
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+            File.WriteAllLines(path, {"first text", "", "second text"})
+            Dim builder As New FormBuilder()
+            builder.Show()
+            Run(builder, "LoadFile", path)
+            builder.BtnSixth.Enabled = True
+            builder.BtnSixth.PerformClick()
+            Assert.Equal(2, builder.gvExcel.ColumnCount)
+            Assert.Equal(IO.Path.GetFileNameWithoutExtension(path), builder.gvExcel.Columns(1).Name)
+            Assert.Equal({"first text", "second text"}, builder.gvExcel.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+            Assert.Equal(Marker, builder.gvSelCols.Rows(0).Cells(1).Value)
+            builder.Close()
+        End Sub
+
+        <Fact>
+        Public Sub ChartWindowRowMenuExportsTheResultGrid()
+            Dim folder As String = ExportFolder()
+            Dim form As New MainForm9()
+            form.ResultsGrid.Columns.Add("mode", "mode") : form.ResultsGrid.Columns.Add("total", "total")
+            form.ResultsGrid.Rows.Add("M", "4")
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.Messages(1737) = form.ViewMenuItem.Text
+            AnsweringDialogs(Sub() Run(form, "OnToolStripItemClicked", form.RowContextMenu, New ToolStripItemClickedEventArgs(form.ViewMenuItem)))
+            Assert.Equal({"mode" & vbTab & "total", "M" & vbTab & "4"}, File.ReadAllLines(IO.Path.Combine(folder, "858412929")))
+        End Sub
+
+        <Fact>
+        Public Sub BubbleChartResetButtonPutsTheChartPictureOnTheClipboard()
+            AppState.BubbleX = New Double() {0, 1}
+            AppState.BubbleY = New Double() {0, 3}
+            AppState.BubbleSizes = New Double() {0, 4}
+            AppState.BubbleLabels = New String() {"", "a"}
+            Using form As New Form3Dbubble()
+                form.Show()
+                Application.DoEvents()
+                Clipboard.Clear()
+                CType(Member(form, "ResetButton"), Button).PerformClick()
+                Assert.True(Clipboard.ContainsImage())
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub BubbleChartTakesTheChartWindowsCasesWhoseLabelsAndSizesStartAtZero()
+            AppState.BubbleX = New Double() {0, 1, 2}
+            AppState.BubbleY = New Double() {0, 3, 4}
+            AppState.BubbleLabels = New String() {"a", "b"}
+            AppState.BubbleSizes = New Double() {5, 5}
+            AppState.BubbleTitle = "cases" : AppState.ChartTitle = Nothing : AppState.BubbleStep = 1
+            Using form As New Form3Dbubble()
+                form.Show()
+                Application.DoEvents()
+                Dim points As DataTable = CType(form.DataGridView0.DataSource, DataTable)
+                Assert.Equal({"a", "b"}, points.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Label"))))
+                Assert.Equal({5.0, 5.0}, points.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("Size"))))
+            End Using
+            AppState.BubbleStep = 0
         End Sub
 
     End Class

@@ -19,13 +19,19 @@ Namespace GalleFen.Tests
             GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty})
         End Sub
 
-        ' Runs the action, closing each modal window it opens; gives the class names of those windows.
-        Private Shared Function OpenedBy(action As Action) As List(Of String)
+        ' Runs the action, closing each modal window it opens (after answer, when given, has acted on
+        ' it); gives the class names of those windows.
+        Private Shared Function OpenedBy(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
             Dim opened As New List(Of String)
             Using closer As New Timer With {.Interval = 200}
                 AddHandler closer.Tick, Sub()
                                             For Each f As Form In Application.OpenForms
-                                                If f.Modal Then opened.Add(f.GetType().Name) : f.Close() : Exit For
+                                                If f.Modal Then
+                                                    opened.Add(f.GetType().Name)
+                                                    If answer IsNot Nothing Then answer(f)
+                                                    If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                                    Exit For
+                                                End If
                                             Next
                                         End Sub
                 closer.Start()
@@ -135,6 +141,47 @@ Namespace GalleFen.Tests
         Public Sub ProjectsItemOpensTheProjectGrid()
             Using form As MainForm8 = NewMainForm(1)
                 Assert.Contains("FormSelGrid", OpenedBy(Sub() form.TopMenu1Item2.PerformClick()))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub SegmenterOfModeFiveOpensTheFirstLoadWindowForTheChosenFile()
+            Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+            IO.Directory.CreateDirectory(folder)
+            Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
+            IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text", 400)))
+            Try
+                Using form As MainForm8 = NewMainForm(1)
+                    ClickOn(form.GetButton15)
+                    Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel),
+                                                             Sub(f)
+                                                                 Dim segmenter As FormSegmenter = TryCast(f, FormSegmenter)
+                                                                 If segmenter IsNot Nothing Then segmenter.FileBox.Text = corpus : segmenter.OkButton.PerformClick()
+                                                             End Sub)
+                    Assert.Equal({"FormSegmenter", "MainForm3"}, opened.ToArray())
+                    Assert.Equal("CORPUS.TXT", AppState.Tokens(3))
+                    ' Closing the first-load window ends the import before its first step.
+                    Assert.Null(form.ThumbnailPictureBox.Image)
+                    Assert.Equal(0, CInt(AppState.ReadMode))
+                End Using
+            Finally
+                IO.Directory.Delete(folder, True)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub GraphStepsItemOpensTheEntryDialogInModeFiveAndPutsTheModeBack()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetLabMenu1Button)
+                Assert.Contains("AddEntryDialog", OpenedBy(Sub() form.TopMenu2Item4.PerformClick()))
+                Assert.Equal(1, CInt(AppState.FormNumber))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ConcordanceStepsItemWithoutACorpusOnlyWarns()
+            Using form As MainForm8 = NewMainForm(1)
+                Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.SetMenuItem04.PerformClick()).ToArray())
             End Using
         End Sub
 

@@ -56,6 +56,22 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The factor graph takes only axes between 1 and the number of components.</summary>
+        <Fact>
+        Public Sub FactorGraphRefusesAnAxisBeyondTheComponents()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.ComponentCount = 3
+            Using form As New MainForm()
+                form.AxisComboBox.Text = "2"
+                form.LegendComboBox.Text = "4"
+                Dim shown As List(Of String) = DialogsTests.Closing(Sub() form.RefreshGraph())
+                Assert.Single(shown)
+                form.AxisComboBox.Text = "0"
+                shown = DialogsTests.Closing(Sub() form.RefreshGraph())
+                Assert.Single(shown)
+            End Using
+        End Sub
+
         ''' <summary>Opening the corpus dialog shows the corpus summary: size, texts, variables, name and path.</summary>
         <Fact>
         Public Sub CorpusDialogShowsTheCorpusSummary()

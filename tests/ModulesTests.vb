@@ -200,4 +200,211 @@ Public Class ModulesTests
         Assert.Equal(4, Enumerable.Range(1, 4).Select(Function(r) membership(r, 3)).Distinct().Count())
     End Sub
 
+    ' --- more entry points the windows call ---
+
+    <Fact>
+    Public Sub StandardizeAndClassify_SpreadsTheSevenBandsOverTheWholeRange()
+        ' ChartForm.28 / ChartConfigurator.6: an ItemCount x ItemCount matrix, seven bands.
+        AppState.ItemCount = 2
+        Dim x(2, 2) As Double, y(2, 2) As Double, z(2, 2) As Short, upper(7) As Double, lower(7) As Double
+        x(1, 1) = 0 : x(1, 2) = 1 : x(2, 1) = 2 : x(2, 2) = 3
+        ReportBuilder.StandardizeAndClassify(x, 1.0, y, 7S, upper, lower, z, 0.0)
+        Assert.Equal(y(2, 2), upper(7), 10)
+        Assert.Equal(New Short() {7, 5, 3, 1}, New Short() {z(1, 1), z(1, 2), z(2, 1), z(2, 2)})
+    End Sub
+
+    <Fact>
+    Public Sub OptimizeLayout_PlacesASquareAtItsDistances()
+        ' MatrixAnalysis.RunAnalysis: distances given as they stand (type 858424489), two axes.
+        Dim d(4, 4) As Single, coords(4, 2) As Single
+        Dim p(,) As Double = {{0, 0}, {0, 0}, {1, 0}, {1, 1}, {0, 1}}
+        For i As Integer = 1 To 4
+            For j As Integer = 1 To 4
+                d(i, j) = CSng(Math.Sqrt((p(i, 0) - p(j, 0)) ^ 2 + (p(i, 1) - p(j, 1)) ^ 2))
+            Next
+        Next
+        MatrixAnalysis.OptimizeLayout(4, 2, d, coords, StringTable2.getLabel(858424489))
+        Assert.True(AppState.LayoutStress < 0.002)
+        Dim diagonal As Double = Math.Sqrt((coords(1, 1) - coords(3, 1)) ^ 2 + (coords(1, 2) - coords(3, 2)) ^ 2)
+        ' The sweep stops once the stress is under its tolerance, so the distances are near, not exact.
+        Assert.InRange(diagonal, 1.3, 1.55)
+    End Sub
+
+    <Fact>
+    Public Sub FillUniqueRandoms_GivesColourComponentsBelow200AndNeverTheEmptySlot()
+        ' ChartForm.17: one colour per row; the used lists start at 0, so 0 is never picked.
+        For n As Integer = 1 To 200
+            Dim r, g, b As Short
+            ChartConfigurator.FillUniqueRandoms(3, r, g, b)
+            Assert.InRange(r, 1S, 199S) : Assert.InRange(g, 1S, 199S) : Assert.InRange(b, 1S, 199S)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ApplyChartDefaults_SetsTheSeriesMarkers()
+        ' FormTabCharts.2: the chart of the tab window.
+        Dim chart As New Gigasoft.ProEssentials.Pego()
+        ChartConfigurator.ApplyChartDefaults(chart)
+        Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.UpTriangleSolid, chart.LineGraphOptions.PointType(1))
+        Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.Square, chart.LineGraphOptions.PointType(6))
+    End Sub
+
+    <Fact>
+    Public Sub Median_OfEvenAndOddCounts_KeepsTheCallersOrder()
+        ' MainForm10.3 centres the coordinates on it.
+        Dim values() As Double = {3, 1, 2, 8}
+        Assert.Equal(2.5, ReportBuilder.Median(values))
+        Assert.Equal(3.0, values(0))
+        Assert.Equal(2.0, ReportBuilder.Median(New Double() {9, 1, 2}))
+        Assert.Throws(Of IndexOutOfRangeException)(Function() ReportBuilder.Median(New Double() {}))
+    End Sub
+
+    <Fact>
+    Public Sub GetTierScore_GivesTheBandOfTheCount_AndZeroOutsideThem()
+        ' MainForm10.26 / MainForm8.9.
+        Assert.Equal(50, ReportBuilder.GetTierScore(100))
+        Assert.Equal(75, ReportBuilder.GetTierScore(750))
+        Assert.Equal(0, ReportBuilder.GetTierScore(99))
+        Assert.Equal(0, ReportBuilder.GetTierScore(5001))
+    End Sub
+
+    <Fact>
+    Public Sub CosineSimilarity_UsesTheSharedElements_AndPercentileRankCountsTiesHalf()
+        ' AnalysisForm / MainForm10.36.
+        Assert.Equal(1 / Math.Sqrt(2), ReportBuilder.CosineSimilarity(New List(Of Double) From {1, 0, 5}, New List(Of Double) From {1, 1}), 10)
+        Assert.True(Double.IsNaN(ReportBuilder.CosineSimilarity(New List(Of Double) From {0, 0}, New List(Of Double) From {1, 1})))
+        Assert.Equal(50D, ReportBuilder.PercentileRank(New Integer() {1, 2, 2, 3}, 2))
+    End Sub
+
+    <Fact>
+    Public Sub CircleAndEllipsePoints_GoRoundTheirCentres()
+        ' MainForm10.36 / MainForm10.37: index 0 unused, point n at angle 0.
+        Dim xs(4) As Double, ys(4) As Double
+        ReportBuilder.ComputeCirclePoints(4, 200, xs, ys)
+        Assert.Equal(210.0, xs(4), 6) : Assert.Equal(10.0, ys(4), 6)
+        Assert.Equal(210.0, ys(1), 6)
+        ReportBuilder.ComputeEllipsePoints(4, xs, ys)
+        Assert.Equal(210.0, xs(4), 6) : Assert.Equal(110.0, ys(1), 6)
+    End Sub
+
+    <Fact>
+    Public Sub CrossProducts_AreCosinesOrDotProducts_AndDistancesEuclidean()
+        ' MainForm9.8 and ExportForm.4: rows 1..num, columns 1..off, upper triangle filled.
+        Dim x(2, 2) As Double
+        x(1, 1) = 1 : x(1, 2) = 0 : x(2, 1) = 1 : x(2, 2) = 1
+        Dim r(2, 2) As Double
+        AppState.UseDotProduct = False
+        ReportBuilder.ComputeCrossProducts(2, 2, x, r)
+        Assert.Equal(1 / Math.Sqrt(2), r(1, 2), 10)
+        Dim dot(2, 2) As Double
+        AppState.UseDotProduct = True
+        ReportBuilder.ComputeCrossProducts(2, 2, x, dot)
+        AppState.UseDotProduct = False
+        Assert.Equal(1.0, dot(1, 2))
+        Dim p(2, 2) As Double, dist(2, 2) As Double
+        p(1, 1) = 1 : p(1, 2) = 2 : p(2, 1) = 4 : p(2, 2) = 6
+        ReportBuilder.EuclideanDistanceMatrix(2, 2, p, dist)
+        Assert.Equal(5.0, dist(1, 2))
+    End Sub
+
+    ' --- the project's own stemmer (StringTable) and the entity decoder ---
+
+    ''' <summary>A StringTable whose tables hold the given endings (the rest unmatched), hex-coded and decoded as the program does.</summary>
+    Private Shared Function Stemmer(ByVal tables As Dictionary(Of String, String())) As StringTable
+        Dim st As New StringTable
+        For Each f As Reflection.FieldInfo In GetType(StringTable).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim entries() As String = CType(f.GetValue(st), String())
+            For i As Integer = 0 To entries.Length - 1
+                Dim text As String = If(tables.ContainsKey(f.Name) AndAlso i < tables(f.Name).Length, tables(f.Name)(i), "#" & i)
+                entries(i) = BitConverter.ToString(System.Text.Encoding.Unicode.GetBytes(text)).Replace("-", "")
+            Next
+        Next
+        st.DecodeAll()
+        Return st
+    End Function
+
+    <Fact>
+    Public Sub StringTable_ResolveName_ReplacesTheFirstLongEndingThatShortensTheWord()
+        ' DataBootstrap.5 (Catalan): ResolveName first.
+        Dim st As StringTable = Stemmer(New Dictionary(Of String, String()) From {
+            {"s_LongEndings", {"ments", "ment"}}, {"s_LongReplacements", {"X", "Y"}}})
+        Dim stem As String = Nothing
+        st.ResolveName("abcments", 8, stem) : Assert.Equal("abcX", stem)
+        st.ResolveName("abcmentment", 11, stem) : Assert.Equal("abcY", stem)
+        st.ResolveName("abcd", 4, stem) : Assert.Equal("abcd", stem)
+    End Sub
+
+    <Fact>
+    Public Sub StringTable_ResolveLongName_TriesMainEndingsAffixesThenTheGradeTables()
+        ' DataBootstrap.5: when ResolveName leaves the word whole, ResolveLongName with its length.
+        Dim st As StringTable = Stemmer(New Dictionary(Of String, String()) From {
+            {"s_Main", {"es"}}, {"s_Affixes", {"#a", "#b", "#c", "#d", "#e", "#f", "#g", "#h", "#i", "#j", "ita"}},
+            {"s_Separators", {"-"}}, {"s_Grade3", {"xy"}}})
+        Dim stem As String = Nothing
+        st.ResolveLongName("cases", 5, stem) : Assert.Equal("cas", stem)
+        st.ResolveLongName("bonita", 6, stem) : Assert.Equal("bon-", stem)
+        st.ResolveLongName("abcxy", 3, stem) : Assert.Equal("abc", stem)
+        ' A grade below 1 skips the grade tables.
+        st.ResolveLongName("abcxy", 0, stem) : Assert.Equal("abcxy", stem)
+    End Sub
+
+    <Fact>
+    Public Sub StringTable_HexToText_ReadsLittleEndianUtf16_AndRejectsAnOddLength()
+        Assert.Equal("AB", StringTable.HexToText("41004200", System.Text.Encoding.Unicode))
+        Assert.Throws(Of ArgumentOutOfRangeException)(Function() StringTable.HexToText("410", System.Text.Encoding.Unicode))
+    End Sub
+
+    <Fact>
+    Public Sub HtmlEntityDecoder_RunsItsReplacementList_AndRefusesNothing()
+        ' Replacement 3 (a pattern with no replacement) deletes its match; replacement 10 (the
+        ' plain-text one) swaps its text. The hidden patterns stand here as their ids.
+        Assert.Equal("ab", HtmlEntityDecoder.Decode("a" & StringTable2.GetString(858130113) & "b"))
+        Assert.Equal("x" & StringTable2.GetString(858397869), HtmlEntityDecoder.Decode("x" & StringTable2.GetString(858128819)))
+        Assert.Equal("plain text", HtmlEntityDecoder.Decode("plain text"))
+        Assert.Throws(Of ArgumentNullException)(Function() HtmlEntityDecoder.Decode(Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub GetFileLength_GivesTheBytes_AndThrowsForAMissingFile()
+        ' ChartForm.8 / MainForm8.7 check the corpus size with it.
+        Dim path As String = System.IO.Path.GetTempFileName()
+        Try
+            System.IO.File.WriteAllBytes(path, New Byte() {1, 2, 3, 4, 5})
+            Assert.Equal(5L, DataBootstrap.GetFileLength(path))
+        Finally
+            System.IO.File.Delete(path)
+        End Try
+        Assert.Throws(Of System.IO.FileNotFoundException)(Function() DataBootstrap.GetFileLength(path))
+    End Sub
+
+    <Fact>
+    Public Sub Varimax_KeepsEachRowsCommunality_AndSharpensTheLoadings()
+        ' ReportBuilder.8: loadings(word 1..n, axis 1..dims).
+        ' A simple structure (two words per axis) turned by 30 degrees.
+        Dim simple(,) As Double = {{0, 0}, {1, 0}, {0.9, 0}, {0, 1}, {0, 0.9}}
+        Dim c As Double = Math.Cos(Math.PI / 6), s As Double = Math.Sin(Math.PI / 6)
+        Dim m(4, 2) As Double
+        For r As Integer = 1 To 4
+            m(r, 1) = simple(r, 0) * c - simple(r, 1) * s : m(r, 2) = simple(r, 0) * s + simple(r, 1) * c
+        Next
+        Dim before() As Double = Enumerable.Range(1, 4).Select(Function(r) m(r, 1) ^ 2 + m(r, 2) ^ 2).ToArray()
+        ReportBuilder.Varimax(2, 4, m)
+        For r As Integer = 1 To 4
+            Assert.Equal(before(r - 1), m(r, 1) ^ 2 + m(r, 2) ^ 2, 6)
+        Next
+        ' Turned back: each word loads on one axis only.
+        Assert.True(Math.Min(Math.Abs(m(1, 1)), Math.Abs(m(1, 2))) < 0.01)
+        Assert.True(Math.Min(Math.Abs(m(3, 1)), Math.Abs(m(3, 2))) < 0.01)
+    End Sub
+
+    <Fact>
+    Public Sub PearsonCorrelation_IsOneForALine_AndZeroForAConstant()
+        ' ReportBuilder_part1 correlates the columns with it.
+        Dim r As Double
+        ReportBuilder.PearsonCorrelation(New Double() {1, 2, 3}, New Double() {2, 4, 6}, r)
+        Assert.Equal(1.0, r, 10)
+        ReportBuilder.PearsonCorrelation(New Double() {1, 2, 3}, New Double() {5, 5, 5}, r)
+        Assert.Equal(0.0, r)
+    End Sub
+
 End Class

@@ -122,6 +122,24 @@ Namespace GalleFen.Tests
             Directory.Delete(folder, True)
         End Sub
 
+        ''' <summary>Opening the tables window on the Cramer tab (Limits(9) 2) while elr(13) is 3:
+        ''' the window warns and hides both grids of that tab instead of loading its table.</summary>
+        <Fact>
+        Public Sub CramerTabIsRefusedWhenItsTableIsNotAvailable()
+            AppState.ekz(12) = StringTable2.GetString(858380341)
+            AppState.Limits(9) = 2
+            AppState.Limits(17) = 0
+            AppState.elr(13) = 3
+            AppState._isLocked = False
+            Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                Raise(form, "OnFormLoad", form, EventArgs.Empty)
+
+                Assert.Same(form.GetTabPage2(), form.GetTabControl1().SelectedTab)
+                Assert.False(form.GetDataGridView2().Visible)
+                Assert.False(form.GetDataGridView3().Visible)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
