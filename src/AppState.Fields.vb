@@ -54,7 +54,15 @@ Partial Module AppState
     Public bRSC As Boolean
     Public BubbleActive As Boolean
     Public BubbleCaptions() As String
-    Public BubbleCases() As Integer
+    ' MainForm9.6's name for the point labels.
+    Public Property BubbleCases As String()
+        Get
+            Return BubbleLabels
+        End Get
+        Set(value As String())
+            BubbleLabels = value
+        End Set
+    End Property
     Public BubbleEmptyLabel As String
     Public BubbleLabels() As String
     Public BubbleMode As Integer
@@ -188,7 +196,15 @@ Partial Module AppState
     Public CurrentId As Integer
     Public CurrentIndex As Integer
     Public CurrentLevel As Integer
-    Public CurrentMode As Integer
+    ' MainForm10's window mode (1 to 5), which ModificaGallery sets as emn from ReportType.
+    Public Property CurrentMode As Integer
+        Get
+            Return emn
+        End Get
+        Set(value As Integer)
+            emn = value
+        End Set
+    End Property
     Public CurrentStep As Integer
     Public CurrentSystem As Boolean
     Public CurrentTable As String
@@ -335,15 +351,65 @@ Partial Module AppState
     Public eqr As Boolean
     Public eqs As Boolean
     Public equ As Boolean
-    Public eqv() As Integer
-    Public eqw() As Double
-    Public eqx() As Double
-    Public eqy() As Double
-    Public eqz() As Integer
+    ' GalleryForm.8's and ChartForm.19's names for the bubble data Form3Dbubble reads.
+    Public Property eqv As String()
+        Get
+            Return BubbleLabels
+        End Get
+        Set(value As String())
+            BubbleLabels = value
+        End Set
+    End Property
+    Public Property eqw As Double()
+        Get
+            Return BubbleX
+        End Get
+        Set(value As Double())
+            BubbleX = value
+        End Set
+    End Property
+    Public Property eqx As Double()
+        Get
+            Return BubbleY
+        End Get
+        Set(value As Double())
+            BubbleY = value
+        End Set
+    End Property
+    Public Property eqy As Double()
+        Get
+            Return BubbleZ
+        End Get
+        Set(value As Double())
+            BubbleZ = value
+        End Set
+    End Property
+    Public Property eqz As Double()
+        Get
+            Return BubbleSizes
+        End Get
+        Set(value As Double())
+            BubbleSizes = value
+        End Set
+    End Property
     Public era As Integer
     Public erb() As String
-    Public erc As String
-    Public erd As String
+    Public Property erc As String
+        Get
+            Return ChartTitle
+        End Get
+        Set(value As String)
+            ChartTitle = value
+        End Set
+    End Property
+    Public Property erd As String
+        Get
+            Return ChartSubtitle
+        End Get
+        Set(value As String)
+            ChartSubtitle = value
+        End Set
+    End Property
     Public ere As Boolean
     Public erh As Boolean
     Public erj As Boolean
@@ -547,7 +613,6 @@ Partial Module AppState
     Public MetricNames(10) As String
     Public Modality As Integer
     Public ModeCode As Integer
-    Public ModeFlags(1) As Integer
     Public ModeLevel As Integer
     ' The elr slots: ChartForm.25 reads slot 13 as its twin ChartForm.6 reads elr(13).
     Public ReadOnly Property ModeValues As Integer()
@@ -628,7 +693,12 @@ Partial Module AppState
     Public ProcessingMode As Integer
     Public ProcessStatus(1) As Integer
     Public ProcessType As Integer
-    Public ProductCode As Integer
+    ' ChartForm's report step: GenerateReport sets elm to 1414 that RunWorkflow reads here.
+    Public ReadOnly Property ProductCode As Integer
+        Get
+            Return elm
+        End Get
+    End Property
     Public ProfileBase As Integer
     Public ProfileLOK As Boolean
     Public ProfileMode As Integer
@@ -836,7 +906,12 @@ Partial Module AppState
     Public TableLoaded As Boolean
     Public TableName As String
     Public TableNames(19) As String
-    Public TableOptions(15) As Integer
+    ' The elr slots: GalleryForm sets slot 15 before FormTabTables reads it as elr(15).
+    Public ReadOnly Property TableOptions As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public TablePoints As Integer
     Public TableReady As Boolean
     Public TablesActive As Boolean
@@ -953,7 +1028,15 @@ Partial Module AppState
     Public Frequencies() As String
 
     ' MainForm7's and MainForm9's state for the bubble chart, the word window and its reads.
-    Public BubbleExtra() As Double
+    ' MainForm9.10's name for the zero-based bubble radii that MainForm9.6 calls BubbleSizes.
+    Public Property BubbleExtra As Double()
+        Get
+            Return BubbleSizes
+        End Get
+        Set(value As Double())
+            BubbleSizes = value
+        End Set
+    End Property
     Public BubbleTags() As String
     Public IsPreloaded, UseAltQuery, KeepPointCount, ChartReady As Boolean
     Public ContextualMode, PropertiesMode, CorrespondenceMode As Boolean

@@ -2,7 +2,7 @@ Partial Public Class Form3Dbubble
 
     ''' <summary>
     ''' Reads the bubble data the caller left in AppState (points 1 to n of BubbleX, BubbleY,
-    ''' BubbleSizes and BubbleLabels), lists the points in the grid, titles the chart with
+    ''' BubbleZ, the size, and BubbleLabels), lists the points in the grid, titles the chart with
     ''' ChartTitle and ChartSubtitle (else BubbleTitle and BubbleSubtitle) and draws the series
     ''' with the option controls applied.
     ''' </summary>
@@ -12,10 +12,8 @@ Partial Public Class Form3Dbubble
         points.Columns.Add("X", GetType(Double))
         points.Columns.Add("Y", GetType(Double))
         points.Columns.Add("Size", GetType(Double))
-        ' MainForm9's case chart (BubbleStep 1) fills labels and sizes from index 0.
-        Dim first As Integer = AppState.BubbleStep
         For i As Integer = 1 To UBound(AppState.BubbleX)
-            points.Rows.Add(AppState.BubbleLabels(i - first), AppState.BubbleX(i), AppState.BubbleY(i), AppState.BubbleSizes(i - first))
+            points.Rows.Add(AppState.BubbleLabels(i), AppState.BubbleX(i), AppState.BubbleY(i), AppState.BubbleZ(i))
         Next
         DataGridView0.DataSource = points
         _chart = WinFormChartControl.Charts(0)

@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class GalleryForm
 
             Dim tabA As New DataTable
 
-            If AppState.ModeFlags(1) <> 2 Then
+            If AppState.SelectionFlags(1) <> 2 Then
                 If AppState.ekz(1) <> StringTable2.awk(858307832) Then
                     AppState.ProbePath = StringTable2.awk(858284942) + ThemeComboBox.Text + StringTable2.awk(858314829) + ThemeComboBox.Text +
                         StringTable2.awk(858308308) + ThemeComboBox.Text + StringTable2.awk(858416017)

@@ -96,7 +96,7 @@ Partial Class MainForm10
             ReDim AppState.BubbleX(nrighe)
             ReDim AppState.BubbleY(nrighe)
             ReDim AppState.BubbleLabels(nrighe)
-            ReDim AppState.BubbleSizes(nrighe)
+            ReDim AppState.BubbleZ(nrighe)
             ReDim AppState.BubbleValues(nrighe - 1)
             ReDim AppState.BubbleCaptions(0)
 
@@ -107,12 +107,12 @@ Partial Class MainForm10
             For _rowIndex = 1 To TavS.Rows.Count
                 AppState.BubbleX(_rowIndex) = TavS.Rows(_rowIndex - 1)(nC1)
                 AppState.BubbleY(_rowIndex) = TavS.Rows(_rowIndex - 1)(nC2)
-                AppState.BubbleSizes(_rowIndex) = TavS.Rows(_rowIndex - 1)(nC3)
+                AppState.BubbleZ(_rowIndex) = TavS.Rows(_rowIndex - 1)(nC3)
                 AppState.BubbleLabels(_rowIndex) = TavS.Rows(_rowIndex - 1)(0)
                 ' Zero coordinates and sizes become 0.001, so no bubble gets an exact zero.
                 If AppState.BubbleX(_rowIndex) = 0 Then AppState.BubbleX(_rowIndex) = 0.001
                 If AppState.BubbleY(_rowIndex) = 0 Then AppState.BubbleY(_rowIndex) = 0.001
-                If AppState.BubbleSizes(_rowIndex) = 0 Then AppState.BubbleSizes(_rowIndex) = 0.001
+                If AppState.BubbleZ(_rowIndex) = 0 Then AppState.BubbleZ(_rowIndex) = 0.001
             Next
 
             If AppState.SourceMode = 1 Then
@@ -131,7 +131,7 @@ Partial Class MainForm10
 
             ' The shared bubble arrays and modes are reset after the dialog closes, so later
             ' charts do not pick up this data.
-            ReDim AppState.BubbleLabels(0), AppState.BubbleX(0), AppState.BubbleY(0), AppState.BubbleSizes(0), AppState.BubbleValues(0) : AppState.BubbleMode = 0 : AppState.BubbleTitle = Nothing : AppState.BubbleSubtitle = Nothing : AppState.ReadMode = 0 : ReDim AppState.BubbleCaptions(0)
+            ReDim AppState.BubbleLabels(0), AppState.BubbleX(0), AppState.BubbleY(0), AppState.BubbleZ(0), AppState.BubbleValues(0) : AppState.BubbleMode = 0 : AppState.BubbleTitle = Nothing : AppState.BubbleSubtitle = Nothing : AppState.ReadMode = 0 : ReDim AppState.BubbleCaptions(0)
 
             Dim tln = StringTable2.GetString(858431740)
             AppState.SetStatusMessage(tln)

@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class MainForm10
 #Region "dichiarazioni"
 #End Region
 
-    Private Sub HandleCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub HandleCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles RecordsGrid.CellClick
         Dim by, idc, stringa, rowh As String, hh, riga As Integer
         Dim integ As Boolean
 

@@ -47,18 +47,18 @@ Partial Friend NotInheritable Class MainForm9
 
         ' These arrays are filled from index 1, with slot 0 unused. BubbleExtra is filled from
         ' index 0.
-        ReDim BubbleX(0 To num), BubbleY(0 To num), BubbleLabels(0 To num), BubbleSizes(0 To num), BubbleExtra(0 To num - 1)
+        ReDim BubbleX(0 To num), BubbleY(0 To num), BubbleLabels(0 To num), BubbleZ(0 To num), BubbleExtra(0 To num - 1)
 
         ' Column 0 is the label, 1 is x, 2 is y and 3 is the size.
         For _rowIndex = 1 To x.Rows.Count
             BubbleX(_rowIndex) = x.Rows(_rowIndex - 1)(1)
             BubbleY(_rowIndex) = x.Rows(_rowIndex - 1)(2)
-            BubbleSizes(_rowIndex) = x.Rows(_rowIndex - 1)(3)
+            BubbleZ(_rowIndex) = x.Rows(_rowIndex - 1)(3)
             BubbleLabels(_rowIndex) = x.Rows(_rowIndex - 1)(0)
             ' Zero values become 0.001, so no coordinate or size is exactly zero.
             If BubbleX(_rowIndex) = 0 Then BubbleX(_rowIndex) = 0.001
             If BubbleY(_rowIndex) = 0 Then BubbleY(_rowIndex) = 0.001
-            If BubbleSizes(_rowIndex) = 0 Then BubbleSizes(_rowIndex) = 0.001
+            If BubbleZ(_rowIndex) = 0 Then BubbleZ(_rowIndex) = 0.001
         Next
 
         If Not KeepPointCount Then PointCount = _rowIndex - 1
@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class MainForm9
 
         AnnotatedChart.Visible = True : AnnotatedChart.Refresh()
 
-        ReDim BubbleLabels(0), BubbleX(0), BubbleY(0), BubbleSizes(0), BubbleExtra(0), BubbleTags(0)
+        ReDim BubbleLabels(0), BubbleX(0), BubbleY(0), BubbleZ(0), BubbleExtra(0), BubbleTags(0)
         ChartState = 0 : ChartTitle = Nothing : ChartSubtitle = Nothing
         ReadMode = 0 : ekz(20) = String.Empty
     End Sub

@@ -218,7 +218,7 @@ Namespace GalleFen.Tests
         Public Sub BubbleChartShowsTheCallersPointsAndRedrawsWithTheChosenScale()
             AppState.BubbleX = New Double() {0, 1, 2}
             AppState.BubbleY = New Double() {0, 3, 4}
-            AppState.BubbleSizes = New Double() {0, 4, 9}
+            AppState.BubbleZ = New Double() {0, 4, 9}
             AppState.BubbleLabels = New String() {"", "a", "b"}
             AppState.ChartTitle = "title"
             Using form As New Form3Dbubble()
@@ -266,7 +266,7 @@ Namespace GalleFen.Tests
         Public Sub BubbleChartResetButtonPutsTheChartPictureOnTheClipboard()
             AppState.BubbleX = New Double() {0, 1}
             AppState.BubbleY = New Double() {0, 3}
-            AppState.BubbleSizes = New Double() {0, 4}
+            AppState.BubbleZ = New Double() {0, 4}
             AppState.BubbleLabels = New String() {"", "a"}
             Using form As New Form3Dbubble()
                 form.Show()
@@ -278,20 +278,17 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
-        Public Sub BubbleChartTakesTheChartWindowsCasesWhoseLabelsAndSizesStartAtZero()
-            AppState.BubbleX = New Double() {0, 1, 2}
-            AppState.BubbleY = New Double() {0, 3, 4}
-            AppState.BubbleLabels = New String() {"a", "b"}
-            AppState.BubbleSizes = New Double() {5, 5}
-            AppState.BubbleTitle = "cases" : AppState.ChartTitle = Nothing : AppState.BubbleStep = 1
+        Public Sub BubbleChartShowsThePeriodsTheGalleryLeavesUnderItsOwnNames()
+            ReDim AppState.eqw(2), AppState.eqx(2), AppState.eqy(2), AppState.eqv(2)
+            AppState.eqw(1) = 1 : AppState.eqx(1) = 3 : AppState.eqy(1) = 4 : AppState.eqv(1) = 1990
+            AppState.eqw(2) = 2 : AppState.eqx(2) = 5 : AppState.eqy(2) = 9 : AppState.eqv(2) = 1991
             Using form As New Form3Dbubble()
                 form.Show()
                 Application.DoEvents()
                 Dim points As DataTable = CType(form.DataGridView0.DataSource, DataTable)
-                Assert.Equal({"a", "b"}, points.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Label"))))
-                Assert.Equal({5.0, 5.0}, points.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("Size"))))
+                Assert.Equal({"1990", "1991"}, points.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Label"))))
+                Assert.Equal({4.0, 9.0}, points.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("Size"))))
             End Using
-            AppState.BubbleStep = 0
         End Sub
 
     End Class
