@@ -33,23 +33,22 @@ Namespace GalleFen.Tests
             Return form
         End Function
 
-        Private Shared Function Controls(Of T As Control)(parent As Control) As IEnumerable(Of T)
-            Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) Controls(Of T)(c).Concat(If(TypeOf c Is T, {CType(c, T)}, {})))
-        End Function
-
-        ''' <summary>Runs the action, answering the save dialog it opens with path.</summary>
-        Private Shared Sub SavingTo(path As String, action As Action)
+        ''' <summary>Runs the action, answering the save dialog it opens in a fresh export folder
+        ''' with the file name the caller gives; returns that folder.</summary>
+        Private Shared Function Saving(action As Action) As String
+            AppState.DefaultExportFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
             Using answer As New Timer With {.Interval = 150}
                 AddHandler answer.Tick, Sub()
-                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                                Controls(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                                                Controls(Of Button)(f).First(Function(b) b.Text = "Save").PerformClick()
-                                            Next
+                                            Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal)
+                                            If f Is Nothing Then Return
+                                            answer.Stop()
+                                            f.AcceptButton.PerformClick()
                                         End Sub
                 answer.Start()
                 action()
             End Using
-        End Sub
+            Return AppState.DefaultExportFolder
+        End Function
 
         ''' <summary>A timer tick of the slideshow counts the current document's category and its
         ''' move to the next document's category, and puts the transition counts on the 3-D bar chart.</summary>
@@ -181,7 +180,6 @@ Namespace GalleFen.Tests
         ''' saves the grid, header first, as tab-separated text.</summary>
         <Fact>
         Public Sub GridMenuExportSavesTheResultGridAsText()
-            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
             Using form As New ChartForm()
                 Dim table As New DataTable()
                 table.Columns.Add("term") : table.Columns.Add("n", GetType(Integer))
@@ -191,11 +189,10 @@ Namespace GalleFen.Tests
                 AppState.Messages(1735) = "export table"
                 form.FirstContextMenu.Items(0).Text = "export table"
 
-                SavingTo(path, Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(form.FirstContextMenu, {New ToolStripItemClickedEventArgs(form.FirstContextMenu.Items(0))}))
+                Dim folder As String = Saving(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(form.FirstContextMenu, {New ToolStripItemClickedEventArgs(form.FirstContextMenu.Items(0))}))
 
-                Assert.Equal({"term" & vbTab & "n", "alpha" & vbTab & "3", "beta" & vbTab & "7"}, IO.File.ReadAllLines(path))
+                Assert.Equal({"term" & vbTab & "n", "alpha" & vbTab & "3", "beta" & vbTab & "7"}, IO.File.ReadAllLines(IO.Directory.GetFiles(folder).Single()))
             End Using
-            IO.File.Delete(path)
         End Sub
 
         ''' <summary>Standard scores are split into seven classes; the lowest value falls in class 1
