@@ -50,21 +50,26 @@ Namespace GalleFen.Tests
             Return AppState.DefaultExportFolder
         End Function
 
+        ''' <summary>One slideshow step (the timer's tick) over two documents of categories A and B,
+        ''' with the given view chosen.</summary>
+        Private Shared Sub SlideshowStep(form As ChartForm, view As RadioButton)
+            AppState.eli = 2
+            view.Checked = True
+            Dim labels = DirectCast(Field(form, "Labels"), String())
+            Dim codes = DirectCast(Field(form, "Codes"), String())
+            labels(1) = "A" : labels(2) = "B"
+            codes(1) = "A" : codes(2) = "B"
+            SetField(form, "Limit", 2)
+            SetField(form, "BaseValue", 250.0F)
+            Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+        End Sub
+
         ''' <summary>A timer tick of the slideshow counts the current document's category and its
         ''' move to the next document's category, and puts the transition counts on the 3-D bar chart.</summary>
         <Fact>
         Public Sub SlideshowTickCountsTheDocumentAndItsTransitionOnThe3DBarChart()
             Using form As New ChartForm()
-                AppState.eli = 2
-                form.LogRadio.Checked = True
-                Dim labels = DirectCast(Field(form, "Labels"), String())
-                Dim codes = DirectCast(Field(form, "Codes"), String())
-                labels(1) = "A" : labels(2) = "B"
-                codes(1) = "A" : codes(2) = "B"
-                SetField(form, "Limit", 2)
-                SetField(form, "BaseValue", 250.0F)
-
-                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+                SlideshowStep(form, form.LogRadio)
 
                 Dim counts = DirectCast(Field(form, "Counts"), Integer())
                 Dim transitions = DirectCast(Field(form, "DataGrid"), Double(,))
@@ -157,16 +162,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub SlideshowTickInTheLinearViewShowsEachCategorysShareOnThe2DChart()
             Using form As ChartForm = ShownWithoutLoad()
-                AppState.eli = 2
-                form.LinearRadio.Checked = True
-                Dim labels = DirectCast(Field(form, "Labels"), String())
-                Dim codes = DirectCast(Field(form, "Codes"), String())
-                labels(1) = "A" : labels(2) = "B"
-                codes(1) = "A" : codes(2) = "B"
-                SetField(form, "Limit", 2)
-                SetField(form, "BaseValue", 250.0F)
-
-                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+                SlideshowStep(form, form.LinearRadio)
 
                 Assert.True(form.GraphControl.Visible)
                 Assert.False(form.GraphMenu.Visible)
