@@ -819,11 +819,47 @@ Partial Module AppState
     Public SelectionStep As Integer
     Public SelectionType As Integer
     Public SelectionValues(8) As String
-    Public SeriesLabels() As String
-    Public SeriesSizes() As Double
-    Public SeriesX() As Double
-    Public SeriesY() As Double
-    Public SeriesZ() As Double
+    ' ChartForm.20's names for the bubble data Form3Dbubble reads.
+    Public Property SeriesLabels As String()
+        Get
+            Return BubbleLabels
+        End Get
+        Set(value As String())
+            BubbleLabels = value
+        End Set
+    End Property
+    Public Property SeriesSizes As Double()
+        Get
+            Return BubbleSizes
+        End Get
+        Set(value As Double())
+            BubbleSizes = value
+        End Set
+    End Property
+    Public Property SeriesX As Double()
+        Get
+            Return BubbleX
+        End Get
+        Set(value As Double())
+            BubbleX = value
+        End Set
+    End Property
+    Public Property SeriesY As Double()
+        Get
+            Return BubbleY
+        End Get
+        Set(value As Double())
+            BubbleY = value
+        End Set
+    End Property
+    Public Property SeriesZ As Double()
+        Get
+            Return BubbleZ
+        End Get
+        Set(value As Double())
+            BubbleZ = value
+        End Set
+    End Property
     Public SessionCount As Integer
     Public SessionCounter As Integer
     Public SessionState As Integer
