@@ -69,9 +69,32 @@ Partial Module AppState
     Public BubbleOption As Boolean
     Public BubbleSizes() As Double
     Public BubbleStep As Integer
-    Public BubbleSubtitle As String
-    Public BubbleTitle As String
-    Public BubbleValues() As String
+    ' MainForm9.6's and MainForm10.21's names for the bubble chart's titles.
+    Public Property BubbleSubtitle As String
+        Get
+            Return ChartSubtitle
+        End Get
+        Set(value As String)
+            ChartSubtitle = value
+        End Set
+    End Property
+    Public Property BubbleTitle As String
+        Get
+            Return ChartTitle
+        End Get
+        Set(value As String)
+            ChartTitle = value
+        End Set
+    End Property
+    ' MainForm10.21's name for the zero-based bubble radii.
+    Public Property BubbleValues As Double()
+        Get
+            Return BubbleSizes
+        End Get
+        Set(value As Double())
+            BubbleSizes = value
+        End Set
+    End Property
     Public BubbleX() As Double
     Public BubbleY() As Double
     Public BubbleZ() As Double

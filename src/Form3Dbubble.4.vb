@@ -3,8 +3,7 @@ Partial Public Class Form3Dbubble
     ''' <summary>
     ''' Reads the bubble data the caller left in AppState (points 1 to n of BubbleX, BubbleY,
     ''' BubbleZ, the size, and BubbleLabels), lists the points in the grid, titles the chart with
-    ''' ChartTitle and ChartSubtitle (else BubbleTitle and BubbleSubtitle) and draws the series
-    ''' with the option controls applied.
+    ''' ChartTitle and ChartSubtitle and draws the series with the option controls applied.
     ''' </summary>
     Private Sub Form3Dbubble_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Dim points As New DataTable
@@ -20,8 +19,8 @@ Partial Public Class Form3Dbubble
         _chart.Series.Clear()
         _chart.Series.Add(_bubbleSeries)
         WinFormChartControl.Labels.Clear()
-        WinFormChartControl.Labels.AddHeader(If(AppState.ChartTitle, AppState.BubbleTitle))
-        WinFormChartControl.Labels.AddHeader(If(AppState.ChartSubtitle, AppState.BubbleSubtitle))
+        WinFormChartControl.Labels.AddHeader(AppState.ChartTitle)
+        WinFormChartControl.Labels.AddHeader(AppState.ChartSubtitle)
         ApplyOptions()
     End Sub
 
