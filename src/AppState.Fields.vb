@@ -816,7 +816,15 @@ Partial Module AppState
     Public SelectedMethod As Integer
     Public SelectedMode As Integer
     Public SelectedNames(5) As String
-    Public SelectedOption As Integer
+    ' MainForm9.7's answer of ConfirmDialog, which MainForm8.5 reads as ClusteringChoice.
+    Public Property SelectedOption As Integer
+        Get
+            Return ClusteringChoice
+        End Get
+        Set(value As Integer)
+            ClusteringChoice = value
+        End Set
+    End Property
     Public SelectedRows As Integer
     Public SelectedThreshold As Integer
     Public SelectedUnits As Integer

@@ -339,10 +339,10 @@ Partial Friend NotInheritable Class MainForm10
             If e.DoubleClick Then
                 Select Case AppState.AnalysisMode
                     Case Is < 3
-                        ' OptionCode 88 stays set only while the title edit runs.
-                        AppState.OptionCode = 88
+                        ' ActionCode 88 stays set only while the title edit runs.
+                        AppState.ActionCode = 88
                         OnTitleEdit(Me, New EventArgs())
-                        AppState.OptionCode = 0
+                        AppState.ActionCode = 0
                     Case 3
                         If CategoryCombo.Text = StringTable2.GetString(858425909) Or CategoryCombo.Text = _labels(15) Then
                             BuildGraph()
