@@ -258,7 +258,15 @@ Partial Module AppState
     Public DialogCode As Integer
     Public DialogFlag As Boolean
     Public DialogFlags(19) As Integer
-    Public DialogMode As Integer
+    ' MainForm10's name for the mode MainForm4 reads as emu.
+    Public Property DialogMode As Integer
+        Get
+            Return emu
+        End Get
+        Set(value As Integer)
+            emu = value
+        End Set
+    End Property
     Public DialogOpen As Boolean
     Public DialogResultCode As Integer
     Public DialogsEnabled As Boolean

@@ -325,15 +325,17 @@ Friend NotInheritable Class HostForms
         End Get
     End Property
 
-    Friend ReadOnly Property SettingsDialog As SettingsDialog
+    ' MainForm10's names for the shared list dialog that AppState.DialogMode (emu) 22, 51, 77
+    ' and 78 drive: MainForm4 reads those modes.
+    Friend ReadOnly Property SettingsDialog As MainForm4
         Get
-            Return My.Forms.SettingsDialog
+            Return My.Forms.MainForm4
         End Get
     End Property
 
-    Friend ReadOnly Property DialogForm As SettingsDialog
+    Friend ReadOnly Property DialogForm As MainForm4
         Get
-            Return My.Forms.SettingsDialog
+            Return My.Forms.MainForm4
         End Get
     End Property
 
