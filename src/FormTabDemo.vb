@@ -1,6 +1,7 @@
-' Chooses the demo corpus by language (the same items as MainForm8's language list) and
-' leaves the choice in AppState.ekz(19). OK answers ReadMode 131 when MainForm8 opens it as a
-' dialog of its own (DialogOpen), else 55.
+' Chooses the corpus file and its language (the same items as MainForm8's language list).
+' Opened as a dialog of its own (DialogOpen, MainForm8.9) OK leaves the file in AppState.FilePath
+' and answers ReadMode 131; else (MainForm8.6) it leaves the language in ekz(19), the file name
+' in ekz(20) (MainForm8.6 finds it in that language's folder) and answers 55.
 Partial Class FormTabDemo
 
     Private Sub FormTabDemo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -13,9 +14,21 @@ Partial Class FormTabDemo
         DemoCombo.SelectedIndex = 0
     End Sub
 
+    Private Sub BrowseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
+        Using dialog As New OpenFileDialog
+            If dialog.ShowDialog(Me) = DialogResult.OK Then FileBox.Text = dialog.FileName
+        End Using
+    End Sub
+
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
-        AppState.ekz(19) = DemoCombo.Text
-        AppState.ReadMode = If(AppState.DialogOpen, 131, 55)
+        If AppState.DialogOpen Then
+            AppState.FilePath = FileBox.Text
+            AppState.ReadMode = 131
+        Else
+            AppState.ekz(19) = DemoCombo.Text
+            AppState.ekz(20) = System.IO.Path.GetFileName(FileBox.Text)
+            AppState.ReadMode = 55
+        End If
         Me.Close()
     End Sub
 

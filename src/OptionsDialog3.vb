@@ -1,6 +1,7 @@
 ' The open options of MainForm8 in advanced mode: the threshold (elr(1), 75 by default), the
 ' case mode and whether reports keep only the higher significance (3.84 instead of 1.96, read by
-' DataImportModule.ExportReport2). OK confirms the open (OpenConfirmed 1); back leaves it at 0.
+' DataImportModule.ExportReport2 on FormHost's OptionsForm, where OK copies it). OK confirms the
+' open (OpenConfirmed 1); back leaves it at 0.
 Partial Class OptionsDialog3
 
     Private Sub OptionsDialog3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -15,6 +16,7 @@ Partial Class OptionsDialog3
         AppState.CaseMode = If(CaseCheck.Checked, 1, 0)
         AppState.OpenModeActive = 1
         AppState.OpenConfirmed = 1
+        FormHost.MainForm.OptionsForm.HighThresholdCheckBox.Checked = HighThresholdCheckBox.Checked
         Me.Close()
     End Sub
 

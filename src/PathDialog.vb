@@ -1,5 +1,5 @@
 ' Chooses the dictionary (AppState.BestDictionary: 1 the program's, 2 the personal one).
-' Back answers 15 in ReportOR and StatusCode, which the two callers read.
+' Back answers 15 in ReportOR, StatusCode, DialogCode and StepCode (MainForm8.5, .6, .7, .9 read one each).
 Partial Class PathDialog
 
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
@@ -10,6 +10,8 @@ Partial Class PathDialog
     Private Sub BackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackButton.Click
         AppState.ReportOR = 15
         AppState.StatusCode = 15
+        AppState.DialogCode = 15
+        AppState.StepCode = 15
         Me.Close()
     End Sub
 

@@ -1,0 +1,89 @@
+Imports System.Reflection
+
+Namespace GalleFen.Tests
+
+    ''' <summary>
+    ''' Written windows give back what their first-commit callers read after they close.
+    ''' </summary>
+    Public Class CallerReadsTests
+
+        <Fact>
+        Public Sub DemoCorpusChosenInMainFormEightIsLookedForInItsLanguageFolder()
+            Dim personal As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+            Dim workFolder As String = personal & StringTable2.GetString(858362245)
+            Dim made As Boolean = Not IO.Directory.Exists(workFolder)
+            IO.Directory.CreateDirectory(workFolder)
+            Try
+                AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+                AppState.UnitIndex = 1 : AppState.ResultText = String.Empty : AppState._configLoaded = False
+                Using form As New MainForm8()
+                    AppState.FormNumber = 1
+                    AppState.FilePath = String.Empty
+                    Using closer As New Timer With {.Interval = 200}
+                        AddHandler closer.Tick, Sub()
+                                                    For Each f As Form In Application.OpenForms
+                                                        If f.Modal Then
+                                                            Dim demo As FormTabDemo = TryCast(f, FormTabDemo)
+                                                            If demo IsNot Nothing Then
+                                                                demo.FileBox.Text = IO.Path.Combine("elsewhere", "corpus.txt")
+                                                                demo.OkButton.PerformClick()
+                                                            ElseIf f.Visible Then
+                                                                f.Close()
+                                                            End If
+                                                            Exit For
+                                                        End If
+                                                    Next
+                                                End Sub
+                        closer.Start()
+                        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.LegendLabel, New Object() {EventArgs.Empty})
+                    End Using
+                    ' The first language of the list, its folder and the chosen file's name.
+                    Assert.Equal(1, CInt(AppState.LanguageChoice))
+                    Assert.Equal(personal & StringTable2.GetString(858362104) & StringTable2.GetString(858362062) & "corpus.txt", AppState.FilePath)
+                    Assert.Equal(String.Empty, AppState.ekz(20))
+                End Using
+            Finally
+                If made Then IO.Directory.Delete(workFolder)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub CorpusFileChosenAsOwnDialogIsLeftInFilePath()
+            AppState.DialogOpen = True
+            Try
+                Dim demo As New FormTabDemo
+                demo.Show()
+                demo.FileBox.Text = "corpus.txt"
+                demo.OkButton.PerformClick()
+                Assert.Equal(131S, AppState.ReadMode)
+                Assert.Equal("corpus.txt", AppState.FilePath)
+            Finally
+                AppState.DialogOpen = False
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub HigherSignificanceChosenInTheOpenOptionsReachesTheReportsReader()
+            ' MainForm8.9 opens a new OptionsDialog3; DataImportModule.2 reads FormHost's OptionsForm.
+            FormHost.MainForm.OptionsForm.HighThresholdCheckBox.Checked = False
+            Dim options As New OptionsDialog3
+            options.Show()
+            options.HighThresholdCheckBox.Checked = True
+            options.OkButton.PerformClick()
+            Assert.Equal(1, AppState.OpenConfirmed)
+            Assert.True(FormHost.MainForm.OptionsForm.HighThresholdCheckBox.Checked)
+        End Sub
+
+        <Fact>
+        Public Sub PathDialogBackCancelsUnderTheNamesEveryCallerTests()
+            AppState.DialogCode = 0 : AppState.StepCode = 0
+            Dim dialog As New PathDialog
+            dialog.Show()
+            dialog.BackButton.PerformClick()
+            Assert.Equal(15, AppState.DialogCode)
+            Assert.Equal(15, AppState.StepCode)
+        End Sub
+
+    End Class
+
+End Namespace
