@@ -575,7 +575,15 @@ Partial Module AppState
     Public kwfile As Integer
     Public LabelApp As String
     Public LabelCount As Integer
-    Public LabelOutput As Integer
+    ' The action code MainForm10.2 leaves in elp (332, 333, 335) before opening OptionsDialog2.
+    Public Property LabelOutput As Integer
+        Get
+            Return elp
+        End Get
+        Set(value As Integer)
+            elp = value
+        End Set
+    End Property
     Public Labels(2) As String
     Public LanguageChanged As Boolean
     Public LanguageChoice As Integer
@@ -857,7 +865,12 @@ Partial Module AppState
     End Property
     Public SelectionStep As Integer
     Public SelectionType As Integer
-    Public SelectionValues(8) As String
+    ' The ekz slots under MainForm10.14's name: MainForm10.13 leaves the picked label in ekz(8).
+    Public ReadOnly Property SelectionValues As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     ' ChartForm.20's names for the bubble data Form3Dbubble reads.
     Public Property SeriesLabels As String()
         Get
