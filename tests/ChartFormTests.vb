@@ -64,6 +64,15 @@ Namespace GalleFen.Tests
             Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
         End Sub
 
+        ''' <summary>The result grid showing two terms and their counts.</summary>
+        Private Shared Sub ShowTwoTerms(form As ChartForm)
+            Dim table As New DataTable()
+            table.Columns.Add("term") : table.Columns.Add("n", GetType(Integer))
+            table.Rows.Add("alpha", 3) : table.Rows.Add("beta", 7)
+            form.GridView.BindingContext = New BindingContext()
+            form.GridView.DataSource = table
+        End Sub
+
         ''' <summary>A timer tick of the slideshow counts the current document's category and its
         ''' move to the next document's category, and puts the transition counts on the 3-D bar chart.</summary>
         <Fact>
@@ -125,11 +134,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub GridLayoutWidensTheLabelColumnAndAlignsTheFigures()
             Using form As New ChartForm()
-                Dim table As New DataTable()
-                table.Columns.Add("term") : table.Columns.Add("n", GetType(Integer))
-                table.Rows.Add("alpha", 3) : table.Rows.Add("beta", 7)
-                form.GridView.BindingContext = New BindingContext()
-                form.GridView.DataSource = table
+                ShowTwoTerms(form)
 
                 Raise(form, "FormatGridColumns")
 
@@ -143,11 +148,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub SortedGridOutsideZScoreModeShowsFiguresOnWhite()
             Using form As New ChartForm()
-                Dim table As New DataTable()
-                table.Columns.Add("term") : table.Columns.Add("n", GetType(Integer))
-                table.Rows.Add("alpha", 3)
-                form.GridView.BindingContext = New BindingContext()
-                form.GridView.DataSource = table
+                ShowTwoTerms(form)
                 form.GridView.Rows(0).Cells(1).Style.BackColor = Color.Red
                 AppState.ZScoreMode = False
 
@@ -177,11 +178,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub GridMenuExportSavesTheResultGridAsText()
             Using form As New ChartForm()
-                Dim table As New DataTable()
-                table.Columns.Add("term") : table.Columns.Add("n", GetType(Integer))
-                table.Rows.Add("alpha", 3) : table.Rows.Add("beta", 7)
-                form.GridView.BindingContext = New BindingContext()
-                form.GridView.DataSource = table
+                ShowTwoTerms(form)
                 AppState.Messages(1735) = "export table"
                 form.FirstContextMenu.Items(0).Text = "export table"
 
