@@ -11,7 +11,15 @@ Partial Module AppState
     Public ActionStep As Integer
     Public active_text As Integer
     Public ActiveLevelCount As Integer
-    Public ActiveModule As Integer
+    ' ExportForm's name for MainForm8's module number (FormNumber 6 opens it).
+    Public Property ActiveModule As Integer
+        Get
+            Return FormNumber
+        End Get
+        Set(value As Integer)
+            FormNumber = value
+        End Set
+    End Property
     Public ActiveRows As Integer
     Public ActiveSelection As Integer
     Public ActiveStep As Integer
@@ -32,13 +40,29 @@ Partial Module AppState
     Public AnalysisKind As Integer
     Public AnalysisLevel As Integer
     Public AnalysisMode As Integer
-    Public AnalysisOk As Boolean
+    ' MainForm9.7's name for ele around RunClusterAnalysis, which clears it (as gruppi) on failure.
+    Public Property AnalysisOk As Boolean
+        Get
+            Return ele
+        End Get
+        Set(value As Boolean)
+            ele = value
+        End Set
+    End Property
     Public AnalysisPending As Boolean
     Public AnalysisReady As Boolean
     Public AnalysisRunning As Boolean
     Public AnalysisStage As Integer
     Public AnalysisStep As Integer
-    Public AnalysisSucceeded As Boolean
+    ' MainForm8.5's name for ele around RunClusterAnalysis, which clears it (as gruppi) on failure.
+    Public Property AnalysisSucceeded As Boolean
+        Get
+            Return ele
+        End Get
+        Set(value As Boolean)
+            ele = value
+        End Set
+    End Property
     Public AnalysisType As Integer
     Public AnoCaption As String
     Public ArrayLen As Integer
@@ -125,7 +149,15 @@ Partial Module AppState
     Public ChartCount As Integer
     Public ChartCounter As Integer
     Public ChartIndex As Integer
-    Public ChartLabels() As String
+    ' FormTabCharts' name for the column names MainForm10.25 leaves for the target chart.
+    Public Property ChartLabels As String()
+        Get
+            Return ChartVarNames
+        End Get
+        Set(value As String())
+            ChartVarNames = value
+        End Set
+    End Property
     Public ChartMode As Integer
     Public ChartOptions(19) As String
     Public ChartSettings(12) As String
@@ -155,7 +187,12 @@ Partial Module AppState
     Public ClusterLabels() As String
     Public ClusterLevels As Integer
     Public ClusterMethod As Integer
-    Public ClusterParameters(1) As Integer
+    ' The cluster count MainForm10.26 leaves in ParamValues(1) before RunStartup reaches BuildSimilarityTables.
+    Public ReadOnly Property ClusterParameters As Integer()
+        Get
+            Return ParamValues
+        End Get
+    End Property
     Public ClusterResult As Integer
     Public cnt As String
     Public codici_cluster As Integer
@@ -168,7 +205,15 @@ Partial Module AppState
     Public ComboReady As Boolean
     Public CommandLock As Integer
     Public CompactLayout As Boolean
-    Public CompareFlag As Boolean
+    ' BuildGraph's flag, which its callers set just before it as SortAscending (MainForm10.42, .11) and ept (MainForm10.2).
+    Public Property CompareFlag As Boolean
+        Get
+            Return SortAscending
+        End Get
+        Set(value As Boolean)
+            SortAscending = value
+        End Set
+    End Property
     Public CompareMode As Boolean
     Public ComponentCount As Integer
     Public ComponentLabels As String
@@ -196,8 +241,17 @@ Partial Module AppState
     Public CorpusLanguage As String
     Public CorpusMode As Integer
     Public CorpusName As String
-    Public CorpusOpenFile As String
-    Public CorpusOpenFileExt As String
+    ' MainForm3's tools rewrite the corpus its caller imports (FilePath), as name and extension.
+    Public ReadOnly Property CorpusOpenFile As String
+        Get
+            Return IO.Path.ChangeExtension(FilePath, Nothing)
+        End Get
+    End Property
+    Public ReadOnly Property CorpusOpenFileExt As String
+        Get
+            Return IO.Path.GetExtension(FilePath)
+        End Get
+    End Property
     Public CorpusTitle As String
     Public CounterIndex As Integer
     Public Counters(16) As Integer
@@ -236,7 +290,15 @@ Partial Module AppState
     Public curva As Integer
     Public CustomModeEnabled As Boolean
     Public DatabaseExists() As Boolean
-    Public DatabaseIndex As Integer
+    ' RunBubbleAnalysis's name (ChartForm.20) for ClusterCount, the cluster count its queries take as ChartForm.14 does.
+    Public Property DatabaseIndex As Integer
+        Get
+            Return ClusterCount
+        End Get
+        Set(value As Integer)
+            ClusterCount = value
+        End Set
+    End Property
     Public DatabasePath As String
     Public DataFolder As String
     Public DataLoaded As Boolean
@@ -273,7 +335,15 @@ Partial Module AppState
     Public DictionaryActive As Boolean
     Public DictionaryLoaded As Boolean
     Public DictionaryName As String
-    Public DictionarySelected As Boolean
+    ' MainForm8.7's name for ele, which GenerateReport clears on every early exit.
+    Public Property DictionarySelected As Boolean
+        Get
+            Return ele
+        End Get
+        Set(value As Boolean)
+            ele = value
+        End Set
+    End Property
     Public DictionaryType As Integer
     Public DIM_KEY_FOUND As Boolean
     Public DIM_Key_Label As String
@@ -317,7 +387,15 @@ Partial Module AppState
     Public elm As Integer
     Public elp As Integer
     Public elr(49) As Integer
-    Public elt As Integer
+    ' DataBootstrap's name for the corpus language (LanguageId).
+    Public Property elt As Integer
+        Get
+            Return LanguageId
+        End Get
+        Set(value As Integer)
+            LanguageId = value
+        End Set
+    End Property
     Public elv As Integer
     Public elw As String
     Public elx As String
@@ -327,7 +405,15 @@ Partial Module AppState
     Public eme As Integer
     Public emf As Integer
     Public emn As Integer
-    Public emq As Integer
+    ' StartBubbleSort's (ChartForm.19) and GalleryForm.8's name for DimensionCount, checked as RunBubbleAnalysis checks it.
+    Public Property emq As Integer
+        Get
+            Return DimensionCount
+        End Get
+        Set(value As Integer)
+            DimensionCount = value
+        End Set
+    End Property
     Public emr As Integer
     Public emu As Integer
     Public emw() As String
@@ -368,7 +454,15 @@ Partial Module AppState
     Public epm As Boolean
     Public epo As Boolean
     Public epq As Boolean
-    Public ept As Boolean
+    ' MainForm10.2's name for the flag MainForm10.42 sets as SortAscending before BuildGraph.
+    Public Property ept As Boolean
+        Get
+            Return SortAscending
+        End Get
+        Set(value As Boolean)
+            SortAscending = value
+        End Set
+    End Property
     Public epu(,) As Double
     Public epv As Boolean
     Public eqa As Integer
@@ -467,7 +561,12 @@ Partial Module AppState
     Public FieldNames(3) As String
     Public FileCount As Integer
     Public CurrentLabel As String
-    Public FileNames(4) As String
+    ' The ekz slots: ExportRowsToFile (MainForm10.34) reads the chosen item ekz(4), as ExportToFile does.
+    Public ReadOnly Property FileNames As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public FilePaths(60) As String
     Public FileType As String
     Public FileTypeChosen As Boolean
@@ -509,9 +608,25 @@ Partial Module AppState
     Public GridReady As Boolean
     Public GridRow As Integer
     Public GroupCodes(2) As String
-    Public GroupCount As Integer
+    ' ChartForm.17's name for ClusterCount, the cluster count its queries take as ChartForm.14 does.
+    Public Property GroupCount As Integer
+        Get
+            Return ClusterCount
+        End Get
+        Set(value As Integer)
+            ClusterCount = value
+        End Set
+    End Property
     Public GroupMode As Boolean
-    Public gruppi As Boolean
+    ' RunClusterAnalysis's name for ele, the flag MainForm9.9 sets before the run and reads after.
+    Public Property gruppi As Boolean
+        Get
+            Return ele
+        End Get
+        Set(value As Boolean)
+            ele = value
+        End Set
+    End Property
     Public GSM_NumAssociazioni As Integer
     Public GuidedMode As Boolean
     Public HasDatabase As Boolean
@@ -552,7 +667,15 @@ Partial Module AppState
     Public IsFormActive As Boolean
     Public IsGeneralView As Boolean
     Public IsIdle As Boolean
-    Public IsLoaded As Boolean
+    ' MainForm6.4's name for FormReady, which MainForm6.3's load sets once the window is laid out.
+    Public Property IsLoaded As Boolean
+        Get
+            Return FormReady
+        End Get
+        Set(value As Boolean)
+            FormReady = value
+        End Set
+    End Property
     Public IsMapView As Boolean
     Public IsMultiSelect As Boolean
     Public IsNewCorpus As Boolean
@@ -590,13 +713,29 @@ Partial Module AppState
     Public LanguageCode As String
     Public LanguageGALLEFEN As Integer
     Public LanguageId As Integer
-    Public LanguageIndex As Integer
+    ' The corpus language MainForm8.6 sets as LanguageId, read by MainForm8.10's import message.
+    Public Property LanguageIndex As Integer
+        Get
+            Return LanguageId
+        End Get
+        Set(value As Integer)
+            LanguageId = value
+        End Set
+    End Property
     Public LanguageMode As Integer
     Public LanguageResources As Resources.ResourceManager
     Public LanguageSuffix As String
     Public LangUsed As Integer
     Public LastAction As Integer
-    Public LastComponent As Double
+    ' MainForm.6's last component, the top axis number RefreshGraph takes (ComponentCount).
+    Public Property LastComponent As Double
+        Get
+            Return ComponentCount
+        End Get
+        Set(value As Double)
+            ComponentCount = CInt(value)
+        End Set
+    End Property
     Public LastCount As Integer
     Public LastKey As Integer
     Public LastMode As Integer
@@ -642,7 +781,15 @@ Partial Module AppState
     Public MaxItems As Integer
     Public MaxLevels As Integer
     Public MaxModalities As Integer
-    Public MaxSessionWords As Integer
+    ' BuildChart's name (ChartForm.18) for FactorCount, the last axis ChartForm.17 accepts.
+    Public Property MaxSessionWords As Integer
+        Get
+            Return FactorCount
+        End Get
+        Set(value As Integer)
+            FactorCount = value
+        End Set
+    End Property
     Public MaxTot As Integer
     Public mCntDoc As Integer
     Public MeasureType As Integer
@@ -652,7 +799,15 @@ Partial Module AppState
     Public MetricNames(10) As String
     Public Modality As Integer
     Public ModeCode As Integer
-    Public ModeLevel As Integer
+    ' ChartForm.4's load name for AnalysisType: type 3 only labels the controls, as in ChartForm.3.
+    Public Property ModeLevel As Integer
+        Get
+            Return AnalysisType
+        End Get
+        Set(value As Integer)
+            AnalysisType = value
+        End Set
+    End Property
     ' The elr slots: ChartForm.25 reads slot 13 as its twin ChartForm.6 reads elr(13).
     Public ReadOnly Property ModeValues As Integer()
         Get
@@ -680,7 +835,15 @@ Partial Module AppState
     Public NullsOption As Integer
     Public Number_Elements As Integer
     Public NumberOfCases As Integer
-    Public NumberOfSubsets As Integer
+    ' BuildPlot2's name (ChartForm_01) for ClusterCount: one subset and one point per cluster.
+    Public Property NumberOfSubsets As Integer
+        Get
+            Return ClusterCount
+        End Get
+        Set(value As Integer)
+            ClusterCount = value
+        End Set
+    End Property
     ' The elr slots: OptionsDialog2 reads slot 13, which ChartForm sets as elr(13) and StatusValues(13).
     Public ReadOnly Property NumericOptions As Integer()
         Get
@@ -707,7 +870,7 @@ Partial Module AppState
     Public PageIndex As Integer
     Public PanelColor As Color
     Public ParameterLabels() As String
-    Public ParamValues(1) As String
+    Public ParamValues(1) As Integer
     Public PareggiaAdesso As Boolean
     Public PendingCount As Integer
     Public PendingUpdate As Boolean
@@ -720,7 +883,15 @@ Partial Module AppState
     Public PlotScale As Double
     Public PlotStage As Integer
     Public PlotType As Integer
-    Public PointCount As Integer
+    ' FormTabCharts' name for the count MainForm10.25 leaves for the target chart.
+    Public Property PointCount As Integer
+        Get
+            Return ChartVarCount
+        End Get
+        Set(value As Integer)
+            ChartVarCount = value
+        End Set
+    End Property
     Public PositionMode As Integer
     Public PrintState As Integer
     Public PrintTitle As String
@@ -751,7 +922,15 @@ Partial Module AppState
     Public ProjectOpen As Boolean
     Public ProjectPath As String
     Public QuaImportMode As Boolean
-    Public QualitativeColumnCount As Integer
+    ' PopulateMainForm's name (ChartForm.3) for ClusterCount, read where ChartForm.4 reads ClusterCount.
+    Public Property QualitativeColumnCount As Integer
+        Get
+            Return ClusterCount
+        End Get
+        Set(value As Integer)
+            ClusterCount = value
+        End Set
+    End Property
     Public QuaMapLoaded As Boolean
     Public QuaMapLoadedW As Boolean
     Public QuaMapStand As Boolean
@@ -775,7 +954,15 @@ Partial Module AppState
     Public RemovedWords() As String
     Public ReplaceConfirmed As Boolean
     Public ReportCaption As String
-    Public ReportCategory As Integer
+    ' MainForm3's name for the corpus language (LanguageId, 1 to 6, 7 other).
+    Public Property ReportCategory As Integer
+        Get
+            Return LanguageId
+        End Get
+        Set(value As Integer)
+            LanguageId = value
+        End Set
+    End Property
     Public ReportCodes(10) As String
     Public ReportLabels(50) As String
     Public ReportOR As Integer
@@ -842,7 +1029,15 @@ Partial Module AppState
         End Set
     End Property
     Public SelectedRows As Integer
-    Public SelectedThreshold As Integer
+    ' The value MainForm10.2 leaves in elp before ReportBuilder.ExportReport(Boolean), as RebuildTables reads it.
+    Public Property SelectedThreshold As Integer
+        Get
+            Return elp
+        End Get
+        Set(value As Integer)
+            elp = value
+        End Set
+    End Property
     Public SelectedUnits As Integer
     Public SelectedWordCount As Integer
     Public Selection_Active As Boolean
@@ -953,7 +1148,12 @@ Partial Module AppState
     Public StartExec As Boolean
     Public StartMode As Integer
     Public StartupState As Integer
-    Public StartupValues(20) As String
+    ' The ekz slots: MainForm3 reads the corpus folder FormBuilder leaves in ekz(20).
+    Public ReadOnly Property StartupValues As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     ' The ekz slots: InputDialog edits ekz(10) that MainForm10.12 leaves here; slot 4 is the item.
     Public ReadOnly Property StateValues As String()
         Get
@@ -1006,7 +1206,12 @@ Partial Module AppState
     Public TablesReady As Boolean
     Public TableSuffix As String
     Public TabMode As Integer
-    Public TabNames(7) As String
+    ' FormTabCharts' name for the parameters: the callers leave the chart's row name in ekz(7).
+    Public ReadOnly Property TabNames As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public tabRowCoocBack() As Integer
     Public tabRowCoocNew() As Integer
     Public TaskCode As Integer
@@ -1040,7 +1245,15 @@ Partial Module AppState
     Public tot_cases As Integer
     Public total_active_selected_variables As Integer
     Public total_categories As Integer
-    Public total_clusters As Integer
+    ' ApplyChartSettings's name (ChartForm.26) for ClusterCount, the number of cluster labels.
+    Public Property total_clusters As Integer
+        Get
+            Return ClusterCount
+        End Get
+        Set(value As Integer)
+            ClusterCount = value
+        End Set
+    End Property
     Public total_variables As Integer
     Public TotColonne As String
     Public TotRighe As String
@@ -1062,7 +1275,12 @@ Partial Module AppState
     Public UseCustomLabel As Boolean
     Public UseDotProduct As Boolean
     Public UseLemmas As Boolean
-    Public UseMap As Boolean
+    ' The map variant MainForm10.2 picks as erk before ReportBuilder.RunAnalysis (TrainAndExportMap sets erk).
+    Public ReadOnly Property UseMap As Boolean
+        Get
+            Return erk
+        End Get
+    End Property
     Public UseModalView As Boolean
     Public UseOldCoWord As Boolean
     Public UsePairMode As Boolean
@@ -1095,7 +1313,12 @@ Partial Module AppState
     Public WindowReady As Boolean
     Public WKN As Integer
     Public wn As Integer
-    Public Word2tag(7) As String
+    ' ExportForm's name for the parameters: slot 7 marks the dendrogram, as MainForm10.32 does in ekz(7).
+    Public ReadOnly Property Word2tag As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public WordList() As String
     Public WordMode As Boolean
     Public WordsPerBase As Boolean
@@ -1111,7 +1334,15 @@ Partial Module AppState
     Public alfa(505) As String
     Public ProfileMatrix(,) As Double
     Public FrequencyMatrix(,) As Double
-    Public OccurrenceMatrix(,) As Double
+    ' MainForm10.3's name for the row-normalised matrix MainForm10.12 leaves in ResultMatrix (elr(38) = 38 defers the row products to ComputeCorrelations).
+    Public Property OccurrenceMatrix As Double(,)
+        Get
+            Return ResultMatrix
+        End Get
+        Set(value As Double(,))
+            ResultMatrix = value
+        End Set
+    End Property
     Public SimilarityMatrix(,) As Double
     Public Frequencies() As String
 

@@ -367,8 +367,9 @@ Partial Friend NotInheritable Class MainForm10
             dx(_rowIndex) = table.Rows(_rowIndex)(2)
 
         Next
+        Dim rawDx() As Single = CType(dx.Clone(), Single())
         For _rowIndex = 0 To table.Rows.Count - 1
-            dx(_rowIndex) = Convert.ToSingle(ReportBuilder.PercentileRank(dx, dx(_rowIndex)))
+            dx(_rowIndex) = Convert.ToSingle(ReportBuilder.PercentileRank(rawDx, rawDx(_rowIndex)))
 
         Next
 

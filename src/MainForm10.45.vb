@@ -6,7 +6,16 @@ Partial Friend NotInheritable Class MainForm10
     Private gnJump As Short
     Private gnRowCount As Integer
     Private gnE As Short
-    Private bolSmallWindowsEvents, bolScarUse, bolAlexGroupsAlreadySaved As Boolean
+    Private bolSmallWindowsEvents, bolAlexGroupsAlreadySaved As Boolean
+    ' The gallery's name for BuildGraph's flag (AppState.CompareFlag): item 2 clears it with _labels(15), as OnRunClick (MainForm10.42) does.
+    Private Property bolScarUse As Boolean
+        Get
+            Return AppState.SortAscending
+        End Get
+        Set(value As Boolean)
+            AppState.SortAscending = value
+        End Set
+    End Property
     Private intFolderLoaded, intMapState As Integer
 
     ' RemoveButton carries the caption of the first command of the type list.

@@ -11,9 +11,9 @@ Partial Module ReportBuilder
     Public Sub RebuildTables(ByRef e As Boolean)
 
         Dim N As Integer = 0, k4 As Integer = 0
-        ' The incoming StepCode is kept in oldelp for the query text below, and StepCode stays 0
-        ' until the tree is built.
-        Dim oldelp As Integer = AppState.StepCode : AppState.StepCode = 0
+        ' The elp MainForm10.2 leaves (from the chosen file, minus one) is kept in oldelp for the
+        ' query text below, and elp stays 0.
+        Dim oldelp As Integer = AppState.elp : AppState.elp = 0
         '
         Dim SourceTable, ClusterTable, MatrixTable, ContingencyTable, ColumnTable As DataTable
         Dim FilterTable, ComboTable, MaxTable, PathTable As DataTable

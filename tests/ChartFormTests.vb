@@ -90,12 +90,12 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>Starting the slideshow (its start button) clears the category counts and the
-        ''' transition matrix and starts the timer.</summary>
+        ''' <summary>Starting the slideshow (its start button) clears the category counts of the
+        ''' clusters the clustering left (ClusterCount) and the transition matrix, and starts the timer.</summary>
         <Fact>
         Public Sub SlideshowStartClearsTheCountsAndStartsTheTimer()
             Using form As New ChartForm()
-                AppState.NumberOfSubsets = 2
+                AppState.ClusterCount = 2
                 AppState.VarLoaded(13) = ""
                 SetField(form, "SelectionState", 1)
                 DirectCast(Field(form, "Counts"), Integer())(1) = 5

@@ -185,6 +185,42 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ' The first-load window shows, and the import uses, the corpus language MainForm8.6 found.
+        <Fact>
+        Public Sub FirstLoadWindowShowsTheCorpusLanguageTheMainWindowFound()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.ReadMode = 0 : AppState.CategoriesEdited = True
+            AppState.LanguageId = 3
+            Using form As New MainForm3()
+                form.Show()
+                Assert.Contains(StringTable2.GetString(858351358), form.GetLanguage1ValueLabel.Text)
+                Assert.Equal(3, AppState.elt)
+                form.Close()
+            End Using
+        End Sub
+
+        ' The first-load window's trimming tool rewrites the corpus its caller is importing.
+        <Fact>
+        Public Sub FirstLoadWindowTrimsTheLinesOfTheCorpusBeingImported()
+            Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+            IO.Directory.CreateDirectory(folder)
+            AppState.FilePath = IO.Path.Combine(folder, "corpus.txt")
+            IO.File.WriteAllLines(AppState.FilePath, {"some words   ", "more words "})
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.ReadMode = 0 : AppState.CategoriesEdited = True
+            Try
+                Using form As New MainForm3()
+                    form.Show()
+                    OpenedBy(Sub() ClickOn(form.GetHyperlinkButton))
+                    Dim trimmed As String = IO.Path.Combine(folder, "corpus" & StringTable2.GetString(858469974))
+                    Assert.Equal({"some words", "more words"}, IO.File.ReadAllLines(trimmed))
+                    form.Close()
+                End Using
+            Finally
+                IO.Directory.Delete(folder, True)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace

@@ -34,8 +34,10 @@ Namespace GalleFen.Tests
             AppState.ekz(12) = StringTable2.GetString(858400443)
             AppState.ekz(2) = "Z"
             AppState.ReadMode = 0
-            AppState.PointCount = 3
-            AppState.ChartLabels = {"", "alpha", "beta", "gamma"}
+            ' As MainForm10.25 leaves them: the row name, the column names, their count, the values.
+            AppState.ekz(7) = "lemma"
+            AppState.ChartVarCount = 3
+            AppState.ChartVarNames = {"", "alpha", "beta", "gamma"}
             AppState.ChartValues = {"", "2.5", "-3", "1"}
             AppState.ValueMode = 2
         End Sub
@@ -51,6 +53,7 @@ Namespace GalleFen.Tests
                 Dim chart = form.GetPegoControl()
                 Assert.Equal(3, chart.PeData.Points)
                 Assert.Equal("beta", chart.PeString.PointLabels(1))
+                Assert.Equal("LEMMA", chart.PeString.MainTitle)
                 Assert.Equal(-3.0F, chart.PeData.Y(0, 1))
                 Assert.Equal(Color.FromArgb(255, 124, 252, 34), chart.PeColor.PointColors(0, 0))
                 Assert.Equal(Color.FromArgb(255, 255, 0, 0), chart.PeColor.PointColors(0, 1))
