@@ -301,7 +301,15 @@ Partial Module AppState
     End Property
     Public DatabasePath As String
     Public DataFolder As String
-    Public DataLoaded As Boolean
+    ' MainForm8.9's name for ele, set before GenerateReport, which clears it on every early exit.
+    Public Property DataLoaded As Boolean
+        Get
+            Return ele
+        End Get
+        Set(value As Boolean)
+            ele = value
+        End Set
+    End Property
     Public DataSourceKind As Integer
     Public DataSourcePath As String
     Public DbMode As Integer

@@ -188,6 +188,31 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A click on a row's first cell opens the chart window with that row: one point
+        ''' per value column.</summary>
+        <Fact>
+        Public Sub RowClickChartsTheRowInTheChartWindow()
+            Using form As ChartForm = ShownWithoutLoad()
+                Dim table As New DataTable()
+                table.Columns.Add("term") : table.Columns.Add("a", GetType(Double)) : table.Columns.Add("b", GetType(Double))
+                table.Rows.Add("alpha", 2.5, -3)
+                form.GridView.DataSource = table
+                Dim points As Integer = -1
+                Using closer As New Timer With {.Interval = 150}
+                    AddHandler closer.Tick, Sub()
+                                                Dim chart = Application.OpenForms.OfType(Of FormTabCharts)().FirstOrDefault()
+                                                If chart Is Nothing Then Return
+                                                closer.Stop()
+                                                points = chart.GetPegoControl().PeData.Points
+                                                chart.Close()
+                                            End Sub
+                    closer.Start()
+                    Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0))
+                End Using
+                Assert.Equal(2, points)
+            End Using
+        End Sub
+
         ''' <summary>Standard scores are split into seven classes; the lowest value falls in class 1
         ''' and the highest in class 7, and elements 0 and 1 are left alone.</summary>
         <Fact>
