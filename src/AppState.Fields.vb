@@ -73,7 +73,15 @@ Partial Module AppState
     Public AvailableCrossings As Integer
     Public batch_attivo As Integer
     Public BestDictionary As Integer
-    Public BinCount As Integer
+    ' MainForm10.42's name for the type 13 that GalleryForm.3 reads, as its twin MainForm10.32 sets AnalysisType = 13.
+    Public Property BinCount As Integer
+        Get
+            Return AnalysisType
+        End Get
+        Set(value As Integer)
+            AnalysisType = value
+        End Set
+    End Property
     Public bModAbb As Integer
     Public bRSC As Boolean
     Public BubbleActive As Boolean
@@ -160,7 +168,12 @@ Partial Module AppState
     End Property
     Public ChartMode As Integer
     Public ChartOptions(19) As String
-    Public ChartSettings(12) As String
+    ' MainForm9.8's name for ekz, whose entries 4 and 12 FormTabCharts reads (as MainForm7.7 sets them).
+    Public ReadOnly Property ChartSettings As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public ChartsReady As Boolean
     Public ChartState As Integer
     Public ChartStatus As Integer
@@ -591,7 +604,15 @@ Partial Module AppState
     Public FlaggedItemsPresent As Boolean
     Public FlowLevel As Integer
     Public ForbiddenChars As String
-    Public ForeignTermsLocation As Integer
+    ' MainForm8.5's stop after DataImportModule.ImportDataFile: its aborts set Import_Aborted to 1.
+    Public Property ForeignTermsLocation As Integer
+        Get
+            Return Import_Aborted
+        End Get
+        Set(value As Integer)
+            Import_Aborted = value
+        End Set
+    End Property
     Public FormIsOpen As Boolean
     Public FormNumber As Integer
     Public FormOpen As Boolean
@@ -613,7 +634,15 @@ Partial Module AppState
     Public GridColumn As Integer
     Public GridLoaded As Boolean
     Public GridMode As Integer
-    Public GridReady As Boolean
+    ' MainForm10.6's load flag: False while the list is rebuilt, True after; MainForm10.24 and .42 read it as IsReady.
+    Public Property GridReady As Boolean
+        Get
+            Return IsReady
+        End Get
+        Set(value As Boolean)
+            IsReady = value
+        End Set
+    End Property
     Public GridRow As Integer
     Public GroupCodes(2) As String
     ' ChartForm.17's name for ClusterCount, the cluster count its queries take as ChartForm.14 does.
@@ -749,7 +778,15 @@ Partial Module AppState
     Public LastMode As Integer
     Public LastOperation As Integer
     Public LastOutputFile As String
-    Public LastOversizedToken As String
+    ' The long token FormBuilder shows: DataBootstrap.FindOversizedToken keeps it in epl.
+    Public Property LastOversizedToken As String
+        Get
+            Return epl
+        End Get
+        Set(value As String)
+            epl = value
+        End Set
+    End Property
     Public LayoutComputed As Integer
     Public LayoutExpField As Integer
     Public LayoutIterations As Integer
@@ -824,7 +861,15 @@ Partial Module AppState
     End Property
     Public ModuleActive As Boolean
     Public ModuleNumber As Integer
-    Public ModuleVisited As Boolean
+    ' MainForm10.32's name for IsReady, which its twin OnRunClick (MainForm10.42) checks and sets at the same steps.
+    Public Property ModuleVisited As Boolean
+        Get
+            Return IsReady
+        End Get
+        Set(value As Boolean)
+            IsReady = value
+        End Set
+    End Property
     Public MoreInfoEnabled As Boolean
     Public MultiCorpus As Boolean
     Public muovi_tabella_excel As Boolean
@@ -1006,7 +1051,15 @@ Partial Module AppState
     Public RowTotal As Integer
     Public RowValues() As String
     Public RunCounter As Integer
-    Public RunMode As Integer
+    ' RunCalculation's name for elj, which its callers set to 1 or 2 before it and test for 99 after.
+    Public Property RunMode As Integer
+        Get
+            Return elj
+        End Get
+        Set(value As Integer)
+            elj = value
+        End Set
+    End Property
     Public ScalarResult As Integer
     Public ScalarValue As Integer
     Public ScaleLabelsByWeight As Boolean
@@ -1055,7 +1108,15 @@ Partial Module AppState
     Public SelectionCount As Integer
     Public SelectionDirty As Boolean
     Public SelectionDone As Boolean
-    Public SelectionFilter As String
+    ' ChartForm.30's name for the title its twin ChartForm.28 sets as ReportTitle before LoadGrid.
+    Public Property SelectionFilter As String
+        Get
+            Return ReportTitle
+        End Get
+        Set(value As String)
+            ReportTitle = value
+        End Set
+    End Property
     Public SelectionFlags(1) As Integer
     Public SelectionIndex As Integer
     Public SelectionLevel As Integer
@@ -1238,7 +1299,12 @@ Partial Module AppState
     Public TextModified As Integer
     Public TextRowCount As Integer
     Public ThemesActive As Boolean
-    Public therm(17) As Integer
+    ' ExportForm.3's name for the slots MainForm10.33 sets to 12 (17, 19) around p20_3.
+    Public ReadOnly Property therm As Integer()
+        Get
+            Return DialogFlags
+        End Get
+    End Property
     Public Thresholds(48) As String
     Public ThresholdValues(2) As Integer
     Public TimeSwitch As Boolean

@@ -619,11 +619,12 @@ Partial Friend NotInheritable Class ConfigForm
         Me.NumericUpDown3.Font = New System.Drawing.Font(StringTable2.awk(858400784), 6.75!, System.Drawing.FontStyle.Bold)
         Me.NumericUpDown3.Location = New System.Drawing.Point(297, 16)
         Me.NumericUpDown3.Margin = New System.Windows.Forms.Padding(4)
-        Me.NumericUpDown3.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NumericUpDown3.Maximum = New Decimal(New Integer() {5, 0, 0, 0})
+        Me.NumericUpDown3.Minimum = New Decimal(New Integer() {2, 0, 0, 0})
         Me.NumericUpDown3.Name = StringTable2.awk(858293596)
         Me.NumericUpDown3.Size = New System.Drawing.Size(59, 21)
         Me.NumericUpDown3.TabIndex = 137
-        Me.NumericUpDown3.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.NumericUpDown3.Value = New Decimal(New Integer() {2, 0, 0, 0})
         '
         'RadioButton5
         '

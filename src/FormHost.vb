@@ -345,9 +345,9 @@ Friend NotInheritable Class HostForms
         End Get
     End Property
 
-    Friend ReadOnly Property p20_3 As AnalysisForm
+    Friend ReadOnly Property p20_3 As ExportForm
         Get
-            Return My.Forms.AnalysisForm
+            Return My.Forms.ExportForm
         End Get
     End Property
 

@@ -215,7 +215,7 @@ Partial Module ReportBuilder
         If bBoolStandardized Then
             For i = 0 To noCols
                 For j As Integer = 0 To noCols
-                    VTm(i, j) /= Math.Sqrt(VTm(i, i)) * Math.Sqrt(VTm(j, j))
+                    VTm(i, j) /= Math.Sqrt(corr(i, i)) * Math.Sqrt(corr(j, j))
                 Next
             Next
         End If

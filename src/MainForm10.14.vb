@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class MainForm10
             AppState.ProbePath = StringTable2.GetString(858448103) + AppState.SelectionValues(8) + StringTable2.GetString(858392976)
             AppState.ExecuteSql(AppState.ProbePath)
             If CType(GetSecondaryChart, Control).Visible = True Then
-                AppState.RefreshPending = True
+                AppState.SkipDialog = True
                 LoadGraphData()
             End If
         End If

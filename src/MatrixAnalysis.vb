@@ -377,10 +377,8 @@ Module MatrixAnalysis
         Next
         AppState.CsvBuffer += StringTable2.getLabel(858391109)
 
-        ' Each array gets n+1 slots but only 0 to n-1 are filled, so the last slot stays 0 and
-        ' goes to Median with the rest.
-        ReDim asse1(n)
-        ReDim asse2(n)
+        ReDim asse1(n - 1)
+        ReDim asse2(n - 1)
         For i = 0 To n - 1
             asse1(i) = coords(i + 1, 1)
             asse2(i) = coords(i + 1, 2)

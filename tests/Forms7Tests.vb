@@ -291,6 +291,104 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A builder showing a CSV of the given lines (the first names the columns), the file named in OpenDialogTemplate.</summary>
+        Private Shared Function BuilderOf(ParamArray lines() As String) As FormBuilder
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
+            File.WriteAllLines(path, lines)
+            Dim builder As New FormBuilder()
+            builder.Show()
+            builder.OpenDialogTemplate.FileName = path
+            Run(builder, "LoadFile", path)
+            builder.BtnSixth.Enabled = True
+            builder.BtnSixth.PerformClick()
+            Return builder
+        End Function
+
+        ''' <summary>A variable column needs at least two values and at most MaxModalities: either fault is listed and no corpus is written.</summary>
+        <Fact>
+        Public Sub AVariableWithOneValueOrMoreThanTheModeLimitIsReported()
+            Dim builder As FormBuilder = BuilderOf("One,Many,Text", "X,a,t1", "X,b,t2", "X,c,t3")
+            AppState.MaxModalities = 2
+            builder.gvSelCols.Rows(0).Cells(3).Value = TextRole
+            builder.gvSelCols.Rows(0).Cells(2).Value = VariableRole
+            builder.gvSelCols.Rows(0).Cells(1).Value = VariableRole
+            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            AppState.MaxModalities = 50
+            Assert.Contains("858278910858397869One858397869858278418", builder.txtOutput.Text)
+            Assert.Contains("858278910858397869Many858397869858278479", builder.txtOutput.Text)
+            Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            builder.Close()
+        End Sub
+
+        ''' <summary>A value left empty or longer than 25 characters is reported with its row number.</summary>
+        <Fact>
+        Public Sub AnEmptyOrOverlongValueIsReportedWithItsRow()
+            Dim builder As FormBuilder = BuilderOf("Sex,Text", "M,t1", "F,t2", ",t3", "ABCDEFGHIJKLMNOPQRSTUVWXYZ1,t4")
+            AppState._setupCompleted = True : AppState.HasError = True
+            SetRoles(builder, VariableRole)
+            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            Assert.Contains("8582794708583978693858397344858278910Sex858397344858279445", builder.txtOutput.Text)
+            Assert.Contains("8582794708583978694858397344858278910Sex858397344858279628", builder.txtOutput.Text)
+            Assert.False(builder.btnScreening.Enabled)
+            builder.Close()
+        End Sub
+
+        ''' <summary>With no variable column and more texts than MaxModalities, the first half of the texts gets one value and the rest the other; a star in a text becomes an ampersand.</summary>
+        <Fact>
+        Public Sub WithoutAVariableTheTextsAreSplitIntoTwoHalvesOverTheModeLimit()
+            Dim builder As FormBuilder = BuilderOf({"Note,Text"}.Concat(Enumerable.Range(1, 7).Select(Function(i) "n,text " & i & " *")).ToArray())
+            AppState.MaxModalities = 3
+            AppState._setupCompleted = True : AppState.HasError = True
+            SetRoles(builder, OtherRole)
+            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            AppState.MaxModalities = 50
+            Dim texts As String() = File.ReadAllText(builder.OpenDialogTemplate.FileName & "858279705").Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal(7, texts.Length)
+            Assert.All(texts.Take(3), Sub(t) Assert.Contains("858279870", t))
+            Assert.All(texts.Skip(3), Sub(t) Assert.Contains("858279833", t))
+            Assert.Contains("text 7 &", texts(6))
+            builder.Close()
+        End Sub
+
+        ''' <summary>The variable manager refuses a name already listed in another case and a name over 25 characters.</summary>
+        <Fact>
+        Public Sub VariableManagerRefusesAListedNameInAnotherCaseAndAnOverlongName()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            SetRoles(builder, VariableRole)
+            Dim manager As New VariableManagerForm(builder)
+            manager.Show()
+            Application.DoEvents()
+            Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
+            For Each name As String In {"SEX", New String("a"c, 26)}
+                CType(Member(manager, "txtAddVar"), TextBox).Text = name
+                Assert.Single(ClosingModals(Sub() CType(Member(manager, "btnAddVar"), Button).PerformClick()))
+            Next
+            Assert.Equal({"Sex"}, names.Items.Cast(Of String)())
+            manager.Close()
+            builder.Close()
+        End Sub
+
+        ''' <summary>Applying a new variable that has a single value asks first; cancelling leaves the builder's variables as they were.</summary>
+        <Fact>
+        Public Sub VariableManagerAsksBeforeApplyingAVariableWithOneValue()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            SetRoles(builder, VariableRole)
+            Dim manager As New VariableManagerForm(builder)
+            manager.Show()
+            Application.DoEvents()
+            CType(Member(manager, "txtAddVar"), TextBox).Text = "Region"
+            CType(Member(manager, "btnAddVar"), Button).PerformClick()
+            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Region"
+            CType(Member(manager, "txtAddMode"), TextBox).Text = "North"
+            CType(Member(manager, "btnAddMode"), Button).PerformClick()
+            Assert.Single(ClosingModals(Sub() CType(Member(manager, "btnApplyChanges"), Button).PerformClick()))
+            Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
+            Assert.False(manager.IsDisposed)
+            manager.Close()
+            builder.Close()
+        End Sub
+
     End Class
 
 End Namespace

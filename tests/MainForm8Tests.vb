@@ -221,6 +221,29 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ' The corpus builder names the over-long word its scan found (DataBootstrap.FindOversizedToken).
+        ' (The separators are a hidden id here, so the space stays inside the word.)
+        <Fact>
+        Public Sub CorpusBuilderNamesTheOverLongWordItFound()
+            Dim token As String = New String("w"c, 60)
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.MaxModalities = 50 : AppState._setupCompleted = False
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
+            IO.File.WriteAllLines(path, {"Sex,Text"}.Concat(Enumerable.Range(1, 6).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text " & If(i = 3, token, "short"))))
+            Using builder As New FormBuilder()
+                builder.Show()
+                builder.OpenDialogTemplate.FileName = path
+                GetType(FormBuilder).GetMethod("LoadFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(builder, New Object() {path})
+                builder.BtnSixth.Enabled = True
+                builder.BtnSixth.PerformClick()
+                builder.gvSelCols.Rows(0).Cells(2).Value = "858274848"
+                builder.gvSelCols.Rows(0).Cells(1).Value = "858274867"
+                OpenedBy(Sub() builder.btnExportExcel.PerformClick())
+                Assert.StartsWith("858276012text " & token, builder.txtOutput.Text)
+                builder.Close()
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

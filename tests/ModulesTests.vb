@@ -407,4 +407,134 @@ Public Class ModulesTests
         Assert.Equal(0.0, r)
     End Sub
 
+    ' --- r1: more rules the jobs rest on ---
+
+    <Fact>
+    Public Sub ComputeCovariance_GivesTheSampleCovariance_AndTheCorrelationWhenAsked()
+        ' MainForm10.21 / ReportBuilder.7: bounds, not counts (three rows, two columns).
+        Dim v(2, 1) As Single
+        v(0, 0) = 2 : v(1, 0) = 4 : v(2, 0) = 6
+        v(0, 1) = 3 : v(1, 1) = 2 : v(2, 1) = 1
+        Dim copy(,) As Single = CType(v.Clone(), Single(,))
+        ReportBuilder.ComputeCovariance(2, 1, copy, False)
+        Assert.Equal(New Single() {4, -2, -2, 1}, New Single() {copy(0, 0), copy(0, 1), copy(1, 0), copy(1, 1)})
+        ReportBuilder.ComputeCovariance(2, 1, v, True)
+        Assert.Equal(1.0, v(0, 0), 5) : Assert.Equal(1.0, v(1, 1), 5)
+        Assert.Equal(-1.0, v(0, 1), 5) : Assert.Equal(-1.0, v(1, 0), 5)
+    End Sub
+
+    <Fact>
+    Public Sub OptimizeLayout_TakesTheRowDistancesOfAnAssociationMatrix()
+        ' ReportBuilder.ExportCenteredCoordinates passes its matrix as "viewclu": rows at 3, 4 and 5 apart.
+        Dim b(3, 3) As Single, coords(3, 2) As Single
+        b(2, 1) = 3 : b(3, 2) = 4
+        MatrixAnalysis.OptimizeLayout(3, 2, b, coords, "viewclu")
+        Dim d = Function(i As Integer, j As Integer) Math.Sqrt((coords(i, 1) - coords(j, 1)) ^ 2 + (coords(i, 2) - coords(j, 2)) ^ 2)
+        Assert.InRange(d(1, 2), 2.7, 3.3)
+        Assert.InRange(d(1, 3), 3.7, 4.3)
+        Assert.InRange(d(2, 3), 4.7, 5.3)
+    End Sub
+
+    <Fact>
+    Public Sub NormalizePercentage_Under1911_StandardizesEachLine_AndZeroesAConstantOne()
+        ' ChartForm.30: TEMPO_tt(column, row), ReadMode 1911, flag off.
+        Dim m(2, 3) As Single
+        m(1, 1) = 1 : m(1, 2) = 2 : m(1, 3) = 3
+        m(2, 1) = 5 : m(2, 2) = 5 : m(2, 3) = 5
+        AppState.ReadMode = 1911
+        ReportBuilder.NormalizePercentage_MEANS_FREQ_ITEMS_STDEV(New Integer(2) {}, m, 3, 2, False)
+        AppState.ReadMode = 0
+        Assert.Equal(0.0F, m(1, 1) + m(1, 2) + m(1, 3), 5)
+        Assert.True(m(1, 1) < m(1, 2) AndAlso m(1, 2) < m(1, 3))
+        Assert.Equal(New Single() {0, 0, 0}, New Single() {m(2, 1), m(2, 2), m(2, 3)})
+    End Sub
+
+    ' --- DataBootstrap's file steps, its stemming by language and DataImportModule's sparse tables ---
+
+    <Fact>
+    Public Sub SplitFile_CutsWholeChunksAndTheRemainder_AndLeavesASmallFileWhole()
+        ' DataBootstrap.PatchDatabaseScript splits a large corpus, then reads chunks 1..chunkCount.
+        Dim root As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "r2split" & Guid.NewGuid().ToString("N"))
+        System.IO.Directory.CreateDirectory(root)
+        Try
+            Dim bytes(2499) As Byte
+            For i As Integer = 0 To 2499 : bytes(i) = CByte(i Mod 251) : Next
+            Dim input As String = System.IO.Path.Combine(root, "corpus.txt")
+            System.IO.File.WriteAllBytes(input, bytes)
+            Dim outDir As String = System.IO.Path.Combine(root, "out"), chunkSize As Integer = 1000, chunks As Short = 0
+            DataBootstrap.SplitFile(input, outDir, chunkSize, chunks)
+            Assert.Equal(3S, chunks)
+            Dim parts() As String = System.IO.Directory.GetFiles(root).Where(Function(f) f <> input).OrderBy(Function(f) f).ToArray()
+            Assert.Equal(New Long() {1000, 1000, 500}, parts.Select(Function(f) New System.IO.FileInfo(f).Length).ToArray())
+            Assert.Equal(bytes, parts.SelectMany(Function(f) System.IO.File.ReadAllBytes(f)).ToArray())
+            ' A size that divides evenly gives no remainder file.
+            Dim even As String = System.IO.Path.Combine(root, "even"), evenDir As String = System.IO.Path.Combine(root, "e"), evenChunks As Short = 0
+            System.IO.File.WriteAllBytes(even, New Byte(1999) {})
+            DataBootstrap.SplitFile(even, evenDir, chunkSize, evenChunks)
+            Assert.Equal(2S, evenChunks)
+            ' A file no larger than the chunk is not split and the count is left as it was.
+            Dim small As String = System.IO.Path.Combine(root, "small"), smallDir As String = System.IO.Path.Combine(root, "s"), kept As Short = 7
+            System.IO.File.WriteAllBytes(small, New Byte(999) {})
+            Dim before As Integer = System.IO.Directory.GetFiles(root).Length
+            DataBootstrap.SplitFile(small, smallDir, chunkSize, kept)
+            Assert.Equal(7S, kept)
+            Assert.Equal(before, System.IO.Directory.GetFiles(root).Length)
+        Finally
+            System.IO.Directory.Delete(root, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConcatenateFiles_AppendsFilesOneToCountAfterWhatTheOutputHolds()
+        ' PatchDatabaseScript: tempFiles(1..chunkCount), slot 0 unused.
+        Dim root As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "r2cat" & Guid.NewGuid().ToString("N"))
+        System.IO.Directory.CreateDirectory(root)
+        Dim savedFolder As String = AppState.elw
+        Try
+            AppState.elw = System.IO.Path.Combine(root, "w")
+            Dim output As String = AppState.elw + StringTable2.awk(858523328)
+            System.IO.File.WriteAllText(output, "head;")
+            Dim files() As String = {System.IO.Path.Combine(root, "none"), System.IO.Path.Combine(root, "1"), System.IO.Path.Combine(root, "2"), System.IO.Path.Combine(root, "3")}
+            System.IO.File.WriteAllText(files(1), "ab") : System.IO.File.WriteAllText(files(2), "cd") : System.IO.File.WriteAllText(files(3), "ef")
+            DataBootstrap.ConcatenateFiles(files, 2S)
+            Assert.Equal("head;abcd", System.IO.File.ReadAllText(output))
+        Finally
+            AppState.elw = savedFolder
+            System.IO.Directory.Delete(root, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StemWords_StemsWordsOverThreeLetters_AndLeavesThemAllForAnUnknownLanguage()
+        ' DataBootstrap.3 (RunSetup): StemWords(lastIndex, words, stems) picks the stemmer by ekz(20).
+        Dim stemWords As Reflection.MethodInfo = GetType(DataBootstrap).GetMethod("StemWords", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim savedLanguage As String = AppState.ekz(20)
+        Try
+            Dim words() As String = {"walking", "ads", "cats"}
+            Dim stems(2) As String
+            AppState.ekz(20) = StringTable2.GetString(858351330)
+            stemWords.Invoke(Nothing, New Object() {2L, words, stems})
+            Assert.Equal(New String() {"walk", "ads", "cat"}, stems)
+            Dim untouched() As String = {"x", "y", "z"}
+            AppState.ekz(20) = "r2-no-language"
+            stemWords.Invoke(Nothing, New Object() {2L, words, untouched})
+            Assert.Equal(New String() {"x", "y", "z"}, untouched)
+        Finally
+            AppState.ekz(20) = savedLanguage
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WriteMatrixTable_CentresEachAxisOnItsMedian()
+        ' Rows 1 to 3: axis 1 holds 1, 2, 9 (median 2), axis 2 holds 4, 6, 8 (median 6).
+        Dim coords(3, 2) As Single
+        coords(1, 1) = 1 : coords(2, 1) = 2 : coords(3, 1) = 9
+        coords(1, 2) = 4 : coords(2, 2) = 6 : coords(3, 2) = 8
+        Dim names() As String = {"", "a", "b", "c"}
+        ' The centred table then goes to the database, which is not here.
+        Assert.ThrowsAny(Of Exception)(Sub() MatrixAnalysis.WriteMatrixTable(3, 2, coords, names))
+        Assert.Equal(New Single() {-1, 0, 7}, New Single() {coords(1, 1), coords(2, 1), coords(3, 1)})
+        Assert.Equal(New Single() {-2, 0, 2}, New Single() {coords(1, 2), coords(2, 2), coords(3, 2)})
+    End Sub
+
 End Class
