@@ -252,7 +252,15 @@ Partial Module AppState
     Public CorpusIndexed As Boolean
     Public CorpusKind As Integer
     Public CorpusLanguage As String
-    Public CorpusMode As Integer
+    ' ExportReport2's name (DataImportModule.2, case 4) for the mode its twin ExportReport tests as AnalysisMode = 2.
+    Public Property CorpusMode As Integer
+        Get
+            Return AnalysisMode
+        End Get
+        Set(value As Integer)
+            AnalysisMode = value
+        End Set
+    End Property
     Public CorpusName As String
     ' MainForm3's tools rewrite the corpus its caller imports (FilePath), as name and extension.
     Public ReadOnly Property CorpusOpenFile As String
@@ -323,12 +331,22 @@ Partial Module AppState
             ele = value
         End Set
     End Property
-    Public DataSourceKind As Integer
+    ' BuildHtmlReport's kind (1 or 3): MainForm10.25 calls it only in CurrentMode (emn) 1 and 3.
+    Public ReadOnly Property DataSourceKind As Integer
+        Get
+            Return emn
+        End Get
+    End Property
     Public DataSourcePath As String
     Public DbMode As Integer
     Public DefaultArguments(0) As String
     Public DefaultReportCategory As Integer
-    Public DefaultThreshold As Double
+    ' RunWorkflow's threshold: elr(1), which MainForm8.9 and OptionsDialog3 set (75 by default); 80 when it is not positive.
+    Public ReadOnly Property DefaultThreshold As Double
+        Get
+            Return elr(1)
+        End Get
+    End Property
     Public DefaultThresholds(2) As String
     Public DeleteSurvey As Boolean
     Public DemoActive As Boolean
@@ -936,15 +954,7 @@ Partial Module AppState
     Public PlotScale As Double
     Public PlotStage As Integer
     Public PlotType As Integer
-    ' FormTabCharts' name for the count MainForm10.25 leaves for the target chart.
-    Public Property PointCount As Integer
-        Get
-            Return ChartVarCount
-        End Get
-        Set(value As Integer)
-            ChartVarCount = value
-        End Set
-    End Property
+    Public PointCount As Integer
     Public PositionMode As Integer
     Public PrintState As Integer
     Public PrintTitle As String
@@ -1051,15 +1061,7 @@ Partial Module AppState
     Public RowTotal As Integer
     Public RowValues() As String
     Public RunCounter As Integer
-    ' RunCalculation's name for elj, which its callers set to 1 or 2 before it and test for 99 after.
-    Public Property RunMode As Integer
-        Get
-            Return elj
-        End Get
-        Set(value As Integer)
-            elj = value
-        End Set
-    End Property
+    Public RunMode As Integer
     Public ScalarResult As Integer
     Public ScalarValue As Integer
     Public ScaleLabelsByWeight As Boolean
@@ -1336,7 +1338,12 @@ Partial Module AppState
     Public TypeTxt As Boolean
     Public UiReady As Boolean
     Public UnitCount As Integer
-    Public UnitLevel As Integer
+    ' ExportReport's (ExportForm.4) name for elj, which its twin ExportData (ExportForm.2) tests before the same statements.
+    Public ReadOnly Property UnitLevel As Integer
+        Get
+            Return elj
+        End Get
+    End Property
     Public UnitScope As Integer
     Public use_multiple_columns As Integer
     Public UseAltDialect As Boolean
@@ -1387,12 +1394,7 @@ Partial Module AppState
     Public WindowReady As Boolean
     Public WKN As Integer
     Public wn As Integer
-    ' ExportForm's name for the parameters: slot 7 marks the dendrogram, as MainForm10.32 does in ekz(7).
-    Public ReadOnly Property Word2tag As String()
-        Get
-            Return ekz
-        End Get
-    End Property
+    Public Word2tag(7) As String
     Public WordList() As String
     Public WordMode As Boolean
     Public WordsPerBase As Boolean
@@ -1433,7 +1435,7 @@ Partial Module AppState
     Public BubbleTags() As String
     Public IsPreloaded, UseAltQuery, KeepPointCount, ChartReady As Boolean
     Public ContextualMode, PropertiesMode, CorrespondenceMode As Boolean
-    Public MaxLimit, LoadedCount, FileKind, ClearScreenFlag As Integer
+    Public LoadedCount, FileKind, ClearScreenFlag As Integer
     Public WindowTexts(11) As String
     Public SettingsPath As String
 

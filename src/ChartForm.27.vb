@@ -336,8 +336,8 @@ Partial Friend NotInheritable Class ChartForm
             For col As Integer = 1 To GetGridView.ColumnCount - 1
                 AppState.[end](col) = GetGridView.Rows(e.RowIndex).Cells(col).Value
             Next
-            ' FormTabCharts draws the row from the names MainForm10.25 fills for the same chart.
-            AppState.ChartVarNames = AppState.emw : AppState.ChartValues = AppState.[end] : AppState.ChartVarCount = AppState.elp
+            ' FormTabCharts draws the row from ChartVarNames, ChartValues and PointCount, as MainForm10.25 hands them on.
+            AppState.ChartVarNames = AppState.emw : AppState.ChartValues = AppState.[end] : AppState.PointCount = AppState.elp
             Dim oBHF As New FormTabCharts
             ' The dialog is modal, so the shared arrays stay filled until it closes. They are
             ' cleared right after.

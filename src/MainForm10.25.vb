@@ -120,6 +120,7 @@ Partial Friend NotInheritable Class MainForm10
                     For _columnIndex = 1 To RecordsGrid.ColumnCount - 1
                         AppState.ChartValues(_columnIndex) = RecordsGrid.Rows(e.RowIndex).Cells(_columnIndex).Value
                     Next
+                    AppState.PointCount = AppState.ChartVarCount
                     Dim FormGraf As New FormTabCharts
                     FormGraf.ShowDialog()
                     For _rowIndex = 1 To AppState.ChartVarCount
@@ -158,6 +159,7 @@ Partial Friend NotInheritable Class MainForm10
                     For _columnIndex = 1 To RecordsGrid.ColumnCount - 1
                         AppState.ChartValues(_columnIndex) = RecordsGrid.Rows(e.RowIndex).Cells(_columnIndex).Value
                     Next
+                    AppState.PointCount = AppState.ChartVarCount
                     Dim FormGraf As New FormTabCharts
                     FormGraf.ShowDialog()
                     For _rowIndex = 1 To AppState.ChartVarCount

@@ -23,6 +23,14 @@ Partial Friend NotInheritable Class MainForm9
     Friend ToggleProgressBar As System.Windows.Forms.Control
     Friend MainTitleBox As System.Windows.Forms.Control
 
+    ' StartSimulation's top factor (MainForm9.10): the last item of the number lists, _baseLimit,
+    ' as its twin in MainForm9.6 tests 10, the open-mode _baseLimit.
+    Private ReadOnly Property MaxLimit As Integer
+        Get
+            Return _baseLimit
+        End Get
+    End Property
+
     Private Function GetComboBox() As System.Windows.Forms.ComboBox
         Return ExtraComboBox
     End Function

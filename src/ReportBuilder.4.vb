@@ -1,8 +1,8 @@
 Partial Module ReportBuilder
 
     ''' <summary>
-    ''' Runs the calculation step. RunMode 1 reads counts with QueryCount and can take relative
-    ''' frequencies from an alternative source. Any other RunMode reads them with QueryValue. Both
+    ''' Runs the calculation step. elj 1 reads counts with QueryCount and can take relative
+    ''' frequencies from an alternative source. Any other elj reads them with QueryValue. Both
     ''' paths stop below 50 cases; otherwise they build the frequency tables, run Optimizer.Solve
     ''' and save the per-case score table.
     ''' </summary>
@@ -62,7 +62,7 @@ Partial Module ReportBuilder
         AppState.RunCommand(cad)
         status = StringTable2.awk(858435273)
         AppState.SetStatus(status)
-        If AppState.RunMode = 1 Then
+        If AppState.elj = 1 Then
             cad = StringTable2.awk(857981203)
         Else
             cad = StringTable2.awk(857981371)
@@ -102,7 +102,7 @@ Partial Module ReportBuilder
         status = StringTable2.awk(857981774)
         AppState.SetStatus(status)
 
-        If AppState.RunMode = 1 Then
+        If AppState.elj = 1 Then
             cad = StringTable2.awk(858633509)
             AppState.ProbeLength = 0
             AppState.QueryCount(cad, AppState.ProbeLength)
@@ -131,7 +131,7 @@ Partial Module ReportBuilder
 
             ' Fewer than 50 cases stops the step. The progress window is closed and a message is
             ' shown in the language chosen by UnitIndex 1 to 4; no message appears for any other
-            ' value. RunMode is then set to 99.
+            ' value. elj is then set to 99.
             If nCases < 50 Then
                 FormHost.GetMain().GetProgress().Close()
                 Select Case AppState.UnitIndex
@@ -144,7 +144,7 @@ Partial Module ReportBuilder
                     Case 4
                         MsgBox(StringTable2.awk(857978929) & Str(nCases) & StringTable2.awk(857978941), MsgBoxStyle.Critical)
                 End Select
-                AppState.RunMode = 99
+                AppState.elj = 99
             Else
                 cad = StringTable2.awk(858379640)
                 AppState.RunCommand(cad)
@@ -337,7 +337,7 @@ Partial Module ReportBuilder
                     Case 4
                         MsgBox(StringTable2.awk(857978929) & Str(nCases) & StringTable2.awk(857987603), MsgBoxStyle.Critical)
                 End Select
-                AppState.RunMode = 99
+                AppState.elj = 99
             Else
                 ReDim itemValues(rowCount)
                 ReDim itemFreqs(rowCount)

@@ -351,14 +351,20 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
-        ''' <summary>The variable manager refuses a name already listed in another case and a name over 25 characters.</summary>
-        <Fact>
-        Public Sub VariableManagerRefusesAListedNameInAnotherCaseAndAnOverlongName()
-            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+        ''' <summary>The variable manager opened on the builder, whose Sex column is a variable.</summary>
+        Private Shared Function ManagerOn(builder As FormBuilder) As VariableManagerForm
             SetRoles(builder, VariableRole)
             Dim manager As New VariableManagerForm(builder)
             manager.Show()
             Application.DoEvents()
+            Return manager
+        End Function
+
+        ''' <summary>The variable manager refuses a name already listed in another case and a name over 25 characters.</summary>
+        <Fact>
+        Public Sub VariableManagerRefusesAListedNameInAnotherCaseAndAnOverlongName()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Dim manager As VariableManagerForm = ManagerOn(builder)
             Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
             For Each name As String In {"SEX", New String("a"c, 26)}
                 CType(Member(manager, "txtAddVar"), TextBox).Text = name
@@ -373,10 +379,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub VariableManagerAsksBeforeApplyingAVariableWithOneValue()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
-            SetRoles(builder, VariableRole)
-            Dim manager As New VariableManagerForm(builder)
-            manager.Show()
-            Application.DoEvents()
+            Dim manager As VariableManagerForm = ManagerOn(builder)
             CType(Member(manager, "txtAddVar"), TextBox).Text = "Region"
             CType(Member(manager, "btnAddVar"), Button).PerformClick()
             CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Region"

@@ -36,6 +36,18 @@ Namespace GalleFen.Tests
             File.Delete(path)
         End Sub
 
+        ''' <summary>The import's analysis mode 2 gives the nine items of the corpus gallery.</summary>
+        <Fact>
+        Public Sub AnalysisModeTwoGivesTheCorpusGallery()
+            Using form As New GalleryForm()
+                AppState.AnalysisMode = 2
+                Run(form, GetType(GalleryForm), "RebuildGalleryItems")
+                AppState.AnalysisMode = 0
+                Assert.Equal(9, form.GetGalleryPanel.Items.Count)
+                Assert.Same(form.GalleryItemTen, form.GetGalleryPanel.Items(0))
+            End Using
+        End Sub
+
         ''' <summary>The grid menu's second item switches between the expanded and the normal display
         ''' and changes its own caption for the next click.</summary>
         <Fact>

@@ -34,9 +34,9 @@ Namespace GalleFen.Tests
             AppState.ekz(12) = StringTable2.GetString(858400443)
             AppState.ekz(2) = "Z"
             AppState.ReadMode = 0
-            ' As MainForm10.25 leaves them: the row name, the column names, their count, the values.
+            ' As MainForm10.25 hands them on: the row name, the column names, their count, the values.
             AppState.ekz(7) = "lemma"
-            AppState.ChartVarCount = 3
+            AppState.PointCount = 3
             AppState.ChartVarNames = {"", "alpha", "beta", "gamma"}
             AppState.ChartValues = {"", "2.5", "-3", "1"}
             AppState.ValueMode = 2
