@@ -181,11 +181,11 @@ Partial Friend NotInheritable Class MainForm7
                     ReportBuilder.RunCalculation()
                     AppState.IsCalculating = False
 
-                    ' Phase 99 after the calculation ends the run early, with the cursor restored
-                    ' and the phase cleared.
-                    If AppState.PhaseCode = 99 Then
+                    ' elj 99 after the calculation (its failure, as every caller reads it) ends the
+                    ' run early, with the cursor restored and elj cleared.
+                    If AppState.elj = 99 Then
                         Cursor.Current = Cursors.Default
-                        AppState.PhaseCode = 0
+                        AppState.elj = 0
                         Exit Sub
                     End If
                 End If
