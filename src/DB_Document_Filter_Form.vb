@@ -1,6 +1,6 @@
 ' Picks the variable (AppState.ekz(2)) and its value (ekz(3)) that filter the documents.
-' Back answers 3 in Choosing_Repetitions, DialogResultCode and elp (each caller reads one) and
-' clears the marker in ekz(1).
+' Back answers 3 in Choosing_Repetitions, DialogResultCode, elp, ExitCode and StopRecursion (each
+' caller reads one) and clears the marker in ekz(1).
 Partial Class DB_Document_Filter_Form
 
     Private Sub DB_Document_Filter_Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -18,6 +18,8 @@ Partial Class DB_Document_Filter_Form
         AppState.Choosing_Repetitions = 3
         AppState.DialogResultCode = 3
         AppState.elp = 3
+        AppState.ExitCode = 3
+        AppState.StopRecursion = 3
         AppState.ekz(1) = String.Empty
         Me.Close()
     End Sub

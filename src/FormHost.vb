@@ -357,9 +357,10 @@ Friend NotInheritable Class HostForms
         End Get
     End Property
 
-    Friend ReadOnly Property TextBuilder As TextBuilder
+    ' MainForm8.5 reads the variable and value it picks (ekz(2), ekz(3)), as after the document filter.
+    Friend ReadOnly Property TextBuilder As DB_Document_Filter_Form
         Get
-            Return My.Forms.TextBuilder
+            Return My.Forms.DB_Document_Filter_Form
         End Get
     End Property
 
@@ -369,9 +370,10 @@ Friend NotInheritable Class HostForms
         End Get
     End Property
 
-    Friend ReadOnly Property SelectionDialog As SelectionDialog
+    ' MainForm8.6 reads the variable and value it picks (ekz(2), ekz(3)), as after the document filter.
+    Friend ReadOnly Property SelectionDialog As DB_Document_Filter_Form
         Get
-            Return My.Forms.SelectionDialog
+            Return My.Forms.DB_Document_Filter_Form
         End Get
     End Property
 

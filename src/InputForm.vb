@@ -1,4 +1,4 @@
-' Asks for the value the callers read back from AppState.ekz(2); an empty value means none given.
+' Asks for the value the callers read back from AppState.ekz(2); an empty value (back) means none given.
 Partial Class InputForm
 
     Private Sub InputForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -11,6 +11,7 @@ Partial Class InputForm
     End Sub
 
     Private Sub BackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackButton.Click
+        AppState.ekz(2) = String.Empty
         Me.Close()
     End Sub
 

@@ -15,6 +15,7 @@ Partial Class OptionsDialog3
     Friend WithEvents ThresholdBox As System.Windows.Forms.NumericUpDown
     Friend WithEvents CaseCheck As System.Windows.Forms.CheckBox
     Friend WithEvents HighThresholdCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents FilterCheck As System.Windows.Forms.CheckBox
     Friend WithEvents OkButton As System.Windows.Forms.Button
     Friend WithEvents BackButton As System.Windows.Forms.Button
 
@@ -23,6 +24,7 @@ Partial Class OptionsDialog3
         Me.ThresholdBox = New System.Windows.Forms.NumericUpDown()
         Me.CaseCheck = New System.Windows.Forms.CheckBox()
         Me.HighThresholdCheckBox = New System.Windows.Forms.CheckBox()
+        Me.FilterCheck = New System.Windows.Forms.CheckBox()
         Me.OkButton = New System.Windows.Forms.Button()
         Me.BackButton = New System.Windows.Forms.Button()
         Me.SuspendLayout()
@@ -50,9 +52,16 @@ Partial Class OptionsDialog3
         Me.HighThresholdCheckBox.TabIndex = 2
         Me.HighThresholdCheckBox.Text = "3.84"
         '
+        'FilterCheck
+        '
+        Me.FilterCheck.Location = New System.Drawing.Point(12, 96)
+        Me.FilterCheck.Name = "FilterCheck"
+        Me.FilterCheck.Size = New System.Drawing.Size(456, 22)
+        Me.FilterCheck.Text = "Filter"
+        '
         'OkButton
         '
-        Me.OkButton.Location = New System.Drawing.Point(12, 102)
+        Me.OkButton.Location = New System.Drawing.Point(12, 130)
         Me.OkButton.Name = "OkButton"
         Me.OkButton.Size = New System.Drawing.Size(90, 26)
         Me.OkButton.TabIndex = 3
@@ -60,7 +69,7 @@ Partial Class OptionsDialog3
         '
         'BackButton
         '
-        Me.BackButton.Location = New System.Drawing.Point(108, 102)
+        Me.BackButton.Location = New System.Drawing.Point(108, 130)
         Me.BackButton.Name = "BackButton"
         Me.BackButton.Size = New System.Drawing.Size(90, 26)
         Me.BackButton.TabIndex = 4
@@ -70,11 +79,12 @@ Partial Class OptionsDialog3
         '
         Me.AcceptButton = Me.OkButton
         Me.CancelButton = Me.BackButton
-        Me.ClientSize = New System.Drawing.Size(480, 140)
+        Me.ClientSize = New System.Drawing.Size(480, 168)
         Me.ControlBox = False
         Me.Controls.Add(Me.ThresholdBox)
         Me.Controls.Add(Me.CaseCheck)
         Me.Controls.Add(Me.HighThresholdCheckBox)
+        Me.Controls.Add(Me.FilterCheck)
         Me.Controls.Add(Me.OkButton)
         Me.Controls.Add(Me.BackButton)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
