@@ -39,7 +39,21 @@ Partial Friend NotInheritable Class MainForm
     End Property
 
     ' The cluster table's size and the run state that BuildChart and ComputeClusters share.
-    Private numeroRighe, NumModo, Righe, Modo, NumMatrici, SM, CurrentChartType As Integer
+    Private Righe, Modo, NumMatrici, SM, CurrentChartType As Integer
+
+    ' RunClusterAnalysis (DataImportModule.12), which every caller runs just before opening this
+    ' window, leaves the clusters-by-variables size of its matrix under these names.
+    Private ReadOnly Property numeroRighe As Integer
+        Get
+            Return AppState.total_active_selected_variables
+        End Get
+    End Property
+
+    Private ReadOnly Property NumModo As Integer
+        Get
+            Return AppState.total_categories
+        End Get
+    End Property
     Private ProcessingActive As Boolean
 
 End Class

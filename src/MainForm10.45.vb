@@ -43,8 +43,26 @@ Partial Friend NotInheritable Class MainForm10
     End Sub
 
     ' The state of the map code in MainForm10.20.vb.
-    Private AnalysisScope, DistanceMode, MapType, ViewState, LinkLevel As Integer
-    Private PairwiseMode, ShowLinks, ClusterReady As Boolean
+    Private AnalysisScope, DistanceMode, ViewState, LinkLevel As Integer
+    Private ClusterReady As Boolean
+    ' The map's custom menu 4 (shown with distance mode 1) sets PlotKind 1..3 right before LoadGraph (MainForm10.13).
+    Private ReadOnly Property MapType As Integer
+        Get
+            Return AppState.PlotKind
+        End Get
+    End Property
+    ' Menu 3 (shown while the colour table su_scpa exists, as the links need) sets ShowUnzipped before LoadGraph.
+    Private ReadOnly Property ShowLinks As Boolean
+        Get
+            Return AppState.ShowUnzipped
+        End Get
+    End Property
+    ' MainForm10.21's layout leaves LayoutValid True when _distances, which the pairwise branch reads, is usable.
+    Private ReadOnly Property PairwiseMode As Boolean
+        Get
+            Return AppState.LayoutValid
+        End Get
+    End Property
     Private ThresholdValue As Double
     Private ComparisonCount As Short
     Private ClusterSettings(15) As Integer
