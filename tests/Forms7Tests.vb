@@ -58,17 +58,8 @@ Namespace GalleFen.Tests
 
         ''' <summary>A builder showing a CSV of one variable (Sex) and one text column, the file named in OpenDialogTemplate as OnOpenClick leaves it.</summary>
         Private Shared Function BuilderWith(header As String, rows As Integer) As FormBuilder
-            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             AppState.MaxModalities = 50
-            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
-            File.WriteAllLines(path, {header}.Concat(Enumerable.Range(1, rows).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text number " & i)))
-            Dim builder As New FormBuilder()
-            builder.Show()
-            builder.OpenDialogTemplate.FileName = path
-            Run(builder, "LoadFile", path)
-            builder.BtnSixth.Enabled = True
-            builder.BtnSixth.PerformClick()
-            Return builder
+            Return BuilderOf({header}.Concat(Enumerable.Range(1, rows).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text number " & i)).ToArray())
         End Function
 
         Private Shared Sub SetRoles(builder As FormBuilder, variableRole As String)
