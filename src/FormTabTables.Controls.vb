@@ -3,6 +3,12 @@ Partial Public Class FormTabTables
     ' The code reaches the controls InitializeComponent creates under these names; the three
     ' Pulsante* names are the tool strip buttons TastoHelp, TastoSalva and ToolStripButton3.
 
+    ' TastoHelp is the Close button (its tooltip is Messages(185), the cancel text MainForm10 gives
+    ' its CancelButton).
+    Private Sub TastoHelp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TastoHelp.Click
+        Me.Close()
+    End Sub
+
     Friend Function GetDataGridView1() As DataGridView
         Return DataGridView1
     End Function

@@ -125,6 +125,15 @@ Namespace GalleFen.Tests
             Directory.Delete(folder, True)
         End Sub
 
+        ''' <summary>The tool strip's Close button closes the tables window.</summary>
+        <Fact>
+        Public Sub CloseButtonClosesTheTablesWindow()
+            Using form As New FormTabTables()
+                form.GetPulsanteMenu1().PerformClick()
+                Assert.True(form.IsDisposed)
+            End Using
+        End Sub
+
         ''' <summary>Opening the tables window on the Cramer tab (Limits(9) 2) while elr(13) is 3:
         ''' the window warns and hides both grids of that tab instead of loading its table.</summary>
         <Fact>
