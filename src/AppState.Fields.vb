@@ -820,7 +820,12 @@ Partial Module AppState
     Public LicenseLevel As Integer
     Public Limit_of_number_of_words_in_cluster_analysis As Integer
     Public Limiter3 As Integer
-    Public Limits(17) As Integer
+    ' The elr slots: FormTabTables reads the number list MainForm9.2 leaves in elr(16), elr(17) before opening it.
+    Public ReadOnly Property Limits As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public LineeEM As Integer
     Public LineeET As Integer
     Public LinksEnabled As Boolean

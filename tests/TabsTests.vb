@@ -125,6 +125,22 @@ Namespace GalleFen.Tests
             Directory.Delete(folder, True)
         End Sub
 
+        ''' <summary>Opened as MainForm9.2 opens it for pairing, the window offers the numbers 1 to
+        ''' the list top MainForm9 leaves in elr(17) and shows the chosen one from elr(16); its
+        ''' tables then come from the database, which is not here.</summary>
+        <Fact>
+        Public Sub PairingWindowOffersTheNumberListOfTheMainWindow()
+            AppState.ekz(12) = StringTable2.GetString(858405404)
+            AppState.ReadMode = 0
+            AppState.elr(16) = 3
+            AppState.elr(17) = 5
+            Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
+                Assert.Equal(5, form.Combo1.Items.Count)
+                Assert.Equal(" 3", form.Combo1.Text)
+            End Using
+        End Sub
+
         ''' <summary>The tool strip's Close button closes the tables window.</summary>
         <Fact>
         Public Sub CloseButtonClosesTheTablesWindow()
