@@ -167,7 +167,12 @@ Partial Module AppState
         End Set
     End Property
     Public ChartMode As Integer
-    Public ChartOptions(19) As String
+    ' The ekz slots: MainForm10.19's LoadChart titles the map with the data file OptionsDialog2 leaves in ekz(19).
+    Public ReadOnly Property ChartOptions As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     ' MainForm9.8's name for ekz, whose entries 4 and 12 FormTabCharts reads (as MainForm7.7 sets them).
     Public ReadOnly Property ChartSettings As String()
         Get
@@ -213,7 +218,12 @@ Partial Module AppState
     Public ColumnCount As Integer
     Public ColumnCounter As Integer
     Public ColumnNames() As String
-    Public ColumnOptions(2) As String
+    ' The ekz slots: FormTabCharts.11 tests slot 2 for the t-score as FormTabCharts.13 and .14 test ekz(2).
+    Public ReadOnly Property ColumnOptions As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public ComboEventsEnabled As Boolean
     Public ComboReady As Boolean
     Public CommandLock As Integer
@@ -233,11 +243,21 @@ Partial Module AppState
     Public CondizioniLemEsc As String
     Public ConfigChanged As Boolean
     Public ConfigOpen As Boolean
-    Public ConfigValues(4) As String
+    ' The ekz slots: FormTabCharts.11 titles the chart with the row name its callers leave in ekz(7).
+    Public ReadOnly Property ConfigValues As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public ConfirmActions As Boolean
     Public ConstraintFlag As Integer
     Public ConstructMap As Boolean
-    Public Context(12) As String
+    ' The ekz slots: FormTabTables.3 picks its texts by the ekz(12) its callers set, as FormTabTables.2 does.
+    Public ReadOnly Property Context As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public ContextActive As Boolean
     Public ContextCaption As String
     Public ContextLevel As Integer
@@ -275,7 +295,12 @@ Partial Module AppState
     End Property
     Public CorpusTitle As String
     Public CounterIndex As Integer
-    Public Counters(16) As Integer
+    ' The elr slots: MainForm8.10 leaves the file size in slot 1 that MainForm3 shows as elr(1) and reads back its slot 5; RunCalculation takes slot 16, around which ChartForm.10 keeps elr(16).
+    Public ReadOnly Property Counters As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public CountMode As Integer
     Public CountResult As Integer
     Public Counts(15) As Integer
@@ -419,13 +444,24 @@ Partial Module AppState
     Public ElabCharts As Boolean
     Public eld As Integer
     Public ele As Boolean
-    Public elg(17) As Integer
+    ' The elr slots: ExportForm.2 tests slot 17 as its twin ExportForm.4 tests elr(17); slot 49 is the pair window BuildTransitionTable reads as elr(49).
+    Public ReadOnly Property elg As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public eli As Integer
     Public elj As Integer
-    Public elk(50) As Integer
+    ' The elr slots: FormTabTables' number box shows elr(16) and hands the choice back in slot 16.
+    Public ReadOnly Property elk As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public elm As Integer
     Public elp As Integer
-    Public elr(49) As Integer
+    ' Slots 1 to 50: MainForm10.7 clears Counters 1 to 50 when it closes, and FormTabTables clears elk(50).
+    Public elr(50) As Integer
     ' DataBootstrap's name for the corpus language (LanguageId).
     Public Property elt As Integer
         Get
@@ -896,7 +932,12 @@ Partial Module AppState
     Public MoreInfoEnabled As Boolean
     Public MultiCorpus As Boolean
     Public muovi_tabella_excel As Boolean
-    Public NetworkValues(48) As Integer
+    ' The elr slots: MainForm10.4's menu caption shows slot 48, which MainForm10.14 matches as elr(48).
+    Public ReadOnly Property NetworkValues As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public NewFileCount As Integer
     Public NextAction As Integer
     Public NextStep As Integer
@@ -926,7 +967,12 @@ Partial Module AppState
             Return elr
         End Get
     End Property
-    Public NumericSettings(16) As Integer
+    ' The elr slots: ChartForm.3 reads slots 7 and 16 that AnalysisForm.2 and RunSetupFlow set as elr(7), elr(16) before opening ChartForm.
+    Public ReadOnly Property NumericSettings As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public oggetti_chiave As Integer
     Public OpenCaption As String
     Public OpenConfirmed As Integer
@@ -938,7 +984,12 @@ Partial Module AppState
     Public OutputKind As Integer
     Public OutputMode As Integer
     Public OutputName As String
-    Public OutputOptions(16) As Integer
+    ' The elr slots: RunAnalysis reads slot 16 in the run where RunStartup branches on elr(16).
+    Public ReadOnly Property OutputOptions As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public OutputTableName As String
     Public p_Flag_Mode_ALT As Integer
     Public p_Flag_T_Format_ON As Integer
@@ -951,7 +1002,12 @@ Partial Module AppState
     Public PendingCount As Integer
     Public PendingUpdate As Boolean
     Public Percentages(60) As String
-    Public percorso(12) As String
+    ' The ekz slots: FormTabCharts' Aggrega export reads the item MainForm10.25 leaves in ekz(4).
+    Public ReadOnly Property percorso As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public PeriodCount As Integer
     Public PeriodLabels As String
     Public PhaseCode As Integer
@@ -969,7 +1025,12 @@ Partial Module AppState
     Public ProbeWordsActive As Boolean
     Public ProceedOk As Boolean
     Public ProcessingMode As Integer
-    Public ProcessStatus(1) As Integer
+    ' The elr slots: ChartForm.3 consumes slot 1 = 6 as its twin ChartForm.4 consumes elr(1).
+    Public ReadOnly Property ProcessStatus As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public ProcessType As Integer
     ' ChartForm's report step: GenerateReport sets elm to 1414 that RunWorkflow reads here.
     Public ReadOnly Property ProductCode As Integer
@@ -1031,7 +1092,12 @@ Partial Module AppState
             LanguageId = value
         End Set
     End Property
-    Public ReportCodes(10) As String
+    ' The ekz slots: FormTabCharts.8 reads the item ekz(4), or ekz(10) after InputDialog (ReadMode 622).
+    Public ReadOnly Property ReportCodes As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public ReportLabels(50) As String
     Public ReportOR As Integer
     Public ReportPrefix As String
@@ -1086,7 +1152,12 @@ Partial Module AppState
     Public SelectedLevel As Integer
     Public SelectedMethod As Integer
     Public SelectedMode As Integer
-    Public SelectedNames(5) As String
+    ' The ekz slots: MainForm10.27 leaves the chosen name in slot 5, which FormTabTables reads as ekz(5).
+    Public ReadOnly Property SelectedNames As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     ' MainForm9.7's answer of ConfirmDialog, which MainForm8.5 reads as ClusteringChoice.
     Public Property SelectedOption As Integer
         Get
@@ -1192,7 +1263,12 @@ Partial Module AppState
             Return ekz
         End Get
     End Property
-    Public SettingValues(16) As Integer
+    ' The elr slots: ChartForm.4 reads slots 7 and 16 as ChartForm.3 reads them (NumericSettings).
+    Public ReadOnly Property SettingValues As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public ShortLabels As Boolean
     Public ShortTitles As Boolean
     Public ShowAssociations As Boolean
@@ -1214,7 +1290,7 @@ Partial Module AppState
     Public SkipAnalysis As Boolean
     Public SkipDialog As Boolean
     Public SkipFilter As Boolean
-    Public Small_GalleFen(1) As Integer
+    Public Small_GalleFen(50) As Integer
     Public SmallCorpus As Boolean
     Public SortAscending As Boolean
     Public SourceKind As Integer
@@ -1261,7 +1337,12 @@ Partial Module AppState
     Public SummarySource As Boolean
     Public SupplementaryName As String
     Public SuppressToggle As Boolean
-    Public Switches(49) As Integer
+    ' The elr slots: FormTabTables.2 tests slot 49 in the mode where FormTabTables.3 tests elr(49).
+    Public ReadOnly Property Switches As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public table_type As Integer
     Public TableCreated As Boolean
     Public TableFound As Boolean
@@ -1269,7 +1350,12 @@ Partial Module AppState
     Public TableKind As Integer
     Public TableLoaded As Boolean
     Public TableName As String
-    Public TableNames(19) As String
+    ' The ekz slots: BuildPairCounts reads the mode-5 setting ExportForm.4 takes from ekz(19).
+    Public ReadOnly Property TableNames As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     ' The elr slots: GalleryForm sets slot 15 before FormTabTables reads it as elr(15).
     Public ReadOnly Property TableOptions As Integer()
         Get
@@ -1312,7 +1398,12 @@ Partial Module AppState
             Return DialogFlags
         End Get
     End Property
-    Public Thresholds(48) As String
+    ' The elr slots: BuildPairCounts keeps the pairs from slot 48 up, as its twin BuildCoOccurrenceTable does from elr(48).
+    Public ReadOnly Property Thresholds As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     Public ThresholdValues(2) As Integer
     Public TimeSwitch As Boolean
     Public titles As New List(Of String)
@@ -1384,7 +1475,12 @@ Partial Module AppState
     Public ValueLabel As String
     Public ValueMode As Integer
     Public VariableCount As Integer
-    Public VariableNames(2) As String
+    ' The ekz slots: FormTabTables.3 reads the two names FormTabTables.2 shows as ekz(1), ekz(2).
+    Public ReadOnly Property VariableNames As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public VariablesFileExists As Boolean
     Public VariablesLoading As Boolean
     Public VarLoaded(13) As String

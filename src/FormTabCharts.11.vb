@@ -160,7 +160,7 @@ Partial Public Class FormTabCharts
         GetAggregaButton().Visible = False
         ShortHelp.Left = 280
         ' The main title is ConfigValues(7) in upper case.
-        GetPegoControl().Visible = False : C = AppState.ekz(7) : N = AppState.ValueCount : GetPepcoControl().PeData.Subsets = 0
+        GetPegoControl().Visible = False : C = AppState.ConfigValues(7) : N = AppState.ValueCount : GetPepcoControl().PeData.Subsets = 0
         Ind = 0
         ' Ind is the total of all frequencies. Any negative frequency aborts the chart before any
         ' point is written.
