@@ -626,7 +626,12 @@ Partial Module AppState
     Public Exten As Integer
     Public ExtendedMode As Boolean
     Public ExtendedOutput As Boolean
-    Public ExtenUse As Integer
+    ' BuildSubsetChart2's name (FormTabCharts.12) for the mode its twin BuildPercentageChart (FormTabCharts.7) tests as AnalysisMode = 5.
+    Public ReadOnly Property ExtenUse As Integer
+        Get
+            Return AnalysisMode
+        End Get
+    End Property
     Public ExternalCall As Boolean
     Public ExternalGroups As Boolean
     Public F_Focal_Length_NEG As Integer
@@ -1143,7 +1148,12 @@ Partial Module AppState
     Public SegmentList As New List(Of String)
     Public SegmentMode As Integer
     Public SegmentsReady As Boolean
-    Public SelectedClick As Integer
+    ' BuildAnnotatedChart's name (FormTabCharts.4) for the mode LoadDetailChart (FormTabCharts.3) tests as AnalysisMode in the same closing lines.
+    Public ReadOnly Property SelectedClick As Integer
+        Get
+            Return AnalysisMode
+        End Get
+    End Property
     Public SelectedCodes(2) As String
     Public SelectedCount As Integer
     Public SelectedDocumentCount As Integer
