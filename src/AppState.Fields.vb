@@ -1053,7 +1053,13 @@ Partial Module AppState
     Public ProgressShown As Boolean
     Public ProgressValue As Integer
     Public ProjectFolder As String
-    Public ProjectOpen As Boolean
+    ' ChartForm.25's toolbar handlers run once ChartForm.4's load has shown the window (WindowReady), as
+    ' MainForm10.41's toolbar handlers wait for the ShowForm its load sets.
+    Public ReadOnly Property ProjectOpen As Boolean
+        Get
+            Return WindowReady
+        End Get
+    End Property
     Public ProjectPath As String
     Public QuaImportMode As Boolean
     ' PopulateMainForm's name (ChartForm.3) for ClusterCount, read where ChartForm.4 reads ClusterCount.

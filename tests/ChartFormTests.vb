@@ -188,6 +188,25 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Once the window's load has shown it, the tables tool stops the slideshow and
+        ''' turns off the style buttons before it rebuilds the tables (which need the database).</summary>
+        <Fact>
+        Public Sub TablesToolWorksOnceTheWindowIsShown()
+            Using form As ChartForm = ShownWithoutLoad(), closer As New Timer With {.Interval = 150}
+                AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+                closer.Start()
+                AppState.WindowReady = True : AppState._isLocked = False : AppState.elr(13) = 0
+                form.RefreshTimer.Enabled = True
+                Try
+                    Raise(form, "TablesToolClick", form, EventArgs.Empty)
+                Catch ex As TargetInvocationException
+                End Try
+                AppState.WindowReady = False
+                Assert.False(form.RefreshTimer.Enabled)
+                Assert.False(form.ApplyButton.Enabled)
+            End Using
+        End Sub
+
         ''' <summary>A click on a row's first cell opens the chart window with that row: one point
         ''' per value column.</summary>
         <Fact>
