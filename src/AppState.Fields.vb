@@ -521,7 +521,13 @@ Partial Module AppState
     Public eoz As Boolean
     Public epb As Integer
     Public epc As Boolean
-    Public epd As Boolean
+    ' The modules' name for AdvancedMode: without it no options dialog is shown and defaults are used,
+    ' as MainForm8.9 does (DataImportModule.9, .16).
+    Public ReadOnly Property epd As Boolean
+        Get
+            Return AdvancedMode
+        End Get
+    End Property
     Public epg As String
     Public eph As Boolean
     Public epi As Boolean
