@@ -791,7 +791,12 @@ Partial Module AppState
     Public ItemCheckEnabled As Boolean
     Public ItemCodes() As Integer
     Public ItemCount As Integer
-    Public ItemLabels() As String
+    ' ShowFilteredChart's name (FormTabCharts.11) for the column names the callers hand on for the target chart.
+    Public ReadOnly Property ItemLabels As String()
+        Get
+            Return ChartVarNames
+        End Get
+    End Property
     Public ItemNames() As String
     Public ItemsAreRows As Boolean
     Public KeepDiagonal As Boolean
@@ -1082,7 +1087,7 @@ Partial Module AppState
     Public QuaMapStand As Boolean
     Public QuaNumVarSupp(1) As Integer
     Public QuaOnlyImportNglob(2) As String
-    Public QuaOutput() As String
+    Public QuaOutput(11) As String
     Public QuaTyMapAssoc As Integer
     Public QueryResult As Integer
     Public QueryText As String
@@ -1493,7 +1498,12 @@ Partial Module AppState
     Public UseVariableColumn As Boolean
     Public UsingDictionaryWin As Boolean
     Public ValueCode As Integer
-    Public ValueCount As Integer
+    ' ShowFilteredChart's name (FormTabCharts.11) for the target chart's point count.
+    Public ReadOnly Property ValueCount As Integer
+        Get
+            Return PointCount
+        End Get
+    End Property
     Public ValueLabel As String
     Public ValueMode As Integer
     Public VariableCount As Integer
@@ -1543,7 +1553,12 @@ Partial Module AppState
         End Set
     End Property
     Public SimilarityMatrix(,) As Double
-    Public Frequencies() As String
+    ' ShowFilteredChart's name (FormTabCharts.11) for the row values the callers hand on for the target chart.
+    Public ReadOnly Property Frequencies As String()
+        Get
+            Return ChartValues
+        End Get
+    End Property
 
     ' MainForm7's and MainForm9's state for the bubble chart, the word window and its reads.
     ' MainForm9.10's name for the zero-based bubble radii that MainForm9.6 calls BubbleSizes.

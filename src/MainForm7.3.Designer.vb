@@ -305,6 +305,9 @@ Partial Friend NotInheritable Class MainForm7
         Me.SingleWordsMenuItem.Checked = True
         ' The grids' export menu and the three work modes.
         Me.ContextMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ExportTableInxlsFormatToolStripMenuItem, Me.ExportTableIncsvFormatToolStripMenuItem})
+        ' OnExportMenuItemClicked tells the two items apart by their text.
+        Me.ExportTableInxlsFormatToolStripMenuItem.Text = "Export table in xls format"
+        Me.ExportTableIncsvFormatToolStripMenuItem.Text = "Export table in csv format"
         Me.cobModalities.Items.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem(), New System.Windows.Forms.ToolStripMenuItem(), New System.Windows.Forms.ToolStripMenuItem()})
         Me.DataGridView11.ContextMenuStrip = Me.ContextMenu1
         Me.DataGridView2.ContextMenuStrip = Me.ContextMenu1

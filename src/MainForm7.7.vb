@@ -430,6 +430,8 @@ Partial NotInheritable Class MainForm7
         For _columnIndex = 1 To resultsGrid.ColumnCount - 1
             AppState.RowValues(_columnIndex) = resultsGrid.Rows(e.RowIndex).Cells(_columnIndex).Value
         Next
+        ' FormTabCharts draws the row from ChartVarNames, ChartValues and PointCount, as MainForm10.25 hands them on.
+        AppState.ChartVarNames = AppState.ColumnNames : AppState.ChartValues = AppState.RowValues : AppState.PointCount = AppState.ColumnCounter
 
         Dim chartForm As New FormTabCharts()
         chartForm.ShowDialog()

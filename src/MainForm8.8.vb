@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class MainForm8
                 '
                 Exit Sub
                 '
-            Case AppState.ena ' document of CORPUS
+            Case AppState.TextFileCaption ' document of CORPUS
                 docPath = ResultsGrid.CurrentRow.Cells(1).Value
                 ' The working document is not offered for copying.
                 If docPath = AppState.ResultText Then

@@ -105,16 +105,17 @@ Partial Module ReportBuilder
         NormalizePercentage_MEANS_FREQ_ITEMS_STDEV(totals, matrix, columns, rows, flag)
     End Sub
 
-    ''' <summary>Share of each data column (1 .. Columns.Count - 1) in the table total, in scores(column).</summary>
+    ''' <summary>Total of each data column (1 .. Columns.Count - 1), in scores(column): AnalysisForm takes the
+    ''' column with the largest whole-number part (CInt) as the best one.</summary>
     Public Sub ComputeColumnScores(ByVal table As DataTable, ByVal scores As Array, ByVal write As Boolean)
-        Dim totals(table.Columns.Count - 1) As Double, grand As Double = 0
+        Dim totals(table.Columns.Count - 1) As Double
         For Each row As DataRow In table.Rows
             For c As Integer = 1 To table.Columns.Count - 1
-                If IsNumeric(row(c)) Then totals(c) += CDbl(row(c)) : grand += CDbl(row(c))
+                If IsNumeric(row(c)) Then totals(c) += CDbl(row(c))
             Next
         Next
         For c As Integer = 1 To Math.Min(table.Columns.Count - 1, scores.Length - 1)
-            Put(scores, If(grand > 0, totals(c) / grand, 0), c)
+            Put(scores, totals(c), c)
         Next
     End Sub
 

@@ -180,6 +180,55 @@ Namespace GalleFen.Tests
             Assert.Equal({"alpha", "beta", "gamma"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
         End Sub
 
+        ''' <summary>The grids' menu: its second item saves the data grid under its own file name, not the first item's.</summary>
+        <Fact>
+        Public Sub WordWindowGridMenuSavesUnderTheNameOfTheChosenItem()
+            Dim folder As String = ExportFolder()
+            Dim form As New MainForm7()
+            ' The load stops at the missing database; the grids are shown by then.
+            Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
+                                                                   End Sub
+            AddHandler Application.ThreadException, stopped
+            Try
+                form.Show()
+                Application.DoEvents()
+                form.DataGridView11.DataSource = Nothing : form.DataGridView11.Columns.Clear()
+                form.DataGridView11.Columns.Add("word", "word") : form.DataGridView11.Columns.Add("count", "count")
+                form.DataGridView11.Rows.Add("alpha", "3")
+                AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
+                Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3"}, File.ReadAllLines(IO.Path.Combine(folder, "858322129")).Take(2))
+                Assert.False(File.Exists(IO.Path.Combine(folder, "858412929")))
+            Finally
+                form.Hide() : form.Dispose()
+                RemoveHandler Application.ThreadException, stopped
+            End Try
+        End Sub
+
+        ''' <summary>In single-select mode a click on a result row opens the chart window with that row: one point per value column.</summary>
+        <Fact>
+        Public Sub WordWindowRowClickChartsTheRowInTheChartWindow()
+            Dim form As New MainForm7()
+            form.ResultsGrid.Columns.Add("word", "word") : form.ResultsGrid.Columns.Add("a", "a") : form.ResultsGrid.Columns.Add("b", "b")
+            form.ResultsGrid.Rows.Add("alpha", "2.5", "-3")
+            form.NextButton.Enabled = False
+            AppState.ReadMode = 0 : AppState.PointCount = 0
+            Dim points As Integer = -1, label As String = Nothing
+            Using closer As New Timer With {.Interval = 150}
+                AddHandler closer.Tick, Sub()
+                                            Dim chart = Application.OpenForms.OfType(Of FormTabCharts)().FirstOrDefault()
+                                            If chart Is Nothing Then Return
+                                            closer.Stop()
+                                            points = chart.GetPegoControl().PeData.Points
+                                            label = chart.GetPegoControl().PeString.PointLabels(1)
+                                            chart.Close()
+                                        End Sub
+                closer.Start()
+                Run(form, "OnGridCellClick", form.ResultsGrid, New DataGridViewCellEventArgs(0, 0))
+            End Using
+            Assert.Equal(2, points)
+            Assert.Equal("b", label)
+        End Sub
+
         <Fact>
         Public Sub ChartWindowGalleryFollowsTheModeAndAnItemRunsItsAction()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()

@@ -81,6 +81,26 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Closing the gallery (FormClosed) clears the analysis state it shared: the
+        ''' outputs, the read mode and both tokens; the window is disposed.</summary>
+        <Fact>
+        Public Sub ClosingTheGalleryClearsItsSharedState()
+            Dim startMode As Integer = AppState.StartMode
+            Using form As New GalleryForm()
+                AppState.StartMode = 5
+                AppState.ReadMode = 3
+                AppState.Tokens(1) = "alpha"
+                AppState.QuaMapLoaded = True
+                Run(form, GetType(Form), "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
+                Assert.Equal(0, CInt(AppState.ReadMode))
+                Assert.Equal(String.Empty, AppState.Tokens(1))
+                Assert.Equal(String.Empty, AppState.QuaOutput(11))
+                Assert.False(AppState.QuaMapLoaded)
+                Assert.True(form.IsDisposed)
+            End Using
+            AppState.StartMode = startMode
+        End Sub
+
         ''' <summary>CopyMatrix returns the transpose: a 2 by 3 matrix gives a 3 by 2 one.</summary>
         <Fact>
         Public Sub CopyMatrixTransposes()

@@ -246,6 +246,22 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ' The third item of the document menu carries the caption MainForm8.2 puts on it
+        ' (TextFileCaption); choosing it asks where to copy the document's corpus.
+        <Fact>
+        Public Sub CopyItemOfTheDocumentMenuAsksForTheDestinationFolder()
+            Using form As MainForm8 = NewMainForm(1)
+                AppState.TextFileCaption = "copy"
+                form.ItemContextMenu.Items(2).Text = AppState.TextFileCaption
+                form.ResultsGrid.Columns.Add("name", "name") : form.ResultsGrid.Columns.Add("path", "path")
+                form.ResultsGrid.Rows.Add("doc", IO.Path.Combine(IO.Path.GetTempPath(), "doc.txt"))
+                form.ResultsGrid.CurrentCell = form.ResultsGrid.Rows(0).Cells(0)
+                Dim chosen As New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(2))
+                Dim onItemClicked As MethodInfo = GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Assert.Equal({"DialogForm", "MessageBoxForm"}, OpenedBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})).ToArray())
+            End Using
+        End Sub
+
         ' The corpus builder names the over-long word its scan found (DataBootstrap.FindOversizedToken).
         ' (The separators are a hidden id here, so the space stays inside the word.)
         <Fact>

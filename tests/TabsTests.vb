@@ -61,15 +61,14 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The histogram button of that window turns the frequencies into a pie of
-        ''' shares of their total.</summary>
+        ''' <summary>The histogram button of that window turns the row its caller handed on into a
+        ''' pie of shares of the row's total.</summary>
         <Fact>
         Public Sub HistogramButtonShowsTheFrequenciesAsShares()
             SetTargetChartInput()
             AppState.InputKind = 0
-            AppState.ValueCount = 3
-            AppState.Frequencies = {"", "2", "3", "5"}
-            AppState.ItemLabels = {"", "a", "b", "c"}
+            AppState.ChartValues = {"", "2", "3", "5"}
+            AppState.ChartVarNames = {"", "a", "b", "c"}
             AppState.ekz(7) = "genres"
             Using form As New FormTabCharts()
                 form.cmdHisto.PerformClick()
@@ -89,8 +88,6 @@ Namespace GalleFen.Tests
         Public Sub NegativeFrequencyFallsBackToTheTargetChart()
             SetTargetChartInput()
             AppState.InputKind = 0
-            AppState.ValueCount = 2
-            AppState.Frequencies = {"", "4", "-1"}
             Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
                 form.cmdHisto.PerformClick()
 
