@@ -2,7 +2,8 @@ Partial Public Class Form3Dbubble
 
     ''' <summary>
     ''' Reads the bubble data the caller left in AppState (points 1 to n of BubbleX, BubbleY,
-    ''' BubbleZ, the size, and BubbleLabels), lists the points in the grid, titles the chart with
+    ''' BubbleZ and BubbleLabels, their sizes 0 to n - 1 in BubbleSizes, which every caller fills
+    ''' as the radii), lists the points in the grid, titles the chart with
     ''' ChartTitle and ChartSubtitle and draws the series with the option controls applied.
     ''' </summary>
     Private Sub Form3Dbubble_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
@@ -10,9 +11,10 @@ Partial Public Class Form3Dbubble
         points.Columns.Add("Label")
         points.Columns.Add("X", GetType(Double))
         points.Columns.Add("Y", GetType(Double))
+        points.Columns.Add("Z", GetType(Double))
         points.Columns.Add("Size", GetType(Double))
         For i As Integer = 1 To UBound(AppState.BubbleX)
-            points.Rows.Add(AppState.BubbleLabels(i), AppState.BubbleX(i), AppState.BubbleY(i), AppState.BubbleZ(i))
+            points.Rows.Add(AppState.BubbleLabels(i), AppState.BubbleX(i), AppState.BubbleY(i), AppState.BubbleZ(i), AppState.BubbleSizes(i - 1))
         Next
         DataGridView0.DataSource = points
         _chart = WinFormChartControl.Charts(0)

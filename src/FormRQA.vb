@@ -11,6 +11,13 @@ Partial Class FormRQA
     Friend Determinism As Double
 
     Private Sub FormRQA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' MainForm10.41's third option opens this window with CanRun set, once ReportBuilder.BuildReport
+        ' has left the measures of the cluster table in ekz(21..32); the first option opens it with CanRun False.
+        If AppState.CanRun Then
+            MeasuresLabel.AutoSize = True
+            MeasuresLabel.Text = String.Join(vbCrLf, AppState.ekz, 21, 12)
+            Exit Sub
+        End If
         Dim name As String = If(AppState.UsePairMode, StringTable2.GetText(858520971), StringTable2.GetText(858391798))
         FillFrom(AppState.LoadTable("SELECT * FROM [" & name.Replace("]", "]]") & "]"))
     End Sub

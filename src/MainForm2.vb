@@ -1,12 +1,12 @@
 ' The small window the program uses two ways: as a progress / wait notice (Show, Refresh, work,
 ' Close) and as a three-way choice (ShowDialog). The choice comes back in AppState.ReadMode:
 ' 1, 2 or 3 for the option picked (the third is the callers' "back"); OK with none picked is 3.
-' Some callers hide OK, so picking an option answers at once. The options are no tab stops, so
-' that the focus a shown window gives its first control never picks one.
+' Where a caller hides OK, picking an option answers at once; else OK answers. The options are
+' no tab stops, so that the focus a shown window gives its first control never picks one.
 Partial Class MainForm2
 
     Private Sub Option_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstOption.Click, SecondOption.Click, ThirdOption.Click
-        OkButton_Click(sender, e)
+        If Not OkButton.Visible Then OkButton_Click(sender, e)
     End Sub
 
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click

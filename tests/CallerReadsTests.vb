@@ -84,6 +84,17 @@ Namespace GalleFen.Tests
             Assert.Equal(15, AppState.StepCode)
         End Sub
 
+        <Fact>
+        Public Sub ColumnCountOfferedByMainFormNineIsTakenWhenConfirmed()
+            ' MainForm9.9 leaves the table's columns in eqb and the count it proposes (6) in emr, and
+            ' clears eqh; OK hands the count back in eqh.
+            AppState.eqb = 10 : AppState.emr = 6 : AppState.eqh = 0
+            Dim dialog As New ColumnCountDialog
+            dialog.Show()
+            dialog.OkButton.PerformClick()
+            Assert.Equal(6, AppState.eqh)
+        End Sub
+
     End Class
 
 End Namespace

@@ -178,6 +178,23 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10.42 and its twins show OK with the three options: the pick the user
+        ''' makes last, confirmed with OK, is the answer.</summary>
+        <Fact>
+        Public Sub ChoiceWindowWithOkShownAnswersTheLastPickOnOk()
+            Dim dialog As New MainForm2
+            dialog.OkButton.Visible = True
+            dialog.Show()
+            AppState.ReadMode = 0
+            dialog.FirstOption.PerformClick()
+            dialog.SecondOption.PerformClick()
+            Assert.False(dialog.IsDisposed)
+            Assert.Equal(0, CInt(AppState.ReadMode))
+            dialog.OkButton.PerformClick()
+            Assert.Equal(2, CInt(AppState.ReadMode))
+            Assert.True(dialog.IsDisposed)
+        End Sub
+
     End Class
 
 End Namespace

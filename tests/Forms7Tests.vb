@@ -258,7 +258,8 @@ Namespace GalleFen.Tests
         Public Sub BubbleChartShowsTheCallersPointsAndRedrawsWithTheChosenScale()
             AppState.BubbleX = New Double() {0, 1, 2}
             AppState.BubbleY = New Double() {0, 3, 4}
-            AppState.BubbleZ = New Double() {0, 4, 9}
+            AppState.BubbleZ = New Double() {0, 5, 6}
+            AppState.BubbleSizes = New Double() {4, 9}
             AppState.BubbleLabels = New String() {"", "a", "b"}
             AppState.ChartTitle = "title"
             Using form As New Form3Dbubble()
@@ -307,6 +308,7 @@ Namespace GalleFen.Tests
             AppState.BubbleX = New Double() {0, 1}
             AppState.BubbleY = New Double() {0, 3}
             AppState.BubbleZ = New Double() {0, 4}
+            AppState.BubbleSizes = New Double() {4}
             AppState.BubbleLabels = New String() {"", "a"}
             Using form As New Form3Dbubble()
                 form.Show()
@@ -319,15 +321,16 @@ Namespace GalleFen.Tests
 
         <Fact>
         Public Sub BubbleChartShowsThePeriodsTheGalleryLeavesUnderItsOwnNames()
-            ReDim AppState.eqw(2), AppState.eqx(2), AppState.eqy(2), AppState.eqv(2)
-            AppState.eqw(1) = 1 : AppState.eqx(1) = 3 : AppState.eqy(1) = 4 : AppState.eqv(1) = 1990
-            AppState.eqw(2) = 2 : AppState.eqx(2) = 5 : AppState.eqy(2) = 9 : AppState.eqv(2) = 1991
+            ReDim AppState.eqw(2), AppState.eqx(2), AppState.eqy(2), AppState.eqv(2), AppState.eqz(1)
+            AppState.eqw(1) = 1 : AppState.eqx(1) = 3 : AppState.eqy(1) = 0.001 : AppState.eqv(1) = 1990 : AppState.eqz(0) = 4
+            AppState.eqw(2) = 2 : AppState.eqx(2) = 5 : AppState.eqy(2) = 0.001 : AppState.eqv(2) = 1991 : AppState.eqz(1) = 9
             Using form As New Form3Dbubble()
                 form.Show()
                 Application.DoEvents()
                 Dim points As DataTable = CType(form.DataGridView0.DataSource, DataTable)
                 Assert.Equal({"1990", "1991"}, points.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Label"))))
                 Assert.Equal({4.0, 9.0}, points.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("Size"))))
+                Assert.Equal({0.001, 0.001}, points.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("Z"))))
             End Using
         End Sub
 

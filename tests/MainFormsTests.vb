@@ -159,6 +159,24 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>MainForm10.41's third option opens the RQA window (CanRun set) right after
+        ''' ReportBuilder.BuildReport has left its measures in ekz(21..32): the window shows them.</summary>
+        <Fact>
+        Public Sub RecurrenceWindowAfterTheClusterReportShowsItsMeasures()
+            For i As Integer = 21 To 32
+                AppState.ekz(i) = "m" & i
+            Next
+            AppState.CanRun = True
+            Try
+                Using form As New FormRQA()
+                    form.Show()
+                    Assert.Equal(String.Join(vbCrLf, Enumerable.Range(21, 12).Select(Function(i) "m" & i)), form.MeasuresLabel.Text)
+                End Using
+            Finally
+                AppState.CanRun = False
+            End Try
+        End Sub
+
     End Class
 
 End Namespace

@@ -112,6 +112,16 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
+        Public Sub ReportItemWindowShowsTheReportTitleItsCallerBuilds()
+            AppState.ReportTitle = "REPORT" : AppState.ekz(20) = "item"
+            Using form As New ChartOptionsForm
+                form.Show()
+                Assert.Equal("REPORT", form.Text)
+                Assert.Equal("item", form.ItemLabel.Text)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub RecurrenceMeasuresFollowTheThreshold()
             ' Items a-b-c-d in a chain: a~b, b~c, c~d recur at 0.5; a~c only at 0.3.
             Dim pairs As New DataTable
