@@ -105,8 +105,8 @@ Partial Module ReportBuilder
         NormalizePercentage_MEANS_FREQ_ITEMS_STDEV(totals, matrix, columns, rows, flag)
     End Sub
 
-    ''' <summary>Total of each data column (1 .. Columns.Count - 1), in scores(column): AnalysisForm takes the
-    ''' column with the largest whole-number part (CInt) as the best one.</summary>
+    ''' <summary>Total of each data column (1 .. Columns.Count - 1), in scores(column): AnalysisForm keeps the
+    ''' column whose score exceeds the rounded (CInt) best so far, so the scores are counts, not shares.</summary>
     Public Sub ComputeColumnScores(ByVal table As DataTable, ByVal scores As Array, ByVal write As Boolean)
         Dim totals(table.Columns.Count - 1) As Double
         For Each row As DataRow In table.Rows
