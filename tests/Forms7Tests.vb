@@ -184,6 +184,8 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub WordWindowGridMenuSavesUnderTheNameOfTheChosenItem()
             Dim folder As String = ExportFolder()
+            ' Unregistered, as the builder tests before may leave it otherwise: the load's installation check then asks nothing.
+            AppState.HasError = False
             Dim form As New MainForm7()
             ' The load stops at the missing database; the grids are shown by then.
             Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
