@@ -217,17 +217,8 @@ Namespace GalleFen.Tests
                 table.Rows.Add("alpha", 2.5, -3)
                 form.GridView.DataSource = table
                 Dim points As Integer = -1
-                Using closer As New Timer With {.Interval = 150}
-                    AddHandler closer.Tick, Sub()
-                                                Dim chart = Application.OpenForms.OfType(Of FormTabCharts)().FirstOrDefault()
-                                                If chart Is Nothing Then Return
-                                                closer.Stop()
-                                                points = chart.GetPegoControl().PeData.Points
-                                                chart.Close()
-                                            End Sub
-                    closer.Start()
-                    Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0))
-                End Using
+                ReadChartOpenedBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0)),
+                                  Sub(chart) points = chart.GetPegoControl().PeData.Points)
                 Assert.Equal(2, points)
             End Using
         End Sub

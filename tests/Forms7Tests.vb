@@ -215,18 +215,11 @@ Namespace GalleFen.Tests
             form.NextButton.Enabled = False
             AppState.ReadMode = 0 : AppState.PointCount = 0
             Dim points As Integer = -1, label As String = Nothing
-            Using closer As New Timer With {.Interval = 150}
-                AddHandler closer.Tick, Sub()
-                                            Dim chart = Application.OpenForms.OfType(Of FormTabCharts)().FirstOrDefault()
-                                            If chart Is Nothing Then Return
-                                            closer.Stop()
-                                            points = chart.GetPegoControl().PeData.Points
-                                            label = chart.GetPegoControl().PeString.PointLabels(1)
-                                            chart.Close()
-                                        End Sub
-                closer.Start()
-                Run(form, "OnGridCellClick", form.ResultsGrid, New DataGridViewCellEventArgs(0, 0))
-            End Using
+            ReadChartOpenedBy(Sub() Run(form, "OnGridCellClick", form.ResultsGrid, New DataGridViewCellEventArgs(0, 0)),
+                              Sub(chart)
+                                  points = chart.GetPegoControl().PeData.Points
+                                  label = chart.GetPegoControl().PeString.PointLabels(1)
+                              End Sub)
             Assert.Equal(2, points)
             Assert.Equal("b", label)
         End Sub
