@@ -306,6 +306,7 @@ Partial Public Class FormBuilder
                         corpusLine = StringLookup.GetString(858279931)
                         textCount += 1
                         textValue = String.Empty
+                        csvHeader = Nothing
 
                         ' csvHeader is reassigned on every selected row, so the header written at
                         ' the end is the one built from the last selected row.

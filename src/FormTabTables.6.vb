@@ -391,9 +391,9 @@ Partial Public Class FormTabTables
                         End If
                         ' When Parameters(49) equals alfa(485), only the first file is offered.
                         If ekz(49) = alfa(485) Then Exit Sub
-                        ' Reads DataGridView4 again, the same source as the first file in this
-                        ' branch, so both files hold the same rows.
-                        Dim DtIND_FOR As DataTable = TryCast(DataGridView4.DataSource, DataTable)
+                        ' The second token's table is on DataGridView5, as the Else branch takes
+                        ' it from DataGridView3.
+                        Dim DtIND_FOR As DataTable = TryCast(DataGridView5.DataSource, DataTable)
                         Dim dlgExportToTxt2 = New SaveFileDialog With {.Filter = alfa(97), .Title = alfa(98)}
                         dlgExportToTxt2.FileName = ProfileName & alfa(487) & Tokens(2)
                         dlgExportToTxt2.InitialDirectory = DefaultExportFolder

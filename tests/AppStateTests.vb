@@ -94,6 +94,32 @@ Public Class AppStateTests
         Assert.True(grid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
     End Sub
 
+    <Fact>
+    Public Sub ApplyTheme_DarkThemeGreysTheWindowAndKeepsInputBoxesWhite()
+        Dim savedDark As Boolean = AppState.DarkModeEnabled, savedTheme As Short = AppState.ThemeIndex
+        Using window As New Form
+            Dim panel As New Panel, box As New TextBox, caption As New Label
+            panel.Controls.Add(box) : panel.Controls.Add(caption) : window.Controls.Add(panel)
+            Try
+                AppState.DarkModeEnabled = False
+                AppState.ApplyTheme(window)
+                Assert.Equal(Form.DefaultBackColor, window.BackColor)
+                AppState.DarkModeEnabled = True : AppState.ThemeIndex = 2
+                AppState.ApplyTheme(window)
+                Assert.Equal(Color.FromArgb(105, 105, 105).ToArgb(), caption.BackColor.ToArgb())
+                Assert.Equal(Color.White, caption.ForeColor)
+                Assert.Equal(Color.White, box.BackColor) : Assert.Equal(Color.Black, box.ForeColor)
+                ' The alternate colours: under theme 2 the window keeps its text colour, plain children turn white.
+                AppState.ApplyAlternateColors(window, Color.Navy, Color.Yellow)
+                Assert.Equal(Color.Yellow, window.ForeColor)
+                Assert.Equal(Color.White, caption.ForeColor) : Assert.Equal(Color.Navy, caption.BackColor)
+                Assert.Equal(Color.Black, box.ForeColor)
+            Finally
+                AppState.DarkModeEnabled = savedDark : AppState.ThemeIndex = savedTheme
+            End Try
+        End Using
+    End Sub
+
     ' --- size limits ---
 
     <Fact>
@@ -109,6 +135,14 @@ Public Class AppStateTests
         Finally
             AppState.HasError = saved
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub CheckLengthLimit_RefusesACorpusOver93Point5MillionCharacters()
+        ' FormBuilder.4 stops the build when this gives False.
+        Assert.True(AppState.CheckLengthLimit(93500000L))
+        CloseNextMessage()
+        Assert.False(AppState.CheckLengthLimit(93500001L))
     End Sub
 
     ''' <summary>Closes the message box the next call shows, once it is open.</summary>

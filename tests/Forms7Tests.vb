@@ -430,6 +430,50 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>The CSV written beside a corpus of 20 texts names each variable once in its header, with text numbering off too.</summary>
+        <Fact>
+        Public Sub TheCsvHeaderNamesEachVariableOnceWithoutNumbering()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 20)
+            SetRoles(builder, VariableRole)
+            builder.CheckBoxSlot35.Checked = False
+            AppState._setupCompleted = False : AppState.HasError = False : AppState.KeepRowIds = False
+            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            Dim name As String = builder.OpenDialogTemplate.FileName
+            Assert.Equal("SEX858451712858276177", File.ReadAllLines(Strings.Left(name, Len(name) - 4) & "858279912")(0))
+            builder.Close()
+        End Sub
+
+        ''' <summary>Deleting a value of a new variable takes it out of the manager's list; the list stays sorted.</summary>
+        <Fact>
+        Public Sub VariableManagerDeletesTheChosenValueOfANewVariable()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Dim manager As VariableManagerForm = ManagerOn(builder)
+            Dim values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
+            CType(Member(manager, "txtAddVar"), TextBox).Text = "Region"
+            CType(Member(manager, "btnAddVar"), Button).PerformClick()
+            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Region"
+            For Each value As String In {"North", "South", "East"}
+                CType(Member(manager, "txtAddMode"), TextBox).Text = value
+                CType(Member(manager, "btnAddMode"), Button).PerformClick()
+            Next
+            values.SelectedIndex = values.FindStringExact("South")
+            AnsweringDialogs(Sub() CType(Member(manager, "btnDelMode"), Button).PerformClick())
+            Assert.Equal({"East", "North"}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
+            manager.Close()
+            builder.Close()
+        End Sub
+
+        ''' <summary>A column among the first five left without a role stops the export at a message: no corpus is written.</summary>
+        <Fact>
+        Public Sub AColumnLeftWithoutARoleStopsTheExport()
+            Dim builder As FormBuilder = BuilderOf("Sex,Note,Text", "M,n,t1", "F,n,t2")
+            builder.gvSelCols.Rows(0).Cells(3).Value = TextRole
+            builder.gvSelCols.Rows(0).Cells(1).Value = VariableRole
+            Assert.Equal({"MessageBoxForm"}, ClosingModals(Sub() builder.btnExportExcel.PerformClick()).ToArray())
+            Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            builder.Close()
+        End Sub
+
     End Class
 
 End Namespace

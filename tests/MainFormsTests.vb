@@ -132,6 +132,27 @@ Namespace GalleFen.Tests
             Assert.Equal(2, AppState.Counters(10))
         End Sub
 
+        ''' <summary>The dialog's one-text tool rewrites the corpus file as one line, each line
+        ''' followed by the separator; a line over 1995 characters before the last one stops it.</summary>
+        <Fact>
+        Public Sub OneTextToolJoinsTheCorpusLinesUnlessAnInnerLineIsTooLong()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim corpus As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName, "corpus.txt")
+            AppState.FilePath = corpus
+            IO.File.WriteAllLines(corpus, {"ab", New String("x"c, 1996), "cd"})
+            Using form As New MainForm3()
+                Assert.Single(DialogsTests.Closing(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty)))
+                Assert.Equal(3, IO.File.ReadAllLines(corpus).Length)
+            End Using
+            IO.File.WriteAllLines(corpus, {"ab", "cd"})
+            Using form As New MainForm3()
+                DialogsTests.Closing(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty))
+                Dim sep As String = StringTable2.GetString(858474918)
+                Assert.Equal("ab" & sep & "cd" & sep, IO.File.ReadAllText(corpus))
+                Assert.True(form.FifthOptionRadio.Checked)
+            End Using
+        End Sub
+
         ''' <summary>Clicking a record puts its title and author in the criteria list once; the
         ''' list menu's remove entry takes the selected one out again.</summary>
         <Fact>

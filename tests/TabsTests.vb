@@ -122,6 +122,36 @@ Namespace GalleFen.Tests
             Directory.Delete(folder, True)
         End Sub
 
+        ''' <summary>With two tokens on the second page (elr(15) 1), the save button writes the
+        ''' first token's table (grid 4) and then the second token's table (grid 5), each to the
+        ''' file named after its token.</summary>
+        <Fact>
+        Public Sub SaveButtonWritesEachTokensTableToItsOwnFile()
+            Dim folder As String = Path.Combine(Path.GetTempPath(), "tabs-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(folder)
+            AppState.DefaultExportFolder = folder
+            AppState.alfa(493) = "two tokens"
+            AppState.ekz(12) = AppState.alfa(493)
+            AppState.ekz(49) = "tokens"
+            AppState.elr(15) = 1
+            AppState.ProfileName = "corpus"
+            AppState.Tokens(1) = "alpha" : AppState.Tokens(2) = "beta"
+            Dim first As New DataTable(), second As New DataTable()
+            first.Columns.Add("form") : first.Rows.Add("casa")
+            second.Columns.Add("form") : second.Rows.Add("mare")
+            Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                form.GetDataGridView4().DataSource = first
+                form.GetDataGridView5().DataSource = second
+
+                form.TastoSalva.PerformClick()
+            End Using
+            AppState.alfa(493) = Nothing : AppState.elr(15) = 0
+
+            Assert.Contains("casa", File.ReadAllText(Path.Combine(folder, "corpusalpha")))
+            Assert.Contains("mare", File.ReadAllText(Path.Combine(folder, "corpusbeta")))
+            Directory.Delete(folder, True)
+        End Sub
+
         ''' <summary>Opened as MainForm9.2 opens it for pairing, the window offers the numbers 1 to
         ''' the list top MainForm9 leaves in elr(17) and shows the chosen one from elr(16); its
         ''' tables then come from the database, which is not here.</summary>
