@@ -467,7 +467,7 @@ Partial Friend NotInheritable Class ExportForm
                         output = output & StringTable2.awk(858397869) & StringTable2.awk(858437401) & NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.awk(858401983), New Object() {vertexTable.Rows(_currentIndex)(0)}, Nothing, Nothing, Nothing) & """"c
                     Next
                     output &= StringTable2.awk(858754825)
-                    For _currentIndex = 0 To edgeCount - 2
+                    For _currentIndex = 0 To edgeCount - 1
                         output = output & "" & Str(edgeTable.Rows(_currentIndex)(1))
                         output = output & "" & Str(edgeTable.Rows(_currentIndex)(3))
                         output = output & "" & Str(edgeTable.Rows(_currentIndex)(4)) & StringTable2.awk(858391109)
