@@ -101,10 +101,10 @@ Public Class AppStateTests
             Dim panel As New Panel, box As New TextBox, caption As New Label
             panel.Controls.Add(box) : panel.Controls.Add(caption) : window.Controls.Add(panel)
             Try
-                AppState.DarkModeEnabled = False
+                AppState.DarkModeEnabled = False : AppState.ThemeIndex = 2
                 AppState.ApplyTheme(window)
                 Assert.Equal(Form.DefaultBackColor, window.BackColor)
-                AppState.DarkModeEnabled = True : AppState.ThemeIndex = 2
+                AppState.DarkModeEnabled = True
                 AppState.ApplyTheme(window)
                 Assert.Equal(Color.FromArgb(105, 105, 105).ToArgb(), caption.BackColor.ToArgb())
                 Assert.Equal(Color.White, caption.ForeColor)

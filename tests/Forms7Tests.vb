@@ -436,7 +436,7 @@ Namespace GalleFen.Tests
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 20)
             SetRoles(builder, VariableRole)
             builder.CheckBoxSlot35.Checked = False
-            AppState._setupCompleted = False : AppState.HasError = False : AppState.KeepRowIds = False
+            AppState._setupCompleted = False : AppState.KeepRowIds = False
             ClosingModals(Sub() builder.btnExportExcel.PerformClick())
             Dim name As String = builder.OpenDialogTemplate.FileName
             Assert.Equal("SEX858451712858276177", File.ReadAllLines(Strings.Left(name, Len(name) - 4) & "858279912")(0))

@@ -133,19 +133,23 @@ Namespace GalleFen.Tests
             AppState.alfa(493) = "two tokens"
             AppState.ekz(12) = AppState.alfa(493)
             AppState.ekz(49) = "tokens"
+            Dim savedOption As Integer = AppState.elr(15)
             AppState.elr(15) = 1
             AppState.ProfileName = "corpus"
             AppState.Tokens(1) = "alpha" : AppState.Tokens(2) = "beta"
             Dim first As New DataTable(), second As New DataTable()
             first.Columns.Add("form") : first.Rows.Add("casa")
             second.Columns.Add("form") : second.Rows.Add("mare")
-            Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
-                form.GetDataGridView4().DataSource = first
-                form.GetDataGridView5().DataSource = second
+            Try
+                Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                    form.GetDataGridView4().DataSource = first
+                    form.GetDataGridView5().DataSource = second
 
-                form.TastoSalva.PerformClick()
-            End Using
-            AppState.alfa(493) = Nothing : AppState.elr(15) = 0
+                    form.TastoSalva.PerformClick()
+                End Using
+            Finally
+                AppState.alfa(493) = Nothing : AppState.elr(15) = savedOption
+            End Try
 
             Assert.Contains("casa", File.ReadAllText(Path.Combine(folder, "corpusalpha")))
             Assert.Contains("mare", File.ReadAllText(Path.Combine(folder, "corpusbeta")))
