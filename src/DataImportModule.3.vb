@@ -118,8 +118,7 @@ Partial Module DataImportModule
         ' Only rows of later items are scanned, so only sim(i, j) with i < j is filled here.
         For i As Integer = 1 To itemCount - 1
             For k As Integer = itemStart(i) To itemStart(i + 1) - 1
-                For idx = itemStart(i + 1) To lastRow
-                    If idx = lastRow Then Exit For
+                For idx = itemStart(i + 1) To CInt(rowCount)
                     If termIds(k) = termIds(idx) Then
                         ' Every matching term pair adds its product. A term repeated within an
                         ' item contributes once per pairing.
@@ -346,8 +345,7 @@ Partial Module DataImportModule
         ' Fills only the upper triangle (later items). The loop below mirrors it.
         For i As Integer = 1 To itemCount - 1
             For k As Integer = itemStart(i) To itemStart(i + 1) - 1
-                For idx = itemStart(i + 1) To lastRow
-                    If idx = lastRow Then Exit For
+                For idx = itemStart(i + 1) To CInt(rowCount)
                     If termIds(k) = termIds(idx) Then
                         sim(i, rowItem(idx)) = sim(i, rowItem(idx)) + weights(k) * weights(idx)
                     End If

@@ -65,9 +65,9 @@ Partial Friend NotInheritable Class MainForm9
         Dim RowList As New List(Of Double())()
         _rowIndex = 0
         While _rowIndex < DataMatrix.GetLength(0)
-            Dim Tmp As Double() = New Double(DataMatrix.GetLength(0) - 1) {}
+            Dim Tmp As Double() = New Double(DataMatrix.GetLength(1) - 1) {}
             Dim J As Integer = 0
-            While J < XRows
+            While J < DataMatrix.GetLength(1)
                 Tmp(J) = DataMatrix(_rowIndex, J)
                 ' Only the increment of J matters here; the Math.Max result is discarded.
                 Math.Max(Threading.Interlocked.Increment(J), J - 1)

@@ -371,14 +371,16 @@ Public NotInheritable Class DendrogramTree
         Return sb.ToString()
     End Function
 
+    ' A node with children is a joined node even where its id is within the leaf count: the
+    ' clustering numbers joined nodes from the largest index its records name (ExportForm.4).
     Private Function Size(ByVal node As Integer) As Double
+        If _children.ContainsKey(node) Then Return _children(node).Sum(Function(c) Size(c))
         If node >= 1 AndAlso node <= _leaves Then Return _sizes(node)
-        If Not _children.ContainsKey(node) Then Return 0
-        Return _children(node).Sum(Function(c) Size(c))
+        Return 0
     End Function
 
     Private Sub Write(ByVal node As Integer, ByVal sb As System.Text.StringBuilder)
-        Dim name As String = If(node >= 1 AndAlso node <= _leaves, _names(node), String.Empty)
+        Dim name As String = If(node >= 1 AndAlso node <= _leaves AndAlso Not _children.ContainsKey(node), _names(node), String.Empty)
         sb.Append("{""name"":""").Append(Replace(Replace(name, "\", "\\"), """", "\""")).Append("""")
         sb.Append(",""size"":").Append(Size(node).ToString(Globalization.CultureInfo.InvariantCulture))
         If _children.ContainsKey(node) AndAlso node <> 0 Then

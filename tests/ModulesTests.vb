@@ -147,7 +147,8 @@ Public Class ModulesTests
 
     <Fact>
     Public Sub DendrogramTree_WritesNestedNodes_AndRejectsNodeZero()
-        Dim tree As New DendrogramTree(2, New String() {"", "a", "b"}, New Integer() {0, 3, 4})
+        ' Three leaves while the records name only a and b: the clustering numbers their join 3.
+        Dim tree As New DendrogramTree(3, New String() {"", "a", "b", "c"}, New Integer() {0, 3, 4, 5})
         tree.Merge(1, 3) : tree.Merge(2, 3) : tree.Merge(3, 0)
         Assert.Equal("{""name"":"""",""size"":7,""children"":[{""name"":""a"",""size"":3},{""name"":""b"",""size"":4}]}", tree.ToText())
         Assert.Throws(Of ArgumentOutOfRangeException)(Sub() tree.Merge(0, 3))
