@@ -862,7 +862,7 @@ Partial Module AppState
     Public LayoutIterations As Integer
     Public LayoutMode As Integer
     Public LayoutRadius As Integer
-    Public LayoutStress As Integer
+    Public LayoutStress As Double
     Public LayoutValid As Boolean
     Public LegendLabels() As String
     Public LegendMode As Integer

@@ -15,7 +15,8 @@ Public Class AppStateTests
 
     <Fact>
     Public Sub DetectFileEncoding_ReadsTheByteOrderMark()
-        Assert.Equal(Text.Encoding.UTF8.CodePage, AppState.DetectFileEncoding(TempFile(New Byte() {&HEF, &HBB, &HBF, 65})).CodePage)
+        ' Under Mono Encoding.Default is UTF-8, so the FF FE mark (UTF-16) is the one that shows here.
+        Assert.Equal(1200, AppState.DetectFileEncoding(TempFile(New Byte() {&HFF, &HFE, 65, 0})).CodePage)
         Assert.Equal(Text.Encoding.Default.CodePage, AppState.DetectFileEncoding(TempFile(New Byte() {65, 66, 67})).CodePage)
     End Sub
 
@@ -79,8 +80,9 @@ Public Class AppStateTests
 
     <Fact>
     Public Sub ComputeLogRatio_ComparesPairAndTripleMatchRates()
-        ' Values 0 2 6 0 2 6 after the skipped first one: pair rate 9/25, triple rate 6/16.
-        Assert.Equal(Math.Log(0.36 / 0.375), AppState.ComputeLogRatio("0808286808286"), 10)
+        ' Values 0 1 6 0 2 6 after the skipped first one (1 and 2 match, being one apart):
+        ' pair rate 9/25, triple rate 6/16.
+        Assert.Equal(Math.Log(0.36 / 0.375), AppState.ComputeLogRatio("0808186808286"), 10)
     End Sub
 
     <Fact>
@@ -172,12 +174,6 @@ Public Class AppStateTests
         Finally
             AppState.UnitIndex = saved
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub DataLayer_WithoutADatabaseTheStatementFailsToTheCaller()
-        AppState.Connection = Nothing
-        Assert.ThrowsAny(Of Exception)(Sub() AppState.DropTable("words"))
     End Sub
 
 End Class

@@ -76,12 +76,13 @@ Namespace GalleFen.Tests
 
         <Fact>
         Public Sub PathDialogBackCancelsUnderTheNamesEveryCallerTests()
-            AppState.DialogCode = 0 : AppState.StepCode = 0
+            AppState.DialogCode = 0 : AppState.StepCode = 0 : AppState.ReportOR = 0 : AppState.StatusCode = 0
             Dim dialog As New PathDialog
             dialog.Show()
             dialog.BackButton.PerformClick()
             Assert.Equal(15, AppState.DialogCode)
             Assert.Equal(15, AppState.StepCode)
+            Assert.Equal(15, AppState.ReportOR) : Assert.Equal(15, AppState.StatusCode)
         End Sub
 
         <Fact>

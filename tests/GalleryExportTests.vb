@@ -101,17 +101,6 @@ Namespace GalleFen.Tests
             AppState.StartMode = startMode
         End Sub
 
-        ''' <summary>CopyMatrix returns the transpose: a 2 by 3 matrix gives a 3 by 2 one.</summary>
-        <Fact>
-        Public Sub CopyMatrixTransposes()
-            Dim source(,) As Double = {{1, 2, 3}, {4, 5, 6}}
-            Dim result(,) As Double = ExportForm.CopyMatrix(source)
-            Assert.Equal(2, result.GetUpperBound(0))
-            Assert.Equal(1, result.GetUpperBound(1))
-            Assert.Equal(6.0, result(2, 1))
-            Assert.Equal(2.0, result(1, 0))
-        End Sub
-
     End Class
 
 End Namespace

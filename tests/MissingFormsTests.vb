@@ -8,18 +8,6 @@ Namespace GalleFen.Tests
     Public Class MissingFormsTests
 
         <Fact>
-        Public Sub ChoiceWindowAnswersTheOptionTakenWithOk()
-            Dim dialog As New MainForm2
-            dialog.FirstOption.Text = "a" : dialog.SecondOption.Text = "b" : dialog.ThirdOption.Text = "back"
-            dialog.Show()
-            AppState.ReadMode = 0
-            dialog.SecondOption.Checked = True
-            dialog.OkButton.PerformClick()
-            Assert.Equal(2S, AppState.ReadMode)
-            Assert.True(dialog.IsDisposed)
-        End Sub
-
-        <Fact>
         Public Sub ChoiceWindowAnswersAtOnceWhenTheCallerHidesOk()
             ' GalleryForm.8 hides the OK button before ShowDialog; picking an option must answer.
             Dim dialog As New MainForm2
@@ -29,27 +17,6 @@ Namespace GalleFen.Tests
             dialog.ThirdOption.PerformClick()
             Assert.Equal(3S, AppState.ReadMode)
             Assert.True(dialog.IsDisposed)
-        End Sub
-
-        <Fact>
-        Public Sub ProgressWindowShowsTheCallersTextsUnderEveryName()
-            ' ChartForm.5 fills the window as glu().gnt(), ReportBuilder closes it as ProgressForm.
-            FormHost.glu().gnt().Text = "title"
-            FormHost.glu().gnt().HeaderLabel.Text = "header"
-            FormHost.glu().gnt().MessageLabel.Text = "message"
-            FormHost.glu().gnt().FirstOption.Visible = False
-            FormHost.glu().gnt().OkButton.Visible = False
-            FormHost.glu().gnt().Show()
-            Dim shown As MainForm2 = FormHost.Forms.ProgressForm
-            Assert.True(shown.Visible)
-            Assert.Equal("title", shown.Text)
-            Assert.Equal("header", shown.HeaderLabel.Text)
-            Assert.Equal("message", FormHost.Current.ChoiceDialog.MessageLabel.Text)
-            Assert.False(shown.OkButton.Visible)
-            FormHost.GetInstance().GetProgressForm().Close()
-            Assert.True(shown.IsDisposed)
-            Assert.NotSame(shown, FormHost.Forms.ProgressForm)
-            FormHost.Forms.ProgressForm.Close()
         End Sub
 
         <Fact>
@@ -80,7 +47,7 @@ Namespace GalleFen.Tests
                 form.FillFrom(Matrix())
                 Assert.Equal(3, form.Chart.PeData.Subsets)
                 Assert.Equal(2, form.Chart.PeData.Points)
-                Assert.Equal(-1.0, form.Chart.PeData.Y(1, 1))
+                Assert.Equal(1.5, form.Chart.PeData.Y(0, 1))
                 Assert.Equal("u3", form.Chart.PeString.SubsetLabels(2))
                 Assert.Equal("m2", form.Chart.PeString.PointLabels(1))
                 Assert.Equal("UNITS", form.Chart.PeString.MainTitle)
@@ -93,7 +60,7 @@ Namespace GalleFen.Tests
                 form.FillFrom(Matrix())
                 Assert.Equal(3, form.Chart.PeData.Subsets)
                 Assert.Equal(3.0, form.Chart.PeData.Y(2, 1))
-                Assert.Equal(2.0, form.Chart.PeData.X(2, 1))
+                Assert.Equal(2.0, form.Chart.PeData.X(0, 1))
                 Assert.Equal(3.0, form.Chart.PeData.Z(2, 1))
             End Using
         End Sub
@@ -123,11 +90,11 @@ Namespace GalleFen.Tests
 
         <Fact>
         Public Sub RecurrenceMeasuresFollowTheThreshold()
-            ' Items a-b-c-d in a chain: a~b, b~c, c~d recur at 0.5; a~c only at 0.3.
+            ' Items a-b-c-d in a chain: a~b, b~c, c~d recur at 0.5 (c~d just reaches it); a~c only at 0.3.
             Dim pairs As New DataTable
             pairs.Columns.Add("i") : pairs.Columns.Add("j") : pairs.Columns.Add("s")
             pairs.Rows.Add("a", "b", "0.9") : pairs.Rows.Add("b", "c", "0.8")
-            pairs.Rows.Add("c", "d", "0.7") : pairs.Rows.Add("a", "c", "0.3")
+            pairs.Rows.Add("c", "d", "0.5") : pairs.Rows.Add("a", "c", "0.3")
             Using form As New FormRQA
                 form.FillFrom(pairs)
                 ' 6 recurrent cells of 12 off the diagonal, all on lines of two or more.

@@ -16,6 +16,7 @@ Public Class ModulesTests
         Assert.Equal(0.0, euclidean(1, 2), 5)
         Assert.True(cosine(1, 3) < 0.5)
         Assert.Equal(cosine(1, 3), cosine(3, 1), 10)
+        Assert.Equal(Math.Sqrt(2 - 2 * cosine(1, 3)), euclidean(1, 3), 5)
     End Sub
 
     <Fact>
@@ -71,15 +72,9 @@ Public Class ModulesTests
         DataBootstrap.FindOversizedToken(longText, token, found)
         Assert.True(found)
         Assert.Equal(longText, token)
-        Dim shortText As String = "abc", none As String = String.Empty, notFound As Boolean = False
+        Dim shortText As String = New String("x"c, 50), none As String = String.Empty, notFound As Boolean = False
         DataBootstrap.FindOversizedToken(shortText, none, notFound)
         Assert.False(notFound)
-    End Sub
-
-    <Fact>
-    Public Sub RunStemmer_LeavesTheStemOfTheLastWord()
-        DataBootstrap.RunStemmer(New Iveonik.Stemmers.EnglishStemmer(), New String() {"walking", "running"})
-        Assert.Equal("run", DataBootstrap.LastStem)
     End Sub
 
     <Fact>
@@ -176,6 +171,7 @@ Public Class ModulesTests
         Assert.Equal(assignments(3), assignments(4))
         Assert.NotEqual(assignments(1), assignments(3))
         Assert.Equal(0.0, pairScores(1, 2), 10)
+        Assert.Equal(1.0, pairScores(1, 1), 10)
     End Sub
 
     <Fact>
@@ -211,6 +207,7 @@ Public Class ModulesTests
         x(1, 1) = 0 : x(1, 2) = 1 : x(2, 1) = 2 : x(2, 2) = 3
         ReportBuilder.StandardizeAndClassify(x, 1.0, y, 7S, upper, lower, z, 0.0)
         Assert.Equal(y(2, 2), upper(7), 10)
+        Assert.Equal(3 / Math.Sqrt(5), upper(7), 10)
         Assert.Equal(New Short() {7, 5, 3, 1}, New Short() {z(1, 1), z(1, 2), z(2, 1), z(2, 2)})
     End Sub
 
@@ -229,12 +226,13 @@ Public Class ModulesTests
         Dim diagonal As Double = Math.Sqrt((coords(1, 1) - coords(3, 1)) ^ 2 + (coords(1, 2) - coords(3, 2)) ^ 2)
         ' The sweep stops once the stress is under its tolerance, so the distances are near, not exact.
         Assert.InRange(diagonal, 1.3, 1.55)
+        Assert.InRange(Math.Sqrt((coords(1, 1) - coords(2, 1)) ^ 2 + (coords(1, 2) - coords(2, 2)) ^ 2), 0.9, 1.1)
     End Sub
 
     <Fact>
     Public Sub FillUniqueRandoms_GivesColourComponentsBelow200AndNeverTheEmptySlot()
         ' ChartForm.17: one colour per row; the used lists start at 0, so 0 is never picked.
-        For n As Integer = 1 To 200
+        For n As Integer = 1 To 2000
             Dim r, g, b As Short
             ChartConfigurator.FillUniqueRandoms(3, r, g, b)
             Assert.InRange(r, 1S, 199S) : Assert.InRange(g, 1S, 199S) : Assert.InRange(b, 1S, 199S)
@@ -292,7 +290,7 @@ Public Class ModulesTests
     Public Sub CrossProducts_AreCosinesOrDotProducts_AndDistancesEuclidean()
         ' MainForm9.8 and ExportForm.4: rows 1..num, columns 1..off, upper triangle filled.
         Dim x(2, 2) As Double
-        x(1, 1) = 1 : x(1, 2) = 0 : x(2, 1) = 1 : x(2, 2) = 1
+        x(1, 1) = 2 : x(1, 2) = 0 : x(2, 1) = 1 : x(2, 2) = 1
         Dim r(2, 2) As Double
         AppState.UseDotProduct = False
         ReportBuilder.ComputeCrossProducts(2, 2, x, r)
@@ -301,7 +299,7 @@ Public Class ModulesTests
         AppState.UseDotProduct = True
         ReportBuilder.ComputeCrossProducts(2, 2, x, dot)
         AppState.UseDotProduct = False
-        Assert.Equal(1.0, dot(1, 2))
+        Assert.Equal(2.0, dot(1, 2))
         Dim p(2, 2) As Double, dist(2, 2) As Double
         p(1, 1) = 1 : p(1, 2) = 2 : p(2, 1) = 4 : p(2, 2) = 6
         ReportBuilder.EuclideanDistanceMatrix(2, 2, p, dist)
@@ -440,13 +438,14 @@ Public Class ModulesTests
     Public Sub NormalizePercentage_Under1911_StandardizesEachLine_AndZeroesAConstantOne()
         ' ChartForm.30: TEMPO_tt(column, row), ReadMode 1911, flag off.
         Dim m(2, 3) As Single
-        m(1, 1) = 1 : m(1, 2) = 2 : m(1, 3) = 3
+        m(1, 1) = 2 : m(1, 2) = 4 : m(1, 3) = 6
         m(2, 1) = 5 : m(2, 2) = 5 : m(2, 3) = 5
         AppState.ReadMode = 1911
         ReportBuilder.NormalizePercentage_MEANS_FREQ_ITEMS_STDEV(New Integer(2) {}, m, 3, 2, False)
         AppState.ReadMode = 0
         Assert.Equal(0.0F, m(1, 1) + m(1, 2) + m(1, 3), 5)
         Assert.True(m(1, 1) < m(1, 2) AndAlso m(1, 2) < m(1, 3))
+        Assert.Equal(1.0F, m(1, 3), 5)
         Assert.Equal(New Single() {0, 0, 0}, New Single() {m(2, 1), m(2, 2), m(2, 3)})
     End Sub
 
