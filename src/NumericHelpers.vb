@@ -372,7 +372,7 @@ Public NotInheritable Class DendrogramTree
     End Function
 
     ' A node with children is a joined node even where its id is within the leaf count: the
-    ' clustering numbers joined nodes from the largest index its records name (ExportForm.4).
+    ' clustering numbers joined nodes from one past the largest index its records name (ExportForm.4).
     Private Function Size(ByVal node As Integer) As Double
         If _children.ContainsKey(node) Then Return _children(node).Sum(Function(c) Size(c))
         If node >= 1 AndAlso node <= _leaves Then Return _sizes(node)
