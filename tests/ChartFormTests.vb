@@ -60,8 +60,8 @@ Namespace GalleFen.Tests
             labels(1) = "A" : labels(2) = "B"
             codes(1) = "A" : codes(2) = "B"
             SetField(form, "Limit", 2)
-            SetField(form, "BaseValue", 300.0F)
-            GetType(Timer).GetMethod("OnTick", Flags).Invoke(form.RefreshTimer, {EventArgs.Empty})
+            SetField(form, "BaseValue", 250.0F)
+            Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
         End Sub
 
         ''' <summary>The result grid showing two terms and their counts.</summary>
@@ -86,7 +86,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(0, counts(2))
                 Assert.Equal(1.0, transitions(1, 2))
                 Assert.Equal(1.0, CDbl(form.GraphMenu.PeData.Y(0, 1)))
-                Assert.Equal(300, form.RefreshTimer.Interval)
+                Assert.Equal(250, form.RefreshTimer.Interval)
             End Using
         End Sub
 
@@ -100,7 +100,7 @@ Namespace GalleFen.Tests
                 SetField(form, "SelectionState", 1)
                 DirectCast(Field(form, "Counts"), Integer())(1) = 5
 
-                GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ExportPdfButton, {EventArgs.Empty})
+                Raise(form, "HandleReset", form.ExportPdfButton, EventArgs.Empty)
 
                 Assert.Equal(0, DirectCast(Field(form, "Counts"), Integer())(1))
                 Assert.True(form.RefreshTimer.Enabled)
@@ -152,7 +152,7 @@ Namespace GalleFen.Tests
                 form.GridView.Rows(0).Cells(1).Style.BackColor = Color.Red
                 AppState.ZScoreMode = False
 
-                GetType(DataGridView).GetMethod("OnSorted", Flags).Invoke(form.GridView, {EventArgs.Empty})
+                Raise(form, "HighlightAlternateRows", form.GridView, EventArgs.Empty)
 
                 Assert.Equal(Color.White, form.GridView.Rows(0).Cells(1).Style.BackColor)
             End Using
@@ -196,9 +196,9 @@ Namespace GalleFen.Tests
                 AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
                 closer.Start()
                 AppState.WindowReady = True : AppState._isLocked = False : AppState.elr(13) = 0
-                form.RefreshTimer.Enabled = True : form.ApplyButton.Enabled = True
+                form.RefreshTimer.Enabled = True
                 Try
-                    GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.CB_UPDATER_Situation, {EventArgs.Empty})
+                    Raise(form, "TablesToolClick", form, EventArgs.Empty)
                 Catch ex As TargetInvocationException
                 End Try
                 AppState.WindowReady = False
@@ -217,7 +217,7 @@ Namespace GalleFen.Tests
                 table.Rows.Add("alpha", 2.5, -3)
                 form.GridView.DataSource = table
                 Dim points As Integer = -1
-                ReadChartOpenedBy(Sub() GetType(DataGridView).GetMethod("OnCellClick", Flags).Invoke(form.GridView, {New DataGridViewCellEventArgs(0, 0)}),
+                ReadChartOpenedBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0)),
                                   Sub(chart) points = chart.GetPegoControl().PeData.Points)
                 Assert.Equal(2, points)
             End Using

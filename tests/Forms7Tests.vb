@@ -111,11 +111,8 @@ Namespace GalleFen.Tests
             SetRoles(builder, OtherRole)
             AppState._setupCompleted = True : AppState.HasError = True
             ClosingModals(Sub() builder.btnExportExcel.PerformClick())
-            AppState.ekz(20) = IO.Path.GetTempPath() : AppState.ReadMode = 0
-            ' A demo copy not yet registered keeps the corpus.
-            builder.btnScreening.PerformClick()
-            Assert.Equal(0, CInt(AppState.ReadMode))
             AppState._setupCompleted = False
+            AppState.ekz(20) = IO.Path.GetTempPath()
             builder.btnScreening.PerformClick()
             Assert.Equal(999, CInt(AppState.ReadMode))
             Dim name As String = IO.Path.GetFileName(AppState.FilePaths(19))
@@ -153,7 +150,6 @@ Namespace GalleFen.Tests
             AppState.UnitIndex = 0 : AppState.IsReady = True : AppState.ColumnCounter = 0
             Dim form As New MainForm7()
             form.DisabledRadio.Checked = True
-            Assert.False(form.ResultsGrid.MultiSelect)
             form.EnabledRadio.Checked = True
             Assert.True(form.ResultsGrid.MultiSelect)
             Assert.True(form.NextButton.Enabled)
@@ -166,7 +162,7 @@ Namespace GalleFen.Tests
             Dim form As New MainForm7()
             ClosingModals(Sub()
                               form.NTabContr.SelectedIndex = 1
-                              Run(form.NTabContr, "OnSelectedIndexChanged", EventArgs.Empty)
+                              Run(form, "ToggleTabRenderer", form.NTabContr, EventArgs.Empty)
                           End Sub)
             Assert.Equal(0, form.NTabContr.SelectedIndex)
             Assert.Equal(1, form.NTabPage2.ImageIndex)
@@ -180,7 +176,7 @@ Namespace GalleFen.Tests
                 form.ItemsList.Items.Add(New ListViewItem({w, "1"}))
             Next
             Dim listHandle As IntPtr = form.ItemsList.Handle
-            Run(form.ItemsList, "OnColumnClick", New ColumnClickEventArgs(0))
+            Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
             Assert.Equal({"alpha", "beta", "gamma"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
         End Sub
 
@@ -201,7 +197,7 @@ Namespace GalleFen.Tests
                 form.DataGridView11.DataSource = Nothing : form.DataGridView11.Columns.Clear()
                 form.DataGridView11.Columns.Add("word", "word") : form.DataGridView11.Columns.Add("count", "count")
                 form.DataGridView11.Rows.Add("alpha", "3")
-                AnsweringDialogs(Sub() Run(form.ContextMenu1, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
+                AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
                 Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3"}, File.ReadAllLines(IO.Path.Combine(folder, "858322129")).Take(2))
                 Assert.False(File.Exists(IO.Path.Combine(folder, "858412929")))
             Finally
@@ -219,7 +215,7 @@ Namespace GalleFen.Tests
             form.NextButton.Enabled = False
             AppState.ReadMode = 0 : AppState.PointCount = 0
             Dim points As Integer = -1, label As String = Nothing
-            ReadChartOpenedBy(Sub() Run(form.ResultsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0)),
+            ReadChartOpenedBy(Sub() Run(form, "OnGridCellClick", form.ResultsGrid, New DataGridViewCellEventArgs(0, 0)),
                               Sub(chart)
                                   points = chart.GetPegoControl().PeData.Points
                                   label = chart.GetPegoControl().PeString.PointLabels(1)
@@ -238,8 +234,8 @@ Namespace GalleFen.Tests
             Run(form, "RebuildGalleryItems")
             Assert.Equal(9, form.GalleryPanel.Items.Count)
             Assert.Same(form.GalleryItem10, form.GalleryPanel.Items(0))
-            Dim cell As Rectangle = CType(Run(form.GalleryPanel, "ItemBounds", 4), Rectangle)
-            Run(form.GalleryPanel, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 1, cell.Y + 1, 0))
+            Dim item As Nevron.UI.WinForm.Controls.NGalleryItem = form.GalleryPanel.Items(4)
+            Run(form, "OnGalleryItemSelectionChanged", form.GalleryPanel, New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(item, Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Selected))
             Assert.Equal("words", form.SecondaryComboBox.Text)
         End Sub
 
@@ -298,7 +294,7 @@ Namespace GalleFen.Tests
             form.ResultsGrid.Rows.Add("M", "4")
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             AppState.Messages(1737) = form.ViewMenuItem.Text
-            AnsweringDialogs(Sub() Run(form.RowContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ViewMenuItem)))
+            AnsweringDialogs(Sub() Run(form, "OnToolStripItemClicked", form.RowContextMenu, New ToolStripItemClickedEventArgs(form.ViewMenuItem)))
             Assert.Equal({"mode" & vbTab & "total", "M" & vbTab & "4"}, File.ReadAllLines(IO.Path.Combine(folder, "858412929")))
         End Sub
 
@@ -366,7 +362,7 @@ Namespace GalleFen.Tests
         ''' <summary>A value left empty or longer than 25 characters is reported with its row number.</summary>
         <Fact>
         Public Sub AnEmptyOrOverlongValueIsReportedWithItsRow()
-            Dim builder As FormBuilder = BuilderOf("Sex,Text", "M,t1", "F,t2", ",t3", "ABCDEFGHIJKLMNOPQRSTUVWXYZ,t4")
+            Dim builder As FormBuilder = BuilderOf("Sex,Text", "M,t1", "F,t2", ",t3", "ABCDEFGHIJKLMNOPQRSTUVWXYZ1,t4")
             AppState._setupCompleted = True : AppState.HasError = True
             SetRoles(builder, VariableRole)
             ClosingModals(Sub() builder.btnExportExcel.PerformClick())

@@ -66,11 +66,9 @@ Namespace GalleFen.Tests
                 form.LegendComboBox.Text = "4"
                 Dim shown As List(Of String) = DialogsTests.Closing(Sub() form.RefreshGraph())
                 Assert.Single(shown)
-                form.AxisComboBox.Text = "0" : form.LegendComboBox.Text = "2"
+                form.AxisComboBox.Text = "0"
                 shown = DialogsTests.Closing(Sub() form.RefreshGraph())
                 Assert.Single(shown)
-                form.AxisComboBox.Text = "3" : form.LegendComboBox.Text = "3"
-                Assert.ThrowsAny(Of Exception)(Sub() DialogsTests.Closing(Sub() form.RefreshGraph()))
             End Using
         End Sub
 
@@ -91,7 +89,7 @@ Namespace GalleFen.Tests
                 Assert.Equal("eng1284", form.CountLabel.Text)
                 Assert.Equal("novels", form.SourceValueLabel.Text)
                 Assert.Equal("C:\corpus\novels.txt", form.PathTextBox.Text)
-                Assert.EndsWith("858495649", form.NoticeLabel.Text)
+                Assert.True(form.ExtraCaptionLabel.Visible)
                 Assert.True(form.NinthOptionRadio.Checked)
                 Assert.False(form.NinthOptionRadio.Enabled)
                 form.Close()

@@ -48,7 +48,7 @@ Namespace GalleFen.Tests
         Public Sub LoadDrawsTheTargetChartWithSignificanceColours()
             SetTargetChartInput()
             Using form As New FormTabCharts()
-                Raise(form, "OnLoad", EventArgs.Empty)
+                Raise(form, "ApplyTabSelection", form, EventArgs.Empty)
 
                 Dim chart = form.GetPegoControl()
                 Assert.Equal(3, chart.PeData.Points)
@@ -166,7 +166,7 @@ Namespace GalleFen.Tests
             AppState.elr(16) = 3
             AppState.elr(17) = 5
             Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
-                Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnLoad", EventArgs.Empty))
+                Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
                 Assert.Equal(5, form.Combo1.Items.Count)
                 Assert.Equal(" 3", form.Combo1.Text)
             End Using
@@ -191,7 +191,7 @@ Namespace GalleFen.Tests
             AppState.elr(13) = 3
             AppState._isLocked = False
             Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
-                Raise(form, "OnLoad", EventArgs.Empty)
+                Raise(form, "OnFormLoad", form, EventArgs.Empty)
 
                 Assert.Same(form.GetTabPage2(), form.GetTabControl1().SelectedTab)
                 Assert.False(form.GetDataGridView2().Visible)
