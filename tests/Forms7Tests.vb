@@ -398,6 +398,17 @@ Namespace GalleFen.Tests
             Return manager
         End Function
 
+        ''' <summary>Adds a new variable in the manager, as its add buttons do, with the given values.</summary>
+        Private Shared Sub AddVariable(manager As VariableManagerForm, name As String, ParamArray values() As String)
+            CType(Member(manager, "txtAddVar"), TextBox).Text = name
+            CType(Member(manager, "btnAddVar"), Button).PerformClick()
+            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = name
+            For Each value As String In values
+                CType(Member(manager, "txtAddMode"), TextBox).Text = value
+                CType(Member(manager, "btnAddMode"), Button).PerformClick()
+            Next
+        End Sub
+
         ''' <summary>The variable manager refuses a name already listed in another case and a name over 25 characters.</summary>
         <Fact>
         Public Sub VariableManagerRefusesAListedNameInAnotherCaseAndAnOverlongName()
@@ -418,11 +429,7 @@ Namespace GalleFen.Tests
         Public Sub VariableManagerAsksBeforeApplyingAVariableWithOneValue()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             Dim manager As VariableManagerForm = ManagerOn(builder)
-            CType(Member(manager, "txtAddVar"), TextBox).Text = "Region"
-            CType(Member(manager, "btnAddVar"), Button).PerformClick()
-            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Region"
-            CType(Member(manager, "txtAddMode"), TextBox).Text = "North"
-            CType(Member(manager, "btnAddMode"), Button).PerformClick()
+            AddVariable(manager, "Region", "North")
             Assert.Single(ClosingModals(Sub() CType(Member(manager, "btnApplyChanges"), Button).PerformClick()))
             Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
             Assert.False(manager.IsDisposed)
@@ -449,13 +456,7 @@ Namespace GalleFen.Tests
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             Dim manager As VariableManagerForm = ManagerOn(builder)
             Dim values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
-            CType(Member(manager, "txtAddVar"), TextBox).Text = "Region"
-            CType(Member(manager, "btnAddVar"), Button).PerformClick()
-            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Region"
-            For Each value As String In {"North", "South", "East"}
-                CType(Member(manager, "txtAddMode"), TextBox).Text = value
-                CType(Member(manager, "btnAddMode"), Button).PerformClick()
-            Next
+            AddVariable(manager, "Region", "North", "South", "East")
             values.SelectedIndex = values.FindStringExact("South")
             AnsweringDialogs(Sub() CType(Member(manager, "btnDelMode"), Button).PerformClick())
             Assert.Equal({"East", "North"}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
