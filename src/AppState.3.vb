@@ -561,7 +561,7 @@ Partial Module AppState
             Try
                 Dim targetFile As String = dialog.FileName
                 ers(targetFile)
-                ' Append mode adds to an existing file instead of replacing it.
+                ' ers has removed an existing file, so the appending writer starts it anew.
                 Using writer As New StreamWriter(dialog.FileName, True)
                     writer.WriteLine(content)
                     writer.Close()

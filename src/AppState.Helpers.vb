@@ -1042,8 +1042,10 @@ Partial Module AppState
     Public Sub SaveLastFolder(ByVal path As String)
         DefaultExportFolder = System.IO.Path.GetDirectoryName(path)
     End Sub
+    ''' <summary>Removes the file: its callers name the path fileToDelete or deleteFile, clear
+    ''' their work files with it, and open the file for appending right after it.</summary>
     Public Sub ers(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub PrepareOutputFile(ByVal path As String)
         SaveLastFolder(path)

@@ -164,9 +164,9 @@ Partial Module ChartConfigurator
 
             String1 = filerow
 
-            ' The writer opens in append mode, so the file holds whatever ResetFile leaves plus
-            ' this run's output.
-            AppState.ResetFile(String1)
+            ' The file is removed first, as ExportMatrixReport does with the same file, so the
+            ' appending writer holds this run's output only.
+            AppState.DeleteFile(String1)
 
             Using mySTREAM As New StreamWriter(filerow, True)
                 mySTREAM.WriteLine(StringTable2.GetString(858472292))

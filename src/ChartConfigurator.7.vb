@@ -85,8 +85,7 @@ Partial Module ChartConfigurator
         _reportFile = _textKeywords
         AppState.ers(_reportFile)
 
-        ' The second argument opens the file for appending, so new lines follow whatever the file
-        ' holds after the previous call.
+        ' The second argument opens the file for appending; ers has removed the old one.
         _report = New StreamWriter(_textKeywords, True)
 
         Try

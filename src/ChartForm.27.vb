@@ -238,8 +238,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
         Dim fileName As String = oSFD1.FileName
         AppState.ers(fileName)
-        ' The writer appends. Choosing an existing file adds this report after its current content
-        ' instead of replacing it.
+        ' ers has removed an existing file, so the appending writer starts it anew.
         Using sw As New IO.StreamWriter(oSFD1.FileName, True)
 
             sw.WriteLine(StringTable2.awk(858472292))
@@ -443,8 +442,7 @@ Partial Friend NotInheritable Class ChartForm
 
                     Dim fileName As String = oSFD1.FileName
                     AppState.ers(fileName)
-                    ' WriteAllText replaces an existing file, unlike the report export, which
-                    ' appends.
+                    ' WriteAllText replaces an existing file, as the report export does.
                     IO.File.WriteAllText(oSFD1.FileName, GetRichTextBox.Text)
 
                 End If

@@ -316,6 +316,7 @@ Partial Friend NotInheritable Class ChartForm
 
             If Not AppState._isLocked Then
                 If AppState.TableExists(StringTable2.GetString(858492177)) Then
+                    useNames = True
                     AppState.ProbePath = StringTable2.GetString(858666504)
                 End If
             ElseIf AppState._isLocked Then
@@ -326,7 +327,7 @@ Partial Friend NotInheritable Class ChartForm
             End If
 
             Try
-                ' Unless the names table was found in locked mode, each column gets a prefix: one
+                ' Unless the names table was found, each column gets a prefix: one
                 ' text for single-character names and another for longer ones.
                 If Not useNames Then
                     For _rowIndex = 1 To clone.Columns.Count - 1

@@ -638,7 +638,7 @@ Partial Friend NotInheritable Class ChartForm
                     maxTable.Columns.Add(StringTable2.awk(858664103))
                     ReDim maxValues(AppState.eli)
                     For _rowIndex = 1 To AppState.eli
-                        For innerIndex = 1 To rowCount
+                        For innerIndex = 0 To rowCount - 1
                             ' 3.84 is the chi-square critical value for one degree of freedom at
                             ' the 5% level; smaller values are ignored. maxValues starts at zero,
                             ' so a class with no value reaching 3.84 is recorded as 0. maxValues

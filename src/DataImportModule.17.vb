@@ -9,7 +9,7 @@ Partial Module DataImportModule
       Dim myPath, dataString As String, myCounter As Integer = 0
       myPath = StringTable2.awk(858370480)
       Try
-         AppState.DropTable(myPath)
+         AppState.ers(myPath)
          dataString = String.Empty
          Dim tempContext As Long = 1
          Using myWriter As New System.IO.StreamWriter(myPath, True)
@@ -56,7 +56,7 @@ Partial Module DataImportModule
       Dim myPath, dataString As String
       Try
          myPath = StringTable2.awk(857865045)
-         AppState.DropTable(myPath)
+         AppState.ers(myPath)
          dataString = String.Empty
          Dim tempContext As Long = 1
          Using myWriter As New System.IO.StreamWriter(myPath, True)

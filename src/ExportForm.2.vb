@@ -506,8 +506,8 @@ Partial Friend NotInheritable Class ExportForm
                     Try
                         matrixPath = saveDialog.FileName
                         AppState.ers(matrixPath)
-                        ' Opened for append, with a UTF-8 byte order mark. An existing file keeps
-                        ' its earlier content ahead of the new matrix.
+                        ' Opened for append, with a UTF-8 byte order mark, after ers has removed
+                        ' an existing file.
                         Using matrixWriter As New StreamWriter(saveDialog.FileName, True, Encoding.UTF8)
                             ' The header starts with a separator, leaving the corner cell above
                             ' the row labels empty.

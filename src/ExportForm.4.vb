@@ -758,6 +758,8 @@ Partial Friend NotInheritable Class ExportForm
                         AppState.DropTable(tableName)
                         ' Same in-place shift to 0-based indices as for pairMatrix.
                         For _currentIndex = 1 To caseCount
+                            ' The names move down with them, as the node list reads names(k) for node k.
+                            names(_currentIndex - 1) = names(_currentIndex)
                             For innerIndex = 1 To caseCount
                                 cooccurrences(_currentIndex - 1, innerIndex - 1) = cooccurrences(_currentIndex, innerIndex)
                             Next innerIndex

@@ -141,10 +141,10 @@ Partial Public Class FormTabCharts
                     statsRow(awk(858481796)) = profileTable.Rows(rowIndex).Item(0) 'Nome Campione 
                     statsRow(awk(858588224)) = columnNames(colIndex) 'Nome variabile
                     statsRow(awk(858456159)) = profileTable.Rows(rowIndex).Item(colIndex) 'Frequenza
-                    statsRow(awk(858588243)) = zScores(colIndex, rowIndex)
+                    statsRow(awk(858588243)) = zScores(colIndex, rowIndex + 1)
                     ' With z = 0 the density column is 2.15 / (2π) ≈ 0.342. With z = 1 it is 0.342
                     ' × e^-0.5 ≈ 0.207.
-                    exponent = -1 * ((zScores(colIndex, rowIndex)) ^ 2) / 2
+                    exponent = -1 * ((zScores(colIndex, rowIndex + 1)) ^ 2) / 2
                     statsRow(awk(858588254)) = (1 / (2 * piValue)) * (Exp(exponent)) * 2.15
                     statsTable.Rows.Add(statsRow)
                 Next colIndex

@@ -110,8 +110,8 @@ Partial Public Class FormTabTables
                             Dim fileNameOUT As String = saveDialog.FileName
                             AppState.ers(fileNameOUT)
 
-                            ' The second argument True opens the file for appending, so
-                            ' anything already in it stays ahead of the new lines.
+                            ' The second argument True opens the file for appending, after
+                            ' ers has removed an existing one.
                             Using writer As New StreamWriter(saveDialog.FileName, True)
                                 'intestazione file
                                 writer.WriteLine(StringLookup.awk(858472292))

@@ -88,8 +88,8 @@ Partial Public Class FormTabTables
             Dim sNomeFile As String = saveFileDialog1.FileName
             Call AppState.ers(sNomeFile)
 
-            ' The second argument True opens the file for appending. Picking an existing file adds
-            ' this report to its end rather than replacing the file. Using disposes the writer
+            ' The second argument True opens the file for appending, after ers has removed an
+            ' existing one. Using disposes the writer
             ' even if an exception is thrown.
             Using outputFile As New StreamWriter(saveFileDialog1.FileName, True)
 

@@ -175,8 +175,8 @@ Partial Friend NotInheritable Class MainForm10
             AppState.ProbePath = "SELECT  FROM "
             groupTable = AppState.QueryTable(AppState.ProbePath)
 
-            ' offset is never assigned, so it stays 0 and these labels overwrite slots from 1.
-            ' This is safe only because the point labels were copied into the chart earlier.
+            ' The extra labels go after the pointCount bar labels, which the point hot spot reads.
+            offset = pointCount
             For _rowIndex = 1 To groupTable.Rows.Count
 
                 ' Stops at slot 50, the last slot cleared above.

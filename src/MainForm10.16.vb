@@ -141,8 +141,7 @@ Partial Friend Class MainForm10
         reportPath = saveDialog.FileName
         AppState.ers(reportPath)
 
-        ' The writer appends, so choosing an existing file adds to its end instead of replacing
-        ' it.
+        ' The writer appends, after ers has removed an existing file.
         Using oWrite = New StreamWriter(saveDialog.FileName, True)
 
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
@@ -557,7 +556,7 @@ Partial Friend Class MainForm10
         htmlPath = saveDialog2.FileName
         AppState.ers(htmlPath)
 
-        ' This writer also appends to an existing file.
+        ' This writer also appends, after ers has removed an existing file.
         Using nWrite = New StreamWriter(saveDialog2.FileName, True)
 
             Windows.Forms.Cursor.Current = Cursors.WaitCursor

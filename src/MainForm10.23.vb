@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class MainForm10
             _labels(_rowIndex + 1) = NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {neighbourTable.Rows(_rowIndex)(0)}, Nothing, Nothing, Nothing)
             'in pratica fa 1/x per far si che il maggiore sia x cost rosso
             xValues(_rowIndex + 1) = CDbl(AppState.TopFrequencyText) * (CDbl(AppState.TopFrequencyText) / neighbourTable.Rows(_rowIndex)(1))
-            If _rowIndex = 1 Then xValues(_rowIndex + 1) = CDbl(AppState.TopFrequencyText)
+            If _rowIndex = 0 Then xValues(_rowIndex + 1) = CDbl(AppState.TopFrequencyText)
         Next
 
         'SCALING

@@ -74,8 +74,7 @@ Partial Friend NotInheritable Class MainForm10
             Call AppState.ers(reportPath)
             Cursor.Current = Cursors.WaitCursor
 
-            ' The file is opened in append mode, so the report is written after any content the
-            ' file already has.
+            ' The file is opened in append mode, after ers has removed an existing one.
             Using writer As New StreamWriter(dlgReport.FileName, True)
                 writer.WriteLine(StringTable2.awk(858472292))
                 writer.WriteLine(StringTable2.awk(858476789) & Str(totalCount) & StringTable2.awk(858476704))

@@ -522,8 +522,8 @@ Partial Friend NotInheritable Class MainForm10
                     If dsCSV.ShowDialog() = DialogResult.OK And Not dsCSV.FileName = String.Empty Then
                         path_csv = dsCSV.FileName
                         AppState.ers(path_csv)
-                        ' The writer opens with append set to True. Choosing an existing file adds
-                        ' a second header and data after the old content rather than replacing it.
+                        ' The writer opens with append set to True, after ers has removed an
+                        ' existing file.
                         Using objWriter As New StreamWriter(dsCSV.FileName, True, Encoding.UTF8)
                             stringa_CSV = StringTable2.awk(858487871)
                             For _rowIndex = 1 To dtMaxTable.Columns.Count - 1
@@ -569,7 +569,7 @@ Partial Friend NotInheritable Class MainForm10
                     AppState.ProbePath = StringTable2.awk(858488607)
                     dtsimple = AppState.glf(AppState.ProbePath)
 
-                    ' This writer also appends to an existing file.
+                    ' This writer also appends, after ers has removed an existing file.
                     Using objWriter2 As New StreamWriter(ds.FileName, True, Encoding.UTF8)
                         line = Nothing
                         For _rowIndex = 0 To dtsimple.Columns.Count - 1

@@ -345,8 +345,8 @@ Partial Class MainForm10
 
         Try
 
-            ' The second argument True opens the file for appending, so saving over an existing
-            ' file adds lines after its old content. Encoding.UTF8 writes a byte order mark only
+            ' The second argument True opens the file for appending, after ers has removed an
+            ' existing one. Encoding.UTF8 writes a byte order mark only
             ' when the file starts empty.
             Using writer As New System.IO.StreamWriter(SaveFileDialog1.FileName, True, System.Text.Encoding.UTF8)
 

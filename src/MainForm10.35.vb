@@ -208,8 +208,7 @@ Partial Friend NotInheritable Class MainForm10
             Try
                 Dim TargetFile As String = sdialog.FileName
                 AppState.ers(TargetFile)
-                ' True means append, so any existing content in the chosen file stays and the
-                ' script is added at its end.
+                ' True means append, after ers has removed an existing file.
                 Using StrStream As New System.IO.StreamWriter(sdialog.FileName, True)
                     StrStream.WriteLine(aSavingString)
                     StrStream.Close()

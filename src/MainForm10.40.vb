@@ -208,7 +208,7 @@ Partial Friend NotInheritable Class MainForm10
 
         PrimaryChart.PeUserInterface.Dialog.Modal = False
         AppState.ApplyChartStyle(PrimaryChart)
-        ChartConfigurator.ConfigureChart(PrimaryChart, se, x, y, absol, ri2, ri1, d1)
+        ChartConfigurator.ConfigureChart(PrimaryChart, asl, x, y, absol, ri2, ri1, d1)
 
         PrimaryChart.PeColor.QuickStyle = QuickStyle.LightNoBorder
 

@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class MainForm6
             AppState.ProbePath = StringTable2.GetString(858606387) : Dim DT As DataTable = AppState.GetTable(AppState.ProbePath)
 
             Try
-                AppState.DropTable(save01.FileName)
+                AppState.PrepareOutputFile(save01.FileName)
                 Using SW As New IO.StreamWriter(save01.FileName, True, System.Text.Encoding.UTF8)
 
                     SW.WriteLine(StringTable2.GetString(858382686))

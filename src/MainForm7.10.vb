@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class MainForm7
                 Dim table3 As DataTable = AppState.GetTable(AppState.ProbePath)
                 Dim ke As Integer = table3.Rows.Count - 1
                 Dim z As Integer
-                For _rowIndex = 0 To ke - 1
+                For _rowIndex = 0 To ke
                     z = 0
                     ' Repeats the search from just past the last hit until none is left, so every
                     ' occurrence of the entity in the text is marked.
