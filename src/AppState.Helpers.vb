@@ -112,9 +112,6 @@ Partial Module AppState
     Public Sub UpdateStatus(ByVal sql As String)
         ExecuteSql(sql)
     End Sub
-    Public Sub VuotaTabella(ByVal sql As String)
-        ExecuteSql(sql)
-    End Sub
     Public Sub erp(ByVal sql As String)
         ExecuteSql(sql)
     End Sub
@@ -234,6 +231,11 @@ Partial Module AppState
         DropTable(name)
     End Sub
     Public Sub ert(ByVal name As String)
+        DropTable(name)
+    End Sub
+    ''' <summary>Its callers pass a table name ("Themes", "CouplesTable") and create that table
+    ''' right after it.</summary>
+    Public Sub VuotaTabella(ByVal name As String)
         DropTable(name)
     End Sub
     ' ---- other names for reading rows

@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class ChartForm
                 ' UseOldCoWord was set to True just above, so only the file check decides this.
                 If found = 1 And AppState.UseOldCoWord Then
                     AppState.ProbePath = StringTable2.GetText(858411312)
-                    AppState.PrepareFile(AppState.ProbePath)
+                    AppState.ExecuteSql(AppState.ProbePath)
                 End If
 
                 BuildGraph()
@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class ChartForm
                 ' UseOldCoWord was just set to False, so only the file check decides this.
                 If found = 1 And AppState.UseOldCoWord = False Then
                     AppState.ProbePath = StringTable2.GetText(858411505)
-                    AppState.PrepareFile(AppState.ProbePath)
+                    AppState.ExecuteSql(AppState.ProbePath)
                 End If
 
                 BuildGraph()
@@ -375,7 +375,7 @@ Partial Friend NotInheritable Class ChartForm
         resetPath = StringTable2.GetText(858712897)
         AppState.ResetFile(resetPath)
         AppState.ProbePath = StringTable2.GetText(858710861)
-        AppState.PrepareFile(AppState.ProbePath)
+        AppState.ExecuteSql(AppState.ProbePath)
 
         'sono qui solo se tab 1 way
 

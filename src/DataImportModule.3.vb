@@ -216,11 +216,11 @@ Partial Module DataImportModule
         For r As Integer = 0 To matrixTable.Rows.Count - 1
             For c As Integer = 2 To columnCount + 1
                 If matrixTable.Rows(r)(c) > thresholds(r) Then
-                    ' data rows are 1-based, matching the label index, while its columns are
-                    ' 0-based.
-                    data(r + 1, c - 2) = CDbl(matrixTable.Rows(r)(c))
+                    ' data rows are 1-based, matching the label index, and so are its columns,
+                    ' which ComputeCrossProducts reads from 1 to columnCount.
+                    data(r + 1, c - 1) = CDbl(matrixTable.Rows(r)(c))
                 Else
-                    data(r + 1, c - 2) = 0
+                    data(r + 1, c - 1) = 0
                 End If
             Next
         Next
@@ -244,7 +244,7 @@ Partial Module DataImportModule
         result.Columns.Add(StringTable2.GetString(858392554))
         Try
             For i As Integer = 1 To rowTotal
-                For j As Integer = 2 To rowTotal - 1
+                For j As Integer = i + 1 To rowTotal
                     ' Products of 0.005 or less are not written.
                     If products(i, j) > 0.005 Then
                         Dim newRow As DataRow = result.NewRow

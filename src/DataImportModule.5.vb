@@ -27,43 +27,43 @@ Partial Module DataImportModule
         ' not mix into this run.
         Dim selString As String
         selString = StringTable2.GetString(858393557)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858393876)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858394068)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858435039)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858426811)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434992)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858394165)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434954)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434659)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434676)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858406051)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434639)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434598)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434623)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434577)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434795)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434763)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434729)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858405609)
-        RunStatement(selString)
+        DropTable(selString)
         ' Marks results as stale until the analysis below completes.
         ResultsReady = False
 
@@ -73,7 +73,7 @@ Partial Module DataImportModule
         Dim choro As String = 0
         Dim ListOfVarStruc As String
         ListOfVarStruc = StringTable2.GetString(858428997)
-        RunStatement(ListOfVarStruc)
+        DropTable(ListOfVarStruc)
 
 
         If ekz(1) <> StringTable2.GetString(858431215) Then
@@ -106,15 +106,15 @@ Partial Module DataImportModule
 
             If elr(16) <> 2 Then
                 ListOfVarStruc = StringTable2.GetString(858435247)
-                RunStatement(ListOfVarStruc)
+                DropTable(ListOfVarStruc)
 
                 selString = StringTable2.GetString(858333860)
-                RunStatement(selString)
+                DropTable(selString)
                 ProbePath = StringTable2.GetString(857812196)
                 RunQuery(ProbePath)
 
                 ListOfVarStruc = StringTable2.GetString(858428997)
-                RunStatement(ListOfVarStruc)
+                DropTable(ListOfVarStruc)
 
                 If ekz(1) <> StringTable2.GetString(858431215) Then
                     ProbePath = StringTable2.GetString(857812820)
@@ -123,9 +123,9 @@ Partial Module DataImportModule
                 End If
                 RunQuery(ProbePath)
                 selString = StringTable2.GetString(858333860)
-                RunStatement(selString)
+                DropTable(selString)
                 ListOfVarStruc = StringTable2.GetString(858435247)
-                RunStatement(ListOfVarStruc)
+                DropTable(ListOfVarStruc)
             End If
         End If
         Dim LineStartWord As Short = 0
@@ -138,7 +138,7 @@ Partial Module DataImportModule
         ' Skipped when Options(16) is 1, whatever the row count was.
         If LineStartWord = 1 And Not elr(16) = 1 And ekz(1) = StringTable2.GetString(858431215) Then 'ENG
             ListOfVarStruc = StringTable2.GetString(858428997)
-            RunStatement(ListOfVarStruc)
+            DropTable(ListOfVarStruc)
 
 
             ProbePath = StringTable2.GetString(857812065)
@@ -176,7 +176,7 @@ Partial Module DataImportModule
             Dim Rh As String = StringTable2.GetString(858428997)
             Dim prffix As String
             selString = StringTable2.GetString(858434705)
-            RunStatement(selString)
+            DropTable(selString)
 
             prffix = StringTable2.GetString(858494920)
             ReportBuilder.BuildReportTables(Al, ss, Rh, XY, range, prffix)
@@ -223,7 +223,7 @@ Partial Module DataImportModule
             ProbePath = StringTable2.GetString(857812690)
             RunQuery(ProbePath)
             selString = StringTable2.GetString(858434795)
-            RunStatement(selString)
+            DropTable(selString)
             ProbePath = StringTable2.GetString(857809226)
             RunQuery(ProbePath)
             selString = StringTable2.GetString(857812678)
@@ -349,7 +349,7 @@ Partial Module DataImportModule
         RunStatement(selString)
 
         selString = StringTable2.GetString(858434676)
-        RunStatement(selString)
+        DropTable(selString)
 
 
         ProbePath = StringTable2.GetString(857810518)
@@ -437,27 +437,27 @@ Partial Module DataImportModule
         Dim prefx As String
         selString = StringTable2.GetString(858434795)
 
-        RunStatement(selString)
+        DropTable(selString)
 
         selString = StringTable2.GetString(858434577)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434729)
-        RunStatement(selString)
+        DropTable(selString)
         selString = StringTable2.GetString(858434690)
-        RunStatement(selString)
+        DropTable(selString)
 
         If ekz(1) = StringTable2.GetString(858431215) Then 'ENG
             selString = StringTable2.GetString(858434598)
-            RunStatement(selString)
+            DropTable(selString)
 
             selString = StringTable2.GetString(858712149)
-            RunStatement(selString)
+            DropTable(selString)
 
             selString = StringTable2.GetString(858434639)
-            RunStatement(selString)
+            DropTable(selString)
 
             selString = StringTable2.GetString(858428975)
-            RunStatement(selString)
+            DropTable(selString)
 
         End If
         Dim nCases As Integer
@@ -486,7 +486,7 @@ Partial Module DataImportModule
         Rh = StringTable2.GetString(858428997)
 
         selString = StringTable2.GetString(858434705)
-        RunStatement(selString)
+        DropTable(selString)
         ' The prefix differs from the one RunStartup passes on the large-table path.
         prefx = StringTable2.GetString(858292892)
         ReportBuilder.BuildReportTables(al, ss, Rh, XY, range, prefx)

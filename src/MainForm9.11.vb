@@ -120,7 +120,7 @@ Partial Friend NotInheritable Class MainForm9
         Else
             AppState.ResetFile(StringTable2.GetString(858421562))
             AppState.ProbePath = StringTable2.GetString(858421513)
-            AppState.PrepareFile(AppState.ProbePath)
+            AppState.ExecuteSql(AppState.ProbePath)
 
             Dim ABZ_WORD_TO_MAP As DataTable = New DataTable
             ABZ_WORD_TO_MAP.Columns.Add(StringTable2.GetString(858394103))
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class MainForm9
 
             AppState.ResetFile(StringTable2.GetString(858409556))
             AppState.ProbePath = StringTable2.GetString(858409627)
-            AppState.PrepareFile(AppState.ProbePath)
+            AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetString(858410413)
             Dim ABZ_YEAR As DataTable = AppState.GetDataTableFromTabFile(AppState.ProbePath)
 

@@ -147,7 +147,7 @@ Partial Module ReportBuilder
                 AppState.elj = 99
             Else
                 cad = StringTable2.awk(858379640)
-                AppState.RunCommand(cad)
+                AppState.ExecuteSql(cad)
                 ' CaseLabels is 1-based with index 0 unused. The label query must return no more
                 ' than nCases rows, or the assignment goes out of range.
                 ReDim AppState.CaseLabels(nCases)
