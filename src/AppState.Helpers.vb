@@ -112,9 +112,6 @@ Partial Module AppState
     Public Sub UpdateStatus(ByVal sql As String)
         ExecuteSql(sql)
     End Sub
-    Public Sub erp(ByVal sql As String)
-        ExecuteSql(sql)
-    End Sub
     Public Sub RunSql(ByVal sql As String)
         ExecuteSql(sql)
     End Sub
@@ -1253,6 +1250,10 @@ Partial Module AppState
         ApplyChartTheme(chart)
     End Sub
     Public Sub AssignManyItems(ByRef chart As Object)
+        ApplyChartTheme(chart)
+    End Sub
+    ''' <summary>Its two callers hand it a chart control as Object and store back what it leaves.</summary>
+    Public Sub erp(ByRef chart As Object)
         ApplyChartTheme(chart)
     End Sub
 
