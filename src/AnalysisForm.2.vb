@@ -520,8 +520,7 @@ Partial Friend NotInheritable Class AnalysisForm
                 Else
                     fileName = saveDialog.FileName
                     AppState.PrepareFile(fileName)
-                    ' The writer appends, so exporting twice to the same file adds a second block
-                    ' instead of replacing the first.
+                    ' The writer appends, after PrepareFile has removed an existing file.
                     Using writer As New StreamWriter(saveDialog.FileName, True, System.Text.Encoding.UTF8)
                         FileClose(1)
                         FileOpen(1, defaultName, Microsoft.VisualBasic.OpenMode.Output)

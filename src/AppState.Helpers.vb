@@ -230,8 +230,8 @@ Partial Module AppState
     Public Sub ert(ByVal name As String)
         DropTable(name)
     End Sub
-    ''' <summary>Its callers pass a table name ("Themes", "CouplesTable") and create that table
-    ''' right after it.</summary>
+    ''' <summary>Its callers pass a table name ("Themes", "CouplesTable"), which they create
+    ''' after it or clear at the end.</summary>
     Public Sub VuotaTabella(ByVal name As String)
         DropTable(name)
     End Sub
@@ -1046,29 +1046,31 @@ Partial Module AppState
     Public Sub ers(ByVal path As String)
         DeleteFile(path)
     End Sub
+    ''' <summary>These names stand where ers stands at its twins: between the save dialog and the
+    ''' writer that opens the chosen file for appending, so they remove the file too.</summary>
     Public Sub PrepareOutputFile(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub PrepareFile(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub RegisterOutputFile(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub UNICODE_CorrectFile(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub PrepareReportFile(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub CheckFileInUse(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub RememberExportPath(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub putSlash(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub ProcessOutputFile(ByVal path As String)
         SaveLastFolder(path)
@@ -1077,7 +1079,7 @@ Partial Module AppState
         SaveLastFolder(path)
     End Sub
     Public Sub DropLock(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
 
     ''' <summary>

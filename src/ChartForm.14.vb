@@ -246,8 +246,7 @@ Partial Friend NotInheritable Class ChartForm
             Else
                 reportPath = reportDialog.FileName
                 AppState.PrepareOutputFile(reportPath)
-                ' The writer opens in append mode, so any text already in the file stays ahead of
-                ' the new lines. PrepareOutputFile runs on the same path just before it opens.
+                ' The writer appends, after PrepareOutputFile has removed an existing file.
                 Using writer As New StreamWriter(reportDialog.FileName, True)
                     writer.WriteLine(StringTable2.GetString(858472292))
                     writer.WriteLine(StringTable2.GetString(858479456))

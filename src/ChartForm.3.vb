@@ -743,9 +743,8 @@ Partial Friend NotInheritable Class ChartForm
                                     Dim outputFile As String = saveDialog.FileName
                                     AppState.RegisterOutputFile(outputFile)
 
-                                    ' Opened in append mode. Choosing an existing file adds the
-                                    ' header and rows after its current content instead of
-                                    ' replacing it.
+                                    ' Opened in append mode, after RegisterOutputFile
+                                    ' has removed an existing file.
                                     Using sw As New StreamWriter(saveDialog.FileName, True)
                                         sw.WriteLine(StringTable2.GetString(858386408))
                                         For _rowIndex = 0 To tableRows - 1

@@ -308,8 +308,7 @@ Partial Friend NotInheritable Class ChartForm
             AppState.PrepareFile(fileName)
             totalSum = 0
             diagonalSum = 0
-            ' The writer opens in append mode, so whatever PrepareFile leaves in the file stays
-            ' ahead of the report.
+            ' The writer opens in append mode after PrepareFile has removed an existing file.
             Using writer As New StreamWriter(saveDialog.FileName, True)
                 Cursor.Current = Cursors.WaitCursor
                 writer.WriteLine(StringTable2.GetString(858472292))

@@ -446,8 +446,7 @@ Partial Module DataImportModule
                 End If
                 AppState.PrepareReportFile((reportPath))
 
-                ' The file is opened for appending, so anything already at reportPath stays ahead
-                ' of this output.
+                ' Opened for appending, after PrepareReportFile has removed an existing file.
                 Using writer As New StreamWriter(reportPath, True)
                     writer.WriteLine(StringTable2.GetString(858472292))
                     writer.WriteLine(StringTable2.GetString(857844572))

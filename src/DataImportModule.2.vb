@@ -592,8 +592,8 @@ Partial Module DataImportModule
                 Try
                     Dim valx As String = otp1.FileName
                     AppState.PrepareOutputFile(valx)
-                    ' The second argument True opens the file in append mode, so existing content
-                    ' is kept ahead of this text.
+                    ' The second argument True opens the file in append mode, after
+                    ' PrepareOutputFile has removed an existing file.
                     Using sw As New System.IO.StreamWriter(otp1.FileName, True)
                         sw.WriteLine(xml)
                         ' The writer is closed before Process.Start, so the text is flushed and

@@ -615,8 +615,7 @@ Partial Module DataImportModule
                 ' saved table is still dropped afterwards.
                 AppState.CheckFileInUse(SaveFileDialog1.FileName)
 
-                ' Append mode is on, so picking an existing file adds this report after its
-                ' current content instead of replacing it.
+                ' Append mode is on, after CheckFileInUse has removed an existing file.
                 Using sw As System.IO.StreamWriter = New System.IO.StreamWriter(SaveFileDialog1.FileName, True)
 
                     sw.WriteLine(reportText)

@@ -39,8 +39,8 @@ Partial Friend NotInheritable Class ExportForm
         If dialog.ShowDialog = DialogResult.OK Then
             Dim nomefile As String = dialog.FileName
             AppState.putSlash(nomefile)
-            ' This writer overwrites the chosen file, unlike the matrix writers below, which
-            ' append to it.
+            ' This writer overwrites the chosen file. The matrix writers below append, but only
+            ' after putSlash has removed an existing file.
             Dim outFile As New System.IO.StreamWriter(dialog.FileName)
             outFile.Write(stringa)
             outFile.Close()
@@ -86,8 +86,7 @@ Partial Friend NotInheritable Class ExportForm
             Try
                 Dim nomeAttributo As String = export.FileName
                 AppState.putSlash(nomeAttributo)
-                ' The second argument is True, so picking an existing file appends a new table
-                ' after its old content.
+                ' The writer opens in append mode after putSlash has removed an existing file.
                 Using sw As New StreamWriter(export.FileName, True, System.Text.Encoding.UTF8)
                     contenuto = String.Empty
                     ' The header starts with a separator, which leaves the top-left cell empty.
@@ -242,7 +241,7 @@ Partial Friend NotInheritable Class ExportForm
             Try
                 Dim nomeAttributo As String = export.FileName
                 AppState.putSlash(nomeAttributo)
-                ' This appends as well, so an existing file keeps its earlier content.
+                ' This appends as well, after putSlash has removed an existing file.
                 Using sw As New StreamWriter(export.FileName, True, System.Text.Encoding.UTF8)
                     contenuto = String.Empty
                     contenuto = StringTable2.GetString(858451712) 'scrive la prima riga

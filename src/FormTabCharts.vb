@@ -205,8 +205,7 @@ Partial Public Class FormTabCharts
         AppState.UNICODE_CorrectFile(nomeFile)
 
         Dim objWriter As System.IO.StreamWriter
-        ' The second argument opens in append mode, so choosing an existing file keeps its content
-        ' and adds this block after it.
+        ' The writer opens in append mode after UNICODE_CorrectFile has removed an existing file.
         objWriter = New System.IO.StreamWriter(SFD.FileName, True)
         Try
             objWriter.WriteLine("<language>")

@@ -234,8 +234,7 @@ Partial Friend NotInheritable Class GalleryForm
                     fileName = saveDialog.FileName
                     AppState.PrepareOutputFile(fileName)
 
-                    ' The file is opened in append mode. Any content that PrepareOutputFile leaves
-                    ' in the file stays ahead of this report.
+                    ' The writer appends, after PrepareOutputFile has removed an existing file.
                     Using writer As New StreamWriter(saveDialog.FileName, True)
                         writer.WriteLine(StringTable2.GetString(858472292))
                         writer.WriteLine(StringTable2.GetString(858326971))

@@ -204,8 +204,7 @@ Partial Friend NotInheritable Class MainForm10
           myDialog1.FileName = String.Empty Then Exit Sub
 
         Dim FN_set As String = myDialog1.FileName() : AppState.DropLock(FN_set)
-        ' The writer opens in append mode, so choosing an existing file adds this report after its
-        ' old contents.
+        ' The writer opens in append mode after DropLock has removed an existing file.
         Using Sw As New System.IO.StreamWriter(myDialog1.FileName, True)
 
             Sw.WriteLine(StringTable2.GetText(858472292))

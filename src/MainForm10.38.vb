@@ -267,8 +267,7 @@ Partial Friend NotInheritable Class MainForm10
             AppState.ProbePath = StringTable2.GetString(858513359) : Dim dt As DataTable = AppState.GetTable(AppState.ProbePath)
             Try
                 Dim fn As String = .FileName : AppState.PrepareFile(fn)
-                ' The writer appends, so the output follows whatever PrepareFile leaves in the
-                ' file.
+                ' The writer opens in append mode after PrepareFile has removed an existing file.
                 Using sw As New StreamWriter(.FileName, True)
                     Dim qta As String, gi As Integer
                     For _rowIndex = 0 To dt.Rows.Count - 1

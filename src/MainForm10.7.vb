@@ -349,8 +349,8 @@ Partial Friend NotInheritable Class MainForm10
             Next
             ' Mode 3 adds its own list after the counter reset.
             If AppState.AnalysisMode = 3 Then
-                ' TryExecuteSql acts as a probe. Only when it succeeds are the next statement,
-                ' ClearTable and a second run of the same probe statement executed. When it fails,
+                ' TryExecuteSql acts as a probe. Only when it succeeds are the next drop, the
+                ' statement and the drop of the probed name executed. When it fails,
                 ' those three steps are skipped and the unconditional mode 3 list still runs.
                 sql = StringTable2.GetString(858435387)
                 If AppState.TryExecuteSql(sql) Then

@@ -45,8 +45,7 @@ Partial NotInheritable Class MainForm7
         Dim savedPath As String = dialog.FileName
         AppState.RememberExportPath(savedPath)
 
-        ' The second argument opens the file for appending, so choosing an existing file adds this
-        ' report after its old content instead of replacing it.
+        ' The writer opens in append mode after RememberExportPath has removed an existing file.
         Using writer As New StreamWriter(dialog.FileName, True)
             writer.WriteLine(StringTable2.GetString(858472292))
             writer.WriteLine(StringTable2.GetString(858643872))

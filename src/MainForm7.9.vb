@@ -165,8 +165,7 @@ Partial Friend NotInheritable Class MainForm7
                     Cursor.Current = Cursors.WaitCursor
                     outputPath = saveDialog.FileName
                     AppState.PrepareOutputFile(outputPath)
-                    ' The writer opens in append mode, so the report lands after whatever
-                    ' PrepareOutputFile left in the file.
+                    ' The writer appends, after PrepareOutputFile has removed an existing file.
                     Using writer As New StreamWriter(saveDialog.FileName, True)
                         writer.WriteLine(StringTable2.GetString(858472292))
                         writer.WriteLine(StringTable2.GetString(857869219))

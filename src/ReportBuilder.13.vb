@@ -395,8 +395,7 @@ Partial Module ReportBuilder
             csn2 = save.FileName
             AppState.PrepareOutputFile(csn2)
 
-            ' The writer opens in append mode, so anything already in the file stays ahead of the
-            ' page.
+            ' The writer opens in append mode after PrepareOutputFile has removed an existing file.
             Using outf As System.IO.StreamWriter = New System.IO.StreamWriter(save.FileName, True)
                 outf.WriteLine(nome)
                 ' The file is closed before Process.Start so the program that opens it sees the

@@ -399,8 +399,7 @@ Partial Module ReportBuilder
             outputPath = saveDialog.FileName
             AppState.PrepareOutputFile(outputPath)
 
-            ' The second argument opens the file for appending, so anything already in it stays
-            ' ahead of the report.
+            ' The writer opens in append mode after PrepareOutputFile has removed an existing file.
             Using writer As New StreamWriter(saveDialog.FileName, True)
                 writer.WriteLine(StringTable2.GetText(858472292))
                 writer.WriteLine(StringTable2.GetText(858485242))
