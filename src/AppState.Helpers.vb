@@ -1046,8 +1046,8 @@ Partial Module AppState
     Public Sub ers(ByVal path As String)
         DeleteFile(path)
     End Sub
-    ''' <summary>These names stand where ers stands at its twins: between the save dialog and the
-    ''' writer that opens the chosen file for appending, so they remove the file too.</summary>
+    ''' <summary>These names stand where ers stands at its twins: just before the writer of the
+    ''' chosen file (mostly after a save dialog, mostly appending), so they remove the file too.</summary>
     Public Sub PrepareOutputFile(ByVal path As String)
         DeleteFile(path)
     End Sub

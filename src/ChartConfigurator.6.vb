@@ -164,8 +164,8 @@ Partial Module ChartConfigurator
 
             String1 = filerow
 
-            ' The file is removed first, as ExportMatrixReport does with the same file, so the
-            ' appending writer holds this run's output only.
+            ' The file is removed first, as ChartConfigurator.7's twin does with its file of this
+            ' name, so the appending writer holds this run's output only.
             AppState.DeleteFile(String1)
 
             Using mySTREAM As New StreamWriter(filerow, True)
