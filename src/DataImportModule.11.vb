@@ -93,7 +93,7 @@ Partial Module DataImportModule
 
         Call LogCreate(iddoc)
 
-        ' Append mode adds the report to the end of an existing file rather than replacing it.
+        ' Append mode, after LogCreate has removed an existing file.
         Using sW As New StreamWriter(saT.FileName, True)
             Cursor.Current = Cursors.Default
             sW.WriteLine(ChrW(8) & ChrW(7))

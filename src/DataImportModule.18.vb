@@ -54,8 +54,10 @@ Partial Module DataImportModule
         AppState.TraceProcedure(stepName)
     End Sub
 
+    ''' <summary>Starts the chosen report file anew: it stands where ers stands at its twins,
+    ''' between the save dialog and the appending writer.</summary>
     Public Sub LogCreate(ByVal fileName As String)
-        AppState.TraceProcedure(fileName)
+        AppState.DeleteFile(fileName)
     End Sub
 
     ''' <summary>True once the grouping table of that name has been built.</summary>

@@ -197,9 +197,8 @@ Partial Public Class FormTabTables
                                         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
                                         Dim exportFile As String = dlgExportToTxt2.FileName
                                         LTrimFile(exportFile)
-                                        ' True opens the file for appending. If the chosen file
-                                        ' already exists, the sequences go after whatever it holds
-                                        ' once LTrimFile has run.
+                                        ' True opens the file for appending, after LTrimFile has
+                                        ' removed an existing one.
                                         Using sw As New StreamWriter(dlgExportToTxt2.FileName, True)
                                             Dim cronw As String = Trim(Combo1.Text)
                                             ProbePath = alfa(499) & DbPrefix & alfa(500) & DbPrefix & alfa(501) & cronw & alfa(502)

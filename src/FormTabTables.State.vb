@@ -36,11 +36,10 @@ Partial Public Class FormTabTables
         AppState.ExportGrid(grid, fileName)
     End Sub
 
-    ''' <summary>Strips the leading blanks of every line of the file, when it exists.</summary>
+    ''' <summary>Removes the chosen file before the appending writer opens it, as the program's
+    ''' other exports do with DeleteFile or ers at the same place.</summary>
     Private Sub LTrimFile(ByVal path As String)
-        If System.IO.File.Exists(path) Then
-            System.IO.File.WriteAllLines(path, System.IO.File.ReadAllLines(path).Select(Function(l) LTrim(l)).ToArray())
-        End If
+        AppState.DeleteFile(path)
     End Sub
 
     ''' <summary>Collapses the white space of a sequence text before it is written.</summary>
