@@ -438,16 +438,16 @@ Partial Friend NotInheritable Class MainForm10
                 Case Is = 1
                     ' This matches the quadrant of the first case: x lies between about minus
                     ' hh/ww and 0, and y between 0 and 1, with a margin on each side.
-                    SetPrimaryChart.PeGrid.Configure.ManualMaxX = -1.2
-                    SetPrimaryChart.PeGrid.Configure.ManualMinX = 0.5
+                    SetPrimaryChart.PeGrid.Configure.ManualMinX = -1.2
+                    SetPrimaryChart.PeGrid.Configure.ManualMaxX = 0.5
                     SetPrimaryChart.PeGrid.Configure.ManualMaxY = 1.2
                     SetPrimaryChart.PeGrid.Configure.ManualMinY = -0.2
                 Case Is = 2
                     ' This mirrors the first case, with x positive and y negative.
                     SetPrimaryChart.PeGrid.Configure.ManualMaxX = 1.2
                     SetPrimaryChart.PeGrid.Configure.ManualMinX = -0.5
-                    SetPrimaryChart.PeGrid.Configure.ManualMaxY = -1.2
-                    SetPrimaryChart.PeGrid.Configure.ManualMinY = 0.2
+                    SetPrimaryChart.PeGrid.Configure.ManualMinY = -1.2
+                    SetPrimaryChart.PeGrid.Configure.ManualMaxY = 0.2
 
             End Select
 
