@@ -253,7 +253,7 @@ Partial Module ReportBuilder
                     dtAlt = AppState.GetTable(cad)
                     rowCount = dtAlt.Rows.Count
                     For j = 0 To rowCount - 1
-                        If dtAlt.Rows(j)(2) > 2 Then
+                        If dtAlt.Rows(j)(2) > 0 Then
                             rowTotals(CInt(dtAlt.Rows(j)(0))) = rowTotals(CInt(dtAlt.Rows(j)(0))) + dtAlt.Rows(j)(2)
                         End If
                     Next
