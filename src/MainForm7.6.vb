@@ -521,6 +521,7 @@ Partial Friend NotInheritable Class MainForm7
             AppState.ProbePath = StringTable2.GetString(858281290)
             variables = AppState.GetTable(AppState.ProbePath)
             rowCount = variables.Rows.Count
+            firstValue = variables.Rows(0)(0)
             For index = 0 To rowCount - 1
                 LanguageComboBox.Items.Add(variables.Rows(index)(0))
             Next index
