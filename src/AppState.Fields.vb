@@ -1091,7 +1091,15 @@ Partial Module AppState
     Public QuaTyMapAssoc As Integer
     Public QueryResult As Integer
     Public QueryText As String
-    Public RangeCheckResult As Integer
+    ' DataImportModule.10's name for the nMax that ShowRangeWarning (DataImportModule.11) leaves at 99999 when the import must stop.
+    Public Property RangeCheckResult As Integer
+        Get
+            Return DataImportModule.nMax
+        End Get
+        Set(value As Integer)
+            DataImportModule.nMax = value
+        End Set
+    End Property
     Public RawValuesMode As Boolean
     Public RecordCount As Integer
     Public RecordCounters(16) As Integer
@@ -1283,7 +1291,15 @@ Partial Module AppState
     End Property
     Public SessionCount As Integer
     Public SessionCounter As Integer
-    Public SessionState As Integer
+    ' AnalysisForm's name for elj: it sets 2 before RunCalculation and tests its 99 after, as DataImportModule.9 does with elj.
+    Public Property SessionState As Integer
+        Get
+            Return elj
+        End Get
+        Set(value As Integer)
+            elj = value
+        End Set
+    End Property
     ' The ekz slots, as Selections in the twin code of MainForm10.9.
     Public ReadOnly Property SessionTexts As String()
         Get
@@ -1532,7 +1548,15 @@ Partial Module AppState
     Public WordMode As Boolean
     Public WordsPerBase As Boolean
     Public WorkerEnded As Boolean
-    Public WorkflowStep As Integer
+    ' RunSetupWorkflow's name for elj: its callers set 1 before it and test the 99 it leaves (elj in DataImportModule.9, ChartForm.10).
+    Public Property WorkflowStep As Integer
+        Get
+            Return elj
+        End Get
+        Set(value As Integer)
+            elj = value
+        End Set
+    End Property
     Public WorkFolder As String
     Public WorkMode As Integer
     Public Xls_simboli_tabella(40) As String

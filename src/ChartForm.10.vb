@@ -317,15 +317,15 @@ Partial Friend NotInheritable Class ChartForm
         AppState.ExportTableToFile(listTable, StringTable2.GetText(858431817))
 
         ' These values are in place before RunCalculation. Both later reset paths return
-        ' ValidationCode, ReadMode and SourceMode to 0.
+        ' ValidationCode, ReadMode and elj to 0.
         AppState.ValidationCode = 2
         AppState.Tokens(1) = String.Empty
         AppState.ReadMode = 2
 
         If AppState._isLocked = False Then
-            AppState.SourceMode = 1
+            AppState.elj = 1
         Else
-            AppState.SourceMode = 2
+            AppState.elj = 2
         End If
 
         Dim savedOption As Short
@@ -394,8 +394,8 @@ Partial Friend NotInheritable Class ChartForm
 
                 ReportBuilder.RunSetupWorkflow()
 
-                ' RunSetupWorkflow leaving SourceMode at 99 is treated as a cancel.
-                If AppState.SourceMode = 99 Then
+                ' RunSetupWorkflow leaving elj at 99 is treated as a cancel.
+                If AppState.elj = 99 Then
                     ResetSession()
                 Else
 
@@ -413,7 +413,7 @@ Partial Friend NotInheritable Class ChartForm
                     AppState.ValidationCode = 0
                     AppState.Tokens(1) = String.Empty
                     AppState.ReadMode = 0
-                    AppState.SourceMode = 0
+                    AppState.elj = 0
                     AppState.elr(13) = 3
 
                     LoadAndReport()
@@ -503,7 +503,7 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.ValidationCode = 0
                 AppState.Tokens(1) = String.Empty
                 AppState.ReadMode = 0
-                AppState.SourceMode = 0
+                AppState.elj = 0
                 AppState.elr(13) = 3
                 ' ViewCode is set to 987 only on the locked Yes path.
                 AppState.ViewCode = 987

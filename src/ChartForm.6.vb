@@ -21,11 +21,11 @@ Partial Friend NotInheritable Class ChartForm
     Dim TavUni As Integer
     Dim TavUnis As Integer
 
-    ' In locked mode, a StatusCode of 1414 or 228 is reset to 0 and the method returns before any
-    ' control changes.
+    ' In locked mode, the 1414 (or 228) that GenerateReport leaves in elm is reset to 0 and the
+    ' method returns before any control changes.
     If AppState._isLocked = True Then
-      If AppState.StatusCode = 1414 Or AppState.StatusCode = 228 Then
-        AppState.StatusCode = 0
+      If AppState.elm = 1414 Or AppState.elm = 228 Then
+        AppState.elm = 0
         Exit Sub
       ElseIf AppState.elr(13) = 3 Then
         SaveButton.Enabled = False

@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class MainForm7
         '     Distribution of FREQUENCIES of words --> Dendrogramma
         '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 
-        If AppState.ela = 99999 Then AppState.ela = 0 : Exit Sub
+        If DataImportModule.nMax = 99999 Then AppState.ela = 0 : Exit Sub
 
         AppState.ela = 0 : AppState.emu = 13
 

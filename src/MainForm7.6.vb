@@ -9,9 +9,9 @@ Partial Friend NotInheritable Class MainForm7
     Private Sub RunMainAction(ByVal sender As Object, ByVal e As System.EventArgs) Handles AnalysisButton.Click
 
         DataImportModule.ShowRangeWarning()
-        ' A TextCount of 99999 on entry skips the whole run. Both branches reset the count to 0
-        ' before anything else is read.
-        If AppState.TextCount = 99999 Then
+        ' The 99999 ShowRangeWarning leaves in nMax (a distinct-word count out of range) skips the
+        ' whole run. Both branches reset TextCount to 0 before anything else is read.
+        If DataImportModule.nMax = 99999 Then
             AppState.TextCount = 0
         Else
             AppState.TextCount = 0

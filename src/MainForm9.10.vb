@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class MainForm9
 
         AnalysisMode = AnalysisMode
 
-        If AnalysisMode = 13 Then
+        If emu = 13 Then
             ChartTitle = Messages(1151) & StringTable2.GetString(858417079)
         Else
             ChartTitle = Messages(1151) & StringTable2.GetString(858417031) & ekz(11)
