@@ -413,7 +413,15 @@ Partial Module AppState
     Public DIM_Key_Label As String
     Public DimensionCount As Integer
     Public DirSav As String
-    Public DisplayMode As Integer
+    ' MainForm10.3's name for ChartMode: it sets 1 just before LoadChart, its only caller, whose one mode test is ChartMode = 1.
+    Public Property DisplayMode As Integer
+        Get
+            Return ChartMode
+        End Get
+        Set(value As Integer)
+            ChartMode = value
+        End Set
+    End Property
     Public DisplayOption As Integer
     Public DisplaySubMode As Integer
     Public DisplayValue As Double
