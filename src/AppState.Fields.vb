@@ -281,7 +281,15 @@ Partial Module AppState
             AnalysisMode = value
         End Set
     End Property
-    Public CorpusName As String
+    ' DataImportModule.ExportReport's name for ReportTitle: its three callers (GalleryForm.11) set ReportTitle just before, for the title slot ExportForm.4 fills with ReportTitle.
+    Public Property CorpusName As String
+        Get
+            Return ReportTitle
+        End Get
+        Set(value As String)
+            ReportTitle = value
+        End Set
+    End Property
     ' MainForm3's tools rewrite the corpus its caller imports (FilePath), as name and extension.
     Public ReadOnly Property CorpusOpenFile As String
         Get
@@ -752,7 +760,15 @@ Partial Module AppState
     Public Import_Aborted As Integer
     Public ImportActive As Boolean
     Public ImportMode As Integer
-    Public ImportState As Integer
+    ' MainForm8.6's name for ViewMode: it sets 2 just before opening the gallery with the theme marker in ekz(1), and GalleryForm.3 opens the theme view on ViewMode = 2.
+    Public Property ImportState As Integer
+        Get
+            Return ViewMode
+        End Get
+        Set(value As Integer)
+            ViewMode = value
+        End Set
+    End Property
     Public ImpPointsFromMenu As Integer
     Public InitFlag As Boolean
     Public InputCorpus As String
@@ -1047,7 +1063,15 @@ Partial Module AppState
     Public ProbeSize As Integer
     Public ProbeValue As Integer
     Public ProbeWordsActive As Boolean
-    Public ProceedOk As Boolean
+    ' MainForm8.6's name for ele around RunSetupFlow, which clears it when the reset is declined.
+    Public Property ProceedOk As Boolean
+        Get
+            Return ele
+        End Get
+        Set(value As Boolean)
+            ele = value
+        End Set
+    End Property
     Public ProcessingMode As Integer
     ' The elr slots: ChartForm.3 consumes slot 1 = 6 as its twin ChartForm.4 consumes elr(1).
     Public ReadOnly Property ProcessStatus As Integer()
@@ -1566,7 +1590,15 @@ Partial Module AppState
         End Set
     End Property
     Public WorkFolder As String
-    Public WorkMode As Integer
+    ' LoadAnalysis's (MainForm10.33) name for the window mode emn: its mode-3 branch fills the lists HandleActionClick acts on only when emn = 3.
+    Public Property WorkMode As Integer
+        Get
+            Return emn
+        End Get
+        Set(value As Integer)
+            emn = value
+        End Set
+    End Property
     Public Xls_simboli_tabella(40) As String
     Public ZScoreMode As Boolean
 

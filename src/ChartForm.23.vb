@@ -368,7 +368,7 @@ Partial Friend NotInheritable Class ChartForm
                     FormHost.Current.ChoiceDialog().Close()
                     ' In this combination the full command list is queued and the method returns
                     ' early. The form stays open and ReadMode is not set to 2222.
-                    Dim isValidated As Boolean = (AppState.ReadMode = 3 And AppState.ProductCode = 1444)
+                    Dim isValidated As Boolean = (AppState.ReadMode = 3 And AppState.ProductCode = 1414)
                     If isValidated = True Then
                         AppState.AppendCommand(StringTable2.GetString(858406064))
                         AppState.AppendCommand(StringTable2.GetString(858393876))

@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class GalleryForm
                 AppState.Labels(2) = UCase(GetRadioSlot01.Text)
             End If
 
-            If AppState.AnalysisType = 3 Then
+            If AppState.SelectionLevel = 3 Then
 
                 If AppState.DoubleMode Then
                     If AppState.ekz(1) <> StringTable2.awk(858307832) Then
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class GalleryForm
             Next
         Next
 
-        If AppState.TableKind = 2 Then
+        If AppState.ViewMode = 2 Then
             AppState.ExecuteStep(StringTable2.awk(858307394))
             AppState.ExecuteStep(StringTable2.awk(858306779))
             AppState.ProbePath = StringTable2.awk(858308840)
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class GalleryForm
                 totalRow(StringTable2.awk(858444171)) = mat.Rows(CurrentIndex)(0)
                 totalRow(StringTable2.awk(858315047)) = mat.Rows(CurrentIndex)(1)
                 totalRow(StringTable2.awk(858315057)) = mat.Rows(CurrentIndex)(2)
-                If AppState.AnalysisType = 3 Then
+                If AppState.SelectionLevel = 3 Then
                     totalRow(StringTable2.awk(858315009)) = mat.Rows(CurrentIndex)(1) + mat.Rows(CurrentIndex)(2)
                 Else
                     totalRow(StringTable2.awk(858315009)) = sums.Rows(CurrentIndex)(1)

@@ -324,11 +324,12 @@ Partial Friend NotInheritable Class MainForm
         Dim DtbInput As DataTable
         Dim SelectedAnalysis As String
 
-        If AppState.FileCount = 1 Then   ' apro il file d'input
+        ' The topic-model export flag, as RunClusterAnalysis reads this file and names its tables.
+        If AppState.topicmodeling_export = 1 Then   ' apro il file d'input
             ' File number 2 is freed first in case it is still open, then reopened.
             FileClose(2)
             FileOpen(2, AppState.DocumentPath, OpenMode.Input, OpenAccess.Default, OpenShare.Default)
-            If AppState.FileCount = 1 Then
+            If AppState.topicmodeling_export = 1 Then
                 StrSplit = StringTable2.GetString(858287342)
             End If
             ' This skips to the first line starting with StrSplit. The reads below pass over four
@@ -420,7 +421,7 @@ Partial Friend NotInheritable Class MainForm
             End If
 
             If Not AppState.AlternateOutput Then
-                If AppState.FileCount = 1 Then
+                If AppState.topicmodeling_export = 1 Then
                     If AppState.MatrixKind = 1 Then
                         AppState.ProbePath = StringTable2.GetString(858288099) & string_JpgLemmi & StringTable2.GetString(858288052)
                     Else
@@ -442,7 +443,7 @@ Partial Friend NotInheritable Class MainForm
                     AppState.SavePath(AppState.ProbePath)
                 End If
             Else
-                If AppState.FileCount = 1 Then
+                If AppState.topicmodeling_export = 1 Then
                     AppState.ProbePath = StringTable2.GetString(858284420) & string_JpgLemmi & StringTable2.GetString(858284126)
                     AppState.SavePath(AppState.ProbePath)
                 Else

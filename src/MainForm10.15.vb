@@ -2,7 +2,7 @@ Partial Class MainForm10
     Inherits System.Windows.Forms.Form
 
     Private Sub HandleProceed(ByVal e As System.Object, ByVal R As System.EventArgs)
-        Select Case AppState.AnalysisKind
+        Select Case AppState.emn
             Case 1
                 _chartType = 4 : AppState.ekz(12) = "Dictionary(4,0,0)|Tables|Dictionary" ' tables
             Case 2
@@ -27,7 +27,7 @@ Partial Class MainForm10
 
         ' crea tabella
 
-        If AppState.AnalysisKind = 1 Then
+        If AppState.emn = 1 Then
             Dim ff As New MainForm2
             ff.Text = AppState.Messages(1056)
             ff.HeaderLabel.Text = AppState.Messages(1010) & StringTable2.GetString(858448802)

@@ -306,7 +306,7 @@ Partial Friend NotInheritable Class MainForm10
         AppState.ActionStep = 1
 
         Cursor.Current = Cursors.WaitCursor
-        If AppState.AnalysisType = 4 And Not AppState.ViewMode = 1 Then
+        If AppState.AnalysisMode = 4 And Not AppState.ViewMode = 1 Then
             AppState.ekz(8) = StringTable2.GetString(858444829)
             AppState.ekz(10) = AppState.ekz(4)
 

@@ -11,9 +11,9 @@ Partial Friend NotInheritable Class MainForm10
 
         Cursor.Current = Cursors.WaitCursor
 
-        ' A RunCounter of 88 skips all table preparation and plots from the tables as they already
-        ' are.
-        If AppState.RunCounter <> 88 Then
+        ' An ActionCode of 88, which the callers set just for this call, skips all table preparation
+        ' and plots from the tables as they already are.
+        If AppState.ActionCode <> 88 Then
 
             AppState.ProbePath = StringTable2.GetString(858458049) : AppState.RecordCount = 0 : AppState.QueryCount(AppState.ProbePath, AppState.RecordCount) : AppState.ekz(20) = String.Empty
 
@@ -387,7 +387,7 @@ Partial Friend NotInheritable Class MainForm10
         PrimaryChart.Refresh() : SpacerPanel.Visible = True : PrimaryChart.Refresh()
 
         ' The flag keeps its value from an earlier call when preparation is skipped, so these
-        ' commands can run even when RunCounter was 88.
+        ' commands can run even when ActionCode was 88.
         If _hasPendingSelection Then
             Dim sq As String = StringTable2.GetString(858431945) : AppState.RunCommand(sq)
             sq = StringTable2.GetString(858431965) : AppState.RunCommand(sq)

@@ -587,7 +587,8 @@ Partial Friend NotInheritable Class MainForm8
                 AppState._isLocked = False
                 DataImportModule.RunSetupFlow()
 
-                If AppState.StepCode = 99 Then
+                ' RunSetupFlow leaves elj at 99 when its calculation or setup workflow fails.
+                If AppState.elj = 99 Then
                     AppState._isLocked = False
                     Exit Sub
                 End If

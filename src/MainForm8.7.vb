@@ -241,8 +241,9 @@ Partial Friend NotInheritable Class MainForm8
                     ' closed right after.
                     MainForm2.Close()
 
-                    ' ReadMode 991 ends the command before the introduction form opens.
-                    If AppState.ReadMode = 991 Then AppState.ReadMode = 0 : Exit Sub
+                    ' ReadMode 69, which BuildAnalysisReport leaves on its range stops, ends the command
+                    ' before the introduction form opens.
+                    If AppState.ReadMode = 69 Then AppState.ReadMode = 0 : Exit Sub
                     AppState.VariablesLoading = True
 
                     'calls the introduction form
