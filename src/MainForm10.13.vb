@@ -700,6 +700,7 @@ Partial Friend NotInheritable Class MainForm10
                             AppState.ActionCode = 88
                             AppState.ReadMode = 0
                             BuildPlot()
+                            AppState.ActionCode = 0
                         Else
                             Exit Sub
                         End If

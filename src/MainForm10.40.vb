@@ -112,8 +112,7 @@ Partial Friend NotInheritable Class MainForm10
                     AppState.ProbeLength = 0 : AppState.ProbePath = StringTable2.GetString(858515250) : AppState.QueryValue(AppState.ProbePath, AppState.ProbeLength)
 
                     ' A result under 10 shows a message and stops the drawing. Setting RunCounter
-                    ' to 999 keeps it away from both 0 and 88, so the next call enters this same
-                    ' branch again.
+                    ' to 999 keeps it away from 0, so the next call enters this same branch again.
                     If AppState.ProbeLength < 10 Then
                         MsgBox(StringTable2.GetString(858515220))
                         sq = StringTable2.GetString(858514832) : AppState.RunCommand(sq)

@@ -90,10 +90,12 @@ Namespace GalleFen.Tests
                 AppState.StartMode = 5
                 AppState.ReadMode = 3
                 AppState.Tokens(1) = "alpha"
+                AppState.SelectionLevel = 3
                 AppState.QuaMapLoaded = True
                 Run(form, GetType(Form), "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
                 Assert.Equal(0, CInt(AppState.ReadMode))
                 Assert.Equal(String.Empty, AppState.Tokens(1))
+                Assert.Equal(0, AppState.SelectionLevel)
                 Assert.Equal(String.Empty, AppState.QuaOutput(11))
                 Assert.False(AppState.QuaMapLoaded)
                 Assert.True(form.IsDisposed)
