@@ -282,13 +282,10 @@ Partial Module AppState
         End Set
     End Property
     ' DataImportModule.ExportReport's name for ReportTitle: its three callers (GalleryForm.11) set ReportTitle just before, for the title slot ExportForm.4 fills with ReportTitle.
-    Public Property CorpusName As String
+    Public ReadOnly Property CorpusName As String
         Get
             Return ReportTitle
         End Get
-        Set(value As String)
-            ReportTitle = value
-        End Set
     End Property
     ' MainForm3's tools rewrite the corpus its caller imports (FilePath), as name and extension.
     Public ReadOnly Property CorpusOpenFile As String
@@ -1591,13 +1588,10 @@ Partial Module AppState
     End Property
     Public WorkFolder As String
     ' LoadAnalysis's (MainForm10.33) name for the window mode emn: its mode-3 branch fills the lists HandleActionClick acts on only when emn = 3.
-    Public Property WorkMode As Integer
+    Public ReadOnly Property WorkMode As Integer
         Get
             Return emn
         End Get
-        Set(value As Integer)
-            emn = value
-        End Set
     End Property
     Public Xls_simboli_tabella(40) As String
     Public ZScoreMode As Boolean
