@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class AnalysisForm
             If AppState.ResetRequested = True Then Exit Sub
         End If
         AppState.ReadMode = 2
-        AppState.SessionState = 2
+        AppState.elj = 2
         ffq.BackColor = ColorTranslator.FromOle(&HC0FFFF)
         ffq.HeaderLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
         ffq.MessageLabel.BackColor = ColorTranslator.FromOle(&HC0FFFF)
@@ -169,9 +169,9 @@ Partial Friend NotInheritable Class AnalysisForm
         ReportBuilder.RunCalculation()
         ffq.Close()
 
-        ' A SessionState of 99 after the calculation ends the session, and the working tables
+        ' An elj of 99 after the calculation ends the session, and the working tables
         ' below are left untouched.
-        If AppState.SessionState = 99 Then
+        If AppState.elj = 99 Then
             Exit Sub
         End If
         tableName = StringTable2.GetString(858435212)

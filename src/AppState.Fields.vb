@@ -1320,15 +1320,6 @@ Partial Module AppState
     End Property
     Public SessionCount As Integer
     Public SessionCounter As Integer
-    ' AnalysisForm's name for elj: it sets 2 before RunCalculation and tests its 99 after, as DataImportModule.9 does with elj.
-    Public Property SessionState As Integer
-        Get
-            Return elj
-        End Get
-        Set(value As Integer)
-            elj = value
-        End Set
-    End Property
     ' The ekz slots, as Selections in the twin code of MainForm10.9.
     Public ReadOnly Property SessionTexts As String()
         Get
@@ -1577,15 +1568,6 @@ Partial Module AppState
     Public WordMode As Boolean
     Public WordsPerBase As Boolean
     Public WorkerEnded As Boolean
-    ' RunSetupWorkflow's name for elj: its callers set 1 before it and test the 99 it leaves (elj in DataImportModule.9, ChartForm.10).
-    Public Property WorkflowStep As Integer
-        Get
-            Return elj
-        End Get
-        Set(value As Integer)
-            elj = value
-        End Set
-    End Property
     Public WorkFolder As String
     ' LoadAnalysis's (MainForm10.33) name for the window mode emn: its mode-3 branch fills the lists HandleActionClick acts on only when emn = 3.
     Public ReadOnly Property WorkMode As Integer

@@ -3,7 +3,7 @@ Partial Module ReportBuilder
     ''' <summary>
     ''' Step 1 checks the record counts, asks before overwriting earlier results, then drops and
     ''' rebuilds the working tables and views. Any other step runs the word-table repair.
-    ''' WorkflowStep 99 on return means the run stopped.
+    ''' elj 99 on return means the run stopped.
     ''' </summary>
     Sub RunSetupWorkflow()
 
@@ -28,7 +28,7 @@ Partial Module ReportBuilder
         Dim insertText, mergeTable As String
         Dim name As String
 
-        If AppState.WorkflowStep = 1 Then
+        If AppState.elj = 1 Then
 
             ' When Options(1) differs from the tested value, a fixed query is used; otherwise
             ' Options(2) and Options(3) are spliced into it. The same split recurs below.
@@ -57,7 +57,7 @@ Partial Module ReportBuilder
                 End Select
 
                 ' 99 marks the workflow as stopped, and nothing below runs in this pass.
-                AppState.WorkflowStep = 99 ' errore interrompe
+                AppState.elj = 99 ' errore interrompe
             Else
 
                 value = 0
@@ -91,7 +91,7 @@ Partial Module ReportBuilder
 
                     End Select
 
-                    AppState.WorkflowStep = 99 ' errore interrompe
+                    AppState.elj = 99 ' errore interrompe
 
                 Else
 
@@ -127,7 +127,7 @@ Partial Module ReportBuilder
                         ' 7 is the No result of a Yes/No message box. The GoTo skips all
                         ' rebuilding, the progress window and the cursor reset.
                         If answer = 7 Then
-                            AppState.WorkflowStep = 99
+                            AppState.elj = 99
                             GoTo fine
                         End If
 
