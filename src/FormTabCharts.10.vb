@@ -72,7 +72,7 @@ Partial Public Class FormTabCharts
 
         'Limita a 30 il numero di campioni per non avere grafici troppo piccoli
         If rowCount > 30 Then
-            MsgBox(Messages(647) & UCase(unitLabel) & Messages(146) & Str(rowCount) & awk(858284677) & Messages(527))
+            MsgBox(Messages(647) & UCase(unitPrefix) & Messages(146) & Str(rowCount) & awk(858284677) & Messages(527))
             Exit Sub
         End If
 

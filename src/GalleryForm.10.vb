@@ -238,6 +238,7 @@ Partial Friend NotInheritable Class GalleryForm
                     Using writer As New StreamWriter(saveDialog.FileName, True)
                         writer.WriteLine(StringTable2.GetString(858472292))
                         writer.WriteLine(StringTable2.GetString(858326971))
+                        profile = AppState.ProfileName
                         writer.WriteLine(StringTable2.GetString(858510381) & profile & StringTable2.GetString(858405921) & AppState.ekz(10) & StringTable2.GetString(858326607))
                         writer.WriteLine(StringTable2.GetString(858472173))
                         writer.WriteLine(StringTable2.GetString(858479573))
