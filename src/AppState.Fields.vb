@@ -40,29 +40,11 @@ Partial Module AppState
     Public AnalysisKind As Integer
     Public AnalysisLevel As Integer
     Public AnalysisMode As Integer
-    ' MainForm9.7's name for ele around RunClusterAnalysis, which clears it (as gruppi) on failure.
-    Public Property AnalysisOk As Boolean
-        Get
-            Return ele
-        End Get
-        Set(value As Boolean)
-            ele = value
-        End Set
-    End Property
     Public AnalysisPending As Boolean
     Public AnalysisReady As Boolean
     Public AnalysisRunning As Boolean
     Public AnalysisStage As Integer
     Public AnalysisStep As Integer
-    ' MainForm8.5's name for ele around RunClusterAnalysis, which clears it (as gruppi) on failure.
-    Public Property AnalysisSucceeded As Boolean
-        Get
-            Return ele
-        End Get
-        Set(value As Boolean)
-            ele = value
-        End Set
-    End Property
     Public AnalysisType As Integer
     Public AnoCaption As String
     Public ArrayLen As Integer
@@ -404,15 +386,6 @@ Partial Module AppState
     Public DictionaryActive As Boolean
     Public DictionaryLoaded As Boolean
     Public DictionaryName As String
-    ' MainForm8.7's name for ele, which GenerateReport clears on every early exit.
-    Public Property DictionarySelected As Boolean
-        Get
-            Return ele
-        End Get
-        Set(value As Boolean)
-            ele = value
-        End Set
-    End Property
     Public DictionaryType As Integer
     Public DIM_KEY_FOUND As Boolean
     Public DIM_Key_Label As String

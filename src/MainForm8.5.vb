@@ -372,11 +372,11 @@ Partial Friend NotInheritable Class MainForm8
 
           ' New String(50) gives 51 slots (indices 0 to 50), recreated empty before every run.
           AppState.ClusterLabels = New String(50) {}
-          ' AnalysisSucceeded starts as True so only RunClusterAnalysis can clear it. The progress
+          ' ele starts as True so only RunClusterAnalysis can clear it. The progress
           ' window is closed on both outcomes.
-          AppState.AnalysisSucceeded = True
+          AppState.ele = True
           DataImportModule.RunClusterAnalysis()
-          If Not AppState.AnalysisSucceeded Then FormHost.Forms.Progress.Close() : Exit Sub
+          If Not AppState.ele Then FormHost.Forms.Progress.Close() : Exit Sub
           FormHost.Forms.Progress.Close()
 
           AppState.UsingDictionaryWin = False

@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class MainForm8
                 End If
 
                 AppState.PrepareOperation()
-                AppState.DictionarySelected = True
+                AppState.ele = True
 
                 ' The first probed file must be 100 to 30000 long. The second, below, must be 100
                 ' to 5000.
@@ -169,9 +169,9 @@ Partial Friend NotInheritable Class MainForm8
                 ' ReadMode 122 after the report opens MainForm7 instead of the dictionary view. It
                 ' then refreshes, sets ViewCode to 0 and ends.
                 If AppState.ReadMode = 122 Then AppState.ReadMode = Nothing : AppState.IsIdle = False : AppState.DictionaryLoaded = False : Dim oFUD As New MainForm7 : oFUD.WindowState = FormWindowState.Minimized : oFUD.ShowDialog(Me) : RefreshForm() : Me.WindowState = FormWindowState.Maximized : AppState.ViewCode = 0 : AppState.RefreshState() : Exit Sub
-                ' DictionarySelected is set to True before the report. If it is False afterwards,
+                ' ele is set to True before the report, which clears it on every early exit. If it is False afterwards,
                 ' the command stops and the dictionary is made inactive again.
-                If AppState.DictionarySelected = False Then AppState.DictionaryActive = False : Exit Sub ' if not selected any dictionary
+                If AppState.ele = False Then AppState.DictionaryActive = False : Exit Sub ' if not selected any dictionary
                 AppState.ekz(35) = StringTable2.GetString(858424489)
                 AppState.ViewCode = 5
                 AppState.IsIdle = False

@@ -163,10 +163,10 @@ Partial Friend NotInheritable Class MainForm9
             ' to 50.
             ReDim AppState.ColumnNames(50)        ' setta grandezza matrice
             ' The flag is set before the run so that only RunClusterAnalysis can clear it.
-            AppState.AnalysisOk = True
+            AppState.ele = True
             DataImportModule.RunClusterAnalysis()
 
-            If Not AppState.AnalysisOk Then Exit Sub
+            If Not AppState.ele Then Exit Sub
 
             FormHost.Current.ProgressWindow.Close()
 
