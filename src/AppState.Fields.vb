@@ -263,12 +263,6 @@ Partial Module AppState
             AnalysisMode = value
         End Set
     End Property
-    ' DataImportModule.ExportReport's name for ReportTitle: its three callers (GalleryForm.11) set ReportTitle just before, for the title slot ExportForm.4 fills with ReportTitle.
-    Public ReadOnly Property CorpusName As String
-        Get
-            Return ReportTitle
-        End Get
-    End Property
     ' MainForm3's tools rewrite the corpus its caller imports (FilePath), as name and extension.
     Public ReadOnly Property CorpusOpenFile As String
         Get
@@ -391,15 +385,6 @@ Partial Module AppState
     Public DIM_Key_Label As String
     Public DimensionCount As Integer
     Public DirSav As String
-    ' MainForm10.3's name for ChartMode: it sets 1 just before LoadChart, its only caller, whose one mode test is ChartMode = 1.
-    Public Property DisplayMode As Integer
-        Get
-            Return ChartMode
-        End Get
-        Set(value As Integer)
-            ChartMode = value
-        End Set
-    End Property
     Public DisplayOption As Integer
     Public DisplaySubMode As Integer
     Public DisplayValue As Double
@@ -1093,15 +1078,6 @@ Partial Module AppState
     Public QuaTyMapAssoc As Integer
     Public QueryResult As Integer
     Public QueryText As String
-    ' DataImportModule.10's name for the nMax that ShowRangeWarning (DataImportModule.11) leaves at 99999 when the import must stop.
-    Public Property RangeCheckResult As Integer
-        Get
-            Return DataImportModule.nMax
-        End Get
-        Set(value As Integer)
-            DataImportModule.nMax = value
-        End Set
-    End Property
     Public RawValuesMode As Boolean
     Public RecordCount As Integer
     Public RecordCounters(16) As Integer
@@ -1542,12 +1518,6 @@ Partial Module AppState
     Public WordsPerBase As Boolean
     Public WorkerEnded As Boolean
     Public WorkFolder As String
-    ' LoadAnalysis's (MainForm10.33) name for the window mode emn: its mode-3 branch fills the lists HandleActionClick acts on only when emn = 3.
-    Public ReadOnly Property WorkMode As Integer
-        Get
-            Return emn
-        End Get
-    End Property
     Public Xls_simboli_tabella(40) As String
     Public ZScoreMode As Boolean
 

@@ -371,8 +371,8 @@ Partial Module DataImportModule
 
         ' 99999 is the value ShowRangeWarning leaves when the import must stop. It is reset to 0
         ' so that the next import starts clear, and the saved cases are removed.
-        If AppState.RangeCheckResult = 99999 Then
-            AppState.RangeCheckResult = 0
+        If nMax = 99999 Then
+            nMax = 0
             myWorkFile = StringTable2.GetString(858435292)
             AppState.DeleteWorkFile(myWorkFile)
             myWorkFile = StringTable2.GetString(858431865)

@@ -552,10 +552,10 @@ Partial Module DataImportModule
 
             If Not AppState.UseSecondLanguage Then
                 reportText = reportText & StringTable2.GetString(858764250)
-                reportText = reportText & StringTable2.GetString(858498770) & AppState.CorpusName & StringTable2.GetString(857805544)
+                reportText = reportText & StringTable2.GetString(858498770) & AppState.ReportTitle & StringTable2.GetString(857805544)
             Else
                 reportText = reportText & StringTable2.GetString(857805518)
-                reportText = reportText & StringTable2.GetString(858498770) & AppState.CorpusName & StringTable2.GetString(857805544)
+                reportText = reportText & StringTable2.GetString(858498770) & AppState.ReportTitle & StringTable2.GetString(857805544)
             End If
 
             If Not AppState.UseSecondLanguage Then

@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim table = StringTable2.GetText(858426811) : AppState.SaveTable(data1, table)
         table = StringTable2.GetText(858406051) : AppState.SaveTable(data2, table)
 
-        AppState.DisplayMode = 1 : AppState.DisplaySubMode = 1
+        AppState.ChartMode = 1 : AppState.DisplaySubMode = 1
 
         LoadChart()
 

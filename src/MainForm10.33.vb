@@ -48,7 +48,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim RifDimen As Object
 
 
-        If AppState.WorkMode = 3 Then
+        If AppState.emn = 3 Then
 
             Cursor.Current = Cursors.WaitCursor
 
