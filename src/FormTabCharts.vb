@@ -249,7 +249,6 @@ Partial Public Class FormTabCharts
 
     End Sub
 
-#If False Then ' repeat of DispatchChartCommand (FormTabCharts.2.vb), which is built and handles cmdHisto.Click
     Private Sub DispatchCommand(sender As Object, e As EventArgs) Handles cmdHisto.Click
 
         ' The section key picks which chart builder runs.
@@ -287,6 +286,5 @@ Partial Public Class FormTabCharts
         End Select
 
     End Sub
-#End If
 
 End Class

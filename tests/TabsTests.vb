@@ -82,6 +82,20 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The histogram button also answers the window's plain section keys (its second
+        ''' dispatcher): a word-position key draws the target chart from the row handed on.</summary>
+        <Fact>
+        Public Sub HistogramButtonDrawsTheChartOfAPlainSectionKey()
+            SetTargetChartInput()
+            AppState.ekz(12) = "POSWOR"
+            Using form As New FormTabCharts()
+                form.cmdHisto.PerformClick()
+
+                Assert.Equal(3, form.GetPegoControl().PeData.Points)
+                Assert.Equal("gamma", form.GetPegoControl().PeString.PointLabels(2))
+            End Using
+        End Sub
+
         ''' <summary>A negative frequency stops the pie: the window warns and draws the target
         ''' chart instead.</summary>
         <Fact>
