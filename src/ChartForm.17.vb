@@ -364,6 +364,8 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl.Refresh()
 
         GraphControl.Visible = True : GraphMenu.Visible = False
+        ' Query_secondo_quadrante() (once, for this space type with more than 20 points) is left
+        ' out: no file holds its body.
     End Sub
 
 End Class

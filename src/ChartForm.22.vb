@@ -112,6 +112,7 @@ Partial Class ChartForm
             x = MsgBox(AppState.Messages(1185), vbYesNo + vbQuestion)
             addt = 0
             If x = 6 Then
+                ' AddRowZero() is left out: no file holds its body.
                 addt = 1 ' AGGIUNTI
             End If
 
