@@ -13,7 +13,7 @@ Partial Public Class FormTabCharts
     Friend WithEvents PesgoControl As Pesgo
 #End If
 
-    Private Sub DispatchChartCommand(ByVal e As Object, ByVal [as] As System.EventArgs) Handles cmdHisto.Click
+    Private Sub DispatchChartCommand(ByVal e As Object, ByVal [as] As System.EventArgs) Handles CmdPie.Click
 
         If AppState.ekz(12) = StringLookup.GetText(858474778) Then
             BuildChart()

@@ -61,17 +61,17 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The histogram button of that window turns the row its caller handed on into a
-        ''' pie of shares of the row's total.</summary>
+        ''' <summary>The pie button of that window turns the row its caller handed on into a pie of
+        ''' shares of the row's total.</summary>
         <Fact>
-        Public Sub HistogramButtonShowsTheFrequenciesAsShares()
+        Public Sub PieButtonShowsTheFrequenciesAsShares()
             SetTargetChartInput()
             AppState.InputKind = 0
             AppState.ChartValues = {"", "2", "3", "5"}
             AppState.ChartVarNames = {"", "a", "b", "c"}
             AppState.ekz(7) = "genres"
             Using form As New FormTabCharts()
-                form.cmdHisto.PerformClick()
+                form.CmdPie.PerformClick()
 
                 Dim pie = form.GetPepcoControl()
                 Assert.Equal(3, pie.PeData.Points)
@@ -82,8 +82,8 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The histogram button also answers the window's plain section keys (its second
-        ''' dispatcher): a word-position key draws the target chart from the row handed on.</summary>
+        ''' <summary>The histogram button answers the window's plain section keys: a word-position
+        ''' key draws the target chart from the row handed on.</summary>
         <Fact>
         Public Sub HistogramButtonDrawsTheChartOfAPlainSectionKey()
             SetTargetChartInput()
@@ -103,7 +103,7 @@ Namespace GalleFen.Tests
             SetTargetChartInput()
             AppState.InputKind = 0
             Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
-                form.cmdHisto.PerformClick()
+                form.CmdPie.PerformClick()
 
                 Assert.Equal(0, form.GetPepcoControl().PeData.Points)
                 Assert.Equal(3, form.GetPegoControl().PeData.Points)
