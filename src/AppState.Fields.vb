@@ -328,15 +328,6 @@ Partial Module AppState
     End Property
     Public DatabasePath As String
     Public DataFolder As String
-    ' MainForm8.9's name for ele, set before GenerateReport, which clears it on every early exit.
-    Public Property DataLoaded As Boolean
-        Get
-            Return ele
-        End Get
-        Set(value As Boolean)
-            ele = value
-        End Set
-    End Property
     ' BuildHtmlReport's kind (1 or 3): MainForm10.25 calls it only in CurrentMode (emn) 1 and 3.
     Public ReadOnly Property DataSourceKind As Integer
         Get

@@ -357,7 +357,7 @@ Partial Friend NotInheritable Class MainForm10
 
     Private Sub OnDataChanged(ByVal sender As System.Object, ByVal args As System.EventArgs)
 
-        If AppState.DataLoaded = Not True Then Exit Sub
+        If AppState.ele = Not True Then Exit Sub
         If PrimaryChart.Visible = True Then
 
             Dim commandText As String = StringTable2.GetString(858405609)

@@ -96,7 +96,7 @@ Partial Friend NotInheritable Class MainForm8
                         DataImportModule.ValidateAndLoadData()
                         ' DialogResultCode 3 is the exit choice. Both conditions are always
                         ' evaluated, because VB "Or" does not short-circuit.
-                        If AppState.DialogResultCode = 3 Or AppState.DataLoaded = False Then ' 3=exit
+                        If AppState.DialogResultCode = 3 Or AppState.ele = False Then ' 3=exit
                             AppState.DialogResultCode = 0
                             Exit Sub
                         Else
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class MainForm8
                 End If
                 ' Set before GenerateReport, so the check below sees whatever state the report
                 ' step leaves.
-                AppState.DataLoaded = True
+                AppState.ele = True
                 AppState.ProbePath = StringTable2.GetText(858369551)
                 AppState.ProbeLength = 0
                 AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength)
@@ -201,7 +201,7 @@ Partial Friend NotInheritable Class MainForm8
                     MsgBox(AppState.Messages(852) & StringTable2.GetText(858402043) & lstring & StringTable2.GetText(858366281) & Str(AppState.ProbeLength) & StringTable2.GetText(858366296))
                     AppState.ProbeLength = 0
                     Cursor.Current = Cursors.Default
-                    AppState.DataLoaded = False
+                    AppState.ele = False
                     Exit Sub
                 Else
                     DataImportModule.GenerateReport()
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class MainForm8
                         Exit Sub
                     End If
                 End If
-                If AppState.DataLoaded = False Then
+                If AppState.ele = False Then
                     Exit Sub
                 Else
                     AppState.MenuState = 5
