@@ -1193,8 +1193,8 @@ Partial Friend NotInheritable Class ConfigForm
     Private Function GetRightSpinEdit() As NumericUpDown
         Return NumericUpDown4
     End Function
-    Private Function GetTopPanel() As ToolStrip
-        Return ToolStrip1
+    Private Function GetTopPanel() As ToolStripButton
+        Return ToolStripButton1
     End Function
     Private Function GetMainTextBox() As ToolStripTextBox
         Return ToolStripTextBox1

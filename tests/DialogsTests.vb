@@ -83,6 +83,19 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The toolbar's toggle folds the logo away and back, and stays on the toolbar to
+        ''' be clicked again.</summary>
+        <Fact>
+        Public Sub ToolbarToggleFoldsTheLogoAndStaysToUnfoldIt()
+            Using form As ConfigForm = NewConfigForm("a b")
+                ClickOn(form.ToolStripButton2)
+                Assert.True(form.ToolStripButton2.Visible)
+                Assert.False(form.ToolStripButton1.Visible)
+                ClickOn(form.ToolStripButton2)
+                Assert.True(form.ToolStripButton1.Visible)
+            End Using
+        End Sub
+
         <Fact>
         Public Sub ConcordanceOfAPhraseIsRefused()
             Using form As ConfigForm = NewConfigForm("the red car and the red car, or the red car.")
