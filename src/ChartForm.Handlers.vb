@@ -1,10 +1,12 @@
 Partial Friend NotInheritable Class ChartForm
 
     ' The slideshow panel (LegendGroup) opens in place of its button; ShowResults closes it and
-    ' shows the button again (ChartForm.20.vb, ChartForm.21.vb).
+    ' shows the button again (ChartForm.20.vb, ChartForm.21.vb). Its keyword list (PopulateList)
+    ' is chosen from there: UpdateView draws the chosen keyword.
     Private Sub OpenSlideshowPanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitButton.Click
         LegendGroup.Visible = True
         LegendGroup.Enabled = True
+        LegendCombo.Enabled = True
         ExitButton.Visible = False
     End Sub
 

@@ -129,6 +129,17 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The slideshow panel opens in place of its button, with its keyword list open to
+        ''' a choice.</summary>
+        <Fact>
+        Public Sub SlideshowPanelOpensWithItsKeywordListToChoose()
+            Using form As New ChartForm()
+                GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ExitButton, {EventArgs.Empty})
+
+                Assert.True(form.LegendCombo.Enabled)
+            End Using
+        End Sub
+
         ''' <summary>A loaded result table is laid out: the label column takes 30 % of the grid, the
         ''' figures are right-aligned and the labels upper-cased.</summary>
         <Fact>
