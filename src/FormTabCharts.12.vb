@@ -3,8 +3,10 @@ Imports Gigasoft.ProEssentials
 Partial Public Class FormTabCharts
     Inherits System.Windows.Forms.Form
 
+#If False Then ' repeat of Pego1 and Pepco1 in FormTabCharts.vb, which are built (FormTabCharts.Controls.vb)
     Friend WithEvents PeChartSurvey As Gigasoft.ProEssentials.Pego
     Friend WithEvents PeChartExtended As Gigasoft.ProEssentials.Pepco
+#End If
 
 #Region "METHODS: Charts"
 
@@ -251,11 +253,11 @@ Partial Public Class FormTabCharts
 
         Next
         Dim oo As Object = PeChartSurvey
-        ' Assigning back to a WithEvents field moves its event handlers to whatever object the
-        ' helper left in oo.
+        ' Storing it back moves the window's event handlers to whatever object the helper left
+        ' in oo.
         AppState.CreateChartInputHistogram(oo)
 
-        PeChartSurvey = oo
+        SetPegoControl(oo)
         ' The defaults go in first so the settings in the With block below override them.
         ChartConfigurator.ApplyChartDefaults(PeChartSurvey)
 

@@ -61,6 +61,16 @@ Partial Public Class FormTabCharts
         Return Pesgo1
     End Function
 
+    ' FormTabCharts.12's survey and extended charts are the same two controls.
+
+    Friend Function PeChartSurvey() As Gigasoft.ProEssentials.Pego
+        Return Pego1
+    End Function
+
+    Friend Function PeChartExtended() As Gigasoft.ProEssentials.Pepco
+        Return Pepco1
+    End Function
+
     Friend Function HistoButton() As ToolStripButton
         Return cmdHisto
     End Function

@@ -38,8 +38,6 @@ Partial Public Class FormTabCharts
         Me.Pepco1 = New Gigasoft.ProEssentials.Pepco()
         Me.Pesgo1 = New Gigasoft.ProEssentials.Pesgo()
         Me.Pego1 = New Gigasoft.ProEssentials.Pego()
-        Me.PeChartSurvey = New Gigasoft.ProEssentials.Pego()
-        Me.PeChartExtended = New Gigasoft.ProEssentials.Pepco()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me._components)
         Me.ShortHelp = New System.Windows.Forms.Label()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
@@ -78,12 +76,6 @@ Partial Public Class FormTabCharts
         Me.Pego1.Size = New System.Drawing.Size(751, 629)
         Me.Pego1.TabIndex = 18
         Me.Pego1.Text = "Pego1"
-        Me.PeChartSurvey.Location = New System.Drawing.Point(0, 31)
-        Me.PeChartSurvey.Size = New System.Drawing.Size(751, 629)
-        Me.PeChartSurvey.Visible = False
-        Me.PeChartExtended.Location = New System.Drawing.Point(0, 31)
-        Me.PeChartExtended.Size = New System.Drawing.Size(751, 629)
-        Me.PeChartExtended.Visible = False
         '
         'ShortHelp
         '
@@ -162,8 +154,6 @@ Partial Public Class FormTabCharts
         Me.ClientSize = New System.Drawing.Size(742, 661)
         Me.Controls.Add(Me.ShortHelp)
         Me.Controls.Add(Me.ToolStrip1)
-        Me.Controls.Add(Me.PeChartSurvey)
-        Me.Controls.Add(Me.PeChartExtended)
         Me.Controls.Add(Me.Pepco1)
         Me.Controls.Add(Me.Pego1)
         Me.Controls.Add(Me.Pesgo1)
