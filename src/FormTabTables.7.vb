@@ -81,7 +81,7 @@ Partial Public Class FormTabTables
             j = 0
         Else
             If TabControl1.TabPages.Count = 2 Then
-                TabControl1.TabPages.Add(TabControl1.TabPages(2))
+                TabControl1.TabPages.Add(GetTabPage3())
             End If
             If Val(Minimo) < 10 Then
                 AppState.ProbePath = StringLookup.awk(858612410) & AppState.emz & StringLookup.awk(858613081) & AppState.emz & StringLookup.awk(858613141) & AppState.emz & StringLookup.awk(858612829) & Minimo & StringLookup.awk(858612477)
