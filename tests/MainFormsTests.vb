@@ -180,6 +180,20 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The lock stays within reach on the criteria tab, which disables the groups the
+        ''' lock keeps, so it can be lifted there.</summary>
+        <Fact>
+        Public Sub LockStaysWithinReachOnTheCriteriaTab()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm5()
+                form.Show()
+                form.LockCheckBox.Checked = True
+                form.MainTabControl.SelectedIndex = 2
+                Assert.True(form.LockCheckBox.Enabled)
+                form.Close()
+            End Using
+        End Sub
+
         ''' <summary>MainForm10.41's third option opens the RQA window (CanRun set) right after
         ''' ReportBuilder.BuildReport has left its measures in ekz(21..32): the window shows them.</summary>
         <Fact>
