@@ -5,8 +5,8 @@ Partial Friend NotInheritable Class MainForm10
 
         ClearButton.Enabled = False
         CategoryCombo.Enabled = False
-        AddGroupButton.Enabled = False
-        AddGroupButton.Enabled = False
+        CloseButton.Enabled = False
+        CloseButton.Enabled = False
         BrowseButton.Enabled = False
 
         TitleLabel.Text = AppState.Messages(656)
@@ -286,14 +286,14 @@ Partial Friend NotInheritable Class MainForm10
                         DragHandleButton.Enabled = True
                         ClearButton.Enabled = True
                         CategoryCombo.Enabled = True
-                        AddGroupButton.Enabled = True
+                        CloseButton.Enabled = True
                         BrowseButton.Enabled = True
                         NewButton.Visible = True
                         DeleteButton2.Visible = True
                         GetSecondaryChart.Visible = False
                         LogoPicture.Visible = False
                         MoveUpButton.Enabled = True
-                        AddGroupButton.Enabled = True
+                        CloseButton.Enabled = True
                         LoadGraphData()
                     End If
                 End If
