@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class MainForm9
     Friend PlotView As Gigasoft.ProEssentials.Pe3do
     Friend ChartDialog As Gigasoft.ProEssentials.Pe3do
     Friend SortComboBox As System.Windows.Forms.ComboBox
-    Friend CaseLabel As System.Windows.Forms.Label
+    Friend CaseLabel As System.Windows.Forms.GroupBox
     Friend PairingButton As System.Windows.Forms.Button
     Friend ReductionCaption As System.Windows.Forms.GroupBox
     Friend ReductionControl As System.Windows.Forms.Control
@@ -44,7 +44,7 @@ Partial Friend NotInheritable Class MainForm9
         Return SubmitButton
     End Function
     Private Function GetApplyButton() As System.Windows.Forms.Button
-        Return ApplyButton
+        Return PrintButton
     End Function
     Private Function GetSearchBox() As System.Windows.Forms.ToolStripTextBox
         Return SearchBox

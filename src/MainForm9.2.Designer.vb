@@ -117,12 +117,11 @@ Partial Friend NotInheritable Class MainForm9
         Me.SecondCancelButton = New System.Windows.Forms.Button
         Me.GalleryLabel = New System.Windows.Forms.Label
         ' Names the code gives to controls created above under other names: the two other charts,
-        ' the number and sort lists of the settings group with the group and its label, and the
-        ' guided-mode group with its pairing button.
+        ' the sort list, the options group, and the guided-mode group with its pairing button.
         Me.AlternateChart = Me.ChartControl : Me.SecondChart = Me.ChartControl : Me.GraphView = Me.ChartControl : Me.ChartGraph = Me.ChartControl
         Me.OverlayChart = Me.SecondaryChart : Me.ThirdChart = Me.SecondaryChart : Me.PlotView = Me.SecondaryChart : Me.ChartDialog = Me.SecondaryChart
         Me.SortComboBox = Me.FilterComboBox
-        Me.CaseLabel = Me.TitleLabel
+        Me.CaseLabel = Me.OptionsGroup
         Me.PairingButton = Me.ExtraButton
         Me.ReductionCaption = Me.FilterGroup
         Me.ReductionControl = New System.Windows.Forms.Control
