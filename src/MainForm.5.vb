@@ -65,7 +65,8 @@ Partial Friend NotInheritable Class MainForm
             Next
         End If
         '*********************************************************************************
-        StatusPanel.Visible = False
+        ' UltraPanel10.Visible = False is left out: no control of this window is that panel (the
+        ' bottom panel holds the buttons Load shows and this routine enables below).
         ChartControl.Visible = False
         PlotControl.Visible = False
         GraphControl.Visible = False
