@@ -70,8 +70,8 @@ Partial Friend NotInheritable Class GalleryForm
         Return PrintButton
     End Function
 
-    Private Function InfoButton() As Label
-        Return StatusLabel
+    Private Function InfoButton() As Button
+        Return DiscardButton
     End Function
 
     Private Function DefaultsButton() As Button
