@@ -393,11 +393,11 @@ Partial Friend NotInheritable Class MainForm6
                 ' The progress window is shown and refreshed before the write so it paints during
                 ' the blocking call. It is closed on both success and failure.
                 FormHost.Forms.ProgressForm.Text = AppState.Messages(1110)
-                FormHost.Forms.ProgressForm.HeaderLabel.Visible = False
-                FormHost.Forms.ProgressForm.MessageLabel.Text = UCase(AppState.Messages(1531))
-                FormHost.Forms.ProgressForm.InfoLabel.Text = UCase(AppState.Messages(219))
+                FormHost.Forms.ProgressForm.InfoLabel.Visible = False
+                FormHost.Forms.ProgressForm.HeaderLabel.Text = UCase(AppState.Messages(1531))
+                FormHost.Forms.ProgressForm.MessageLabel.Text = UCase(AppState.Messages(219))
+                FormHost.Forms.ProgressForm.HeaderLabel.Visible = True
                 FormHost.Forms.ProgressForm.MessageLabel.Visible = True
-                FormHost.Forms.ProgressForm.InfoLabel.Visible = True
                 FormHost.Forms.ProgressForm.FirstOption.Visible = False
                 FormHost.Forms.ProgressForm.SecondOption.Visible = False
                 FormHost.Forms.ProgressForm.ThirdOption.Visible = False
