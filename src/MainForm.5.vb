@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class MainForm
         End If
         '*********************************************************************************
         ' UltraPanel10.Visible = False is left out: no control of this window is that panel (the
-        ' bottom panel holds the buttons Load shows and this routine enables below).
+        ' bottom panel holds the buttons Load shows, which this routine sets below).
         ChartControl.Visible = False
         PlotControl.Visible = False
         GraphControl.Visible = False

@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class MainForm9
         ApplySelection(sender, e)
     End Sub
 
-    ''' <summary>The side panel's button runs the same report grid as ApplyButton (gallery item 15 calls either).</summary>
+    ''' <summary>The side panel's text button runs the same report grid as the icon ApplyButton; the gallery's report item calls this or BuildReportGrid.</summary>
     Private Sub HandlePrintClick(ByVal sender As Object, ByVal e As EventArgs) Handles PrintButton.Click
         BuildReportGrid(sender, e)
     End Sub
