@@ -38,7 +38,7 @@ Partial Module ReportBuilder
         ' apply to every other code.
         If AppState.ValidationCode = 75 Then
             cad = StringTable2.awk(857984845)
-            AppState.RunCommand(cad)
+            AppState.ExecuteSql(cad)
         Else
             If AppState.ValidationCode = 2 Then AppState.ReadMode = 2
             ' The token overrides the ReadMode set from ValidationCode. It is cleared afterwards
@@ -52,14 +52,14 @@ Partial Module ReportBuilder
             Else
                 cad = StringTable2.awk(857984517)
             End If
-            AppState.RunCommand(cad)
+            AppState.ExecuteSql(cad)
             nCategories = 0
             nCases = 0
             Cursor.Current = Cursors.WaitCursor
         End If
 
         cad = StringTable2.awk(857981256)
-        AppState.RunCommand(cad)
+        AppState.ExecuteSql(cad)
         status = StringTable2.awk(858435273)
         AppState.SetStatus(status)
         If AppState.elj = 1 Then
@@ -67,13 +67,13 @@ Partial Module ReportBuilder
         Else
             cad = StringTable2.awk(857981371)
         End If
-        AppState.RunCommand(cad)
+        AppState.ExecuteSql(cad)
         cad = StringTable2.awk(857980969)
-        AppState.RunCommand(cad)
+        AppState.ExecuteSql(cad)
         status = StringTable2.awk(858435051)
         AppState.SetStatus(status)
         cad = StringTable2.awk(857981166)
-        AppState.RunCommand(cad)
+        AppState.ExecuteSql(cad)
 
         Dim whereClause As String = Nothing
         AppState.BuildQuery(AppState.QueryText, whereClause)
@@ -98,7 +98,7 @@ Partial Module ReportBuilder
         status = StringTable2.awk(858431776)
         AppState.SetStatus(status)
         cad = StringTable2.awk(857981730)
-        AppState.RunCommand(cad)
+        AppState.ExecuteSql(cad)
         status = StringTable2.awk(857981774)
         AppState.SetStatus(status)
 
@@ -275,7 +275,7 @@ Partial Module ReportBuilder
                 status = StringTable2.awk(858435081)
                 AppState.SetStatus(status)
                 cad = StringTable2.awk(857987399)
-                AppState.RunCommand(cad)
+                AppState.ExecuteSql(cad)
                 dtOut = New DataTable()
                 dtOut.Columns.Add(StringTable2.awk(858481830))
                 dtOut.Columns.Add(StringTable2.awk(857987355))
@@ -302,13 +302,13 @@ Partial Module ReportBuilder
             status = StringTable2.awk(858385407)
             AppState.SetStatus(status)
             cad = StringTable2.awk(857987556)
-            AppState.RunCommand(cad)
+            AppState.ExecuteSql(cad)
             counterValue = CShort(AppState.Counters(16))
             cad = StringTable2.awk(858385079) & CStr(CInt(counterValue)) & StringTable2.awk(858385895)
             AppState.ExecuteSql(cad)
             AppState.Counters(16) = 0
             cad = StringTable2.awk(857987270)
-            AppState.RunCommand(cad)
+            AppState.ExecuteSql(cad)
 
             cad = StringTable2.awk(858382650)
             dtSource = AppState.GetTable(cad)
@@ -422,7 +422,7 @@ Partial Module ReportBuilder
                 status = StringTable2.awk(858435081)
                 AppState.SetStatus(status)
                 cad = StringTable2.awk(857987399)
-                AppState.RunCommand(cad)
+                AppState.ExecuteSql(cad)
                 dtResult = New DataTable()
                 dtResult.Columns.Add(StringTable2.awk(858481830))
                 dtResult.Columns.Add(StringTable2.awk(857987355))
