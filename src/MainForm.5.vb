@@ -202,7 +202,7 @@ fin:
         Dim PrimoFile As String = Txt(858285559)
         DropTable(PrimoFile)
         ProbePath = Txt(858285513)
-        RunCommand(ProbePath)
+        ExecuteSql(ProbePath)
         Dim MATRIX(CInt(numeroRighe), CInt(Modo)) As Double
         Dim JJ(CInt(numeroRighe)) As Short
         '*********************************************************************************
@@ -243,7 +243,7 @@ fin:
         DropTable(PrimoFile)
         '======================================================================================
         ProbePath = Txt(858286076)
-        RunCommand(ProbePath)
+        ExecuteSql(ProbePath)
         Dim trov(CInt(numeroRighe)) As Short
         For _rowIndex = 1 To numeroRighe
             ' The distances are re-created for every row, so no sums carry over between rows.
@@ -304,26 +304,26 @@ fin:
         PrimoFile = Txt(858281366)
         DropTable(PrimoFile)
         ProbePath = Txt(858285629)
-        RunCommand(ProbePath)
+        ExecuteSql(ProbePath)
         ProbePath = Txt(858290467)
-        RunCommand(ProbePath)
+        ExecuteSql(ProbePath)
         ProbePath = Txt(858290448)
-        RunCommand(ProbePath)
+        ExecuteSql(ProbePath)
         ProbePath = Txt(858290268)
-        RunCommand(ProbePath)
+        ExecuteSql(ProbePath)
         If NumMatrici = 1 Then
             PrimoFile = Txt(858281030)
             DropTable(PrimoFile)
             PrimoFile = Txt(858290383)
             DropTable(PrimoFile)
             ProbePath = Txt(858290337)
-            RunCommand(ProbePath)
+            ExecuteSql(ProbePath)
             ProbePath = Txt(858291191)
-            RunCommand(ProbePath)
+            ExecuteSql(ProbePath)
             PrimoFile = Txt(858406747)
             DropTable(PrimoFile)
             ProbePath = Txt(858290786)
-            RunCommand(ProbePath)
+            ExecuteSql(ProbePath)
         End If
         ' ProcessingActive was cleared at the start and is set again only now, just before the
         ' export.
@@ -333,7 +333,7 @@ fin:
             PrimoFile = Txt(858406747)
             DropTable(PrimoFile)
             ProbePath = Txt(858290740)
-            RunCommand(ProbePath)
+            ExecuteSql(ProbePath)
             PrimoFile = Txt(858290383)
             DropTable(PrimoFile)
         End If
