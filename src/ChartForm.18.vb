@@ -49,8 +49,8 @@ Partial Friend NotInheritable Class ChartForm
         AppState.ProbePath = StringTable2.GetString(858696984)
         AppState.ExecuteScript(AppState.ProbePath)
 
-        ' Each ExecuteCommand is followed by the FindInFile check that sets its flag. Keep each
-        ' command and its check together and in this order.
+        ' Each DropTable is followed by the FindInFile check that sets its flag. Keep each drop
+        ' and its check together and in this order.
         AppState.DropTable(StringTable2.GetString(858406051))
 
         Dim sw As Short = 0
@@ -223,7 +223,7 @@ Partial Friend NotInheritable Class ChartForm
         GetChartControl().Visible = False
         GraphControl().Visible = False
 
-        AppState.ExecuteCommand(StringTable2.GetString(858697509))
+        AppState.DropTable(StringTable2.GetString(858697509))
 
         ' Calling Rnd with a negative argument and then Randomize with a fixed seed makes the VB
         ' random sequence start the same way on every call. Anything drawn from Rnd after this
@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class ChartForm
             If AppState.ColumnNames(1) <> StringTable2.GetString(858377767) Then
                 AppState.ProbePath = StringTable2.GetString(858697285)
             Else
-                AppState.ExecuteCommand(StringTable2.GetString(858697436))
+                AppState.DropTable(StringTable2.GetString(858697436))
 
                 AppState.ProbePath = StringTable2.GetString(858697391)
                 AppState.ExecuteScript(AppState.ProbePath)
@@ -749,7 +749,7 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl().Visible = True
         GraphControl().PeLegend.Show = False
 
-        AppState.ExecuteCommand(StringTable2.GetString(858697436))
+        AppState.DropTable(StringTable2.GetString(858697436))
 
     End Sub
 

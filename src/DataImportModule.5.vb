@@ -219,7 +219,7 @@ Partial Module DataImportModule
             BuildGroupedTable()
 
             selString = StringTable2.GetString(857812678)
-            RunStatement(selString)
+            DropTable(selString)
             ProbePath = StringTable2.GetString(857812690)
             RunQuery(ProbePath)
             selString = StringTable2.GetString(858434795)
@@ -227,7 +227,7 @@ Partial Module DataImportModule
             ProbePath = StringTable2.GetString(857809226)
             RunQuery(ProbePath)
             selString = StringTable2.GetString(857812678)
-            RunStatement(selString)
+            DropTable(selString)
 
         End If
 
@@ -253,10 +253,10 @@ Partial Module DataImportModule
         Dim selString As String
 
         selString = StringTable2.GetString(857809183)
-        RunStatement(selString)
+        DropTable(selString)
 
         selString = StringTable2.GetString(857809389)
-        RunStatement(selString)
+        DropTable(selString)
 
 
         ProbePath = StringTable2.GetString(857809344)
@@ -289,14 +289,14 @@ Partial Module DataImportModule
         RunQuery(ProbePath)
 
         selString = StringTable2.GetString(857809183)
-        RunStatement(selString)
+        DropTable(selString)
 
         selString = StringTable2.GetString(857809389)
-        RunStatement(selString)
+        DropTable(selString)
 
 
         selString = StringTable2.GetString(857810304)
-        RunStatement(selString)
+        DropTable(selString)
 
         ProbePath = StringTable2.GetString(857810325)
         RunQuery(ProbePath)
@@ -346,7 +346,7 @@ Partial Module DataImportModule
         SaveTable(MyCode_DataTable, choroX)
 
         selString = StringTable2.GetString(857810304)
-        RunStatement(selString)
+        DropTable(selString)
 
         selString = StringTable2.GetString(858434676)
         DropTable(selString)
@@ -493,7 +493,7 @@ Partial Module DataImportModule
 
 
         selString = StringTable2.GetString(857816396) '
-        RunStatement(selString)
+        DropTable(selString)
 
         ProbePath = StringTable2.GetString(857816360)
         RunQuery(ProbePath)

@@ -414,10 +414,10 @@ uscita:
         '=========================================================================================================================================
 
         stringasql01 = StringTable2.GetString(858553392)
-        AppState.ExecuteCommand(stringasql01)
+        AppState.DropTable(stringasql01)
 
         stringasql01 = StringTable2.GetString(858553435)
-        AppState.ExecuteCommand(stringasql01)
+        AppState.DropTable(stringasql01)
 
         stringasql01 = StringTable2.GetString(858435355)
         AppState.DropTable(stringasql01)

@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class MainForm7
             writer.WriteLine(StringTable2.GetString(858472173))
 
             txt = StringTable2.GetString(857867632)
-            AppState.ExecuteCommand(txt)
+            AppState.DropTable(txt)
             Dim t_pivot As DataTable
             AppState.ProbePath = StringTable2.GetString(857867585)
             AppState.ExecuteQuery(AppState.ProbePath)
@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class MainForm7
             Dim recPivot As Integer = t_pivot.Rows.Count
 
             txt = StringTable2.GetString(857867632)
-            AppState.ExecuteCommand(txt)
+            AppState.DropTable(txt)
             If recPivot > 100 Then recPivot = 100
             ' From here QueryTextBox.Text collects an on-screen copy of each category block.
             QueryTextBox.Text = String.Empty
