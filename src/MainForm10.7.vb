@@ -64,8 +64,8 @@ Partial Friend NotInheritable Class MainForm10
             Next
             AppState.SelectedItem = 0
 
-            ' Each statement runs in the listed order. Nothing in this handler catches exceptions,
-            ' so if an ExecuteSql call throws, the statements after it are not run.
+            ' Each drop runs in the listed order. Nothing in this handler catches exceptions, so if
+            ' a call throws, the drops after it are not run.
             sql = StringTable2.GetString(858406051)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858429369)
@@ -81,19 +81,19 @@ Partial Friend NotInheritable Class MainForm10
             sql = StringTable2.GetString(858428997)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858431303)
-            AppState.ExecuteSql(sql)
+            AppState.DropTable(sql)
             sql = StringTable2.GetString(858429023)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858428975)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858428931)
-            AppState.ExecuteSql(sql)
+            AppState.DropTable(sql)
             sql = StringTable2.GetString(858425307)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858428944)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858429155)
-            AppState.ExecuteSql(sql)
+            AppState.DropTable(sql)
             sql = StringTable2.GetString(858429168)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858429168)
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class MainForm10
             sql = StringTable2.GetString(858426018)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858429099)
-            AppState.ExecuteSql(sql)
+            AppState.DropTable(sql)
             sql = StringTable2.GetString(858392180)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858429116)
@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class MainForm10
             sql = StringTable2.GetString(858434219)
             AppState.DropTable(sql)
             ' ChartsReady, ChartCount and FreeMode are cleared partway through the list, not at
-            ' the start. If an earlier ExecuteSql call throws, these keep their old values.
+            ' the start. If an earlier call throws, these keep their old values.
             AppState.ChartsReady = False
             sql = StringTable2.GetString(858426429)
             AppState.DropTable(sql)
@@ -275,7 +275,7 @@ Partial Friend NotInheritable Class MainForm10
             sql = StringTable2.GetString(858406051)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858434824)
-            AppState.ExecuteSql(sql)
+            AppState.DropTable(sql)
             sql = StringTable2.GetString(858434843)
             AppState.DropTable(sql)
             sql = StringTable2.GetString(858435051)
@@ -334,13 +334,13 @@ Partial Friend NotInheritable Class MainForm10
                 sql = StringTable2.GetString(858434705)
                 AppState.DropTable(sql)
                 sql = StringTable2.GetString(858435430)
-                AppState.ExecuteSql(sql)
+                AppState.DropTable(sql)
                 sql = StringTable2.GetString(858435448)
-                AppState.ExecuteSql(sql)
+                AppState.DropTable(sql)
                 sql = StringTable2.GetString(858435408)
                 AppState.DropTable(sql)
                 sql = StringTable2.GetString(858435366)
-                AppState.ExecuteSql(sql)
+                AppState.DropTable(sql)
             End If
             ' Counters must have an upper bound of at least 50. All modes that reach this point
             ' start the next session with slots 1 to 50 at zero.
@@ -396,7 +396,7 @@ Partial Friend NotInheritable Class MainForm10
                 query = StringTable2.GetString(858426018)
                 AppState.DropTable(query)
                 query = StringTable2.GetString(858434824)
-                AppState.ExecuteSql(query)
+                AppState.DropTable(query)
                 query = StringTable2.GetString(858434874)
                 AppState.DropTable(query)
                 query = StringTable2.GetString(858435022)
@@ -414,7 +414,7 @@ Partial Friend NotInheritable Class MainForm10
                 query = StringTable2.GetString(858435051)
                 AppState.DropTable(query)
                 query = StringTable2.GetString(858435127)
-                AppState.ExecuteSql(query)
+                AppState.DropTable(query)
                 query = StringTable2.GetString(858435081)
                 AppState.DropTable(query)
                 query = StringTable2.GetString(858435303)
@@ -460,17 +460,17 @@ Partial Friend NotInheritable Class MainForm10
                 query = StringTable2.GetString(858431921)
                 AppState.DropTable(query)
                 query = StringTable2.GetString(858428931)
-                AppState.ExecuteSql(query)
+                AppState.DropTable(query)
                 query = StringTable2.GetString(858431883)
                 AppState.DropTable(query)
                 query = StringTable2.GetString(858431586)
                 AppState.DropTable(query)
                 query = StringTable2.GetString(858431603)
-                AppState.ExecuteSql(query)
+                AppState.DropTable(query)
                 query = StringTable2.GetString(858431556)
                 AppState.DropTable(query)
                 query = StringTable2.GetString(858431577)
-                AppState.ExecuteSql(query)
+                AppState.DropTable(query)
                 query = StringTable2.GetString(858431534)
                 AppState.DropTable(query)
             End If
