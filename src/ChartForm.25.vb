@@ -609,7 +609,7 @@ Partial Friend NotInheritable Class ChartForm
         Return GetType(Strings).InvokeMember(StringTable2.GetText(858401983), BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.Static, Nothing, Nothing, New Object() {value})
     End Function
 
-    Private Sub ExitFromToolbar() Handles ZoomButton.Click
+    Private Sub ExitFromToolbar() Handles ResizeButton.Click
 
         'da toolbar, esce saltando TUTTO
         AppState.ClearResults() 'ripulire

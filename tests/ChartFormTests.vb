@@ -140,6 +140,18 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The toolbar's close button, the one with the close tooltip, leaves the window
+        ''' with the code that tells its caller to skip the rest.</summary>
+        <Fact>
+        Public Sub CloseButtonLeavesWithTheSkipCode()
+            Using form As New ChartForm()
+                AppState.ReadMode = 0
+                GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ResizeButton, {EventArgs.Empty})
+
+                Assert.Equal(2222, AppState.ReadMode)
+            End Using
+        End Sub
+
         ''' <summary>A loaded result table is laid out: the label column takes 30 % of the grid, the
         ''' figures are right-aligned and the labels upper-cased.</summary>
         <Fact>
