@@ -4,7 +4,7 @@ Imports System.Text
 Partial Friend NotInheritable Class GalleryForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ItemContextMenu.ItemClicked
+    Private Sub OnMenuItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ItemContextMenu.ItemClicked, RowContextMenu.ItemClicked
 
         ItemContextMenu.Hide()
 

@@ -64,6 +64,20 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The export button's menu copies the result grid, as the grid's own menu does.</summary>
+        <Fact>
+        Public Sub ExportButtonMenuCopiesTheResultGrid()
+            Using form As New GalleryForm()
+                AppState.Messages(1735) = "copy"
+                form.RowContextMenu.Items(0).Text = "copy"
+                form.DataGrid.Columns.Add("term", "term")
+                form.DataGrid.Rows.Add("alpha")
+                Clipboard.Clear()
+                Run(form.RowContextMenu, GetType(ToolStrip), "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(0)))
+                Assert.Equal({"term", "alpha"}, Clipboard.GetText().Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+            End Using
+        End Sub
+
         ''' <summary>Outside the filter mode a checked word becomes the first token; with only one
         ''' word checked no report runs and the list stays open for the second.</summary>
         <Fact>
