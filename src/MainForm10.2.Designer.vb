@@ -188,7 +188,7 @@ Partial Class MainForm10
         Me.SearchCaptionLabel = New System.Windows.Forms.Label()
         Me.lblSelectFirstVar_Dim = New System.Windows.Forms.Label()
         Me.InfoLabel = New System.Windows.Forms.Label()
-        Me.ResultsLabel = New System.Windows.Forms.Label()
+        Me.ResultsLabel = Me.TitleTextBox
         Me.BigFontTextBox = New System.Windows.Forms.TextBox()
         Me.MultiChartPanel = New System.Windows.Forms.Panel()
         Me.CloudLabelCheck = New System.Windows.Forms.CheckBox()

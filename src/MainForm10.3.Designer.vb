@@ -175,7 +175,7 @@ Partial Class MainForm10
     Friend WithEvents SearchCaptionLabel As System.Windows.Forms.Label
     Friend WithEvents lblSelectFirstVar_Dim As System.Windows.Forms.Label
     Friend WithEvents InfoLabel As System.Windows.Forms.Label
-    Friend WithEvents ResultsLabel As System.Windows.Forms.Label
+    Friend WithEvents ResultsLabel As System.Windows.Forms.TextBox
     Friend WithEvents BigFontTextBox As System.Windows.Forms.TextBox
     Friend WithEvents MultiChartPanel As System.Windows.Forms.Panel
     Friend WithEvents CloudLabelCheck As System.Windows.Forms.CheckBox

@@ -117,14 +117,15 @@ Partial Friend NotInheritable Class MainForm9
         Me.SecondCancelButton = New System.Windows.Forms.Button
         Me.GalleryLabel = New System.Windows.Forms.Label
         ' Names the code gives to controls created above under other names: the two other charts,
-        ' the sort list, the options group, and the guided-mode group with its pairing button.
+        ' the sort list, the options group, the guided-mode group with its pairing button, and the
+        ' close-template button (ChartForm's ResizeButton, which takes the same tooltip).
         Me.AlternateChart = Me.ChartControl : Me.SecondChart = Me.ChartControl : Me.GraphView = Me.ChartControl : Me.ChartGraph = Me.ChartControl
         Me.OverlayChart = Me.SecondaryChart : Me.ThirdChart = Me.SecondaryChart : Me.PlotView = Me.SecondaryChart : Me.ChartDialog = Me.SecondaryChart
         Me.SortComboBox = Me.FilterComboBox
         Me.CaseLabel = Me.OptionsGroup
         Me.PairingButton = Me.ExtraButton
         Me.ReductionCaption = Me.FilterGroup
-        Me.ReductionControl = New System.Windows.Forms.Control
+        Me.ReductionControl = Me.FooterButton
         Me.ClusteringControl = New System.Windows.Forms.Control
         Me.ClusterInstructionsControl = New System.Windows.Forms.Control
         Me.HideGridOptionsControl = New System.Windows.Forms.Control
