@@ -682,15 +682,6 @@ Partial Module AppState
         End Set
     End Property
     Public GroupMode As Boolean
-    ' RunClusterAnalysis's name for ele, the flag MainForm9.9 sets before the run and reads after.
-    Public Property gruppi As Boolean
-        Get
-            Return ele
-        End Get
-        Set(value As Boolean)
-            ele = value
-        End Set
-    End Property
     Public GSM_NumAssociazioni As Integer
     Public GuidedMode As Boolean
     Public HasDatabase As Boolean

@@ -213,23 +213,23 @@ Partial Module DataImportModule
                 ' From here on crows holds the number of distinct labels, not a row index.
                 crows = cdict.Count
 
-                ' Fewer than 3 or more than 50 distinct labels ends the run with gruppi False.
+                ' Fewer than 3 or more than 50 distinct labels ends the run with ele False.
                 ' From 21 to 50 labels, the user decides whether to go on.
                 If crows < 3 Then
                     FormHost.GetEditor().GetProgressForm().Close()
                     MsgBox(StringTable2.GetString(857834585) & Str(crows) & StringTable2.GetString(857834536) & Str(minip) & StringTable2.GetString(857834689))
-                    AppState.gruppi = False
+                    AppState.ele = False
                     Exit Sub
                 End If
                 If crows > 50 Then
                     FormHost.GetEditor().GetProgressForm().Close()
                     MsgBox(StringTable2.GetString(857834632) & Str(50) & StringTable2.GetString(857834652) & Str(minip) & StringTable2.GetString(857835322))
-                    AppState.gruppi = False
+                    AppState.ele = False
                     Exit Sub
                 End If
                 If crows > 20 Then
                     If MessageBox.Show(StringTable2.GetString(858531301) & Str(crows) & StringTable2.GetString(857835458), StringTable2.GetString(857835394), MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.No Then
-                        AppState.gruppi = False
+                        AppState.ele = False
                         Exit Sub
                     End If
                 End If
@@ -397,11 +397,11 @@ Partial Module DataImportModule
         End If
 
         If barStr = StringTable2.GetString(858287892) Then
-            ' Stopping here closes the progress form and restores the cursor, leaving gruppi
+            ' Stopping here closes the progress form and restores the cursor, leaving ele
             ' False.
             FormHost.GetEditor().GetProgressForm().Close()
             Cursor.Current = Cursors.Default
-            AppState.gruppi = False
+            AppState.ele = False
             Exit Sub
         End If
 
