@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.IO
-
 ''' <summary>
 ''' The data layer: the program keeps its work tables in SQL Server and reaches them through one
 ''' shared connection. Each job has one implementation; the other names the callers use hand on

@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.IO
-
 ''' <summary>
 ''' The names the program uses for the data-layer jobs, each handing on to the one
 ''' implementation in AppState.Data.vb, and the smaller file, text, chart and start-up helpers.

@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System.IO
-
 ''' <summary>
 ''' A small key file: [section] lines, each followed by key=value lines. Values are read from
 ''' the file when it is opened; WriteValue changes them in memory and Flush writes the file.

@@ -2,7 +2,8 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' The machine code the licence and trial key files are bound to, and the key derived from it.
+''' The machine code the licence and trial key files are bound to, and the key derived from it
+''' (a stand-in that refuses every key: see ComputeKey).
 ''' </summary>
 Public NotInheritable Class ChecksumReader
 
@@ -19,9 +20,13 @@ Public NotInheritable Class ChecksumReader
         Return ReadChecksum(source)
     End Function
 
-    ''' <summary>The key that belongs to a machine code (20 digits).</summary>
+    ''' <summary>
+    ''' The key that belongs to a machine code. The maker's key derivation is not in this repository:
+    ''' like a licence server's stand-in, this one refuses every key. It gives a new random value on
+    ''' every call, so no licence file matches it and no key can be made for it.
+    ''' </summary>
     Public Shared Function ComputeKey(ByVal code As String) As String
-        Return Digits("key|" & code)
+        Return Guid.NewGuid().ToString("N")
     End Function
 
     Public Shared Function DeriveKey(ByVal code As String) As String

@@ -1,18 +1,16 @@
 Option Strict Off
 Option Explicit On
 
-Imports Microsoft.Win32
-
 ''' <summary>
 ''' Makes sure named values exist under a registry key (main hive plus sub key), so that later
 ''' reads find them.
 ''' </summary>
 Public Class RegistryStore
 
-    Private _mainKey As RegistryKey
+    Private _mainKey As Microsoft.Win32.RegistryKey
     Private _subKey As String
 
-    Public Sub SetMainKey(ByVal mainKey As RegistryKey)
+    Public Sub SetMainKey(ByVal mainKey As Microsoft.Win32.RegistryKey)
         _mainKey = mainKey
     End Sub
 
@@ -22,7 +20,7 @@ Public Class RegistryStore
 
     ''' <summary>Creates the value, empty, when the key does not hold it yet.</summary>
     Public Sub AddKeys(ByVal name As String)
-        Using key As RegistryKey = _mainKey.CreateSubKey(_subKey)
+        Using key As Microsoft.Win32.RegistryKey = _mainKey.CreateSubKey(_subKey)
             If key.GetValue(name) Is Nothing Then key.SetValue(name, String.Empty)
         End Using
     End Sub
