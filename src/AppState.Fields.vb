@@ -376,7 +376,6 @@ Partial Module AppState
     Public DIM_Key_Label As String
     Public DimensionCount As Integer
     Public DirSav As String
-    Public DisplayOption As Integer
     Public DisplaySubMode As Integer
     Public DisplayValue As Double
     Public DistanceMatrix(,) As Double
@@ -858,7 +857,6 @@ Partial Module AppState
     Public MaxCaseCount As Integer
     Public MaxClusters As Integer
     Public MaxCodes As Integer
-    Public MaxDimensions As Integer
     Public MaxItems As Integer
     Public MaxLevels As Integer
     Public MaxModalities As Integer

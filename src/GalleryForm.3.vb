@@ -265,7 +265,7 @@ Friend NotInheritable Partial Class GalleryForm
             LabelComboBox.Items.Clear()
             ' Str adds a leading space to positive numbers, so the items read " 1", " 2" and so
             ' on. Any text matched against these items needs that space.
-            For CurrentIndex = 1 To AppState.MaxDimensions
+            For CurrentIndex = 1 To AppState.FactorCount
                 LegendComboBox.Items.Add(Str(CurrentIndex))
                 MarkerComboBox.Items.Add(Str(CurrentIndex))
                 LabelComboBox.Items.Add(Str(CurrentIndex))

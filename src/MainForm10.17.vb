@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class MainForm10
 
         If AppState.AnalysisMode = 4 And Not _isBusy Then
             Cursor.Current = Cursors.WaitCursor
-            If AppState.AnalysisMode = 4 And Not AppState.DisplayOption = 1 Then
+            If AppState.AnalysisMode = 4 And Not AppState.ViewMode = 1 Then
                 ' In mode 4 the annotation text is read one slot past the hot spot index. The
                 ' other modes read it without that offset.
                 AppState.ekz(4) = _annotationTexts(e.AnnotationIndex + 1)
