@@ -13,10 +13,9 @@ Namespace Gigasoft.ProEssentials.EventArg
 
     Public Class DataHotSpotEventArgs
         Inherits EventArgs
-        Public Sub New(ByVal subsetIndex As Integer, ByVal pointIndex As Integer)
-            Me.SubsetIndex = subsetIndex : Me.PointIndex = pointIndex
+        Public Sub New(ByVal pointIndex As Integer)
+            Me.PointIndex = pointIndex
         End Sub
-        Public ReadOnly Property SubsetIndex As Integer
         Public ReadOnly Property PointIndex As Integer
     End Class
 

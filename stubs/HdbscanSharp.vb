@@ -28,7 +28,6 @@ End Namespace
 Namespace HdbscanSharp.Hdbscanstar
     Public Class OutlierScore
         Public Property Score As Double
-        Public Property CoreDistance As Double
         Public Property Id As Integer
     End Class
 End Namespace
@@ -196,7 +195,7 @@ Namespace HdbscanSharp.Runner
                 result.Labels(i) = labelOf(pointCluster(i))
                 Dim m As Double = maxLambda(pointCluster(i))
                 Dim score As Double = If(m = 0, 0, 1 - pointLambda(i) / m)
-                result.OutliersScore.Add(New Hdbscanstar.OutlierScore With {.Score = score, .CoreDistance = core(i), .Id = i})
+                result.OutliersScore.Add(New Hdbscanstar.OutlierScore With {.Score = score, .Id = i})
             Next
             result.OutliersScore.Sort(Function(a, b) a.Score.CompareTo(b.Score))
             Return result
