@@ -41,7 +41,7 @@ Partial Module AppState
             If bom(1) = 0 Then
                 If bom(2) = &HFE Then
                     If bom(3) = &HFF Then
-                        result = Text.Encoding.UTF32
+                        result = New Text.UTF32Encoding(True, True)
                     End If
                 End If
             End If

@@ -21,8 +21,9 @@ Public Class AppStateTests
     End Sub
 
     <Fact>
-    Public Sub DetectFileEncoding_FeFfIsBigEndianUtf16()
+    Public Sub DetectFileEncoding_FeFfIsBigEndianUtf16AndUtf32()
         Assert.Equal(1201, AppState.DetectFileEncoding(TempFile(New Byte() {&HFE, &HFF, 0, 65})).CodePage)
+        Assert.Equal(12001, AppState.DetectFileEncoding(TempFile(New Byte() {0, 0, &HFE, &HFF, 0, 0, 0, 65})).CodePage)
     End Sub
 
     <Fact>
