@@ -556,7 +556,7 @@ Partial Friend NotInheritable Class MainForm6
                    Val(GetLemmaCountBox.Text) > 5000 Then
 
                     wlm(0) = AppState.Messages(552)
-                    wlm(1) = GetFormCountBox.Text
+                    wlm(1) = GetLemmaCountBox.Text
                     wlm(2) = StringTable2.GetText(858601946)
                     wlm(3) = AppState.Messages(408)
                     wlm(4) = Str(5000)
