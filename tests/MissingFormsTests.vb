@@ -40,16 +40,27 @@ Namespace GalleFen.Tests
             Return table
         End Function
 
+        ' The class-by-category table ReportBuilder.ProcessDataset writes: one row per non-zero cell.
+        Private Shared Function Cells() As DataTable
+            Dim table As New DataTable
+            table.Columns.Add("class", GetType(Integer)) : table.Columns.Add("category", GetType(Integer)) : table.Columns.Add("value", GetType(Double))
+            table.Rows.Add(1, 2, 1.5)
+            table.Rows.Add(2, 1, 2.0)
+            table.Rows.Add(3, 2, 3.0)
+            table.Rows.Add(3, 1, -1.0)
+            Return table
+        End Function
+
         <Fact>
         Public Sub HeatMapIsFilledFromTheMatrix()
             AppState.ekz(39) = "UNITS"
             Using form As New frmHeatMap
-                form.FillFrom(Matrix())
+                form.FillFrom(Cells())
                 Assert.Equal(3, form.Chart.PeData.Subsets)
                 Assert.Equal(2, form.Chart.PeData.Points)
                 Assert.Equal(1.5, form.Chart.PeData.Y(0, 1))
-                Assert.Equal("u3", form.Chart.PeString.SubsetLabels(2))
-                Assert.Equal("m2", form.Chart.PeString.PointLabels(1))
+                Assert.Equal(0.0, form.Chart.PeData.Y(1, 1))
+                Assert.Equal("3", form.Chart.PeString.SubsetLabels(2))
                 Assert.Equal("UNITS", form.Chart.PeString.MainTitle)
             End Using
         End Sub
@@ -57,7 +68,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ThreeDViewIsFilledFromTheMatrix()
             Using form As New frmPego3d
-                form.FillFrom(Matrix())
+                form.FillFrom(Cells())
                 Assert.Equal(3, form.Chart.PeData.Subsets)
                 Assert.Equal(3.0, form.Chart.PeData.Y(2, 1))
                 Assert.Equal(2.0, form.Chart.PeData.X(0, 1))
