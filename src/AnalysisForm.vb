@@ -452,7 +452,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Else
             AppState.ProbePath = StringTable2.GetString(858539304)
             Dim df As DataTable = AppState.GetTable(AppState.ProbePath)
-            ReportBuilder.ComputeColumnScores(df, immediate_Vprime_ids, writeMatrix)
+            ReportBuilder.ComputeKernelWeights(df, immediate_Vprime_ids, writeMatrix)
         End If
         '
         Dim diff_DSTable As New DataTable()
@@ -519,13 +519,13 @@ Partial Friend NotInheritable Class AnalysisForm
             Next
 
         Else
-            Dim maxRow As Integer = -999999999, indexMax As Integer = 0
+            Dim maxRow As Single = -999999999, indexMax As Integer = 0
 
             ' On ties the first column wins.
             For j As Integer = 1 To nc - 2
                 ' calcola il max e assegna la colonna corrispondente al max
                 If immediate_Vprime_ids(j) > maxRow Then
-                    maxRow = CInt(immediate_Vprime_ids(j))
+                    maxRow = CSng(immediate_Vprime_ids(j))
                     indexMax = j
                 End If
             Next j

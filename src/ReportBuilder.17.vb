@@ -105,20 +105,6 @@ Partial Module ReportBuilder
         NormalizePercentage_MEANS_FREQ_ITEMS_STDEV(totals, matrix, columns, rows, flag)
     End Sub
 
-    ''' <summary>Total of each data column (1 .. Columns.Count - 1), in scores(column): AnalysisForm keeps the
-    ''' column whose score exceeds the rounded (CInt) best so far, so the scores are counts, not shares.</summary>
-    Public Sub ComputeColumnScores(ByVal table As DataTable, ByVal scores As Array, ByVal write As Boolean)
-        Dim totals(table.Columns.Count - 1) As Double
-        For Each row As DataRow In table.Rows
-            For c As Integer = 1 To table.Columns.Count - 1
-                If IsNumeric(row(c)) Then totals(c) += CDbl(row(c))
-            Next
-        Next
-        For c As Integer = 1 To Math.Min(table.Columns.Count - 1, scores.Length - 1)
-            Put(scores, totals(c), c)
-        Next
-    End Sub
-
     ''' <summary>Sample standard deviation; 0 for fewer than two values.</summary>
     Public Function StandardDeviation(ByVal values As IEnumerable(Of Double)) As Double
         Dim n As Integer = values.Count()
