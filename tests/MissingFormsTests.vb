@@ -31,12 +31,13 @@ Namespace GalleFen.Tests
             Assert.Equal("words", AppState.ekz(10))
         End Sub
 
-        Private Shared Function Matrix() As DataTable
+        ' The point table MainForm10.3 and BuildGraph2 write: kind, point label, x, y.
+        Private Shared Function Points() As DataTable
             Dim table As New DataTable
-            table.Columns.Add("unit") : table.Columns.Add("m1", GetType(Double)) : table.Columns.Add("m2", GetType(Double))
-            table.Rows.Add("u1", 0.5, 1.5)
-            table.Rows.Add("u2", 2.0, -1.0)
-            table.Rows.Add("u3", 0.0, 3.0)
+            table.Columns.Add("kind") : table.Columns.Add("label") : table.Columns.Add("x", GetType(Double)) : table.Columns.Add("y", GetType(Double))
+            table.Rows.Add("P", "sun", 0.5, 1.5)
+            table.Rows.Add("P", "sea", 2.0, -1.0)
+            table.Rows.Add("P", "sky", 0.0, 3.0)
             Return table
         End Function
 
@@ -80,10 +81,11 @@ Namespace GalleFen.Tests
         Public Sub DualBarShowsTheTwoWords()
             AppState.ekz(30) = "FRAMEWORK" : AppState.ekz(31) = "ITEMS"
             Using form As New frmDualBar
-                form.FillFrom(Matrix())
+                form.FillFrom(Points())
                 Assert.Equal(2, form.Chart.PeData.Subsets)
                 Assert.Equal(3, form.Chart.PeData.Points)
                 Assert.Equal("ITEMS", form.Chart.PeString.SubsetLabels(1))
+                Assert.Equal("sea", form.Chart.PeString.PointLabels(1))
                 Assert.Equal(1.5, form.Chart.PeData.Y(1, 0))
                 Assert.Equal(2.0, form.Chart.PeData.Y(0, 1))
             End Using
