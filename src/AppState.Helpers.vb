@@ -1071,10 +1071,10 @@ Partial Module AppState
         DeleteFile(path)
     End Sub
     Public Sub ProcessOutputFile(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub CheckFile(ByVal path As String)
-        SaveLastFolder(path)
+        DeleteFile(path)
     End Sub
     Public Sub DropLock(ByVal path As String)
         DeleteFile(path)
