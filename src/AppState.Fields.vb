@@ -35,7 +35,15 @@ Partial Module AppState
     Public AnalisiCorrentePathFile As String
     Public Analysis_Type As Integer
     Public AnalysisActive As Integer
-    Public AnalysisCaption As String
+    ' MainForm10.41's name for the title the grid window shows (TableViewerForm reads ReportTitle, as MainForm.3 sets it).
+    Public Property AnalysisCaption As String
+        Get
+            Return ReportTitle
+        End Get
+        Set(value As String)
+            ReportTitle = value
+        End Set
+    End Property
     Public AnalysisFlag As Boolean
     Public AnalysisKind As Integer
     Public AnalysisLevel As Integer
