@@ -144,18 +144,19 @@ Partial Public Class FormBuilder
     End Sub
 
     ''' <summary>
-    ''' Takes the role picked for a column: a text column gives the texts to export, variable
-    ''' columns fill lbVars and m_ExcelTableVariables. Nothing happens while the variable manager
+    ''' Takes the role picked for a column: the text column of lowest index gives the texts to
+    ''' export (as ExportCorpus keeps it), variable columns fill lbVars and m_ExcelTableVariables. Nothing happens while the variable manager
     ''' rebuilds the grids and they do not have the same columns.
     ''' </summary>
     Private Sub OnColumnRoleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles gvSelCols.CellContentClick, gvSelCols.CellValueChanged
         If e.RowIndex <> 0 OrElse e.ColumnIndex < 1 OrElse m_ExcelTable Is Nothing OrElse gvSelCols.ColumnCount <> gvExcel.ColumnCount Then Return
         gvSelCols.CommitEdit(DataGridViewDataErrorContexts.Commit)
-        If Convert.ToString(gvSelCols.Rows(0).Cells(e.ColumnIndex).Value) = StringLookup.awk(858274848) Then
-            m_iTextColIndex = e.ColumnIndex
-            m_iTextColIndexArray = e.ColumnIndex - 1
-            m_MyTextStrings = (From row As DataGridViewRow In gvExcel.Rows Select Convert.ToString(row.Cells(e.ColumnIndex).Value)).ToList()
-        End If
+        m_iTextColIndex = -1
+        For n As Integer = gvSelCols.ColumnCount - 1 To 1 Step -1
+            If Convert.ToString(gvSelCols.Rows(0).Cells(n).Value) = StringLookup.awk(858274848) Then m_iTextColIndex = n
+        Next
+        m_iTextColIndexArray = m_iTextColIndex - 1
+        m_MyTextStrings = If(m_iTextColIndex < 1, New List(Of String), (From row As DataGridViewRow In gvExcel.Rows Select Convert.ToString(row.Cells(m_iTextColIndex).Value)).ToList())
         _lastSelectedIndex = CShort(e.ColumnIndex)
         lbVars.Items.Clear()
         For n As Integer = 1 To gvSelCols.ColumnCount - 1

@@ -74,6 +74,10 @@ Namespace GalleFen.Tests
             Assert.Equal(Marker, builder.gvSelCols.Rows(0).Cells(1).Value)
             SetRoles(builder, VariableRole)
             Assert.Equal(Enumerable.Range(1, 6).Select(Function(i) "text number " & i), builder.m_MyTextStrings)
+            ' A column given the text role and then another role gives the texts back to the text column left.
+            builder.gvSelCols.Rows(0).Cells(1).Value = TextRole
+            builder.gvSelCols.Rows(0).Cells(1).Value = VariableRole
+            Assert.Equal(Enumerable.Range(1, 6).Select(Function(i) "text number " & i), builder.m_MyTextStrings)
             Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
             builder.lbVars.SelectedIndex = 0
             Assert.Equal(2, builder.lbModes.Items.Count)
