@@ -493,8 +493,13 @@ Partial Module AppState
     Public Sub MeasureWords(ByVal sql As String, ByRef result As Object)
         CountRows(sql, result)
     End Sub
-    Public Sub PrepareClusterTable(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+    ''' <summary>The category columns of the named table, its key column left out (as MainForm10.29
+    ''' counts eli): DataImportModule.13 and ChartForm.5 name the table they have just written.</summary>
+    Public Sub CountCategoryColumns(ByVal name As String, ByRef count As Object)
+        count = QueryTable("SELECT TOP 0 * FROM [" & name.Replace("]", "]]") & "]").Columns.Count - 1
+    End Sub
+    Public Sub PrepareClusterTable(ByVal name As String, ByRef count As Object)
+        CountCategoryColumns(name, count)
     End Sub
     Public Sub QueryRowCount(ByVal sql As String, ByRef result As Object)
         CountRows(sql, result)

@@ -302,7 +302,7 @@ Partial Friend NotInheritable Class ChartForm
             Else
                 AppState.ekp = StringTable2.awk(858382096)
             End If
-            AppState.ern(AppState.ekp, AppState.eli)
+            AppState.CountCategoryColumns(AppState.ekp, AppState.eli)
             AppState.ProbePath = StringTable2.awk(858660272)
             AppState.ProbeLength = 0
             AppState.erq(AppState.ProbePath, AppState.ProbeLength)
@@ -319,7 +319,7 @@ Partial Friend NotInheritable Class ChartForm
                 Close()
             Else
                 AppState.ekp = StringTable2.awk(858653642)
-                AppState.ern(AppState.ekp, AppState.eli)
+                AppState.CountCategoryColumns(AppState.ekp, AppState.eli)
                 LineStyleCombo.Enabled = True
                 AppState.ProbePath = StringTable2.awk(858659946)
                 ' ekl carries every distinct count, so it is cleared before each one.
