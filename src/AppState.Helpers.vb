@@ -893,8 +893,11 @@ Partial Module AppState
         ExportTableToFile(table, name)
     End Sub
 
-    ''' <summary>erq with only a name reads nothing back.</summary>
-    Public Sub erq(ByVal sql As String, Optional ByRef result As Object = Nothing)
+    ''' <summary>erq with only a name (MainForm8.8's working document, once connected) is a step no
+    ''' file holds: the name is no statement, and the twin in MainForm8.10 runs none there.</summary>
+    Public Sub erq(ByVal name As String)
+    End Sub
+    Public Sub erq(ByVal sql As String, ByRef result As Object)
         CountRows(sql, result)
     End Sub
 
