@@ -72,11 +72,31 @@ Partial Module AppState
     ''' <summary>
     ''' Puts the first value a query returns into result; no row or a null gives 0.
     ''' </summary>
-    Public Sub CountRows(ByVal sql As String, ByRef result As Object)
+    Public Sub ReadScalar(ByVal sql As String, ByRef result As Object)
         Using command As SqlClient.SqlCommand = NewCommand(sql)
             Dim value As Object = command.ExecuteScalar()
             If value Is Nothing OrElse IsDBNull(value) Then value = 0
             result = value
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Puts into result the number of rows a query returns (its callers count distinct words,
+    ''' units, categories or the rows of a table); a query whose one column has no name, an
+    ''' aggregate such as Count (*), gives its value instead. No row or a null gives 0.
+    ''' </summary>
+    Public Sub CountRows(ByVal sql As String, ByRef result As Object)
+        Using command As SqlClient.SqlCommand = NewCommand(sql)
+            Using reader As SqlClient.SqlDataReader = command.ExecuteReader()
+                Dim aggregate As Boolean = reader.FieldCount = 1 AndAlso reader.GetName(0) = String.Empty
+                Dim rows As Integer = 0
+                result = 0
+                While reader.Read()
+                    rows += 1
+                    If aggregate AndAlso Not IsDBNull(reader(0)) Then result = reader(0)
+                End While
+                If Not aggregate Then result = rows
+            End Using
         End Using
     End Sub
 

@@ -335,124 +335,121 @@ Partial Module AppState
     End Function
     ' ---- other names for reading one value
     Public Sub err(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountRecords(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryScalar(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadSetting(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountTableRows(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ExtractValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub LibAssegnaDimensioni(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ero(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetScalarText(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountLines(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetMaxValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
-    End Sub
-    Public Sub ReadScalar(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetFileLength(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ExtractStoredValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetRecordCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetScalar(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetScalarCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadNumber(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub eru(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountEntries(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountSheetRows(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetLongValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetScalarValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub MeasureLines(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub RC(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadItemCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountColumns(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountFileRows(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountItems(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetSingleValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub LoadHeaders(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub MeasureProbe(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryLong(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryNumber(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadRecordCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub RunScalarQuery(ByVal sql As String, ByRef result As Object)
         CountRows(sql, result)
@@ -461,37 +458,37 @@ Partial Module AppState
         CountRows(sql, result)
     End Sub
     Public Sub CountPairs(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountProbeRows(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountRecords3(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountRecordsDirect(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountWords(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ExecuteScalar(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetCountValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetNumericValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetSumValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub MeasureEntries(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub MeasureWords(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     ''' <summary>The category columns of the named table, its key column left out (as MainForm10.29
     ''' counts eli): DataImportModule.13 and ChartForm.5 name the table they have just written.</summary>
@@ -502,145 +499,145 @@ Partial Module AppState
         CountCategoryColumns(name, count)
     End Sub
     Public Sub QueryRowCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryScalarEx(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QuerySingle(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryTotal(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadLongValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadMacroValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadOption(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadProbe(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadStoredCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadStoredValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub RunCountQuery(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub SQL_TBL_ROWSCOUNTER_2(ByVal sql As String, ByRef result As Object)
         CountRows(sql, result)
     End Sub
     Public Sub readDataReader(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ChkXYNumerical(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountGroupedResults(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountMatches(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountProbeItems(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountQueryResults(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountQueryRows(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountRecords2(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub CountVariables(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub FileOpenByLng(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetLongScalar(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub GetProbeLength(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub LibAssociaTabelle(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub MeasureProbeFile(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ProbeFileLength(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryMaxId(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryMaximum(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QuerySum(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub RN(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadFirstLine(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadMaxIndex(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadProbeLength(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ReadRowCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub SumWords(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub checking(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub leggoexcel(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub readRecordset(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryScalarValue(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryScalarTotal(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryScalarCount(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ern(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ExecuteSql(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ExecuteCommand(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub ExecuteNonQuery(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub erp(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     ' ---- other names for is there a table
     Public Function gle(ByVal name As String) As Boolean
@@ -898,7 +895,7 @@ Partial Module AppState
     Public Sub erq(ByVal name As String)
     End Sub
     Public Sub erq(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
 
     ''' <summary>CheckTableExists leaves its answer in TableFound.</summary>
@@ -1407,7 +1404,7 @@ Partial Module AppState
         ExecuteSql(sql)
     End Sub
     Public Sub CountFields(ByVal sql As String, ByRef count As Object)
-        CountRows(sql, count)
+        ReadScalar(sql, count)
     End Sub
 
 End Module
