@@ -304,7 +304,15 @@ Partial Module AppState
     Public CurrentAnalysis As String
     Public CurrentCommand As Integer
     Public CurrentFileName As String
-    Public CurrentFolder As String
+    ' MainForm8.10's name for elw, the analysis folder its twins MainForm8.5 and MainForm8.8 set the same way and DataBootstrap's import reads.
+    Public Property CurrentFolder As String
+        Get
+            Return elw
+        End Get
+        Set(value As String)
+            elw = value
+        End Set
+    End Property
     Public CurrentId As Integer
     Public CurrentIndex As Integer
     Public CurrentLevel As Integer

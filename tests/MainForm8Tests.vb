@@ -176,7 +176,7 @@ Namespace GalleFen.Tests
             IO.Directory.CreateDirectory(folder)
             Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
             IO.File.WriteAllText(corpus, String.Join(vbLf, Enumerable.Repeat("some words of a text", 400)))
-            AppState.elr(1) = 40000
+            AppState.elr(1) = 40000 : AppState.elw = Nothing
             Dim shown As String = Nothing
             Try
                 Using form As MainForm8 = NewMainForm(1)
@@ -192,6 +192,8 @@ Namespace GalleFen.Tests
             End Try
             ' 400 lines of 20 characters and 399 line feeds: 8399 bytes, 8 whole KB.
             Assert.Equal(" 8" & StringTable2.GetString(858769070), shown)
+            ' The corpus folder is left where the import reads it.
+            Assert.StartsWith(folder, AppState.elw)
         End Sub
 
         <Fact>
