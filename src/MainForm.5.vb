@@ -10,8 +10,9 @@ Partial Friend NotInheritable Class MainForm
         Dim Long1 As Integer
         Dim jk() As Integer
         Dim MColonne, MRighe As Integer
-        ' With no database open, nothing is read and no control changes.
-        If HasDatabase = False Then GoTo fin
+        ' Until the window's load sets Flag_Excel (as it does around its own direct call), nothing
+        ' is read and no control changes.
+        If Flag_Excel = False Then GoTo fin
         '=======================================================================================
         Dim rdt As New DataTable
         ' When the combo shows Messages(720) without its first three characters, the chart shows

@@ -38,7 +38,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub GraphMenuSwitchesBetweenPointAndBubblePlots()
             Using form As New MainForm()
-                AppState.HasDatabase = False
+                AppState.Flag_Excel = False
                 ChooseMenu(form.GraphControl, 2, 2)
                 Assert.Equal(2, AppState.ReadMode)
                 ChooseMenu(form.GraphControl, 2, 1)
@@ -50,7 +50,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub BarChartMenuSetsTheRebuildMode()
             Using form As New MainForm()
-                AppState.HasDatabase = False
+                AppState.Flag_Excel = False
                 ChooseMenu(form.ChartControl, 0, 2)
                 Assert.Equal(75, AppState.ReadMode)
             End Using
