@@ -21,7 +21,15 @@ Partial Module AppState
         End Set
     End Property
     Public ActiveRows As Integer
-    Public ActiveSelection As Integer
+    ' MainForm10.12's name for SelectionStep, cleared with the two word buttons as MainForm10.10 clears it.
+    Public Property ActiveSelection As Integer
+        Get
+            Return SelectionStep
+        End Get
+        Set(value As Integer)
+            SelectionStep = value
+        End Set
+    End Property
     Public ActiveStep As Integer
     Public ActiveView As Integer
     Public AdvancedMode As Boolean
@@ -742,7 +750,15 @@ Partial Module AppState
     Public IsEditing As Boolean
     Public IsExample As Boolean
     Public IsFiltered As Boolean
-    Public IsFormActive As Boolean
+    ' ChartForm.3's name for WindowReady: PopulateMainForm swaps the windows between the same two settings as ChartForm.4's twin branch, and ChartForm.25 reads it as ProjectOpen.
+    Public Property IsFormActive As Boolean
+        Get
+            Return WindowReady
+        End Get
+        Set(value As Boolean)
+            WindowReady = value
+        End Set
+    End Property
     Public IsGeneralView As Boolean
     Public IsIdle As Boolean
     ' MainForm6.4's name for FormReady, which MainForm6.3's load sets once the window is laid out.
@@ -858,7 +874,15 @@ Partial Module AppState
     Public LineeET As Integer
     Public LinksEnabled As Boolean
     Public ListIdxDoc_Uniq(1) As Integer
-    Public ListReady As Boolean
+    ' MainForm7.4's name for ItemCheckEnabled: FillListView clears it while it checks every item and sets it after, as MainForm7.8's twin does around the same list's ItemCheck handler.
+    Public Property ListReady As Boolean
+        Get
+            Return ItemCheckEnabled
+        End Get
+        Set(value As Boolean)
+            ItemCheckEnabled = value
+        End Set
+    End Property
     Public LoadMode As Integer
     Public LoadStep As Integer
     Public LoadStopped As Boolean
@@ -1155,7 +1179,15 @@ Partial Module AppState
     End Property
     Public SelectedCodes(2) As String
     Public SelectedCount As Integer
-    Public SelectedDocumentCount As Integer
+    ' ChartForm.3's name for ItemCount: PopulateMainForm counts the documents where ChartForm.4's twin branch sets ItemCount.
+    Public Property SelectedDocumentCount As Integer
+        Get
+            Return ItemCount
+        End Get
+        Set(value As Integer)
+            ItemCount = value
+        End Set
+    End Property
     Public SelectedDocuments() As String
     Public SelectedItem As Integer
     Public SelectedLevel As Integer
@@ -1384,7 +1416,15 @@ Partial Module AppState
     End Property
     Public tabRowCoocBack() As Integer
     Public tabRowCoocNew() As Integer
-    Public TaskCode As Integer
+    ' MainForm8.6's name for emu: its import sets 10 (a mode MainForm4 reads) and its cleanup drops the six tables and clears it as ImportDatasets' twin clears emu.
+    Public Property TaskCode As Integer
+        Get
+            Return emu
+        End Get
+        Set(value As Integer)
+            emu = value
+        End Set
+    End Property
     Public taskTM As Integer
     Public TASW_HighBound As Double
     Public TASW_LowBound As Double
