@@ -632,8 +632,9 @@ Partial Friend NotInheritable Class MainForm10
         'dissimilarity dbt
 
         AppState.DialogMode = 51
-        ' DialogFlag is cleared before opening, so the dialog starts from false.
-        AppState.DialogFlag = False
+        ' eng, which MainForm4 reads, is cleared before opening (as GalleryForm.8 does), so the
+        ' dialog starts from false.
+        AppState.eng = False
         FormHost.Forms.DialogForm.ShowDialog()
         AppState.DialogMode = 0
         RunSammonMapping()

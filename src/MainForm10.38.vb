@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class MainForm10
             MsgBox(StringTable2.GetString(858506254))
             Return
         End If
-        AppState.DialogMode = 77 : AppState.DialogFlag = False
+        AppState.DialogMode = 77 : AppState.eng = False
         FormHost.Instance.SettingsDialog.ShowDialog()
         ' DialogMode is set only for the duration of ShowDialog and then returned to 0.
         AppState.DialogMode = 0
@@ -25,7 +25,7 @@ Partial Friend NotInheritable Class MainForm10
     End Sub
 
     Private Sub ApplySearchFilter()
-        AppState.DialogMode = 78 : AppState.DialogFlag = False
+        AppState.DialogMode = 78 : AppState.eng = False
         ' The dialog reads the uppercased texts of the two buttons from Parameters 5 and 6.
         AppState.ekz(5) = UCase(NewButton.Text) : AppState.ekz(6) = UCase(DeleteButton2.Text)
         FormHost.Instance.SettingsDialog.ShowDialog()
