@@ -379,7 +379,12 @@ Partial Module AppState
     Public Dialog_Choice As Integer
     Public DialogCode As Integer
     Public DialogFlag As Boolean
-    Public DialogFlags(19) As Integer
+    ' The elr slots: MainForm10.33 sets slots 17 and 19 to 12 around ExportForm, whose twins ExportForm.2 and ExportForm.4 test elr(17) = 12 (ExportForm.3 as therm).
+    Public ReadOnly Property DialogFlags As Integer()
+        Get
+            Return elr
+        End Get
+    End Property
     ' MainForm10's name for the mode MainForm4 reads as emu.
     Public Property DialogMode As Integer
         Get
@@ -1440,7 +1445,7 @@ Partial Module AppState
     Public TextModified As Integer
     Public TextRowCount As Integer
     Public ThemesActive As Boolean
-    ' ExportForm.3's name for the slots MainForm10.33 sets to 12 (17, 19) around p20_3.
+    ' ExportForm.3's name for the elr slots MainForm10.33 sets to 12 (17, 19) around p20_3.
     Public ReadOnly Property therm As Integer()
         Get
             Return DialogFlags
