@@ -93,7 +93,6 @@ Partial Module AppState
             BubbleLabels = value
         End Set
     End Property
-    Public BubbleEmptyLabel As String
     Public BubbleLabels() As String
     Public BubbleMode As Integer
     Public BubbleOption As Boolean

@@ -126,10 +126,11 @@ Partial Friend NotInheritable Class MainForm9
             For _rowIndex = 0 To PointCount - 1
                 AppState.BubbleSizes(_rowIndex) = 5
             Next _rowIndex
-            AppState.BubbleEmptyLabel = AppState.Messages(1163)
-            If AppState.ChartType = 10 Then AppState.BubbleEmptyLabel = AppState.Messages(1161)
+            ' The bubble window's title and subtitle, as MainForm9.10 sets them for the same window.
+            AppState.ChartTitle = AppState.Messages(1163)
+            If AppState.ChartType = 10 Then AppState.ChartTitle = AppState.Messages(1161)
             ' Subtracting 1 shows the chosen case numbers again.
-            AppState.BubbleTitle = StringTable2.GetString(858403443) & Str(s0 - 1) & StringTable2.GetString(858403395) & Str(s1 - 1) & StringTable2.GetString(858414226) & Str(s2 - 1)
+            AppState.ChartSubtitle = StringTable2.GetString(858403443) & Str(s0 - 1) & StringTable2.GetString(858403395) & Str(s1 - 1) & StringTable2.GetString(858414226) & Str(s2 - 1)
             AppState.BubbleActive = True
             AppState.BubbleStep = 1
             AnnotatedChart.Visible = True : AnnotatedChart.Refresh()
@@ -148,8 +149,8 @@ Partial Friend NotInheritable Class MainForm9
             ReDim AppState.BubbleSizes(0)
             ReDim AppState.BubbleLabels(0)
             AppState.BubbleStep = 0
-            AppState.BubbleEmptyLabel = Nothing
-            AppState.BubbleTitle = Nothing
+            AppState.ChartTitle = Nothing
+            AppState.ChartSubtitle = Nothing
             AppState.ReadMode = 0
             AppState.BubbleActive = False
         End If
