@@ -1116,9 +1116,9 @@ Partial Class ChartForm
                     GetTertiaryComboBox.Items.Clear()
                     GetQuaternaryComboBox.Items.Clear()
                     GetQuinaryComboBox.Items.Clear()
-                    For _rowIndex = 1 To AppState.MaxClusters
+                    For _rowIndex = 1 To AppState.ClusterCount
                         ' Str gives items with a leading space, such as " 1". The lists hold the
-                        ' values 1 to MaxClusters.
+                        ' values 1 to ClusterCount, set just above, as ChartForm.6 fills them.
                         GetTertiaryComboBox.Items.Add(Str(_rowIndex))
                         GetQuaternaryComboBox.Items.Add(Str(_rowIndex))
                         GetQuinaryComboBox.Items.Add(Str(_rowIndex))
