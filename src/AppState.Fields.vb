@@ -864,7 +864,12 @@ Partial Module AppState
     Public LegendMode As Integer
     Public LemmaMode As Integer
     Public LemmiNormalized As Boolean
-    Public LetterLabels As Boolean
+    ' MainForm9.6's name for ele: its bubble chart picks the letter or number queries (same ids) as its twin GalleryForm.8 does on ele.
+    Public ReadOnly Property LetterLabels As Boolean
+        Get
+            Return ele
+        End Get
+    End Property
     Public LicenseLevel As Integer
     Public Limit_of_number_of_words_in_cluster_analysis As Integer
     Public Limiter3 As Integer
