@@ -339,7 +339,6 @@ Partial Module AppState
     Public CurrentVariable As String
     Public curva As Integer
     Public CustomModeEnabled As Boolean
-    Public DatabaseExists() As Boolean
     ' RunBubbleAnalysis's name (ChartForm.20) for ClusterCount, the cluster count its queries take as ChartForm.14 does.
     Public Property DatabaseIndex As Integer
         Get

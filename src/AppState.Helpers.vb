@@ -676,6 +676,10 @@ Partial Module AppState
     Public Function FileExists(ByVal name As String) As Boolean
         Return TableExists(name)
     End Function
+    ''' <summary>ChartForm.12's name for the check its twins (ChartForm.10, ChartForm.16) make as FileExists on the same name.</summary>
+    Public Function DatabaseExists(ByVal name As String) As Boolean
+        Return TableExists(name)
+    End Function
     Public Function HasRun(ByVal name As String) As Boolean
         Return TableExists(name)
     End Function
