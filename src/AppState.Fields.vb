@@ -289,7 +289,12 @@ Partial Module AppState
             Return IO.Path.GetExtension(FilePath)
         End Get
     End Property
-    Public CorpusTitle As String
+    ' GalleryForm's and MainForm7's name for ResultText, the chosen corpus their title boxes show, as the twin loads in ChartForm.3/.4 and MainForm7.3's resize show it.
+    Public ReadOnly Property CorpusTitle As String
+        Get
+            Return ResultText
+        End Get
+    End Property
     Public CounterIndex As Integer
     ' The elr slots: MainForm8.10 leaves the file size in slot 1 that MainForm3 shows as elr(1) and reads back its slot 5; RunCalculation takes slot 16, around which ChartForm.10 keeps elr(16).
     Public ReadOnly Property Counters As Integer()
