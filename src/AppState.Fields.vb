@@ -62,7 +62,12 @@ Partial Module AppState
     Public AnalysisStage As Integer
     Public AnalysisStep As Integer
     Public AnalysisType As Integer
-    Public AnoCaption As String
+    ' MainForm.3's load name for ResultText in its file box, which MainForm.3's end of load and MainForm.4's resize fill from ResultText.
+    Public ReadOnly Property AnoCaption As String
+        Get
+            Return ResultText
+        End Get
+    End Property
     Public ArrayLen As Integer
     Public AskLayoutSettings As Boolean
     Public AskUser As Boolean
@@ -1002,7 +1007,12 @@ Partial Module AppState
         End Get
     End Property
     Public oggetti_chiave As Integer
-    Public OpenCaption As String
+    ' MainForm9.2's name for ResultText, the chosen corpus its file box shows, as MainForm's twin box and GalleryForm's title (CorpusTitle) show it.
+    Public ReadOnly Property OpenCaption As String
+        Get
+            Return ResultText
+        End Get
+    End Property
     Public OpenConfirmed As Integer
     Public OpenModeActive As Integer
     Public OptionCode As Integer
@@ -1123,7 +1133,12 @@ Partial Module AppState
     Public RemovedWordCount As Integer
     Public RemovedWords() As String
     Public ReplaceConfirmed As Boolean
-    Public ReportCaption As String
+    ' ReportBuilder.13's name for ReportTitle in its page header, where its twin page in ExportForm.4 (same ids) puts ReportTitle.
+    Public ReadOnly Property ReportCaption As String
+        Get
+            Return ReportTitle
+        End Get
+    End Property
     ' MainForm3's name for the corpus language (LanguageId, 1 to 6, 7 other).
     Public Property ReportCategory As Integer
         Get
@@ -1443,7 +1458,12 @@ Partial Module AppState
     Public TASW_LowBound As Double
     Public TASW_NumberOfCurves As Integer
     Public Temp As Boolean
-    Public TempFolder As String
+    ' ExportForm.4's name for WorkFolder, where MainForm10.17 and ReportBuilder.12 write and delete the same temporary tree file.
+    Public ReadOnly Property TempFolder As String
+        Get
+            Return WorkFolder
+        End Get
+    End Property
     Public TemplateClickMode As Integer
     Public TemporalTemporalClicked As Boolean
     Public TermNames() As String
