@@ -676,7 +676,15 @@ Partial Module AppState
             Import_Aborted = value
         End Set
     End Property
-    Public FormIsOpen As Boolean
+    ' MainForm.4's name for eng, set while MainForm4 (FormHost.InfoBoxForm) is open so that it works on table 858405888.
+    Public Property FormIsOpen As Boolean
+        Get
+            Return eng
+        End Get
+        Set(value As Boolean)
+            eng = value
+        End Set
+    End Property
     Public FormNumber As Integer
     Public FormOpen As Boolean
     Public FormReady As Boolean
@@ -872,7 +880,15 @@ Partial Module AppState
     Public LegendLabels() As String
     Public LegendMode As Integer
     Public LemmaMode As Integer
-    Public LemmiNormalized As Boolean
+    ' MainForm.4's name for elz: both pick table 858405910 over 858406122, MainForm4's exit rebuilding 858405888 from the one picked.
+    Public Property LemmiNormalized As Boolean
+        Get
+            Return elz
+        End Get
+        Set(value As Boolean)
+            elz = value
+        End Set
+    End Property
     ' MainForm9.6's name for ele: its bubble chart picks the letter or number queries (same ids) as its twin GalleryForm.8 does on ele.
     Public ReadOnly Property LetterLabels As Boolean
         Get

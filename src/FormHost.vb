@@ -413,9 +413,11 @@ Friend NotInheritable Class HostForms
         End Get
     End Property
 
-    Friend ReadOnly Property InfoBoxForm As InfoBoxForm
+    ' MainForm.4's name for MainForm4 in its eng mode: RunUpdateCheck needs the table 858405888
+    ' that MainForm4 rebuilds there from 858405910 or 858406122, as its own choice (elz) picks.
+    Friend ReadOnly Property InfoBoxForm As MainForm4
         Get
-            Return My.Forms.InfoBoxForm
+            Return My.Forms.MainForm4
         End Get
     End Property
 
