@@ -237,8 +237,10 @@ Partial Module AppState
     Public Function glf(ByVal sql As String) As DataTable
         Return QueryTable(sql)
     End Function
+    ''' <summary>DataImportModule.2 hands GetTable bare table names (exp.DOC_list, …, which it checks
+    ''' with TableExists) as well as statements: a name with no space reads the whole table.</summary>
     Public Function GetTable(ByVal sql As String) As DataTable
-        Return QueryTable(sql)
+        Return QueryTable(If(sql.Contains(" "), sql, "SELECT * FROM " & sql))
     End Function
     Public Function LoadTable(ByVal sql As String) As DataTable
         Return QueryTable(sql)
@@ -421,8 +423,10 @@ Partial Module AppState
     Public Sub ReadItemCount(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
+    ''' <summary>The columns of the named table (DataImportModule.2 and DataImportModule hand bare
+    ''' names such as exp.bestcoupling and stop over 50 variables), or of a statement's result.</summary>
     Public Sub CountColumns(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
+        result = QueryTable(If(sql.Contains(" "), sql, "SELECT TOP 0 * FROM " & sql)).Columns.Count
     End Sub
     Public Sub CountFileRows(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
@@ -559,7 +563,7 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     Public Sub CountVariables(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
+        CountColumns(sql, result)
     End Sub
     Public Sub FileOpenByLng(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
@@ -924,16 +928,11 @@ Partial Module AppState
     End Sub
 
     ''' <summary>
-    ''' Opens the database of the document at path, built the way the forms build it: provider,
-    ''' options, then the data source with the path. With no path the shared connection opens.
+    ''' Opens the shared connection. ChartForm.12, the one caller that hands a name, hands the
+    ''' table it reads next (the name it checks with DatabaseExists and other steps drop as a
+    ''' table), so the name does not change the connection.
     ''' </summary>
-    Public Sub OpenDatabase(ByVal path As String)
-        If path <> String.Empty Then
-            ConnectionProvider = StringTable2.GetString(858350899)
-            ConnectionOptions = StringTable2.GetString(858350861)
-            ConnectionSource = StringTable2.GetString(858363917) & path
-            Connection = New SqlClient.SqlConnection(ConnectionString)
-        End If
+    Public Sub OpenDatabase(ByVal name As String)
         OpenConnection()
     End Sub
 
