@@ -17,9 +17,9 @@ Partial Friend NotInheritable Class ChartForm
         GetRichTextBox().Visible = False
         GetGridView().Visible = False
 
-        ' Leaves without drawing only when the session is unlocked and column name 7 is not empty.
-        ' A locked session always goes on.
-        If AppState._isLocked = False Then If AppState.ColumnNames(7) <> String.Empty Then Exit Sub
+        ' Leaves without drawing only when the session is unlocked and slot 7 (the term ChartForm.27
+        ' and ChartForm.30 leave there) is not empty. A locked session always goes on.
+        If AppState._isLocked = False Then If AppState.ekz(7) <> String.Empty Then Exit Sub
 
         GetRichTextBox().Visible = False
 
@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class ChartForm
         AppState.SortDataTable(DS5, StringTable2.GetString(858697509))
 
         If AppState.UseAnnotations = True Then
-            If AppState.ColumnNames(1) <> StringTable2.GetString(858377767) Then
+            If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                 AppState.ProbePath = StringTable2.GetString(858697285)
             Else
                 AppState.DropTable(StringTable2.GetString(858697436))
