@@ -1497,7 +1497,7 @@ Partial Module AppState
     ' ExportForm.3's name for the elr slots MainForm10.33 sets to 12 (17, 19) around p20_3.
     Public ReadOnly Property therm As Integer()
         Get
-            Return DialogFlags
+            Return elr
         End Get
     End Property
     ' The elr slots: BuildPairCounts keeps the pairs from slot 48 up, as its twin BuildCoOccurrenceTable does from elr(48).

@@ -145,8 +145,9 @@ Partial Public Class FormBuilder
 
     ''' <summary>
     ''' Takes the role picked for a column: the text column of lowest index gives the texts to
-    ''' export (as ExportCorpus keeps it), variable columns fill lbVars and m_ExcelTableVariables. Nothing happens while the variable manager
-    ''' rebuilds the grids and they do not have the same columns.
+    ''' export (as ExportCorpus keeps it), variable columns fill lbVars and m_ExcelTableVariables.
+    ''' Nothing happens while the variable manager rebuilds the grids and they do not have the same
+    ''' columns.
     ''' </summary>
     Private Sub OnColumnRoleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles gvSelCols.CellContentClick, gvSelCols.CellValueChanged
         If e.RowIndex <> 0 OrElse e.ColumnIndex < 1 OrElse m_ExcelTable Is Nothing OrElse gvSelCols.ColumnCount <> gvExcel.ColumnCount Then Return
