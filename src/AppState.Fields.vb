@@ -103,7 +103,8 @@ Partial Module AppState
     Public BubbleOption As Boolean
     Public BubbleSizes() As Double
     Public BubbleStep As Integer
-    ' MainForm9.6's and MainForm10.21's names for the bubble chart's titles.
+    ' MainForm10.21's names for the bubble chart's titles, which Form3Dbubble reads as ChartTitle and
+    ' ChartSubtitle.
     Public Property BubbleSubtitle As String
         Get
             Return ChartSubtitle

@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class ExportForm
                     AppState.DropTable(tableName)
                     sql = StringTable2.awk(858747203)
                     AppState.ExecuteSql(sql)
-                    ' When Options(17) is 12 the links come straight from a query; for any other
+                    ' When elr(17) is 12 the links come straight from a query; for any other
                     ' value they are derived from the matrix below.
                     If AppState.elr(17) = 12 Then
                         sql = StringTable2.awk(858747154)

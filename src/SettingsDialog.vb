@@ -1,5 +1,5 @@
-' The settings dialog the callers drive through AppState.DialogMode. OK sets DialogFlag;
-' back clears it and answers ReadMode 999.
+' The settings dialog DataImportModule.7 opens before its closing steps: back answers ReadMode
+' 999, which makes the caller leave with its working tables in place.
 Partial Class SettingsDialog
 
     Private Sub SettingsDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -7,12 +7,10 @@ Partial Class SettingsDialog
     End Sub
 
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
-        AppState.DialogFlag = True
         Me.Close()
     End Sub
 
     Private Sub BackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackButton.Click
-        AppState.DialogFlag = False
         AppState.ReadMode = 999
         Me.Close()
     End Sub

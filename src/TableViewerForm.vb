@@ -1,6 +1,6 @@
 ' Shows the table the caller has just written (the database table named by
-' StringTable2 id 858431883) in a grid, under the report title MainForm.3 builds for it in
-' AppState.ReportTitle.
+' StringTable2 id 858431883) in a grid, under the report title MainForm.3 and MainForm10.41
+' build for it in AppState.ReportTitle.
 Partial Class TableViewerForm
 
     Private Sub TableViewerForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
