@@ -384,9 +384,6 @@ Partial Module AppState
     Public Sub GetFileLength(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
-    Public Sub ExtractStoredValue(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
-    End Sub
     Public Sub GetRecordCount(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
@@ -418,9 +415,6 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     Public Sub RC(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
-    End Sub
-    Public Sub ReadItemCount(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
     ''' <summary>The columns of the named table (DataImportModule.2 and DataImportModule hand bare

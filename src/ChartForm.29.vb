@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class ChartForm
                 CB_UPDATER_Situation.Items.Add(AppState.Messages(1248))
                 AppState.ProbePath = StringTable2.GetString(858377782)
                 AppState.ProbeSize = 0
-                AppState.ReadItemCount(AppState.ProbePath, AppState.ProbeSize)
+                AppState.CountRows(AppState.ProbePath, AppState.ProbeSize)
                 ' The extra mode is offered only when the item count is 3000 or less.
                 If AppState.ProbeSize <= 3000 Then
                     CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
@@ -460,7 +460,7 @@ Partial Friend NotInheritable Class ChartForm
 
             AppState.ProbePath = StringTable2.GetString(858313799)
             AppState.ProbeLength = 0
-            AppState.ReadItemCount(AppState.ProbePath, AppState.ProbeLength)
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             pairCount = AppState.ProbeLength
             termCount = pairCount
 
@@ -565,7 +565,7 @@ Partial Friend NotInheritable Class ChartForm
         If AppState.TableExists(StringTable2.GetString(858425178)) Then
             AppState.ProbePath = StringTable2.GetString(858721257)
             AppState.ProbeLength = 0
-            AppState.ReadItemCount(AppState.ProbePath, AppState.ProbeLength)
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             If AppState.ProbeLength > 0 Then
                 ' The checks below can only disable the second button, so they override this
                 ' result. If the table is missing, the button's state is left as it was.
@@ -589,7 +589,7 @@ Partial Friend NotInheritable Class ChartForm
         If hasTable = 1 Then
             AppState.ProbePath = StringTable2.GetString(858721192)
             AppState.ProbeLength = 0
-            AppState.ReadItemCount(AppState.ProbePath, AppState.ProbeLength)
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             If AppState.ProbeLength = 0 Then
                 GetSecondRadioButton.Enabled = False
             End If

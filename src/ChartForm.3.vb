@@ -319,12 +319,12 @@ Partial Friend NotInheritable Class ChartForm
                     Else
                         AppState.ProbePath = StringTable2.GetString(858369551)
                         AppState.ProbeLength = 0
-                        AppState.ExtractStoredValue(AppState.ProbePath, AppState.ProbeLength)
+                        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                         formsCount = CInt(AppState.ProbeLength)
 
                         AppState.ProbePath = StringTable2.GetString(858381930)
                         AppState.ProbeLength = 0
-                        AppState.ExtractStoredValue(AppState.ProbePath, AppState.ProbeLength)
+                        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                         documentsCount = CInt(AppState.ProbeLength)
 
                         ' Index 0 stays unused. processTable must hold at least documentsCount
@@ -642,7 +642,7 @@ Partial Friend NotInheritable Class ChartForm
 
                             AppState.ProbePath = StringTable2.GetString(858377782)
                             AppState.ProbeCount = 0
-                            AppState.ExtractStoredValue(AppState.ProbePath, AppState.ProbeCount)
+                            AppState.CountRows(AppState.ProbePath, AppState.ProbeCount)
                             ' At most 3000 stored units adds the extra analysis choice; the same
                             ' threshold applies again after counting.
                             If AppState.ProbeCount <= 3000 Then
@@ -1117,7 +1117,7 @@ Partial Friend NotInheritable Class ChartForm
                         If AppState.ekz(1) = StringTable2.GetString(858377767) Then
                             AppState.ProbePath = StringTable2.GetString(858425603)
                             AppState.ProbeLength = 0
-                            AppState.ExtractStoredValue(AppState.ProbePath, AppState.ProbeLength)
+                            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                             totalUnits = CInt(AppState.ProbeLength)
                         Else
                             AppState.ProbePath = StringTable2.GetString(858506473)
@@ -1158,7 +1158,7 @@ Partial Friend NotInheritable Class ChartForm
                         End If
                     Else
                         AppState.ProbePath = StringTable2.GetString(858377782)
-                        AppState.ExtractStoredValue(AppState.ProbePath, AppState.ProbeLength)
+                        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                         If AppState.ProbeLength <= 3000 Then
                             CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
                         End If

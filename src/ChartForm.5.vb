@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class ChartForm
                     AppState.erv(AppState.ProbePath)
                     AppState.ProbePath = StringTable2.awk(858313799)
                     AppState.ProbeLength = 0
-                    AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                    AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                     labelCount = CInt(AppState.ProbeLength)
                     termCount = labelCount
                     termTable = AppState.glf(AppState.ProbePath)
@@ -694,7 +694,7 @@ Partial Friend NotInheritable Class ChartForm
                         thirdColumn = checkTable.Columns(2).ColumnName.ToString()
                         AppState.ProbePath = StringTable2.awk(858474868) & thirdColumn & StringTable2.awk(858359117) & thirdColumn & StringTable2.awk(858416017)
                         AppState.ProbeLength = 0
-                        AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                         ' CStr, unlike Str, adds no leading space to the count.
                         AppState.ProbePath = StringTable2.awk(858359099) & CStr(AppState.ProbeLength) & StringTable2.awk(858397353)
                         AppState.erv(AppState.ProbePath)

@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class ExportForm
         If hasTable = 1 Then
             sql = StringTable2.awk(858750068)
             AppState.ProbeLength = 0
-            AppState.QueryCount(sql, AppState.ProbeLength)
+            AppState.CountRows(sql, AppState.ProbeLength)
             rowCount = CInt(AppState.ProbeLength)
         End If
         html = Nothing
@@ -719,12 +719,12 @@ Partial Friend NotInheritable Class ExportForm
                                 sql = StringTable2.awk(858762710)
                             End If
                             AppState.ProbeLength = 0
-                            AppState.QueryCount(sql, AppState.ProbeLength)
+                            AppState.CountRows(sql, AppState.ProbeLength)
                             caseCount = CInt(AppState.ProbeLength)
                         Else
                             sql = StringTable2.awk(858766364)
                             AppState.ProbeLength = 0
-                            AppState.QueryCount(sql, AppState.ProbeLength)
+                            AppState.CountRows(sql, AppState.ProbeLength)
                             caseCount = CInt(AppState.ProbeLength)
                             ReDim names(caseCount)
                             nameTable = AppState.QueryTable(sql)
@@ -847,7 +847,7 @@ Partial Friend NotInheritable Class ExportForm
                         Else
                             sql = StringTable2.awk(858762710)
                             AppState.ProbeLength = 0
-                            AppState.QueryCount(sql, AppState.ProbeLength)
+                            AppState.CountRows(sql, AppState.ProbeLength)
                             caseCount = CInt(AppState.ProbeLength)
                             ReDim sourceMatrix(caseCount, caseCount)
                             positiveCount = 0

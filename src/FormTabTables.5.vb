@@ -32,7 +32,7 @@ Partial Public Class FormTabTables
             ' back is 0 and the key counts as empty.
             AppState.ProbePath = StringLookup.awk(858610180) + upperKey + StringLookup.awk(858392976)
             AppState.ProbeLength = 0
-            AppState.err(AppState.ProbePath, AppState.ProbeLength)
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             index = AppState.ProbeLength
 
             ' An empty result blocks the export only when elj is not 2. With elj = 2 the count
@@ -530,9 +530,9 @@ Partial Public Class FormTabTables
 
                 AppState.ProbePath = StringLookup.awk(858471548) & AppState.ekz(4) + StringLookup.awk(858471587)
                 AppState.ProbeLength = 0
-                AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
 
-                ' The marking loops below are bounded by these err counts, not by Rows.Count,
+                ' The marking loops below are bounded by these counts, not by Rows.Count,
                 ' so each table from glf must hold at least as many rows as its count.
                 Dim firstCount As Integer = AppState.ProbeLength
 
@@ -543,7 +543,7 @@ Partial Public Class FormTabTables
                 ' report name and the file header upper-case them.
                 AppState.ProbePath = StringLookup.awk(858471548) & secondKey + StringLookup.awk(858471587)
                 AppState.ProbeLength = 0
-                AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
 
                 Dim secondCount As Integer = AppState.ProbeLength
 
@@ -551,7 +551,7 @@ Partial Public Class FormTabTables
 
                 AppState.ProbePath = StringLookup.awk(858471548) & thirdKey + StringLookup.awk(858471587)
                 AppState.ProbeLength = 0
-                AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
 
                 Dim thirdCount As Integer = AppState.ProbeLength
 
@@ -643,7 +643,7 @@ Partial Public Class FormTabTables
                         End If
 
                         AppState.ProbeLength = 0
-                        AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
 
                         ' rowCount bounds the segment loop, so textTable must hold at least
                         ' that many rows. Reassigning rowCount inside the loop does not change
@@ -712,7 +712,7 @@ Partial Public Class FormTabTables
 
                             AppState.ProbePath = StringLookup.awk(858468748) & groupValue & String.Empty
                             AppState.ProbeLength = 0
-                            AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                             ' rowCount now holds the count of the first header query and
                             ' bounds the header loop below. headerTable may come from the
                             ' other query, so that table must hold at least rowCount rows.
@@ -725,7 +725,7 @@ Partial Public Class FormTabTables
                             End If
 
                             AppState.ProbeLength = 0
-                            AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                             Dim headerCount As Integer = AppState.ProbeLength
 
                             Dim headerTable As DataTable = AppState.glf(AppState.ProbePath)

@@ -29,11 +29,11 @@ Partial Module ReportBuilder
         Else
             AppState.ProbePath = StringTable2.awk(858369551) ' count words
             AppState.ProbeLength = 0
-            AppState.err(AppState.ProbePath, AppState.ProbeLength)
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             uklett = CInt(AppState.ProbeLength)
             AppState.ProbePath = StringTable2.awk(858381930) ' count letters
             AppState.ProbeLength = 0
-            AppState.err(AppState.ProbePath, AppState.ProbeLength)
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             Ufound = CInt(AppState.ProbeLength)
             ' Index 0 is left unused so word i sits at emw(i).
             AppState.emw = New String(Ufound) {}
