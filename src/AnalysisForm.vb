@@ -11,11 +11,11 @@ Partial Friend NotInheritable Class AnalysisForm
 
         AppState.ProbePath = StringTable2.GetString(858540947)
         AppState.ProbeLength = Nothing
-        AppState.ReadSetting(AppState.ProbePath, AppState.ProbeLength)
+        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
         Dim n_Computations_max_columns As Integer = CInt(AppState.ProbeLength)  ' ----- numero max di colonne
         AppState.ProbePath = StringTable2.GetString(858541781)
         AppState.ProbeLength = Nothing
-        AppState.ReadSetting(AppState.ProbePath, AppState.ProbeLength)
+        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
         Dim n_Computations_max_elements As Integer = CInt(AppState.ProbeLength)  ' ----- numero max di occorrenze in matrix 
         ' The column limit is clamped to at least 1.
         If n_Computations_max_columns < 1 Then n_Computations_max_columns = 1
@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class AnalysisForm
         '
         AppState.ProbePath = StringTable2.GetString(858538251)
         AppState.ProbeLength = Nothing
-        AppState.ReadSetting(AppState.ProbePath, AppState.ProbeLength)
+        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
         Dim selection As Double = CDbl(AppState.ProbeLength)
         If selection < 2 Then
             MsgBox(StringTable2.GetString(858541080), MsgBoxStyle.OkOnly)

@@ -405,9 +405,6 @@ Partial Module AppState
     Public Sub CountSheetRows(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
-    Public Sub GetLongValue(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
-    End Sub
     Public Sub GetScalarValue(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
@@ -506,9 +503,6 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     Public Sub QueryTotal(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
-    End Sub
-    Public Sub ReadLongValue(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
     Public Sub ReadMacroValue(ByVal sql As String, ByRef result As Object)

@@ -439,7 +439,7 @@ Partial Friend NotInheritable Class ChartForm
                         ' so Codes(1) is read even when the count is too high.
                         If (limitCount <= 3000) And (AppState.ekz(1) <> StringTable2.GetText(858377767)) Then GetModeComboBox().Items.Add(AppState.Messages(308))
                     Else
-                        AppState.ProbePath = StringTable2.GetText(858377782) : AppState.ProbeValue = 0 : AppState.ReadLongValue(AppState.ProbePath, AppState.ProbeValue)
+                        AppState.ProbePath = StringTable2.GetText(858377782) : AppState.ProbeValue = 0 : AppState.CountRows(AppState.ProbePath, AppState.ProbeValue)
                         ' As in the unlocked path, a value of exactly 3000 still adds the entry.
                         If AppState.ProbeValue <= 3000 Then GetModeComboBox().Items.Add(AppState.Messages(1360))
                     End If
@@ -521,7 +521,7 @@ Partial Friend NotInheritable Class ChartForm
                     AppState.ProbePath = StringTable2.GetText(858506473) : AppState.ProbeLength = 0 : AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength) : limitCount = AppState.ProbeLength
                     If (limitCount <= 3000) And (AppState.ekz(1) <> StringTable2.GetText(858377767)) Then GetModeComboBox().Items.Add(AppState.Messages(308))
                 Else
-                    AppState.ProbePath = StringTable2.GetText(858377782) : AppState.ProbeValue = 0 : AppState.ReadLongValue(AppState.ProbePath, AppState.ProbeValue)
+                    AppState.ProbePath = StringTable2.GetText(858377782) : AppState.ProbeValue = 0 : AppState.CountRows(AppState.ProbePath, AppState.ProbeValue)
                     If AppState.ProbeValue <= 3000 Then GetModeComboBox().Items.Add(AppState.Messages(1360))
                 End If
 

@@ -203,12 +203,12 @@ Partial Friend NotInheritable Class ChartForm
                     End If
                     AppState.ProbePath = StringTable2.GetString(858681938)
                     AppState.ProbeLength = 0
-                    AppState.GetLongValue(AppState.ProbePath, AppState.ProbeLength)
+                    AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                     extraCount = CInt(AppState.ProbeLength)
                     If extraCount > 0 Then
                         AppState.ProbePath = StringTable2.GetString(858683430)
                         AppState.ProbeLength = 0
-                        AppState.GetLongValue(AppState.ProbePath, AppState.ProbeLength)
+                        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                         extraValue = CInt(AppState.ProbeLength)
                         hasExtraInfo = 1
                     End If
@@ -688,12 +688,12 @@ Partial Friend NotInheritable Class ChartForm
                         End If
                         AppState.ProbePath = StringTable2.GetString(858685846)
                         AppState.ProbeLength = 0
-                        AppState.GetLongValue(AppState.ProbePath, AppState.ProbeLength)
+                        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                         extraCount = CInt(AppState.ProbeLength)
                         If extraCount > 0 Then
                             AppState.ProbePath = StringTable2.GetString(858685695)
                             AppState.ProbeLength = 0
-                            AppState.GetLongValue(AppState.ProbePath, AppState.ProbeLength)
+                            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                             extraValue = CInt(AppState.ProbeLength)
                             hasExtraInfo = 1
                         End If

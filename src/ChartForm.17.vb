@@ -197,7 +197,7 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.ProbePath = StringTable2.GetText(858401446)
             End If
             AppState.ProbeLength = 0
-            Call AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
+            Call AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             ' totFreq is the divisor for every bubble size below. Z thus becomes an item's share
             ' of all counted records, e.g. 12 of 400 gives 0.03.
             totFreq = CInt(AppState.ProbeLength)
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.ProbePath = StringTable2.GetText(858696303)
             End If
             AppState.ProbeLength = 0
-            Call AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
+            Call AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             totFreq = CInt(AppState.ProbeLength)
             If flagGL1 = 1 Then
                 AppState.ProbePath = StringTable2.GetText(858376944) & Trim(Str(AppState.GroupCount)) _

@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class ChartForm
             AppState.ProbeLength = 0
             ' The total is taken before ProbePath is reused for the statements below, and it
             ' becomes the divisor for the bubble sizes.
-            AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
 
             conteggi = AppState.ProbeLength
 
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class ChartForm
             AppState.ProbePath = StringTable2.GetText(858696303)
 
             AppState.ProbeLength = 0
-            AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             conteggi = AppState.ProbeLength
 
 

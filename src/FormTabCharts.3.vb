@@ -176,7 +176,7 @@ Partial Public Class FormTabCharts
         mydata.Dispose()
         AppState.ProbePath = StringLookup.GetText(858584128)
         AppState.ProbeLength = 0
-        AppState.QueryCount(AppState.ProbePath, AppState.ProbeLength)
+        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
         Dim n As Integer = AppState.ProbeLength
         Dim ttem() As Double
         ReDim ttem(n)

@@ -223,14 +223,14 @@ Partial Public Class FormTabTables
 
                     AppState.ProbePath = StringLookup.awk(858681938)
                     AppState.ProbeLength = 0
-                    AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                    AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                     NumCasi = AppState.ProbeLength
                     ' The second count is read only when the first is positive. Otherwise NumCasi2
                     ' and FlagCasi keep their default of 0.
                     If NumCasi > 0 Then
                         AppState.ProbePath = StringLookup.awk(858683430)
                         AppState.ProbeLength = 0
-                        AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                         NumCasi2 = AppState.ProbeLength
                         FlagCasi = 1
                     End If
@@ -682,12 +682,12 @@ Partial Public Class FormTabTables
 
                     AppState.ProbePath = StringLookup.awk(858685846)
                     AppState.ProbeLength = 0
-                    AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                    AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                     NumCasi = AppState.ProbeLength
                     If NumCasi > 0 Then
                         AppState.ProbePath = StringLookup.awk(858685695)
                         AppState.ProbeLength = 0
-                        AppState.err(AppState.ProbePath, AppState.ProbeLength)
+                        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                         NumCasi2 = AppState.ProbeLength
                         FlagCasi = 1
                     End If

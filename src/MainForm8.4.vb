@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class MainForm8
         Dim is_caa_ll As Boolean = False
         ' ProbeLength is zeroed before each query because the query writes its result back into
         ' it. Without the reset, a stale value could remain.
-        AppState.ProbePath = StringTable2.GetString(858360979) : AppState.ProbeLength = 0 : AppState.QueryCount(AppState.ProbePath, AppState.ProbeLength)
+        AppState.ProbePath = StringTable2.GetString(858360979) : AppState.ProbeLength = 0 : AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
         ' The row count is only checked when the first count is under 10000. Larger counts never
         ' disable HoverLabel here.
         If AppState.ProbeLength < 10000 Then
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' probe result must stay within the Short range.
                 Dim live As Short = CShort(AppState.ProbeLength)
 
-                AppState.ProbePath = StringTable2.GetString(858359219) : AppState.ProbeLength = 0 : AppState.QueryCount(AppState.ProbePath, AppState.ProbeLength)
+                AppState.ProbePath = StringTable2.GetString(858359219) : AppState.ProbeLength = 0 : AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                 ' This is the row limit for enabling ResetLabel. For example, RowMargin = 20 gives
                 ' 120, so 121 rows or more disables it.
                 Dim rows As Integer = 100 + AppState.RowMargin
