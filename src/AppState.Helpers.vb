@@ -464,9 +464,6 @@ Partial Module AppState
     Public Sub CountRecordsDirect(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
-    Public Sub CountWords(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
-    End Sub
     Public Sub ExecuteScalar(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub

@@ -51,7 +51,7 @@ Partial Friend Module DataImportModule
         If cv.ekz(1) <> StringTable2.GetString(858406261) Then
             cv.ProbePath = StringTable2.GetString(858313944)
             cv.ProbeLength = 0
-            ' QueryScalar and QueryCount are called with ProbeLength, which is zeroed before each
+            ' QueryScalar and CountRows are called with ProbeLength, which is zeroed before each
             ' call and read back afterwards as the result.
             cv.QueryScalar(cv.ProbePath, cv.ProbeLength)
             docCount = CInt(cv.ProbeLength)
@@ -211,7 +211,7 @@ Partial Friend Module DataImportModule
                         cv.ProbePath = StringTable2.GetString(858406167) & cv.ekz(2) & StringTable2.GetString(858406293) & cv.ekz(3) & StringTable2.GetString(858405991)
                     End If
                     cv.ProbeLength = 0
-                    cv.QueryCount(cv.ProbePath, cv.ProbeLength)
+                    cv.CountRows(cv.ProbePath, cv.ProbeLength)
                     wordCount = CInt(cv.ProbeLength)
                     ' Above 250 the message is only informational and the run continues. The same
                     ' limit then skips the matrix block, so the report is written without a

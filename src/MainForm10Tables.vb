@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class MainForm10
       Dim sDocumentMetadata As DataTable = AppState.DocumentsTable(AppState.ProbePath)
 
       Dim wordsInDoc As Integer = 0
-      AppState.CountWords(AppState.ProbePath, wordsInDoc)
+      AppState.CountRows(AppState.ProbePath, wordsInDoc)
 
       ' DocsCount is raised by one only to name the first column, then lowered again at the
       ' decrement below, so the per-row queries use the first value.
@@ -343,7 +343,7 @@ Partial Friend NotInheritable Class MainForm10
 
     If AppState.AnalysisMode = 4 Then
       AppState.ProbePath = StringTable2.GetString(858456491)
-      AppState.CountWords(AppState.ProbePath, whatchoice)
+      AppState.CountRows(AppState.ProbePath, whatchoice)
     End If
 
     If AppState.AnalysisMode = 3 Then
