@@ -40,7 +40,7 @@ Partial Friend NotInheritable Class MainForm10
             Else
                 ProbePath = StringTable2.GetString(858425573)
             End If
-            ProbeLength = 0 : ReadScalar(ProbePath, ProbeLength) : wordTotal = CInt(ProbeLength)
+            ProbeLength = 0 : CountRows(ProbePath, ProbeLength) : wordTotal = CInt(ProbeLength)
         End If
 
         DropTable(StringTable2.GetString(858434366))
@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class MainForm10
                 Try
                     ProbeLength = 0 : ReadScalar(ProbePath, ProbeLength) : wordId = CShort(ProbeLength)
                     ProbePath = StringTable2.GetString(858440735)
-                    ProbeLength = 0 : ReadScalar(ProbePath, ProbeLength) : id = CShort(ProbeLength)
+                    ProbeLength = 0 : CountRows(ProbePath, ProbeLength) : id = CShort(ProbeLength)
                     ComputeCorrelations(wordId, id)
 
                     If Not ColumnExists(StringTable2.GetString(858434067), StringTable2.GetString(858441114)) Then
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class MainForm10
 
                     ProbePath = StringTable2.GetString(858446744) : ExecuteSql(ProbePath)
                     ProbePath = StringTable2.GetString(858446420)
-                    ProbeLength = 0 : ReadScalar(ProbePath, ProbeLength) : _displayLimit = CInt(ProbeLength)
+                    ProbeLength = 0 : CountRows(ProbePath, ProbeLength) : _displayLimit = CInt(ProbeLength)
                     If _displayLimit > 20 Then
                         _displayLimit = 20
                     End If
