@@ -79,9 +79,13 @@ Partial Module DataImportModule
     End Sub
     Public Sub LoadRegistrationData()
     End Sub
-    Public Sub ResolveDataPath(ByRef path As String)
-    End Sub
     Public Sub fgq()
+    End Sub
+
+    ''' <summary>The working document's database file, which RunSetup puts after id 858363917 in its
+    ''' connection as MainForm8.5, MainForm8.8 and MainForm8.10 put AppState.ResultText.</summary>
+    Public Sub ResolveDataPath(ByRef path As String)
+        path = AppState.ResultText
     End Sub
 
 End Module
