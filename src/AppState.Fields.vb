@@ -1171,7 +1171,12 @@ Partial Module AppState
             Return ekz
         End Get
     End Property
-    Public ReportLabels(50) As String
+    ' GalleryForm.9's name for the ekz slots it leaves for FormTabTables: slots 49 and 50, which FormTabTables.6 and ReportBuilder_part1 read as ekz and no other file sets, and 1, the source its caption shows.
+    Public ReadOnly Property ReportLabels As String()
+        Get
+            Return ekz
+        End Get
+    End Property
     Public ReportOR As Integer
     Public ReportPrefix As String
     Public ReportReady As Boolean

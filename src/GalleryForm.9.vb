@@ -400,7 +400,7 @@ Partial Friend NotInheritable Class GalleryForm
             End If
 
             AppState.TableOptions(15) = 2
-            AppState.ekz(49) = ""
+            AppState.ReportLabels(49) = ""
             AppState.Tokens(1) = LabWSource
 
             CancelButton.Enabled = True
@@ -488,14 +488,14 @@ Partial Friend NotInheritable Class GalleryForm
                 Return
             End If
 
-            AppState.ekz(49) = ""
+            AppState.ReportLabels(49) = ""
 
         End If
 
         If GetRadioSlot02.Checked Then
-            AppState.ekz(50) = "Pearson's coefficient"
+            AppState.ReportLabels(50) = "Pearson's coefficient"
         Else
-            AppState.ekz(50) = "Friedman test"
+            AppState.ReportLabels(50) = "Friedman test"
         End If
 
         ItemsView.Refresh()
@@ -520,8 +520,8 @@ Partial Friend NotInheritable Class GalleryForm
 
         ' These labels are cleared after the modal dialog closes so they do not carry into the
         ' next report.
-        AppState.ekz(49) = String.Empty
-        AppState.ekz(50) = String.Empty
+        AppState.ReportLabels(49) = String.Empty
+        AppState.ReportLabels(50) = String.Empty
 
         Cursor.Current = Cursors.Default
 
