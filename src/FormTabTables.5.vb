@@ -28,8 +28,7 @@ Partial Public Class FormTabTables
         Dim upperKey As String = UCase(tableKey)
 
         If AppState.emn = 1 Then
-            ' ProbeLength is zeroed before the count, so if the count leaves it untouched the count read
-            ' back is 0 and the key counts as empty.
+            ' A count of 0 (no row for the key) means the key counts as empty.
             AppState.ProbePath = StringLookup.awk(858610180) + upperKey + StringLookup.awk(858392976)
             AppState.ProbeLength = 0
             AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
