@@ -81,6 +81,17 @@ Partial Module AppState
     End Sub
 
     ''' <summary>
+    ''' Puts into result the first value of the last row a query returns, and leaves it as it was
+    ''' when there is no row: MainForm10.30, MainForm10.31 and ReportBuilder.3 read statement
+    ''' 858491604 that way before the test DataImportModule.9 makes after eru, and eru's callers
+    ''' clear the value first.
+    ''' </summary>
+    Public Sub ReadLastValue(ByVal sql As String, ByRef result As Object)
+        Dim table As DataTable = QueryTable(sql)
+        If table.Rows.Count > 0 Then result = table.Rows(table.Rows.Count - 1)(0)
+    End Sub
+
+    ''' <summary>
     ''' Puts into result the number of rows a query returns (its callers count distinct words,
     ''' units, categories or the rows of a table); a query whose one column has no name, an
     ''' aggregate such as Count (*), gives its value instead. No row or a null gives 0.

@@ -397,7 +397,7 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     Public Sub eru(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
+        ReadLastValue(sql, result)
     End Sub
     Public Sub CountEntries(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
