@@ -373,7 +373,7 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     Public Sub GetScalarText(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
+        ReadLastValue(sql, result)
     End Sub
     Public Sub CountLines(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
