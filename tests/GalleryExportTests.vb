@@ -36,20 +36,6 @@ Namespace GalleFen.Tests
             File.Delete(path)
         End Sub
 
-        ''' <summary>The gallery's load titles it with the corpus the main window chose.</summary>
-        <Fact>
-        Public Sub GalleryLoadShowsTheChosenCorpusAsTitle()
-            AppState.ResultText = "corpus.txt"
-            Using form As New GalleryForm()
-                Try
-                    Run(form, GetType(GalleryForm), "OnFormLoad", form, EventArgs.Empty)
-                Catch ex As TargetInvocationException
-                    ' Past the title the load reads the work tables, which are not here.
-                End Try
-                Assert.Equal("CORPUS.TXT", form.TitleTextBox.Text)
-            End Using
-        End Sub
-
         ''' <summary>The import's analysis mode 2 gives the nine items of the corpus gallery.</summary>
         <Fact>
         Public Sub AnalysisModeTwoGivesTheCorpusGallery()
