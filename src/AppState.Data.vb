@@ -82,14 +82,14 @@ Partial Module AppState
 
     ''' <summary>
     ''' Puts into result the first value of the last row a query returns, and leaves it as it was
-    ''' when there is no row: MainForm10.30, MainForm10.31 and ReportBuilder.3 read statement
-    ''' 858491604 that way before the test DataImportModule.9 makes after eru; eru's callers and
-    ''' those of GetScalarText (ChartForm.14 reads the class labels FormTabTables.9 reads with eru)
-    ''' clear the value first.
+    ''' when there is no row or that value is null: MainForm10.30, MainForm10.31 and
+    ''' ReportBuilder.3 read statement 858491604 that way before the test DataImportModule.9 makes
+    ''' after eru; eru's callers and those of GetScalarText (ChartForm.14 reads the class labels
+    ''' FormTabTables.9 reads with eru) clear the value first.
     ''' </summary>
     Public Sub ReadLastValue(ByVal sql As String, ByRef result As Object)
         Dim table As DataTable = QueryTable(sql)
-        If table.Rows.Count > 0 Then result = table.Rows(table.Rows.Count - 1)(0)
+        If table.Rows.Count > 0 AndAlso Not IsDBNull(table.Rows(table.Rows.Count - 1)(0)) Then result = table.Rows(table.Rows.Count - 1)(0)
     End Sub
 
     ''' <summary>
