@@ -89,7 +89,9 @@ Partial Module AppState
     ''' </summary>
     Public Sub ReadLastValue(ByVal sql As String, ByRef result As Object)
         Dim table As DataTable = QueryTable(sql)
-        If table.Rows.Count > 0 AndAlso Not IsDBNull(table.Rows(table.Rows.Count - 1)(0)) Then result = table.Rows(table.Rows.Count - 1)(0)
+        If table.Rows.Count = 0 Then Return
+        Dim value As Object = table.Rows(table.Rows.Count - 1)(0)
+        If Not IsDBNull(value) Then result = value
     End Sub
 
     ''' <summary>
