@@ -723,12 +723,10 @@ End Class
 ''' <summary>
 ''' Correspondence analysis of a table whose column 0 holds the labels and whose other columns
 ''' hold counts. The result (label, coordinates on the first two axes and, where the caller gives
-''' one weight per label, that weight) is kept in LastResult and, when save is True, stored under
-''' tableName through AppState.SaveTable.
+''' one weight per label, that weight) is stored under tableName through AppState.SaveTable when
+''' save is True.
 ''' </summary>
 Public NotInheritable Class DataProcessor
-    Public Shared LastResult As DataTable
-
     Public Shared Sub Process(ByVal table As DataTable, ByVal matrix As Object, ByVal labels As Object, ByVal count As Integer, ByVal weights As Object, ByVal tableName As String, ByVal save As Boolean)
         Dim rows As Integer = table.Rows.Count, cols As Integer = table.Columns.Count - 1
         Dim result As New DataTable
@@ -744,7 +742,6 @@ Public NotInheritable Class DataProcessor
             If withWeights Then row(3) = Num(CType(weights, Array).GetValue(r + 1))
             result.Rows.Add(row)
         Next
-        LastResult = result
         If save Then AppState.SaveTable(result, tableName)
     End Sub
 

@@ -57,20 +57,16 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>Phrase counting works at both ends of its size control: the smallest size lists
-        ''' the word pairs, the largest the five-word phrases, each seen three times.</summary>
+        ''' <summary>Phrase counting works at the top of its size control: the largest size lists the
+        ''' five-word phrases seen three times (the pair list above is its smallest size).</summary>
         <Fact>
-        Public Sub PhraseCountingListsPhrasesAtTheSmallestAndLargestSize()
+        Public Sub PhraseCountingListsPhrasesAtTheLargestSize()
             Using form As ConfigForm = NewConfigForm("a b c d e a b c d e a b c d e")
                 form.RadioButton5.Checked = True
-                Dim shown As New List(Of String())
-                For Each size As Decimal In {form.NumericUpDown3.Minimum, form.NumericUpDown3.Maximum}
-                    form.NumericUpDown3.Value = size
-                    ClickOn(form.Button16)
-                    shown.Add(form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray())
-                Next
-                Assert.Equal(New String() {"a b=3", "b c=3", "c d=3", "d e=3"}, shown(0))
-                Assert.Equal(New String() {"a b c d e=3"}, shown(1))
+                form.NumericUpDown3.Value = form.NumericUpDown3.Maximum
+                ClickOn(form.Button16)
+                Dim rows = form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray()
+                Assert.Equal(New String() {"a b c d e=3"}, rows)
             End Using
         End Sub
 

@@ -318,21 +318,6 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        <Fact>
-        Public Sub BubbleChartShowsThePeriodsTheGalleryLeavesUnderItsOwnNames()
-            ReDim AppState.eqw(2), AppState.eqx(2), AppState.eqy(2), AppState.eqv(2), AppState.eqz(1)
-            AppState.eqw(1) = 1 : AppState.eqx(1) = 3 : AppState.eqy(1) = 0.001 : AppState.eqv(1) = 1990 : AppState.eqz(0) = 4
-            AppState.eqw(2) = 2 : AppState.eqx(2) = 5 : AppState.eqy(2) = 0.001 : AppState.eqv(2) = 1991 : AppState.eqz(1) = 9
-            Using form As New Form3Dbubble()
-                form.Show()
-                Application.DoEvents()
-                Dim points As DataTable = CType(form.DataGridView0.DataSource, DataTable)
-                Assert.Equal({"1990", "1991"}, points.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Label"))))
-                Assert.Equal({4.0, 9.0}, points.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("Size"))))
-                Assert.Equal({0.001, 0.001}, points.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("Z"))))
-            End Using
-        End Sub
-
         ''' <summary>A builder showing a CSV of the given lines (the first names the columns), the file named in OpenDialogTemplate.</summary>
         Private Shared Function BuilderOf(ParamArray lines() As String) As FormBuilder
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()

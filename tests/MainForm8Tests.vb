@@ -150,15 +150,23 @@ Namespace GalleFen.Tests
             IO.Directory.CreateDirectory(folder)
             Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
             IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text", 400)))
+            AppState.elr(1) = 40000 : AppState.elw = Nothing
             Try
                 Using form As MainForm8 = NewMainForm(1)
                     ClickOn(form.GetButton15)
+                    Dim shown As String = Nothing
                     Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel),
                                                              Sub(f)
                                                                  Dim segmenter As FormSegmenter = TryCast(f, FormSegmenter)
                                                                  If segmenter IsNot Nothing Then segmenter.FileBox.Text = corpus : segmenter.OkButton.PerformClick()
+                                                                 If TypeOf f Is MainForm3 Then shown = DirectCast(f, MainForm3).NoteLabel.Text
                                                              End Sub)
                     Assert.Equal({"FormSegmenter", "MainForm3"}, opened.ToArray())
+                    ' The first-load window shows the corpus size in KB that MainForm8.10 measured
+                    ' (Counters(1), its elr(1)): 400 lines of 20 characters and 399 line ends, 8 whole KB.
+                    Assert.Equal(" 8" & StringTable2.GetString(858769070), shown)
+                    ' The corpus folder is left where the import reads it.
+                    Assert.StartsWith(folder, AppState.elw)
                     Assert.Equal("CORPUS.TXT", AppState.Tokens(3))
                     ' Closing the first-load window ends the import before its first step.
                     Assert.Null(form.ThumbnailPictureBox.Image)
@@ -167,33 +175,6 @@ Namespace GalleFen.Tests
             Finally
                 IO.Directory.Delete(folder, True)
             End Try
-        End Sub
-
-        ' The first-load window shows the corpus size in KB that MainForm8.10 measured (Counters(1), its elr(1)).
-        <Fact>
-        Public Sub FirstLoadWindowShowsTheCorpusSizeTheMainWindowMeasured()
-            Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-            IO.Directory.CreateDirectory(folder)
-            Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
-            IO.File.WriteAllText(corpus, String.Join(vbLf, Enumerable.Repeat("some words of a text", 400)))
-            AppState.elr(1) = 40000 : AppState.elw = Nothing
-            Dim shown As String = Nothing
-            Try
-                Using form As MainForm8 = NewMainForm(1)
-                    ClickOn(form.GetButton15)
-                    OpenedBy(Sub() ClickOn(form.HoverLabel),
-                             Sub(f)
-                                 If TypeOf f Is FormSegmenter Then DirectCast(f, FormSegmenter).FileBox.Text = corpus : DirectCast(f, FormSegmenter).OkButton.PerformClick()
-                                 If TypeOf f Is MainForm3 Then shown = DirectCast(f, MainForm3).NoteLabel.Text
-                             End Sub)
-                End Using
-            Finally
-                IO.Directory.Delete(folder, True)
-            End Try
-            ' 400 lines of 20 characters and 399 line feeds: 8399 bytes, 8 whole KB.
-            Assert.Equal(" 8" & StringTable2.GetString(858769070), shown)
-            ' The corpus folder is left where the import reads it.
-            Assert.StartsWith(folder, AppState.elw)
         End Sub
 
         <Fact>

@@ -179,11 +179,9 @@ Public Class ModulesTests
         Dim table As New DataTable
         table.Columns.Add("w") : table.Columns.Add("a", GetType(Double)) : table.Columns.Add("b", GetType(Double))
         table.Rows.Add("x", 10, 1) : table.Rows.Add("y", 1, 10) : table.Rows.Add("z", 10, 1)
-        DataProcessor.Process(table, Nothing, Nothing, 0, Nothing, "t", False)
-        Dim result As DataTable = DataProcessor.LastResult
-        Assert.Equal(3, result.Rows.Count)
-        Assert.Equal(CDbl(result.Rows(0)(1)), CDbl(result.Rows(2)(1)), 10)
-        Assert.True(Math.Sign(CDbl(result.Rows(0)(1))) <> Math.Sign(CDbl(result.Rows(1)(1))))
+        Dim coordinates(,) As Double = DataProcessor.RowCoordinates(table, 2)
+        Assert.Equal(coordinates(0, 0), coordinates(2, 0), 10)
+        Assert.True(Math.Sign(coordinates(0, 0)) <> Math.Sign(coordinates(1, 0)))
     End Sub
 
     <Fact>
