@@ -3,7 +3,7 @@ Imports Microsoft.VisualBasic.CompilerServices
 Partial Friend NotInheritable Class MainForm10
     Inherits System.Windows.Forms.Form
 
-    Private Sub ConfirmAndRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfirmAndRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
 
         ' StartExec is set before the load and checked after it, so the load can cancel the rest
         ' of this handler by clearing it.
