@@ -181,18 +181,19 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>With the linear view chosen, a slideshow step shows each category's share of the
+        ''' <summary>With the linear view chosen, each slideshow step shows each category's share of the
         ''' documents counted so far on the 2-D chart, in place of the 3-D bars.</summary>
         <Fact>
         Public Sub SlideshowTickInTheLinearViewShowsEachCategorysShareOnThe2DChart()
             Using form As ChartForm = ShownWithoutLoad()
                 SlideshowStep(form, form.LinearRadio)
+                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
 
                 Assert.True(form.GraphControl.Visible)
                 Assert.False(form.GraphMenu.Visible)
-                Assert.Equal(1.0, CDbl(form.GraphControl.PeData.Z(0, 0)))
-                Assert.Equal(0.0, CDbl(form.GraphControl.PeData.Z(0, 1)))
-                Assert.Equal("A: 100.00%", form.GraphControl.PeAnnotation.Graph.Text(0))
+                Assert.Equal(0.5, CDbl(form.GraphControl.PeData.Z(0, 0)))
+                Assert.Equal(0.5, CDbl(form.GraphControl.PeData.Z(0, 1)))
+                Assert.Equal("A: 50.00%", form.GraphControl.PeAnnotation.Graph.Text(0))
             End Using
         End Sub
 

@@ -66,7 +66,7 @@ Namespace GalleFen.Tests
                 form.LegendComboBox.Text = "4"
                 Dim shown As List(Of String) = DialogsTests.Closing(Sub() form.RefreshGraph())
                 Assert.Single(shown)
-                form.AxisComboBox.Text = "0"
+                form.AxisComboBox.Text = "0" : form.LegendComboBox.Text = "2"
                 shown = DialogsTests.Closing(Sub() form.RefreshGraph())
                 Assert.Single(shown)
             End Using
