@@ -461,6 +461,8 @@ Namespace GalleFen.Tests
             builder.gvSelCols.Rows(0).Cells(1).Value = VariableRole
             Assert.Equal({"MessageBoxForm"}, ClosingModals(Sub() builder.btnExportExcel.PerformClick()).ToArray())
             Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            ' The export never started: it would have coloured the text column before its own checks.
+            Assert.Equal(Color.Empty, builder.gvExcel.Columns(3).DefaultCellStyle.BackColor)
             builder.Close()
         End Sub
 
