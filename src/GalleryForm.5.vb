@@ -556,7 +556,7 @@ Partial Friend NotInheritable Class GalleryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub OnModeChanged(sender As Object, e As EventArgs)
+    Private Sub OnModeChanged(sender As Object, e As EventArgs) Handles SeriesComboBox.SelectionChangeCommitted
 
         If SeriesComboBox.Text = AppState.Messages(1495) Then
             AppState.UseSeries = False
@@ -573,7 +573,7 @@ Partial Friend NotInheritable Class GalleryForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub OnViewChanged(sender As Object, e As EventArgs)
+    Private Sub OnViewChanged(sender As Object, e As EventArgs) Handles FormatComboBox.SelectionChangeCommitted
 
         AppState.SelectionActive = True
         '----------------------------------

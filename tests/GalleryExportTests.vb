@@ -95,6 +95,26 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Choosing a series option, or a view, in the gallery's lists runs the change the
+        ''' gallery's own code runs after filling them: the series choice sets UseSeries and goes on
+        ''' to the view change.</summary>
+        <Fact>
+        Public Sub ChoosingTheSeriesOrTheViewRunsTheViewChange()
+            Using form As New GalleryForm()
+                AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+                AppState.Messages(1495) = "one" : AppState.Messages(1496) = "two"
+                form.SeriesComboBox.Items.AddRange({"one", "two"})
+                form.SeriesComboBox.SelectedIndex = 1
+                AppState.UseSeries = False : AppState.SelectionActive = False
+                Run(form.SeriesComboBox, GetType(ComboBox), "OnSelectionChangeCommitted", EventArgs.Empty)
+                Assert.True(AppState.UseSeries)
+                Assert.True(AppState.SelectionActive)
+                AppState.SelectionActive = False
+                Run(form.FormatComboBox, GetType(ComboBox), "OnSelectionChangeCommitted", EventArgs.Empty)
+                Assert.True(AppState.SelectionActive)
+            End Using
+        End Sub
+
         ''' <summary>Closing the gallery (FormClosed) clears the analysis state it shared: the
         ''' outputs, the read mode and both tokens; the window is disposed.</summary>
         <Fact>
