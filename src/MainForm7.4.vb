@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class MainForm7
     Friend WithEvents RemoveLastCheck As CheckBox
     Friend WithEvents ConfirmButton As Button
 
-    Private Sub LoadGrid(sender As Object, e As EventArgs) Handles GridButton.Click
+    Private Sub LoadGrid(sender As Object, e As EventArgs) Handles GridButton.Click, ComputeDataMenuItem.Click
         AppState.StepFlag = 0
         ResultsGrid.Visible = False
         AppState.ProbePath = StringTable2.GetString(858636046)

@@ -544,7 +544,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' Recomputes the Export and Start state from three counts, then loads the word table into
     ''' WordsGrid. Does nothing past the reset of GridCode when the table checked first is missing.
     ''' </summary>
-    Private Sub BuildGridView(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BuildGridView(ByVal sender As Object, ByVal e As System.EventArgs) Handles UndoButton.Click
 
         ' ================================================================================
         '             DIMENSIONI TABELLA DELLE PAROLE
