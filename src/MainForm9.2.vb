@@ -81,8 +81,9 @@ Partial Friend NotInheritable Class MainForm9
     End Sub
 
     ''' <summary>
-    ''' Redraws only when one of the two charts is visible: it clears the stored setting and goes
-    ''' through the same validation as a change of ScaleComboBox. RefreshMessages does the same.
+    ''' Redraws only when one of the two charts is visible: it clears the stored setting and runs
+    ''' ValidateAndShowBubbleChart, which checks the two case boxes and shows the bubble chart
+    ''' again. RefreshMessages does the same.
     ''' </summary>
     Private Sub RefreshStatus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LayoutComboBox.SelectedIndexChanged
         Dim key As String
@@ -90,7 +91,7 @@ Partial Friend NotInheritable Class MainForm9
         If AnnotatedChart.Visible Or AlternateChart.Visible Then
             key = StringTable2.GetString(858405609)
             AppState.ClearSetting(key)
-            ApplySelection(ScaleComboBox, New EventArgs())
+            ValidateAndShowBubbleChart()
         End If
     End Sub
 
@@ -103,7 +104,7 @@ Partial Friend NotInheritable Class MainForm9
         If AnnotatedChart.Visible Or AlternateChart.Visible Then
             key = StringTable2.GetString(858405609)
             AppState.ClearSetting(key)
-            ApplySelection(ScaleComboBox, New EventArgs())
+            ValidateAndShowBubbleChart()
         End If
     End Sub
 
