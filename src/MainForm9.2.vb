@@ -81,9 +81,8 @@ Partial Friend NotInheritable Class MainForm9
     End Sub
 
     ''' <summary>
-    ''' Redraws only when one of the two charts is visible: it clears the stored setting and runs
-    ''' ValidateAndShowBubbleChart, which checks the two case boxes and shows the bubble chart
-    ''' again. RefreshMessages does the same.
+    ''' Redraws only when one of the two charts is visible: it clears the stored setting and goes
+    ''' through the same validation as a change of ScaleComboBox. RefreshMessages does the same.
     ''' </summary>
     Private Sub RefreshStatus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LayoutComboBox.SelectedIndexChanged
         Dim key As String
