@@ -1039,9 +1039,9 @@ Partial Friend NotInheritable Class ChartForm
                     GetTertiaryComboBox.Items.Clear()
                     GetQuaternaryComboBox.Items.Clear()
                     GetQuinaryComboBox.Items.Clear()
-                    ' The three count lists offer 1 to MaxItems; a MaxItems of 0 or less leaves
-                    ' them empty.
-                    For _rowIndex = 1 To AppState.MaxItems
+                    ' The three count lists offer 1 to ClusterCount (QualitativeColumnCount above),
+                    ' as ChartForm.4 and ChartForm.6 fill them.
+                    For _rowIndex = 1 To AppState.ClusterCount
                         GetTertiaryComboBox.Items.Add(Str(_rowIndex))
                         GetQuaternaryComboBox.Items.Add(Str(_rowIndex))
                         GetQuinaryComboBox.Items.Add(Str(_rowIndex))
