@@ -7,7 +7,7 @@ Imports System.IO
 Partial Friend NotInheritable Class MainForm10
     Inherits System.Windows.Forms.Form
 
-    Private _pointLabels() As String
+    Private _pointLabels(500) As String
 
     Private Sub RefreshResultsGrid()
 

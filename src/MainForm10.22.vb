@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic.CompilerServices
 Partial Friend NotInheritable Class MainForm10
     Inherits Form
 
-    Private _rowLabels() As String
+    Private _rowLabels(500) As String
 
     ''' <summary>
     ''' The chart is built only when the source table exists. Otherwise nothing on the form is

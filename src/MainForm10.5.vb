@@ -195,7 +195,7 @@ Partial Friend NotInheritable Class MainForm10
         GetSecondaryChart.PeFunction.ReinitializeResetImage()
         GetSecondaryChart.PeFunction.Reset()
 
-        ' Slots 1 to bvp (at most 20) are used, and slot 0 stays unused. _labels needs at least
+        ' Slots 1 to bvp (at most 20) are used, and slot 0 stays unused. _itemLabels needs at least
         ' bvp + 1 slots too.
         Dim bvq(50) As Single
         Dim bvr(50) As Single
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class MainForm10
             ' 0) but still counts as one of the bvp points.
             If (bvo.Rows(_rowIndex - 1).Item(1) <> String.Empty) Then
 
-                _labels(_rowIndex) = UCase(Trim(bvo.Rows(_rowIndex - 1).Item(1)))
+                _itemLabels(_rowIndex) = UCase(Trim(bvo.Rows(_rowIndex - 1).Item(1)))
 
                 bvt = bvo.Rows(_rowIndex - 1).Item(3)
                 ' Column 3 is read as a fraction. A value of 0.8 gives bvq = 80 and bvr = 20.
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class MainForm10
         GetSecondaryChart.PeString.SubsetLabels(2) = StringTable2.GetString(858430831)
 
         For _rowIndex = 1 To bvp
-            GetSecondaryChart.PeString.PointLabels(_rowIndex - 1) = _labels(_rowIndex)
+            GetSecondaryChart.PeString.PointLabels(_rowIndex - 1) = _itemLabels(_rowIndex)
 
             ' Subset 0 gets its Y values from column 2, scaled to percent.
             GetSecondaryChart.PeData.Y(0, _rowIndex - 1) = bvs(_rowIndex)
@@ -265,7 +265,7 @@ Partial Friend NotInheritable Class MainForm10
 
         For _rowIndex = 1 To bvp
             ' The custom menu text lists every plotted label after the heading.
-            bvh = bvh & StringTable2.GetString(858410145) & _labels(_rowIndex)
+            bvh = bvh & StringTable2.GetString(858410145) & _itemLabels(_rowIndex)
         Next
 
         GetSecondaryChart.PeUserInterface.Menu.CustomMenuText(0) = bvh
