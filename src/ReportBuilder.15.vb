@@ -63,7 +63,7 @@ Partial Module ReportBuilder
         ReDim weighted(lastColumn, rowCount)
         For rowIndex = 0 To rowCount - 1
             For column = 1 To lastColumn - 1
-                powered(column, rowIndex + 1) = Math.Pow(profiles(column, rowIndex + 1), columnMarginals(rowIndex))
+                powered(column, rowIndex + 1) = Math.Pow(profiles(column, rowIndex + 1), columnMarginals(rowIndex + 1))
             Next
         Next
 
@@ -72,7 +72,7 @@ Partial Module ReportBuilder
                 If position = 1 Then
                     weighted(column, position) = (powered(column, position) * rowMarginals(column))
                 Else
-                    weighted(column, position) = (powered(column, position) * powered(column, position - 1))
+                    weighted(column, position) = (powered(column, position) * weighted(column, position - 1))
                 End If
             Next
         Next
@@ -80,8 +80,8 @@ Partial Module ReportBuilder
         ReDim weights(lastColumn - 1)
 
         For index = 1 To lastColumn - 1
-            ' Only the last position is read; for rowCount above 1 it is the product of the last
-            ' two powered rows, so rowMarginals matters only when rowCount is 1.
+            ' The last position holds the class share times every smoothed word share raised to
+            ' the word's count in the last column.
             weights(index) = weighted(index, rowCount)
         Next
 

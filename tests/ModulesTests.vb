@@ -20,6 +20,19 @@ Public Class ModulesTests
     End Sub
 
     <Fact>
+    Public Sub ComputeKernelWeights_ScoresEachClassOnEveryWordOfTheText()
+        ' AnalysisForm's automatic pick: words by classes, the text's own counts last.
+        Dim table As New DataTable
+        table.Columns.Add("w") : table.Columns.Add("a", GetType(Integer)) : table.Columns.Add("b", GetType(Integer)) : table.Columns.Add("text", GetType(Integer))
+        table.Rows.Add("x", 10, 0, 3) : table.Rows.Add("y", 8, 1, 2) : table.Rows.Add("z", 1, 9, 0) : table.Rows.Add("v", 1, 1, 1)
+        Dim weights() As Double = Nothing
+        ReportBuilder.ComputeKernelWeights(table, weights, True)
+        ' 20/31 (11/24)^3 (9/24)^2 (2/24) against 11/31 (1/15)^3 (2/15)^2 (2/15), rescaled to sum 1.
+        Assert.Equal(0.99966, weights(1), 4)
+        Assert.Equal(0.00034, weights(2), 4)
+    End Sub
+
+    <Fact>
     Public Sub ComputeWeights_SumsToTheInertiaOfTheTable()
         ' ChartForm.LoadReportTable: matrix(group, term), one weight per term.
         Dim m(2, 3) As Single
