@@ -182,7 +182,7 @@ Partial Module AppState
         For r = 0 To (rows - 1)
             For c = 1 To cols
                 ' Null and negative cells become 0 but still count toward the mean and deviation.
-                If (IsDBNull(grid.Rows(r).Cells(c).Value) Or (grid.Rows(r).Cells(c).Value < 0)) Then
+                If (IsDBNull(grid.Rows(r).Cells(c).Value) OrElse (grid.Rows(r).Cells(c).Value < 0)) Then
                     x(cell) = 0.0
                 Else
                     x(cell) = CType(grid.Rows(r).Cells(c).Value, Double)
@@ -288,7 +288,7 @@ Partial Module AppState
             For c2 = 1 To cols
                 ' Only positive cells are painted. Band 1, band 0 and zeroed cells keep their
                 ' current back color.
-                If (grid.Rows(r1).Cells(c2).Value > 0) Then
+                If (x(cell) > 0) Then
                     If (p(cell) = 7) Then
                         grid.Rows(r1).Cells(c2).Style.BackColor = Color.RoyalBlue
                     ElseIf (p(cell) = 6) Then
