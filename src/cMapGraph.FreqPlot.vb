@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class MainForm10
             eKK(_rowIndex) = 0
             eKM(_rowIndex) = 0
             eKI(_rowIndex) = 0
-            _labels(_rowIndex) = String.Empty
+            _itemLabels(_rowIndex) = String.Empty
         Next _rowIndex
 
         Dim adapter As SqlClient.SqlDataAdapter
@@ -82,7 +82,7 @@ Partial Friend NotInheritable Class MainForm10
         ' Data rows are 0-based and the arrays 1-based. The query must return at least _lag rows
         ' or Rows(_rowIndex - 1) throws.
         For _rowIndex = 1 To _lag
-            _labels(_rowIndex) = CStr(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {myTable.Rows(_rowIndex - 1)(0)}, Nothing, Nothing, Nothing))
+            _itemLabels(_rowIndex) = CStr(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {myTable.Rows(_rowIndex - 1)(0)}, Nothing, Nothing, Nothing))
             eKK(_rowIndex) = myTable.Rows(_rowIndex - 1)(1)        'frq 1
             ' All three series start from the same frequency value.
             eKM(_rowIndex) = eKK(_rowIndex)
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class MainForm10
 
         '*** Labels (names)
         For _rowIndex = 1 To _lag
-            SecondaryChart.PeString.PointLabels(_rowIndex - 1) = _labels(_rowIndex)
+            SecondaryChart.PeString.PointLabels(_rowIndex - 1) = _itemLabels(_rowIndex)
             If _chartType = 3 Then
                 SecondaryChart.PeData.Y(0, _rowIndex - 1) = eKK(_rowIndex)
                 SecondaryChart.PeData.Y(1, _rowIndex - 1) = eKM(_rowIndex)
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class MainForm10
         ' Builds the first pop-up menu entry from a heading followed by every charted label.
         _currentTable = AppState.Messages(429) & StringTable2.GetString(858397869) & LCase(AppState.Messages(601))
         For _rowIndex = 1 To _lag
-            _currentTable = _currentTable & StringTable2.GetString(858410145) & _labels(_rowIndex)
+            _currentTable = _currentTable & StringTable2.GetString(858410145) & _itemLabels(_rowIndex)
         Next _rowIndex
         Me.SecondaryChart.PeUserInterface.Menu.CustomMenuText(0) = _currentTable
 
@@ -178,8 +178,8 @@ Partial Friend NotInheritable Class MainForm10
                 ' loop ends once the slot sum passes 50.
                 For _rowIndex = 0 To myTable2.Rows.Count - 1
                     If _displayLimit + _rowIndex > 50 Then Exit For
-                    _labels(_displayLimit + _rowIndex + 1) = CStr(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {myTable2.Rows(_rowIndex)(0)}, Nothing, Nothing, Nothing))
-                    _menuText = _menuText & StringTable2.GetString(858410145) & _labels(_displayLimit + _rowIndex + 1)
+                    _itemLabels(_displayLimit + _rowIndex + 1) = CStr(NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {myTable2.Rows(_rowIndex)(0)}, Nothing, Nothing, Nothing))
+                    _menuText = _menuText & StringTable2.GetString(858410145) & _itemLabels(_displayLimit + _rowIndex + 1)
                 Next _rowIndex
             End If
         Catch ex As Data.SqlClient.SqlException
