@@ -908,7 +908,7 @@ Partial Module AppState
     Public LineeEM As Integer
     Public LineeET As Integer
     Public LinksEnabled As Boolean
-    Public ListIdxDoc_Uniq(1) As Integer
+    Public ListIdxDoc_Uniq(20) As Integer
     ' MainForm7.4's name for ItemCheckEnabled: FillListView clears it while it checks every item and sets it after, as MainForm7.8's twin does around the same list's ItemCheck handler.
     Public Property ListReady As Boolean
         Get

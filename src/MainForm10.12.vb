@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class MainForm10
         ' in front of this on an empty result.
         AppState.StateValues(10) = CStr(UCase(graphTable.Rows(0).Item(0)))
 
-        For _rowIndex = 0 To graphTable.Rows.Count - 1
+        For _rowIndex = 0 To pointCount - 1
 
             _itemLabels(_rowIndex + 1) = CStr(UCase(graphTable.Rows(_rowIndex).Item(0)))
 
