@@ -50,16 +50,6 @@ Public Class AppStateTests
         Assert.Equal("12", table.Rows(0)(1))
     End Sub
 
-    <Fact>
-    Public Sub ExportDataToCsv_WritesTheHeaderThenOneLinePerRow()
-        Dim table As New DataTable
-        table.Columns.Add("word") : table.Columns.Add("count", GetType(Integer))
-        table.Rows.Add("sun", 12) : table.Rows.Add("moon", 3)
-        Dim path As String = IO.Path.GetTempFileName()
-        Assert.True(AppState.ExportDataToCSV(path, table, "sheet", "error"))
-        Assert.Equal(New String() {"word" & vbTab & "count", "sun" & vbTab & "12", "moon" & vbTab & "3"}, File.ReadAllLines(path))
-    End Sub
-
     ' --- numbers ---
 
     <Fact>

@@ -48,21 +48,6 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
-        Public Sub CorpusFileChosenAsOwnDialogIsLeftInFilePath()
-            AppState.DialogOpen = True
-            Try
-                Dim demo As New FormTabDemo
-                demo.Show()
-                demo.FileBox.Text = "corpus.txt"
-                demo.OkButton.PerformClick()
-                Assert.Equal(131S, AppState.ReadMode)
-                Assert.Equal("corpus.txt", AppState.FilePath)
-            Finally
-                AppState.DialogOpen = False
-            End Try
-        End Sub
-
-        <Fact>
         Public Sub HigherSignificanceChosenInTheOpenOptionsReachesTheReportsReader()
             ' MainForm8.9 opens a new OptionsDialog3; DataImportModule.2 reads FormHost's OptionsForm.
             FormHost.MainForm.OptionsForm.HighThresholdCheckBox.Checked = False

@@ -115,8 +115,11 @@ Namespace GalleFen.Tests
             SetRoles(builder, OtherRole)
             AppState._setupCompleted = True : AppState.HasError = True
             ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            AppState.ekz(20) = IO.Path.GetTempPath() : AppState.ReadMode = 0
+            ' A demo copy not yet registered keeps the corpus.
+            builder.btnScreening.PerformClick()
+            Assert.Equal(0, CInt(AppState.ReadMode))
             AppState._setupCompleted = False
-            AppState.ekz(20) = IO.Path.GetTempPath()
             builder.btnScreening.PerformClick()
             Assert.Equal(999, CInt(AppState.ReadMode))
             Dim name As String = IO.Path.GetFileName(AppState.FilePaths(19))

@@ -104,6 +104,51 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
+        Public Sub ModesTwoToFourWithoutACorpusWarnAndDisableEveryOption()
+            Using form As MainForm8 = NewMainForm(1)
+                For Each mode As Control In {form.GetLabMenu2Button, form.GetLabMenu3Button(), form.GetLabMenu4Button}
+                    ClickOn(form.GetLabMenu1Button)
+                    Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() ClickOn(mode)).ToArray())
+                    Assert.False(form.LegendLabel.Enabled Or form.ResetLabel.Enabled Or form.ToggleLabel.Enabled Or form.SelectLabel.Enabled Or form.HoverLabel.Enabled)
+                Next
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub OwnCorpusOptionOfModeOneOpensTheFirstLoadWindowForTheChosenFile()
+            Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+            IO.Directory.CreateDirectory(folder)
+            Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
+            IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text", 400)))
+            Try
+                Using form As MainForm8 = NewMainForm(1)
+                    ClickOn(form.GetLabMenu1Button)
+                    Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.ResetLabel),
+                                                             Sub(f)
+                                                                 Dim demo As FormTabDemo = TryCast(f, FormTabDemo)
+                                                                 If demo IsNot Nothing Then demo.FileBox.Text = corpus : demo.OkButton.PerformClick()
+                                                             End Sub)
+                    Assert.Equal({"FormTabDemo", "MainForm3"}, opened.ToArray())
+                End Using
+            Finally
+                IO.Directory.Delete(folder, True)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub KeyButtonWithoutAPendingCheckOnlyWarns()
+            Using form As MainForm8 = NewMainForm(1)
+                Dim saved As Boolean = AppState.HasError
+                AppState.HasError = False : AppState.PendingCheck = False : AppState.IsVerified = False
+                Try
+                    Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.KeyButton.PerformClick()).ToArray())
+                Finally
+                    AppState.HasError = saved
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub LicenceTimerWithoutTheKeyFileLeavesTheCopyUnregistered()
             Using form As MainForm8 = NewMainForm(1)
                 AppState.IsLicensed = True
@@ -190,20 +235,6 @@ Namespace GalleFen.Tests
         Public Sub ConcordanceStepsItemWithoutACorpusOnlyWarns()
             Using form As MainForm8 = NewMainForm(1)
                 Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.SetMenuItem04.PerformClick()).ToArray())
-            End Using
-        End Sub
-
-        ' The first-load window shows, and the import uses, the corpus language MainForm8.6 found.
-        <Fact>
-        Public Sub FirstLoadWindowShowsTheCorpusLanguageTheMainWindowFound()
-            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
-            AppState.ReadMode = 0 : AppState.CategoriesEdited = True
-            AppState.LanguageId = 3
-            Using form As New MainForm3()
-                form.Show()
-                Assert.Contains(StringTable2.GetString(858351358), form.GetLanguage1ValueLabel.Text)
-                Assert.Equal(3, AppState.elt)
-                form.Close()
             End Using
         End Sub
 

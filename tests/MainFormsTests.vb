@@ -76,7 +76,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub CorpusDialogShowsTheCorpusSummary()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
-            AppState.ReadMode = 0 : AppState.ReportCategory = 1 : AppState.SelectionType = 1
+            AppState.ReadMode = 0 : AppState.LanguageId = 1 : AppState.SelectionType = 1
             AppState.CategoriesEdited = True
             AppState.elr(1) = 40000 : AppState.elr(2) = 1 : AppState.elr(3) = 5 : AppState.elr(4) = 3 : AppState.elr(9) = 2
             AppState.DictionaryName = "novels"
@@ -89,6 +89,7 @@ Namespace GalleFen.Tests
                 Assert.Equal("eng1284", form.CountLabel.Text)
                 Assert.Equal("novels", form.SourceValueLabel.Text)
                 Assert.Equal("C:\corpus\novels.txt", form.PathTextBox.Text)
+                Assert.Contains(StringTable2.GetString(858351330), form.GetLanguage1ValueLabel.Text)
                 Assert.True(form.ExtraCaptionLabel.Visible)
                 Assert.True(form.NinthOptionRadio.Checked)
                 Assert.False(form.NinthOptionRadio.Enabled)

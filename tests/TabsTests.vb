@@ -129,10 +129,7 @@ Namespace GalleFen.Tests
                 form.GetPulsanteMenu01().PerformClick()
             End Using
 
-            Dim written As String = File.ReadAllText(Directory.GetFiles(folder).Single())
-            Assert.Contains("casa", written)
-            Assert.Contains("mare", written)
-            Assert.Contains("12", written)
+            Assert.Equal({"form" & vbTab & "n", "casa" & vbTab & "12", "mare" & vbTab & "7"}, File.ReadAllLines(Directory.GetFiles(folder).Single()))
             Directory.Delete(folder, True)
         End Sub
 
