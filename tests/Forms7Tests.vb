@@ -81,6 +81,8 @@ Namespace GalleFen.Tests
             Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
             builder.lbVars.SelectedIndex = 0
             Assert.Equal(2, builder.lbModes.Items.Count)
+            builder.lbModes.SelectedIndex = 1
+            Assert.Equal({"text number 2", "text number 4", "text number 6"}, builder.txtCorpusDetail.Lines)
             builder.Close()
         End Sub
 
