@@ -73,7 +73,7 @@ Partial Friend NotInheritable Class MainForm10
 
         ReDim xValues(50), yValues(50), zValues(500)
 
-        System.Array.Clear(_itemLabels, 0, 501)
+        System.Array.Clear(_pointLabels, 0, 501)
         AppState.ProbePath = StringTable2.GetString(858465579) + wrd + StringTable2.GetString(858465561) + wrd + StringTable2.GetString(858465396) + wrd + StringTable2.GetString(858465312) + wrd + StringTable2.GetString(858465343) + wrd + StringTable2.GetString(858465387)
         Dim neighbourTable As System.Data.DataTable = AppState.QueryTable(AppState.ProbePath)
 
@@ -81,7 +81,7 @@ Partial Friend NotInheritable Class MainForm10
         If pointCount > 20 Then pointCount = 20
         AppState.TopFrequencyText = neighbourTable.Rows(0)(1)
         For _rowIndex = 0 To pointCount - 1
-            _itemLabels(_rowIndex + 1) = NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {neighbourTable.Rows(_rowIndex)(0)}, Nothing, Nothing, Nothing)
+            _pointLabels(_rowIndex + 1) = NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {neighbourTable.Rows(_rowIndex)(0)}, Nothing, Nothing, Nothing)
             'in pratica fa 1/x per far si che il maggiore sia x cost rosso
             xValues(_rowIndex + 1) = CDbl(AppState.TopFrequencyText) * (CDbl(AppState.TopFrequencyText) / neighbourTable.Rows(_rowIndex)(1))
             If _rowIndex = 0 Then xValues(_rowIndex + 1) = CDbl(AppState.TopFrequencyText)
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class MainForm10
         _statusText = StringTable2.GetString(858420961)
 
         AppState.PrepareChart(PrimaryChart)
-        ChartConfigurator.ConfigureChart(PrimaryChart, _itemLabels, xValues, yValues, zValues, _rowCount2, chartMode, _statusText)
+        ChartConfigurator.ConfigureChart(PrimaryChart, _pointLabels, xValues, yValues, zValues, _rowCount2, chartMode, _statusText)
 
         PrimaryChart.PeGrid.Configure.ManualScaleControlX = ManualScaleControl.MinMax
         PrimaryChart.PeGrid.Configure.ManualScaleControlY = ManualScaleControl.MinMax
@@ -215,12 +215,12 @@ Partial Friend NotInheritable Class MainForm10
             _annotationIndex += 1
 
 
-            _annotationTexts(_annotationIndex) = _itemLabels(_rowIndex)
+            _annotationTexts(_annotationIndex) = _pointLabels(_rowIndex)
             PrimaryChart.PeAnnotation.Graph.X(_annotationIndex) = xValues(_rowIndex)
             PrimaryChart.PeAnnotation.Graph.Y(_annotationIndex) = yValues(_rowIndex)
             PrimaryChart.PeAnnotation.Graph.Type(_annotationIndex) = 37
             PrimaryChart.PeAnnotation.Graph.Color(_annotationIndex) = Color.FromArgb(255, 0, 0, 0)
-            PrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = _itemLabels(_rowIndex)
+            PrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = _pointLabels(_rowIndex)
             PrimaryChart.PeAnnotation.Graph.InFront(_annotationIndex) = 2
             PrimaryChart.PeAnnotation.Graph.FontSize(_annotationIndex) = 0.9
             PrimaryChart.PeAnnotation.Graph.Bold(_annotationIndex) = True

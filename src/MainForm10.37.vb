@@ -182,8 +182,8 @@ Partial Friend NotInheritable Class MainForm10
 
             ReDim words(500)
             ReDim weights(500)
-            ' _chartLabels must hold at least 501 elements, or Array.Clear throws.
-            Array.Clear(_chartLabels, 0, 501)
+            ' _pointLabels must hold at least 501 elements, or Array.Clear throws.
+            Array.Clear(_pointLabels, 0, 501)
             selectedCount = 0
 
             ' These sentinels assume coordinates lie between -9999 and 9999.
@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 For _rowIndex = 1 To itemCount
                     words(_rowIndex) = LCase(resultTable.Rows(_rowIndex - 1)(1))
-                    _chartLabels(_rowIndex) = words(_rowIndex)
+                    _pointLabels(_rowIndex) = words(_rowIndex)
                     xCoords(_rowIndex) = CDbl(resultTable.Rows(_rowIndex - 1)(2))
                     yCoords(_rowIndex) = CDbl(resultTable.Rows(_rowIndex - 1)(3))
                     ' A zero coordinate is nudged to 0.001 so the strict quadrant tests further
