@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class MainForm10
         If Not (AppState.ViewMode = 4) Then
             If [as].MenuIndex = 0 Then
                 '--  set identifications
-                AppState.ekz(8) = _pointLabels([as].SubmenuIndex)
+                AppState.ekz(8) = _itemLabels([as].SubmenuIndex)
                 Me.ConfirmCurrentAction()
             End If
             If [as].MenuIndex = 1 Then
@@ -488,8 +488,8 @@ Partial Friend NotInheritable Class MainForm10
                 AppState.ReadProbe(AppState.ProbePath, AppState.ProbeLength)
                 Me.PageOffset = CInt(AppState.ProbeLength)
                 ' The probe length offsets the submenu into the label list. An offset of 10 with
-                ' submenu 1 reads _pointLabels(10).
-                AppState.ekz(8) = _pointLabels(Me.PageOffset + [as].SubmenuIndex - 1)
+                ' submenu 1 reads _itemLabels(10).
+                AppState.ekz(8) = _itemLabels(Me.PageOffset + [as].SubmenuIndex - 1)
                 Me.ConfirmCurrentActionAlt()
 
             End If

@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class MainForm10
                     If n > 0 Then
                         i = 1
                         For _rowIndex = 0 To n - 1
-                            _pointNames(i) = CStr(f2.Rows(_rowIndex).Item(0))
+                            _pointLabels(i) = CStr(f2.Rows(_rowIndex).Item(0))
                             x(i) = f2.Rows(_rowIndex).Item(1)
                             i = i + 1
                         Next
@@ -189,7 +189,7 @@ Partial Friend NotInheritable Class MainForm10
                         ' starts at index 1 as in the first case.
                         If i < 1 Then i = 1
                         For _rowIndex = 0 To nrows - 1
-                            _pointNames(i) = CStr(f2.Rows(_rowIndex).Item(0))
+                            _pointLabels(i) = CStr(f2.Rows(_rowIndex).Item(0))
                             x(i) = f2.Rows(_rowIndex).Item(1)
                             i = i + 1
                         Next
@@ -247,7 +247,7 @@ Partial Friend NotInheritable Class MainForm10
             numsets = 1
 
             AppState.PrepareChart(SetPrimaryChart)
-            ChartConfigurator.ConfigureChart(SetPrimaryChart, _pointNames, x, y, s, _rowCount2, numsets, graphtitle)
+            ChartConfigurator.ConfigureChart(SetPrimaryChart, _pointLabels, x, y, s, _rowCount2, numsets, graphtitle)
             SetPrimaryChart.PeData.Subsets = 1
             SetPrimaryChart.PeData.Points = _rowCount2
 
@@ -313,12 +313,12 @@ Partial Friend NotInheritable Class MainForm10
                         SetPrimaryChart.PeAnnotation.Graph.Color(_annotationIndex) = Color.FromArgb(100, 0, 0, 255)
                         SetPrimaryChart.PeAnnotation.Graph.InFront(_annotationIndex) = CType(1, AnnotationInFront)
                         _annotationIndex = _annotationIndex + 1
-                        _annotationTexts(_annotationIndex) = _pointNames(_rowIndex)
+                        _annotationTexts(_annotationIndex) = _pointLabels(_rowIndex)
                         SetPrimaryChart.PeAnnotation.Graph.X(_annotationIndex) = x(_rowIndex)
                         SetPrimaryChart.PeAnnotation.Graph.Y(_annotationIndex) = y(_rowIndex)
                         SetPrimaryChart.PeAnnotation.Graph.Type(_annotationIndex) = 37
                         SetPrimaryChart.PeAnnotation.Graph.Color(_annotationIndex) = Color.FromArgb(255, 0, 0, 0)
-                        SetPrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = _pointNames(_rowIndex)
+                        SetPrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = _pointLabels(_rowIndex)
                         SetPrimaryChart.PeAnnotation.Graph.BackColor = Color.FromArgb(200, 255, 255, 255)
                         SetPrimaryChart.PeAnnotation.Graph.InFront(_annotationIndex) = CType(2, AnnotationInFront)
                         SetPrimaryChart.PeAnnotation.Graph.FontSize(_annotationIndex) = 0.9
@@ -357,12 +357,12 @@ Partial Friend NotInheritable Class MainForm10
                         SetPrimaryChart.PeAnnotation.Graph.Color(_annotationIndex) = Color.FromArgb(100, 0, 0, 255)
                         SetPrimaryChart.PeAnnotation.Graph.InFront(_annotationIndex) = CType(1, AnnotationInFront)
                         _annotationIndex = _annotationIndex + 1
-                        _annotationTexts(_annotationIndex) = _pointNames(_rowIndex)
+                        _annotationTexts(_annotationIndex) = _pointLabels(_rowIndex)
                         SetPrimaryChart.PeAnnotation.Graph.X(_annotationIndex) = x(_rowIndex)
                         SetPrimaryChart.PeAnnotation.Graph.Y(_annotationIndex) = y(_rowIndex)
                         SetPrimaryChart.PeAnnotation.Graph.Type(_annotationIndex) = 37
                         SetPrimaryChart.PeAnnotation.Graph.Color(_annotationIndex) = Color.FromArgb(255, 0, 0, 0)
-                        SetPrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = _pointNames(_rowIndex)
+                        SetPrimaryChart.PeAnnotation.Graph.Text(_annotationIndex) = _pointLabels(_rowIndex)
                         SetPrimaryChart.PeAnnotation.Graph.BackColor = Color.FromArgb(200, 255, 255, 255)
                         SetPrimaryChart.PeAnnotation.Graph.InFront(_annotationIndex) = CType(2, AnnotationInFront)
                         SetPrimaryChart.PeAnnotation.Graph.FontSize(_annotationIndex) = 0.9

@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic.CompilerServices
 Partial Friend NotInheritable Class MainForm10
     Inherits Form
 
-    Private _rowLabels(500) As String
+    Private _rowLabels() As String
 
     ''' <summary>
     ''' The chart is built only when the source table exists. Otherwise nothing on the form is
@@ -33,9 +33,9 @@ Partial Friend NotInheritable Class MainForm10
         Dim yValues(500) As Double
         Dim labels(500) As String
         Dim sizes(500) As Double
-        ' _rowLabels must already be allocated with at least 501 elements, because this clears
+        ' _pointLabels must already be allocated with at least 501 elements, because this clears
         ' indexes 0 to 500.
-        Array.Clear(_rowLabels, 0, 501)
+        Array.Clear(_pointLabels, 0, 501)
 
         ' The working table is cleared before it is rebuilt, and it is dropped again once the
         ' chart data has been read.
@@ -84,7 +84,7 @@ Partial Friend NotInheritable Class MainForm10
                 sourceRow.Item(0) = callArgs(0)
             End If
             labels(_rowIndex) = CStr(converted)
-            _rowLabels(_rowIndex) = labels(_rowIndex)
+            _pointLabels(_rowIndex) = labels(_rowIndex)
             xValues(_rowIndex) = table.Rows(_rowIndex - 1).Item(1)
             yValues(_rowIndex) = table.Rows(_rowIndex - 1).Item(2)
             If stopIndex = 0 And table.Rows(_rowIndex - 1).Item(0) = StringTable2.GetText(858394050) Then

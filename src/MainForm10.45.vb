@@ -1,7 +1,6 @@
 Partial Friend NotInheritable Class MainForm10
     Inherits System.Windows.Forms.Form
 
-    Private _pointNames(500) As String
     Private gnJump As Short
     Private gnRowCount As Integer
     Private gnE As Short
