@@ -115,27 +115,6 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
-        Public Sub OwnCorpusOptionOfModeOneOpensTheFirstLoadWindowForTheChosenFile()
-            Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-            IO.Directory.CreateDirectory(folder)
-            Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
-            IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text", 400)))
-            Try
-                Using form As MainForm8 = NewMainForm(1)
-                    ClickOn(form.GetLabMenu1Button)
-                    Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.ResetLabel),
-                                                             Sub(f)
-                                                                 Dim demo As FormTabDemo = TryCast(f, FormTabDemo)
-                                                                 If demo IsNot Nothing Then demo.FileBox.Text = corpus : demo.OkButton.PerformClick()
-                                                             End Sub)
-                    Assert.Equal({"FormTabDemo", "MainForm3"}, opened.ToArray())
-                End Using
-            Finally
-                IO.Directory.Delete(folder, True)
-            End Try
-        End Sub
-
-        <Fact>
         Public Sub KeyButtonWithoutAPendingCheckOnlyWarns()
             Using form As MainForm8 = NewMainForm(1)
                 Dim saved As Boolean = AppState.HasError
@@ -190,7 +169,7 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
-        Public Sub SegmenterOfModeFiveOpensTheFirstLoadWindowForTheChosenFile()
+        Public Sub SegmenterOfModeFiveAndOwnCorpusOfModeOneOpenTheFirstLoadWindowForTheChosenFile()
             Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
             IO.Directory.CreateDirectory(folder)
             Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
@@ -216,6 +195,14 @@ Namespace GalleFen.Tests
                     ' Closing the first-load window ends the import before its first step.
                     Assert.Null(form.ThumbnailPictureBox.Image)
                     Assert.Equal(0, CInt(AppState.ReadMode))
+                    ' Mode one's own-corpus option asks for the file in FormTabDemo and goes on the same way.
+                    ClickOn(form.GetLabMenu1Button)
+                    opened = OpenedBy(Sub() ClickOn(form.ResetLabel),
+                                      Sub(f)
+                                          Dim demo As FormTabDemo = TryCast(f, FormTabDemo)
+                                          If demo IsNot Nothing Then demo.FileBox.Text = corpus : demo.OkButton.PerformClick()
+                                      End Sub)
+                    Assert.Equal({"FormTabDemo", "MainForm3"}, opened.ToArray())
                 End Using
             Finally
                 IO.Directory.Delete(folder, True)
