@@ -129,6 +129,8 @@ Partial Friend NotInheritable Class MainForm10
             ' The label comes from a public static member of Strings chosen by name at run time,
             ' called with column 1 of the row.
             _itemLabels(_rowIndex) = CStr(GetType(Strings).InvokeMember(StringTable2.Lookup(858401983), BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.Static, Nothing, Nothing, New Object() {itemsTable.Rows(_rowIndex - 1)(1)}))
+            ' The primary chart's point click (OnHotSpotClick) reads the clicked label in _pointLabels.
+            _pointLabels(_rowIndex) = _itemLabels(_rowIndex)
             ' Each item's radius is the reference squared over its own column-5 value, so smaller
             ' values plot further out. With reference 100 and a row value of 50 the radius is 200.
             xValues(_rowIndex) = CDbl(AppState.ReferenceValue) * (CDbl(AppState.ReferenceValue) / itemsTable.Rows(_rowIndex - 1)(5))
