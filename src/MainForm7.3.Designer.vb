@@ -316,6 +316,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.Plugin_Form.Visible = False
         Me.ItemsList.Size = New System.Drawing.Size(420, 300)
         Me.ResultsGrid.Size = New System.Drawing.Size(600, 300)
+        Me.ResultsGrid.AllowUserToAddRows = False
         Me.WordsGrid.Size = New System.Drawing.Size(600, 300)
         Me.DataGridView11.Size = New System.Drawing.Size(600, 300)
         Me.__n38a92b0c3f70fee87216c50f.Size = New System.Drawing.Size(600, 300)
@@ -329,6 +330,14 @@ Partial Friend NotInheritable Class MainForm7
         Me.MainPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.MainPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.NameTextBox, Me.ApplyButton, Me.CancelButton, Me.ResetButton, Me.SaveButton, Me.CloseButton, Me.ButtonsPanel, Me.HelpButton, Me.BrowseButton, Me.OpenButton, Me.DeleteButton, Me.OptionsGroup, Me.FilterComboBox, Me.ExportGroup, Me.SortComboBox, Me.HeaderPanel, Me.RemoveButton, Me.MoveDownButton, Me.RefreshButton, Me.ExportButton, Me.PrintButton, Me.PreviewButton, Me.StartButton, Me.StopButton, Me.LanguageComboBox, Me.ProfileGroup, Me.NextButton, Me.PreviousButton, Me.UndoButton, Me.EnabledRadio, Me.DisabledRadio, Me.StatusLabel, Me.TitleLabel, Me.FooterLabel, Me.LeftPanel, Me.RightPanel, Me.ItemsList, Me.FooterPanel, Me.ResultsGrid, Me.ProfileTextBox, Me.OptionRadio1, Me.OptionRadio2, Me.ProfileComboBox, Me.GridButton, Me.ChartButton, Me.TableButton, Me.ReportButton, Me.InfoLabel, Me.HintLabel, Me.RemoveLastCheck, Me.ConfirmButton, Me.itemsComboBox, Me.AnalysisButton, Me.BtnXLSDefaultDir, Me.ContextUnitsButton, Me.CreateDatabaseButton, Me.LoadCorpusButton, Me.TablesButton, Me.VariablesButton, Me.WorkButton, Me.btnAnalisiTesti, Me.btnBertin, Me.btnCor, Me.CValueComboBox, Me.ComboBox13, Me.ComboBox4, Me.ComboBox5, Me.FilterVariableComboBox, Me.TokensComboBox, Me.VariablesComboBox, Me.cobGroupsFile, Me.VariablesListBox, Me.CheckBox14, Me.CheckBox2, Me.chkCOR, Me.chkTeste, Me.TabRendererToggle, Me.ContextControl, Me.ResultsPanel, Me.actionPanel, Me.pnlContext, Me.WordFreqPanel, Me.Plugin_Form, Me.Panel8, Me.grbTypeOfPrinting, Me.grpFramesTableElements, Me.grpProperty, Me.grpSelect, Me.CorpusInfoLabel, Me.CountLabel, Me.GenderLabel, Me.StopListLabel, Me.WaitLabel, Me.lblCases, Me.lblContextHelp, Me.lblDescriptor, Me.lblFileHeader, Me.lblFileName, Me.lblFramCaption, Me.lblGroups, Me.lblIDperiodi, Me.lblTextReuters, Me.GenderPicture, Me.StopListPicture, Me.ModeOneRadio, Me.ModeTwoRadio, Me.ModeThreeRadio, Me.RadioButton1, Me.RadioButton2, Me.PrimaryOption, Me.SecondaryOptionRadio, Me.rbtnCases, Me.FindTextBox, Me.InfoTextBox, Me.QueryTextBox, Me.ReplaceTextBox, Me.TextBox13, Me.TextBox8, Me.TextBox_cases, Me.TextBox_codification, Me.TextBox_codification_supplementary, Me.TextBox_favorites, Me.TextBox_new_section, Me.TextBox_section, Me.textBox_supplementary, Me.RichTextBox_preview_current, Me.reportTextBox, Me.DataGridView11, Me.DataGridView_codified_0, Me.WordsGrid, Me.__n38a92b0c3f70fee87216c50f, Me.ThresholdControl, Me.ResultsView})
         Me.MainPanel.Controls.Add(Me.btRun)
+        ' A radio clears every other radio of its container: each set the code reads as one choice
+        ' (multi-select, the three modes, the two list options, the two item options, the two result
+        ' options) sits in a panel of its own.
+        For Each radios As System.Windows.Forms.RadioButton() In New System.Windows.Forms.RadioButton()() {New System.Windows.Forms.RadioButton() {Me.EnabledRadio, Me.DisabledRadio}, New System.Windows.Forms.RadioButton() {Me.ModeOneRadio, Me.ModeTwoRadio, Me.ModeThreeRadio}, New System.Windows.Forms.RadioButton() {Me.OptionRadio1, Me.OptionRadio2}, New System.Windows.Forms.RadioButton() {Me.RadioButton1, Me.RadioButton2}, New System.Windows.Forms.RadioButton() {Me.PrimaryOption, Me.SecondaryOptionRadio}}
+            Dim group As New System.Windows.Forms.FlowLayoutPanel With {.AutoSize = True}
+            group.Controls.AddRange(radios)
+            Me.MainPanel.Controls.Add(group)
+        Next
         Me.DataGridView2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.DataGridView3.Dock = System.Windows.Forms.DockStyle.Fill
         Me.NTabPage1.Controls.Add(Me.MainPanel)
@@ -339,6 +348,14 @@ Partial Friend NotInheritable Class MainForm7
         Me.Controls.Add(Me.NTabContr)
         Me.Controls.Add(Me.ToolStrip1)
         Me.ClientSize = New System.Drawing.Size(1200, 800)
+    End Sub
+
+    ''' <summary>The three word modes are one choice, as HandleModeChange reads them and ReloadSelection checks the last one again: checking one clears the other two.</summary>
+    Private Sub KeepOneWordMode(ByVal sender As Object, ByVal e As System.EventArgs) Handles SingleWordsMenuItem.CheckedChanged, CoOccurrenceMenuItem.CheckedChanged, ContextWordsMenuItem.CheckedChanged
+        If Not CType(sender, System.Windows.Forms.ToolStripMenuItem).Checked Then Return
+        For Each item As System.Windows.Forms.ToolStripMenuItem In {SingleWordsMenuItem, CoOccurrenceMenuItem, ContextWordsMenuItem}
+            If item IsNot sender Then item.Checked = False
+        Next
     End Sub
 
 End Class

@@ -158,11 +158,14 @@ Namespace GalleFen.Tests
         Public Sub WordWindowMultiSelectRadioLetsSeveralRowsGoToTheChart()
             AppState.UnitIndex = 0 : AppState.IsReady = True : AppState.ColumnCounter = 0
             Dim form As New MainForm7()
+            form.ModeTwoRadio.Checked = True
             form.DisabledRadio.Checked = True
             form.EnabledRadio.Checked = True
             Assert.True(form.ResultsGrid.MultiSelect)
             Assert.True(form.NextButton.Enabled)
             Assert.True(AppState.IsMultiSelect)
+            ' The mode the run reads next (MainForm7.6) is a choice of its own.
+            Assert.True(form.ModeTwoRadio.Checked)
         End Sub
 
         <Fact>
