@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class MainForm7
 
             ' TABLE - get data of the relational table
             Dim dt As New System.Data.DataTable
-            dt = CType(__n38a92b0c3f70fee87216c50f.DataSource, DataTable)
+            dt = CType(ResultsGrid.DataSource, DataTable)
 
             ' Over 9999 rows the list is not built, and the chart below still opens.
             If dt.Rows.Count > 9999 Then
@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class MainForm7
         If AppState.gle(StringTable2.awk(858425178)) Then CorpusHasChanged = 1 ' corpus changed after the last model run
 
         ' corpus has remained unchanged after the last model run
-        Dim Dt As New DataTable : Dt = TryCast(__n38a92b0c3f70fee87216c50f.DataSource, DataTable)
+        Dim Dt As New DataTable : Dt = TryCast(ResultsGrid.DataSource, DataTable)
         ' A first column named after these message texts counts as an unchanged corpus, whatever
         ' the check above found.
         If Dt.Columns.Item(0).ColumnName = Strings.Left(AppState.Messages(1160), Len(AppState.Messages(1160)) - 1) + StringTable2.awk(858417031) + UCase(AppState.Messages(1520)) Then
