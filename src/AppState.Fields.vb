@@ -527,7 +527,6 @@ Partial Module AppState
             Return AdvancedMode
         End Get
     End Property
-    Public epg As String
     Public eph As Boolean
     Public epi As Boolean
     Public epl As String
@@ -817,7 +816,6 @@ Partial Module AppState
     Public KeepRowIds As Boolean
     Public KeyValue As Integer
     Public kwfile As Integer
-    Public LabelApp As String
     Public LabelCount As Integer
     ' The action code MainForm10.2 leaves in elp (332, 333, 335) before opening OptionsDialog2.
     Public Property LabelOutput As Integer

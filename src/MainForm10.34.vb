@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class MainForm10
         tlabctop += StringTable2.rs(858498630) & DirDefault & StringTable2.rs(858498648)
         tlabctop += StringTable2.rs(858498606)
         tlabctop += StringTable2.rs(858498801)
-        tlabctop += StringTable2.rs(858498770) & AppState.LabelApp & StringTable2.rs(858498736)
+        tlabctop += StringTable2.rs(858498770) & AppState.ReportTitle & StringTable2.rs(858498736)
         tlabctop += StringTable2.rs(858498694) 'Encoding
         tlabctop += StringTable2.rs(858503496)
         Dim ltdate As String = ImageResources.ReturnLocalDateDMY()

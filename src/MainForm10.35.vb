@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class MainForm10
         aSavingString += StringTable2.awk(858498630) & xlPath & StringTable2.awk(858498648)
         aSavingString += StringTable2.awk(858498606)
         aSavingString += StringTable2.awk(858498801)
-        aSavingString += StringTable2.awk(858498770) & AppState.epg & StringTable2.awk(858498736)
+        aSavingString += StringTable2.awk(858498770) & AppState.ReportTitle & StringTable2.awk(858498736)
         aSavingString += StringTable2.awk(858498694)
         aSavingString += StringTable2.awk(858503496)
         Dim DocumentName As String = ImageResources.gna()
