@@ -203,14 +203,14 @@ Partial Friend NotInheritable Class MainForm6
             Return TopicNumeric
         End Get
     End Property
-    Private ReadOnly Property Panel1() As Panel
+    Private ReadOnly Property Panel1() As ToolStrip
         Get
-            Return SidePanel
+            Return MainToolStrip
         End Get
     End Property
-    Private ReadOnly Property TextBox1() As TextBox
+    Private ReadOnly Property TextBox1() As ToolStripButton
         Get
-            Return SearchTextBox
+            Return ToolStripButton1
         End Get
     End Property
     Friend StemPanel As New Panel

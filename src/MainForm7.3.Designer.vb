@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class MainForm7
     Friend Data_PictureBox As Nevron.UI.WinForm.Controls.NTabPage
     Friend Cluster_PictureBox As Nevron.UI.WinForm.Controls.NTabPage
     Friend ToolStripMenuItem142 As System.Windows.Forms.ContextMenuStrip
-    Friend SearchBar As System.Windows.Forms.ToolStrip
+    Friend SearchBar As System.Windows.Forms.ToolStripButton
     Friend DockPanel1 As System.Windows.Forms.ToolStripTextBox
     Friend SearchToolBox As System.Windows.Forms.ToolStripTextBox
     Friend OptionToolStripButton As System.Windows.Forms.ToolStripButton
@@ -281,7 +281,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.Data_PictureBox = Me.NTabPage1
         Me.Cluster_PictureBox = Me.NTabPage2
         Me.ToolStripMenuItem142 = Me.ContextMenu1
-        Me.SearchBar = Me.ToolStrip1
+        Me.SearchBar = Me.ToolStripButton1
         Me.DockPanel1 = Me.ToolStripTextBox1
         Me.SearchToolBox = Me.ToolStripTextBox1
         Me.OptionToolStripButton = Me.ToolStripButton2

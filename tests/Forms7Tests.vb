@@ -168,6 +168,30 @@ Namespace GalleFen.Tests
             Assert.True(form.ModeTwoRadio.Checked)
         End Sub
 
+        ''' <summary>Narrowed, the word window and the co-occurrence window fold their logo as the other
+        ''' windows do; the word window's toolbar, with the toggle that unfolds it, stays.</summary>
+        <Fact>
+        Public Sub NarrowedWordAndCoOccurrenceWindowsFoldOnlyTheirLogo()
+            AppState.IsReady = True
+            Dim form As New MainForm7()
+            AppState.UiReady = True
+            Try
+                form.WindowState = FormWindowState.Normal
+                form.Width = 1000
+                Assert.False(form.ToolStripButton1.Available)
+                Assert.True(form.ToolStripButton2.Available)
+                AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+                Using cooccurrence As New MainForm6()
+                    AppState.FormReady = True
+                    cooccurrence.WindowState = FormWindowState.Normal
+                    cooccurrence.Width = 1000
+                    Assert.False(cooccurrence.ToolStripButton1.Available)
+                End Using
+            Finally
+                AppState.UiReady = False : AppState.FormReady = False
+            End Try
+        End Sub
+
         <Fact>
         Public Sub WordWindowFallsBackToTheDataTabUntilClusteringHasRun()
             AppState.IsReady = True : AppState.ClusterDone = False
