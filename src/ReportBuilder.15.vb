@@ -63,26 +63,31 @@ Partial Module ReportBuilder
         ReDim weighted(lastColumn, rowCount)
         For rowIndex = 0 To rowCount - 1
             For column = 1 To lastColumn - 1
-                powered(column, rowIndex + 1) = Math.Pow(profiles(column, rowIndex + 1), columnMarginals(rowIndex + 1))
+                powered(column, rowIndex + 1) = columnMarginals(rowIndex + 1) * Math.Log(profiles(column, rowIndex + 1))
             Next
         Next
 
         For column = 1 To lastColumn - 1
             For position = 1 To rowCount
                 If position = 1 Then
-                    weighted(column, position) = (powered(column, position) * rowMarginals(column))
+                    weighted(column, position) = powered(column, position) + Math.Log(rowMarginals(column))
                 Else
-                    weighted(column, position) = (powered(column, position) * weighted(column, position - 1))
+                    weighted(column, position) = powered(column, position) + weighted(column, position - 1)
                 End If
             Next
         Next
 
         ReDim weights(lastColumn - 1)
 
+        ' The last position holds the log of the class share times every smoothed word share raised
+        ' to the word's count in the last column; the largest is taken as 1 before Exp, so a long
+        ' text does not underflow every class to 0.
+        Dim maxLog As Double = Double.NegativeInfinity
         For index = 1 To lastColumn - 1
-            ' The last position holds the class share times every smoothed word share raised to
-            ' the word's count in the last column.
-            weights(index) = weighted(index, rowCount)
+            If weighted(index, rowCount) > maxLog Then maxLog = weighted(index, rowCount)
+        Next
+        For index = 1 To lastColumn - 1
+            weights(index) = Math.Exp(weighted(index, rowCount) - maxLog)
         Next
 
         Dim total As Double = 0

@@ -30,6 +30,12 @@ Public Class ModulesTests
         ' 20/31 (11/24)^3 (9/24)^2 (2/24) against 11/31 (1/15)^3 (2/15)^2 (2/15), rescaled to sum 1.
         Assert.Equal(0.99966, weights(1), 4)
         Assert.Equal(0.00034, weights(2), 4)
+        ' A long text (1,200 tokens), whose plain product would underflow to 0 for both classes.
+        For Each row As DataRow In table.Rows
+            row("text") = CInt(row("text")) * 200
+        Next
+        ReportBuilder.ComputeKernelWeights(table, weights, True)
+        Assert.Equal(1.0, weights(1), 6)
     End Sub
 
     <Fact>
