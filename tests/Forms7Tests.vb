@@ -164,8 +164,11 @@ Namespace GalleFen.Tests
             Assert.True(form.ResultsGrid.MultiSelect)
             Assert.True(form.NextButton.Enabled)
             Assert.True(AppState.IsMultiSelect)
-            ' The mode the run reads next (MainForm7.6) is a choice of its own.
+            ' The mode the run reads next (MainForm7.6) is a choice of its own, and so is the word mode.
             Assert.True(form.ModeTwoRadio.Checked)
+            form.SingleWordsMenuItem.Checked = True
+            form.CoOccurrenceMenuItem.Checked = True
+            Assert.False(form.SingleWordsMenuItem.Checked)
         End Sub
 
         ''' <summary>Narrowed, the word window and the co-occurrence window fold their logo as the other
