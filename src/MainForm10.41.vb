@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class MainForm10
     Private Sub HandleIdleEvent(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
 
-    Private Sub HandleSearchClick(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripOpenButton.Click
+    Private Sub HandleSearchClick(ByVal sender As Object, ByVal e As EventArgs) Handles LanguageComboBox.SelectionChangeCommitted
         Dim Form As GalleFen.FormTabTables
         Dim Msg As String
 
