@@ -247,7 +247,7 @@ Partial Friend NotInheritable Class MainForm10
         LoadData(ekz(4))
     End Sub
 
-    Private Sub HandleGridCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub HandleGridCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles EntryGrid.CellClick
         Dim word As String
         If e.RowIndex <> -1 Then
             If ViewMode = 2 Then
