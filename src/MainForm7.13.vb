@@ -1,6 +1,14 @@
 Partial Friend NotInheritable Class MainForm7
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>The three word modes are one choice, as HandleModeChange reads them and ReloadSelection checks the last one again: checking one clears the other two.</summary>
+    Private Sub KeepOneWordMode(ByVal sender As Object, ByVal e As System.EventArgs) Handles SingleWordsMenuItem.CheckedChanged, CoOccurrenceMenuItem.CheckedChanged, ContextWordsMenuItem.CheckedChanged
+        If Not CType(sender, ToolStripMenuItem).Checked Then Return
+        For Each item As ToolStripMenuItem In {SingleWordsMenuItem, CoOccurrenceMenuItem, ContextWordsMenuItem}
+            If item IsNot sender Then item.Checked = False
+        Next
+    End Sub
+
     ''' <summary>The word grid's look: the word column in bold, rows in alternating colours.</summary>
     Private Sub FormatWordsGrid(ByVal grid As DataGridView)
         grid.Columns(0).DefaultCellStyle.Font = New Font(grid.Font, FontStyle.Bold)

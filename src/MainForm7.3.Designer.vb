@@ -347,12 +347,4 @@ Partial Friend NotInheritable Class MainForm7
         Me.ClientSize = New System.Drawing.Size(1200, 800)
     End Sub
 
-    ''' <summary>The three word modes are one choice, as HandleModeChange reads them and ReloadSelection checks the last one again: checking one clears the other two.</summary>
-    Private Sub KeepOneWordMode(ByVal sender As Object, ByVal e As System.EventArgs) Handles SingleWordsMenuItem.CheckedChanged, CoOccurrenceMenuItem.CheckedChanged, ContextWordsMenuItem.CheckedChanged
-        If Not CType(sender, System.Windows.Forms.ToolStripMenuItem).Checked Then Return
-        For Each item As System.Windows.Forms.ToolStripMenuItem In {SingleWordsMenuItem, CoOccurrenceMenuItem, ContextWordsMenuItem}
-            If item IsNot sender Then item.Checked = False
-        Next
-    End Sub
-
 End Class

@@ -172,7 +172,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Narrowed, the word window and the co-occurrence window fold their logo as the other
-        ''' windows do; the word window's toolbar, with the toggle that unfolds it, stays.</summary>
+        ''' windows do; the rest of the word window's toolbar stays.</summary>
         <Fact>
         Public Sub NarrowedWordAndCoOccurrenceWindowsFoldOnlyTheirLogo()
             AppState.IsReady = True
