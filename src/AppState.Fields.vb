@@ -692,7 +692,16 @@ Partial Module AppState
     Public FrameLabels As String
     Public FreeMode As Integer
     Public FREQ(10) As Integer
-    Public FromDemo As Boolean
+    ' MainForm8.6's name for DialogOpen: cleared before the demo dialog and set before the gallery,
+    ' where MainForm8.9 sets DialogOpen; the demo dialog reads it to know its caller.
+    Public Property FromDemo As Boolean
+        Get
+            Return DialogOpen
+        End Get
+        Set(value As Boolean)
+            DialogOpen = value
+        End Set
+    End Property
     Public FromFileOpenConc As Integer
     Public fullpath_tm As String
     Public FullTextQuery As Boolean

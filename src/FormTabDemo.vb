@@ -1,7 +1,8 @@
 ' Chooses the corpus file and its language (the same items as MainForm8's language list).
-' Opened as a dialog of its own (DialogOpen, MainForm8.9) OK leaves the file in AppState.FilePath
-' and answers ReadMode 131; else (MainForm8.6) it leaves the language in ekz(19), the file name
-' in ekz(20) (MainForm8.6 finds it in that language's folder) and answers 55.
+' Opened as a dialog of its own (DialogOpen, set by MainForm8.9; MainForm8.6 clears it as
+' FromDemo), OK leaves the file in AppState.FilePath and answers ReadMode 131; else (MainForm8.6)
+' it leaves the language in ekz(19), the file name in ekz(20) (MainForm8.6 finds it in that
+' language's folder) and answers 55.
 Partial Class FormTabDemo
 
     Private Sub FormTabDemo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -19,6 +19,7 @@ Namespace GalleFen.Tests
                 Using form As New MainForm8()
                     AppState.FormNumber = 1
                     AppState.FilePath = String.Empty
+                    AppState.DialogOpen = True  ' as a gallery run from MainForm8.9 leaves it
                     Using closer As New Timer With {.Interval = 200}
                         AddHandler closer.Tick, Sub()
                                                     For Each f As Form In Application.OpenForms
