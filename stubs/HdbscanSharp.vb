@@ -116,8 +116,9 @@ Namespace HdbscanSharp.Runner
                 node += 1
             Next
 
-            ' Condense: walk down from the root; a split into two parts of at least MinClusterSize
-            ' points makes two new clusters, smaller parts fall out of the cluster as noise.
+            ' Condense: walk down from the root; the merges of one height are cut together, a split
+            ' into two or more parts of at least MinClusterSize points makes new clusters, smaller
+            ' parts fall out of the cluster as noise.
             Dim minSize As Integer = Math.Max(p.MinClusterSize, 2)
             Dim parentOf As New List(Of Integer) From {-1}
             Dim birth As New List(Of Double) From {0.0}
@@ -137,23 +138,30 @@ Namespace HdbscanSharp.Runner
                     Continue While
                 End If
                 Dim lam As Double = lambdaOf(height(nd))
-                Dim a As Integer = left(nd), b As Integer = right(nd)
-                If size(a) >= minSize AndAlso size(b) >= minSize Then
-                    For Each child In {a, b}
+                ' The parts: what hangs below the merges at this height.
+                Dim parts As New List(Of Integer), open As New Stack(Of Integer)
+                open.Push(nd)
+                While open.Count > 0
+                    Dim x As Integer = open.Pop()
+                    If x >= n AndAlso height(x) = height(nd) Then
+                        open.Push(right(x)) : open.Push(left(x))
+                    Else
+                        parts.Add(x)
+                    End If
+                End While
+                Dim bigParts As Integer = parts.Where(Function(x) size(x) >= minSize).Count()
+                For Each child In parts
+                    If size(child) < minSize Then
+                        FallOut(child, cl, lam, n, left, right, pointCluster, pointLambda, stability, birth)
+                    ElseIf bigParts >= 2 Then
                         parentOf.Add(cl) : birth.Add(lam) : stability.Add(0.0) : children.Add(New List(Of Integer))
                         children(cl).Add(parentOf.Count - 1)
                         stability(cl) += size(child) * (lam - birth(cl))
                         work.Push(Tuple.Create(child, parentOf.Count - 1))
-                    Next
-                Else
-                    For Each child In {a, b}
-                        If size(child) >= minSize Then
-                            work.Push(Tuple.Create(child, cl))
-                        Else
-                            FallOut(child, cl, lam, n, left, right, pointCluster, pointLambda, stability, birth)
-                        End If
-                    Next
-                End If
+                    Else
+                        work.Push(Tuple.Create(child, cl))
+                    End If
+                Next
             End While
 
             ' Select clusters bottom-up by stability (the root cluster is never selected).
