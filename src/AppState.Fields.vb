@@ -204,7 +204,6 @@ Partial Module AppState
     Public ClusterCount As Integer
     Public ClusterDone As Boolean
     Public ClusteringChoice As Integer
-    Public ClusteringMethod As Integer
     Public ClusterLabels() As String
     Public ClusterLevels As Integer
     Public ClusterMethod As Integer
@@ -423,8 +422,6 @@ Partial Module AppState
     Public DocumentNames As String
     Public DocumentPath As String
     Public DoubleMode As Boolean
-    Public DrawMode As Integer
-    Public DrawParams(17) As Integer
     Public DualLegend As Boolean
     Public EditCount As Integer
     Public EditionLevel As Integer
@@ -691,7 +688,6 @@ Partial Module AppState
     Public FormsList() As String
     Public FrameLabels As String
     Public FreeMode As Integer
-    Public FREQ(10) As Integer
     ' MainForm8.6's name for DialogOpen: cleared before the demo dialog and set before the gallery,
     ' where MainForm8.9 sets DialogOpen; the demo dialog reads it to know its caller.
     Public Property FromDemo As Boolean
@@ -746,7 +742,6 @@ Partial Module AppState
     Public I_T_analysis As Integer
     Public IdMode As Integer
     Public IgnoreOversized As Boolean
-    Public immUte As Integer
     Public Import_Aborted As Integer
     Public ImportActive As Boolean
     Public ImportMode As Integer
@@ -1192,7 +1187,6 @@ Partial Module AppState
     Public ReportStep As Integer
     Public ReportTitle As String
     Public ReportType As Integer
-    Public RequestedClusters As String
     Public RequestedMode As Integer
     Public ReservedCount As Integer
     Public ResetCode As Integer
@@ -1247,8 +1241,6 @@ Partial Module AppState
     End Property
     Public SelectedDocuments() As String
     Public SelectedItem As Integer
-    Public SelectedLevel As Integer
-    Public SelectedMethod As Integer
     Public SelectedMode As Integer
     ' The ekz slots: MainForm10.27 leaves the chosen name in slot 5, which FormTabTables reads as ekz(5).
     Public ReadOnly Property SelectedNames As String()
@@ -1524,7 +1516,6 @@ Partial Module AppState
     Public TopFrequencyText As Object
     Public TopicCount As Integer
     Public topicmodeling_export As Integer
-    Public tot_cases As Integer
     Public total_active_selected_variables As Integer
     Public total_categories As Integer
     ' ApplyChartSettings's name (ChartForm.26) for ClusterCount, the number of cluster labels.

@@ -474,19 +474,6 @@ Public Class AnalysisData
         Return _output
     End Function
 
-    ''' <summary>Sammon stress of the current layout.</summary>
-    Public Function Stress() As Double
-        Dim num As Double = 0, den As Double = 0
-        For i As Integer = 0 To _output.Length - 1
-            For j As Integer = i + 1 To _output.Length - 1
-                If _distances(i, j) <= 0 Then Continue For
-                num += (_distances(i, j) - RowDistance(_output, i, j)) ^ 2 / _distances(i, j)
-                den += _distances(i, j)
-            Next
-        Next
-        Return If(den > 0, num / den, 0)
-    End Function
-
     Public Function cio() As Double()()
         Return GetPoints()
     End Function

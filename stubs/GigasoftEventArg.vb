@@ -13,25 +13,16 @@ Namespace Gigasoft.ProEssentials.EventArg
 
     Public Class DataHotSpotEventArgs
         Inherits EventArgs
-        Public Sub New(ByVal pointIndex As Integer)
-            Me.PointIndex = pointIndex
-        End Sub
         Public ReadOnly Property PointIndex As Integer
     End Class
 
     Public Class PointHotSpotEventArgs
         Inherits EventArgs
-        Public Sub New(ByVal pointIndex As Integer)
-            Me.PointIndex = pointIndex
-        End Sub
         Public ReadOnly Property PointIndex As Integer
     End Class
 
     Public Class GraphAnnotHotSpotEventArgs
         Inherits EventArgs
-        Public Sub New(ByVal annotationIndex As Integer, ByVal doubleClick As Boolean)
-            Me.AnnotationIndex = annotationIndex : Me.DoubleClick = doubleClick
-        End Sub
         Public ReadOnly Property AnnotationIndex As Integer
         Public ReadOnly Property DoubleClick As Boolean
     End Class

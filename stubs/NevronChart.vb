@@ -25,7 +25,6 @@ Namespace Nevron.Chart
 
     Public Class NDataLabelStyle
         Public Property Format As String
-        Public Property Visible As Boolean = True
     End Class
 
     Public Class NTextStyle

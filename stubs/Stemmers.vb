@@ -140,7 +140,6 @@ Namespace BulStem
     Public Enum StemmingLevel
         Level1 = 1
         Level2 = 2
-        Level3 = 3
     End Enum
 
     ''' <summary>Lucene's Bulgarian stemmer has one set of rules; the level is kept as given.</summary>

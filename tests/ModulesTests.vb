@@ -175,8 +175,12 @@ Public Class ModulesTests
         Dim map As New AnalysisData(10, 2, 10)
         map.cio(points)
         For i As Integer = 1 To 500 : map.gki() : Next
-        Assert.True(map.Stress() < 0.001)
-        Assert.Equal(2, map.cio()(0).Length)
+        Dim layout()() As Double = map.cio()
+        Dim distance = Function(a As Integer, b As Integer) Math.Sqrt((layout(a)(0) - layout(b)(0)) ^ 2 + (layout(a)(1) - layout(b)(1)) ^ 2)
+        Assert.Equal(2, layout(0).Length)
+        Assert.Equal(1.0, distance(0, 1), 2)
+        Assert.Equal(Math.Sqrt(2), distance(0, 3), 2)
+        Assert.Equal(Math.Sqrt(0.5), distance(4, 2), 2)
     End Sub
 
     <Fact>
