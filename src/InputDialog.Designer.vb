@@ -62,9 +62,9 @@ Partial Class InputDialog
         Me.ClientSize = New System.Drawing.Size(480, 152)
         Me.ControlBox = False
         Me.Controls.Add(Me.ValueBox)
-        Me.Controls.Add(Me.DetailPanel)
         Me.Controls.Add(Me.OkButton)
         Me.Controls.Add(Me.BackButton)
+        Me.Controls.Add(Me.DetailPanel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Name = "InputDialog"
         Me.ShowInTaskbar = False

@@ -24,7 +24,10 @@ Namespace GalleFen.Tests
             AppState.ekz(8) = "other mode"
             AppState.ekz(10) = "word"
             Dim dialog As New InputDialog
+            dialog.Height = 250 : dialog.DetailPanel.Height = 200   ' as MainForm10.17 sizes it
             dialog.Show()
+            Dim okCentre As New Drawing.Point(dialog.OkButton.Left + 5, dialog.OkButton.Top + 5)
+            Assert.Same(dialog.OkButton, dialog.GetChildAtPoint(okCentre))
             dialog.ValueBox.Text = " words "
             dialog.OkButton.PerformClick()
             Assert.Equal(622S, AppState.ReadMode)
