@@ -59,7 +59,7 @@ Partial Public Class FormBuilder
     End Function
 
     Private Sub AppendTextToFile(ByVal text As String, ByVal path As String)
-        System.IO.File.AppendAllText(path, text)
+        System.IO.File.AppendAllText(path, text, System.Text.Encoding.UTF8)
     End Sub
 
     ''' <summary>Empties the grids and lists and lets go of the tables of the previous file.</summary>

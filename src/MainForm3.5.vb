@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class MainForm3
             strLine &= StringTable2.GetString(858474918)
             sbStringBuider.Append(strLine)
         End While
-        File.WriteAllText(strOutputFileName, sbStringBuider.ToString)
+        File.WriteAllText(strOutputFileName, sbStringBuider.ToString, System.Text.Encoding.UTF8)
         srReader.Close()
         srReader.Dispose()
 

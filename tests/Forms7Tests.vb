@@ -97,6 +97,8 @@ Namespace GalleFen.Tests
             Dim written As String = File.ReadAllText(corpus)
             Assert.Contains("text number 6", written)
             Assert.Contains("SEX", written)
+            ' The import reads a corpus without a byte-order mark as Windows-1252 (DataBootstrap).
+            Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, File.ReadAllBytes(corpus).Take(3))
             Assert.True(builder.btnScreening.Enabled)
             builder.Close()
         End Sub

@@ -145,11 +145,12 @@ Namespace GalleFen.Tests
                 Assert.Single(DialogsTests.Closing(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty)))
                 Assert.Equal(3, IO.File.ReadAllLines(corpus).Length)
             End Using
-            IO.File.WriteAllLines(corpus, {"ab", "cd"})
+            IO.File.WriteAllLines(corpus, {ChrW(224) & "b", "cd"})
             Using form As New MainForm3()
                 DialogsTests.Closing(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty))
                 Dim sep As String = StringTable2.GetString(858474918)
-                Assert.Equal("ab" & sep & "cd" & sep, IO.File.ReadAllText(corpus))
+                ' Read as the import reads it: Windows-1252 unless the file has a byte-order mark.
+                Assert.Equal(ChrW(224) & "b" & sep & "cd" & sep, IO.File.ReadAllText(corpus, Text.Encoding.GetEncoding(1252)))
                 Assert.True(form.FifthOptionRadio.Checked)
             End Using
         End Sub
