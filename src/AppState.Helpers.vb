@@ -335,7 +335,9 @@ Partial Module AppState
     Public Function GetDataTableFromTabFile(ByVal sql As String) As DataTable
         Return QueryTable(sql)
     End Function
-    ' ---- other names for reading one value
+    ' ---- other names for reading one value; RunScalarQuery and the SQL_TBL_ROWSCOUNTER names
+    ' count rows, and CountColumns, CountVariables, CountCategoryColumns and PrepareClusterTable
+    ' count columns
     Public Sub err(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
@@ -1038,7 +1040,8 @@ Partial Module AppState
         DeleteFile(path)
     End Sub
     ''' <summary>These names stand where ers stands at its twins: just before the writer of the
-    ''' chosen file (mostly after a save dialog, mostly appending), so they remove the file too.</summary>
+    ''' chosen file (mostly after a save dialog, mostly appending), so they remove the file too;
+    ''' ProcessOutputFile and CheckFile stand before and after the temporary tree file's writer.</summary>
     Public Sub PrepareOutputFile(ByVal path As String)
         DeleteFile(path)
     End Sub

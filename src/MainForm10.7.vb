@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class MainForm10
         AppState.IsAnalysisLoaded = False
         AppState.IsClosing = True
 
-        ' Mode 5 runs only its own cleanup list. It skips the save offer, the shared statement
+        ' Mode 5 runs only its own cleanup list. It skips the save offer, the shared drop
         ' list, the mode 3 and 4 lists and the final assignment to e.Cancel. Nothing on this path
         ' sets e.Cancel, so the close goes ahead.
         If AppState.AnalysisMode = 5 Then
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class MainForm10
             End If
 
             ' This shared list runs for every mode except 5, before the mode 4 and mode 3 lists.
-            ' Some of its keys also appear in the mode-specific lists, so those statements run
+            ' Some of its keys also appear in the mode-specific lists, so those tables are dropped
             ' again in that mode.
             sql = StringTable2.GetString(858433556)
             AppState.DropTable(sql)
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class MainForm10
             sql = StringTable2.GetString(858435022)
             AppState.DropTable(sql)
 
-            ' Mode 4 adds these statements after the shared list and before the counter reset.
+            ' Mode 4 adds these drops after the shared list and before the counter reset.
             If AppState.AnalysisMode = 4 Then
                 sql = StringTable2.GetString(858393557)
                 AppState.DropTable(sql)
@@ -474,7 +474,7 @@ Partial Friend NotInheritable Class MainForm10
                 query = StringTable2.GetString(858431534)
                 AppState.DropTable(query)
             End If
-            ' These final statements run last for every mode except 5, after any mode-specific
+            ' These final drops run last for every mode except 5, after any mode-specific
             ' list.
             query = StringTable2.GetString(858431491)
             AppState.DropTable(query)

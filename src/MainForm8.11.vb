@@ -114,7 +114,7 @@ Partial Friend NotInheritable Class MainForm8
     ''' </summary>
     Private Sub SetGraphTheme(sender As Object, e As System.EventArgs) Handles GetRadioButton34.Click, GetRadioButton33.Click, GetRadioButton32.Click
 
-        ' While graph options are disabled nothing happens, not even the registry write.
+        ' While EventsEnabled is False nothing happens, not even the registry write.
         If Not AppState.EventsEnabled Then Exit Sub
 
         Dim S1 As String = LCase(Label3.Text)
