@@ -122,7 +122,7 @@ Partial Module ChartConfigurator
 
         '/* read rows and clolumns list*/
         If CallByName(CallByName(e, StringTable2.GetString(858371897), CallType.Get), StringTable2.GetString(857865770), CallType.Get) = StringTable2.GetString(858402430) Then
-            ' Subset tables are sized and filled only when Options(11) is non-empty. GetCount
+            ' Subset tables are sized and filled only when ekz(11) is non-empty. GetCount
             ' returns the number of subsets in ierr, and terra1 is sized ierr by npts by npts.
             If AppState.ekz(11) <> String.Empty Then
                 AppState.ProbePath = StringTable2.GetString(858684034) & AppState.ekz(11) & StringTable2.GetString(858672167) & AppState.ekz(11) & String.Empty

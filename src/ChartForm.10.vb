@@ -330,7 +330,7 @@ Partial Friend NotInheritable Class ChartForm
 
         Dim savedOption As Short
 
-        ' Options(16) is put back after the calculation, so the value in effect beforehand is the
+        ' elr(16) is put back after the calculation, so the value in effect beforehand is the
         ' one left afterwards.
         savedOption = AppState.elr(16)
         ReportBuilder.RunCalculation()
@@ -409,7 +409,7 @@ Partial Friend NotInheritable Class ChartForm
                     AppState.DropTable(StringTable2.GetText(858492209))
                     AppState.DropTable(StringTable2.GetText(858492249))
 
-                    ' State goes back to 0 and Options(13) is set to 3 before LoadAndReport runs.
+                    ' State goes back to 0 and elr(13) is set to 3 before LoadAndReport runs.
                     AppState.ValidationCode = 0
                     AppState.Tokens(1) = String.Empty
                     AppState.ReadMode = 0

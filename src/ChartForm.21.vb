@@ -308,8 +308,8 @@ Partial Friend NotInheritable Class ChartForm
         End If
 
         Cursor.Current = Cursors.Default
-        ' Results are shown when the legend panel was open, or when Flags(9) carries the marker
-        ' from 858700834. In both cases Flags(9) is cleared, so the results are shown only once
+        ' Results are shown when the legend panel was open, or when ekz(9) carries the marker
+        ' from 858700834. In both cases ekz(9) is cleared, so the results are shown only once
         ' per request.
         If LegendGroup.Visible Then
             LegendGroup.Visible = False
@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class ChartForm
         AppState.GetScalarValue(AppState.ProbePath, AppState.ProbeValue)
         rowCount = CInt(AppState.ProbeValue)
         ' And evaluates both sides. The limits include their bounds: up to 3000 adds the extra
-        ' mode, and up to 100000 enables ExitButton. Both require that Flags(1) does not match
+        ' mode, and up to 100000 enables ExitButton. Both require that ekz(1) does not match
         ' 858377767.
         If rowCount <= 3000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then
             CB_UPDATER_Situation.Items.Add(AppState.Messages(308))

@@ -51,7 +51,7 @@ Partial Class ChartForm
             End If
 
             Cursor.Current = Cursors.WaitCursor
-            ' The first export is offered only when Settings(13) is zero. The later exports do not
+            ' The first export is offered only when elr(13) is zero. The later exports do not
             ' depend on that setting.
             If AppState.elr(13) = 0 Then
 
@@ -516,8 +516,8 @@ Partial Class ChartForm
                         vtemp = finale1.NewRow()
 
                         If AppState.eqt.Count > 1 Then
-                            ' Column 0 holds a 1-based position in TermList, hence the minus one;
-                            ' a stored value of 1 reads TermList(0).
+                            ' Column 0 holds a 1-based position in eqt, hence the minus one;
+                            ' a stored value of 1 reads eqt(0).
                             vtemp(StringTable2.GetString(858417779)) = AppState.eqt(temp9.Rows(_rowIndex - 1)(0) - 1).ToString()
                         Else
                             vtemp(StringTable2.GetString(858417779)) = temp9.Rows(_rowIndex - 1)(0)
@@ -641,8 +641,8 @@ Partial Class ChartForm
                         row3(StringTable2.GetString(858491060)) = temp202.Rows(_rowIndex - 1)(1)
 
                         If AppState.eqt.Count > 1 Then
-                            ' Column 2 holds a 1-based position in TermList, so a stored value of
-                            ' 3 reads TermList(2).
+                            ' Column 2 holds a 1-based position in eqt, so a stored value of
+                            ' 3 reads eqt(2).
                             row3(StringTable2.GetString(858705523)) = AppState.eqt(temp202.Rows(_rowIndex - 1)(2) - 1).ToString()
                         Else
                             row3(StringTable2.GetString(858705523)) = temp202.Rows(_rowIndex - 1)(2)

@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class ChartForm
                     AppState.ReadMode = 0
                     AppState.ProbePath = StringTable2.GetString(858707726)
                     AppState.ExecuteCommand(AppState.ProbePath)
-                    ' When Options(13) is 3, only the two fallback commands can run. Any other
+                    ' When elr(13) is 3, only the two fallback commands can run. Any other
                     ' value first runs the cluster-count command and queues more.
                     Dim isPreset As Boolean = (AppState.elr(13) = 3L)
                     If isPreset = True Then

@@ -86,7 +86,7 @@ Partial Friend NotInheritable Class ChartForm
 
             Cursor.Current = Cursors.WaitCursor
             Try
-                ' The file opened here is fixed under OutputFolder. Any failure to start it is
+                ' The file opened here is fixed under WorkFolder. Any failure to start it is
                 ' only reported in a message box.
                 fileToOpen = AppState.WorkFolder & StringTable2.ReturnMessage(858710314)
                 Process.Start(fileToOpen)
@@ -298,7 +298,7 @@ Partial Friend NotInheritable Class ChartForm
         Cursor.Current = Cursors.WaitCursor
 
         Try
-            ' This path is built from OutputFolder and the default name, not from the name chosen
+            ' This path is built from WorkFolder and the default name, not from the name chosen
             ' in the save dialog.
             reportPath = AppState.WorkFolder & StringTable2.ReturnMessage(858718093)
             Process.Start(reportPath)

@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class ChartForm
         BrowseButton.Text = StringTable2.GetString(858419389)
         HelpToolTip.SetToolTip(BrowseButton, nodeTip)
 
-        ' Lock mode picks the window title and labels. Unlocked mode also clears OptionValues 11
+        ' Lock mode picks the window title and labels. Unlocked mode also clears ekz 11
         ' and 13, the latter being checked again before AboutButton is enabled.
         If Not AppState._isLocked Then
             Me.Text = AppState.Messages(1080) & StringTable2.GetString(858382159) & UCase(AppState.ProfileName) & StringTable2.GetString(858463844)
@@ -386,7 +386,7 @@ Partial Friend NotInheritable Class ChartForm
                             command = StringTable2.GetString(858406747)
                             AppState.ManageVariables(command)
 
-                            ' Four step paths, chosen by ProcessingMode and OptionValues(1), each
+                            ' Four step paths, chosen by ProcessingMode and ekz(1), each
                             ' with levelCode placed between a fixed prefix and suffix.
                             If AppState.ProcessingMode = 1 Then
                                 If Not (AppState.ekz(1) = StringTable2.GetString(858377767)) Then
@@ -1072,7 +1072,7 @@ Partial Friend NotInheritable Class ChartForm
                         AppState.ExtractValue(AppState.ProbePath, AppState.ProbeLength)
                         itemCount = CInt(AppState.ProbeLength)
                         ' More than 3000 units hides the extra analysis choice. More than 100000
-                        ' units, or OptionValues(1) equal to the compared string, disables
+                        ' units, or ekz(1) equal to the compared string, disables
                         ' ExitButton.
                         If itemCount <= 3000 And Not (AppState.ekz(1) = StringTable2.GetString(858377767)) Then
                             CB_UPDATER_Situation.Items.Add(AppState.Messages(308))
@@ -1217,7 +1217,7 @@ Partial Friend NotInheritable Class ChartForm
 
                         AboutButton.Visible = True
                         ' Above 3000 kept units, AboutButton stays visible but keeps the disabled
-                        ' state set when the form was labelled. At or below 3000, OptionValues(13)
+                        ' state set when the form was labelled. At or below 3000, ekz(13)
                         ' decides both visibility and enabling.
                         If keptUnits <= 3000 Then
                             If AppState.ekz(13) = StringTable2.GetString(858391784) Then

@@ -77,7 +77,7 @@ Partial Friend NotInheritable Class ChartForm
                 ExportButtonClick(ExportButton, New EventArgs)
 
             ElseIf e.Item.Index = 9 Then
-                ' When Options(13) is 3, a message is shown instead of the action used for item 7.
+                ' When elr(13) is 3, a message is shown instead of the action used for item 7.
                 If AppState.elr(13) = 3 Then
                     MsgBox(StringTable2.GetString(858380605))
                 Else

@@ -1148,7 +1148,7 @@ Partial Class ChartForm
                         AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
                         rowCount = CInt(AppState.ProbeLength)
                         ' The extra view is offered only when there are at most 3000 records and
-                        ' Options(1) does not hold the value tested here.
+                        ' ekz(1) does not hold the value tested here.
                         If rowCount <= 3000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                             CB_UPDATER_Situation.Items.Add(AppState.Messages(308))
                         End If

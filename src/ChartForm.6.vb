@@ -85,7 +85,7 @@ Partial Friend NotInheritable Class ChartForm
 
     If AppState._isLocked = False Then
       LegendGroup.Visible = False
-      ' Exit is enabled only for a length of at most 100000 and when OptionFlags(1) differs from
+      ' Exit is enabled only for a length of at most 100000 and when ekz(1) differs from
       ' the listed string.
       If AppState.ProbeLength <= 100000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then
         ExitButton.Enabled = True
@@ -168,7 +168,7 @@ Partial Friend NotInheritable Class ChartForm
     GetQuaternaryComboBox.Text = StringTable2.GetString(858406086)
     GetQuinaryComboBox.Text = StringTable2.GetString(858406142)
 
-    ' Unlocked mode compares OptionValues(13) with 3 and locked mode compares ValidationCode with
+    ' Unlocked mode compares elr(13) with 3 and locked mode compares ValidationCode with
     ' 99. The two actions run only when they differ.
     If AppState._isLocked = False Then
       ixpu = CInt(AppState.elr(13))

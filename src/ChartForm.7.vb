@@ -152,7 +152,7 @@ Partial Friend NotInheritable Class ChartForm
                 End If
                 AppState.ExecuteQuery(AppState.ProbePath)
             End If
-            ' Parameters(38) holds this value only around the RunAnalysis call and is cleared
+            ' ekz(38) holds this value only around the RunAnalysis call and is cleared
             ' right after it.
             AppState.ekz(38) = StringTable2.GetString(858667560)
             ReportBuilder.RunAnalysis(StringTable2.GetString(858667572), False)

@@ -1004,7 +1004,7 @@ Partial Module DataBootstrap
             FormHost.glu().gny().FilterTextBox().Refresh()
 
             sqlText = StringTable2.awk(857794636)
-            ' Fill opens the connection in ekg when it is closed and closes it again afterwards.
+            ' Fill opens the connection in Connection when it is closed and closes it again afterwards.
             ' An already open connection is left open.
             adapter = New System.Data.SqlClient.SqlDataAdapter(sqlText, AppState.Connection)
             frequencyTable = New System.Data.DataTable()

@@ -5,10 +5,10 @@ Partial Module DataBootstrap
 
     ''' <summary>
     ''' Fills stems(0..lastIndex) from words(0..lastIndex) using the stemmer picked by
-    ''' AppState.Options(20). Both arrays need at least lastIndex + 1 elements. A lastIndex of -1
+    ''' AppState.ekz(20). Both arrays need at least lastIndex + 1 elements. A lastIndex of -1
     ''' makes every loop a no-op. stems is written in place, so the caller sees the results even
     ''' though it is passed ByVal. Words of three characters or fewer, including Nothing (Len gives
-    ''' 0), are copied unchanged. If Options(20) matches no branch, stems is left untouched.
+    ''' 0), are copied unchanged. If ekz(20) matches no branch, stems is left untouched.
     ''' </summary>
     Private Sub StemWords(ByVal lastIndex As Long, ByVal words() As String, ByVal stems() As String)
         ' ********************************************************************************************

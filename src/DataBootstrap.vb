@@ -147,7 +147,7 @@ Module DataBootstrap
         ' Set SQLSERVER parameters:
         Dim prefix, middle, serverPart, connectionString As String
         If AppState.DataSourcePath.Contains(StringTable2.awk(858350940)) Then
-            ' AppState.emg is rewritten in place, so the change outlasts this call.
+            ' AppState.DataSourcePath is rewritten in place, so the change outlasts this call.
             AppState.DataSourcePath = AppState.DataSourcePath.Replace(StringTable2.awk(858350940), StringTable2.awk(858350890))
         End If
         prefix = StringTable2.awk(858350899)

@@ -289,8 +289,8 @@ Partial Module DataImportModule
                 Dim varLine As String = Nothing
                 If groupCount > 1 Then
                     varLine = "Variables: "
-                    ' Labels from GroupLabels take precedence over "(group n)". They are looked up
-                    ' at itemId - 1, so item IDs must start at 1 and stay below GroupLabels.Count
+                    ' Labels from eqt take precedence over "(group n)". They are looked up
+                    ' at itemId - 1, so item IDs must start at 1 and stay below eqt.Count
                     ' + 1.
                     If eqt.Count > 1 Then
                         varLine = varLine & " (" & Trim(eqt(itemId - 1).ToString()) & ")"

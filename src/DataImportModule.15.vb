@@ -75,8 +75,8 @@ Partial Friend Module DataImportModule
 
         ' passNumber is spliced into the query text, not passed as a parameter.
         passNumber = 2
-        ' The context query has four variants, chosen by AnalysisType, DbSettings(1) and
-        ' DbSettings(11). DbSettings(2) and DbSettings(3) are concatenated into the SQL text in
+        ' The context query has four variants, chosen by AnalysisType, ekz(1) and
+        ' ekz(11). ekz(2) and ekz(3) are concatenated into the SQL text in
         ' two of them.
         If cv.AnalysisType = 1 Then
             If cv.ekz(1) <> StringTable2.GetString(858406261) Then
@@ -203,7 +203,7 @@ Partial Friend Module DataImportModule
                 categoriesTable = cv.QueryTable(cv.ProbePath)
                 categoryCount = categoriesTable.Rows.Count
                 ' The word-count and matrix steps run unless WeightingMode is 1. Under the
-                ' DbSettings(1) value that uses DbSettings(2) and (3), they always run.
+                ' ekz(1) value that uses ekz(2) and (3), they always run.
                 If cv.WeightingMode <> 1 Or cv.ekz(1) = StringTable2.GetString(858406261) Then
                     If cv.ekz(1) <> StringTable2.GetString(858406261) Then
                         cv.ProbePath = StringTable2.GetString(858406213)
@@ -220,7 +220,7 @@ Partial Friend Module DataImportModule
                         MsgBox(cv.Messages(648) & StringTable2.GetString(858402043) & cv.Messages(1104), MsgBoxStyle.Information, StringTable2.GetString(858396743))
                     End If
                     ' A second scalar can veto the matrix. If it is below 1 (below 2 under the
-                    ' other DbSettings(1) value), wordCount is forced to 500. That is above the
+                    ' other ekz(1) value), wordCount is forced to 500. That is above the
                     ' 250 limit, so the check at the matrix block fails and the matrix and weights
                     ' are not built.
                     cv.ProbePath = StringTable2.GetString(858411340)
@@ -280,7 +280,7 @@ Partial Friend Module DataImportModule
                         statsTable = cv.QueryTable(cv.ProbePath)
                         If cv.ekz(1) <> StringTable2.GetString(858406261) Then
                             ' The factor count is the stats column count minus 4, or minus 5 under
-                            ' the other DbSettings(1) value. A negative result is replaced by 2: 3
+                            ' the other ekz(1) value. A negative result is replaced by 2: 3
                             ' columns under the first rule give -1, which becomes 2. A result of
                             ' exactly 0 is kept.
                             factorCount = statsTable.Columns.Count - 4
@@ -318,7 +318,7 @@ Partial Friend Module DataImportModule
     End Sub
 
     ''' <summary>
-    ''' Clears the session. DbSettings(1) is emptied first, so any later comparison against it no
+    ''' Clears the session. ekz(1) is emptied first, so any later comparison against it no
     ''' longer matches a stored setting. Most tables are dropped unconditionally; the TableExists
     ''' checks guard only the steps that run SQL or inspect a table.
     ''' </summary>

@@ -86,7 +86,7 @@ Partial Module DataImportModule
         CountRecords(ProbePath, ProbeLength)
         ' CInt throws OverflowException if the count exceeds the Integer range.
         Dim totalrow As Integer = CInt(ProbeLength)
-        ' Too many rows with Options(16) = 1 hands over to RunWorkflow and closes the form first.
+        ' Too many rows with elr(16) = 1 hands over to RunWorkflow and closes the form first.
         ' A ReadMode of 999 afterwards means that run was abandoned, so nothing further is built.
         If elr(16) = 1 And totalrow > MaxItems Then
             frmSetVariableCluster.Close()
@@ -135,7 +135,7 @@ Partial Module DataImportModule
         If TableExists(selString) = True Then LineStartWord = 1
 
 
-        ' Skipped when Options(16) is 1, whatever the row count was.
+        ' Skipped when elr(16) is 1, whatever the row count was.
         If LineStartWord = 1 And Not elr(16) = 1 And ekz(1) = StringTable2.GetString(858431215) Then 'ENG
             ListOfVarStruc = StringTable2.GetString(858428997)
             DropTable(ListOfVarStruc)
@@ -153,7 +153,7 @@ Partial Module DataImportModule
 
         Dim totalCol As Integer = CInt(ProbeLength)
         If ekz(1) = StringTable2.GetString(858431215) Then
-            ' Fewer than 10 keywords is rejected only when Settings(1) matches this language
+            ' Fewer than 10 keywords is rejected only when ekz(1) matches this language
             ' value; other languages go on with any count.
             If totalCol < 10 Then
                 MsgBox(Messages(542), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
@@ -193,7 +193,7 @@ Partial Module DataImportModule
 
         If ekz(1) = StringTable2.GetString(858431215) Then 'ENG
             If totalCol < 10 Then
-                ' The message lists the column name from Settings(3) and the actual count, which
+                ' The message lists the column name from ekz(3) and the actual count, which
                 ' Str prints with a leading space.
                 MsgBox(Messages(548) & ekz(3) & StringTable2.GetString(858445477) & Messages(320) & Str(totalCol) & Messages(666) & StringTable2.GetString(858402043) & Messages(640), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
                 ReadMode = 999

@@ -31,7 +31,7 @@ Partial Module DataImportModule
         AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
         rowCount = CInt(AppState.ProbeLength)
 
-        ' The threshold is 80 only when Options(1) matches this text and OptionFlags(1) is not
+        ' The threshold is 80 only when ekz(1) matches this text and elr(1) is not
         ' positive. Every other case takes AppState.DefaultThreshold.
         If AppState.ekz(1) <> StringTable2.GetText(858431215) Then
             threshold = AppState.DefaultThreshold

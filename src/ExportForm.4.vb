@@ -470,7 +470,7 @@ Partial Friend NotInheritable Class ExportForm
                             Next
                             If column = caseCount Then Exit For
                         Next column
-                        ' RunClustering is called with clusterMode 11 while Flags(15) is 2 and
+                        ' RunClustering is called with clusterMode 11 while elr(15) is 2 and
                         ' IsBusy is True. Both are set back below once the call returns without
                         ' ReadMode 77. A ReadMode of 77 ends the export with a message and no
                         ' file.

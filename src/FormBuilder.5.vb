@@ -216,7 +216,7 @@ Partial Public Class FormBuilder
 
     ''' <summary>
     ''' Copies the corpus into the work folder where the main window looks for it
-    ''' (StringArgs(20)\name\name), names it in TlFname and closes with ReadMode 999, which makes the
+    ''' (ekz(20)\name\name), names it in TlFname and closes with ReadMode 999, which makes the
     ''' main window import it.
     ''' </summary>
     Private Sub ProcessFollowUp()

@@ -177,7 +177,7 @@ Partial Public Class FormTabCharts
         AggregaButton.Visible = False
 
 
-        ' The same ExtenUse = 5 test that picked the query adds the Items(3) suffix to the title.
+        ' The same ExtenUse = 5 test that picked the query adds the ekz(3) suffix to the title.
         ' It is done after the image refresh.
         If AppState.ExtenUse = 5 Then
             PeChartExtended.PeString.MainTitle = PeChartExtended.PeString.MainTitle &

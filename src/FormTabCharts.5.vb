@@ -153,7 +153,7 @@ Partial Public Class FormTabCharts
     End Sub
 
     Private Overloads Sub OnFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        ' Params(7) is cleared and the menu unlocked before the form is disposed.
+        ' ekz(7) is cleared and the menu unlocked before the form is disposed.
         AppState.ekz(7) = String.Empty
         AppState.MenuLocked = False
 

@@ -18,8 +18,8 @@ Partial Class FormTabCharts
 
         'Setting of query
         If AppState.AnalysisMode = 5 Then
-            ' Language 10 uses its own query text; mode 5 builds the query around TVAR(2) and
-            ' TVAR(3).
+            ' Language 10 uses its own query text; mode 5 builds the query around ekz(2) and
+            ' ekz(3).
             If AppState.LanguageGALLEFEN <> 10 Then
                 AppState.ProbePath = StringLookup.GetString(858590221) & AppState.ekz(2) & StringLookup.GetString(858315267) & AppState.ekz(3) & StringLookup.GetString(858591050)
             Else
@@ -142,7 +142,7 @@ Partial Class FormTabCharts
 
         Text = Trim(UCase(AppState.Messages(1528)))
         AggregaButton.Visible = False
-        ' Mode 5 names TVAR(3) in the title, matching the query built for that mode.
+        ' Mode 5 names ekz(3) in the title, matching the query built for that mode.
         If AppState.AnalysisMode = 5 Then
             PegoControl.PeString.MainTitle = PegoControl.PeString.MainTitle & StringLookup.GetString(858474969) & UCase(AppState.ekz(3)) & StringLookup.GetString(858463844)
         End If

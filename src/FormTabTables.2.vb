@@ -2,7 +2,7 @@ Partial Public Class FormTabTables
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Sets up the window for the analysis chosen in Settings(12). Each branch sets toolbar
+    ''' Sets up the window for the analysis chosen in ekz(12). Each branch sets toolbar
     ''' buttons, title, tabs and texts. The shared sizing after the Select Case needs the branch
     ''' work done first.
     ''' </summary>
@@ -215,7 +215,7 @@ Partial Public Class FormTabTables
                     End If
                 End If
                 ' These selections run in order, so a Limits(9) of 2 or 3 overrides the choice
-                ' made from Options(6).
+                ' made from ekz(6).
                 If AppState.ekz(6) = StringLookup.GetString(858380334) Then
                     GetTabControl1().SelectedIndex = 2
                 End If

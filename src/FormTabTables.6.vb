@@ -11,7 +11,7 @@ Partial Public Class FormTabTables
     Inherits Form
 
     ''' <summary>
-    ''' Handles the export button. AnalysisParams(12) picks the branch, then the selected tab,
+    ''' Handles the export button. ekz(12) picks the branch, then the selected tab,
     ''' UnitType, AnalysisMode or OptionValues(15) picks the tables. Each table gets its own save
     ''' dialog, so cancelling one skips only that file and any later dialog in the branch still
     ''' opens.
@@ -306,7 +306,7 @@ Partial Public Class FormTabTables
                 Case alfa(457)
                     Dim DtFORMS As New DataTable
                     Dim DtVARIABLES As New DataTable
-                    ' Int16, so an OptionValues(16) value outside -32768 to 32767 raises
+                    ' Int16, so an elr(16) value outside -32768 to 32767 raises
                     ' OverflowException on assignment.
                     Dim GROUPNUMBER As Int16
                     If elr(15) = 1 Then
@@ -371,8 +371,8 @@ Partial Public Class FormTabTables
                     If elr(15) = 1 Then
                         Dim DtFORMS As DataTable = TryCast(DataGridView4.DataSource, DataTable)
                         Dim dlgExportToTxt = New SaveFileDialog With {.Filter = alfa(97), .Title = alfa(98)}
-                        ' The suggested name ends with AnalysisParams(3) or Tokens(1), depending
-                        ' on Parameters(49).
+                        ' The suggested name ends with ekz(3) or Tokens(1), depending
+                        ' on ekz(49).
                         If ekz(49) = alfa(485) Then
                             dlgExportToTxt.FileName = ProfileName & alfa(486) & ekz(3)
                         Else
@@ -388,7 +388,7 @@ Partial Public Class FormTabTables
                             End If
                             System.Windows.Forms.Cursor.Current = Cursors.Default
                         End If
-                        ' When Parameters(49) equals alfa(485), only the first file is offered.
+                        ' When ekz(49) equals alfa(485), only the first file is offered.
                         If ekz(49) = alfa(485) Then Exit Sub
                         ' The second token's table is on DataGridView5, as the Else branch takes
                         ' it from DataGridView3.

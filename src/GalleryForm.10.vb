@@ -144,9 +144,9 @@ Partial Friend NotInheritable Class GalleryForm
                 If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                     AppState.ProbePath = StringTable2.GetString(858328227)
                 Else
-                    ' Parameters(2) and Parameters(3) are set only on this branch, and the queries
+                    ' ekz(2) and ekz(3) are set only on this branch, and the queries
                     ' at 144, 359 and 375 read them. The second pass does not reset them, so
-                    ' Parameters(3) still holds the first-pass value of Parameters(10).
+                    ' ekz(3) still holds the first-pass value of ekz(10).
                     AppState.ekz(2) = ThemeComboBox().Text
                     AppState.ekz(3) = AppState.ekz(10)
                     AppState.ProbePath = StringTable2.GetString(858328702) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858325478)
@@ -287,8 +287,8 @@ Partial Friend NotInheritable Class GalleryForm
                             AppState.ProbePath = StringTable2.GetString(858468748) & groupId & ""
                             labelsTable = AppState.GetDataTable(AppState.ProbePath)
                             labelCount = labelsTable.Rows.Count
-                            ' Group ids are treated as 1-based when indexing GroupLabels: id 1
-                            ' reads GroupLabels(0). Labels are used only when there are more than
+                            ' Group ids are treated as 1-based when indexing eqt: id 1
+                            ' reads eqt(0). Labels are used only when there are more than
                             ' one of them. The second pass never uses them.
                             If AppState.eqt.Count > 1 Then
                                 header = StringTable2.GetString(858479284) & Trim(AppState.eqt(CInt(groupId - 1)).ToString())
@@ -372,9 +372,9 @@ Partial Friend NotInheritable Class GalleryForm
                         Cursor.Current = Cursors.Default
 
                         ' Unless RadioSlot04 is checked, the export runs a second time for the
-                        ' other token. Parameters(10) stays switched after this method returns.
+                        ' other token. ekz(10) stays switched after this method returns.
                         If Not GetRadioSlot04().Checked Then
-                            ' If Parameters(10) is neither token, it becomes Tokens(1).
+                            ' If ekz(10) is neither token, it becomes Tokens(1).
                             If AppState.ekz(10) = AppState.Tokens(1) Then
                                 AppState.ekz(10) = AppState.Tokens(2)
                             Else

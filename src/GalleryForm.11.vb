@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class GalleryForm
                 ElseIf CType(s, Nevron.UI.WinForm.Controls.NGalleryItemEventArgs).Item.Index = 3 Then
                     '   DEFAULT CATEGORIES
                     AppState.IsNewCorpus = False
-                    ' When CorpusInfo(1) is empty, the title leaves out the CorpusInfo(3) segment
+                    ' When ekz(1) is empty, the title leaves out the ekz(3) segment
                     ' and its separator. The profile name is always upper-cased.
                     If AppState.ekz(1) = String.Empty Then
                         AppState.ReportTitle = StringTable2.GetString(858457331) + UCase(AppState.ProfileName) + StringTable2.GetString(858392945) + Me.ThemeComboBox.Text

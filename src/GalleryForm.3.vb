@@ -300,7 +300,7 @@ Friend NotInheritable Partial Class GalleryForm
             Try
                 If AppState.ekz(1) = StringTable2.GetString(858307832) Then
                     countValue = ThemeComboBox.Items.Count
-                    ' The entry equal to Selection(2) is removed, and the first remaining entry is
+                    ' The entry equal to ekz(2) is removed, and the first remaining entry is
                     ' then shown. If nothing remains, Items(0) raises and the Catch below shows
                     ' the message.
                     For CurrentIndex = 0 To countValue - 1
@@ -392,8 +392,8 @@ Friend NotInheritable Partial Class GalleryForm
                 ForwardButton.Enabled = True
             End If
         End If
-        ' Both titles share the same prefix. Only when Selection(1) matches one of the two markers
-        ' is Selection(3) appended.
+        ' Both titles share the same prefix. Only when ekz(1) matches one of the two markers
+        ' is ekz(3) appended.
         If Not (AppState.ekz(1) = StringTable2.GetString(858307077)) And Not (AppState.ekz(1) = StringTable2.GetString(858307832)) Then
             _languageCode = UCase(AppState.ProfileName)
             Me.Text = Text & StringTable2.GetString(858405973) & UCase(AppState.Messages(324)) & StringTable2.GetString(858405921) & UCase(_languageCode) & StringTable2.GetString(858405935)

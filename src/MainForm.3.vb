@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class MainForm
 
                 AppState.ekz(1) = AppState.ekz(1)
 
-                ' When Options(1) is empty, the Options(3) part is left out of the title.
+                ' When ekz(1) is empty, the ekz(3) part is left out of the title.
                 If AppState.ekz(1) = String.Empty Then
 
                     AppState.ReportTitle = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) _
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Options(12) is set before the charts form opens. I_T_analysis is set to 95 only after the
+    ''' ekz(12) is set before the charts form opens. I_T_analysis is set to 95 only after the
     ''' form closes.
     ''' </summary>
     Private Sub ShowChartsForm()
@@ -566,7 +566,7 @@ Partial Friend NotInheritable Class MainForm
 
         xFile = AppState.ProfileName
 
-        ' The title suffix shows the bare profile name when Options(2) is set. Otherwise it shows
+        ' The title suffix shows the bare profile name when ekz(2) is set. Otherwise it shows
         ' an upper-cased caption with the profile name.
         If AppState.ekz(2) <> String.Empty Then
 

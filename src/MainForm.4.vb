@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class MainForm
         If Me.Height > 120 Then
 
             ' The Double result is rounded to even when it is stored in the Integer height. For
-            ' example, Height 600 and a MenuBar height of 24 give 484.5, which is stored as 484.
+            ' example, Height 600 and a MainToolStrip height of 24 give 484.5, which is stored as 484.
             MainPanel.Height = Me.Height - 91.5 - MainToolStrip.Height
             GraphControl.Height = MainPanel.Height
             ChartControl.Height = MainPanel.Height
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class MainForm
 
         AppState.SetFolder(SelectedAnalysis)
 
-        ' In all four branches, LemmiNormalized is True whenever Options(7) differs from the
+        ' In all four branches, LemmiNormalized is True whenever ekz(7) differs from the
         ' compared string. The checked state of the chart only picks which path is saved.
         If AppState.TypeTxt Then
             If (Not (AppState.ekz(7) = StringTable2.GetString(858286351))) Then

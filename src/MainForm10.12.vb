@@ -542,7 +542,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 ReportBuilder.LoadCooccurrences(queryKey, totalWeight, frequencyMatrix, AppState.DistanceMatrix)
 
-                ' Flags(38) is 38 only while the correspondence computation runs.
+                ' elr(38) is 38 only while the correspondence computation runs.
                 AppState.elr(38) = 38
                 ReportBuilder.ComputeCorrespondence(totalWeight, frequencyMatrix, AppState.DistanceMatrix, similarityMatrix, AppState.ResultMatrix)
                 AppState.elr(38) = 0

@@ -741,7 +741,7 @@ Partial Friend NotInheritable Class MainForm10
                             EntryGrid.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             EntryGrid.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                             EntryGrid.Cursor = Cursors.Hand
-                            ' Selection(6) is copied from Selection(12) before Selection(12) is
+                            ' ekz(6) is copied from ekz(12) before ekz(12) is
                             ' cleared below. Reversing that order would lose the value.
                             AppState.ekz(6) = AppState.ekz(12)
                             HandleActionClick2(CategoryCombo, New System.EventArgs())

@@ -60,7 +60,7 @@ Partial Class MainForm10
                 Dim f As New GalleFen.FormTabTables
                 f.ShowDialog()
                 AppState.ReturnToForm = 1 'torna a Form Voc
-                ' Clearing Parameters(12) here means the mode string lasts only while the tables
+                ' Clearing ekz(12) here means the mode string lasts only while the tables
                 ' window is open.
                 AppState.NextStep = 9 : AppState.ekz(12) = String.Empty : AppState.ReadMode = 1111
             Else

@@ -261,7 +261,7 @@ Partial Friend NotInheritable Class MainForm10
                 MsgBox(StringTable2.GetString(858457601), MsgBoxStyle.OkOnly)
             Else
                 Cursor.Current = Cursors.WaitCursor
-                ' Params(8) is parked in Params(11) while the detail dialog runs and put back
+                ' ekz(8) is parked in ekz(11) while the detail dialog runs and put back
                 ' afterwards.
                 AppState.ekz(11) = AppState.ekz(8)
                 AppState.ekz(8) = StringTable2.GetString(858457630)
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class MainForm10
                     EntryGrid.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     EntryGrid.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     EntryGrid.Cursor = Cursors.Hand
-                    ' OptionCode 98 reloads chart 2 with Params(12) as the new Params(6). Any
+                    ' OptionCode 98 reloads chart 2 with ekz(12) as the new ekz(6). Any
                     ' other code reruns the category action.
                     If AppState.OptionCode = 98 Then
                         AppState.ekz(6) = AppState.ekz(12)
@@ -324,8 +324,8 @@ Partial Friend NotInheritable Class MainForm10
                         HandleActionClick2(CategoryCombo, New EventArgs())
                     End If
                 End If
-                ' These parameters are cleared whether or not the dialog returned 622. Params(6)
-                ' takes Params(12) again before it is emptied.
+                ' These parameters are cleared whether or not the dialog returned 622. ekz(6)
+                ' takes ekz(12) again before it is emptied.
                 AppState.ekz(10) = String.Empty
                 AppState.ekz(6) = AppState.ekz(12)
                 AppState.ekz(12) = String.Empty

@@ -10,7 +10,7 @@ Partial Class MainForm10
 
         ' Outside corpus scope this flag sends drawing to the sized-label branch. It also rules
         ' out clustering, bubble colours and the bubble plotting method, which all test
-        ' OptionFlags(7) <> "&ch.".
+        ' ekz(7) <> "&ch.".
         If AnalysisScope <> 1 Then ekz(7) = "&ch."
         Dim exactMatch As Byte = 0
         If TableExists("ExactMatch") Then exactMatch = 1
@@ -538,7 +538,7 @@ Partial Class MainForm10
         SetPrimaryChart.PePlot.Option.GraphDataLabels = False
         SetPrimaryChart.PeAnnotation.Graph.Moveable = True
 
-        ' And binds tighter than Or, so this reads as OptionFlags(7) <> "&ch." Or (OptionFlags(11)
+        ' And binds tighter than Or, so this reads as ekz(7) <> "&ch." Or (ekz(11)
         ' = "&ch." And PairwiseMode). This block overwrites the text, colour and font settings
         ' that the branches above gave the first comparisons annotations.
         If ekz(7) <> "&ch." Or ekz(11) = "&ch." And PairwiseMode = True Then
@@ -581,7 +581,7 @@ Partial Class MainForm10
         SetPrimaryChart.PeColor.GraphForeground = Color.FromArgb(255, 0, 0, 0)
         SetPrimaryChart.PeUserInterface.HotSpot.GraphAnnotation = True
         ' The default must be set before the test below, so an empty flag turns on bubble plotting
-        ' unless OptionFlags(7) is set.
+        ' unless ekz(7) is set.
         If ekz(11) = String.Empty Then ekz(11) = "&ch."
         If ekz(11) = "&ch." And ekz(7) <> "&ch." Then
             SetPrimaryChart.PePlot.Allow.Bubble = True

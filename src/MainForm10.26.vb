@@ -19,7 +19,7 @@ Partial Friend NotInheritable Class MainForm10
         AppState.ReadValue(AppState.ProbePath, AppState.ValueCode) : ir = AppState.ValueCode
 
         ' Up to 100, ir is stored in ParamValues(1) as it is. Above 100, GetTierScore(ir) is
-        ' stored instead. StateFlags(16) keeps the value 2 only if it already had it.
+        ' stored instead. elr(16) keeps the value 2 only if it already had it.
         If ir <= 100 Then
 
             ' Str puts a leading space before non-negative numbers, so Str(42) gives " 42".
@@ -192,7 +192,7 @@ Partial Friend NotInheritable Class MainForm10
         NAME_do = StringTable2.GetText(858475684)
 
         ' In a one-line If, the statements after Else all belong to Else, so the suffix and third
-        ' project name are appended only when ProjectNames(1) equals the table string.
+        ' project name are appended only when ekz(1) equals the table string.
         Dim NAME_da As String : If AppState.ekz(1) <> StringTable2.GetText(858431215) Then NAME_da = AppState.ProfileName _
                        Else NAME_da = AppState.ProfileName : NAME_da &= StringTable2.GetText(858392686) & AppState.ekz(3)
 

@@ -401,7 +401,7 @@ Partial Class MainForm10
         If DeleteButton.Text = AppState.Messages(1309) Then
 
             ' ReadMode 878 is reset to 0 before the refresh, so the refresh runs once. The next
-            ' click only calls auz.
+            ' click only calls RunReportQuery.
             If AppState.ReadMode = 878 Then
                 AppState.ReadMode = 0
                 Windows.Forms.Cursor.Current = Cursors.WaitCursor

@@ -60,17 +60,17 @@ Partial Friend NotInheritable Class MainForm10
                 End If
             End If
             If FilterComboBox.Text = StatusText And SortComboBox.Text <> AppState.Messages(1309) And All_Words = False Then
-                ' Parameters(2) is kept here and written back at the end of this branch, because
+                ' ekz(2) is kept here and written back at the end of this branch, because
                 ' the input dialog below may change it during the run.
                 Percentage = AppState.ekz(2)
                 If AppState.TableExists(StringTable2.GetText(858435051)) = False Then
                     ' The input dialog appears only while the grid is hidden. With the grid
-                    ' visible, an empty Parameters(2) goes straight to the exit below.
+                    ' visible, an empty ekz(2) goes straight to the exit below.
                     If AppState.ekz(2) = String.Empty And RecordsGrid.Visible = False Then
                         Dim FormData As New InputForm
                         FormData.ShowDialog()
                     End If
-                    ' An empty Parameters(2) after the dialog means no value was given, so
+                    ' An empty ekz(2) after the dialog means no value was given, so
                     ' ReadMode goes back to 0 and no table is built.
                     If AppState.ekz(2) = String.Empty Then
                         AppState.ReadMode = 0
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class MainForm10
                 ' FORM VARIABLE -> USED
                 ' **********************************************************************************************************
                 If SortComboBox.Text = AppState.Messages(1309) Then
-                    ' A non-empty _selectedName replaces Parameters(4). An empty one keeps
+                    ' A non-empty _selectedName replaces ekz(4). An empty one keeps
                     ' whatever value was there before.
                     If _selectedName <> String.Empty Then
                         AppState.ekz(4) = _selectedName
@@ -228,7 +228,7 @@ Partial Friend NotInheritable Class MainForm10
                             Exit Sub
                         ElseIf AppState.ReadMode = 1 Then
                             AppState.ReadMode = 0
-                            ' DendrogramMode, Parameters(7), ReadMode 341 and FlowLevel 4 hold
+                            ' DendrogramMode, ekz(7), ReadMode 341 and FlowLevel 4 hold
                             ' only while the dendrogram window is open. All of them are set back
                             ' to their defaults once it closes.
                             AppState.DendrogramMode = True
@@ -313,7 +313,7 @@ Partial Friend NotInheritable Class MainForm10
                     AppState.AnalysisType = 13
                     Dim TabellazioGlob As DataTable = New DataTable
                     TabellazioGlob = TabellaInput.Copy
-                    ' OptionFlags(16) is 1 only around this ComputeTables call. The cross-table
+                    ' elr(16) is 1 only around this ComputeTables call. The cross-table
                     ' branch uses CrossTableMode for the same step instead.
                     AppState.elr(16) = 1
                     DataProcessor.ComputeTables(TabellazioGlob, Matrix, Labels, Count, Supp, StringTable2.GetText(858493794), Selected)

@@ -588,7 +588,7 @@ Partial Friend NotInheritable Class MainForm10
             'for stats with supplementary variables
 
             If AppState.ekz(1) = String.Empty Then
-                ' The name includes SelectionParts(3) only when SelectionParts(1) is not empty.
+                ' The name includes ekz(3) only when ekz(1) is not empty.
                 AppState.SupplementaryName = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858500756) & AppState.ekz(4)
             Else
                 AppState.SupplementaryName = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858392945) & AppState.ekz(3) & StringTable2.GetString(858500756) & AppState.ekz(4)

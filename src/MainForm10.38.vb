@@ -26,7 +26,7 @@ Partial Friend NotInheritable Class MainForm10
 
     Private Sub ApplySearchFilter()
         AppState.DialogMode = 78 : AppState.eng = False
-        ' The dialog reads the uppercased texts of the two buttons from Parameters 5 and 6.
+        ' The dialog reads the uppercased texts of the two buttons from ekz 5 and 6.
         AppState.ekz(5) = UCase(NewButton.Text) : AppState.ekz(6) = UCase(DeleteButton2.Text)
         FormHost.Instance.SettingsDialog.ShowDialog()
         AppState.DialogMode = 0

@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class MainForm10
             ' is maximized afterwards.
             Me.Hide()
         End If
-        ' The chart license is installed and locked before PrepareForm and the rest of the setup
+        ' The chart license is installed and locked before ModificaGallery and the rest of the setup
         ' run.
         Dim license As New Nevron.NLicense(StringTable2.GetString(858395768))
         Nevron.NLicenseManager.Instance.SetLicense(license)
@@ -225,8 +225,8 @@ Partial Friend NotInheritable Class MainForm10
                     AppState.LegendMode = 1
                     ResetLayout()
             End Select
-            ' With Settings(1) empty, the title ends after the profile name. Otherwise the
-            ' Messages(979) label and Settings(3) are appended. Only report types 1 and 2 change
+            ' With ekz(1) empty, the title ends after the profile name. Otherwise the
+            ' Messages(979) label and ekz(3) are appended. Only report types 1 and 2 change
             ' the title here.
             If AppState.ekz(1) = String.Empty Then
                 TitleSuffix = UCase(AppState.ProfileName)

@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class MainForm10
         _chartType = 4
         AppState.ekz(12) = StringTable2.GetText(858448833)
 
-        ' Both conditions must hold to stop the search: Values(1) matches the text and Values(2)
+        ' Both conditions must hold to stop the search: ekz(1) matches the text and ekz(2)
         ' is empty.
         If AppState.ekz(1) = StringTable2.GetText(858425651) And AppState.ekz(2) = String.Empty Then
             Exit Sub
@@ -235,7 +235,7 @@ Partial Friend NotInheritable Class MainForm10
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         If GetFourthRadio.Checked Then
-            ' The view reloads only when Values(35) changes, so repeated selection of the same
+            ' The view reloads only when ekz(35) changes, so repeated selection of the same
             ' option does nothing.
             If AppState.ekz(35) <> StringTable2.GetText(858424489) Then
                 AppState.ekz(35) = StringTable2.GetText(858424489)
@@ -425,7 +425,7 @@ Partial Friend NotInheritable Class MainForm10
         AppState.DropTable(FileName)
 
         Dim TempPath As String
-        ' Clears the 43 slots Values(20) through Values(62). The loop uses the shared _rowIndex
+        ' Clears the 43 slots ekz(20) through ekz(62). The loop uses the shared _rowIndex
         ' field.
         For _rowIndex = 20 To 62
             AppState.ekz(_rowIndex) = String.Empty
@@ -551,7 +551,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 Case StatusText
                     System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-                    ' SavedPath is put back only when the dialog empties Values(2) and the grid's
+                    ' SavedPath is put back only when the dialog empties ekz(2) and the grid's
                     ' first header equals the given text.
                     SavedPath = AppState.ekz(2)
                     HeaderText = String.Empty

@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class MainForm10
             End If
 
             If TypeComboBox.Text = StatusText And ThemeComboBox.Text <> AppState.Messages(1309) And Not cancelled Then
-                ' Settings(2) is saved here and restored only at the end of this branch. The early
+                ' ekz(2) is saved here and restored only at the end of this branch. The early
                 ' exits below leave whatever InputForm or BuildRowNumberedGrid put there.
                 Dim savedFilter As String = AppState.ekz(2)
                 Dim contextTable As String = StringTable2.GetText(858435051)
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class MainForm10
                 Next _rowIndex
 
                 If ThemeComboBox.Text = AppState.Messages(1309) Then
-                    ' A non-empty _selectedName overrides Settings(4). If Settings(4) is still
+                    ' A non-empty _selectedName overrides ekz(4). If ekz(4) is still
                     ' empty, the options dialog is skipped and the charts open directly.
                     If Not _selectedName = String.Empty Then
                         AppState.ekz(4) = _selectedName
@@ -420,15 +420,15 @@ Partial Friend NotInheritable Class MainForm10
         If GetSecondRadio.Checked Then
             AppState.ekz(1) = AppState.ekz(1)
             If AppState.ekz(1) = String.Empty Then
-                ' PrintTitle is built before the print form opens, from Settings(4) when
-                ' Settings(1) is empty and otherwise from Settings(3).
+                ' PrintTitle is built before the print form opens, from ekz(4) when
+                ' ekz(1) is empty and otherwise from ekz(3).
                 AppState.PrintTitle = StringTable2.GetText(858457331) & UCase(AppState.ProfileName) & StringTable2.GetText(858458087) & AppState.ekz(4)
             Else
                 AppState.PrintTitle = StringTable2.GetText(858457331) & UCase(AppState.ProfileName) & StringTable2.GetText(858392945) & AppState.ekz(3) _
                             & StringTable2.GetText(858458087) & AppState.ekz(3)
             End If
 
-            ' Settings(20) is cleared both before and after the print form. PrintState is set to 3
+            ' ekz(20) is cleared both before and after the print form. PrintState is set to 3
             ' once the form closes.
             AppState.ekz(20) = String.Empty
             FormHost.Forms().PrintForm().ShowDialog()

@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 ElseIf as1.Item.Index = 1 Then
                     _chartType = 4
-                    ' SessionValues(12) is set before the existence check. If the check fails and
+                    ' ekz(12) is set before the existence check. If the check fails and
                     ' the method returns, the value stays set, because it is cleared only after
                     ' the dialog closes.
                     ekz(12) = xTrad(1076)

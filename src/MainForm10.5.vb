@@ -124,8 +124,8 @@ Partial Friend NotInheritable Class MainForm10
         FilterComboBox.Items.Add(AppState.Messages(1654))
         FilterComboBox.Text = RemoveButton.Text
 
-        ' The title always shows the profile name. When SessionValues(1) equals the tested string,
-        ' it also shows SessionValues(3).
+        ' The title always shows the profile name. When ekz(1) equals the tested string,
+        ' it also shows ekz(3).
         Dim bvg As Boolean = (Not (AppState.ekz(1) = StringTable2.GetString(858430429)))
         If (bvg = True) Then
             by = UCase(AppState.ProfileName)

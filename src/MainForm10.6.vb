@@ -128,7 +128,7 @@ Partial Friend NotInheritable Class MainForm10
             FilterOptionsGroup.Text = AppState.Messages(49)
         End If
 
-        ' Only the other branch adds Params(3) to the title, and it sets the title even when
+        ' Only the other branch adds ekz(3) to the title, and it sets the title even when
         ' DualLegend is on.
         If AppState.ekz(1) <> StringTable2.Lookup(858428922) Then
             TitleSuffix = UCase(AppState.ProfileName)
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class MainForm10
             SubmitButton.Enabled = True
         End If
 
-        ' This test sets the button's final state: it is enabled only when Params(1) matches the
+        ' This test sets the button's final state: it is enabled only when ekz(1) matches the
         ' lookup.
         If AppState.ekz(1) = StringTable2.Lookup(858428922) Then
             SubmitButton.Enabled = True
@@ -226,7 +226,7 @@ Partial Friend NotInheritable Class MainForm10
         End Try
 
         ' This needs at least one row in the grid. It runs even after a caught SQL error, and
-        ' stores the first cell of the first row in Params(4).
+        ' stores the first cell of the first row in ekz(4).
         AppState.ekz(4) = EntryGrid.Rows(0).Cells(0).Value.ToString
 
         MainLayout.Visible = True

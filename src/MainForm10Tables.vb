@@ -54,7 +54,7 @@ Partial Friend NotInheritable Class MainForm10
             AppState.ekz(8) = StringTable2.GetString(858444829)
             AppState.ekz(10) = AppState.ekz(12)
 
-            ' An empty entry returns here before the cleanup below, so CommandArgs(8) and (10)
+            ' An empty entry returns here before the cleanup below, so ekz(8) and (10)
             ' stay set.
             If AppState.ekz(10) = String.Empty Then Return
 
@@ -98,13 +98,13 @@ Partial Friend NotInheritable Class MainForm10
 
             ' Clears the arguments used by this dialog so the next dialog does not see them.
             AppState.ekz(10) = String.Empty
-            ' The entry moves into CommandArgs(6) before CommandArgs(12) is cleared.
+            ' The entry moves into ekz(6) before ekz(12) is cleared.
             AppState.ekz(6) = AppState.ekz(12)
             AppState.ekz(12) = String.Empty
             AppState.ekz(11) = String.Empty
             AppState.ekz(8) = String.Empty
           Else
-            ' CommandArgs(11) is set before the dialog and cleared after it.
+            ' ekz(11) is set before the dialog and cleared after it.
             If AppState.ekz(1) = StringTable2.GetString(858425651) Or AppState.ekz(1) = StringTable2.GetString(858431215) Then
               AppState.ekz(11) = StringTable2.GetString(858460071)
             Else

@@ -250,7 +250,7 @@ Partial Friend NotInheritable Class MainForm3
             DetailLabel.Text = AppState.Messages(101)
         End If
 
-        ' The short-text option can be chosen only when CorpusInfo(3) is 1.
+        ' The short-text option can be chosen only when elr(3) is 1.
         If AppState.elr(3) = 1 Then ShortTextOption.Enabled = True Else ShortTextOption.Enabled = False
 
         If AppState.elr(9) = 2 Then
@@ -259,7 +259,7 @@ Partial Friend NotInheritable Class MainForm3
             CountLabel.Text = AppState.Messages(1283)
         End If
 
-        ' When CorpusInfo(2) is not 2 and CorpusInfo(3) is not 1, the Fifth option is forced and
+        ' When elr(2) is not 2 and elr(3) is not 1, the Fifth option is forced and
         ' the info caption is replaced.
         If AppState.elr(2) <> 2 And AppState.elr(3) <> 1 Then
             ThirdOptionRadio.Checked = False
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class MainForm3
             InfoLabel.Text = AppState.Messages(1292)
         End If
 
-        ' Twelfth checked rules out Thirteenth and Tenth. CorpusInfo(5) = 2 records that choice in
+        ' Twelfth checked rules out Thirteenth and Tenth. elr(5) = 2 records that choice in
         ' shared state.
         If TwelfthOptionRadio.Checked Then
             ThirteenthOptionRadio.Checked = False
@@ -284,7 +284,7 @@ Partial Friend NotInheritable Class MainForm3
 
         CancelButton.Focus()
 
-        ' For 1, only key 2 is usable and CorpusInfo(11) is set to 2. For 2 to 500, keys 0 and 1
+        ' For 1, only key 2 is usable and elr(11) is set to 2. For 2 to 500, keys 0 and 1
         ' are enabled. Values of 0 or less, or over 500, match no case.
         Select Case AppState.elr(3)
             Case 1
@@ -312,7 +312,7 @@ Partial Friend NotInheritable Class MainForm3
             GetOptionKey1.Enabled = False
         End If
 
-        ' Limits by CorpusInfo(1): above 5000 Fifth is checked, above 15000 Extra and Eleventh are
+        ' Limits by elr(1): above 5000 Fifth is checked, above 15000 Extra and Eleventh are
         ' disabled, and above 30000 Ninth is checked and then disabled.
         If AppState.elr(1) > 15000 Then
             ThirdOptionRadio.Enabled = False

@@ -97,7 +97,7 @@ Partial Friend NotInheritable Class MainForm5
 
                 ' ==============================================================================================================================
                 Dim fn As Int32 = GetSecondaryGrid().Rows.Count
-                ' SharedValues(19) names a column-1 value to reselect. It is cleared afterwards
+                ' ekz(19) names a column-1 value to reselect. It is cleared afterwards
                 ' whether or not a row matched, so it applies only once.
                 If (AppState.ekz(19) <> String.Empty) Then
                     For _scanIndex = 0 To GetSecondaryGrid().RowCount - 1

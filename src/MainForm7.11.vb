@@ -109,7 +109,7 @@ ByVal e As System.EventArgs
             Exit Sub
         End If
 
-        ' Options(38) holds this choice only while RunAnalysis runs. It is cleared right after.
+        ' ekz(38) holds this choice only while RunAnalysis runs. It is cleared right after.
         If OptionToolStripButton.Checked = True Then
             AppState.ekz(38) = StringTable2.GetString(858667560)
         Else

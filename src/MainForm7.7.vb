@@ -229,7 +229,7 @@ Partial NotInheritable Class MainForm7
                     Dim itemTable As DataTable = AppState.QueryTable(AppState.ProbePath)
                     matchCount = itemTable.Rows.Count
                     ' With more than one group name the co-occurrence id is a 1-based index, so id
-                    ' 3 reads GroupNames(2) and ids must lie between 1 and GroupNames.Count.
+                    ' 3 reads eqt(2) and ids must lie between 1 and eqt.Count.
                     ' Otherwise the raw id is shown when the group table exists, and the label
                     ' starts empty when it does not.
                     If AppState.eqt.Count > 1 Then
@@ -415,7 +415,7 @@ Partial NotInheritable Class MainForm7
         AppState.ColumnCounter = 0
         ' ReDim gives indices 0 to ColumnCount, one more than the data columns: with 5 grid
         ' columns both arrays have 6 slots and only 1–4 are filled. Slot 0 stays unused because
-        ' cell 0 holds the item key passed in Parameters(7).
+        ' cell 0 holds the item key passed in ekz(7).
         ReDim AppState.RowValues(resultsGrid.ColumnCount)
         ReDim AppState.ColumnNames(resultsGrid.ColumnCount)
 

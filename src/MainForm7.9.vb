@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class MainForm7
                         writer.WriteLine(StringTable2.GetString(857868950))
                         writer.WriteLine(StringTable2.GetString(858472173))
                         writer.WriteLine(StringTable2.GetString(858472173))
-                        ' An empty CurrentOptions(9) selects contexts without a keyword filter.
+                        ' An empty ekz(9) selects contexts without a keyword filter.
                         ' Otherwise a helper table is rebuilt and the option is spliced into the
                         ' query.
                         If AppState.ekz(9) = "" Then
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class MainForm7
                             labelsTable = AppState.GetTable(AppState.ProbePath)
                             labelCount = labelsTable.Rows.Count
                             If AppState.eqt.Count > 1 Then
-                                ' DocumentLabels is indexed by docId - 1, so document ids are
+                                ' eqt is indexed by docId - 1, so document ids are
                                 ' taken to start at 1. Labels are used only when there is more
                                 ' than one of them.
                                 header = StringTable2.GetString(858479284) & Trim(AppState.eqt(CInt(docId - 1)).ToString())
@@ -267,7 +267,7 @@ Partial Friend NotInheritable Class MainForm7
                                     ' ends when InStr returns 0.
                                     position = InStr(position + 1, StringTable2.GetString(858397869) & UCase(contextText) & StringTable2.GetString(858397869), StringTable2.GetString(858397869) & UCase(keywordsTable.Rows(_rowIndex)(1)) & StringTable2.GetString(858397869))
                                     If position > 0 Then
-                                        ' A keyword whose first column equals CurrentOptions(9)
+                                        ' A keyword whose first column equals ekz(9)
                                         ' gets a different opening marker from the other keywords.
                                         ' Both share the same closing marker.
                                         If UCase(keywordsTable.Rows(_rowIndex)(0)) = UCase(AppState.ekz(9)) Then

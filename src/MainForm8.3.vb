@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class MainForm8
     ''' result exists or too few documents or rows were imported.
     ''' </summary>
     Friend Sub HandleModeTwoClick(e As Object, [as] As EventArgs) Handles GetLabMenu2Button.Click
-        ' VB's And evaluates both sides, so IsDataReady runs even when _configLoaded is False. The
+        ' VB's And evaluates both sides, so IsConfigValid runs even when _configLoaded is False. The
         ' switch is refused only when the config is loaded and the data is not ready.
         If AppState._configLoaded And Not IsConfigValid() Then
             MsgBox(StringTable2.GetString(858361256))

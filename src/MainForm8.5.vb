@@ -40,7 +40,7 @@ Partial Friend NotInheritable Class MainForm8
                 MsgBox(AppState.Messages(516)) : Exit Sub
               End If
             End If
-            ' mess(20) holds this text only while the titles are built and is cleared after the
+            ' ekz(20) holds this text only while the titles are built and is cleared after the
             ' labels update.
             AppState.ekz(20) = StringTable2.GetString(858364145)
 
@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class MainForm8
             AppState.elw = AppState.ResultText : AppState.ProfileName = WorksheetOnly
             AppState.Initialize_Globals() : GetProvvCorpusLabel().Text = StringTable2.GetString(858364025) + UCase(AppState.ProfileName) + AppState.TitleSuffix
             Dim ForStatistics As DirectoryInfo = New DirectoryInfo(AppState.elw)
-            ' When currAnal is not an existing folder, the statistics folder becomes the selected
+            ' When elw is not an existing folder, the statistics folder becomes the selected
             ' file's parent folder plus a fixed suffix.
             If Not ForStatistics.Exists Then AppState.elw = ForStatistics.Parent.FullName + StringTable2.GetString(858364798)
             Dim A1 As String = Nothing
@@ -198,11 +198,11 @@ Partial Friend NotInheritable Class MainForm8
             TextBuilderTitle.Visible = True : TextBuilderTitle.Refresh()
             ' A StopRecursion of 3 after TextBuilder cancels in the same way.
             If AppState.StopRecursion = 3 Then AppState.StopRecursion = 0 : AppState.Continuous_Variable_Thresholds = 0 : AppState.BestDictionary = 0 : Exit Sub
-            ' The size limits apply only when mess(2) differs from this string. Otherwise
+            ' The size limits apply only when ekz(2) differs from this string. Otherwise
             ' processing goes on without them.
             If AppState.ekz(2) <> StringTable2.GetString(858392959) Then
-              ' While mess(1) still holds the value written before the dialog, the probed path is
-              ' built from mess(2) and mess(3). Otherwise a fixed path is probed.
+              ' While ekz(1) still holds the value written before the dialog, the probed path is
+              ' built from ekz(2) and ekz(3). Otherwise a fixed path is probed.
               If AppState.ekz(1) = StringTable2.GetString(858428922) Then
                 AppState.ProbePath = StringTable2.GetString(858364555) + AppState.ekz(2) + StringTable2.GetString(858365267) + _
                                      AppState.ekz(2) + StringTable2.GetString(858365385) + _
@@ -389,7 +389,7 @@ Partial Friend NotInheritable Class MainForm8
         End If
 
       Case 5
-        ' EditMode 3 and mess(20) hold only while AddEntryDialog is open and are reset right
+        ' EditMode 3 and ekz(20) hold only while AddEntryDialog is open and are reset right
         ' after.
         AppState.EditMode = 3
         AppState.ekz(20) = StringTable2.GetString(858365592)

@@ -52,7 +52,7 @@ Partial Friend NotInheritable Class MainForm8
                     AppState.ReadMode = 0
                     fileName = AppState.TlFname
                     ' The last 4 characters of TlFname are dropped to name a subfolder under
-                    ' StringArgs(20). "corpus.txt" gives "corpus". A name shorter than 4
+                    ' ekz(20). "corpus.txt" gives "corpus". A name shorter than 4
                     ' characters makes Strings.Left throw on a negative length.
                     folderPath = AppState.ekz(20) & StringTable2.GetString(858364798) & Strings.Left(AppState.TlFname, Len(AppState.TlFname) - 4) & StringTable2.GetString(858364798)
                     AppState.FilePath = folderPath & fileName
@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class MainForm8
 
                 AppState.ekz(2) = String.Empty
                 AppState.ekz(3) = String.Empty
-                ' This matches the value ShowItemDialog stores in StringArgs(1) when ReadMode is
+                ' This matches the value ShowItemDialog stores in ekz(1) when ReadMode is
                 ' 2, which is the only path that runs ValidateAndLoadData.
                 If AppState.ekz(1) = StringTable2.GetString(858424813) Then
                     DataImportModule.ValidateAndLoadData()
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.ProbePath = StringTable2.GetString(858364927)
                 AppState.QueryCount(AppState.ProbePath, AppState.ProbeLength)
 
-                ' These are size tiers for Options(48): under 100,000 gives 1, 100,000 to 499,999
+                ' These are size tiers for elr(48): under 100,000 gives 1, 100,000 to 499,999
                 ' gives 3, 500,000 to 999,999 gives 5, and 1,000,000 or more gives 7. For example,
                 ' 250,000 gives 3.
                 If AppState.ProbeLength < 100000 Then
@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.ekz(20) = StringTable2.GetString(858362280)
                 addDialog = New AddEntryDialog
                 addDialog.ShowDialog(Me)
-                ' StringArgs(20) is cleared after the dialog because the builder step builds its
+                ' ekz(20) is cleared after the dialog because the builder step builds its
                 ' folder path from that slot.
                 AppState.ekz(20) = String.Empty
                 AppState.EntryMode = 0
@@ -267,7 +267,7 @@ Partial Friend NotInheritable Class MainForm8
         Dim dialog As MainForm2
 
         ' An unregistered copy never sees the choice dialog. It gets ReadMode 1 and an empty
-        ' StringArgs(1), so data loading is skipped.
+        ' ekz(1), so data loading is skipped.
         If Not AppState.IsRegistered Then
             AppState.ReadMode = 1
             AppState.ekz(1) = String.Empty
@@ -599,7 +599,7 @@ Partial Friend NotInheritable Class MainForm8
                     Exit Sub
                 End If
 
-                ' A ReadMode of 1532 from setup hands control to OnRestartRequested instead of
+                ' A ReadMode of 1532 from setup hands control to OnFormLoad instead of
                 ' opening the chart.
                 If AppState.ReadMode = 1532 Then
                     AppState._isLocked = False
@@ -660,7 +660,7 @@ Partial Friend NotInheritable Class MainForm8
 
                 If AppState.ekz(1) <> String.Empty Then
                     AppState.ExitCode = 0
-                    ' StringArgs(1) is overwritten before the selection dialog, so its earlier
+                    ' ekz(1) is overwritten before the selection dialog, so its earlier
                     ' value only decides whether the dialog appears.
                     AppState.ekz(1) = StringTable2.GetString(858307832)
                     FormHost.Forms.SelectionDialog.ShowDialog(Me)

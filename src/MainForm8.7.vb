@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class MainForm8
 
                         MainForm2.Show()
                         MainForm2.Refresh()
-                        ' The lock is released only when Settings(11) matches the expected value.
+                        ' The lock is released only when ekz(11) matches the expected value.
                         If AppState.ekz(11) = StringTable2.GetString(858417037) Then AppState._isLocked = False Else AppState._isLocked = True
                     Else
                         AppState.ekz(11) = StringTable2.GetString(858416738) : AppState.NoVariables = True

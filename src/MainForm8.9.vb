@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class MainForm8
                     AppState.StepCode = CShort(AppState.ScalarValue)
                     AppState.IsIdle = False
                     ' Without advanced mode, no options dialog is shown. Fixed defaults are used
-                    ' instead: Settings(16)=1, OpenMode 1, confirmed, Parameters(1)=75.
+                    ' instead: elr(16)=1, OpenMode 1, confirmed, elr(1)=75.
                     If AppState.AdvancedMode = False Then
                         AppState.elr(16) = 1
                         AppState.OpenModeActive = 1
@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class MainForm8
                             Me.StatusLabel().Visible = True
                             Me.StatusLabel().Refresh()
                             Dim ris As Short
-                            ' An idcode of 100 or less goes into Parameters(1) unchanged. A larger
+                            ' An idcode of 100 or less goes into elr(1) unchanged. A larger
                             ' one is mapped through GetTierScore. The three prompts differ only in
                             ' the Messages index in the middle (1583, 1585, 1586).
                             If idcode <= 100 Then
@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class MainForm8
                                 AppState.elr(1) = idcode
                                 AppState.elr(16) = 1
                             Else
-                                ' Settings(16) keeps the value 2 if it was already 2. Every other
+                                ' elr(16) keeps the value 2 if it was already 2. Every other
                                 ' case sets it to 1.
                                 If AppState.elr(16) = 2 Then
                                     ris = CShort(MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ekz(3) & _
@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.StepCode = 0
                 AppState.AnalysisActive = 1
                 AppState.IsIdle = False
-                ' Without advanced mode, Arguments(1) is cleared, so the table selection below is
+                ' Without advanced mode, ekz(1) is cleared, so the table selection below is
                 ' skipped. Which of the two analysis kinds runs depends only on whether that table
                 ' exists.
                 If AppState.AdvancedMode = False Then
@@ -257,7 +257,7 @@ Partial Friend NotInheritable Class MainForm8
                 '-------------------------
                 If AppState.ekz(1) <> String.Empty Then
                     AppState.DialogResultCode = 0
-                    ' Before the table dialog opens, Arguments(1) is replaced with the table key
+                    ' Before the table dialog opens, ekz(1) is replaced with the table key
                     ' that matches the analysis kind.
                     If AppState.ekz(11) = StringTable2.GetText(858416738) Then
                         AppState.ekz(1) = StringTable2.GetText(858307077)
@@ -321,7 +321,7 @@ Partial Friend NotInheritable Class MainForm8
                             AppState.AnalysisActive = 0
                             Exit Sub
                         End If
-                        ' An empty Arguments(1) means no table was selected. That gives
+                        ' An empty ekz(1) means no table was selected. That gives
                         ' ProcessType 1 here, and 3 in the branches below. A selection gives 2 or
                         ' 4.
                         If AppState.ekz(1) = String.Empty Then

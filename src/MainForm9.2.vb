@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class MainForm9
             ' Val reads only the leading number of the combo text, so an item " 5" written by Str
             ' gives 5, and text that starts with no digit gives 0.
             AppState.elr(16) = CInt(Val(GetComboBox.Text))
-            ' SessionInfo(12) holds its value only while the modal dialog is open and is emptied
+            ' ekz(12) holds its value only while the modal dialog is open and is emptied
             ' as soon as it closes.
             AppState.ekz(12) = StringTable2.GetString(858405404)
             FormHost.Forms.PairingDialog.ShowDialog()

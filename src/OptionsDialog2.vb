@@ -261,7 +261,7 @@ Partial Friend Class OptionsDialog2
             If _Option1_1.Checked Then
                 AppState.ekz(19) = Trim(ComboInput.Text)
             Else
-                ' An empty Selection(19) means the whole set. ReadMode is 2 for both choices in
+                ' An empty ekz(19) means the whole set. ReadMode is 2 for both choices in
                 ' these modes.
                 AppState.ekz(19) = String.Empty
             End If

@@ -30,8 +30,8 @@ Partial Module ReportBuilder
 
         If AppState.elj = 1 Then
 
-            ' When Options(1) differs from the tested value, a fixed query is used; otherwise
-            ' Options(2) and Options(3) are spliced into it. The same split recurs below.
+            ' When ekz(1) differs from the tested value, a fixed query is used; otherwise
+            ' ekz(2) and ekz(3) are spliced into it. The same split recurs below.
             If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
                 AppState.ProbePath = StringTable2.GetString(857974673)
             Else
@@ -341,7 +341,7 @@ Partial Module ReportBuilder
                     columnsTable.Columns.Add(StringTable2.GetString(858308413))
                     columnsTable.Columns.Add(StringTable2.GetString(857983988))
 
-                    ' The first row carries Options(2) and Options(3) only when Options(1) matches
+                    ' The first row carries ekz(2) and ekz(3) only when ekz(1) matches
                     ' the tested value.
                     If AppState.ekz(1) <> StringTable2.GetString(858377767) Then
 
@@ -468,7 +468,7 @@ Partial Module ReportBuilder
                             AppState.ProbePath = StringTable2.GetString(858490720)
                             AppState.ExecuteSql(AppState.ProbePath)
 
-                            ' Options(11) receives the same value that was looked up in
+                            ' ekz(11) receives the same value that was looked up in
                             ' mergeTable.
                             AppState.ekz(11) = StringTable2.GetString(858392990)
 
