@@ -57,14 +57,13 @@ Partial Friend NotInheritable Class MainForm5
         Me.SecondPanel.Location = New System.Drawing.Point(8, 264)
         Me.SecondPanel.Size = New System.Drawing.Size(560, 280)
         Me.SecondPanel.Visible = False
-        Me.ThirdPanel.Controls.Add(Me.ChangeList)
         Me.ThirdPanel.Controls.Add(Me.FilterBox)
         Me.ThirdPanel.Controls.Add(Me.ThirdActionButton)
         Me.ThirdPanel.Controls.Add(Me.NinthActionButton)
         Me.ThirdPanel.Location = New System.Drawing.Point(576, 264)
         Me.ThirdPanel.Size = New System.Drawing.Size(192, 280)
         Me.ChangeList.ContextMenuStrip = Me.ListContextMenu
-        Me.ChangeList.Location = New System.Drawing.Point(0, 0)
+        Me.ChangeList.Location = New System.Drawing.Point(576, 264)
         Me.ChangeList.Size = New System.Drawing.Size(192, 180)
         Me.FilterBox.Location = New System.Drawing.Point(0, 188)
         Me.FilterBox.Size = New System.Drawing.Size(192, 20)
@@ -102,6 +101,7 @@ Partial Friend NotInheritable Class MainForm5
         Me.Controls.Add(Me.MainTabControl)
         Me.Controls.Add(Me.FirstPanel)
         Me.Controls.Add(Me.SecondPanel)
+        Me.Controls.Add(Me.ChangeList)
         Me.Controls.Add(Me.ThirdPanel)
         Me.Controls.Add(Me.ThirdGroupBox)
         Me.Controls.Add(Me.FifthGroupBox)

@@ -178,6 +178,10 @@ Namespace GalleFen.Tests
                 Invoke(form.ListContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RemoveMenuItem))
                 Assert.Equal(0, form.ChangeList.Items.Count)
                 Assert.Equal(String.Empty, form.FilterBox.Text)
+                ' The criteria tab hides the panel of the other tabs and loads the list for itself.
+                form.MainTabControl.SelectedIndex = 2
+                Assert.Equal(1, form.ChangeList.Items.Count)
+                Assert.True(form.ChangeList.Visible)
                 form.Close()
             End Using
         End Sub
