@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class MainForm7
         AppState.ListReady = True
     End Sub
 
-    Private Sub HandleFormStateChanged(sender As Object, e As EventArgs) Handles ProfileComboBox.SelectedIndexChanged
+    Private Sub HandleFormStateChanged(sender As Object, e As EventArgs) Handles PreviewButton.Click
         EnabledRadio.Enabled = False
         DisabledRadio.Enabled = False
         NextButton.Enabled = False

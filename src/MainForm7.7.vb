@@ -449,7 +449,7 @@ Partial NotInheritable Class MainForm7
     ''' Keeps grid multi-select, NextButton and AppState.IsMultiSelect in step with the radio
     ''' choice.
     ''' </summary>
-    Private Sub OnMultiSelectChanged(sender As Object, e As EventArgs) Handles DisabledRadio.CheckedChanged
+    Private Sub OnMultiSelectChanged(sender As Object, e As EventArgs) Handles DisabledRadio.CheckedChanged, EnabledRadio.CheckedChanged
         If AppState.IsReady = False Then Exit Sub
         ' ColumnCounter = 21 doubles as a one-shot flag set below when multi-select is turned on:
         ' the next call only clears it and returns. In a single-line If, the statements after the

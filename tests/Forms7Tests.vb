@@ -166,11 +166,32 @@ Namespace GalleFen.Tests
             Assert.True(form.ResultsGrid.MultiSelect)
             Assert.True(form.NextButton.Enabled)
             Assert.True(AppState.IsMultiSelect)
+            form.DisabledRadio.Checked = True
+            Assert.False(form.ResultsGrid.MultiSelect)
+            Assert.False(AppState.IsMultiSelect)
             ' The mode the run reads next (MainForm7.6) is a choice of its own, and so is the word mode.
             Assert.True(form.ModeTwoRadio.Checked)
             form.SingleWordsMenuItem.Checked = True
             form.CoOccurrenceMenuItem.Checked = True
             Assert.False(form.SingleWordsMenuItem.Checked)
+        End Sub
+
+        ''' <summary>The word window's run button starts the job its caption names (the single-word
+        ''' import begins by emptying the profile list); choosing a profile starts nothing.</summary>
+        <Fact>
+        Public Sub WordWindowRunButtonStartsTheChosenModeAndAProfileChoiceDoesNot()
+            AppState.UnitIndex = 0 : AppState.IsReady = True
+            Dim form As New MainForm7()
+            form.PreviewButton.Text = UCase(AppState.Messages(1516))
+            form.ProfileComboBox.Items.AddRange({"one", "two"})
+            form.ProfileComboBox.SelectedIndex = 1
+            Assert.Equal(2, form.ProfileComboBox.Items.Count)
+            Try
+                DialogsTests.Closing(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.PreviewButton, {EventArgs.Empty}))
+            Catch ex As Exception
+                ' The import goes on to the missing database.
+            End Try
+            Assert.Equal(0, form.ProfileComboBox.Items.Count)
         End Sub
 
         ''' <summary>Narrowed, the word window and the co-occurrence window fold their logo as the other
