@@ -1078,7 +1078,7 @@ Partial Module AppState
     Public PrintTitle As String
     Public ProbeCount As Integer
     Public ProbeSize As Integer
-    Public ProbeValue As Integer
+    Public ProbeValue As Single
     Public ProbeWordsActive As Boolean
     ' MainForm8.6's name for ele around RunSetupFlow, which clears it when the reset is declined.
     Public Property ProceedOk As Boolean
