@@ -430,7 +430,7 @@ Partial Module AppState
     Public EigenOptions(1) As Integer
     Public ekk As Boolean
     Public ekl As Integer
-    Public ekn As Integer
+    Public ekn As Single
     Public ekp As String
     Public eku As String
     Public ekw As Integer
@@ -1103,7 +1103,7 @@ Partial Module AppState
             Return elm
         End Get
     End Property
-    Public ProfileBase As Integer
+    Public ProfileBase As Double
     Public ProfileLOK As Boolean
     Public ProfileMode As Integer
     Public ProfilePending As Boolean
