@@ -28,7 +28,7 @@ Partial Class FormRQA
 
     Friend Sub FillFrom(ByVal pairs As DataTable)
         ThresholdBox.DecimalPlaces = 2 : ThresholdBox.Increment = 0.05D : ThresholdBox.Maximum = 1
-        If ThresholdBox.Value = 0 Then ThresholdBox.Value = 0.5D
+        If _pairs Is Nothing Then ThresholdBox.Value = 0.5D
         _pairs = pairs
         Dim index As New Dictionary(Of String, Integer)
         For Each row As DataRow In pairs.Rows

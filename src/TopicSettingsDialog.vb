@@ -6,7 +6,7 @@ Partial Class TopicSettingsDialog
         CountsLabel.Text = CStr(AppState.eqa) & " / " & CStr(AppState.eqb) & " / " & CStr(AppState.eqc)
         BetaBox.DecimalPlaces = 3 : BetaBox.Increment = 0.01D : BetaBox.Maximum = 100
         AlphaBox.DecimalPlaces = 3 : AlphaBox.Increment = 0.01D : AlphaBox.Maximum = 100
-        IterationsBox.Maximum = 100000 : IterationsBox.Minimum = 1
+        IterationsBox.Maximum = Short.MaxValue : IterationsBox.Minimum = 1
         TopicsBox.Maximum = 1000 : TopicsBox.Minimum = 1
         BetaBox.Value = CDec(AppState.eqe)
         AlphaBox.Value = CDec(AppState.eqf)

@@ -117,8 +117,8 @@ Namespace GalleFen.Tests
                 Assert.Equal(0.5, form.RecurrenceRate, 6)
                 Assert.Equal(1.0, form.Determinism, 6)
                 Assert.Equal(6, form.Chart.PeData.Points)
-                form.ThresholdBox.Value = 0.25D
-                ' a~c adds two isolated cells: 8 of 12, 6 of them on lines.
+                form.ThresholdBox.Value = 0D
+                ' Every pair recurs; a~c adds two isolated cells: 8 of 12, 6 of them on lines.
                 Assert.Equal(8 / 12, form.RecurrenceRate, 6)
                 Assert.Equal(6 / 8, form.Determinism, 6)
             End Using
