@@ -198,9 +198,8 @@ Namespace GalleFen.Tests
         ''' windows do; the rest of the word window's toolbar stays.</summary>
         <Fact>
         Public Sub NarrowedWordAndCoOccurrenceWindowsFoldOnlyTheirLogo()
-            AppState.IsReady = True
+            AppState.IsReady = True   ' as MainForm7's load leaves it
             Dim form As New MainForm7()
-            AppState.UiReady = True
             Try
                 form.WindowState = FormWindowState.Normal
                 form.Width = 1000
@@ -214,7 +213,7 @@ Namespace GalleFen.Tests
                     Assert.False(cooccurrence.ToolStripButton1.Available)
                 End Using
             Finally
-                AppState.UiReady = False : AppState.FormReady = False
+                AppState.IsReady = False : AppState.FormReady = False
             End Try
         End Sub
 
