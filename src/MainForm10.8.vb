@@ -2,7 +2,7 @@ Partial Friend NotInheritable Class MainForm10
     Inherits Form
 
     ''' <summary>
-    ''' Runs on every Resize and does nothing unless AppState.Simulator is set, so every later test
+    ''' Runs on every Resize and does nothing unless AppState.Simulator (FormReady) is set, so every later test
     ''' of Simulator inside this method is already true. The layout is chosen by FromFileOpenConc (1
     ''' to 5), _autoSave, the multi-colour option and _imageToggled. The paths that end in Exit Sub
     ''' skip the shared tail, including the final Hide of the host form.
