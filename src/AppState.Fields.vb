@@ -698,7 +698,14 @@ Partial Module AppState
             DialogOpen = value
         End Set
     End Property
-    Public FromFileOpenConc As Integer
+    ' MainForm10.8's name for the window mode emn (1 to 5, ModificaGallery's copy of ReportType): only its layout shows
+    ' ContentPanel (type 5's controls, which ResetScreen captions) and SearchPanel (ApplyButton2, captioned for type 4),
+    ' and it stacks FooterGroup, which the load shows for type 1; MainForm10.41 switches ReportType, then reruns both.
+    Public ReadOnly Property FromFileOpenConc As Integer
+        Get
+            Return emn
+        End Get
+    End Property
     Public fullpath_tm As String
     Public FullTextQuery As Boolean
     Public GalleryOpen As Boolean
