@@ -1550,16 +1550,7 @@ Partial Module AppState
     Public TrackCellEdits As Boolean
     Public Type_of_File As Integer
     Public TypeTxt As Boolean
-    ' MainForm7.3's name for IsReady, which MainForm7's load clears while it sets the window up and sets
-    ' at its end (MainForm7.7 and .11 read it as IsReady); only ReloadSelection, behind its own guard, set UiReady.
-    Public Property UiReady As Boolean
-        Get
-            Return IsReady
-        End Get
-        Set(value As Boolean)
-            IsReady = value
-        End Set
-    End Property
+    Public UiReady As Boolean
     Public UnitCount As Integer
     ' ExportReport's (ExportForm.4) name for elj, which its twin ExportData (ExportForm.2) tests before the same statements.
     Public ReadOnly Property UnitLevel As Integer

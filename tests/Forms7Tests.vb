@@ -198,8 +198,9 @@ Namespace GalleFen.Tests
         ''' windows do; the rest of the word window's toolbar stays.</summary>
         <Fact>
         Public Sub NarrowedWordAndCoOccurrenceWindowsFoldOnlyTheirLogo()
-            AppState.IsReady = True   ' as MainForm7's load leaves it
+            AppState.IsReady = True
             Dim form As New MainForm7()
+            AppState.UiReady = True
             Try
                 form.WindowState = FormWindowState.Normal
                 form.Width = 1000
@@ -213,7 +214,7 @@ Namespace GalleFen.Tests
                     Assert.False(cooccurrence.ToolStripButton1.Available)
                 End Using
             Finally
-                AppState.IsReady = False : AppState.FormReady = False
+                AppState.UiReady = False : AppState.FormReady = False
             End Try
         End Sub
 
