@@ -105,6 +105,17 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
+        Public Sub TopicSettingsOkTakesTheLargestSweepCountOffered()
+            AppState.eqe = 0.1 : AppState.eqf = 0.1 : AppState.eqg = 100 : AppState.eqh = 10
+            Using dialog As New TopicSettingsDialog
+                dialog.Show()
+                dialog.IterationsBox.Value = dialog.IterationsBox.Maximum
+                dialog.OkButton.PerformClick()
+                Assert.Equal(CInt(dialog.IterationsBox.Maximum), AppState.eqg)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub RecurrenceMeasuresFollowTheThreshold()
             ' Items a-b-c-d in a chain: a~b, b~c, c~d recur at 0.5 (c~d just reaches it); a~c only at 0.3.
             Dim pairs As New DataTable
