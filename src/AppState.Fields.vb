@@ -1622,7 +1622,14 @@ Partial Module AppState
     Public WordList() As String
     Public WordMode As Boolean
     Public WordsPerBase As Boolean
-    Public WorkerEnded As Boolean
+    ' MainForm.4's name for Flag_Excel: MainForm.3's load sets Flag_Excel right before it maximizes the window
+    ' and at its end, and MainForm.5 calls the resize layout only while it is set, as MainForm10's layout waits
+    ' on FormReady; nothing set WorkerEnded, so MainForm's resize layout never ran.
+    Public ReadOnly Property WorkerEnded As Boolean
+        Get
+            Return Flag_Excel
+        End Get
+    End Property
     Public WorkFolder As String
     Public Xls_simboli_tabella(40) As String
     Public ZScoreMode As Boolean

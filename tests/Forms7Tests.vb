@@ -194,10 +194,10 @@ Namespace GalleFen.Tests
             Assert.Equal(0, form.ProfileComboBox.Items.Count)
         End Sub
 
-        ''' <summary>Narrowed, the word window and the co-occurrence window fold their logo as the other
-        ''' windows do; the rest of the word window's toolbar stays.</summary>
+        ''' <summary>Narrowed, the word, co-occurrence and cluster chart windows fold their logo as the
+        ''' other windows do; the rest of the word window's toolbar stays.</summary>
         <Fact>
-        Public Sub NarrowedWordAndCoOccurrenceWindowsFoldOnlyTheirLogo()
+        Public Sub NarrowedWordCoOccurrenceAndClusterWindowsFoldOnlyTheirLogo()
             AppState.IsReady = True
             Dim form As New MainForm7()
             AppState.UiReady = True
@@ -213,8 +213,14 @@ Namespace GalleFen.Tests
                     cooccurrence.Width = 1000
                     Assert.False(cooccurrence.ToolStripButton1.Available)
                 End Using
+                Using clusters As New MainForm()
+                    AppState.Flag_Excel = True   ' as MainForm's load leaves it
+                    clusters.WindowState = FormWindowState.Normal
+                    clusters.Width = 1000
+                    Assert.False(clusters.ToolbarButton.Available)
+                End Using
             Finally
-                AppState.UiReady = False : AppState.FormReady = False
+                AppState.UiReady = False : AppState.FormReady = False : AppState.Flag_Excel = False
             End Try
         End Sub
 
