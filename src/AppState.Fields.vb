@@ -1385,13 +1385,10 @@ Partial Module AppState
     ' MainForm10.8's name for FormReady: MainForm10.5's ResetScreen sets FormReady just before its explicit
     ' HandleFormResize, as MainForm6.3's load does before its twin OnResize (same width and height rules,
     ' Opacity 0 while not ready); nothing set Simulator, so the window's layout never ran.
-    Public Property Simulator As Boolean
+    Public ReadOnly Property Simulator As Boolean
         Get
             Return FormReady
         End Get
-        Set(value As Boolean)
-            FormReady = value
-        End Set
     End Property
     Public SkipAnalysis As Boolean
     Public SkipDialog As Boolean
