@@ -1221,7 +1221,13 @@ Partial Module AppState
     Public RunMode As Integer
     Public ScalarResult As Integer
     Public ScalarValue As Integer
-    Public ScaleLabelsByWeight As Boolean
+    ' GalleryForm.7's name for epo: GalleryForm.8's chart menu 1 (submenus 953/744, the menu BuildGraph builds) sets
+    ' epo True or False and then calls BuildGraph, which sizes the labels by weight on it; nothing read epo.
+    Public ReadOnly Property ScaleLabelsByWeight As Boolean
+        Get
+            Return epo
+        End Get
+    End Property
     Public SearchMode As Integer
     Public SegmentCount As Integer
     Public SegmenterOpen As Boolean
