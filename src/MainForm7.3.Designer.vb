@@ -309,6 +309,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.cobModalities.Items.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem(), New System.Windows.Forms.ToolStripMenuItem(), New System.Windows.Forms.ToolStripMenuItem()})
         Me.DataGridView11.ContextMenuStrip = Me.ContextMenu1
         Me.DataGridView2.ContextMenuStrip = Me.ContextMenu1
+        Me.DataGridView3.ContextMenuStrip = Me.ContextMenu1
         Me.DataGridView_codified_0.Columns.Add(String.Empty, String.Empty)
         Me.ItemsList.View = System.Windows.Forms.View.Details
         Me.Plugin_Form.Visible = False

@@ -268,6 +268,8 @@ Namespace GalleFen.Tests
                 AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
                 Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3"}, File.ReadAllLines(IO.Path.Combine(folder, "858322129")).Take(2))
                 Assert.False(File.Exists(IO.Path.Combine(folder, "858412929")))
+                ' The menu's handler exports the grid of the chosen tab: each of the three grids offers it.
+                Assert.All({form.DataGridView11, form.DataGridView2, form.DataGridView3}, Sub(g) Assert.Same(form.ContextMenu1, g.ContextMenuStrip))
             Finally
                 form.Hide() : form.Dispose()
                 RemoveHandler Application.ThreadException, stopped
