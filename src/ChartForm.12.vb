@@ -74,7 +74,7 @@ Partial Friend NotInheritable Class ChartForm
 
         If (LegendGroup.Visible = True) Then
             e.Visible = False
-            A_map.Visible = False
+            A_map.Enabled = False
 
             index = 0
             ' Index 1 means the database file exists. Codes are then looked up with QueryCount;
