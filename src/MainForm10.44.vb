@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class MainForm10
                         MsgBox(xTrad(1074))
                         Exit Sub
                     End If
-                    CheckTrialRegistry()
+                    CheckTrialRegistry(xTrad(1075))
                     bolScarUse = False
                     BuildGraph()
 
@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class MainForm10
 
                 ElseIf as1.Item.Index = 2 Then
                     SortCombo.Text = _labels(15)
-                    CheckTrialRegistry()
+                    CheckTrialRegistry(xTrad(1075))
                     bolScarUse = False
                     BuildGraph()
 
