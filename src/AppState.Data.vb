@@ -115,6 +115,8 @@ Partial Module AppState
     End Sub
 
     Public Function TableExists(ByVal name As String) As Boolean
+        ' MainForm10.20 asks with the statement that reads the table ("select * from dfrvgroup").
+        If name.StartsWith("select * from ", StringComparison.OrdinalIgnoreCase) Then name = name.Substring(14)
         Using command As SqlClient.SqlCommand = NewCommand("SELECT OBJECT_ID(@p0, 'U')", name)
             Return Not IsDBNull(command.ExecuteScalar())
         End Using
