@@ -317,6 +317,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.ResultsGrid.Size = New System.Drawing.Size(600, 300)
         Me.ResultsGrid.AllowUserToAddRows = False
         Me.WordsGrid.Size = New System.Drawing.Size(600, 300)
+        Me.WordsGrid.AllowUserToAddRows = False
         Me.DataGridView11.Size = New System.Drawing.Size(600, 300)
         Me.DataGridView_codified_0.Size = New System.Drawing.Size(300, 150)
         Me.reportTextBox.Size = New System.Drawing.Size(600, 300)

@@ -276,6 +276,20 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The word table's z-score colours span its own values: no empty row for typing counts as zeros.</summary>
+        <Fact>
+        Public Sub WordWindowWordTableColoursSpanItsOwnValues()
+            Using form As New MainForm7()
+                Dim words As New DataTable()
+                words.Columns.Add("word") : words.Columns.Add("a", GetType(Double)) : words.Columns.Add("b", GetType(Double))
+                words.Rows.Add("x", 10, 11) : words.Rows.Add("y", 12, 13) : words.Rows.Add("z", 14, 15)
+                form.WordsGrid.DataSource = words   ' as BuildGridView binds it before colouring
+                AppState.ColorizeZScoreCells(form.WordsGrid)
+                Assert.True(form.WordsGrid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
+                Assert.Equal(Color.RoyalBlue, form.WordsGrid.Rows(2).Cells(2).Style.BackColor)
+            End Using
+        End Sub
+
         ''' <summary>In single-select mode a click on a result row opens the chart window with that row: one point per value column.</summary>
         <Fact>
         Public Sub WordWindowRowClickChartsTheRowInTheChartWindow()
