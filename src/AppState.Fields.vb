@@ -241,7 +241,13 @@ Partial Module AppState
     End Property
     Public CompareMode As Boolean
     Public ComponentCount As Integer
-    Public ComponentLabels As String
+    ' MainForm.6's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before RefreshGraph reads them;
+    ' nothing set ComponentLabels and no caller of LoadTopValues read [end].
+    Public ReadOnly Property ComponentLabels As String()
+        Get
+            Return [end]
+        End Get
+    End Property
     Public CondizioniLemEsc As String
     Public ConfigChanged As Boolean
     Public ConfigOpen As Boolean
@@ -492,7 +498,13 @@ Partial Module AppState
     Public emy() As String
     Public emz As String
     Public ena As String
-    Public end_dx As String
+    ' ChartForm.17's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before BuildGraph reads them;
+    ' nothing set end_dx and no caller of LoadTopValues read [end].
+    Public ReadOnly Property end_dx As String()
+        Get
+            Return [end]
+        End Get
+    End Property
     Public ene As Integer
     Public enf As Boolean
     Public eng As Boolean
@@ -686,7 +698,13 @@ Partial Module AppState
     Public FormOpen As Boolean
     Public FormReady As Boolean
     Public FormsList() As String
-    Public FrameLabels As String
+    ' MainForm9.4's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before BuildChart reads them;
+    ' nothing set FrameLabels and no caller of LoadTopValues read [end].
+    Public ReadOnly Property FrameLabels As String()
+        Get
+            Return [end]
+        End Get
+    End Property
     Public FreeMode As Integer
     ' MainForm8.6's name for DialogOpen: cleared before the demo dialog and set before the gallery,
     ' where MainForm8.9 sets DialogOpen; the demo dialog reads it to know its caller.
@@ -1043,7 +1061,13 @@ Partial Module AppState
     Public OpenModeActive As Integer
     Public OptionCode As Integer
     Public opzGui_MultiColorConteggio As Boolean
-    Public OrdinalSuffixes As String
+    ' ChartForm.18's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before BuildChart reads them;
+    ' nothing set OrdinalSuffixes and no caller of LoadTopValues read [end].
+    Public ReadOnly Property OrdinalSuffixes As String()
+        Get
+            Return [end]
+        End Get
+    End Property
     Public OutputIndex As Integer
     Public OutputKind As Integer
     Public OutputMode As Integer
@@ -1073,7 +1097,13 @@ Partial Module AppState
         End Get
     End Property
     Public PeriodCount As Integer
-    Public PeriodLabels As String
+    ' GalleryForm.6's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before PlotResults reads them;
+    ' nothing set PeriodLabels and no caller of LoadTopValues read [end].
+    Public ReadOnly Property PeriodLabels As String()
+        Get
+            Return [end]
+        End Get
+    End Property
     Public PhaseCode As Integer
     Public PlotKind As Integer
     Public PlotScale As Double
