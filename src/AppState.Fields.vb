@@ -1513,8 +1513,8 @@ Partial Module AppState
             Return ekz
         End Get
     End Property
-    Public tabRowCoocBack() As Integer
-    Public tabRowCoocNew() As Integer
+    Public tabRowCoocBack(50) As Integer
+    Public tabRowCoocNew(50) As Integer
     ' MainForm8.6's name for emu: its import sets 10 (a mode MainForm4 reads) and its cleanup drops the six tables and clears it as ImportDatasets' twin clears emu.
     Public Property TaskCode As Integer
         Get
