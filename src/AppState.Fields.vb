@@ -698,7 +698,7 @@ Partial Module AppState
     Public FormOpen As Boolean
     Public FormReady As Boolean
     Public FormsList() As String
-    ' MainForm9.4's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before BuildChart reads them;
+    ' MainForm9.4's name for [end], the axis labels ReportBuilder.LoadTopValues fills in BuildChart's map and profile branches;
     ' nothing set FrameLabels and no caller of LoadTopValues read [end].
     Public ReadOnly Property FrameLabels As String()
         Get
