@@ -1436,7 +1436,17 @@ Partial Module AppState
     Public SourceMode As Integer
     Public SQL_Set_Single_Text_Labels As Boolean
     Public Stage As Integer
-    Public StartExec As Boolean
+    ' MainForm10.26's name for SQL_Set_Single_Text_Labels: it sets StartExec before DataImportModule.ValidateAndLoadData,
+    ' which clears SQL_Set_Single_Text_Labels on each exit that cancels the load (back, unchanged or empty filter, too
+    ' many or too few documents), and stops when it is False.
+    Public Property StartExec As Boolean
+        Get
+            Return SQL_Set_Single_Text_Labels
+        End Get
+        Set(value As Boolean)
+            SQL_Set_Single_Text_Labels = value
+        End Set
+    End Property
     Public StartMode As Integer
     Public StartupState As Integer
     ' The ekz slots: MainForm3 reads the corpus folder FormBuilder leaves in ekz(20).

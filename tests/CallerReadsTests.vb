@@ -48,6 +48,21 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10.26's refresh sets StartExec, runs the document filter's load and stops on False: going back clears it.</summary>
+        <Fact>
+        Public Sub AssociationsRefreshStopsWhenTheDocumentFilterGoesBack()
+            AppState.ekz(19) = String.Empty
+            Using closer As New Timer With {.Interval = 200}
+                AddHandler closer.Tick, Sub()
+                                            Dim filter = Application.OpenForms.OfType(Of DB_Document_Filter_Form)().FirstOrDefault()
+                                            If filter IsNot Nothing AndAlso filter.Modal Then filter.BackButton.PerformClick()
+                                        End Sub
+                closer.Start()
+                AppState.StartExec = True : DataImportModule.ValidateAndLoadData()   ' as MainForm10.26:10
+            End Using
+            Assert.False(AppState.StartExec)
+        End Sub
+
         <Fact>
         Public Sub HigherSignificanceChosenInTheOpenOptionsReachesTheReportsReader()
             ' MainForm8.9 opens a new OptionsDialog3; DataImportModule.2 reads FormHost's OptionsForm.
