@@ -1434,17 +1434,26 @@ Partial Module AppState
     Public SortAscending As Boolean
     Public SourceKind As Integer
     Public SourceMode As Integer
-    Public SQL_Set_Single_Text_Labels As Boolean
-    Public Stage As Integer
-    ' MainForm10.26's name for SQL_Set_Single_Text_Labels: it sets StartExec before DataImportModule.ValidateAndLoadData,
-    ' which clears SQL_Set_Single_Text_Labels on each exit that cancels the load (back, unchanged or empty filter, too
-    ' many or too few documents), and stops when it is False.
-    Public Property StartExec As Boolean
+    ' DataImportModule.8's name for ele: ApplyTierBySize sets it before the load and ValidateAndLoadData clears it on each
+    ' exit that cancels (back, unchanged or empty filter, too many or too few documents), as MainForm8.6 (ProceedOk),
+    ' MainForm8.9 (ele) and MainForm10.26 (StartExec) test right after.
+    Public Property SQL_Set_Single_Text_Labels As Boolean
         Get
-            Return SQL_Set_Single_Text_Labels
+            Return ele
         End Get
         Set(value As Boolean)
-            SQL_Set_Single_Text_Labels = value
+            ele = value
+        End Set
+    End Property
+    Public Stage As Integer
+    ' MainForm10.26's name for ele: it sets StartExec before DataImportModule.ValidateAndLoadData, which clears ele
+    ' (SQL_Set_Single_Text_Labels there) on each exit that cancels the load, and stops when it is False.
+    Public Property StartExec As Boolean
+        Get
+            Return ele
+        End Get
+        Set(value As Boolean)
+            ele = value
         End Set
     End Property
     Public StartMode As Integer
