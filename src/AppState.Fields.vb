@@ -820,7 +820,13 @@ Partial Module AppState
             FormReady = value
         End Set
     End Property
-    Public IsMapView As Boolean
+    ' FormTabCharts.5's name for ele: its load titles the word chart by it and then calls BuildChart3, which
+    ' (FormTabCharts.10, 'Se NON è mappa') builds the unit's chart by ekz(4) when ele is False and the map otherwise.
+    Public ReadOnly Property IsMapView As Boolean
+        Get
+            Return ele
+        End Get
+    End Property
     Public IsMultiSelect As Boolean
     Public IsNewCorpus As Boolean
     Public IsPersonalDictionary As Boolean
