@@ -1123,7 +1123,7 @@ Partial Module AppState
     Public ProbeSize As Integer
     Public ProbeValue As Single
     Public ProbeWordsActive As Boolean
-    ' MainForm8.6's name for ele around RunSetupFlow, which clears it when the reset is declined.
+    ' MainForm8.6's name for ele around RunSetupFlow, which clears it when the reset is declined, and DataImportModule's load.
     Public Property ProceedOk As Boolean
         Get
             Return ele
@@ -1440,7 +1440,7 @@ Partial Module AppState
     Public SortAscending As Boolean
     Public SourceKind As Integer
     Public SourceMode As Integer
-    ' DataImportModule.8's name for ele: ApplyTierBySize sets it before the load and ValidateAndLoadData clears it on each
+    ' DataImportModule.8's name for ele: ApplyTierBySize's automatic branch sets it before the load and ValidateAndLoadData clears it on each
     ' exit that cancels (back, unchanged or empty filter, too many or too few documents), as MainForm8.6 (ProceedOk),
     ' MainForm8.9 (ele) and MainForm10.26 (StartExec) test right after.
     Public Property SQL_Set_Single_Text_Labels As Boolean

@@ -51,7 +51,7 @@ Namespace GalleFen.Tests
         ''' <summary>MainForm10.26's refresh sets StartExec, runs the document filter's load and stops on False: going back clears it.</summary>
         <Fact>
         Public Sub AssociationsRefreshStopsWhenTheDocumentFilterGoesBack()
-            AppState.ekz(19) = String.Empty
+            AppState.ekz(19) = String.Empty : AppState.ProceedOk = True   ' as MainForm8.6:75 before the same load
             Using closer As New Timer With {.Interval = 200}
                 AddHandler closer.Tick, Sub()
                                             Dim filter = Application.OpenForms.OfType(Of DB_Document_Filter_Form)().FirstOrDefault()
@@ -61,6 +61,7 @@ Namespace GalleFen.Tests
                 AppState.StartExec = True : DataImportModule.ValidateAndLoadData()   ' as MainForm10.26:10
             End Using
             Assert.False(AppState.StartExec)
+            Assert.False(AppState.ProceedOk)   ' as MainForm8.6:94 reads it
         End Sub
 
         <Fact>
