@@ -1642,7 +1642,13 @@ Partial Module AppState
     Public USER_Tipo_Caratteristiche As Integer
     Public UserChoice As Integer
     Public UseRecordContext As Boolean
-    Public UseSecondLanguage As Boolean
+    ' DataImportModule.ExportReport's name for IsNewCorpus: GalleryForm.11's NEW CORPUS item sets IsNewCorpus True, calls
+    ' ExportReport(1) and clears it, where the DEFAULT CATEGORIES item clears it before the same call; nothing read IsNewCorpus.
+    Public ReadOnly Property UseSecondLanguage As Boolean
+        Get
+            Return IsNewCorpus
+        End Get
+    End Property
     Public UseSeries As Boolean
     Public UseVariableColumn As Boolean
     Public UsingDictionaryWin As Boolean
