@@ -984,7 +984,13 @@ Partial Module AppState
     Public MenuLocked As Boolean
     Public MenuState As Integer
     Public MetricNames(10) As String
-    Public Modality As Integer
+    ' MainForm10Tables' name for ViewMode: its grid menu opens the term dialog (ekz(8) 858444829, ReadMode 622) in mode 4
+    ' unless it is 1, as the identical blocks in MainForm10.17 and .23 test ViewMode.
+    Public ReadOnly Property Modality As Integer
+        Get
+            Return ViewMode
+        End Get
+    End Property
     Public ModeCode As Integer
     ' ChartForm.4's load name for AnalysisType: type 3 only labels the controls, as in ChartForm.3.
     Public Property ModeLevel As Integer
