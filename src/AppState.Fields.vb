@@ -829,7 +829,13 @@ Partial Module AppState
     End Property
     Public IsMultiSelect As Boolean
     Public IsNewCorpus As Boolean
-    Public IsPersonalDictionary As Boolean
+    ' MainForm8.5's name for AdvancedMode: without it the defaults are used and no PathDialog or ConfirmDialog opens,
+    ' as MainForm8.9 does.
+    Public ReadOnly Property IsPersonalDictionary As Boolean
+        Get
+            Return AdvancedMode
+        End Get
+    End Property
     Public IsProcessed As Boolean
     Public IsReady As Boolean
     Public IsRefreshing As Boolean
@@ -1422,7 +1428,12 @@ Partial Module AppState
     Public ShowImportNote As Boolean
     Public ShownColumns As Integer
     Public ShownRows As Integer
-    Public ShowOptionsDialog As Boolean
+    ' MainForm9.7's name for AdvancedMode: the twin of MainForm8.5's clustering defaults or ConfirmDialog (IsPersonalDictionary there).
+    Public ReadOnly Property ShowOptionsDialog As Boolean
+        Get
+            Return AdvancedMode
+        End Get
+    End Property
     Public ShowOriginalData As Boolean
     Public ShowPrintReport As Boolean
     Public ShowResults As Boolean
