@@ -821,7 +821,8 @@ Partial Module AppState
         End Set
     End Property
     ' FormTabCharts.5's name for ele: its load titles the word chart by it and then calls BuildChart3, which
-    ' (FormTabCharts.10, 'Se NON è mappa') builds the unit's chart by ekz(4) when ele is False and the map otherwise.
+    ' (FormTabCharts.10, 'Se NON è mappa') builds the unit's chart by ekz(4) when ele is False (ReadMode not 577)
+    ' and the map otherwise.
     Public ReadOnly Property IsMapView As Boolean
         Get
             Return ele
@@ -830,7 +831,7 @@ Partial Module AppState
     Public IsMultiSelect As Boolean
     Public IsNewCorpus As Boolean
     ' MainForm8.5's name for AdvancedMode: without it the defaults are used and no PathDialog or ConfirmDialog opens,
-    ' as MainForm8.9 does.
+    ' as MainForm8.9 does for PathDialog and OptionsDialog3.
     Public ReadOnly Property IsPersonalDictionary As Boolean
         Get
             Return AdvancedMode

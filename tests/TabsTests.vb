@@ -65,14 +65,18 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub WordChartTitleFollowsTheMapFlagOfItsChart()
             AppState.ekz(12) = StringTable2.GetString(858585050) : AppState.ekz(4) = "unit"
-            For Each isMap As Boolean In {False, True}
-                AppState.ele = isMap
-                Using form As New FormTabCharts()
-                    ' BuildChart3 then reads the database, which fails here after the title is set.
-                    Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "ApplyTabSelection", form, EventArgs.Empty))
-                    Assert.Equal(If(isMap, StringTable2.GetString(858585082), StringTable2.GetString(858584996) & "UNIT" & StringTable2.GetString(858405935)), form.Text)
-                End Using
-            Next
+            Try
+                For Each isMap As Boolean In {False, True}
+                    AppState.ele = isMap
+                    Using form As New FormTabCharts()
+                        ' BuildChart3 then reads the database, which fails here after the title is set.
+                        Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "ApplyTabSelection", form, EventArgs.Empty))
+                        Assert.Equal(If(isMap, StringTable2.GetString(858585082), StringTable2.GetString(858584996) & "UNIT" & StringTable2.GetString(858405935)), form.Text)
+                    End Using
+                Next
+            Finally
+                AppState.ele = False : AppState.MenuLocked = False
+            End Try
         End Sub
 
         ''' <summary>The pie button of that window turns the row its caller handed on into a pie of
