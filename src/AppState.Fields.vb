@@ -37,7 +37,13 @@ Partial Module AppState
     Public AllowMultipleInstances As Boolean
     Public AllVariables As Boolean
     Public AlternateForeColor As Color
-    Public AlternateOutput As Boolean
+    ' MainForm.4's LoadDataAndExport's name for ProcessingActive: MainForm.5's ComputeClusters, its only caller, clears
+    ' ProcessingActive on entry and sets it right before the call; the other branch repeats RunClusterAnalysis.
+    Public ReadOnly Property AlternateOutput As Boolean
+        Get
+            Return ProcessingActive
+        End Get
+    End Property
     Public AlternateTables As Boolean
     Public AlternateTitles As Boolean
     Public AnalisiCorrentePathFile As String
@@ -1145,6 +1151,7 @@ Partial Module AppState
             ele = value
         End Set
     End Property
+    Public ProcessingActive As Boolean
     Public ProcessingMode As Integer
     ' The elr slots: ChartForm.3 consumes slot 1 = 6 as its twin ChartForm.4 consumes elr(1).
     Public ReadOnly Property ProcessStatus As Integer()

@@ -54,6 +54,5 @@ Partial Friend NotInheritable Class MainForm
             Return AppState.total_categories
         End Get
     End Property
-    Private ProcessingActive As Boolean
 
 End Class
