@@ -1083,7 +1083,8 @@ Partial Module AppState
         End Get
     End Property
     Public OpenConfirmed As Integer
-    Public OpenModeActive As Integer
+    ' MainForm8.9 sets and tests it as 1, MainForm9.2 tests it = True: only text "1" answers both, so it is a String.
+    Public OpenModeActive As String = "0"
     Public OptionCode As Integer
     Public opzGui_MultiColorConteggio As Boolean
     ' ChartForm.18's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before BuildChart reads them;

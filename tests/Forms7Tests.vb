@@ -323,6 +323,23 @@ Namespace GalleFen.Tests
             Assert.Equal("words", form.SecondaryComboBox.Text)
         End Sub
 
+        ''' <summary>The plain start (MainForm8.9 sets open mode 1) opens the chart window in open mode: its caption and lists.</summary>
+        <Fact>
+        Public Sub ChartWindowOpensInOpenModeAfterThePlainStart()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.Messages(1027) = "open mode"
+            AppState.OpenModeActive = 1   ' as MainForm8.9:65
+            Try
+                Using form As New MainForm9()
+                    ' The load goes on to the analysis, which reads the database here.
+                    Assert.ThrowsAny(Of Exception)(Sub() Run(form, "InitializeForm", form, EventArgs.Empty))
+                    Assert.Equal("open mode", form.Text)
+                End Using
+            Finally
+                AppState.OpenModeActive = 0 : AppState.EventsEnabled = False
+            End Try
+        End Sub
+
         <Fact>
         Public Sub ChartWindowToolbarButtonShowsAndHidesTheSearchBox()
             Dim form As New MainForm9()
