@@ -323,18 +323,18 @@ Namespace GalleFen.Tests
             Assert.Equal("words", form.SecondaryComboBox.Text)
         End Sub
 
-        ''' <summary>The plain start (MainForm8.9 sets open mode 1) opens the chart window in open mode: its caption and lists.</summary>
+        ''' <summary>After the plain start (MainForm8.9 sets open mode 1) the chart window's setup resets the crossing total before the analysis, as in open mode.</summary>
         <Fact>
-        Public Sub ChartWindowOpensInOpenModeAfterThePlainStart()
-            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
-            AppState.Messages(1027) = "open mode"
+        Public Sub ChartWindowSetupRunsInOpenModeAfterThePlainStart()
+            Dim form As New MainForm9()
+            form.ExtraComboBox.Text = "words"
+            AppState.AvailableCrossings = 7 : AppState.CrossingTotal = 0
             AppState.OpenModeActive = 1   ' as MainForm8.9:65
+            AppState.EventsEnabled = True
             Try
-                Using form As New MainForm9()
-                    ' The load goes on to the analysis, which reads the database here.
-                    Assert.ThrowsAny(Of Exception)(Sub() Run(form, "InitializeForm", form, EventArgs.Empty))
-                    Assert.Equal("open mode", form.Text)
-                End Using
+                ' The analysis that follows reads the database, which fails here.
+                Assert.ThrowsAny(Of Exception)(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty))
+                Assert.Equal(7, CInt(AppState.CrossingTotal))
             Finally
                 AppState.OpenModeActive = 0 : AppState.EventsEnabled = False
             End Try
