@@ -247,13 +247,6 @@ Partial Module AppState
     End Property
     Public CompareMode As Boolean
     Public ComponentCount As Integer
-    ' MainForm.6's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before RefreshGraph reads them;
-    ' nothing set ComponentLabels and no caller of LoadTopValues read [end].
-    Public ReadOnly Property ComponentLabels As String()
-        Get
-            Return [end]
-        End Get
-    End Property
     Public CondizioniLemEsc As String
     Public ConfigChanged As Boolean
     Public ConfigOpen As Boolean
@@ -504,13 +497,6 @@ Partial Module AppState
     Public emy() As String
     Public emz As String
     Public ena As String
-    ' ChartForm.17's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before BuildGraph reads them;
-    ' nothing set end_dx and no caller of LoadTopValues read [end].
-    Public ReadOnly Property end_dx As String()
-        Get
-            Return [end]
-        End Get
-    End Property
     Public ene As Integer
     Public enf As Boolean
     Public eng As Boolean
@@ -704,13 +690,6 @@ Partial Module AppState
     Public FormOpen As Boolean
     Public FormReady As Boolean
     Public FormsList() As String
-    ' MainForm9.4's name for [end], the axis labels ReportBuilder.LoadTopValues fills in BuildChart's map and profile branches;
-    ' nothing set FrameLabels and no caller of LoadTopValues read [end].
-    Public ReadOnly Property FrameLabels As String()
-        Get
-            Return [end]
-        End Get
-    End Property
     Public FreeMode As Integer
     ' MainForm8.6's name for DialogOpen: cleared before the demo dialog and set before the gallery,
     ' where MainForm8.9 sets DialogOpen; the demo dialog reads it to know its caller.
@@ -1087,13 +1066,6 @@ Partial Module AppState
     Public OpenModeActive As String = "0"
     Public OptionCode As Integer
     Public opzGui_MultiColorConteggio As Boolean
-    ' ChartForm.18's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before BuildChart reads them;
-    ' nothing set OrdinalSuffixes and no caller of LoadTopValues read [end].
-    Public ReadOnly Property OrdinalSuffixes As String()
-        Get
-            Return [end]
-        End Get
-    End Property
     Public OutputIndex As Integer
     Public OutputKind As Integer
     Public OutputMode As Integer
@@ -1123,13 +1095,6 @@ Partial Module AppState
         End Get
     End Property
     Public PeriodCount As Integer
-    ' GalleryForm.6's name for [end], the axis labels ReportBuilder.LoadTopValues fills right before PlotResults reads them;
-    ' nothing set PeriodLabels and no caller of LoadTopValues read [end].
-    Public ReadOnly Property PeriodLabels As String()
-        Get
-            Return [end]
-        End Get
-    End Property
     Public PhaseCode As Integer
     Public PlotKind As Integer
     Public PlotScale As Double

@@ -288,11 +288,11 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl.PeFont.SubTitle.Font = "Times New Roman"
         GraphControl.PeFont.MainTitle.Font = "Times New Roman"
         GraphControl.PeFont.SizeTitleCntl = 1.0F
-        ' Each axis title carries the pole taken from end_dx at that axis number.
+        ' Each axis title carries the pole taken from [end] at that axis number.
         GraphControl.PeString.SubTitle = "Coordinates on X: " & Str(CDbl(GetTertiaryComboBox.Text)) & " - pole " _
-            & String.Format(StringTable2.GetText(858409984), AppState.end_dx(CInt(CDbl(GetTertiaryComboBox.Text)))) _
+            & String.Format(StringTable2.GetText(858409984), AppState.[end](CInt(CDbl(GetTertiaryComboBox.Text)))) _
             & " , Coordinates on Y: " & Str(CDbl(GetQuaternaryComboBox.Text)) & " - pole " _
-            & String.Format(StringTable2.GetText(858409984), AppState.end_dx(CInt(CDbl(GetQuaternaryComboBox.Text)))) & "s"
+            & String.Format(StringTable2.GetText(858409984), AppState.[end](CInt(CDbl(GetQuaternaryComboBox.Text)))) & "s"
 
         kap = 0
         ' Annotation slots are 0-based (kap) while the data arrays are 1-based, so kap always

@@ -679,10 +679,10 @@ Partial Friend NotInheritable Class ChartForm
 
         GraphControl().PeString.MainTitle = StringTable2.GetString(858334103) & Str(NUM_R) & UCase(AppState.Messages(1623))
 
-        ' Str adds a leading space before a positive number. OrdinalSuffixes is indexed by the
+        ' Str adds a leading space before a positive number. [end] is indexed by the
         ' rounded combo value, and the checks at the top keep that index between 1 and
         ' MaxSessionWords for plain numeric text.
-        GraphControl().PeString.SubTitle = StringTable2.GetString(858403443) & Str(CDbl(GetTertiaryComboBox().Text)) & StringTable2.GetString(858410043) & String.Format(StringTable2.GetString(858409984), AppState.OrdinalSuffixes(CInt(CDbl(GetTertiaryComboBox().Text)))) & StringTable2.GetString(858410003) & Str(CDbl(GetQuaternaryComboBox().Text)) & StringTable2.GetString(858410043) & String.Format(StringTable2.GetString(858409984), AppState.OrdinalSuffixes(CInt(CDbl(GetQuaternaryComboBox().Text)))) & StringTable2.GetString(858410212)
+        GraphControl().PeString.SubTitle = StringTable2.GetString(858403443) & Str(CDbl(GetTertiaryComboBox().Text)) & StringTable2.GetString(858410043) & String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(GetTertiaryComboBox().Text)))) & StringTable2.GetString(858410003) & Str(CDbl(GetQuaternaryComboBox().Text)) & StringTable2.GetString(858410043) & String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(GetQuaternaryComboBox().Text)))) & StringTable2.GetString(858410212)
 
         GraphControl().PeFont.SubTitle.Font = StringTable2.GetString(858395664)
 

@@ -315,12 +315,12 @@ Partial Friend NotInheritable Class GalleryForm
 
 
         ' periodi parola orizzontale
-        If AppState.PeriodLabels IsNot Nothing Then
+        If AppState.[end] IsNot Nothing Then
 
 
             ' Both combo values were already checked to lie in 1..PeriodCount, so they serve
-            ' directly as indices into PeriodLabels.
-            Me.SecondaryChart.PeString.SubTitle = "Horizontal Time Period: " + Str(CDbl(Me.LegendComboBox.Text)) + AppState.Tokens(15) + String.Format(AppState.Tokens(945), AppState.PeriodLabels(CInt(CDbl(Me.LegendComboBox.Text)))) + "   Vertical Time Period: " + Str(CDbl(Me.MarkerComboBox.Text)) + AppState.Tokens(15) + String.Format(AppState.Tokens(945), AppState.PeriodLabels(CInt(CDbl(Me.MarkerComboBox.Text)))) + " "
+            ' directly as indices into [end].
+            Me.SecondaryChart.PeString.SubTitle = "Horizontal Time Period: " + Str(CDbl(Me.LegendComboBox.Text)) + AppState.Tokens(15) + String.Format(AppState.Tokens(945), AppState.[end](CInt(CDbl(Me.LegendComboBox.Text)))) + "   Vertical Time Period: " + Str(CDbl(Me.MarkerComboBox.Text)) + AppState.Tokens(15) + String.Format(AppState.Tokens(945), AppState.[end](CInt(CDbl(Me.MarkerComboBox.Text)))) + " "
         End If
 
 

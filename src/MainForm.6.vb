@@ -305,10 +305,10 @@ Partial Friend NotInheritable Class MainForm
         GraphControl.PeAnnotation.Graph.BackColor = Color.FromArgb(200, 255, 255, 255)
         Dim axisTitle As String = Trim(AxisComboBox.Text) + StringTable2.GetString(858410035) + Trim(SecondAxisComboBox.Text)
         GraphControl.PeString.MainTitle = InputTextBox.Text
-        ' Long subtitles also name each component through ComponentLabels, indexed by the axis
+        ' Long subtitles also name each component through [end], indexed by the axis
         ' number.
         If Not AppState.ShortTitles Then
-            GraphControl.PeString.SubTitle = StringTable2.GetString(858403443) + Str(CDbl(AxisComboBox.Text)) + StringTable2.GetString(858410043) + String.Format(StringTable2.GetString(858409984), AppState.ComponentLabels(CInt(CDbl(AxisComboBox.Text)))) + StringTable2.GetString(858410003) + Str(CDbl(SecondAxisComboBox.Text)) + StringTable2.GetString(858410043) + String.Format(StringTable2.GetString(858409984), AppState.ComponentLabels(CInt(CDbl(SecondAxisComboBox.Text)))) + StringTable2.GetString(858410212)
+            GraphControl.PeString.SubTitle = StringTable2.GetString(858403443) + Str(CDbl(AxisComboBox.Text)) + StringTable2.GetString(858410043) + String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(AxisComboBox.Text)))) + StringTable2.GetString(858410003) + Str(CDbl(SecondAxisComboBox.Text)) + StringTable2.GetString(858410043) + String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(SecondAxisComboBox.Text)))) + StringTable2.GetString(858410212)
         Else
             GraphControl.PeString.SubTitle = StringTable2.GetString(858403443) + Str(CDbl(AxisComboBox.Text)) + StringTable2.GetString(858403395) + Str(CDbl(SecondAxisComboBox.Text))
         End If

@@ -311,27 +311,27 @@ Partial Friend NotInheritable Class MainForm9
         AnnotatedChart.PeString.MainTitle = SecondaryComboBox.Text
 
         If Not AppState.ProfileLOK Then
-            ' CInt(CDbl(...)) indexes FrameLabels with the group number already checked to be in
+            ' CInt(CDbl(...)) indexes [end] with the group number already checked to be in
             ' 1.._counterA.
             AnnotatedChart.PeString.SubTitle = StringTable2.GetString(858403443) +
                                     Str(CDbl(LayoutComboBox.Text)) +
                                     StringTable2.GetString(858410043) +
-                                    String.Format(StringTable2.GetString(858409984), AppState.FrameLabels(CInt(CDbl(LayoutComboBox.Text)))) +
+                                    String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(LayoutComboBox.Text)))) +
                                     StringTable2.GetString(858410003) +
                                     Str(CDbl(ModeComboBox.Text)) +
                                     StringTable2.GetString(858410043) +
-                                    String.Format(StringTable2.GetString(858409984), AppState.FrameLabels(CInt(CDbl(ModeComboBox.Text)))) +
+                                    String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(ModeComboBox.Text)))) +
                                     StringTable2.GetString(858410212)
         Else
             If Not AppState.ShowFamilyDetails Then
                 AnnotatedChart.PeString.SubTitle = StringTable2.GetString(858410221) +
                                         Str(CDbl(LayoutComboBox.Text)) +
                                         StringTable2.GetString(858410043) +
-                                        String.Format(StringTable2.GetString(858409984), AppState.FrameLabels(CInt(CDbl(LayoutComboBox.Text)))) +
+                                        String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(LayoutComboBox.Text)))) +
                                         StringTable2.GetString(858410236) +
                                         Str(CDbl(ModeComboBox.Text)) +
                                         StringTable2.GetString(858410043) +
-                                        String.Format(StringTable2.GetString(858409984), AppState.FrameLabels(CInt(CDbl(ModeComboBox.Text)))) +
+                                        String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(ModeComboBox.Text)))) +
                                         StringTable2.GetString(858410212)
             Else
                 ' With family details shown, the subtitle lists only the two group numbers, not
