@@ -1431,28 +1431,7 @@ Partial Module AppState
     Public SortAscending As Boolean
     Public SourceKind As Integer
     Public SourceMode As Integer
-    ' DataImportModule.8's name for ele: ApplyTierBySize's automatic branch sets it before the load and ValidateAndLoadData clears it on each
-    ' exit that cancels (back, unchanged or empty filter, too many or too few documents), as MainForm8.6 (ProceedOk),
-    ' MainForm8.9 (ele) and MainForm10.26 (StartExec) test right after.
-    Public Property SQL_Set_Single_Text_Labels As Boolean
-        Get
-            Return ele
-        End Get
-        Set(value As Boolean)
-            ele = value
-        End Set
-    End Property
     Public Stage As Integer
-    ' MainForm10.26's name for ele: it sets StartExec before DataImportModule.ValidateAndLoadData, which clears ele
-    ' (SQL_Set_Single_Text_Labels there) on each exit that cancels the load, and stops when it is False.
-    Public Property StartExec As Boolean
-        Get
-            Return ele
-        End Get
-        Set(value As Boolean)
-            ele = value
-        End Set
-    End Property
     Public StartMode As Integer
     Public StartupState As Integer
     ' The ekz slots: MainForm3 reads the corpus folder FormBuilder leaves in ekz(20).

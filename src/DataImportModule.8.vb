@@ -171,7 +171,7 @@ Partial Module DataImportModule
         If Not AppState.Manual_Tier_Choice Then
             AppState.Selection_Mode = 1
             AppState.elr(35) = 0
-            AppState.SQL_Set_Single_Text_Labels = True
+            AppState.ele = True
             AppState.ProbeLength = 0
             AppState.ProbePath = StringTable2.GetString(858364927)
             AppState.SQL_TBL_ROWSCOUNTER(AppState.ProbePath, AppState.ProbeLength)
@@ -237,21 +237,21 @@ Partial Module DataImportModule
         Dim SQL_Text_Command As String
 
         If AppState.ekz(19) = StringTable2.GetString(858395886) Then
-            AppState.SQL_Set_Single_Text_Labels = False
+            AppState.ele = False
             Exit Sub
         End If
         If AppState.ekz(2) = AppState.ekz(9) And AppState.ekz(3) = AppState.ekz(10) Then
-            AppState.SQL_Set_Single_Text_Labels = False
+            AppState.ele = False
             Exit Sub
         End If
         If AppState.Choosing_Repetitions = 3 Then
             AppState.Choosing_Repetitions = 0
-            AppState.SQL_Set_Single_Text_Labels = False
+            AppState.ele = False
             Exit Sub
         End If
         If AppState.ekz(3) = String.Empty Then
             AppState.Choosing_Repetitions = 0
-            AppState.SQL_Set_Single_Text_Labels = False
+            AppState.ele = False
             Exit Sub
         End If
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
@@ -396,7 +396,7 @@ Partial Module DataImportModule
 
         If Documents_Counter > 5000L Then
             MsgBox(AppState.Messages(699) & Str(5000L) & AppState.Messages(76), vbExclamation)
-            AppState.SQL_Set_Single_Text_Labels = False
+            AppState.ele = False
         ElseIf Documents_Counter < 10 Then
             MsgBox(AppState.Messages(548) & AppState.ekz(3) & StringTable2.GetString(858445477) & AppState.Messages(320) & Str(Documents_Counter) & AppState.Messages(666) & StringTable2.GetString(858402043) & AppState.Messages(640), vbExclamation)
             SQL_Text_Command = StringTable2.GetString(858434333)
@@ -406,7 +406,7 @@ Partial Module DataImportModule
             AppState.ekz(2) = String.Empty
             AppState.ekz(3) = String.Empty
             AppState.Selection_Active = False
-            AppState.SQL_Set_Single_Text_Labels = False
+            AppState.ele = False
         End If
     End Sub
 End Module

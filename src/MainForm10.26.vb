@@ -5,13 +5,13 @@ Partial Friend NotInheritable Class MainForm10
 
     Private Sub ConfirmAndRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
 
-        ' StartExec is set before the load and checked after it, so the load can cancel the rest
+        ' ele is set before the load and checked after it, so the load can cancel the rest
         ' of this handler by clearing it.
-        AppState.StartExec = True : DataImportModule.ValidateAndLoadData()
+        AppState.ele = True : DataImportModule.ValidateAndLoadData()
 
         Dim ir As Integer : Dim Ans As Integer
 
-        If AppState.StartExec = False Then Exit Sub
+        If AppState.ele = False Then Exit Sub
 
         AppState.ProbePath = StringTable2.GetText(858474986) : AppState.ValueCode = 0
         ' ValueCode is reset before the read. If the read leaves it unchanged, ir is 0 and the

@@ -48,7 +48,7 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>MainForm10.26's refresh sets StartExec, runs the document filter's load and stops on False: going back clears it.</summary>
+        ''' <summary>MainForm10.26's refresh sets ele, runs the document filter's load and stops on False: going back clears it.</summary>
         <Fact>
         Public Sub AssociationsRefreshStopsWhenTheDocumentFilterGoesBack()
             AppState.ekz(19) = String.Empty : AppState.ProceedOk = True   ' as MainForm8.6:75 before the same load
@@ -58,9 +58,9 @@ Namespace GalleFen.Tests
                                             If filter IsNot Nothing AndAlso filter.Modal Then filter.BackButton.PerformClick()
                                         End Sub
                 closer.Start()
-                AppState.StartExec = True : DataImportModule.ValidateAndLoadData()   ' as MainForm10.26:10
+                AppState.ele = True : DataImportModule.ValidateAndLoadData()   ' as MainForm10.26:10
             End Using
-            Assert.False(AppState.StartExec)
+            Assert.False(AppState.ele)
             Assert.False(AppState.ProceedOk)   ' as MainForm8.6:94 reads it
         End Sub
 
