@@ -37,13 +37,6 @@ Partial Module AppState
     Public AllowMultipleInstances As Boolean
     Public AllVariables As Boolean
     Public AlternateForeColor As Color
-    ' MainForm.4's LoadDataAndExport's name for ProcessingActive: MainForm.5's ComputeClusters, its only caller, clears
-    ' ProcessingActive on entry and sets it right before the call; the other branch repeats RunClusterAnalysis.
-    Public ReadOnly Property AlternateOutput As Boolean
-        Get
-            Return ProcessingActive
-        End Get
-    End Property
     Public AlternateTables As Boolean
     Public AlternateTitles As Boolean
     Public AnalisiCorrentePathFile As String
@@ -805,23 +798,8 @@ Partial Module AppState
             FormReady = value
         End Set
     End Property
-    ' FormTabCharts.5's name for ele: its load titles the word chart by it and then calls BuildChart3, which
-    ' (FormTabCharts.10, 'Se NON è mappa') builds the unit's chart by ekz(4) when ele is False (ReadMode not 577)
-    ' and the map otherwise.
-    Public ReadOnly Property IsMapView As Boolean
-        Get
-            Return ele
-        End Get
-    End Property
     Public IsMultiSelect As Boolean
     Public IsNewCorpus As Boolean
-    ' MainForm8.5's name for AdvancedMode: without it the defaults are used and no PathDialog or ConfirmDialog opens,
-    ' as MainForm8.9 does for PathDialog and OptionsDialog3.
-    Public ReadOnly Property IsPersonalDictionary As Boolean
-        Get
-            Return AdvancedMode
-        End Get
-    End Property
     Public IsProcessed As Boolean
     Public IsReady As Boolean
     Public IsRefreshing As Boolean
@@ -976,13 +954,6 @@ Partial Module AppState
     Public MenuLocked As Boolean
     Public MenuState As Integer
     Public MetricNames(10) As String
-    ' MainForm10Tables' name for ViewMode: its grid menu opens the term dialog (ekz(8) 858444829, ReadMode 622) in mode 4
-    ' unless it is 1, as the identical blocks in MainForm10.17 and .23 test ViewMode.
-    Public ReadOnly Property Modality As Integer
-        Get
-            Return ViewMode
-        End Get
-    End Property
     Public ModeCode As Integer
     ' ChartForm.4's load name for AnalysisType: type 3 only labels the controls, as in ChartForm.3.
     Public Property ModeLevel As Integer
@@ -1117,7 +1088,6 @@ Partial Module AppState
             ele = value
         End Set
     End Property
-    Public ProcessingActive As Boolean
     Public ProcessingMode As Integer
     ' The elr slots: ChartForm.3 consumes slot 1 = 6 as its twin ChartForm.4 consumes elr(1).
     Public ReadOnly Property ProcessStatus As Integer()
@@ -1243,13 +1213,6 @@ Partial Module AppState
     Public RunMode As Integer
     Public ScalarResult As Integer
     Public ScalarValue As Integer
-    ' GalleryForm.7's name for epo: GalleryForm.8's chart menu 1 (submenus 953/744, the menu BuildGraph builds) sets
-    ' epo True or False and then calls BuildGraph, which sizes the labels by weight on it; nothing read epo.
-    Public ReadOnly Property ScaleLabelsByWeight As Boolean
-        Get
-            Return epo
-        End Get
-    End Property
     Public SearchMode As Integer
     Public SegmentCount As Integer
     Public SegmenterOpen As Boolean
@@ -1402,12 +1365,6 @@ Partial Module AppState
     Public ShowImportNote As Boolean
     Public ShownColumns As Integer
     Public ShownRows As Integer
-    ' MainForm9.7's name for AdvancedMode: the twin of MainForm8.5's clustering defaults or ConfirmDialog (IsPersonalDictionary there).
-    Public ReadOnly Property ShowOptionsDialog As Boolean
-        Get
-            Return AdvancedMode
-        End Get
-    End Property
     Public ShowOriginalData As Boolean
     Public ShowPrintReport As Boolean
     Public ShowResults As Boolean
@@ -1656,14 +1613,6 @@ Partial Module AppState
     Public WordList() As String
     Public WordMode As Boolean
     Public WordsPerBase As Boolean
-    ' MainForm.4's name for Flag_Excel: MainForm.3's load sets Flag_Excel right before it maximizes the window
-    ' and at its end, and MainForm.5 calls the resize layout only while it is set, as MainForm10's layout waits
-    ' on FormReady; nothing set WorkerEnded, so MainForm's resize layout never ran.
-    Public ReadOnly Property WorkerEnded As Boolean
-        Get
-            Return Flag_Excel
-        End Get
-    End Property
     Public WorkFolder As String
     Public Xls_simboli_tabella(40) As String
     Public ZScoreMode As Boolean

@@ -80,7 +80,7 @@ Partial Public Class FormTabCharts
                 Me.Text = StringLookup.GetString(858585082)
                 BuildPercentageChart()
             Case StringLookup.GetString(858585050)
-                If AppState.IsMapView = False Then
+                If AppState.ele = False Then
                     Me.Text = StringLookup.GetString(858584996) & UCase(AppState.ekz(4)) & StringLookup.GetString(858405935)
                 Else
                     Me.Text = StringLookup.GetString(858585082)

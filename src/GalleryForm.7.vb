@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class GalleryForm
             Next
             Me.SecondaryChart.PePlot.Option.AllowDataLabels = CType(2, Gigasoft.ProEssentials.Enums.AllowDataLabels)
         Else
-            If AppState.ScaleLabelsByWeight = True Then
+            If AppState.epo = True Then
                 AppState.ResetTable(StringTable2.GetString(858409556))
                 If AppState.TableExists(StringTable2.GetString(858435051)) = True Then AppState.ProbePath = StringTable2.GetString(858324227) Else AppState.ProbePath = StringTable2.GetString(858324443)
                 ' Min and max start at ±99999, so any weight beyond that range would not be picked
@@ -183,7 +183,7 @@ Partial Friend NotInheritable Class GalleryForm
         SecondaryChart.Visible = True
         ' All four assignments run only when weight scaling is on. QuickStyle 10 is set and then
         ' immediately replaced by 1.
-        If AppState.ScaleLabelsByWeight = True Then SecondaryChart.PePlot.Option.GraphDataLabels = False : SecondaryChart.PeUserInterface.Menu.AnnotationControl = True : SecondaryChart.PeColor.QuickStyle = CType(10, Gigasoft.ProEssentials.Enums.QuickStyle) : SecondaryChart.PeColor.QuickStyle = CType(1, Gigasoft.ProEssentials.Enums.QuickStyle)
+        If AppState.epo = True Then SecondaryChart.PePlot.Option.GraphDataLabels = False : SecondaryChart.PeUserInterface.Menu.AnnotationControl = True : SecondaryChart.PeColor.QuickStyle = CType(10, Gigasoft.ProEssentials.Enums.QuickStyle) : SecondaryChart.PeColor.QuickStyle = CType(1, Gigasoft.ProEssentials.Enums.QuickStyle)
         menuText = AppState.Messages(1445) & StringTable2.GetString(858410145) & AppState.Messages(205) & StringTable2.GetString(858410145) & AppState.Messages(174) : SecondaryChart.PeUserInterface.Menu.CustomMenuText(0) = menuText
         ' All three menu assignments depend on the title matching message 672. Otherwise slots 1
         ' and 2 keep whatever they held before.

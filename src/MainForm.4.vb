@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class MainForm
     Private Sub ResizeLayout(sender As Object, e As EventArgs) Handles Me.Resize
         ' ----------------------------------------------------------------------
 
-        If AppState.WorkerEnded Then
+        If AppState.Flag_Excel Then
 
             ' Both bounds are exclusive, so only widths 501-1299 hide the toolbar button, and
             ' nothing here shows it again.
@@ -420,7 +420,7 @@ Partial Friend NotInheritable Class MainForm
                 End If
             End If
 
-            If Not AppState.AlternateOutput Then
+            If Not ProcessingActive Then
                 If AppState.topicmodeling_export = 1 Then
                     If AppState.MatrixKind = 1 Then
                         AppState.ProbePath = StringTable2.GetString(858288099) & string_JpgLemmi & StringTable2.GetString(858288052)

@@ -54,5 +54,6 @@ Partial Friend NotInheritable Class MainForm
             Return AppState.total_categories
         End Get
     End Property
+    Private ProcessingActive As Boolean
 
 End Class

@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class MainForm10
         Else
           ' A Nothing cell value throws here.
           AppState.ekz(12) = EntryGrid.CurrentRow.Cells(0).Value.ToString
-          If AppState.AnalysisMode = 4 And Not (AppState.Modality = 1) Then
+          If AppState.AnalysisMode = 4 And Not (AppState.ViewMode = 1) Then
 
             AppState.ekz(8) = StringTable2.GetString(858444829)
             AppState.ekz(10) = AppState.ekz(12)

@@ -112,7 +112,7 @@ Partial Friend NotInheritable Class MainForm8
 
         ' Without a personal dictionary the choice is fixed at 1. Otherwise the path dialog sets
         ' it.
-        If Not AppState.IsPersonalDictionary Then
+        If Not AppState.AdvancedMode Then
           AppState.BestDictionary = 1
         Else
           Dim BDIi As PathDialog = New PathDialog()
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class MainForm8
           If ItemCount < 20 Then MsgBox(StringTable2.GetString(858411929) + Str(ItemCount) + StringTable2.GetString(858411639), MsgBoxStyle.OkOnly) : Exit Sub
         End If
 
-        If Not AppState.IsPersonalDictionary Then
+        If Not AppState.AdvancedMode Then
           ' Types below 10 use method 2, with 3 levels when the probed file has at least 3 lines
           ' and 2 otherwise. Types 10 and above use method 1 with 3 levels.
           If AppState.AnalysisType < 10 Then

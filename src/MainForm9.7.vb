@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class MainForm9
 
         ' Without the options dialog, defaults are used. Modes 10 and up get method 1, and lower
         ' modes get method 2.
-        If Not AppState.ShowOptionsDialog Then
+        If Not AppState.AdvancedMode Then
             If AppState.AnalysisMode < 10 Then
                 AppState.SelectedOption = 1
                 AppState.ClusterMethod = 2
