@@ -434,7 +434,7 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     Public Sub MeasureProbe(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
+        CountRows(sql, result)
     End Sub
     Public Sub QueryLong(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
@@ -529,7 +529,7 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     Public Sub ChkXYNumerical(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
+        CountRows(sql, result)
     End Sub
     Public Sub CountGroupedResults(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)

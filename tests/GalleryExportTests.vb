@@ -48,6 +48,27 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A filter item checked in the fourth mode counts the cases the filter keeps before
+        ''' any table opens (fewer than 3 stop it); with no server here the reader that counts is
+        ''' seen in the failure.</summary>
+        <Fact>
+        Public Sub FilterItemCountsTheCasesItKeeps()
+            Dim saved = AppState.Connection
+            AppState.Connection = New System.Data.SqlClient.SqlConnection()
+            Try
+                Using form As New GalleryForm()
+                    AppState.ItemCheckEnabled = False
+                    form.ItemsView.Items.Add("x = 1").Checked = True
+                    AppState.ItemCheckEnabled = True
+                    form.GetRadioSlot04.Checked = True
+                    Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Run(form, GetType(GalleryForm), "OnListItemChecked", form.ItemsView, Nothing))
+                    Assert.Contains("CountRows", ex.InnerException.StackTrace)
+                End Using
+            Finally
+                AppState.Connection = saved
+            End Try
+        End Sub
+
         ''' <summary>The grid menu's second item switches between the expanded and the normal display
         ''' and changes its own caption for the next click.</summary>
         <Fact>
