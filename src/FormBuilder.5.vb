@@ -216,11 +216,12 @@ Partial Public Class FormBuilder
 
     ''' <summary>
     ''' Copies the corpus into the work folder where the main window looks for it
-    ''' (ekz(20)\name\name), names it in TlFname and closes with ReadMode 999, which makes the
-    ''' main window import it.
+    ''' (ekz(20)\name\name), names it in TlFname and its folder in ekz(20) and closes with
+    ''' ReadMode 999, which makes the main window import it.
     ''' </summary>
     Private Sub ProcessFollowUp()
         AppState.TlFname = System.IO.Path.GetFileName(AppState.FilePaths(19))
+        AppState.ekz(20) = System.IO.Path.GetDirectoryName(AppState.FilePaths(19))
         Dim folder As String = AppState.ekz(20) & StringLookup.GetString(858364798) & Strings.Left(AppState.TlFname, Len(AppState.TlFname) - 4) & StringLookup.GetString(858364798)
         System.IO.Directory.CreateDirectory(folder)
         System.IO.File.Copy(AppState.FilePaths(19), folder & AppState.TlFname, True)

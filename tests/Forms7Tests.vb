@@ -119,7 +119,8 @@ Namespace GalleFen.Tests
             SetRoles(builder, OtherRole)
             AppState._setupCompleted = True : AppState.HasError = True
             ClosingModals(Sub() builder.btnExportExcel.PerformClick())
-            AppState.ekz(20) = IO.Path.GetTempPath() : AppState.ReadMode = 0
+            ' MainForm8 opens the builder with ekz(20) empty; the builder names the corpus folder there itself.
+            AppState.ekz(20) = String.Empty : AppState.ReadMode = 0
             ' A demo copy not yet registered keeps the corpus.
             builder.btnScreening.PerformClick()
             Assert.Equal(0, CInt(AppState.ReadMode))
@@ -128,6 +129,7 @@ Namespace GalleFen.Tests
             Assert.Equal(999, CInt(AppState.ReadMode))
             Dim name As String = IO.Path.GetFileName(AppState.FilePaths(19))
             Assert.Equal(name, AppState.TlFname)
+            Assert.Equal(IO.Path.GetDirectoryName(AppState.FilePaths(19)), AppState.ekz(20))
             Dim folder As String = AppState.ekz(20) & "858364798" & Strings.Left(name, Len(name) - 4) & "858364798"
             Assert.True(File.Exists(folder & name))
             Assert.False(builder.Visible)
