@@ -479,7 +479,7 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     Public Sub MeasureEntries(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
+        CountRows(sql, result)
     End Sub
     Public Sub MeasureWords(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)

@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class MainForm8
                     Dim col_name As String = db_details.Columns(2).ColumnName.ToString
 
                     AppState.ProbePath = StringTable2.GetString(858474868) & col_name & StringTable2.GetString(858359117) & col_name & StringTable2.GetString(858416017)
-                    AppState.ProbeLength = 0 : AppState.QueryTotal(AppState.ProbePath, AppState.ProbeLength)
+                    AppState.ProbeLength = 0 : AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
 
                     ' The total read just above is placed directly into this statement, so it must
                     ' be computed before the statement runs.

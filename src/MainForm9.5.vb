@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class MainForm9
                     AppState.ProbePath = StringTable2.GetString(858410761)
                 End If
                 AppState.ProbeLength = 0
-                AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
+                AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                 firstCount = CInt(AppState.ProbeLength)
                 AppState.ProbePath = StringTable2.GetString(858410926)
                 AppState.ProbeLength = 0
@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class MainForm9
                     AppState.ProbePath = StringTable2.GetString(858410725)
                 End If
                 AppState.ProbeLength = 0
-                AppState.CountRecords(AppState.ProbePath, AppState.ProbeLength)
+                AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                 firstCount = CInt(AppState.ProbeLength)
                 AppState.ProbePath = StringTable2.GetString(858410646)
                 AppState.ProbeLength = 0
