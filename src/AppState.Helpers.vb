@@ -937,6 +937,8 @@ Partial Module AppState
     End Sub
 
     Private Function GridText(ByVal grid As DataGridView) As String
+        ' A grid on no form (MainForm7.11 hands its table over in one) binds its DataSource only once it has a BindingContext.
+        If grid.BindingContext Is Nothing Then grid.BindingContext = New BindingContext()
         Dim text As New System.Text.StringBuilder
         Dim cells As New List(Of String)
         For Each column As DataGridViewColumn In grid.Columns
