@@ -345,7 +345,7 @@ Partial Friend NotInheritable Class MainForm10
                 End If
             Else
                 If i = 1 Then
-                    cv.ProbePath = StringTable2.GetString(858480803) : cv.ProbeLength = 0 : t = CInt(cv.ProbeLength)
+                    cv.ProbePath = StringTable2.GetString(858480803) : cv.ProbeLength = 0 : cv.erq(cv.ProbePath, cv.ProbeLength) : t = CInt(cv.ProbeLength)
                 End If
                 Dim j1 As Int16 = 0
                 strCheck = StringTable2.GetString(858491510)
