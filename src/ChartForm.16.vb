@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class ChartForm
             SelectionState = 0
             AppState.ProbePath = StringTable2.GetString(858689585) & Trim(Str(AppState.SelectedCount)) & StringTable2.GetString(858689772)
             Limit = 0
-            AppState.QueryScalar(AppState.ProbePath, Limit)
+            AppState.CountRows(AppState.ProbePath, Limit)
         End If
 
         If AppState.ekz(5) <> LegendCombo.Text Then

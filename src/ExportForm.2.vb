@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class ExportForm
         End If
         If tableFound = 1 Then
             AppState.ProbeLength = 0
-            AppState.err(StringTable2.awk(858750068), AppState.ProbeLength)
+            AppState.CountRows(StringTable2.awk(858750068), AppState.ProbeLength)
             countValue = CInt(AppState.ProbeLength)
         End If
         output = Nothing

@@ -247,6 +247,27 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>With ALL DATA chosen, the slideshow's end (Limit) is the number of rows of the
+        ''' document list that ExportMatrixReport reads row by row and counts into the same Limit
+        ''' (ChartConfigurator.6, its fx); with no server here the reader used is seen in the failure.</summary>
+        <Fact>
+        Public Sub AllDataRefreshCountsTheRowsOfTheDocumentList()
+            Dim saved = AppState.Connection
+            AppState.Connection = New System.Data.SqlClient.SqlConnection()
+            AppState.eky = False
+            Try
+                Using form As New ChartForm()
+                    form.LogRadio.Checked = True
+                    form.LegendCombo.Items.Add(StringTable2.GetString(858402430))
+                    form.LegendCombo.Text = StringTable2.GetString(858402430)
+                    Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Raise(form, "RefreshChart"))
+                    Assert.Contains("CountRows", ex.InnerException.StackTrace)
+                End Using
+            Finally
+                AppState.Connection = saved
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
