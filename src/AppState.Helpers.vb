@@ -434,7 +434,7 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     Public Sub MeasureProbe(ByVal sql As String, ByRef result As Object)
-        CountRows(sql, result)
+        ReadScalar(sql, result)
     End Sub
     Public Sub QueryLong(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)

@@ -204,6 +204,7 @@ Partial Friend NotInheritable Class ChartForm
                           StringTable2.GetString(858404593) & Trim(GetQuaternaryComboBox().Text) & _
                           StringTable2.GetString(858408066)
 
+                    AppState.ExecuteScript(AppState.ProbePath)
                 End If
 
             End If

@@ -94,8 +94,8 @@ Partial Friend NotInheritable Class MainForm9
             End Select
 
             AppState.ProbeLength = 0
-            ' ProbeLength goes into MeasureProbe and is then read back as the row count.
-            AppState.MeasureProbe(AppState.ProbePath, AppState.ProbeLength)
+            ' ProbeLength goes into CountRows and is then read back as the row count.
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             nr = CInt(AppState.ProbeLength)
 
             ' Below 20 rows the count is shown and nothing else runs: no dialog, progress window

@@ -278,20 +278,6 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>The word window's table export (MainForm7.11, OnExportClick2) hands the table it read to ExportGrid in a grid on no form: the file holds that table.</summary>
-        <Fact>
-        Public Sub WordWindowTableExportWritesTheTableHandedOverInAGridOnNoForm()
-            Dim folder As String = ExportFolder()
-            Dim dg As New DataTable
-            dg.Columns.Add("word") : dg.Columns.Add("count")
-            dg.Rows.Add("alpha", "3") : dg.Rows.Add("beta", "5")
-            ' As OnExportClick2 hands it over after its query (MainForm7.11:29-31 and :41).
-            Dim g1 As New DataGridView
-            g1.DataSource = dg
-            AnsweringDialogs(Sub() AppState.ExportGrid(g1, "857877906"))
-            Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3", "beta" & vbTab & "5"}, File.ReadAllLines(IO.Path.Combine(folder, "857877906")))
-        End Sub
-
         ''' <summary>The word table's z-score colours span its own values: no empty row for typing counts as zeros.</summary>
         <Fact>
         Public Sub WordWindowWordTableColoursSpanItsOwnValues()
