@@ -22,7 +22,7 @@ Partial Module DataImportModule
         Else
             AppState.ProbePath = "SEMPLICI-VALIDATED"
         End If
-        AppState.ExecuteSql(AppState.ProbePath)
+        AppState.ShowStatus(AppState.ProbePath)
         '-----------------------------------------------------------------------------
         Dim escludi As String
         Dim ris As Integer
@@ -393,7 +393,7 @@ Partial Module DataImportModule
             Line = Line + " " + Trim(Ff_Fp.Rows(ii)(0)) + "|IDREP=" + Str(ii) + "|END="
             Dim sheet_name As String = "Forms report"
             AppState.ProbePath = "Forms " + sheet_name + Line
-            AppState.ExecuteSql(AppState.ProbePath)
+            AppState.ShowStatus(AppState.ProbePath)
 
             '  ______________________
             ' DOCs FREQ FORMA PER FORMA
