@@ -24,15 +24,15 @@ Partial Friend NotInheritable Class ChartForm
             GraphMenu.PeAnnotation.Table.Show = False
             GraphMenu.PeAnnotation.Table.Working = 1
             GraphMenu.PeAnnotation.Table.Show = False
-            GraphMenu.PeData.Subsets = AppState.SelectedCount
-            GraphMenu.PeData.Points = AppState.SelectedCount
+            GraphMenu.PeData.Subsets = AppState.ClusterCount
+            GraphMenu.PeData.Points = AppState.ClusterCount
         End If
         MaxValue = -99999
         '*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*-*
         If LogRadio.Checked Then
             If LegendCombo.Text = StringTable2.GetString(858402430) Then
-                For _rowIndex = 0 To AppState.SelectedCount - 1
-                    For j = 0 To AppState.SelectedCount - 1
+                For _rowIndex = 0 To AppState.ClusterCount - 1
+                    For j = 0 To AppState.ClusterCount - 1
                         GraphMenu.PeData.Y(_rowIndex, j) = IndexGrid(_rowIndex + 1, j + 1)
                         If GraphMenu.PeData.Y(_rowIndex, j) > MaxValue Then MaxValue = GraphMenu.PeData.Y(_rowIndex, j)
                     Next
@@ -45,8 +45,8 @@ Partial Friend NotInheritable Class ChartForm
                     If Trim(CStr(tagTable.Rows(iAnString1).Item(1))) = Trim(LegendCombo.Text) Then Exit For
                 Next
 
-                For _rowIndex = 0 To AppState.SelectedCount - 1
-                    For j = 0 To AppState.SelectedCount - 1
+                For _rowIndex = 0 To AppState.ClusterCount - 1
+                    For j = 0 To AppState.ClusterCount - 1
                         GraphMenu.PeData.Y(_rowIndex, j) = CubeData(iAnString1 + 1, _rowIndex + 1, j + 1)
                         If GraphMenu.PeData.Y(_rowIndex, j) > MaxValue Then MaxValue = GraphMenu.PeData.Y(_rowIndex, j)
                     Next
@@ -61,11 +61,11 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.QuerySum(AppState.ProbePath, ln)
                 Limit = ln
 
-                AppState.ProbePath = StringTable2.GetString(858682652) & LTrim(Str(AppState.SelectedCount)) & _
-                        StringTable2.GetString(858682818) & LTrim(Str(AppState.SelectedCount)) & _
-                        StringTable2.GetString(858682785) & LTrim(Str(AppState.SelectedCount)) & _
-                        StringTable2.GetString(858682814) & Trim(Str(AppState.SelectedCount)) & _
-                        StringTable2.GetString(858682490) & Trim(Str(AppState.SelectedCount)) & _
+                AppState.ProbePath = StringTable2.GetString(858682652) & LTrim(Str(AppState.ClusterCount)) & _
+                        StringTable2.GetString(858682818) & LTrim(Str(AppState.ClusterCount)) & _
+                        StringTable2.GetString(858682785) & LTrim(Str(AppState.ClusterCount)) & _
+                        StringTable2.GetString(858682814) & Trim(Str(AppState.ClusterCount)) & _
+                        StringTable2.GetString(858682490) & Trim(Str(AppState.ClusterCount)) & _
                         String.Empty
 
                 countTable = AppState.GetTable(AppState.ProbePath)
@@ -88,15 +88,15 @@ Partial Friend NotInheritable Class ChartForm
                 ln = 0
                 AppState.QueryScalar(AppState.ProbePath, ln)
 
-                AppState.ProbePath = StringTable2.GetString(858682652) & Trim(Str(AppState.SelectedCount)) & _
-                StringTable2.GetString(858682818) & Trim(Str(AppState.SelectedCount)) & _
-                StringTable2.GetString(858682785) & Trim(Str(AppState.SelectedCount)) & _
+                AppState.ProbePath = StringTable2.GetString(858682652) & Trim(Str(AppState.ClusterCount)) & _
+                StringTable2.GetString(858682818) & Trim(Str(AppState.ClusterCount)) & _
+                StringTable2.GetString(858682785) & Trim(Str(AppState.ClusterCount)) & _
                 StringTable2.GetString(858690011) & AppState.ekz(11) & StringTable2.GetString(858660153) & Trim(LegendCombo.Text) & _
-                StringTable2.GetString(858689609) & Trim(Str(AppState.SelectedCount)) & _
+                StringTable2.GetString(858689609) & Trim(Str(AppState.ClusterCount)) & _
                 String.Empty
                 countTable = AppState.GetTable(AppState.ProbePath)
 
-                For _rowIndex = 1 To AppState.SelectedCount
+                For _rowIndex = 1 To AppState.ClusterCount
                     GraphControl.PeData.Z(0, _rowIndex - 1) = 0
                 Next
                 For _rowIndex = 1 To countTable.Rows.Count
@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class ChartForm
             GraphControl.PeAnnotation.Table.Rows = 0
             GraphControl.PeAnnotation.Table.Columns = 0
 
-            For _rowIndex = 1 To AppState.SelectedCount
+            For _rowIndex = 1 To AppState.ClusterCount
                 GraphControl.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
                 GraphControl.PeAnnotation.Graph.Text(_rowIndex - 1) = Labels(_rowIndex) & StringTable2.GetString(858410043) & Format(GraphControl.PeData.Z(0, _rowIndex - 1) * 100, StringTable2.GetString(858393336)) & StringTable2.GetString(858410212)
                 GraphControl.PeAnnotation.Graph.InFront(_rowIndex - 1) = 2
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class ChartForm
             Limit = ColumnMap(iAnString1 + 1)
         Else
             SelectionState = 0
-            AppState.ProbePath = StringTable2.GetString(858689585) & Trim(Str(AppState.SelectedCount)) & StringTable2.GetString(858689772)
+            AppState.ProbePath = StringTable2.GetString(858689585) & Trim(Str(AppState.ClusterCount)) & StringTable2.GetString(858689772)
             Limit = 0
             AppState.CountRows(AppState.ProbePath, Limit)
         End If
@@ -156,8 +156,8 @@ Partial Friend NotInheritable Class ChartForm
         If AppState.ekz(5) <> LegendCombo.Text Then
             AppState.ekz(5) = LegendCombo.Text
             SelectionState = 0
-            For _rowIndex = 1 To AppState.SelectedCount
-                For j = 1 To AppState.SelectedCount
+            For _rowIndex = 1 To AppState.ClusterCount
+                For j = 1 To AppState.ClusterCount
                     DataGrid(_rowIndex, j) = 0
                     Counts(_rowIndex) = 0
                 Next

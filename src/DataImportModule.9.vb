@@ -469,7 +469,6 @@ Partial Module DataImportModule
                     AppState.ProbePath = StringTable2.awk(857832580)
                     AppState.erv(AppState.ProbePath)
                     AppState.ProbePath = StringTable2.awk(858684358)
-                    AppState.erv(AppState.ProbePath)
                     AppState.ela = 0
                 End If
             End If

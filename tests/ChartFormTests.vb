@@ -247,14 +247,15 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>With ALL DATA chosen, the slideshow's end (Limit) is the number of rows of the
-        ''' document list that ExportMatrixReport reads row by row and counts into the same Limit
-        ''' (ChartConfigurator.6, its fx); with no server here the reader used is seen in the failure.</summary>
+        ''' <summary>With ALL DATA chosen, the refresh draws one subset and one point per cluster, as
+        ''' BuildPlot2 does, and the slideshow's end (Limit) is the number of rows of the cluster
+        ''' count's document list, which ExportMatrixReport reads row by row (ChartConfigurator.6); with
+        ''' no server here the reader used is seen in the failure.</summary>
         <Fact>
-        Public Sub AllDataRefreshCountsTheRowsOfTheDocumentList()
+        Public Sub AllDataRefreshDrawsTheClustersAndCountsTheRowsOfTheDocumentList()
             Dim saved = AppState.Connection
             AppState.Connection = New System.Data.SqlClient.SqlConnection()
-            AppState.eky = False
+            AppState.eky = False : AppState.ClusterCount = 2
             Try
                 Using form As New ChartForm()
                     form.LogRadio.Checked = True
@@ -262,9 +263,11 @@ Namespace GalleFen.Tests
                     form.LegendCombo.Text = StringTable2.GetString(858402430)
                     Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Raise(form, "RefreshChart"))
                     Assert.Contains("CountRows", ex.InnerException.StackTrace)
+                    Assert.Equal(2, form.GraphMenu.PeData.Subsets)
+                    Assert.Equal(StringTable2.GetString(858689585) & "2" & StringTable2.GetString(858689772), AppState.ProbePath)
                 End Using
             Finally
-                AppState.Connection = saved
+                AppState.Connection = saved : AppState.ClusterCount = 0
             End Try
         End Sub
 
