@@ -31,8 +31,8 @@ Partial Class FormRQA
         If _pairs Is Nothing Then ThresholdBox.Value = 0.5D
         _pairs = pairs
         Dim index As New Dictionary(Of String, Integer)
-        For Each row As DataRow In pairs.Rows
-            For k As Integer = 0 To 1
+        For k As Integer = 0 To 1
+            For Each row As DataRow In pairs.Rows
                 If Not index.ContainsKey(CStr(row(k))) Then index.Add(CStr(row(k)), index.Count)
             Next
         Next

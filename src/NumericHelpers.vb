@@ -875,10 +875,12 @@ End Class
 ''' <summary>
 ''' Ward clustering of the records (rows 1..records of data, variables 1..variables):
 ''' membership(record, level) is the class of the record when the tree is cut into level + 1
-''' classes, categories(level) the height of that cut, for levels 1 to 19.
+''' classes, categories(level) the height of that cut, for levels 1 to 19; clusters the number of
+''' classes chosen (DataImportModule.12 marks it and takes it as the count of active variables): the
+''' one whose next merge rises most above the merge that formed it.
 ''' </summary>
 Public NotInheritable Class CategoryCalculator
-    Public Shared Sub calcola_categorie(ByVal records As Integer, ByVal variables As Integer, ByVal data As Array, ByVal clusters As Integer,
+    Public Shared Sub calcola_categorie(ByVal records As Integer, ByVal variables As Integer, ByVal data As Array, ByRef clusters As Integer,
                                         ByRef membership(,) As Integer, ByRef categories() As Double)
         Dim x(records - 1)() As Double
         For r As Integer = 0 To records - 1
@@ -900,6 +902,10 @@ Public NotInheritable Class CategoryCalculator
             Clusterer.Cut(records, groups)
             For r As Integer = 1 To records : membership(r, level) = Clusterer.Membership(r) : Next
             If records - groups >= 1 Then categories(level) = Clusterer.MergeHeight(records - groups + 1)
+        Next
+        clusters = 2
+        For groups As Integer = 3 To levels
+            If categories(groups - 1) - categories(groups) > categories(clusters - 1) - categories(clusters) Then clusters = groups
         Next
     End Sub
 End Class

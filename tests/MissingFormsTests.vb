@@ -135,6 +135,24 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        <Fact>
+        Public Sub RecurrenceKeepsTheItemOrderOfThePairTableWhenAnEarlyPairIsMissing()
+            ' DataImportModule.3 writes the pairs of the items a, b, c, d as i < j, item by item, and leaves
+            ' out a pair of no similarity (here a~b and a~d), so the table starts with a~c although b comes
+            ' before c; MainForm10.41's option hands that table to FillFrom (FormRQA_Load).
+            Dim pairs As New DataTable
+            pairs.Columns.Add("i") : pairs.Columns.Add("j") : pairs.Columns.Add("s")
+            pairs.Rows.Add("a", "c", "0.9") : pairs.Rows.Add("b", "c", "0.9")
+            pairs.Rows.Add("b", "d", "0.9") : pairs.Rows.Add("c", "d", "0.9")
+            Using form As New FormRQA
+                form.FillFrom(pairs)
+                ' In the order a, b, c, d: a~c and b~d lie on one diagonal, b~c and c~d on the next, so all
+                ' 8 recurrent cells of 12 are on lines of two (in the order a, c, b, d only 6 of them were).
+                Assert.Equal(8 / 12, form.RecurrenceRate, 6)
+                Assert.Equal(1.0, form.Determinism, 6)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

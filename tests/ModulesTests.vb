@@ -211,8 +211,10 @@ Public Class ModulesTests
     Public Sub CategoryCalculator_CutsTheWardTreeLevelByLevel()
         Dim data(4, 2) As Double
         data(1, 1) = 0 : data(2, 1) = 0.1 : data(3, 1) = 5 : data(4, 1) = 5.2
-        Dim membership(,) As Integer = Nothing, categories() As Double = Nothing
-        CategoryCalculator.calcola_categorie(4, 2, data, 2, membership, categories)
+        Dim membership(,) As Integer = Nothing, categories() As Double = Nothing, chosen As Integer = 0
+        CategoryCalculator.calcola_categorie(4, 2, data, chosen, membership, categories)
+        ' Two tight pairs far apart: the two classes are chosen.
+        Assert.Equal(2, chosen)
         Assert.Equal(membership(1, 1), membership(2, 1))
         Assert.NotEqual(membership(1, 1), membership(3, 1))
         Assert.Equal(4, Enumerable.Range(1, 4).Select(Function(r) membership(r, 3)).Distinct().Count())
