@@ -932,7 +932,6 @@ Partial Module AppState
     Public MatrixKind As Integer
     Public MatrixMode As Integer
     Public MatrixPending As Boolean
-    Public MaxCaseCount As Integer
     Public MaxClusters As Integer
     Public MaxCodes As Integer
     Public MaxItems As Integer

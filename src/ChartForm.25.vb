@@ -276,7 +276,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
 
 
-        AppState.elr(17) = AppState.SelectedCount
+        AppState.elr(17) = AppState.ClusterCount
         If Me.ThemeCombo.Text = StringTable2.GetText(858405392) Then
             AppState.elr(15) = 2
         Else

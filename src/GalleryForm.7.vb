@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class GalleryForm
 
         NotesTextBox.Visible = False
         ' Sets the upper bound that the two position boxes are checked against below.
-        MaxValue = AppState.MaxCaseCount
+        MaxValue = AppState.FactorCount
         Dim labels() As String
         Dim menuText As String
         Dim showDocLabels As Int16

@@ -48,6 +48,31 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The facet chart accepts positions up to the factor count its boxes are filled to
+        ''' (GalleryForm.5) and goes on to its statements, as ChartForm.18's twin checks the same boxes.</summary>
+        <Fact>
+        Public Sub FacetChartAcceptsPositionsUpToTheFactorCount()
+            Dim saved = AppState.Connection
+            AppState.Connection = New System.Data.SqlClient.SqlConnection()
+            AppState.FactorCount = 3
+            Using answer As New Timer With {.Interval = 150}
+                AddHandler answer.Tick, Sub()
+                                            Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal)
+                                            If f IsNot Nothing Then f.Close()
+                                        End Sub
+                answer.Start()
+                Try
+                    Using form As New GalleryForm()
+                        form.LegendComboBox.Text = "2" : form.MarkerComboBox.Text = "3"
+                        Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Run(form, GetType(GalleryForm), "BuildGraph"))
+                        Assert.Contains("ExecuteSql", ex.InnerException.StackTrace)
+                    End Using
+                Finally
+                    AppState.Connection = saved : AppState.FactorCount = 0
+                End Try
+            End Using
+        End Sub
+
         ''' <summary>A filter item checked in the fourth mode counts the cases the filter keeps before
         ''' any table opens (fewer than 3 stop it); with no server here the reader that counts is
         ''' seen in the failure.</summary>
