@@ -1064,7 +1064,6 @@ Partial Module AppState
             Return ekz
         End Get
     End Property
-    Public PeriodCount As Integer
     Public PhaseCode As Integer
     Public PlotKind As Integer
     Public PlotScale As Double

@@ -36,10 +36,10 @@ Partial Friend NotInheritable Class GalleryForm
 
 
         ' Due termini in orizzontale e verticale
-        Me.MaxValue = AppState.PeriodCount
+        Me.MaxValue = AppState.FactorCount
         ReportBuilder.LoadTopValues()
         ' Val returns 0 for non-numeric text, so an empty or non-numeric entry fails the "< 1"
-        ' test. Both periods must lie between 1 and PeriodCount, which the subtitle lookup below
+        ' test. Both periods must lie between 1 and FactorCount, which the subtitle lookup below
         ' depends on.
         If Val(Trim(Me.LegendComboBox.Text)) < 1 _
             Or Val(Trim(Me.LegendComboBox.Text)) > Me.MaxValue Then
@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class GalleryForm
         If AppState.[end] IsNot Nothing Then
 
 
-            ' Both combo values were already checked to lie in 1..PeriodCount, so they serve
+            ' Both combo values were already checked to lie in 1..FactorCount, so they serve
             ' directly as indices into [end].
             Me.SecondaryChart.PeString.SubTitle = "Horizontal Time Period: " + Str(CDbl(Me.LegendComboBox.Text)) + AppState.Tokens(15) + String.Format(AppState.Tokens(945), AppState.[end](CInt(CDbl(Me.LegendComboBox.Text)))) + "   Vertical Time Period: " + Str(CDbl(Me.MarkerComboBox.Text)) + AppState.Tokens(15) + String.Format(AppState.Tokens(945), AppState.[end](CInt(CDbl(Me.MarkerComboBox.Text)))) + " "
         End If
@@ -362,7 +362,7 @@ Partial Friend NotInheritable Class GalleryForm
 
         ' Custom menu items 1 and 2 are hidden in three cases: the horizontal period is not before
         ' the vertical one, the vertical period is the last one, or there are 50 or more points.
-        If Val(Trim(LegendComboBox.Text)) >= Val(Trim(MarkerComboBox.Text)) Or Me.MarkerComboBox.Text = AppState.PeriodCount Or PointCount >= 50 Then
+        If Val(Trim(LegendComboBox.Text)) >= Val(Trim(MarkerComboBox.Text)) Or Me.MarkerComboBox.Text = AppState.FactorCount Or PointCount >= 50 Then
             Me.SecondaryChart.PeUserInterface.Menu.CustomMenu(1, 1) = Enums.CustomMenu.Hide
             Me.SecondaryChart.PeUserInterface.Menu.CustomMenu(1, 2) = Enums.CustomMenu.Hide
 

@@ -48,7 +48,7 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The facet chart accepts positions up to the factor count its boxes are filled to
+        ''' <summary>The facet chart and the word map accept positions up to the factor count their boxes are filled to
         ''' (GalleryForm.5) and goes on to its statements, as ChartForm.18's twin checks the same boxes.</summary>
         <Fact>
         Public Sub FacetChartAcceptsPositionsUpToTheFactorCount()
@@ -66,9 +66,12 @@ Namespace GalleFen.Tests
                         form.LegendComboBox.Text = "2" : form.MarkerComboBox.Text = "3"
                         Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Run(form, GetType(GalleryForm), "BuildGraph"))
                         Assert.Contains("ExecuteSql", ex.InnerException.StackTrace)
+                        ' The word map of the same boxes (PlotResults, which GalleryForm.5 runs right after filling them) goes on too.
+                        AppState.CustomModeEnabled = True
+                        Assert.ThrowsAny(Of InvalidOperationException)(Sub() form.PlotResults())
                     End Using
                 Finally
-                    AppState.Connection = saved : AppState.FactorCount = 0
+                    AppState.Connection = saved : AppState.FactorCount = 0 : AppState.CustomModeEnabled = False
                 End Try
             End Using
         End Sub
