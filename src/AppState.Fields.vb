@@ -67,7 +67,6 @@ Partial Module AppState
             Return ResultText
         End Get
     End Property
-    Public ArrayLen As Integer
     Public AskLayoutSettings As Boolean
     Public AskUser As Boolean
     Public AutoChart As Boolean

@@ -33,13 +33,13 @@ Partial Friend NotInheritable Class ChartForm
         Dim j As Integer
         If AppState.VarLoaded(1) = "Evan" Then
             MsgBox("YOU CAN ONLY USE TAL-LAB-PLUS RELEASE", MsgBoxStyle.OkOnly)
-        ElseIf Val(Trim(GetTertiaryComboBox.Text)) < 1 Or Val(Trim(GetTertiaryComboBox.Text)) > AppState.ArrayLen Then
+        ElseIf Val(Trim(GetTertiaryComboBox.Text)) < 1 Or Val(Trim(GetTertiaryComboBox.Text)) > AppState.NumberOfSubsets Then
             MsgBox(AppState.Messages(835), MsgBoxStyle.OkOnly)
             GetTertiaryComboBox.Focus()
             ' File number 2 is closed on each validation failure. The progress dialog has not been
             ' shown yet, so nothing else needs undoing.
             FileClose(2)
-        ElseIf Val(Trim(GetQuaternaryComboBox.Text)) < 1 Or Val(Trim(GetQuaternaryComboBox.Text)) > AppState.ArrayLen Then
+        ElseIf Val(Trim(GetQuaternaryComboBox.Text)) < 1 Or Val(Trim(GetQuaternaryComboBox.Text)) > AppState.NumberOfSubsets Then
             MsgBox(AppState.Messages(919), MsgBoxStyle.OkOnly)
             GetQuaternaryComboBox.Focus()
             FileClose(2)

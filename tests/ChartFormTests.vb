@@ -247,6 +247,25 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The cluster plot accepts the positions its lists offer (1 to the cluster count,
+        ''' ChartForm.6) and goes on to read its data, looping to the same count.</summary>
+        <Fact>
+        Public Sub ClusterPlotAcceptsPositionsUpToTheClusterCount()
+            Dim saved = AppState.Connection
+            AppState.Connection = New System.Data.SqlClient.SqlConnection()
+            AppState.ClusterCount = 3
+            Using form As New ChartForm(), closer As New Timer With {.Interval = 150}
+                AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+                closer.Start()
+                Try
+                    form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 3"
+                    Assert.Throws(Of TargetInvocationException)(Sub() Raise(form, "BuildPlot2"))
+                Finally
+                    AppState.Connection = saved : AppState.ClusterCount = 0
+                End Try
+            End Using
+        End Sub
+
         ''' <summary>With ALL DATA chosen, the refresh draws one subset and one point per cluster, as
         ''' BuildPlot2 does, and the slideshow's end (Limit) is the number of rows of the cluster
         ''' count's document list, which ExportMatrixReport reads row by row (ChartConfigurator.6); with
