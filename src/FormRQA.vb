@@ -30,12 +30,30 @@ Partial Class FormRQA
         ThresholdBox.DecimalPlaces = 2 : ThresholdBox.Increment = 0.05D : ThresholdBox.Maximum = 1
         If _pairs Is Nothing Then ThresholdBox.Value = 0.5D
         _pairs = pairs
-        Dim index As New Dictionary(Of String, Integer)
-        For k As Integer = 0 To 1
-            For Each row As DataRow In pairs.Rows
-                If Not index.ContainsKey(CStr(row(k))) Then index.Add(CStr(row(k)), index.Count)
+        ' The items are numbered in the order the pair writers walk them (DataImportModule.3: rows by
+        ' i, then by j, with i before j), recovered from the rows: each row's i comes before its j, and
+        ' each row's i (or, under the same i, its j) before the next row's; rows out of that order give
+        ' way to the first item not yet numbered.
+        Dim following As New Dictionary(Of String, List(Of String)), preceding As New Dictionary(Of String, Integer)
+        Dim previous As DataRow = Nothing
+        For Each row As DataRow In pairs.Rows
+            For k As Integer = 0 To 1
+                If Not preceding.ContainsKey(CStr(row(k))) Then preceding.Add(CStr(row(k)), 0) : following.Add(CStr(row(k)), New List(Of String))
             Next
+            Dim links As New List(Of String()) From {New String() {CStr(row(0)), CStr(row(1))}}
+            If previous IsNot Nothing Then links.Add(If(CStr(previous(0)) = CStr(row(0)), New String() {CStr(previous(1)), CStr(row(1))}, New String() {CStr(previous(0)), CStr(row(0))}))
+            For Each link As String() In links
+                following(link(0)).Add(link(1)) : preceding(link(1)) += 1
+            Next
+            previous = row
         Next
+        Dim index As New Dictionary(Of String, Integer)
+        While index.Count < preceding.Count
+            Dim item As String = preceding.Keys.FirstOrDefault(Function(name) Not index.ContainsKey(name) AndAlso preceding(name) <= 0)
+            If item Is Nothing Then item = preceding.Keys.First(Function(name) Not index.ContainsKey(name))
+            index.Add(item, index.Count)
+            For Each name As String In following(item) : preceding(name) -= 1 : Next
+        End While
         Dim n As Integer = index.Count
         Dim recur(n, n) As Boolean
         For Each row As DataRow In pairs.Rows

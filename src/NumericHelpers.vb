@@ -877,7 +877,7 @@ End Class
 ''' membership(record, level) is the class of the record when the tree is cut into level + 1
 ''' classes, categories(level) the height of that cut, for levels 1 to 19; clusters the number of
 ''' classes chosen (DataImportModule.12 marks it and takes it as the count of active variables): the
-''' one whose next merge rises most above the merge that formed it.
+''' one whose next merge rises most, as a ratio, above the merge that formed it.
 ''' </summary>
 Public NotInheritable Class CategoryCalculator
     Public Shared Sub calcola_categorie(ByVal records As Integer, ByVal variables As Integer, ByVal data As Array, ByRef clusters As Integer,
@@ -905,7 +905,7 @@ Public NotInheritable Class CategoryCalculator
         Next
         clusters = 2
         For groups As Integer = 3 To levels
-            If categories(groups - 1) - categories(groups) > categories(clusters - 1) - categories(clusters) Then clusters = groups
+            If categories(groups) > 0 AndAlso categories(groups - 1) * categories(clusters) > categories(clusters - 1) * categories(groups) Then clusters = groups
         Next
     End Sub
 End Class

@@ -150,6 +150,13 @@ Namespace GalleFen.Tests
                 ' 8 recurrent cells of 12 are on lines of two (in the order a, c, b, d only 6 of them were).
                 Assert.Equal(8 / 12, form.RecurrenceRate, 6)
                 Assert.Equal(1.0, form.Determinism, 6)
+                ' Items a, b, X, Y with the pairs a~Y, b~X, b~Y kept: X comes before Y (same i, j ascending),
+                ' and no recurrent cell then lies on a diagonal line.
+                pairs.Rows.Clear()
+                pairs.Rows.Add("a", "Y", "0.9") : pairs.Rows.Add("b", "X", "0.9") : pairs.Rows.Add("b", "Y", "0.9")
+                form.FillFrom(pairs)
+                Assert.Equal(6 / 12, form.RecurrenceRate, 6)
+                Assert.Equal(0.0, form.Determinism, 6)
             End Using
         End Sub
 

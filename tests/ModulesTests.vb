@@ -209,15 +209,15 @@ Public Class ModulesTests
 
     <Fact>
     Public Sub CategoryCalculator_CutsTheWardTreeLevelByLevel()
-        Dim data(4, 2) As Double
-        data(1, 1) = 0 : data(2, 1) = 0.1 : data(3, 1) = 5 : data(4, 1) = 5.2
+        Dim data(6, 2) As Double
+        data(1, 1) = 0 : data(2, 1) = 0.1 : data(3, 1) = 5 : data(4, 1) = 5.1 : data(5, 1) = 10 : data(6, 1) = 10.1
         Dim membership(,) As Integer = Nothing, categories() As Double = Nothing, chosen As Integer = 0
-        CategoryCalculator.calcola_categorie(4, 2, data, chosen, membership, categories)
-        ' Two tight pairs far apart: the two classes are chosen.
-        Assert.Equal(2, chosen)
-        Assert.Equal(membership(1, 1), membership(2, 1))
-        Assert.NotEqual(membership(1, 1), membership(3, 1))
-        Assert.Equal(4, Enumerable.Range(1, 4).Select(Function(r) membership(r, 3)).Distinct().Count())
+        CategoryCalculator.calcola_categorie(6, 2, data, chosen, membership, categories)
+        ' Three tight pairs far apart: the three classes are chosen (level 2), the pairs split last.
+        Assert.Equal(3, chosen)
+        Assert.Equal(membership(1, 2), membership(2, 2))
+        Assert.Equal(3, Enumerable.Range(1, 6).Select(Function(r) membership(r, 2)).Distinct().Count())
+        Assert.Equal(6, Enumerable.Range(1, 6).Select(Function(r) membership(r, 5)).Distinct().Count())
     End Sub
 
     ' --- more entry points the windows call ---
