@@ -136,7 +136,6 @@ Partial Module AppState
     Public CallerCode As Integer
     Public CampioneSpezzoni As Boolean
     Public CanRun As Boolean
-    Public CaseCount As Integer
     Public CaseLabels() As String
     Public CaseMode As Integer
     Public CategoriesEdited As Boolean
@@ -1419,7 +1418,6 @@ Partial Module AppState
     Public StopRecursion As Integer
     Public StopRequested As Boolean
     Public StoredCount As Integer
-    Public SubsetCount As Integer
     Public SubsetStage As Integer
     Public SubtitleMode As Integer
     Public SummarySource As Boolean

@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class ChartForm
 
     ''' <summary>
     ''' Builds the chart for the range given in the tertiary and quaternary combo boxes. It runs the
-    ''' scripts for the chosen mode, fills one subset for each of SubsetCount from that subset's
+    ''' scripts for the chosen mode, fills one subset for each of ClusterCount from that subset's
     ''' table, then sets limits, styles, titles and the menu. An out-of-range entry shows a message
     ''' and returns before the graph is reinitialised.
     ''' </summary>
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class ChartForm
         DS5.Columns.Add(StringTable2.GetString(858697325))
         DS5.Columns.Add(StringTable2.GetString(858697342))
 
-        ' For each row, finds the subset column from 1 to SubsetCount with the largest value. The
+        ' For each row, finds the subset column from 1 to ClusterCount with the largest value. The
         ' strict > keeps the first column on ties, so values 2, 5, 5 give column 2 and 5. A row
         ' whose values never exceed -99999 keeps column 0.
         For _rowIndex = 0 To (nhmer.Rows.Count - 1)
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class ChartForm
             Dim MAX_1 As Single = -99999
             Dim ST_MAX_1 As Short = 0
 
-            For J = 1 To AppState.SubsetCount
+            For J = 1 To AppState.ClusterCount
 
                 If nhmer.Rows(_rowIndex).Item(J) > MAX_1 Then
                     MAX_1 = nhmer.Rows(_rowIndex).Item(J)
@@ -291,7 +291,7 @@ Partial Friend NotInheritable Class ChartForm
                 For _rowIndex = 0 To (nhmer.Rows.Count - 1)
 
                     Dim SUB_1 As Single = 0
-                    For J = 1 To AppState.SubsetCount
+                    For J = 1 To AppState.ClusterCount
                         SUB_1 = SUB_1 + nhmer.Rows(_rowIndex).Item(J)
                     Next J
 
@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class ChartForm
 
         Dim MinX As Single = -9999 : Dim MaxX As Single = 9999 : Dim MinY As Single = -9999 : Dim MaxY As Single = 9999
 
-        GraphControl().PeData.Subsets = AppState.SubsetCount
+        GraphControl().PeData.Subsets = AppState.ClusterCount
 
         AppState.ProbePath = StringTable2.GetString(858694114)
         ' ProbeLength sets the point count here and also bounds the padding loop inside the subset
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class ChartForm
 
         I2 = 0
 
-        For _rowIndex = 0 To (AppState.SubsetCount - 1)
+        For _rowIndex = 0 To (AppState.ClusterCount - 1)
 
             AppState.ProbePath = StringTable2.GetString(858693653) & Trim(GetTertiaryComboBox().Text) & _
                 StringTable2.GetString(858693850) & Trim(GetQuaternaryComboBox().Text) & _
@@ -475,12 +475,12 @@ Partial Friend NotInheritable Class ChartForm
         ' before use and wraps after 5, so subsets 1 to 6 get 3, 5, 7, 9, 11 and then 3 again.
         gazi(1) = 3 : gazi(2) = 5 : gazi(3) = 7 : gazi(4) = 9 : gazi(5) = 11
 
-        Dim M1 As Integer = AppState.SubsetCount - 1
+        Dim M1 As Integer = AppState.ClusterCount - 1
 
         Dim Fory As Short = 0
 
         If AppState.UseAnnotations = False Then
-            For _rowIndex = 0 To (AppState.SubsetCount - 1)
+            For _rowIndex = 0 To (AppState.ClusterCount - 1)
 
                 Fory = Fory + 1
 

@@ -40,9 +40,9 @@ Partial Friend NotInheritable Class ChartForm
             AppState.ProbePath = StringTable2.GetString(858701572)
             AppState.ExecuteSql(AppState.ProbePath)
 
-            ' Files are numbered from 1. With a FileCount of zero, nothing runs and the summary
+            ' Files are numbered from 1. With a ClusterCount of zero, nothing runs and the summary
             ' table stays empty.
-            For fileIndex = 1 To AppState.FileCount
+            For fileIndex = 1 To AppState.ClusterCount
                 ' Str puts a leading space before non-negative numbers, so Trim is needed. For
                 ' example, Str(7) gives " 7" and Trim makes it "7".
                 fileText = Trim(Str(fileIndex))
@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class ChartForm
                     labelTable = New DataTable()
                     labelTable.Columns.Add(StringTable2.GetString(858394088))
                     labelTable.Columns.Add(StringTable2.GetString(858681589))
-                    For _rowIndex = 1 To AppState.FileCount
+                    For _rowIndex = 1 To AppState.ClusterCount
                         labelRow = labelTable.NewRow()
                         If _rowIndex < 10 Then
                             code = StringTable2.GetString(858418117) & Format(Trim(Str(_rowIndex)))
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class ChartForm
                     labelTable = New DataTable()
                     labelTable.Columns.Add(StringTable2.GetString(858394088))
                     labelTable.Columns.Add(StringTable2.GetString(858681589))
-                    For _rowIndex = 1 To AppState.FileCount
+                    For _rowIndex = 1 To AppState.ClusterCount
                         labelRow = labelTable.NewRow()
                         If _rowIndex < 10 Then
                             code = StringTable2.GetString(858418117) & Format(Trim(Str(_rowIndex)))
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class ChartForm
                 ' Fewer label rows than files means some files have no label. Then _filePaths(1)
                 ' is dropped and every label is rebuilt with another query. The result is saved
                 ' under the name that matches _isLocked.
-                If existingCount < AppState.FileCount Then
+                If existingCount < AppState.ClusterCount Then
                     AppState.DropTable(_filePaths(1))
                     If Not AppState._isLocked Then
                         AppState.ProbePath = StringTable2.GetString(858681383)
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class ChartForm
                     labelTable = New DataTable()
                     labelTable.Columns.Add(StringTable2.GetString(858394088))
                     labelTable.Columns.Add(StringTable2.GetString(858681589))
-                    For _rowIndex = 1 To AppState.FileCount
+                    For _rowIndex = 1 To AppState.ClusterCount
                         labelRow = labelTable.NewRow()
                         If _rowIndex < 10 Then
                             code = StringTable2.GetString(858418117) & Format(Trim(Str(_rowIndex)))
@@ -254,7 +254,7 @@ Partial Friend NotInheritable Class ChartForm
                 labelTable = New DataTable()
                 labelTable.Columns.Add(StringTable2.GetString(858394088))
                 labelTable.Columns.Add(StringTable2.GetString(858681589))
-                For _rowIndex = 1 To AppState.FileCount
+                For _rowIndex = 1 To AppState.ClusterCount
                     If _rowIndex < 10 Then
                         code = StringTable2.GetString(858418117) & Format(Trim(Str(_rowIndex)))
                     Else

@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class ChartForm
                 ' The chart is drawn only for fewer than 31 rows and at most 20 selected items.
                 ' Otherwise only the warning text is built. The export is still offered either
                 ' way.
-                If rowCount < 31 And AppState.SelectedCount <= 20 Then
+                If rowCount < 31 And AppState.ClusterCount <= 20 Then
                     ' The array is 1-based: slot 0 is unused and row i of the table is at index i
                     ' - 1.
                     rowTotals = New Long(rowCount) {}

@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class ChartForm
 
         GetGridView.Visible = False
 
-        Dim NSel As Int32 = AppState.CaseCount
+        Dim NSel As Int32 = AppState.ClusterCount
 
         Dim dv As DataTable
         Dim dt As DataTable
@@ -25,7 +25,7 @@ Partial Friend NotInheritable Class ChartForm
 
         ' More than 30 cases only triggers a warning; the chart is still built.
         If NSel > 30 Then
-            varGroup = AppState.Messages(647) & AppState.Messages(266) & AppState.Messages(146) & Str(AppState.CaseCount) & StringTable2.GetString(858672608) & AppState.Messages(527)
+            varGroup = AppState.Messages(647) & AppState.Messages(266) & AppState.Messages(146) & Str(AppState.ClusterCount) & StringTable2.GetString(858672608) & AppState.Messages(527)
             MsgBox(varGroup)
         End If
 
@@ -45,7 +45,7 @@ Partial Friend NotInheritable Class ChartForm
         MainGraph.PeFunction.Reset()
         ' Columns become subsets and cases become points, so Y is indexed (column, case).
         MainGraph.PeData.Subsets = AppState.ColumnCount
-        MainGraph.PeData.Points = AppState.CaseCount
+        MainGraph.PeData.Points = AppState.ClusterCount
 
         Dim LabelsMark As Short = 0
         If AppState.QueryExists(_filePaths(1)) = True Then
@@ -65,7 +65,7 @@ Partial Friend NotInheritable Class ChartForm
         Else
             ' Without the label query, cases are numbered from 1: the third case gets the prefix
             ' followed by "3".
-            For _rowIndex = 1 To AppState.CaseCount
+            For _rowIndex = 1 To AppState.ClusterCount
                 MainGraph.PeString.PointLabels(_rowIndex - 1) = StringTable2.GetString(858287121) & Trim(Str(CDbl(Trim(_rowIndex))))
             Next _rowIndex
         End If
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class ChartForm
 
         ' Table row _rowIndex - 1 holds case _rowIndex, and its values sit in columns 2 to
         ' ColumnCount + 1. Columns 0 and 1 are not plotted.
-        For _rowIndex = 1 To AppState.CaseCount
+        For _rowIndex = 1 To AppState.ClusterCount
             e = 0
             For CountCol = 2 To AppState.ColumnCount + 1
                 ' The Math function is called by a name taken from the string table, and e sums
@@ -226,9 +226,9 @@ Partial Friend NotInheritable Class ChartForm
             If AppState.ekz(5) <> LegendCombo.Text Then
                 AppState.ekz(5) = LegendCombo.Text
                 SelectionState = 0
-                ' DataGrid and Counts are addressed from index 1 to CaseCount.
-                For _rowIndex = 1 To AppState.CaseCount
-                    For i = 1 To AppState.CaseCount
+                ' DataGrid and Counts are addressed from index 1 to ClusterCount.
+                For _rowIndex = 1 To AppState.ClusterCount
+                    For i = 1 To AppState.ClusterCount
                         DataGrid(_rowIndex, i) = 0
                         Counts(_rowIndex) = 0
                     Next i

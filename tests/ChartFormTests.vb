@@ -247,6 +247,24 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The cluster bars draw one point per cluster (ChartForm.9's BuildPlot, whose
+        ''' refresh clears the same cells as ChartForm.16's) before they read the labels.</summary>
+        <Fact>
+        Public Sub ClusterBarsDrawOnePointPerCluster()
+            Dim saved = AppState.Connection
+            AppState.Connection = New System.Data.SqlClient.SqlConnection()
+            AppState.ClusterCount = 3
+            Try
+                Using form As New ChartForm()
+                    GetType(ChartForm).GetField("_filePaths", Flags).SetValue(form, New String() {"", "labels"})
+                    Assert.Throws(Of TargetInvocationException)(Sub() Raise(form, "BuildPlot"))
+                    Assert.Equal(3, form.MainGraph.PeData.Points)
+                End Using
+            Finally
+                AppState.Connection = saved : AppState.ClusterCount = 0
+            End Try
+        End Sub
+
         ''' <summary>The cluster plot accepts the positions its lists offer (1 to the cluster count,
         ''' ChartForm.6) and goes on to read its data, looping to the same count.</summary>
         <Fact>
