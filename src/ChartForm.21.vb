@@ -34,13 +34,13 @@ Partial Friend NotInheritable Class ChartForm
             End If
             ExportReport()
         Else
-            ' The summary table is dropped and recreated once, before the file loop, so every
-            ' file's rows below go into the same fresh table.
+            ' The summary table is dropped and recreated once, before the cluster loop, so every
+            ' cluster's rows below go into the same fresh table.
             AppState.DropTable(StringTable2.GetString(858307435))
             AppState.ProbePath = StringTable2.GetString(858701572)
             AppState.ExecuteSql(AppState.ProbePath)
 
-            ' Files are numbered from 1. With a ClusterCount of zero, nothing runs and the summary
+            ' Clusters are numbered from 1. With a ClusterCount of zero, nothing runs and the summary
             ' table stays empty.
             For fileIndex = 1 To AppState.ClusterCount
                 ' Str puts a leading space before non-negative numbers, so Trim is needed. For
@@ -115,7 +115,7 @@ Partial Friend NotInheritable Class ChartForm
                         End If
                         labelRow(StringTable2.GetString(858394088)) = StringTable2.GetString(858482030) & code
                         AppState.ProbePath = StringTable2.GetString(858701496) + code + StringTable2.GetString(858392976)
-                        ' labelText is reset for each file, so a value from the previous file is
+                        ' labelText is reset for each cluster, so a value from the previous cluster is
                         ' not carried into this row.
                         labelText = ""
                         AppState.GetScalarText(AppState.ProbePath, labelText)
@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class ChartForm
                     existingCount = CInt(AppState.ProbeLength)
                 End If
 
-                ' Fewer label rows than files means some files have no label. Then _filePaths(1)
+                ' Fewer label rows than clusters means some clusters have no label. Then _filePaths(1)
                 ' is dropped and every label is rebuilt with another query. The result is saved
                 ' under the name that matches _isLocked.
                 If existingCount < AppState.ClusterCount Then
@@ -244,8 +244,8 @@ Partial Friend NotInheritable Class ChartForm
 
         If AppState._isLocked Then
             ' The default labels are built only when the locked label table is missing. Both
-            ' columns get the same code, so each file is labelled by its own code. For example,
-            ' file 4 gets the 858482030 prefix, then the 858418117 prefix, then "4" in both
+            ' columns get the same code, so each cluster is labelled by its own code. For example,
+            ' cluster 4 gets the 858482030 prefix, then the 858418117 prefix, then "4" in both
             ' columns.
             If Not AppState.TableExists(StringTable2.GetString(858380373)) Then
                 AppState.DropTable(StringTable2.GetString(858380373))

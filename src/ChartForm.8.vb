@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class ChartForm
                         End If
                     Next
                 Next
-                ' The chart is drawn only for fewer than 31 rows and at most 20 selected items.
+                ' The chart is drawn only for fewer than 31 rows and at most 20 clusters.
                 ' Otherwise only the warning text is built. The export is still offered either
                 ' way.
                 If rowCount < 31 And AppState.ClusterCount <= 20 Then
@@ -220,7 +220,7 @@ Partial Friend NotInheritable Class ChartForm
                 GetGridView.Visible = False
                 If rowCount < 31 Then
                     ' warningText is set only when the chart was skipped. With fewer than 31 rows
-                    ' but more than 20 selected items, the plain prompt is used.
+                    ' but more than 20 clusters, the plain prompt is used.
                     answer = CShort(MsgBox(AppState.Messages(1406), MsgBoxStyle.YesNo Or MsgBoxStyle.Question))
                 Else
                     answer = CShort(MsgBox(warningText & StringTable2.GetString(858402043) & AppState.Messages(1406), MsgBoxStyle.YesNo Or MsgBoxStyle.Question))

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class ChartForm
     Inherits Form
 
     ''' <summary>
-    ''' Draws one bar per case with one subset per column, each value transformed and then divided
+    ''' Draws one bar per cluster with one subset per column, each value transformed and then divided
     ''' by its row total.
     ''' </summary>
     Private Sub BuildPlot()
@@ -23,14 +23,14 @@ Partial Friend NotInheritable Class ChartForm
         Dim sControlLabels As String
         Dim nLabel As Short
 
-        ' More than 30 cases only triggers a warning; the chart is still built.
+        ' More than 30 clusters only triggers a warning; the chart is still built.
         If NSel > 30 Then
             varGroup = AppState.Messages(647) & AppState.Messages(266) & AppState.Messages(146) & Str(AppState.ClusterCount) & StringTable2.GetString(858672608) & AppState.Messages(527)
             MsgBox(varGroup)
         End If
 
         varGroup = String.Empty
-        ' NSel is reused below as a plain loop counter, so the case count it held is dropped here.
+        ' NSel is reused below as a plain loop counter, so the cluster count it held is dropped here.
         NSel = 0
 
         GetRichTextBox.Visible = False
@@ -43,7 +43,7 @@ Partial Friend NotInheritable Class ChartForm
         MainGraph.PeFunction.Reinitialize()
         MainGraph.PeFunction.ReinitializeResetImage()
         MainGraph.PeFunction.Reset()
-        ' Columns become subsets and cases become points, so Y is indexed (column, case).
+        ' Columns become subsets and clusters become points, so Y is indexed (column, cluster).
         MainGraph.PeData.Subsets = AppState.ColumnCount
         MainGraph.PeData.Points = AppState.ClusterCount
 
@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class ChartForm
                 MainGraph.PeString.PointLabels(NSel) = dv.Rows(NSel)(1)
             Next NSel
         Else
-            ' Without the label query, cases are numbered from 1: the third case gets the prefix
+            ' Without the label query, clusters are numbered from 1: the third cluster gets the prefix
             ' followed by "3".
             For _rowIndex = 1 To AppState.ClusterCount
                 MainGraph.PeString.PointLabels(_rowIndex - 1) = StringTable2.GetString(858287121) & Trim(Str(CDbl(Trim(_rowIndex))))
@@ -74,7 +74,7 @@ Partial Friend NotInheritable Class ChartForm
 
         dt = AppState.QueryTable(AppState.ProbePath)
 
-        ' Table row _rowIndex - 1 holds case _rowIndex, and its values sit in columns 2 to
+        ' Table row _rowIndex - 1 holds cluster _rowIndex, and its values sit in columns 2 to
         ' ColumnCount + 1. Columns 0 and 1 are not plotted.
         For _rowIndex = 1 To AppState.ClusterCount
             e = 0
