@@ -251,17 +251,15 @@ Namespace GalleFen.Tests
         ''' refresh clears the same cells as ChartForm.16's) before they read the labels.</summary>
         <Fact>
         Public Sub ClusterBarsDrawOnePointPerCluster()
-            Dim saved = AppState.Connection
-            AppState.Connection = New System.Data.SqlClient.SqlConnection()
             AppState.ClusterCount = 3
             Try
                 Using form As New ChartForm()
                     GetType(ChartForm).GetField("_filePaths", Flags).SetValue(form, New String() {"", "labels"})
-                    Assert.Throws(Of TargetInvocationException)(Sub() Raise(form, "BuildPlot"))
+                    FailureWithoutServer(Sub() Raise(form, "BuildPlot"))
                     Assert.Equal(3, form.MainGraph.PeData.Points)
                 End Using
             Finally
-                AppState.Connection = saved : AppState.ClusterCount = 0
+                AppState.ClusterCount = 0
             End Try
         End Sub
 
@@ -269,19 +267,15 @@ Namespace GalleFen.Tests
         ''' ChartForm.6) and goes on to read its data, looping to the same count.</summary>
         <Fact>
         Public Sub ClusterPlotAcceptsPositionsUpToTheClusterCount()
-            Dim saved = AppState.Connection
-            AppState.Connection = New System.Data.SqlClient.SqlConnection()
             AppState.ClusterCount = 3
-            Using form As New ChartForm(), closer As New Timer With {.Interval = 150}
-                AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
-                closer.Start()
-                Try
+            Try
+                Using form As New ChartForm()
                     form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 3"
-                    Assert.Throws(Of TargetInvocationException)(Sub() Raise(form, "BuildPlot2"))
-                Finally
-                    AppState.Connection = saved : AppState.ClusterCount = 0
-                End Try
-            End Using
+                    FailureWithoutServer(Sub() Raise(form, "BuildPlot2"))
+                End Using
+            Finally
+                AppState.ClusterCount = 0
+            End Try
         End Sub
 
         ''' <summary>With ALL DATA chosen, the refresh draws one subset and one point per cluster, as
@@ -290,21 +284,18 @@ Namespace GalleFen.Tests
         ''' no server here the reader used is seen in the failure.</summary>
         <Fact>
         Public Sub AllDataRefreshDrawsTheClustersAndCountsTheRowsOfTheDocumentList()
-            Dim saved = AppState.Connection
-            AppState.Connection = New System.Data.SqlClient.SqlConnection()
             AppState.eky = False : AppState.ClusterCount = 2
             Try
                 Using form As New ChartForm()
                     form.LogRadio.Checked = True
                     form.LegendCombo.Items.Add(StringTable2.GetString(858402430))
                     form.LegendCombo.Text = StringTable2.GetString(858402430)
-                    Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Raise(form, "RefreshChart"))
-                    Assert.Contains("CountRows", ex.InnerException.StackTrace)
+                    Assert.Contains("CountRows", FailureWithoutServer(Sub() Raise(form, "RefreshChart")).StackTrace)
                     Assert.Equal(2, form.GraphMenu.PeData.Subsets)
                     Assert.Equal(StringTable2.GetString(858689585) & "2" & StringTable2.GetString(858689772), AppState.ProbePath)
                 End Using
             Finally
-                AppState.Connection = saved : AppState.ClusterCount = 0
+                AppState.ClusterCount = 0
             End Try
         End Sub
 

@@ -345,15 +345,12 @@ Namespace GalleFen.Tests
         ''' <summary>The chart window's OK counts the rows of its word query before it opens anything (MainForm9.7); with no server here the reader that counts is seen in the failure.</summary>
         <Fact>
         Public Sub ChartWindowOkCountsTheRowsOfTheWordQuery()
-            Dim saved = AppState.Connection
-            AppState.Connection = New System.Data.SqlClient.SqlConnection()
             AppState.AnalysisMode = 1
             Try
                 Dim form As New MainForm9()
-                Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty))
-                Assert.Contains("CountRows", ex.InnerException.StackTrace)
+                Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty)).StackTrace)
             Finally
-                AppState.Connection = saved : AppState.AnalysisMode = 0
+                AppState.AnalysisMode = 0
             End Try
         End Sub
 

@@ -52,28 +52,18 @@ Namespace GalleFen.Tests
         ''' (GalleryForm.5) and goes on to its statements, as ChartForm.18's twin checks the same boxes.</summary>
         <Fact>
         Public Sub FacetChartAcceptsPositionsUpToTheFactorCount()
-            Dim saved = AppState.Connection
-            AppState.Connection = New System.Data.SqlClient.SqlConnection()
             AppState.FactorCount = 3
-            Using answer As New Timer With {.Interval = 150}
-                AddHandler answer.Tick, Sub()
-                                            Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal)
-                                            If f IsNot Nothing Then f.Close()
-                                        End Sub
-                answer.Start()
-                Try
-                    Using form As New GalleryForm()
-                        form.LegendComboBox.Text = "2" : form.MarkerComboBox.Text = "3"
-                        Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Run(form, GetType(GalleryForm), "BuildGraph"))
-                        Assert.Contains("ExecuteSql", ex.InnerException.StackTrace)
-                        ' The word map of the same boxes (PlotResults, which GalleryForm.5 runs right after filling them) goes on too.
-                        AppState.CustomModeEnabled = True
-                        Assert.ThrowsAny(Of InvalidOperationException)(Sub() form.PlotResults())
-                    End Using
-                Finally
-                    AppState.Connection = saved : AppState.FactorCount = 0 : AppState.CustomModeEnabled = False
-                End Try
-            End Using
+            Try
+                Using form As New GalleryForm()
+                    form.LegendComboBox.Text = "2" : form.MarkerComboBox.Text = "3"
+                    Assert.Contains("ExecuteSql", FailureWithoutServer(Sub() Run(form, GetType(GalleryForm), "BuildGraph")).StackTrace)
+                    ' The word map of the same boxes (PlotResults, which GalleryForm.5 runs right after filling them) goes on too.
+                    AppState.CustomModeEnabled = True
+                    FailureWithoutServer(Sub() form.PlotResults())
+                End Using
+            Finally
+                AppState.FactorCount = 0 : AppState.CustomModeEnabled = False
+            End Try
         End Sub
 
         ''' <summary>A filter item checked in the fourth mode counts the cases the filter keeps before
@@ -81,20 +71,13 @@ Namespace GalleFen.Tests
         ''' seen in the failure.</summary>
         <Fact>
         Public Sub FilterItemCountsTheCasesItKeeps()
-            Dim saved = AppState.Connection
-            AppState.Connection = New System.Data.SqlClient.SqlConnection()
-            Try
-                Using form As New GalleryForm()
-                    AppState.ItemCheckEnabled = False
-                    form.ItemsView.Items.Add("x = 1").Checked = True
-                    AppState.ItemCheckEnabled = True
-                    form.GetRadioSlot04.Checked = True
-                    Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Run(form, GetType(GalleryForm), "OnListItemChecked", form.ItemsView, Nothing))
-                    Assert.Contains("CountRows", ex.InnerException.StackTrace)
-                End Using
-            Finally
-                AppState.Connection = saved
-            End Try
+            Using form As New GalleryForm()
+                AppState.ItemCheckEnabled = False
+                form.ItemsView.Items.Add("x = 1").Checked = True
+                AppState.ItemCheckEnabled = True
+                form.GetRadioSlot04.Checked = True
+                Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, GetType(GalleryForm), "OnListItemChecked", form.ItemsView, Nothing)).StackTrace)
+            End Using
         End Sub
 
         ''' <summary>The grid menu's second item switches between the expanded and the normal display

@@ -45,17 +45,14 @@ Namespace GalleFen.Tests
         ''' queries (MainForm9.7); with no server here the reader that counts is seen in the failure.</summary>
         <Fact>
         Public Sub AnalysisEntryCountsTheRowsOfTheTypeQuery()
-            Dim saved = AppState.Connection
-            AppState.Connection = New System.Data.SqlClient.SqlConnection()
             Try
                 Using form As MainForm8 = NewMainForm(1)
                     AppState.FormNumber = 4 : AppState.AnalysisType = 4 : AppState.AnalysisReady = True
                     Dim handler As MethodInfo = GetType(MainForm8).GetMethod("HandleMainMenuClick", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() handler.Invoke(form, New Object() {form, EventArgs.Empty}))
-                    Assert.Contains("CountRows", ex.InnerException.StackTrace)
+                    Assert.Contains("CountRows", FailureWithoutServer(Sub() handler.Invoke(form, New Object() {form, EventArgs.Empty})).StackTrace)
                 End Using
             Finally
-                AppState.Connection = saved : AppState.FormNumber = 0 : AppState.AnalysisType = 0 : AppState.AnalysisReady = False
+                AppState.FormNumber = 0 : AppState.AnalysisType = 0 : AppState.AnalysisReady = False
             End Try
         End Sub
 

@@ -22,4 +22,27 @@ Namespace GalleFen.Tests
 
     End Module
 
+    Friend Module NoServer
+
+        ''' <summary>Runs a step of the program (by reflection or directly) with a connection that has
+        ''' no server, closing any message it shows; gives the failure its first statement meets, whose
+        ''' stack names the reader the step used.</summary>
+        Friend Function FailureWithoutServer(action As Action) As Exception
+            Dim saved = AppState.Connection
+            AppState.Connection = New System.Data.SqlClient.SqlConnection()
+            Using closer As New Timer With {.Interval = 150}
+                AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+                closer.Start()
+                Try
+                    Dim failure As Exception = Record.Exception(action)
+                    Assert.NotNull(failure)
+                    Return If(TypeOf failure Is Reflection.TargetInvocationException, failure.InnerException, failure)
+                Finally
+                    AppState.Connection = saved
+                End Try
+            End Using
+        End Function
+
+    End Module
+
 End Namespace
