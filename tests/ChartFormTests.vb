@@ -247,29 +247,18 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The cluster bars draw one point per cluster (ChartForm.9's BuildPlot, whose
-        ''' refresh clears the same cells as ChartForm.16's) before they read the labels.</summary>
+        ''' <summary>The cluster charts take the cluster count their lists are filled to (ChartForm.6):
+        ''' the bars (ChartForm.9's BuildPlot, whose refresh clears the same cells as ChartForm.16's)
+        ''' draw one point per cluster before they read the labels, and the plot (BuildPlot2) accepts
+        ''' positions up to that count and goes on to read its data.</summary>
         <Fact>
-        Public Sub ClusterBarsDrawOnePointPerCluster()
+        Public Sub ClusterChartsTakeTheClusterCount()
             AppState.ClusterCount = 3
             Try
                 Using form As New ChartForm()
                     GetType(ChartForm).GetField("_filePaths", Flags).SetValue(form, New String() {"", "labels"})
                     FailureWithoutServer(Sub() Raise(form, "BuildPlot"))
                     Assert.Equal(3, form.MainGraph.PeData.Points)
-                End Using
-            Finally
-                AppState.ClusterCount = 0
-            End Try
-        End Sub
-
-        ''' <summary>The cluster plot accepts the positions its lists offer (1 to the cluster count,
-        ''' ChartForm.6) and goes on to read its data, looping to the same count.</summary>
-        <Fact>
-        Public Sub ClusterPlotAcceptsPositionsUpToTheClusterCount()
-            AppState.ClusterCount = 3
-            Try
-                Using form As New ChartForm()
                     form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 3"
                     FailureWithoutServer(Sub() Raise(form, "BuildPlot2"))
                 End Using

@@ -116,7 +116,7 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
-        Public Sub RecurrenceMeasuresFollowTheThreshold()
+        Public Sub RecurrenceMeasuresFollowTheThresholdAndTheWritersOrder()
             ' Items a-b-c-d in a chain: a~b, b~c, c~d recur at 0.5 (c~d just reaches it); a~c only at 0.3.
             Dim pairs As New DataTable
             pairs.Columns.Add("i") : pairs.Columns.Add("j") : pairs.Columns.Add("s")
@@ -132,19 +132,12 @@ Namespace GalleFen.Tests
                 ' Every pair recurs; a~c adds two isolated cells: 8 of 12, 6 of them on lines.
                 Assert.Equal(8 / 12, form.RecurrenceRate, 6)
                 Assert.Equal(6 / 8, form.Determinism, 6)
-            End Using
-        End Sub
-
-        <Fact>
-        Public Sub RecurrenceKeepsTheItemOrderOfThePairTableWhenAnEarlyPairIsMissing()
-            ' DataImportModule.3 writes the pairs of the items a, b, c, d as i < j, item by item, and leaves
-            ' out a pair of no similarity (here a~b and a~d), so the table starts with a~c although b comes
-            ' before c; MainForm10.41's option hands that table to FillFrom (FormRQA_Load).
-            Dim pairs As New DataTable
-            pairs.Columns.Add("i") : pairs.Columns.Add("j") : pairs.Columns.Add("s")
-            pairs.Rows.Add("a", "c", "0.9") : pairs.Rows.Add("b", "c", "0.9")
-            pairs.Rows.Add("b", "d", "0.9") : pairs.Rows.Add("c", "d", "0.9")
-            Using form As New FormRQA
+                ' DataImportModule.3 writes the pairs of the items a, b, c, d as i < j, item by item, and
+                ' leaves out a pair of no similarity (here a~b and a~d), so the table starts with a~c
+                ' although b comes before c; MainForm10.41's option hands that table to FillFrom.
+                pairs.Rows.Clear()
+                pairs.Rows.Add("a", "c", "0.9") : pairs.Rows.Add("b", "c", "0.9")
+                pairs.Rows.Add("b", "d", "0.9") : pairs.Rows.Add("c", "d", "0.9")
                 form.FillFrom(pairs)
                 ' In the order a, b, c, d: a~c and b~d lie on one diagonal, b~c and c~d on the next, so all
                 ' 8 recurrent cells of 12 are on lines of two (in the order a, c, b, d only 6 of them were).
