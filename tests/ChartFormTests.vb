@@ -260,7 +260,7 @@ Namespace GalleFen.Tests
                     FailureWithoutServer(Sub() Raise(form, "BuildPlot"))
                     Assert.Equal(3, form.MainGraph.PeData.Points)
                     form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 3"
-                    FailureWithoutServer(Sub() Raise(form, "BuildPlot2"))
+                    Assert.Contains("FileOpenByLng", FailureWithoutServer(Sub() Raise(form, "BuildPlot2")).StackTrace)
                 End Using
             Finally
                 AppState.ClusterCount = 0

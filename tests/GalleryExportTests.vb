@@ -59,7 +59,7 @@ Namespace GalleFen.Tests
                     Assert.Contains("ExecuteSql", FailureWithoutServer(Sub() Run(form, GetType(GalleryForm), "BuildGraph")).StackTrace)
                     ' The word map of the same boxes (PlotResults, which GalleryForm.5 runs right after filling them) goes on too.
                     AppState.CustomModeEnabled = True
-                    FailureWithoutServer(Sub() form.PlotResults())
+                    Assert.Contains("TableExists", FailureWithoutServer(Sub() form.PlotResults()).StackTrace)
                 End Using
             Finally
                 AppState.FactorCount = 0 : AppState.CustomModeEnabled = False

@@ -29,11 +29,11 @@ Namespace GalleFen.Tests
         ''' stack names the reader the step used.</summary>
         Friend Function FailureWithoutServer(action As Action) As Exception
             Dim saved = AppState.Connection
-            AppState.Connection = New System.Data.SqlClient.SqlConnection()
             Using closer As New Timer With {.Interval = 150}
                 AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
                 closer.Start()
                 Try
+                    AppState.Connection = New System.Data.SqlClient.SqlConnection()
                     Dim failure As Exception = Record.Exception(action)
                     Assert.NotNull(failure)
                     Return If(TypeOf failure Is Reflection.TargetInvocationException, failure.InnerException, failure)
