@@ -335,7 +335,7 @@ Namespace GalleFen.Tests
             AppState.EventsEnabled = True
             Try
                 ' The analysis that follows reads the database, which fails here.
-                Assert.ThrowsAny(Of Exception)(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty))
+                FailureWithoutServer(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty))
                 Assert.Equal(7, CInt(AppState.CrossingTotal))
             Finally
                 AppState.OpenModeActive = 0 : AppState.EventsEnabled = False

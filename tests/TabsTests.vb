@@ -70,7 +70,7 @@ Namespace GalleFen.Tests
                     AppState.ele = isMap
                     Using form As New FormTabCharts()
                         ' BuildChart3 then reads the database, which fails here after the title is set.
-                        Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "ApplyTabSelection", form, EventArgs.Empty))
+                        FailureWithoutServer(Sub() Raise(form, "ApplyTabSelection", form, EventArgs.Empty))
                         Assert.Equal(If(isMap, StringTable2.GetString(858585082), StringTable2.GetString(858584996) & "UNIT" & StringTable2.GetString(858405935)), form.Text)
                     End Using
                 Next
