@@ -264,12 +264,12 @@ Partial Friend NotInheritable Class ChartForm
         PlotStyle = 1
         STRtitolo = "-"
         GraphControl.PeAnnotation.Show = False
+        Call AppState.InitializeGraph(GraphControl)
+        Call ChartConfigurator.ConfigureChart(GraphControl, Text, X, Y, Z, RowsCount, PlotStyle, STRtitolo)
         ' RowsCount becomes the row count plus one to match the 1-based arrays. The loop "1 To
         ' RowsCount - 1" then reaches every filled slot. The 50 and 20 thresholds below test this
         ' raised value, so 49 rows already counts as 50.
         RowsCount = RowsCount + 1
-        Call AppState.InitializeGraph(GraphControl)
-        Call ChartConfigurator.ConfigureChart(GraphControl, Text, X, Y, Z, RowsCount, PlotStyle, STRtitolo)
         ' Rnd with a negative argument followed by Randomize reseeds the generator to a fixed
         ' state. Any Rnd sequence after this point repeats on every redraw.
         Rnd(-1) : Randomize(0)

@@ -93,7 +93,7 @@ Partial Public Class FormTabCharts
                     ' The radius grows as a word's value falls below the reference. With reference
                     ' 40, a word at 40 gets radius 40 and a word at 20 gets 40 * (40 / 20) = 80.
                     x_mm(i3 + 1) = AppState.ProfileBase * (AppState.ProfileBase / MyTabProfilo.Rows(i3)(1))
-                    If i3 = 1 Then x_mm(i3 + 1) = AppState.ProfileBase
+                    If i3 = 0 Then x_mm(i3 + 1) = AppState.ProfileBase
                 Next i3
 
                 ' -----------------------------------------------------------------------------------------------------------------

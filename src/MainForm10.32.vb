@@ -359,7 +359,7 @@ Partial Friend NotInheritable Class MainForm10
             Dim TabellaRighe As DataRow = Tabellazio.NewRow
             ' The identifier column and the joined column both take their values from the per-text
             ' query, not from the descriptor table.
-            TabellaRighe(StringTable2.GetText(858405189)) = SelkAnalTabella.Rows(_rowIndex).Item(0)
+            TabellaRighe(StringTable2.GetText(858405189)) = SelkAnalTabella.Rows(0).Item(0)
             For _columnIndex = 0 To SelkAnalTabella.Rows.Count - 1
                 ' Each per-text row adds its column 1 value passed through a late-bound Strings
                 ' function, then a separator, then its column 2 value formatted with one substring
