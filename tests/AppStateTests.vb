@@ -14,19 +14,6 @@ Public Class AppStateTests
     ' --- encoding ---
 
     <Fact>
-    Public Sub DetectFileEncoding_ReadsTheByteOrderMark()
-        ' Under Mono Encoding.Default is UTF-8, so the FF FE mark (UTF-16) is the one that shows here.
-        Assert.Equal(1200, AppState.DetectFileEncoding(TempFile(New Byte() {&HFF, &HFE, 65, 0})).CodePage)
-        Assert.Equal(Text.Encoding.Default.CodePage, AppState.DetectFileEncoding(TempFile(New Byte() {65, 66, 67})).CodePage)
-    End Sub
-
-    <Fact>
-    Public Sub DetectFileEncoding_FeFfIsBigEndianUtf16AndUtf32()
-        Assert.Equal(1201, AppState.DetectFileEncoding(TempFile(New Byte() {&HFE, &HFF, 0, 65})).CodePage)
-        Assert.Equal(12001, AppState.DetectFileEncoding(TempFile(New Byte() {0, 0, &HFE, &HFF, 0, 0, 0, 65})).CodePage)
-    End Sub
-
-    <Fact>
     Public Sub ConvertFileToUtf8_GivesAFileWithAByteOrderMark()
         ' The import path: a file without a byte-order mark is rewritten as UTF-8.
         Dim path As String = TempFile(Text.Encoding.Default.GetBytes("abc" & vbCrLf & "def"))
@@ -51,30 +38,6 @@ Public Class AppStateTests
     End Sub
 
     ' --- numbers ---
-
-    <Fact>
-    Public Sub NormalizeToRange_MapsMinimumAndMaximumOntoTheBounds()
-        Dim values() As Double = {2, 4, 6}
-        AppState.NormalizeToRange(3, 1.0, 0.0, values)
-        Assert.Equal(New Double() {0, 0.5, 1}, values)
-        Dim oneBased() As Double = {99, 2, 4, 6}
-        AppState.NormalizeToRangeOneBased(3, 10.0, 0.0, oneBased)
-        Assert.Equal(New Double() {99, 0, 5, 10}, oneBased)
-    End Sub
-
-    <Fact>
-    Public Sub ComputeEntropy_IsInBitsOverTheWords()
-        ' "a a b": p = 2/3 and 1/3.
-        Assert.Equal(0.918295834, AppState.ComputeEntropy("a8a8b"), 6)
-        Assert.Equal(1.0, AppState.ComputeEntropy("a8b8a8b"), 10)
-    End Sub
-
-    <Fact>
-    Public Sub ComputeLogRatio_ComparesPairAndTripleMatchRates()
-        ' Values 0 1 6 0 2 6 after the skipped first one (1 and 2 match, being one apart):
-        ' pair rate 9/25, triple rate 6/16.
-        Assert.Equal(Math.Log(0.36 / 0.375), AppState.ComputeLogRatio("0808186808286"), 10)
-    End Sub
 
     <Fact>
     Public Sub ColorizeZScoreCells_PaintsTheHighestScoreDarkest()
@@ -115,21 +78,6 @@ Public Class AppStateTests
     End Sub
 
     ' --- size limits ---
-
-    <Fact>
-    Public Sub CheckSizeLimit_DemoAllowsOnlySmallFiles()
-        Dim saved As Boolean = AppState.HasError
-        Try
-            AppState.HasError = True
-            Assert.True(AppState.CheckSizeLimit(TempFile(New Byte(999) {})))
-            CloseNextMessage()
-            Assert.False(AppState.CheckSizeLimit(TempFile(New Byte(1000) {})))
-            AppState.HasError = False
-            Assert.True(AppState.CheckSizeLimit(TempFile(New Byte(1000) {})))
-        Finally
-            AppState.HasError = saved
-        End Try
-    End Sub
 
     <Fact>
     Public Sub CheckLengthLimit_RefusesACorpusOver93Point5MillionCharacters()

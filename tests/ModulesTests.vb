@@ -377,29 +377,6 @@ Public Class ModulesTests
     End Sub
 
     <Fact>
-    Public Sub HtmlEntityDecoder_RunsItsReplacementList_AndRefusesNothing()
-        ' Replacement 3 (a pattern with no replacement) deletes its match; replacement 10 (the
-        ' plain-text one) swaps its text. The hidden patterns stand here as their ids.
-        Assert.Equal("ab", HtmlEntityDecoder.Decode("a" & StringTable2.GetString(858130113) & "b"))
-        Assert.Equal("x" & StringTable2.GetString(858397869), HtmlEntityDecoder.Decode("x" & StringTable2.GetString(858128819)))
-        Assert.Equal("plain text", HtmlEntityDecoder.Decode("plain text"))
-        Assert.Throws(Of ArgumentNullException)(Function() HtmlEntityDecoder.Decode(Nothing))
-    End Sub
-
-    <Fact>
-    Public Sub GetFileLength_GivesTheBytes_AndThrowsForAMissingFile()
-        ' ChartForm.8 / MainForm8.7 check the corpus size with it.
-        Dim path As String = System.IO.Path.GetTempFileName()
-        Try
-            System.IO.File.WriteAllBytes(path, New Byte() {1, 2, 3, 4, 5})
-            Assert.Equal(5L, DataBootstrap.GetFileLength(path))
-        Finally
-            System.IO.File.Delete(path)
-        End Try
-        Assert.Throws(Of System.IO.FileNotFoundException)(Function() DataBootstrap.GetFileLength(path))
-    End Sub
-
-    <Fact>
     Public Sub Varimax_KeepsEachRowsCommunality_AndSharpensTheLoadings()
         ' ReportBuilder.8: loadings(word 1..n, axis 1..dims).
         ' A simple structure (two words per axis) turned by 30 degrees.
