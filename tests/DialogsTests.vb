@@ -103,6 +103,21 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The concordance report is refused without RadioButton4 or over 500 rows; 500 rows go on to the save dialog.</summary>
+        <Fact>
+        Public Sub ReportIsRefusedWithoutRadioButtonFourAndOverFiveHundredRows()
+            Using form As ConfigForm = NewConfigForm("a b")
+                form.RadioButton4.Checked = False
+                Assert.Equal({StringTable2.GetString(858300676)}, ShownBy(Sub() ClickOn(form.Button15)))
+                form.RadioButton4.Checked = True
+                form.DataGrid1.ColumnCount = 3 : form.DataGrid1.RowCount = 501
+                Assert.Equal({StringTable2.GetString(858300891)}, ShownBy(Sub() ClickOn(form.Button15)))
+                ' Mono rejects the dialog's hidden filter, so going on shows as that failure.
+                form.DataGrid1.RowCount = 500
+                Assert.IsType(Of ArgumentException)(Record.Exception(Sub() ShownBy(Sub() ClickOn(form.Button15)))?.InnerException)
+            End Using
+        End Sub
+
         <Fact>
         Public Sub CoOccurrenceSearchWithoutAWordStopsBeforeTheQuery()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -115,6 +130,26 @@ Namespace GalleFen.Tests
                 Assert.Single(shown)
                 Assert.False(form.StemPanel.Enabled)
                 Assert.Null(form.ResultsGrid.DataSource)
+            End Using
+        End Sub
+
+        ''' <summary>The row menu warns on an empty grid before any export; the cell menu switches the cell display and its caption.</summary>
+        <Fact>
+        Public Sub CoOccurrenceMenusWarnOnAnEmptyGridAndSwitchTheCellDisplay()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.Messages(744) = "normal" : AppState.Messages(953) = "expanded"
+            Dim caption = Function(choice As String) StringTable2.GetString(858307564) & choice & StringTable2.GetString(858397353)
+            Dim choose = Sub(menu As ToolStrip, item As ToolStripItem) GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(menu, New Object() {New ToolStripItemClickedEventArgs(item)})
+            Using form As New MainForm6()
+                form.RowMenu.Items(0).Text = AppState.Messages(1735)
+                Assert.Equal({StringTable2.GetString(858605662)}, ShownBy(Sub() choose(form.RowMenu, form.RowMenu.Items(0))))
+                form.ResultsGrid.Columns.Add("word", "word") : form.ResultsGrid.Rows.Add("alpha")
+                form.CellMenu.Items(1).Text = caption("expanded")
+                AppState.CellMenuOption = False
+                ShownBy(Sub() choose(form.CellMenu, form.CellMenu.Items(1)))
+                Assert.True(AppState.CellMenuOption)
+                Assert.Equal(caption("normal"), form.CellMenu.Items(1).Text)
+                Assert.Equal("ALPHA - WORD: ALPHA", CType(GetType(MainForm6).GetMethod("GetToolStripTextBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), ToolStripTextBox).Text)
             End Using
         End Sub
 

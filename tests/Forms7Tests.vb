@@ -196,6 +196,26 @@ Namespace GalleFen.Tests
             Assert.Equal(0, form.ProfileComboBox.Items.Count)
         End Sub
 
+        ''' <summary>The chart of selected rows takes 3 to 21 rows: 2 do nothing, 22 are refused, 3 and 21 go on to the tables.</summary>
+        <Fact>
+        Public Sub WordWindowChartsThreeToTwentyOneSelectedRows()
+            AppState.IsReady = True : AppState.ColumnCounter = 0
+            Dim form As New MainForm7()
+            ShownBy(Sub()
+                        form.DisabledRadio.Checked = True : form.EnabledRadio.Checked = True
+                    End Sub)
+            form.ResultsGrid.ColumnCount = 2 : form.ResultsGrid.RowCount = 22
+            Dim choose = Sub(count As Integer)
+                             form.ResultsGrid.ClearSelection()
+                             For i As Integer = 0 To count - 1 : form.ResultsGrid.Rows(i).Selected = True : Next
+                         End Sub
+            Dim click As Action = Sub() Run(form.NextButton, "OnClick", EventArgs.Empty)
+            choose(2) : Assert.Empty(ShownBy(click))
+            choose(22) : Assert.Equal({StringTable2.GetString(858640610)}, ShownBy(click))
+            choose(3) : Assert.Contains("DropTable", FailureWithoutServer(click).StackTrace)
+            choose(21) : Assert.Contains("DropTable", FailureWithoutServer(click).StackTrace)
+        End Sub
+
         ''' <summary>Narrowed, the word, co-occurrence and cluster chart windows fold their logo as the
         ''' other windows do; the rest of the word window's toolbar stays.</summary>
         <Fact>

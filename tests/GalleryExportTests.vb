@@ -6,7 +6,7 @@ Namespace GalleFen.Tests
     ''' <summary>
     ''' GalleryForm (the analysis gallery) and ExportForm (network export and cluster analysis):
     ''' their jobs run through the forms' own handlers, raised as the joined events raise them. The
-    ''' forms are created, not shown; the paths taken here do not reach the database.
+    ''' forms are created, not shown; the paths taken here stop before the database or at its first call.
     ''' </summary>
     Public Class GalleryExportTests
 
@@ -167,6 +167,21 @@ Namespace GalleFen.Tests
                 Assert.True(form.IsDisposed)
             End Using
             AppState.StartMode = startMode
+        End Sub
+
+        ''' <summary>The network check refuses mode 3 with bModAbb set before it reads the work tables, which it reads otherwise.</summary>
+        <Fact>
+        Public Sub NetworkCheckRefusesModeThreeWithBModAbbBeforeTheTables()
+            AppState.nTM = 3 : AppState.bModAbb = 1
+            Try
+                Using form As New ExportForm()
+                    Assert.Equal({StringTable2.GetString(858759737)}, ShownBy(Sub() Run(form.sixthButton, GetType(Control), "OnClick", EventArgs.Empty)))
+                    AppState.bModAbb = 0
+                    Assert.Contains("TableExists", FailureWithoutServer(Sub() Run(form.sixthButton, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+                End Using
+            Finally
+                AppState.nTM = 0 : AppState.bModAbb = 0
+            End Try
         End Sub
 
     End Class

@@ -234,6 +234,23 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The language list's second entry sets unit 4 (the culture that follows is a hidden id here and stops the switch).</summary>
+        <Fact>
+        Public Sub LanguageListSecondEntryChoosesUnitFour()
+            Dim culture As String = AppState.CultureName
+            Using form As MainForm8 = NewMainForm(1)
+                AppState.IsReady = True
+                Try
+                    form.SetComboBox29.Items.AddRange({858351330, 858351340, 858351358, 858351305}.Select(Function(id) CObj(StringTable2.GetString(id))).ToArray())
+                    form.SetComboBox29.SelectedIndex = 1
+                    Record.Exception(Sub() ShownBy(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.SetComboBox29, {EventArgs.Empty})))
+                    Assert.Equal(4, CInt(AppState.UnitIndex))
+                Finally
+                    AppState.UnitIndex = 1 : AppState.CultureName = culture
+                End Try
+            End Using
+        End Sub
+
         <Fact>
         Public Sub ConcordanceStepsItemWithoutACorpusOnlyWarns()
             Using form As MainForm8 = NewMainForm(1)

@@ -115,9 +115,9 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The dialog's OK lets the import go on (Counters(10) not 2); closing it otherwise stops it.</summary>
+        ''' <summary>The dialog's OK lets the import go on (Counters(10) not 2); closing it otherwise, or its reset, stops it.</summary>
         <Fact>
-        Public Sub CorpusDialogOkGoesOnAndCloseStopsTheImport()
+        Public Sub CorpusDialogOkGoesOnAndCloseOrResetStopsTheImport()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             AppState.ReadMode = 0 : AppState.SelectionType = 1 : AppState.CategoriesEdited = True
             AppState.Counters(10) = 0
@@ -131,6 +131,14 @@ Namespace GalleFen.Tests
             form.Show()
             form.Close()
             Assert.Equal(2, AppState.Counters(10))
+            ' Reset ends the import and closes even in ReadMode 999, where a plain close goes on.
+            AppState.Counters(10) = 0 : AppState.ReadMode = 999
+            form = New MainForm3()
+            form.Show()
+            form.ResetButton.PerformClick()
+            Assert.Equal(2, AppState.Counters(10))
+            Assert.Equal(0, AppState.ReadMode)
+            Assert.True(form.IsDisposed)
         End Sub
 
         ''' <summary>The dialog's one-text tool rewrites the corpus file as one line, each line

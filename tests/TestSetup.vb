@@ -45,4 +45,27 @@ Namespace GalleFen.Tests
 
     End Module
 
+    Friend Module MessageBoxes
+
+        ''' <summary>Runs the action, closing each modal window it opens; gives the text of each
+        ''' message box (Mono's MessageBoxForm keeps it in msgbox_text) or the class name of any
+        ''' other window.</summary>
+        Friend Function ShownBy(action As Action) As String()
+            Dim shown As New List(Of String)
+            Using closer As New Timer With {.Interval = 150}
+                AddHandler closer.Tick, Sub()
+                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Modal).ToList()
+                                                Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                                shown.Add(If(text Is Nothing, f.GetType().Name, CStr(text.GetValue(f))))
+                                                f.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                action()
+            End Using
+            Return shown.ToArray()
+        End Function
+
+    End Module
+
 End Namespace
