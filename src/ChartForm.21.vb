@@ -407,6 +407,7 @@ Partial Friend NotInheritable Class ChartForm
             AppState.ProbePath = StringTable2.GetString(858281290)
             typeTable = AppState.GetTable(AppState.ProbePath)
             rowCount = typeTable.Rows.Count
+            selectedText = typeTable.Rows(0)(0)
             ChartTypeCombo.Items.Clear()
             _rowIndex = 0
             For _rowIndex = 0 To rowCount - 1

@@ -609,6 +609,7 @@ Partial Friend NotInheritable Class ChartForm
                                 AppState.ProbePath = StringTable2.GetString(858281290)
                                 classesTable = AppState.ReadExchangeFile(AppState.ProbePath)
                                 itemCount = classesTable.Rows.Count
+                                selectedClass = classesTable.Rows(0)(0)
                                 _rowIndex = 0
                                 For _rowIndex = 0 To itemCount - 1
                                     If classesTable.Rows(_rowIndex)(0) <> StringTable2.GetString(858392990) Then

@@ -648,6 +648,7 @@ Partial Class ChartForm
                             AppState.ProbePath = StringTable2.GetString(858281290)
                             groupsTable = AppState.GetTable(AppState.ProbePath)
                             rowCount = groupsTable.Rows.Count
+                            selectedItem = groupsTable.Rows(0)(0)
                             _rowIndex = 0
                             For _rowIndex = 0 To rowCount - 1
                                 If groupsTable.Rows(_rowIndex)(0) <> StringTable2.GetString(858392990) Then

@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class MainForm8
             ' When elw is not an existing folder, the statistics folder becomes the selected
             ' file's parent folder plus a fixed suffix.
             If Not ForStatistics.Exists Then AppState.elw = ForStatistics.Parent.FullName + StringTable2.GetString(858364798)
-            Dim A1 As String = Nothing
+            Dim A1 As String = WorksheetOnly
             Dim SS As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + StringTable2.GetString(858364742)
 
             ' An empty register is created first, so the reader below always finds the file.

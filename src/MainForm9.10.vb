@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class MainForm9
 
         Dim er As String = StringTable2.GetString(858409556) : CheckTrialRegistry(er)
 
-        If AnalysisMode = 4 Then ProbePath = StringTable2.GetString(858409514) Else ProbePath = StringTable2.GetString(858409627)
+        If emu = 4 Then ProbePath = StringTable2.GetString(858409514) Else ProbePath = StringTable2.GetString(858409627)
 
         ExecuteCommand(ProbePath)
 
@@ -86,7 +86,7 @@ Partial Friend NotInheritable Class MainForm9
 
         er = StringTable2.GetString(858409556) : CheckTrialRegistry(er)
 
-        AnalysisMode = AnalysisMode
+        emu = emu
 
         If emu = 13 Then
             ChartTitle = Messages(1151) & StringTable2.GetString(858417079)
@@ -95,7 +95,7 @@ Partial Friend NotInheritable Class MainForm9
         End If
 
         ' This overrides the title chosen above.
-        If AnalysisMode = 10 Or ekz(11) = StringTable2.GetString(858417037) Or ekz(11) = StringTable2.GetString(858391274) Or ekz(11) = StringTable2.GetString(858416738) Then ChartTitle = Messages(1151) & StringTable2.GetString(858417031) & Messages(672)
+        If emu = 10 Or ekz(11) = StringTable2.GetString(858417037) Or ekz(11) = StringTable2.GetString(858391274) Or ekz(11) = StringTable2.GetString(858416738) Then ChartTitle = Messages(1151) & StringTable2.GetString(858417031) & Messages(672)
 
         ChartSubtitle = StringTable2.GetString(858403443) & Str(cop3) & StringTable2.GetString(858403395) & Str(cop4) & StringTable2.GetString(858414226) & Str(cop5)
 
