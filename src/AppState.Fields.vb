@@ -1091,17 +1091,6 @@ Partial Module AppState
             Return elr
         End Get
     End Property
-    ' MainForm8.9's name for emu: it sets 1 or 2 just before opening the gallery, whose options dialog
-    ' (GalleryForm.8 ShowOptionsDialog) opens MainForm4, whose load picks its list by emu Case 1 to 4;
-    ' 3 or 4 before MainForm9, whose bubble step (MainForm9.10) tests emu = 4. No emu name sets 1, 2 or 4.
-    Public Property ProcessType As Integer
-        Get
-            Return emu
-        End Get
-        Set(value As Integer)
-            emu = value
-        End Set
-    End Property
     ' ChartForm's report step: GenerateReport sets elm to 1414 that RunWorkflow reads here.
     Public ReadOnly Property ProductCode As Integer
         Get

@@ -75,7 +75,7 @@ Partial Friend NotInheritable Class MainForm8
                     ' OpenConfirmed 0 means the options were not confirmed, so nothing is loaded.
                     If AppState.OpenConfirmed = 0 Then Exit Sub
                     If AppState.OpenModeActive = 1 Then
-                        AppState.ProcessType = 7
+                        AppState.emu = 7
                         Me.StatusLabel().Visible = True
                         Me.StatusLabel().Refresh()
                         AppState.MenuState = 4
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class MainForm8
                             End If
 
                         End If
-                        AppState.ProcessType = 7 : AppState.MenuState = 4
+                        AppState.emu = 7 : AppState.MenuState = 4
                         AppState.IsIdle = False
                         DataImportModule.RunStartup()
                         If AppState.ReadMode = 999 Then
@@ -322,12 +322,13 @@ Partial Friend NotInheritable Class MainForm8
                             Exit Sub
                         End If
                         ' An empty ekz(1) means no table was selected. That gives
-                        ' ProcessType 1 here, and 3 in the branches below. A selection gives 2 or
-                        ' 4.
+                        ' emu 1 here, and 3 in the branches below. A selection gives 2 or
+                        ' 4. MainForm4's load (from the gallery's options) and MainForm9.10's
+                        ' bubble step read them.
                         If AppState.ekz(1) = String.Empty Then
-                            AppState.ProcessType = 1
+                            AppState.emu = 1
                         Else
-                            AppState.ProcessType = 2
+                            AppState.emu = 2
                         End If
                         AppState.DialogOpen = True : AppState.AnalysisActive = 1 : AppState.IsIdle = False : AppState.ReadMode = 0 : AppState.StopRequested = False
                         Dim cc As New GalleryForm : cc.WindowState = FormWindowState.Minimized
@@ -342,9 +343,9 @@ Partial Friend NotInheritable Class MainForm8
                         RefreshForm()
                     Case StringTable2.GetText(858417037)
                         If AppState.ekz(1) = String.Empty Then
-                            AppState.ProcessType = 3
+                            AppState.emu = 3
                         Else
-                            AppState.ProcessType = 4
+                            AppState.emu = 4
                         End If
                         AppState.ThemesActive = True
                         Cursor.Current = Cursors.WaitCursor
@@ -380,9 +381,9 @@ Partial Friend NotInheritable Class MainForm8
                         End If
                     Case StringTable2.GetText(858391274)
                         If AppState.ekz(1) = String.Empty Then
-                            AppState.ProcessType = 3
+                            AppState.emu = 3
                         Else
-                            AppState.ProcessType = 4
+                            AppState.emu = 4
                         End If
                         AppState.ThemesActive = True
                         Cursor.Current = Cursors.WaitCursor

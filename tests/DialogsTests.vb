@@ -114,7 +114,9 @@ Namespace GalleFen.Tests
                 Assert.Equal({StringTable2.GetString(858300891)}, ShownBy(Sub() ClickOn(form.Button15)))
                 ' Mono rejects the dialog's hidden filter, so going on shows as that failure.
                 form.DataGrid1.RowCount = 500
-                Assert.IsType(Of ArgumentException)(Record.Exception(Sub() ShownBy(Sub() ClickOn(form.Button15)))?.InnerException)
+                Dim failure As Exception = Record.Exception(Sub() ShownBy(Sub() ClickOn(form.Button15)))?.InnerException
+                Assert.IsType(Of ArgumentException)(failure)
+                Assert.Contains("set_Filter", failure.StackTrace)
             End Using
         End Sub
 
