@@ -152,7 +152,7 @@ Partial Friend Class OptionsDialog2
                         K1 = StringTable2.GetString(858749259)
                         K2 = StringTable2.GetString(858749241)
                     Case 4
-                        _Option1_0.Text = StringTable2.GetString(858749212)
+                        _Option1_1.Text = StringTable2.GetString(858749212)
                         K1 = StringTable2.GetString(858749437)
                         K2 = StringTable2.GetString(858749361)
                 End Select
@@ -191,7 +191,7 @@ Partial Friend Class OptionsDialog2
                         K1 = StringTable2.GetString(858749259)
                         K2 = StringTable2.GetString(858749241)
                     Case 4
-                        _Option1_0.Text = StringTable2.GetString(858748942)
+                        _Option1_1.Text = StringTable2.GetString(858748942)
                         K1 = StringTable2.GetString(858749437)
                         K2 = StringTable2.GetString(858749361)
                 End Select
