@@ -1062,7 +1062,6 @@ Partial Module AppState
             Return ekz
         End Get
     End Property
-    Public PhaseCode As Integer
     Public PlotKind As Integer
     Public PlotScale As Double
     Public PlotStage As Integer
@@ -1485,7 +1484,6 @@ Partial Module AppState
     Public TemporalTemporalClicked As Boolean
     Public TermNames() As String
     Public test As Boolean
-    Public TextCount As Integer
     Public TextFileCaption As String
     Public TextModified As Integer
     Public TextRowCount As Integer

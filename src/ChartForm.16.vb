@@ -86,7 +86,7 @@ Partial Friend NotInheritable Class ChartForm
 
                 AppState.ProbePath = StringTable2.GetString(858693304) & AppState.ekz(11) & StringTable2.GetString(858660153) & Trim(LegendCombo.Text) & StringTable2.GetString(858689822)
                 ln = 0
-                AppState.QueryScalar(AppState.ProbePath, ln)
+                AppState.CountRows(AppState.ProbePath, ln)
 
                 AppState.ProbePath = StringTable2.GetString(858682652) & Trim(Str(AppState.ClusterCount)) & _
                 StringTable2.GetString(858682818) & Trim(Str(AppState.ClusterCount)) & _

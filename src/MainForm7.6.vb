@@ -10,11 +10,12 @@ Partial Friend NotInheritable Class MainForm7
 
         DataImportModule.ShowRangeWarning()
         ' The 99999 ShowRangeWarning leaves in nMax (a distinct-word count out of range) skips the
-        ' whole run. Both branches reset TextCount to 0 before anything else is read.
+        ' whole run. Both branches reset nMax to 0, as DataImportModule.10 does after the same test;
+        ' this file's one name for nMax also holds the text count below.
         If DataImportModule.nMax = 99999 Then
-            AppState.TextCount = 0
+            DataImportModule.nMax = 0
         Else
-            AppState.TextCount = 0
+            DataImportModule.nMax = 0
             Dim f1, f2, f3 As Boolean
 
             ' The two radios stay disabled until BuildGridView builds a word table and re-enables
@@ -48,17 +49,18 @@ Partial Friend NotInheritable Class MainForm7
             Dim baseCode As Integer = 115
             Dim savedPhase As Integer
 
-            ' The phase is cleared before the dialog and restored from savedPhase only if the
-            ' dialog leaves ReadMode at 3. Any other value starts a new run with whatever phase
-            ' the dialog set.
-            savedPhase = AppState.PhaseCode
-            AppState.PhaseCode = 0
+            ' The phase is elj, which RunCalculation reads (1: QueryCount) and leaves at 99 on
+            ' failure (tested below under the same name). It is cleared before the dialog and
+            ' restored from savedPhase only if the dialog leaves ReadMode at 3. Any other value
+            ' starts a new run with whatever phase the dialog set (the written dialog sets none).
+            savedPhase = AppState.elj
+            AppState.elj = 0
             AppState.AllVariables = False
             Dim choiceForm As ChoiceDialog = New ChoiceDialog
             choiceForm.ShowDialog()
 
             If AppState.ReadMode = 3 Then
-                AppState.PhaseCode = savedPhase
+                AppState.elj = savedPhase
                 savedPhase = 0
                 AppState.ReadMode = 0
                 StartButton.Enabled = True
@@ -116,11 +118,11 @@ Partial Friend NotInheritable Class MainForm7
                 ' cannot carry over from an earlier probe.
                 AppState.ProbeLength = 0
                 AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength)
-                AppState.TextCount = AppState.ProbeLength
+                DataImportModule.nMax = AppState.ProbeLength
 
                 ' Phase 10 only loads the item list and returns. No calculation, queries or
                 ' progress form follow.
-                If AppState.PhaseCode = 10 Then
+                If AppState.elj = 10 Then
                     LoadItemList()
                     CorpusInfoLabel.Text = UCase(AppState.Messages(801)) & StringTable2.GetString(858410043) & UCase(AppState.Messages(785)) & StringTable2.GetString(858397353)
                     CountLabel.Visible = True
@@ -194,7 +196,7 @@ Partial Friend NotInheritable Class MainForm7
 
                 AppState.RunStep(StringTable2.GetString(858435212))
 
-                If AppState.PhaseCode = 1 Then
+                If AppState.elj = 1 Then
                     AppState.ProbePath = StringTable2.GetString(858509625)
                 Else
                     AppState.ProbePath = StringTable2.GetString(858670829)
@@ -207,7 +209,7 @@ Partial Friend NotInheritable Class MainForm7
                 FormHost.Forms.ProgressForm.Close()
                 _dialogResult = MsgBox(AppState.Messages(1204), MsgBoxStyle.YesNo + MsgBoxStyle.Question)
                 If _dialogResult = MsgBoxResult.Yes Then
-                    If AppState.PhaseCode = 1 Then
+                    If AppState.elj = 1 Then
                         ExportFilteredData()
                     Else
                         ExportDataTable()
@@ -220,7 +222,7 @@ Partial Friend NotInheritable Class MainForm7
                 AppState.ProbePath = StringTable2.GetString(858636046)
                 AppState.ProbeLength = 0
                 AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength)
-                AppState.TextCount = AppState.ProbeLength
+                DataImportModule.nMax = AppState.ProbeLength
 
                 RemoveButton.Enabled = True
                 TablesButton.Enabled = True
@@ -229,7 +231,7 @@ Partial Friend NotInheritable Class MainForm7
                 ' These limits hold only until BuildGridView runs below. When the word table
                 ' exists, it sets Export and Start again from its own counts, so its rule wins.
                 ' Here 3 to 50 texts enable both; 2 or 51 disable them.
-                If AppState.TextCount > 2 And AppState.TextCount <= 50 Then
+                If DataImportModule.nMax > 2 And DataImportModule.nMax <= 50 Then
                     ExportButton.Enabled = True
                     StartButton.Enabled = True
                 Else
@@ -238,14 +240,14 @@ Partial Friend NotInheritable Class MainForm7
                 End If
 
                 ' In either phase, Context Units needs 2 to 50 texts; a single text disables it.
-                If AppState.PhaseCode = 1 Then
-                    If AppState.TextCount > 1 And AppState.TextCount <= 50 Then
+                If AppState.elj = 1 Then
+                    If DataImportModule.nMax > 1 And DataImportModule.nMax <= 50 Then
                         ContextUnitsButton.Enabled = True
                     Else
                         ContextUnitsButton.Enabled = False
                     End If
                 Else
-                    If AppState.TextCount > 1 And AppState.TextCount <= 50 Then
+                    If DataImportModule.nMax > 1 And DataImportModule.nMax <= 50 Then
                         ContextUnitsButton.Enabled = True
                     Else
                         ContextUnitsButton.Enabled = False
@@ -316,7 +318,7 @@ Partial Friend NotInheritable Class MainForm7
                 FormHost.Forms.ProgressForm.Show()
                 FormHost.Forms.ProgressForm.Refresh()
 
-                If AppState.PhaseCode = 1 Then
+                If AppState.elj = 1 Then
                     AppState.RunStep(StringTable2.GetString(858639804))
                     AppState.RunStep(StringTable2.GetString(858639756))
                     AppState.ProbePath = StringTable2.GetString(858639456)
@@ -338,14 +340,14 @@ Partial Friend NotInheritable Class MainForm7
 
                 FormHost.Forms.ProgressForm.Close()
                 AppState.RunStep(StringTable2.GetString(858431807))
-                If AppState.PhaseCode = 1 Then
+                If AppState.elj = 1 Then
                     AppState.ProbePath = StringTable2.GetString(858636718)
                 Else
                     AppState.ProbePath = StringTable2.GetString(858636312)
                 End If
 
                 AppState.ExecuteQuery(AppState.ProbePath)
-                If AppState.PhaseCode = 1 Then
+                If AppState.elj = 1 Then
                     CorpusInfoLabel.Text = AppState.Messages(313) & StringTable2.GetString(858410043) & UCase(AppState.Messages(322)) & StringTable2.GetString(858397353)
                 Else
                     CorpusInfoLabel.Text = AppState.Messages(1360) & StringTable2.GetString(858410043) & UCase(AppState.Messages(322)) & StringTable2.GetString(858397353)
@@ -360,7 +362,7 @@ Partial Friend NotInheritable Class MainForm7
                 Dim CLP, CLU As Integer
                 Dim NPC As Integer
 
-                If AppState.PhaseCode = 1 Then
+                If AppState.elj = 1 Then
                     AppState.ProbePath = StringTable2.GetString(858510791)
                     AppState.ProbeLength = 0
                     AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength)
@@ -379,22 +381,22 @@ Partial Friend NotInheritable Class MainForm7
                         Case 1
                             MsgBox(StringTable2.GetString(858637087) & Str(NPC) &
                                      StringTable2.GetString(858637250) & Str(CLP) &
-                                     StringTable2.GetString(858637217) & Str(AppState.TextCount) &
+                                     StringTable2.GetString(858637217) & Str(DataImportModule.nMax) &
                                      StringTable2.GetString(858637197), MsgBoxStyle.Information)
                         Case 2
                             MsgBox(StringTable2.GetString(858637211) & Str(NPC) &
                                    StringTable2.GetString(858636864) & Str(CLP) &
-                                   StringTable2.GetString(858636837) & Str(AppState.TextCount) &
+                                   StringTable2.GetString(858636837) & Str(DataImportModule.nMax) &
                                    StringTable2.GetString(858637197), MsgBoxStyle.Information)
                         Case 3
                             MsgBox(StringTable2.GetString(858636816) & Str(NPC) &
                                    StringTable2.GetString(858637050) & Str(CLP) &
-                                   StringTable2.GetString(858637019) & Str(AppState.TextCount) &
+                                   StringTable2.GetString(858637019) & Str(DataImportModule.nMax) &
                                    StringTable2.GetString(858637197), MsgBoxStyle.Information)
                         Case 4
                             MsgBox(StringTable2.GetString(858636933) & Str(NPC) &
                                    StringTable2.GetString(858637683) & Str(CLP) &
-                                   StringTable2.GetString(858637653) & Str(AppState.TextCount) &
+                                   StringTable2.GetString(858637653) & Str(DataImportModule.nMax) &
                                    StringTable2.GetString(858637197), MsgBoxStyle.Information)
                     End Select
                 Else
@@ -412,23 +414,23 @@ Partial Friend NotInheritable Class MainForm7
                         Case 1
                             MsgBox(StringTable2.GetString(858637723) & Str(NPC) &
                                      StringTable2.GetString(858637439) & Str(CLP) &
-                                     StringTable2.GetString(858637217) & Str(AppState.TextCount) &
+                                     StringTable2.GetString(858637217) & Str(DataImportModule.nMax) &
                                      StringTable2.GetString(858637197), MsgBoxStyle.Information)
 
                         Case 2
                             MsgBox(StringTable2.GetString(858637347) & Str(NPC) &
                                  StringTable2.GetString(858637317) & Str(CLP) &
-                                 StringTable2.GetString(858636837) & Str(AppState.TextCount) &
+                                 StringTable2.GetString(858636837) & Str(DataImportModule.nMax) &
                                  StringTable2.GetString(858637197), MsgBoxStyle.Information)
                         Case 3
                             MsgBox(StringTable2.GetString(858637551) & Str(NPC) &
                                StringTable2.GetString(858637522) & Str(CLP) &
-                               StringTable2.GetString(858637019) & Str(AppState.TextCount) &
+                               StringTable2.GetString(858637019) & Str(DataImportModule.nMax) &
                                StringTable2.GetString(858637197), MsgBoxStyle.Information)
                         Case 4
                             MsgBox(StringTable2.GetString(858637491) & Str(NPC) &
                                   StringTable2.GetString(858637457) & Str(CLP) &
-                                  StringTable2.GetString(858637653) & Str(AppState.TextCount) &
+                                  StringTable2.GetString(858637653) & Str(DataImportModule.nMax) &
                                   StringTable2.GetString(858637197), MsgBoxStyle.Information)
                     End Select
                 End If
@@ -445,7 +447,7 @@ Partial Friend NotInheritable Class MainForm7
                 End Select
                 ' Only phase 2 enables the secondary option and the threshold. The primary option
                 ' is disabled in every phase.
-                If AppState.PhaseCode = 2 Then
+                If AppState.elj = 2 Then
                     PrimaryOption.Enabled = False
                     SecondaryOptionRadio.Checked = True
                     SecondaryOptionRadio.Enabled = True

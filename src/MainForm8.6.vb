@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' OverflowException.
                 AppState.SelectedMode = CShort(AppState.ProbeLength)
                 AppState.caller_module_name = 2
-                AppState.StepCode = 1
+                AppState.elj = 1
                 AppState.ProbeLength = 0
                 AppState.ProbePath = StringTable2.GetString(858364927)
                 AppState.QueryCount(AppState.ProbePath, AppState.ProbeLength)

@@ -62,11 +62,14 @@ Partial Friend NotInheritable Class MainForm9
         Dim nr As Integer
 
 
+        ' The mode is emu, as MainForm9.10 reads it: MainForm8.9 opens this window with 3 (no
+        ' table) or 4 (a table) under either ekz(11) that Case 3 splits on, MainForm8.6 with 10,
+        ' and MainForm9.9 sets 3 before running the same 858412318 statement.
         ' The row-count check applies only to modes below 5. For a mode outside 1 to 4, no case
         ' matches and the query left over from earlier is measured.
-        If AppState.AnalysisMode < 5 Then
+        If AppState.emu < 5 Then
 
-            Select Case AppState.AnalysisMode
+            Select Case AppState.emu
 
                 Case 1          ' in dialog
 
@@ -111,7 +114,7 @@ Partial Friend NotInheritable Class MainForm9
         ' Without the options dialog, defaults are used. Modes 10 and up get method 1, and lower
         ' modes get method 2.
         If Not AppState.AdvancedMode Then
-            If AppState.AnalysisMode < 10 Then
+            If AppState.emu < 10 Then
                 AppState.SelectedOption = 1
                 AppState.ClusterMethod = 2
                 AppState.ClusterLevels = 3
@@ -152,11 +155,11 @@ Partial Friend NotInheritable Class MainForm9
 
             Dim stepName = StringTable2.GetString(858411594) : AppState.TraceStep(stepName)
             ' Modes 5 to 9 set no query here, so the previous ProbePath is passed on.
-            If AppState.AnalysisMode = 1 Then AppState.ProbePath = StringTable2.GetString(858411613)   '""select valore, IdLem, ppX from lem_symbol order by IdLem""
-            If AppState.AnalysisMode = 2 Then AppState.ProbePath = StringTable2.GetString(858411711)   '"select d.context,l.valore, l.IdLem from lem_symbol as l, lem_docs as d where l.IdLem = d.IDLemma order by d.SysIdFrase, d.position, l.IdLem"
-            If AppState.AnalysisMode = 3 Then AppState.ProbePath = StringTable2.GetString(858412318)   '"select d.SysContext,l.valore, l.IdLem, l.Ppx from lem_symbol as l, lem_docs as d where (l.IdLem = d.IDLemma AND d.SysDoc = " & Str(cv.enz) & ") OR l.IdLem = 1 order by d.SysContext, l.IdLem"
-            If AppState.AnalysisMode = 4 Then AppState.ProbePath = StringTable2.GetString(858412151)   '"select valore, IdLem, ppX from lem_symbol order by IdLem"
-            If AppState.AnalysisMode = 10 Then AppState.ProbePath = StringTable2.GetString(858412166)  '"select * from TC_ANA"
+            If AppState.emu = 1 Then AppState.ProbePath = StringTable2.GetString(858411613)   '""select valore, IdLem, ppX from lem_symbol order by IdLem""
+            If AppState.emu = 2 Then AppState.ProbePath = StringTable2.GetString(858411711)   '"select d.context,l.valore, l.IdLem from lem_symbol as l, lem_docs as d where l.IdLem = d.IDLemma order by d.SysIdFrase, d.position, l.IdLem"
+            If AppState.emu = 3 Then AppState.ProbePath = StringTable2.GetString(858412318)   '"select d.SysContext,l.valore, l.IdLem, l.Ppx from lem_symbol as l, lem_docs as d where (l.IdLem = d.IDLemma AND d.SysDoc = " & Str(cv.enz) & ") OR l.IdLem = 1 order by d.SysContext, l.IdLem"
+            If AppState.emu = 4 Then AppState.ProbePath = StringTable2.GetString(858412151)   '"select valore, IdLem, ppX from lem_symbol order by IdLem"
+            If AppState.emu = 10 Then AppState.ProbePath = StringTable2.GetString(858412166)  '"select * from TC_ANA"
             AppState.UpdateStatus(AppState.ProbePath)
 
             ' ReDim without Preserve discards the old names and leaves 51 empty slots, indexed 0

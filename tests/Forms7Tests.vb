@@ -365,12 +365,12 @@ Namespace GalleFen.Tests
         ''' <summary>The chart window's OK counts the rows of its word query before it opens anything (MainForm9.7); with no server here the reader that counts is seen in the failure.</summary>
         <Fact>
         Public Sub ChartWindowOkCountsTheRowsOfTheWordQuery()
-            AppState.AnalysisMode = 1
+            AppState.emu = 1
             Try
                 Dim form As New MainForm9()
                 Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty)).StackTrace)
             Finally
-                AppState.AnalysisMode = 0
+                AppState.emu = 0
             End Try
         End Sub
 
