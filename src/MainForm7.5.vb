@@ -83,9 +83,9 @@ Partial Friend NotInheritable Class MainForm7
         '     Distribution of FREQUENCIES of words --> Dendrogramma
         '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 
-        If DataImportModule.nMax = 99999 Then AppState.ela = 0 : Exit Sub
+        If DataImportModule.nMax = 99999 Then DataImportModule.nMax = 0 : Exit Sub
 
-        AppState.ela = 0 : AppState.emu = 13
+        DataImportModule.nMax = 0 : AppState.emu = 13
 
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 

@@ -64,7 +64,8 @@ Partial Friend NotInheritable Class MainForm9
 
         ' The mode is emu, as MainForm9.10 reads it: MainForm8.9 opens this window with 3 (no
         ' table) or 4 (a table) under either ekz(11) that Case 3 splits on, MainForm8.6 with 10,
-        ' and MainForm9.9 sets 3 before running the same 858412318 statement.
+        ' and MainForm9.9 sets 3 before running the same 858412318 statement; MainForm8.7 sets none,
+        ' so the last window's emu is read.
         ' The row-count check applies only to modes below 5. For a mode outside 1 to 4, no case
         ' matches and the query left over from earlier is measured.
         If AppState.emu < 5 Then
@@ -154,7 +155,7 @@ Partial Friend NotInheritable Class MainForm9
             Cursor.Current = Cursors.WaitCursor
 
             Dim stepName = StringTable2.GetString(858411594) : AppState.TraceStep(stepName)
-            ' Modes 5 to 9 set no query here, so the previous ProbePath is passed on.
+            ' Modes other than 1 to 4 and 10 set no query here, so the previous ProbePath is passed on.
             If AppState.emu = 1 Then AppState.ProbePath = StringTable2.GetString(858411613)   '""select valore, IdLem, ppX from lem_symbol order by IdLem""
             If AppState.emu = 2 Then AppState.ProbePath = StringTable2.GetString(858411711)   '"select d.context,l.valore, l.IdLem from lem_symbol as l, lem_docs as d where l.IdLem = d.IDLemma order by d.SysIdFrase, d.position, l.IdLem"
             If AppState.emu = 3 Then AppState.ProbePath = StringTable2.GetString(858412318)   '"select d.SysContext,l.valore, l.IdLem, l.Ppx from lem_symbol as l, lem_docs as d where (l.IdLem = d.IDLemma AND d.SysDoc = " & Str(cv.enz) & ") OR l.IdLem = 1 order by d.SysContext, l.IdLem"
