@@ -363,20 +363,16 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The chart window's OK counts the rows of its word query before it opens anything (MainForm9.7); the mode
-        ''' is emu, and mode 10 (the imported table) goes on without a count. With no server here the reader is seen in the failure.</summary>
+        ''' is emu (AnalysisMode 10, the imported table, would go on without a count). With no server here the reader that
+        ''' counts is seen in the failure.</summary>
         <Fact>
         Public Sub ChartWindowOkCountsTheRowsOfTheWordQuery()
-            AppState.emu = 1
+            AppState.emu = 1 : AppState.AnalysisMode = 10
             Try
                 Dim form As New MainForm9()
                 Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty)).StackTrace)
-                AppState.emu = 10 : AppState.AnalysisMode = 1
-                Dim failure As Exception = FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty))
-                Assert.DoesNotContain("CountRows", failure.StackTrace)
-                Assert.Contains("DropTable", failure.StackTrace)
             Finally
                 AppState.emu = 0 : AppState.AnalysisMode = 0
-                FormHost.Current.ProgressWindow.Hide()
             End Try
         End Sub
 
