@@ -37,10 +37,10 @@ Partial Friend NotInheritable Class MainForm9
                 LayoutComboBox.Focus() : FileClose(2) : Return
             ElseIf Val(Trim(ModeComboBox.Text)) < 1 Or Val(Trim(ModeComboBox.Text)) > _counterA Then
                 MsgBox(AppState.Messages(919))
-                LayoutComboBox.Focus() : FileClose(2) : Return
+                ModeComboBox.Focus() : FileClose(2) : Return
             ElseIf Val(Trim(ModeComboBox.Text)) >= _counterA Then
                 MsgBox(AppState.Messages(919))
-                LayoutComboBox.Focus() : FileClose(2) : Return
+                ModeComboBox.Focus() : FileClose(2) : Return
             End If
 
             ilast = 0               ': check if there is the "sums" row in categories
