@@ -377,6 +377,7 @@ Partial Module AppState
     Public DemoActive As Boolean
     Public DemoItems As New List(Of String)
     Public DendrogramMode As Boolean
+    Public DendroLevel As Integer
     Public DendroMode As Boolean
     Public DetailFlag As Boolean
     Public Dialog_Choice As Integer
@@ -656,6 +657,7 @@ Partial Module AppState
     Public Flag_starter As Boolean
     Public flagcoll As Boolean
     Public FlaggedItemsPresent As Boolean
+    Public FlowLevel As Integer
     Public ForbiddenChars As String
     ' MainForm8.5's stop after DataImportModule.ImportDataFile: its aborts set Import_Aborted to 1.
     Public Property ForeignTermsLocation As Integer

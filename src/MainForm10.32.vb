@@ -228,8 +228,7 @@ Partial Friend NotInheritable Class MainForm10
                             Exit Sub
                         ElseIf AppState.ReadMode = 1 Then
                             AppState.ReadMode = 0
-                            ' DendrogramMode, ekz(7), ReadMode 341 and level 4 in elj (the level
-                            ' ExportForm tests from 3 up) hold
+                            ' DendrogramMode, ekz(7), ReadMode 341 and FlowLevel 4 hold
                             ' only while the dendrogram window is open. All of them are set back
                             ' to their defaults once it closes.
                             AppState.DendrogramMode = True
@@ -237,13 +236,13 @@ Partial Friend NotInheritable Class MainForm10
                             ' salvo l'ID del metodo keywords
                             AppState.ReadMode = 341
                             ' mantiene il flusso del programma all'interno delle enniadi
-                            AppState.elj = 4
+                            AppState.FlowLevel = 4
                             ' The same table is dropped both before and after the dendrogram
                             ' window, so none is left from an earlier run or for the next one.
                             AppState.DropTable(StringTable2.GetText(858405609))
                             Dim FormTabDen As New GalleFen.ExportForm
                             FormTabDen.ShowDialog()
-                            AppState.elj = 0
+                            AppState.FlowLevel = 0
                             AppState.ekz(7) = String.Empty
                             AppState.DendrogramMode = False
                             AppState.ReadMode = 0

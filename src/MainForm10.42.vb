@@ -319,12 +319,12 @@ Partial Friend NotInheritable Class MainForm10
                             AppState.DendroMode = True
                             AppState.ekz(7) = StringTable2.GetText(858391784)
                             AppState.ReadMode = 341
-                            AppState.elj = 4
+                            AppState.DendroLevel = 4
                             tableName = StringTable2.GetText(858405609)
                             AppState.DropTable(tableName)
                             Dim dendro As GalleFen.ExportForm = New GalleFen.ExportForm()
                             dendro.ShowDialog()
-                            AppState.elj = 0
+                            AppState.DendroLevel = 0
                             AppState.ekz(7) = String.Empty
                             AppState.DendroMode = False
                             AppState.ReadMode = 0
