@@ -23,21 +23,6 @@ Namespace GalleFen.Tests
             Return found
         End Function
 
-        ' Runs the action, closing each modal window it opens; gives the titles of those windows.
-        Friend Shared Function Closing(action As Action) As List(Of String)
-            Dim closed As New List(Of String)
-            Using closer As New Timer With {.Interval = 200}
-                AddHandler closer.Tick, Sub()
-                                            For Each f As Form In Application.OpenForms
-                                                If f.Modal Then closed.Add(f.Text) : f.Close() : Exit For
-                                            Next
-                                        End Sub
-                closer.Start()
-                action()
-            End Using
-            Return closed
-        End Function
-
         Private Shared Function NewConfigForm(text As String) As ConfigForm
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             AppState.CsvBuffer = text
@@ -98,7 +83,7 @@ Namespace GalleFen.Tests
                 form.RadioButton5.Checked = True
                 form.NumericUpDown3.Value = 2
                 ClickOn(form.Button16)
-                Dim shown As List(Of String) = Closing(Sub() ClickOn(form.Button19))
+                Dim shown As String() = ShownBy(Sub() ClickOn(form.Button19))
                 Assert.Single(shown)
             End Using
         End Sub
@@ -128,7 +113,7 @@ Namespace GalleFen.Tests
                 Assert.True(form.ScopeRadioTwo.Checked And form.FormatRadioTwo.Checked)
                 form.StemPanel.Enabled = True
                 Dim run As Control = AllControls(form).OfType(Of Nevron.UI.WinForm.Controls.NButton)().Single()
-                Dim shown As List(Of String) = Closing(Sub() ClickOn(run))
+                Dim shown As String() = ShownBy(Sub() ClickOn(run))
                 Assert.Single(shown)
                 Assert.False(form.StemPanel.Enabled)
                 Assert.Null(form.ResultsGrid.DataSource)
@@ -213,8 +198,8 @@ Namespace GalleFen.Tests
             Try
                 Using form As New OptionsDialog2()
                     form.Show()
-                    Closing(Sub() form._Option1_0.Checked = True)
-                    Dim shown As List(Of String) = Closing(Sub() ClickOn(form.TastoAbilita))
+                    ShownBy(Sub() form._Option1_0.Checked = True)
+                    Dim shown As String() = ShownBy(Sub() ClickOn(form.TastoAbilita))
                     Assert.Single(shown)
                     Assert.Equal(0, CInt(AppState.ReadMode))
                     Assert.False(form.IsDisposed)

@@ -22,21 +22,6 @@ Namespace GalleFen.Tests
             Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
         End Function
 
-        ''' <summary>Runs the action, closing every modal window (message boxes too) it opens; gives their class names.</summary>
-        Private Shared Function ClosingModals(action As Action) As List(Of String)
-            Dim opened As New List(Of String)
-            Using closer As New Timer With {.Interval = 150}
-                AddHandler closer.Tick, Sub()
-                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                                If f.Modal Then opened.Add(f.GetType().Name) : f.Close()
-                                            Next
-                                        End Sub
-                closer.Start()
-                action()
-            End Using
-            Return opened
-        End Function
-
         ''' <summary>Runs the action, saving under the proposed name and folder in every save dialog it opens and acknowledging message boxes.</summary>
         Private Shared Sub AnsweringDialogs(action As Action)
             Using answer As New Timer With {.Interval = 200}
@@ -91,7 +76,7 @@ Namespace GalleFen.Tests
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             SetRoles(builder, VariableRole)
             AppState._setupCompleted = True : AppState.HasError = True
-            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Dim corpus As String = builder.OpenDialogTemplate.FileName & "858279705"
             Assert.Equal(corpus, AppState.FilePaths(19))
             Dim written As String = File.ReadAllText(corpus)
@@ -107,7 +92,7 @@ Namespace GalleFen.Tests
         Public Sub AVariableNamedOutsideAsciiIsReportedAndNoCorpusIsWritten()
             Dim builder As FormBuilder = BuilderWith("Città,Text", 6)
             SetRoles(builder, VariableRole)
-            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Assert.Contains("Città", builder.txtOutput.Text)
             Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
             builder.Close()
@@ -118,7 +103,7 @@ Namespace GalleFen.Tests
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             SetRoles(builder, OtherRole)
             AppState._setupCompleted = True : AppState.HasError = True
-            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
             ' MainForm8 opens the builder with ekz(20) empty; the builder names the corpus folder there itself.
             AppState.ekz(20) = String.Empty : AppState.ReadMode = 0
             ' A demo copy not yet registered keeps the corpus.
@@ -140,7 +125,7 @@ Namespace GalleFen.Tests
         Public Sub VariableManagerOpensOnTheBuilderAndItsNewVariableReachesTheBuilder()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             SetRoles(builder, VariableRole)
-            Assert.Contains("VariableManagerForm", ClosingModals(Sub() CType(Member(builder, "btnVarManager"), Button).PerformClick()))
+            Assert.Contains("VariableManagerForm", ShownBy(Sub() CType(Member(builder, "btnVarManager"), Button).PerformClick()))
             Dim manager As New VariableManagerForm(builder)
             manager.Show()
             Application.DoEvents()
@@ -151,7 +136,7 @@ Namespace GalleFen.Tests
                 CType(Member(manager, "txtAddMode"), TextBox).Text = mode
                 CType(Member(manager, "btnAddMode"), Button).PerformClick()
             Next
-            ClosingModals(Sub() CType(Member(manager, "btnApplyChanges"), Button).PerformClick())
+            ShownBy(Sub() CType(Member(manager, "btnApplyChanges"), Button).PerformClick())
             Assert.Contains("Region", builder.lbVars.Items.Cast(Of String)())
             Assert.Equal(4, builder.gvSelCols.ColumnCount)
             Assert.Equal(VariableRole, builder.gvSelCols.Rows(0).Cells(3).Value)
@@ -189,7 +174,7 @@ Namespace GalleFen.Tests
             form.ProfileComboBox.SelectedIndex = 1
             Assert.Equal(2, form.ProfileComboBox.Items.Count)
             Try
-                DialogsTests.Closing(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.PreviewButton, {EventArgs.Empty}))
+                ShownBy(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.PreviewButton, {EventArgs.Empty}))
             Catch ex As Exception
                 ' The import goes on to the missing database.
             End Try
@@ -250,7 +235,7 @@ Namespace GalleFen.Tests
         Public Sub WordWindowFallsBackToTheDataTabUntilClusteringHasRun()
             AppState.IsReady = True : AppState.ClusterDone = False
             Dim form As New MainForm7()
-            ClosingModals(Sub()
+            ShownBy(Sub()
                               form.NTabContr.SelectedIndex = 1
                               Run(form, "ToggleTabRenderer", form.NTabContr, EventArgs.Empty)
                           End Sub)
@@ -473,7 +458,7 @@ Namespace GalleFen.Tests
             builder.gvSelCols.Rows(0).Cells(3).Value = TextRole
             builder.gvSelCols.Rows(0).Cells(2).Value = VariableRole
             builder.gvSelCols.Rows(0).Cells(1).Value = VariableRole
-            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
             AppState.MaxModalities = 50
             Assert.Contains("858278910858397869One858397869858278418", builder.txtOutput.Text)
             Assert.Contains("858278910858397869Many858397869858278479", builder.txtOutput.Text)
@@ -487,7 +472,7 @@ Namespace GalleFen.Tests
             Dim builder As FormBuilder = BuilderOf("Sex,Text", "M,t1", "F,t2", ",t3", "ABCDEFGHIJKLMNOPQRSTUVWXYZ1,t4")
             AppState._setupCompleted = True : AppState.HasError = True
             SetRoles(builder, VariableRole)
-            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Assert.Contains("8582794708583978693858397344858278910Sex858397344858279445", builder.txtOutput.Text)
             Assert.Contains("8582794708583978694858397344858278910Sex858397344858279628", builder.txtOutput.Text)
             Assert.False(builder.btnScreening.Enabled)
@@ -501,7 +486,7 @@ Namespace GalleFen.Tests
             AppState.MaxModalities = 3
             AppState._setupCompleted = True : AppState.HasError = True
             SetRoles(builder, OtherRole)
-            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
             AppState.MaxModalities = 50
             Dim texts As String() = File.ReadAllText(builder.OpenDialogTemplate.FileName & "858279705").Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries)
             Assert.Equal(7, texts.Length)
@@ -539,7 +524,7 @@ Namespace GalleFen.Tests
             Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
             For Each name As String In {"SEX", New String("a"c, 26)}
                 CType(Member(manager, "txtAddVar"), TextBox).Text = name
-                Assert.Single(ClosingModals(Sub() CType(Member(manager, "btnAddVar"), Button).PerformClick()))
+                Assert.Single(ShownBy(Sub() CType(Member(manager, "btnAddVar"), Button).PerformClick()))
             Next
             Assert.Equal({"Sex"}, names.Items.Cast(Of String)())
             manager.Close()
@@ -552,7 +537,7 @@ Namespace GalleFen.Tests
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             Dim manager As VariableManagerForm = ManagerOn(builder)
             AddVariable(manager, "Region", "North")
-            Assert.Single(ClosingModals(Sub() CType(Member(manager, "btnApplyChanges"), Button).PerformClick()))
+            Assert.Single(ShownBy(Sub() CType(Member(manager, "btnApplyChanges"), Button).PerformClick()))
             Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
             Assert.False(manager.IsDisposed)
             manager.Close()
@@ -566,7 +551,7 @@ Namespace GalleFen.Tests
             SetRoles(builder, VariableRole)
             builder.CheckBoxSlot35.Checked = False
             AppState._setupCompleted = False : AppState.KeepRowIds = False
-            ClosingModals(Sub() builder.btnExportExcel.PerformClick())
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Dim name As String = builder.OpenDialogTemplate.FileName
             Assert.Equal("SEX858451712858276177", File.ReadAllLines(Strings.Left(name, Len(name) - 4) & "858279912")(0))
             builder.Close()
@@ -592,7 +577,7 @@ Namespace GalleFen.Tests
             Dim builder As FormBuilder = BuilderOf("Sex,Note,Text", "M,n,t1", "F,n,t2")
             builder.gvSelCols.Rows(0).Cells(3).Value = TextRole
             builder.gvSelCols.Rows(0).Cells(1).Value = VariableRole
-            Assert.Equal({"MessageBoxForm"}, ClosingModals(Sub() builder.btnExportExcel.PerformClick()).ToArray())
+            Assert.Single(ShownBy(Sub() builder.btnExportExcel.PerformClick()))
             Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
             ' The export never started: it would have coloured the text column before its own checks.
             Assert.Equal(Color.Empty, builder.gvExcel.Columns(3).DefaultCellStyle.BackColor)

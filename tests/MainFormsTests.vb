@@ -64,10 +64,10 @@ Namespace GalleFen.Tests
             Using form As New MainForm()
                 form.AxisComboBox.Text = "2"
                 form.LegendComboBox.Text = "4"
-                Dim shown As List(Of String) = DialogsTests.Closing(Sub() form.RefreshGraph())
+                Dim shown As String() = ShownBy(Sub() form.RefreshGraph())
                 Assert.Single(shown)
                 form.AxisComboBox.Text = "0" : form.LegendComboBox.Text = "2"
-                shown = DialogsTests.Closing(Sub() form.RefreshGraph())
+                shown = ShownBy(Sub() form.RefreshGraph())
                 Assert.Single(shown)
             End Using
         End Sub
@@ -150,12 +150,12 @@ Namespace GalleFen.Tests
             AppState.FilePath = corpus
             IO.File.WriteAllLines(corpus, {"ab", New String("x"c, 1996), "cd"})
             Using form As New MainForm3()
-                Assert.Single(DialogsTests.Closing(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty)))
+                Assert.Single(ShownBy(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty)))
                 Assert.Equal(3, IO.File.ReadAllLines(corpus).Length)
             End Using
             IO.File.WriteAllLines(corpus, {ChrW(224) & "b", "cd"})
             Using form As New MainForm3()
-                DialogsTests.Closing(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty))
+                ShownBy(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty))
                 Dim sep As String = StringTable2.GetString(858474918)
                 ' Read as the import reads it: Windows-1252 unless the file has a byte-order mark.
                 Assert.Equal(ChrW(224) & "b" & sep & "cd" & sep, IO.File.ReadAllText(corpus, Text.Encoding.GetEncoding(1252)))
