@@ -774,7 +774,7 @@ Partial Class ChartForm
                     matrixDialog.InitialDirectory = AppState.DefaultExportFolder
 
                     If Not AppState._isLocked Then
-                        If matrixDialog.ShowDialog() = DialogResult.OK Or matrixDialog.FileName <> String.Empty Then
+                        If matrixDialog.ShowDialog() = DialogResult.OK And matrixDialog.FileName <> String.Empty Then
                             Try
                                 matrixFile = matrixDialog.FileName
                                 AppState.DeleteFile(matrixFile)
@@ -799,7 +799,7 @@ Partial Class ChartForm
                     Else
                         AppState.ProbePath = StringTable2.GetString(858386389)
                         exportTable = AppState.GetTable(AppState.ProbePath)
-                        If matrixDialog.ShowDialog() = DialogResult.OK Or matrixDialog.FileName <> String.Empty Then
+                        If matrixDialog.ShowDialog() = DialogResult.OK And matrixDialog.FileName <> String.Empty Then
                             Try
                                 exportFile = matrixDialog.FileName
                                 AppState.DeleteFile(exportFile)
@@ -826,7 +826,7 @@ Partial Class ChartForm
                     termsDialog.Title = StringTable2.GetString(858451351)
                     termsDialog.InitialDirectory = AppState.DefaultExportFolder
 
-                    If termsDialog.ShowDialog() = DialogResult.OK Or termsDialog.FileName <> String.Empty Then
+                    If termsDialog.ShowDialog() = DialogResult.OK And termsDialog.FileName <> String.Empty Then
                         If Not AppState._isLocked Then
                             AppState.ProbePath = StringTable2.GetString(858385963)
                         Else
