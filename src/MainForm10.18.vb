@@ -80,13 +80,13 @@ Partial Friend NotInheritable Class MainForm10
         ' used when that combo shows message 796; otherwise the second, read from eigy_ord, is
         ' used.
         If GetSecondRadio.Checked = True Then
-            If ThemeComboBox.Text = AppState.Messages(796) Then
+            If ThemeComboBox.Text = UCase(AppState.Messages(796)) Then
                 _loadStage = 1
             Else
                 _loadStage = 2
             End If
         Else
-            If CategoryCombo.Text = AppState.Messages(796) Then
+            If CategoryCombo.Text = UCase(AppState.Messages(796)) Then
                 _loadStage = 1
             Else
                 _loadStage = 2
