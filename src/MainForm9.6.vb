@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class MainForm9
         Dim ilast As Integer
         Dim s0, s1, s2 As Short
 
-        If AppState.ChartType = 10 Or AppState.ChartType = 3 Then AppState.BubbleActive = True
+        If AppState.emu = 10 Or AppState.emu = 3 Then AppState.BubbleActive = True
 
 
         ' --- control for errors in the case boxes
@@ -128,7 +128,7 @@ Partial Friend NotInheritable Class MainForm9
             Next _rowIndex
             ' The bubble window's title and subtitle, as MainForm9.10 sets them for the same window.
             AppState.ChartTitle = AppState.Messages(1163)
-            If AppState.ChartType = 10 Then AppState.ChartTitle = AppState.Messages(1161)
+            If AppState.emu = 10 Then AppState.ChartTitle = AppState.Messages(1161)
             ' Subtracting 1 shows the chosen case numbers again.
             AppState.ChartSubtitle = StringTable2.GetString(858403443) & Str(s0 - 1) & StringTable2.GetString(858403395) & Str(s1 - 1) & StringTable2.GetString(858414226) & Str(s2 - 1)
             AppState.BubbleActive = True
