@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl.PePlot.Allow.Bubble = True
         stringa2 = AppState.Messages(1445) & StringTable2.GetText(858410145) & AppState.Messages(205) & StringTable2.GetText(858410145) & AppState.Messages(174)
         GraphControl.PeUserInterface.Menu.CustomMenuText(0) = stringa2
-        If Not CB_UPDATER_Situation.Text = AppState.Messages(1247) Then
+        If Not CB_UPDATER_Situation.Text = AppState.Messages(1223) Then
             stringa2 = StringTable2.GetText(858413846) & AppState.Messages(953) & StringTable2.GetText(858410145) & AppState.Messages(744)
             GraphControl.PeUserInterface.Menu.CustomMenuText(1) = stringa2
             stringa3 = AppState.Messages(1444) & StringTable2.GetText(858410145) & AppState.Messages(953) & StringTable2.GetText(858410145) & AppState.Messages(744)
