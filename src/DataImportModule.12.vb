@@ -229,6 +229,7 @@ Partial Module DataImportModule
                 End If
                 If crows > 20 Then
                     If MessageBox.Show(StringTable2.GetString(858531301) & Str(crows) & StringTable2.GetString(857835458), StringTable2.GetString(857835394), MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.No Then
+                        FormHost.GetEditor().GetProgressForm().Close()
                         AppState.ele = False
                         Exit Sub
                     End If

@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class MainForm9
             AppState.ele = True
             DataImportModule.RunClusterAnalysis()
             ' ele is set True just before the analysis. If it comes back False, the routine stops
-            ' with gnt still open and no results window shown.
+            ' (RunClusterAnalysis has closed gnt) and no results window is shown.
             If AppState.ele = False Then Exit Sub
             FormHost.glu.gnt.Close()
             AppState.eky = False
