@@ -780,7 +780,7 @@ Partial Friend NotInheritable Class ChartForm
                                         For _rowIndex = 0 To ngramsTable.Rows.Count - 1
                                             line = Nothing
                                             line = Str(ngramsTable.Rows(_rowIndex)(0)) & StringTable2.GetString(858451712) & _
-                                             Str(ngramsTable.Rows(_rowIndex)(1)) & StringTable2.GetString(858386380) & _
+                                             Str(ngramsTable.Rows(_rowIndex)(1)) & StringTable2.GetString(858451712) & _
                                              Str(ngramsTable.Rows(_rowIndex)(2))
                                             sw.WriteLine(line)
                                         Next
