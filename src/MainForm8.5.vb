@@ -260,6 +260,7 @@ Partial Friend NotInheritable Class MainForm8
 
         AppState.CurrentCommand = 3
         DataImportModule.RunWithProgress()
+        FormHost.Forms.Progress.Close()
         ' A ReadMode of 881 after the run skips the summary and resets ReadMode.
         If AppState.ReadMode = 881 Then Cursor.Current = Cursors.Default : AppState.ReadMode = 0 : Exit Sub
         RefreshForm()
