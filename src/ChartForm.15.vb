@@ -664,6 +664,7 @@ Partial Friend Class ChartForm
 
             AppState.ProbePath = StringTable2.GetText(858693149)
             AppState.ExecuteSql(AppState.ProbePath)
+            FormHost.Forms.InfoBox.Close()
             Windows.Forms.Cursor.Current = Cursors.Default
 
         End If
