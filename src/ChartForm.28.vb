@@ -141,9 +141,9 @@ Partial Friend NotInheritable Class ChartForm
             using_Writer.WriteLine(StringTable2.ReturnMessage(858476168))
             using_Writer.WriteLine(StringTable2.ReturnMessage(858510537))
             using_Writer.WriteLine(StringTable2.ReturnMessage(858714496))
-            ' Labels and DataGrid are read from index 1 to NumberOfSubsets, so both must be sized for at
-            ' least NumberOfSubsets in each used dimension.
-            For _rowIndex = 1 To AppState.NumberOfSubsets
+            ' Labels and DataGrid are read from index 1 to ItemCount, so both must be sized for at
+            ' least ItemCount in each used dimension.
+            For _rowIndex = 1 To AppState.ItemCount
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858714508) & Labels(_rowIndex) & StringTable2.ReturnMessage(858714523))
             Next
             using_Writer.WriteLine(StringTable2.ReturnMessage(858714212))
@@ -151,14 +151,14 @@ Partial Friend NotInheritable Class ChartForm
 
             '----
 
-            ReDim rowTotals(AppState.NumberOfSubsets)
+            ReDim rowTotals(AppState.ItemCount)
             ' MaxValue is an Integer, so each Double assigned to it below is rounded (2.5 becomes
             ' 2, 3.5 becomes 4).
             MaxValue = -9999
-            For _rowIndex = 1 To AppState.NumberOfSubsets
+            For _rowIndex = 1 To AppState.ItemCount
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858714508) & Labels(_rowIndex) & StringTable2.ReturnMessage(858714523))
                 rowTotal = 0
-                For col = 1 To AppState.NumberOfSubsets
+                For col = 1 To AppState.ItemCount
                     using_Writer.WriteLine(StringTable2.ReturnMessage(858330994) & Str(DataGrid(_rowIndex, col)) & StringTable2.ReturnMessage(858472557))
                     DataGrid(_rowIndex, col) = DataGrid(_rowIndex, col)
                     ' rowTotal is an Integer, so the sum is rounded after every addition.
@@ -182,18 +182,18 @@ Partial Friend NotInheritable Class ChartForm
             using_Writer.WriteLine(StringTable2.ReturnMessage(858476168))
             using_Writer.WriteLine(StringTable2.ReturnMessage(858510537))
             using_Writer.WriteLine(StringTable2.ReturnMessage(858714496))
-            For _rowIndex = 1 To AppState.NumberOfSubsets
+            For _rowIndex = 1 To AppState.ItemCount
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858714508) & Labels(_rowIndex) & StringTable2.ReturnMessage(858714523))
             Next
             using_Writer.WriteLine(StringTable2.ReturnMessage(858714212))
             using_Writer.WriteLine(StringTable2.ReturnMessage(858714233))
 
-            For _rowIndex = 1 To AppState.NumberOfSubsets
+            For _rowIndex = 1 To AppState.ItemCount
 
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858477703))
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858714508) & Labels(_rowIndex) & StringTable2.ReturnMessage(858714523))
 
-                For col = 1 To AppState.NumberOfSubsets
+                For col = 1 To AppState.ItemCount
                     ' A row whose total is zero is written unnormalised, which avoids dividing by
                     ' zero. For a row of 2, 3 and 5 (total 10) the output is 0.2, 0.3 and 0.5.
                     If rowTotals(_rowIndex) > 0 Then
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class ChartForm
             '----
 
             meanValue = 0
-            ReDim scores(AppState.NumberOfSubsets, AppState.NumberOfSubsets)
+            ReDim scores(AppState.ItemCount, AppState.ItemCount)
             ' Seven classes are used. The bound arrays run 0 to 7, and only 1 to 7 are filled.
             intervalCount = 7
 
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class ChartForm
 
             ' Cells start at class 0. A cell left at 0 matches none of the seven writes below, so
             ' that row loses a cell.
-            Dim classes(AppState.NumberOfSubsets, AppState.NumberOfSubsets) As Int16
+            Dim classes(AppState.ItemCount, AppState.ItemCount) As Int16
 
             using_Writer.WriteLine(StringTable2.ReturnMessage(858472173))
 
@@ -237,15 +237,15 @@ Partial Friend NotInheritable Class ChartForm
             using_Writer.WriteLine(StringTable2.ReturnMessage(858476168))
             using_Writer.WriteLine(StringTable2.ReturnMessage(858510537))
             using_Writer.WriteLine(StringTable2.ReturnMessage(858714496))
-            For _rowIndex = 1 To AppState.NumberOfSubsets
+            For _rowIndex = 1 To AppState.ItemCount
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858714508) & Labels(_rowIndex) & StringTable2.ReturnMessage(858714523))
             Next
             using_Writer.WriteLine(StringTable2.ReturnMessage(858714233))
 
-            For _rowIndex = 1 To AppState.NumberOfSubsets
+            For _rowIndex = 1 To AppState.ItemCount
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858714508) & Labels(_rowIndex) & StringTable2.ReturnMessage(858714523))
                 rowTotal = 0
-                For col = 1 To AppState.NumberOfSubsets
+                For col = 1 To AppState.ItemCount
 
                     If classes(_rowIndex, col) = 1 Then using_Writer.WriteLine(StringTable2.ReturnMessage(858714122))
                     If classes(_rowIndex, col) = 2 Then using_Writer.WriteLine(StringTable2.ReturnMessage(858714319))
@@ -263,7 +263,7 @@ Partial Friend NotInheritable Class ChartForm
 
             using_Writer.WriteLine(StringTable2.ReturnMessage(858472173))
             ' The block of closing lines is written only when there are at least three items.
-            If AppState.NumberOfSubsets >= 3 Then
+            If AppState.ItemCount >= 3 Then
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858472173))
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858714670))
                 using_Writer.WriteLine(StringTable2.ReturnMessage(858714640))
