@@ -119,10 +119,10 @@ Partial Friend NotInheritable Class ChartForm
 
         '----------------------------------------------------------------------------
 
+        AppState.ers(manage_file.FileName)
         Using using_Writer As New StreamWriter(manage_file.FileName, True)
 
-            ' The writer opens with append set to True, so exporting again to the same file adds a
-            ' second report after the first.
+            ' ers has removed an existing file, so the appending writer starts it anew.
             using_Writer.WriteLine(StringTable2.ReturnMessage(858472292))
             using_Writer.WriteLine(StringTable2.ReturnMessage(858717822))
             using_Writer.WriteLine(StringTable2.ReturnMessage(858717741) & LegendCombo.Text & (StringTable2.ReturnMessage(858395654)))
