@@ -209,6 +209,6 @@ Partial Friend NotInheritable Class ChartForm
         ExportPdfButton.Enabled = True
         ResetColorButton.Enabled = True
         ' The timer is turned back on only after the charts and the matrix have been reset.
-        RefreshTimer.Enabled = True
+        IsComplete = False : RefreshTimer.Enabled = True
     End Sub
 End Class
