@@ -159,6 +159,7 @@ Partial Module DataImportModule
                 MsgBox(Messages(542), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
                 ' ReadMode 999 is the abort flag callers check; it is set before leaving so a
                 ' half-prepared analysis is not continued.
+                frmSetVariableCluster.Dispose()
                 ReadMode = 999
                 Exit Sub
             End If
