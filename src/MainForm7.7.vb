@@ -154,7 +154,7 @@ Partial NotInheritable Class MainForm7
         dialog = New SaveFileDialog With {.FileName = fileName, .Filter = StringTable2.GetString(858468505), .Title = StringTable2.GetString(858469232),
                                        .InitialDirectory = AppState.DefaultExportFolder}
 
-        If (dialog.ShowDialog <> DialogResult.OK) Or (dialog.FileName = String.Empty) Then Exit Sub
+        If (dialog.ShowDialog <> DialogResult.OK) Or (dialog.FileName = String.Empty) Then FormHost.Instance.ProgressWindow.Close() : Exit Sub
         Dim savedPath As String = dialog.FileName
         AppState.RememberExportPath(savedPath)
         ' The save dialog's message loop can reset Cursor.Current, so the wait cursor is set again
