@@ -57,6 +57,8 @@ Partial Friend NotInheritable Class ChartForm
         AppState.ProbePath = StringTable2.awk(858672231) & AppState.ekz(11) & StringTable2.awk(858672167) & AppState.ekz(11) & StringTable2.awk(858672141)
         dt_a = AppState.glf(AppState.ProbePath)
 
+        LegendCombo.Items.Clear()
+        LegendCombo.Items.Add(StringTable2.awk(858402430))
         For _rowIndex = 1 To errore
             LegendCombo.Items.Add(dt_a.Rows(_rowIndex - 1).Item(1))
         Next _rowIndex
