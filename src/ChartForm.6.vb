@@ -99,13 +99,14 @@ Partial Friend NotInheritable Class ChartForm
       AppState.IsReady = False
       LegendCombo.Text = StringTable2.GetString(858402430)
       ' Unlocked data outside 50 to 300000 is rejected: 49 fails, while 50 and 300000 pass. The
-      ' progress form is closed here as well, as on the normal path, ReadMode becomes 69 (the code
-      ' the openers test after ShowDialog, as ChartForm.3 and .4 leave it) and the form closes.
+      ' progress form is closed here as well, as on the normal path, StatusCode becomes 69 and the
+      ' form closes. The openers' ReadMode 69 is not set: their 69 branch does not restore the main
+      ' window, which the load this exit returns into minimizes.
       If AppState.ProbeLength < 50 Or AppState.ProbeLength > 300000 Then
         MsgBox(AppState.Messages(541) + StringTable2.GetString(858431201) + Str(AppState.ProbeLength) + StringTable2.GetString(858487285) + AppState.Messages(750), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
         FormHost.GetInstance().GetProgressForm().Close()
         Cursor.Current = Cursors.Default
-        AppState.ReadMode = 69
+        AppState.StatusCode = 69
         Me.Close()
         Exit Sub
       End If
