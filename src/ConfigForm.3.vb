@@ -515,12 +515,14 @@ Partial Friend NotInheritable Class ConfigForm
 
     ''' <summary>
     ''' The text its caller leaves in AppState.CsvBuffer is shown and split into the word list
-    ''' that the counts read; then the controls are marked ready.
+    ''' that the counts read; then the controls are marked ready and the window is maximized (two
+    ''' openers create it minimized, as they do the windows that maximize themselves on load).
     ''' </summary>
     Private Sub ConfigForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         GetRichTextBox1().Text = AppState.CsvBuffer
         _selectedFiles = (From m As Match In Regex.Matches(GetRichTextBox1().Text, "\w+") Select m.Value).ToArray()
         AppState.ctrlsOK = True
+        Me.WindowState = FormWindowState.Maximized
     End Sub
 
     Private Sub ClearTextView(ByVal sender As Object, ByVal e As EventArgs)
