@@ -194,6 +194,12 @@ Partial Friend NotInheritable Class MainForm5
         Return ThirdContextMenu
     End Function
 
+    ''' <summary>Both openers create the window minimized (MainForm8.9, MainForm8.10); it maximizes
+    ''' itself on load, as the other windows they open minimized do.</summary>
+    Private Sub MainForm5_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        WindowState = FormWindowState.Maximized
+    End Sub
+
     ''' <summary>Loads the records grid again, keeping the sort order last chosen.</summary>
     Private Sub LoadRecordsGrid()
         ReloadGrid(String.Empty)
