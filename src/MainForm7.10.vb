@@ -333,6 +333,7 @@ Partial Friend NotInheritable Class MainForm7
                     stringa = StringTable2.GetString(858479252) & struttura & StringTable2.GetString(858479994)
                 Else
                     stringa = StringTable2.GetString(857872706) + t_pivot.Rows(xy).Item(0) + StringTable2.GetString(858479994)
+                    writer.WriteLine(stringa)
                     writer.WriteLine(StringTable2.GetString(858472173))
                     stringa = StringTable2.GetString(858479252) & struttura & StringTable2.GetString(858479994)
                 End If
