@@ -441,7 +441,7 @@ Partial Friend NotInheritable Class ExportForm
                     ' nodeCount is reused as the link count from here on.
                     nodeCount = linkTable.Rows.Count
                     For _currentIndex = 0 To nodeCount - 1
-                        weightText = Format(Str(linkTable.Rows(_currentIndex)(StringTable2.awk(858494283))), StringTable2.awk(858393336))
+                        weightText = LTrim(Str(CDbl(Format(linkTable.Rows(_currentIndex)(StringTable2.awk(858494283)), StringTable2.awk(858393336)))))
                         ' Link ids are zero-based row positions; the ends are taken unchanged from
                         ' columns 1 and 3.
                         output = output & StringTable2.awk(858459595) & Trim(Str(_currentIndex)) & StringTable2.awk(858459031) & Trim(CStr(linkTable.Rows(_currentIndex)(1))) & StringTable2.awk(858458725) & Trim(CStr(linkTable.Rows(_currentIndex)(3))) & StringTable2.awk(858458619)
