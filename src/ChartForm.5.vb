@@ -288,13 +288,14 @@ Partial Friend NotInheritable Class ChartForm
         AppState.erq(AppState.ProbePath, AppState.ProbeLength)
         recordCount = CInt(AppState.ProbeLength)
         ' Every later step sits in the Else branch, so after Close() the method reaches End Sub
-        ' without running them. ReadMode is set to 69 on both empty-result exits, the code the
-        ' window's openers test after ShowDialog.
+        ' without running them. AppState.elm is set to 69 on both empty-result exits (not the
+        ' openers' ReadMode 69: the loads and handlers this returns into go on to minimize the
+        ' main window, which only the openers' normal path restores).
         If recordCount < 1 Then
             MsgBox(AppState.Messages(759) & StringTable2.awk(858487285) & AppState.Messages(1113), MsgBoxStyle.Exclamation, StringTable2.awk(858396743))
             System.Windows.Forms.Cursor.Current = Cursors.Default
             FormHost.glu().gnt().Close()
-            AppState.ReadMode = 69
+            AppState.elm = 69
             Close()
         Else
             If Not isExtended Then
@@ -315,7 +316,7 @@ Partial Friend NotInheritable Class ChartForm
                     System.Windows.Forms.Cursor.Current = Cursors.Default
                     FormHost.glu().gnt().Close()
                 End If
-                AppState.ReadMode = 69
+                AppState.elm = 69
                 Close()
             Else
                 AppState.ekp = StringTable2.awk(858653642)
