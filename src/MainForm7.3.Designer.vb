@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.NTabContr.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Controls.Add(Me.NTabContr)
         Me.Controls.Add(Me.ToolStrip1)
-        Me.ClientSize = New System.Drawing.Size(1200, 800)
+        Me.ClientSize = New System.Drawing.Size(1604, 881)
     End Sub
 
 End Class

@@ -202,13 +202,15 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Narrowed, the word, co-occurrence and cluster chart windows fold their logo as the
-        ''' other windows do; the rest of the word window's toolbar stays.</summary>
+        ''' other windows do; the rest of the word window's toolbar stays. A word window built after
+        ''' another (UiReady left set) keeps its logo until it is narrowed.</summary>
         <Fact>
         Public Sub NarrowedWordCoOccurrenceAndClusterWindowsFoldOnlyTheirLogo()
             AppState.IsReady = True
-            Dim form As New MainForm7()
             AppState.UiReady = True
+            Dim form As New MainForm7()
             Try
+                Assert.True(form.ToolStripButton1.Available)
                 form.WindowState = FormWindowState.Normal
                 form.Width = 1000
                 Assert.False(form.ToolStripButton1.Available)
