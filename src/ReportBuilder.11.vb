@@ -239,9 +239,8 @@ Partial Module ReportBuilder
 
             Next level
 
-            ' Both strings hold the same pieces, so they have equal length. The result is
-            ' stringataMaxima without its last character.
-            stringataMaxima1 = Left(stringataMaxima, Len(stringataMaxima1) - 1)
+            ' The upward list loses its last separator.
+            stringataMaxima1 = Left(stringataMaxima1, Len(stringataMaxima1) - 1)
 
             AppState.VuotaTabella(StringTable2.GetString(858435408))
 
