@@ -127,11 +127,11 @@ Partial Friend NotInheritable Class GalleryForm
 
                 DataGrid.Columns(0).Frozen = True
 
-                AppState.ColorizeZScoreCells(DataGrid)
-
                 ' Sorts by the first data column, highest first; at least two columns are needed.
+                ' The cells are coloured after the sort, which rebuilds the bound rows.
                 DataGrid.Sort(DataGrid.Columns(DataGrid.Columns(1).Name),
                 ComponentModel.ListSortDirection.Descending)
+                AppState.ColorizeZScoreCells(DataGrid)
 
                 DataGrid.Refresh()
                 DataGrid.Show()

@@ -162,7 +162,6 @@ Partial Friend NotInheritable Class MainForm10
         RecordsGrid.Columns(0).HeaderCell.Value = StringTable2.GetString(858412948)
         RecordsGrid.Columns(0).Frozen = True
         Dim grid As DataGridView = RecordsGrid
-        AppState.ColorizeZScoreCells(grid)
         FormatGrid(grid)
         HandleFormResize(Me, New EventArgs())
         RecordsGrid.Columns(0).Width = CInt(RecordsGrid.Width * 1.5 / 8)
@@ -175,6 +174,7 @@ Partial Friend NotInheritable Class MainForm10
         RecordsGrid.Refresh()
         RecordsGrid.Visible = True
         RecordsGrid.Sort(RecordsGrid.Columns(1), System.ComponentModel.ListSortDirection.Descending)
+        AppState.ColorizeZScoreCells(grid)
         GetSecondaryChart.Visible = False
         PrimaryChart.Visible = False
         SpacerPanel.Visible = True
