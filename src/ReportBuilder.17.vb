@@ -58,8 +58,8 @@ Partial Module ReportBuilder
     ''' Row normalisation of a count matrix held as matrix(row 1..rows, column 1..columns). With
     ''' the flag set each row becomes its share profile (cell / row total); under ReadMode 1911 the
     ''' rows are then standardized (mean 0, standard deviation 1); under ReadMode 1988 the caller
-    ''' smooths the counts itself and the matrix is left as it is. AppState.emr gets the number of
-    ''' rows with a positive total.
+    ''' smooths the counts itself and the matrix is left as it is. AppState.emr gets the index of the
+    ''' last row with a positive total (ChartForm.5 lists its classes 1 to emr).
     ''' </summary>
     Public Sub NormalizePercentage_MEANS_FREQ_ITEMS_STDEV(ByVal totals As Object, ByVal matrix As Array, ByVal columns As Integer, ByVal rows As Integer, ByVal flag As Object)
         Dim used As Integer = 0
