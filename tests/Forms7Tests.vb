@@ -207,9 +207,9 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub NarrowedWordCoOccurrenceAndClusterWindowsFoldOnlyTheirLogo()
             AppState.IsReady = True
-            AppState.UiReady = True
-            Dim form As New MainForm7()
             Try
+                AppState.UiReady = True
+                Dim form As New MainForm7()
                 Assert.True(form.ToolStripButton1.Available)
                 form.WindowState = FormWindowState.Normal
                 form.Width = 1000
