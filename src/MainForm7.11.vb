@@ -119,7 +119,7 @@ ByVal e As System.EventArgs
 
         Dim dtx As DataTable
 
-        dtx = CType(Me.DataGridView11.DataSource, DataTable)
+        dtx = CType(Me.ResultsGrid.DataSource, DataTable)
 
 
         Dim d1 As String = StringTable2.GetString(858388676)
@@ -612,15 +612,15 @@ ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs
 
 
             ' An invisible grid, or one with fewer than two rows, is not exported.
-            If DataGridView11.Visible = False Then
+            If ResultsGrid.Visible = False Then
                 Exit Sub
             End If
 
-            If DataGridView11.Rows.Count < 2 Then
+            If ResultsGrid.Rows.Count < 2 Then
                 Exit Sub
             End If
 
-            grid = DataGridView11
+            grid = ResultsGrid
 
         ElseIf TabControl_Data.SelectedIndex = 1 Then
 

@@ -77,7 +77,6 @@ Partial Friend NotInheritable Class MainForm7
     Friend WithEvents textBox_supplementary As System.Windows.Forms.TextBox
     Friend WithEvents RichTextBox_preview_current As System.Windows.Forms.RichTextBox
     Friend WithEvents reportTextBox As System.Windows.Forms.RichTextBox
-    Friend WithEvents DataGridView11 As System.Windows.Forms.DataGridView
     Friend WithEvents DataGridView_codified_0 As System.Windows.Forms.DataGridView
     Friend WithEvents WordsGrid As System.Windows.Forms.DataGridView
     Friend WithEvents ThresholdControl As System.Windows.Forms.NumericUpDown
@@ -257,7 +256,6 @@ Partial Friend NotInheritable Class MainForm7
         Me.textBox_supplementary = New System.Windows.Forms.TextBox()
         Me.RichTextBox_preview_current = New System.Windows.Forms.RichTextBox()
         Me.reportTextBox = New System.Windows.Forms.RichTextBox()
-        Me.DataGridView11 = New System.Windows.Forms.DataGridView()
         Me.DataGridView_codified_0 = New System.Windows.Forms.DataGridView()
         Me.WordsGrid = New System.Windows.Forms.DataGridView()
         Me.ThresholdControl = New System.Windows.Forms.NumericUpDown()
@@ -307,7 +305,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.ExportTableInxlsFormatToolStripMenuItem.Text = "Export table in xls format"
         Me.ExportTableIncsvFormatToolStripMenuItem.Text = "Export table in csv format"
         Me.cobModalities.Items.AddRange(New System.Windows.Forms.ToolStripItem() {New System.Windows.Forms.ToolStripMenuItem(), New System.Windows.Forms.ToolStripMenuItem(), New System.Windows.Forms.ToolStripMenuItem()})
-        Me.DataGridView11.ContextMenuStrip = Me.ContextMenu1
+        Me.ResultsGrid.ContextMenuStrip = Me.ContextMenu1
         Me.DataGridView2.ContextMenuStrip = Me.ContextMenu1
         Me.DataGridView3.ContextMenuStrip = Me.ContextMenu1
         Me.DataGridView_codified_0.Columns.Add(String.Empty, String.Empty)
@@ -318,7 +316,6 @@ Partial Friend NotInheritable Class MainForm7
         Me.ResultsGrid.AllowUserToAddRows = False
         Me.WordsGrid.Size = New System.Drawing.Size(600, 300)
         Me.WordsGrid.AllowUserToAddRows = False
-        Me.DataGridView11.Size = New System.Drawing.Size(600, 300)
         Me.DataGridView_codified_0.Size = New System.Drawing.Size(300, 150)
         Me.reportTextBox.Size = New System.Drawing.Size(600, 300)
         Me.RichTextBox_preview_current.Size = New System.Drawing.Size(300, 150)
@@ -327,7 +324,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.QueryTextBox.Multiline = True
         Me.MainPanel.AutoScroll = True
         Me.MainPanel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.MainPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.NameTextBox, Me.ApplyButton, Me.CancelButton, Me.ResetButton, Me.SaveButton, Me.CloseButton, Me.ButtonsPanel, Me.HelpButton, Me.BrowseButton, Me.OpenButton, Me.DeleteButton, Me.OptionsGroup, Me.FilterComboBox, Me.ExportGroup, Me.SortComboBox, Me.HeaderPanel, Me.RemoveButton, Me.MoveDownButton, Me.RefreshButton, Me.ExportButton, Me.PrintButton, Me.PreviewButton, Me.StartButton, Me.StopButton, Me.LanguageComboBox, Me.ProfileGroup, Me.NextButton, Me.PreviousButton, Me.UndoButton, Me.EnabledRadio, Me.DisabledRadio, Me.StatusLabel, Me.TitleLabel, Me.FooterLabel, Me.LeftPanel, Me.RightPanel, Me.ItemsList, Me.FooterPanel, Me.ResultsGrid, Me.ProfileTextBox, Me.OptionRadio1, Me.OptionRadio2, Me.ProfileComboBox, Me.GridButton, Me.ChartButton, Me.TableButton, Me.ReportButton, Me.InfoLabel, Me.HintLabel, Me.RemoveLastCheck, Me.ConfirmButton, Me.itemsComboBox, Me.AnalysisButton, Me.BtnXLSDefaultDir, Me.ContextUnitsButton, Me.CreateDatabaseButton, Me.LoadCorpusButton, Me.TablesButton, Me.VariablesButton, Me.WorkButton, Me.btnAnalisiTesti, Me.btnBertin, Me.btnCor, Me.CValueComboBox, Me.ComboBox13, Me.ComboBox4, Me.ComboBox5, Me.FilterVariableComboBox, Me.TokensComboBox, Me.VariablesComboBox, Me.cobGroupsFile, Me.VariablesListBox, Me.CheckBox14, Me.CheckBox2, Me.chkCOR, Me.chkTeste, Me.TabRendererToggle, Me.ContextControl, Me.ResultsPanel, Me.actionPanel, Me.pnlContext, Me.WordFreqPanel, Me.Plugin_Form, Me.Panel8, Me.grbTypeOfPrinting, Me.grpFramesTableElements, Me.grpProperty, Me.grpSelect, Me.CorpusInfoLabel, Me.CountLabel, Me.GenderLabel, Me.StopListLabel, Me.WaitLabel, Me.lblCases, Me.lblContextHelp, Me.lblDescriptor, Me.lblFileHeader, Me.lblFileName, Me.lblFramCaption, Me.lblGroups, Me.lblIDperiodi, Me.lblTextReuters, Me.GenderPicture, Me.StopListPicture, Me.ModeOneRadio, Me.ModeTwoRadio, Me.ModeThreeRadio, Me.RadioButton1, Me.RadioButton2, Me.PrimaryOption, Me.SecondaryOptionRadio, Me.rbtnCases, Me.FindTextBox, Me.InfoTextBox, Me.QueryTextBox, Me.ReplaceTextBox, Me.TextBox13, Me.TextBox8, Me.TextBox_cases, Me.TextBox_codification, Me.TextBox_codification_supplementary, Me.TextBox_favorites, Me.TextBox_new_section, Me.TextBox_section, Me.textBox_supplementary, Me.RichTextBox_preview_current, Me.reportTextBox, Me.DataGridView11, Me.DataGridView_codified_0, Me.WordsGrid, Me.ThresholdControl, Me.ResultsView})
+        Me.MainPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.NameTextBox, Me.ApplyButton, Me.CancelButton, Me.ResetButton, Me.SaveButton, Me.CloseButton, Me.ButtonsPanel, Me.HelpButton, Me.BrowseButton, Me.OpenButton, Me.DeleteButton, Me.OptionsGroup, Me.FilterComboBox, Me.ExportGroup, Me.SortComboBox, Me.HeaderPanel, Me.RemoveButton, Me.MoveDownButton, Me.RefreshButton, Me.ExportButton, Me.PrintButton, Me.PreviewButton, Me.StartButton, Me.StopButton, Me.LanguageComboBox, Me.ProfileGroup, Me.NextButton, Me.PreviousButton, Me.UndoButton, Me.EnabledRadio, Me.DisabledRadio, Me.StatusLabel, Me.TitleLabel, Me.FooterLabel, Me.LeftPanel, Me.RightPanel, Me.ItemsList, Me.FooterPanel, Me.ResultsGrid, Me.ProfileTextBox, Me.OptionRadio1, Me.OptionRadio2, Me.ProfileComboBox, Me.GridButton, Me.ChartButton, Me.TableButton, Me.ReportButton, Me.InfoLabel, Me.HintLabel, Me.RemoveLastCheck, Me.ConfirmButton, Me.itemsComboBox, Me.AnalysisButton, Me.BtnXLSDefaultDir, Me.ContextUnitsButton, Me.CreateDatabaseButton, Me.LoadCorpusButton, Me.TablesButton, Me.VariablesButton, Me.WorkButton, Me.btnAnalisiTesti, Me.btnBertin, Me.btnCor, Me.CValueComboBox, Me.ComboBox13, Me.ComboBox4, Me.ComboBox5, Me.FilterVariableComboBox, Me.TokensComboBox, Me.VariablesComboBox, Me.cobGroupsFile, Me.VariablesListBox, Me.CheckBox14, Me.CheckBox2, Me.chkCOR, Me.chkTeste, Me.TabRendererToggle, Me.ContextControl, Me.ResultsPanel, Me.actionPanel, Me.pnlContext, Me.WordFreqPanel, Me.Plugin_Form, Me.Panel8, Me.grbTypeOfPrinting, Me.grpFramesTableElements, Me.grpProperty, Me.grpSelect, Me.CorpusInfoLabel, Me.CountLabel, Me.GenderLabel, Me.StopListLabel, Me.WaitLabel, Me.lblCases, Me.lblContextHelp, Me.lblDescriptor, Me.lblFileHeader, Me.lblFileName, Me.lblFramCaption, Me.lblGroups, Me.lblIDperiodi, Me.lblTextReuters, Me.GenderPicture, Me.StopListPicture, Me.ModeOneRadio, Me.ModeTwoRadio, Me.ModeThreeRadio, Me.RadioButton1, Me.RadioButton2, Me.PrimaryOption, Me.SecondaryOptionRadio, Me.rbtnCases, Me.FindTextBox, Me.InfoTextBox, Me.QueryTextBox, Me.ReplaceTextBox, Me.TextBox13, Me.TextBox8, Me.TextBox_cases, Me.TextBox_codification, Me.TextBox_codification_supplementary, Me.TextBox_favorites, Me.TextBox_new_section, Me.TextBox_section, Me.textBox_supplementary, Me.RichTextBox_preview_current, Me.reportTextBox, Me.DataGridView_codified_0, Me.WordsGrid, Me.ThresholdControl, Me.ResultsView})
         Me.MainPanel.Controls.Add(Me.btRun)
         ' A radio clears every other radio of its container: each set the code reads as one choice
         ' (multi-select, the three modes, the two list options, the two item options, the two result

@@ -271,14 +271,14 @@ Namespace GalleFen.Tests
             Try
                 form.Show()
                 Application.DoEvents()
-                form.DataGridView11.DataSource = Nothing : form.DataGridView11.Columns.Clear()
-                form.DataGridView11.Columns.Add("word", "word") : form.DataGridView11.Columns.Add("count", "count")
-                form.DataGridView11.Rows.Add("alpha", "3")
+                form.ResultsGrid.DataSource = Nothing : form.ResultsGrid.Columns.Clear()
+                form.ResultsGrid.Columns.Add("word", "word") : form.ResultsGrid.Columns.Add("count", "count")
+                form.ResultsGrid.Rows.Add("alpha", "3") : form.ResultsGrid.Rows.Add("beta", "2")
                 AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
                 Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3"}, File.ReadAllLines(IO.Path.Combine(folder, "858322129")).Take(2))
                 Assert.False(File.Exists(IO.Path.Combine(folder, "858412929")))
                 ' The menu's handler exports the grid of the chosen tab: each of the three grids offers it.
-                Assert.All({form.DataGridView11, form.DataGridView2, form.DataGridView3}, Sub(g) Assert.Same(form.ContextMenu1, g.ContextMenuStrip))
+                Assert.All({form.ResultsGrid, form.DataGridView2, form.DataGridView3}, Sub(g) Assert.Same(form.ContextMenu1, g.ContextMenuStrip))
             Finally
                 form.Hide() : form.Dispose()
                 RemoveHandler Application.ThreadException, stopped
