@@ -93,6 +93,7 @@ Partial Friend NotInheritable Class MainForm8
                         AppState.ekz(1) = StringTable2.GetText(858431215)
                         AppState.ekz(2) = String.Empty
                         AppState.ekz(3) = String.Empty
+                        AppState.ele = True
                         DataImportModule.ValidateAndLoadData()
                         ' DialogResultCode 3 is the exit choice. Both conditions are always
                         ' evaluated, because VB "Or" does not short-circuit.
