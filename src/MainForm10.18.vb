@@ -77,8 +77,8 @@ Partial Friend NotInheritable Class MainForm10
         Dim nx As Integer
 
         ' The radio button chooses which combo decides. The first layout, read from eigx_ord, is
-        ' used when that combo shows message 796 upper-cased; otherwise the second, read from eigy_ord, is
-        ' used.
+        ' used when that combo shows message 796 upper-cased; otherwise the second, read from
+        ' eigy_ord, is used.
         If GetSecondRadio.Checked = True Then
             If ThemeComboBox.Text = UCase(AppState.Messages(796)) Then
                 _loadStage = 1
