@@ -28,11 +28,11 @@ Partial Friend NotInheritable Class MainForm7
             StartButton.Enabled = False
             NextButton.Enabled = False
 
-            ' A later checked radio overrides an earlier one. With none checked, _minSteps is left
+            ' A later checked mode item overrides an earlier one. With none checked, _minSteps is left
             ' unchanged.
-            f1 = ModeOneRadio.Checked
-            f2 = ModeTwoRadio.Checked
-            f3 = ModeThreeRadio.Checked
+            f1 = SingleWordsMenuItem.Checked
+            f2 = ContextWordsMenuItem.Checked
+            f3 = CoOccurrenceMenuItem.Checked
             If f1 = True Then
                 _minSteps = 1
             End If

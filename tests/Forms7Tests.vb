@@ -147,7 +147,6 @@ Namespace GalleFen.Tests
         Public Sub WordWindowMultiSelectRadioLetsSeveralRowsGoToTheChart()
             AppState.UnitIndex = 0 : AppState.IsReady = True : AppState.ColumnCounter = 0
             Dim form As New MainForm7()
-            form.ModeTwoRadio.Checked = True
             form.DisabledRadio.Checked = True
             form.EnabledRadio.Checked = True
             Assert.True(form.ResultsGrid.MultiSelect)
@@ -156,8 +155,7 @@ Namespace GalleFen.Tests
             form.DisabledRadio.Checked = True
             Assert.False(form.ResultsGrid.MultiSelect)
             Assert.False(AppState.IsMultiSelect)
-            ' The mode the run reads next (MainForm7.6) is a choice of its own, and so is the word mode.
-            Assert.True(form.ModeTwoRadio.Checked)
+            ' The word mode (the run reads it, MainForm7.6) is a choice of its own.
             form.SingleWordsMenuItem.Checked = True
             form.CoOccurrenceMenuItem.Checked = True
             Assert.False(form.SingleWordsMenuItem.Checked)
