@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class GalleryForm
 
     ''' <summary>A click on a cell (simulated on cell 0,0 after a load) makes it the current cell.</summary>
     Private Sub DataGrid_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataGrid.CellClick
-        If e.RowIndex >= 0 And e.RowIndex < DataGrid.Rows.Count And e.ColumnIndex < DataGrid.Columns.Count Then
+        If e.RowIndex >= 0 And e.RowIndex < DataGrid.Rows.Count And e.ColumnIndex >= 0 And e.ColumnIndex < DataGrid.Columns.Count Then
             DataGrid.CurrentCell = DataGrid.Rows(e.RowIndex).Cells(e.ColumnIndex)
         End If
     End Sub
