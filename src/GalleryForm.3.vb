@@ -166,7 +166,7 @@ Friend NotInheritable Partial Class GalleryForm
                         If Trim(PaletteComboBox.Items(CurrentIndex).ToString()) = AppState.ekz(2) Then
                             _matchedValue = AppState.ekz(2)
                             PaletteComboBox.Items.RemoveAt(CurrentIndex)
-                            PaletteComboBox.Text = Trim(PaletteComboBox.Items(CurrentIndex - 1).ToString())
+                            PaletteComboBox.Text = Trim(PaletteComboBox.Items(0).ToString())
                             FormHost.Forms.ProgressForm.Close()
                             Exit For
                         End If
