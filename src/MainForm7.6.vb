@@ -28,8 +28,8 @@ Partial Friend NotInheritable Class MainForm7
             StartButton.Enabled = False
             NextButton.Enabled = False
 
-            ' A later checked mode item overrides an earlier one. With none checked, _minSteps is left
-            ' unchanged.
+            ' A later checked mode item overrides an earlier one. With none checked, _minSteps is
+            ' left unchanged.
             f1 = SingleWordsMenuItem.Checked
             f2 = ContextWordsMenuItem.Checked
             f3 = CoOccurrenceMenuItem.Checked

@@ -444,8 +444,8 @@ Partial Friend NotInheritable Class MainForm8
                     Dim line As String = String.Empty
                     ' The reader still holds the list file open, so it is closed before
                     ' File.ReadAllLines and File.WriteAllLines reopen the same path. If no line
-                    ' starts with dbPath's file name, lineIndex stays 0 and the first line of the list is
-                    ' the one removed.
+                    ' starts with dbPath's file name, lineIndex stays 0 and the first line of the
+                    ' list is the one removed.
                     Dim reader As New StreamReader(listPath)
                     Dim index As Integer = 0
                     Dim lineIndex As Integer = 0
