@@ -22,10 +22,11 @@ Partial Friend NotInheritable Class ChartForm
     Dim TavUnis As Integer
 
     ' In locked mode, the 1414 (or 228) that GenerateReport leaves in elm is reset to 0 and the
-    ' method returns before any control changes.
+    ' method returns before any control changes, closing the progress form as its other exits do.
     If AppState._isLocked = True Then
       If AppState.elm = 1414 Or AppState.elm = 228 Then
         AppState.elm = 0
+        FormHost.GetInstance().GetProgressForm().Close()
         Exit Sub
       ElseIf AppState.elr(13) = 3 Then
         SaveButton.Enabled = False

@@ -152,6 +152,25 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>In locked mode the report step a report has just run (GenerateReport leaves 1414)
+        ''' is skipped once, closing the progress window the chart's load showed.</summary>
+        <Fact>
+        Public Sub LockedReportStepAfterAReportSkipsOnceAndClosesTheProgressWindow()
+            Dim progress As MainForm2 = FormHost.GetInstance().GetProgressForm()
+            Using form As New ChartForm()
+                AppState._isLocked = True : AppState.elm = 1414
+                progress.Show()
+                Try
+                    Raise(form, "LoadAndReport")
+                Finally
+                    AppState._isLocked = False
+                End Try
+
+                Assert.False(progress.Visible)
+                Assert.Equal(0, AppState.elm)
+            End Using
+        End Sub
+
         ''' <summary>A loaded result table is laid out: the label column takes 30 % of the grid, the
         ''' figures are right-aligned and the labels upper-cased.</summary>
         <Fact>
