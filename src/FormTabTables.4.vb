@@ -86,8 +86,7 @@ Partial Public Class FormTabTables
                 max_riga = CInt(AppState.ProbeLength)
                 Dim tm_txt As DataTable = AppState.LoadTable(AppState.ProbePath)
                 ' The end value is read once, so reassigning max_riga inside the loop does not
-                ' change how many segments are written. The count must stay within Short range
-                ' because _currentRow is a Short.
+                ' change how many segments are written.
                 For _currentRow = 0 To max_riga - 1
                     _currentText = CStr(tm_txt.Rows(_currentRow)(StringLookup.GetString(858468806)))
                     sw.WriteLine(StringLookup.GetString(858472173))

@@ -3,7 +3,7 @@ Partial Class FormTabTables
     Inherits System.Windows.Forms.Form
 
     Private _rowIndex As Integer
-    Private _currentRow As Short
+    Private _currentRow As Integer
     Private _reportKey As String
     Private _caption As String
     Private _currentText As String
