@@ -143,6 +143,25 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A theme button sets the theme it stands for, then saves it (the registry key name
+        ''' is a hidden string Mono refuses, so the save is seen in the failure). The caption the
+        ''' handler reads is set as the load sets it (MainForm8.2's unit block).</summary>
+        <Fact>
+        Public Sub ThemeButtonSetsItsThemeThenSavesIt()
+            Using form As MainForm8 = NewMainForm(1)
+                Dim savedDark As Boolean = AppState.DarkModeEnabled, savedTheme As Short = AppState.ThemeIndex
+                AppState.EventsEnabled = True : AppState.ThemeIndex = 0
+                form.Label3.Text = UCase(StringTable2.GetString(858352249))
+                Try
+                    Dim failure = Assert.Throws(Of TargetInvocationException)(Sub() ClickOn(form.GetRadioButton33))
+                    Assert.Contains("SetValue", failure.InnerException.StackTrace)
+                    Assert.Equal(1S, AppState.ThemeIndex)
+                Finally
+                    AppState.EventsEnabled = False : AppState.DarkModeEnabled = savedDark : AppState.ThemeIndex = savedTheme
+                End Try
+            End Using
+        End Sub
+
         <Fact>
         Public Sub LicenceTimerWithoutTheKeyFileLeavesTheCopyUnregistered()
             Using form As MainForm8 = NewMainForm(1)
