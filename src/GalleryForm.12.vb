@@ -176,9 +176,12 @@ Partial Friend NotInheritable Class GalleryForm
         AppState.UseSeries = SeriesComboBox.Text <> AppState.Messages(1495)
     End Sub
 
-    ''' <summary>The variables of the chosen table become the items to check.</summary>
+    ''' <summary>The variables of the chosen table become the items to check, in the one column
+    ''' a details list needs to show them (as wide as the list, as SeriesListView's).</summary>
     Private Sub PrepareGrid()
         ItemsView.Items.Clear()
+        ItemsView.Columns.Clear()
+        ItemsView.Columns.Add(Trim(ThemeComboBox.Text), ItemsView.Width)
         For Each column As DataColumn In AppState.QueryTable("SELECT TOP 0 * FROM [" & Trim(ThemeComboBox.Text) & "]").Columns
             ItemsView.Items.Add(column.ColumnName)
         Next
