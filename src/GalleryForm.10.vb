@@ -289,7 +289,7 @@ Partial Friend NotInheritable Class GalleryForm
                             labelCount = labelsTable.Rows.Count
                             ' Group ids are treated as 1-based when indexing eqt: id 1
                             ' reads eqt(0). Labels are used only when there are more than
-                            ' one of them. The second pass never uses them.
+                            ' one of them. The second pass uses them the same way.
                             If AppState.eqt.Count > 1 Then
                                 header = StringTable2.GetString(858479284) & Trim(AppState.eqt(CInt(groupId - 1)).ToString())
                             ElseIf hasGroups = 1 Then
@@ -544,9 +544,10 @@ Partial Friend NotInheritable Class GalleryForm
                                     AppState.ProbePath = StringTable2.GetString(858468748) & groupId & ""
                                     secondLabels = AppState.GetDataTable(AppState.ProbePath)
                                     labelCount = secondLabels.Rows.Count
-                                    ' In this pass the header depends only on the hasGroups flag
-                                    ' from the first pass; GroupLabels is not consulted.
-                                    If hasGroups = 1 Then
+                                    ' Headers as in the first pass: eqt labels, else hasGroups.
+                                    If AppState.eqt.Count > 1 Then
+                                        header = StringTable2.GetString(858479284) & Trim(AppState.eqt(CInt(groupId - 1)).ToString())
+                                    ElseIf hasGroups = 1 Then
                                         header = StringTable2.GetString(858479238) & Trim(CStr(groupId))
                                     Else
                                         header = String.Empty
