@@ -59,9 +59,9 @@ Partial Module DataBootstrap
             InputFileSizeBytes = GetFileLength(p)
             FileBaseName = GetFileName(p)
             If Not IO.File.Exists(p) Then ErrMessage = StringTable2.GetString(857799128) + inputFile + StringTable2.GetString(857799076)
-            ' A file no larger than ChunkSize is not split. ErrMessage becomes non-empty, no chunk
+            ' A file smaller than ChunkSize is not split. ErrMessage becomes non-empty, no chunk
             ' is written and NumberOfChunks keeps its value.
-            If InputFileSizeBytes <= ChunkSize Then
+            If InputFileSizeBytes < ChunkSize Then
                 ErrMessage = p & StringTable2.GetString(857799097) & InputFileSizeBytes & StringTable2.GetString(857799050) & ChunkSize & StringTable2.GetString(858397353)
             End If
             If ErrMessage = String.Empty Then

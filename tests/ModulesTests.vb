@@ -467,14 +467,15 @@ Public Class ModulesTests
             Dim parts() As String = System.IO.Directory.GetFiles(root).Where(Function(f) f <> input).OrderBy(Function(f) f).ToArray()
             Assert.Equal(New Long() {1000, 1000, 500}, parts.Select(Function(f) New System.IO.FileInfo(f).Length).ToArray())
             Assert.Equal(bytes, parts.SelectMany(Function(f) System.IO.File.ReadAllBytes(f)).ToArray())
-            ' A size that divides evenly gives no remainder file.
+            ' A file of exactly one chunk, which the corpus import sends to the split, gives one chunk
+            ' and no remainder file.
             Dim even As String = System.IO.Path.Combine(root, "even"), evenDir As String = System.IO.Path.Combine(root, "e"), evenChunks As Short = 0
-            System.IO.File.WriteAllBytes(even, New Byte(1999) {})
+            System.IO.File.WriteAllBytes(even, New Byte(999) {})
             DataBootstrap.SplitFile(even, evenDir, chunkSize, evenChunks)
-            Assert.Equal(2S, evenChunks)
-            ' A file no larger than the chunk is not split and the count is left as it was.
+            Assert.Equal(1S, evenChunks)
+            ' A file smaller than the chunk is not split and the count is left as it was.
             Dim small As String = System.IO.Path.Combine(root, "small"), smallDir As String = System.IO.Path.Combine(root, "s"), kept As Short = 7
-            System.IO.File.WriteAllBytes(small, New Byte(999) {})
+            System.IO.File.WriteAllBytes(small, New Byte(998) {})
             Dim before As Integer = System.IO.Directory.GetFiles(root).Length
             DataBootstrap.SplitFile(small, smallDir, chunkSize, kept)
             Assert.Equal(7S, kept)
