@@ -542,8 +542,8 @@ Partial Friend NotInheritable Class ChartForm
                             AppState.ProbePath = StringTable2.GetString(858384781)
                             lemmasTable = AppState.ReadExchangeFile(AppState.ProbePath)
                             wordCount = lemmasTable.Rows.Count
-                            ' FormsList is not resized on this path, so it must already have room
-                            ' for wordCount entries from index 1 upward.
+                            ' FormsList is 1-based and sized to the lemma table, as in the branch above.
+                            ReDim AppState.FormsList(wordCount)
                             For j = 1 To wordCount
                                 AppState.FormsList(j) = Trim(CStr(lemmasTable.Rows(j - 1)(0)))
                             Next
