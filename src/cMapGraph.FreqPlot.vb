@@ -141,7 +141,7 @@ Partial Friend NotInheritable Class MainForm10
         Me.SecondaryChart.PeLegend.Style = CType(1, LegendStyle)
         Me.SecondaryChart.PeLegend.Location = CType(0, LegendLocation)
         Me.SecondaryChart.PeConfigure.ImageAdjustBottom = 50
-        Me.SecondaryChart.PeString.YAxisLabel = StringTable2.GetString(858397869)
+        Me.SecondaryChart.PeString.XAxisLabel = StringTable2.GetString(858397869)
         Me.SecondaryChart.PeString.YAxisLabel = StringTable2.GetString(858397869)
         Me.SecondaryChart.PeColor.QuickStyle = CType(4, QuickStyle)
         Me.SecondaryChart.PeGrid.LineControl = CType(3, GridLineControl)
