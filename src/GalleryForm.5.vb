@@ -712,8 +712,8 @@ Partial Friend NotInheritable Class GalleryForm
         '--------------
         BuildGraph()
         '--------------
-        ChartControl.Visible = True
-        ChartControl.Refresh()
+        SecondaryChart.Visible = True
+        SecondaryChart.Refresh()
 
         System.Windows.Forms.Cursor.Current = Cursors.Default
 
