@@ -645,6 +645,9 @@ Partial Public Class FormBuilder
             txtOutput.ForeColor = Color.Red
             txtOutput.Text = ex.Message
             GetSplitContainerSlot6().Panel2Collapsed = False
+            If _workingForm IsNot Nothing Then _workingForm.Close()
+            _workingForm = Nothing
+            GetStartControl().Enabled = True
         End Try
     End Sub
 
