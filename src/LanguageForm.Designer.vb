@@ -109,7 +109,7 @@ Partial Class LanguageForm
         Me.EspLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.EspLabel.Size = New System.Drawing.Size(80, 25)
         Me.EspLabel.TabIndex = 7
-        Me.EspLabel.Text = "FRANÇAIS"
+        Me.EspLabel.Text = "ESPAÑOL"
         Me.EspLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'FraLabel
@@ -124,7 +124,7 @@ Partial Class LanguageForm
         Me.FraLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.FraLabel.Size = New System.Drawing.Size(80, 25)
         Me.FraLabel.TabIndex = 6
-        Me.FraLabel.Text = "ITALIANO"
+        Me.FraLabel.Text = "FRANÇAIS"
         Me.FraLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'ItaLabel
@@ -139,7 +139,7 @@ Partial Class LanguageForm
         Me.ItaLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.ItaLabel.Size = New System.Drawing.Size(80, 25)
         Me.ItaLabel.TabIndex = 5
-        Me.ItaLabel.Text = "ESPAÑOL"
+        Me.ItaLabel.Text = "ITALIANO"
         Me.ItaLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'EngLabel

@@ -158,13 +158,16 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
-        Public Sub LanguageChoiceStoresTheLanguageNumberAndCloses()
+        Public Sub LanguageChoiceUnderItsNameStoresTheLanguageNumberAndCloses()
             AppState.UnitIndex = 0
             Dim form As New LanguageForm()
             Dim chosen As Integer, stillShown As Boolean
             Try
                 form.Show()
-                AllControls(form).OfType(Of RadioButton)().First(Function(r) r.Name = "rbITA").Checked = True
+                ' The button the user takes is the one under the language's name.
+                Dim name As Label = AllControls(form).OfType(Of Label)().First(Function(l) l.Text = "ITALIANO")
+                Dim middle As Integer = name.Left + name.Width \ 2
+                AllControls(form).OfType(Of RadioButton)().First(Function(r) r.Left <= middle AndAlso middle < r.Right).Checked = True
                 chosen = AppState.UnitIndex : stillShown = form.Visible
             Finally
                 ' Closing the form with no language chosen ends the program.
