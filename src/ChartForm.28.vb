@@ -298,9 +298,7 @@ Partial Friend NotInheritable Class ChartForm
         Cursor.Current = Cursors.WaitCursor
 
         Try
-            ' This path is built from WorkFolder and the default name, not from the name chosen
-            ' in the save dialog.
-            reportPath = AppState.WorkFolder & StringTable2.ReturnMessage(858718093)
+            reportPath = manage_file.FileName
             Process.Start(reportPath)
         Catch [error] As Exception
             MsgBox(StringTable2.ReturnMessage(858296046))
