@@ -23,7 +23,7 @@ Partial Module DataImportModule
         Dim similarityMatrix(,) As Double
         Dim distances() As Double
         Dim clusterCount As Integer
-        Dim frequencies() As Integer
+        Dim frequencies() As Long
         Dim itemNames() As String
         Dim colCount As Long
         Dim pairCount, k, position As Single
@@ -61,7 +61,7 @@ Partial Module DataImportModule
 
             AppState.ProbePath = StringTable2.GetString(857816568)
             itemTable = AppState.QueryTable(AppState.ProbePath)
-            frequencies = New Integer(itemTable.Rows.Count) {}
+            frequencies = New Long(itemTable.Rows.Count) {}
             itemNames = New String(itemTable.Rows.Count) {}
             itemCount = itemTable.Rows.Count
             totalFrequency = 0
