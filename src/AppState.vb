@@ -487,6 +487,7 @@ Partial Module AppState
         If flag = True Then
             DarkModeEnabled = True
             ThemeIndex = 0
+            PanelColor = Color.Silver
             FormHost.Forms.Form1.GetRadioButton34.Checked = True
 
         Else
@@ -494,16 +495,19 @@ Partial Module AppState
             If flag = True Then
                 DarkModeEnabled = True
                 ThemeIndex = 1
+                PanelColor = Color.FromArgb(135, 206, 250)
                 FormHost.Forms.Form1.GetRadioButton33.Checked = True
             Else
                 flag = valore = StringTable2.GetString(858370399)
                 If flag = True Then
                     ThemeIndex = 2
+                    PanelColor = Color.FromArgb(80, 80, 80)
                     FormHost.Forms.Form1.GetRadioButton32.Checked = True
                     DarkModeEnabled = True
                 Else
                     DarkModeEnabled = True
                     ThemeIndex = 1
+                    PanelColor = Color.FromArgb(135, 206, 250)
                     FormHost.Forms.Form1.GetRadioButton33.Checked = True
 
                 End If
