@@ -64,9 +64,13 @@ Partial Friend NotInheritable Class MainForm3
 
     ''' <summary>
     ''' OK: ReadMode 999 makes CleanUpOnClosing leave Counters(10) as is, so the import goes on.
+    ''' Counters(6) hands the import its cut mode from the segment radios, each beside its label
+    ''' (the first commit's LabSentences, LabChuncks, LabParagraphs): 2 sentences, 1 chunks of
+    ''' 200 to 400 characters, 3 paragraphs of 1600 to 2000.
     ''' </summary>
     Private Sub AcceptAndClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         AppState.ReadMode = 999
+        If ThirdOptionRadio.Checked Then AppState.Counters(6) = 2 Else If FifthOptionRadio.Checked Then AppState.Counters(6) = 3 Else AppState.Counters(6) = 1
         Me.Close()
     End Sub
 End Class
