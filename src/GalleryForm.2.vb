@@ -81,6 +81,7 @@ Partial Friend NotInheritable Class GalleryForm
         AppState.Tokens(1) = String.Empty
         AppState.Tokens(2) = String.Empty
         AppState.SelectionLevel = 0
+        AppState.SelectionFlags(1) = 0
         AppState.QuaOnlyImportNglob(2) = String.Empty
         AppState.QuaMapLoadedW = False
         AppState.QuaMapLoaded = False

@@ -148,7 +148,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Closing the gallery (FormClosed) clears the analysis state it shared: the
-        ''' outputs, the read mode and both tokens; the window is disposed.</summary>
+        ''' outputs, the read mode, both tokens and the two-word flags; the window is disposed.</summary>
         <Fact>
         Public Sub ClosingTheGalleryClearsItsSharedState()
             Dim startMode As Integer = AppState.StartMode
@@ -156,12 +156,13 @@ Namespace GalleFen.Tests
                 AppState.StartMode = 5
                 AppState.ReadMode = 3
                 AppState.Tokens(1) = "alpha"
-                AppState.SelectionLevel = 3
+                AppState.SelectionLevel = 3 : AppState.SelectionFlags(1) = 2
                 AppState.QuaMapLoaded = True
                 Run(form, GetType(Form), "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
                 Assert.Equal(0, CInt(AppState.ReadMode))
                 Assert.Equal(String.Empty, AppState.Tokens(1))
                 Assert.Equal(0, AppState.SelectionLevel)
+                Assert.Equal(0, AppState.SelectionFlags(1))
                 Assert.Equal(String.Empty, AppState.QuaOutput(11))
                 Assert.False(AppState.QuaMapLoaded)
                 Assert.True(form.IsDisposed)
