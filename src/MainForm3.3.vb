@@ -66,11 +66,16 @@ Partial Friend NotInheritable Class MainForm3
     ''' OK: ReadMode 999 makes CleanUpOnClosing leave Counters(10) as is, so the import goes on.
     ''' Counters(6) hands the import its cut mode from the segment radios, each beside its label
     ''' (the first commit's LabSentences, LabChuncks, LabParagraphs): 2 sentences, 1 chunks of
-    ''' 200 to 400 characters, 3 paragraphs of 1600 to 2000.
+    ''' 200 to 400 characters, 3 paragraphs of 1600 to 2000. Counters(5) is the lemma choice
+    ''' (1 yes, 2 no, as the load records No) and Counters(11) the keyword criterion (2 for the
+    ''' chi-square and occurrence keys, which ValidateSetup takes, as the load records key 2; 1
+    ''' for the tf key, which builds the IDF table).
     ''' </summary>
     Private Sub AcceptAndClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         AppState.ReadMode = 999
         If ThirdOptionRadio.Checked Then AppState.Counters(6) = 2 Else If FifthOptionRadio.Checked Then AppState.Counters(6) = 3 Else AppState.Counters(6) = 1
+        If TwelfthOptionRadio.Checked Then AppState.Counters(5) = 2 Else AppState.Counters(5) = 1
+        If GetOptionKey0.Checked Then AppState.Counters(11) = 1 Else AppState.Counters(11) = 2
         Me.Close()
     End Sub
 End Class

@@ -115,7 +115,7 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The dialog's OK lets the import go on (Counters(10) not 2) with the cut mode of the checked segment radio; closing it otherwise, or its reset, stops it.</summary>
+        ''' <summary>The dialog's OK lets the import go on (Counters(10) not 2) with the checked segment, lemma and keyword choices; closing it otherwise, or its reset, stops it.</summary>
         <Fact>
         Public Sub CorpusDialogOkGoesOnAndCloseOrResetStopsTheImport()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -123,11 +123,11 @@ Namespace GalleFen.Tests
             AppState.Counters(10) = 0
             Dim form As New MainForm3()
             form.Show()
-            form.ThirdOptionRadio.Checked = True
+            form.ThirdOptionRadio.Checked = True : form.TwelfthOptionRadio.Checked = True : form.GetOptionKey0.Checked = True
             form.CancelButton.PerformClick()
             Assert.True(form.IsDisposed)
             Assert.Equal(0, AppState.Counters(10))
-            Assert.Equal(2, AppState.Counters(6))
+            Assert.Equal({2, 2, 1}, {AppState.Counters(6), AppState.Counters(5), AppState.Counters(11)})
             Assert.Equal(0, AppState.ReadMode)
             form = New MainForm3()
             form.Show()
