@@ -326,7 +326,7 @@ Partial Module DataImportModule
                         ' Column 0 is the group number used as the index and column 1 is its size;
                         ' a group number above groupCount is out of range.
                         supplementarySizes(CInt(supplementaryData.Rows(i)(0))) = CInt(supplementaryData.Rows(i)(1))
-                        supplementaryTotal = supplementaryTotal + supplementarySizes(CInt(supplementaryData.Rows(i)(0)))
+                        supplementaryTotal = supplementaryTotal + CInt(supplementaryData.Rows(i)(1))
                     Next
                 End If
 
