@@ -268,8 +268,9 @@ Partial Module ReportBuilder
         size = CInt(AppState.ScalarResult)
 
         ReDim matrix(size, size)
-        ' CShort throws an overflow if the setting is above 32767.
-        window = CShort(AppState.elr(49))
+        ' A window of 0 counts no pair, so an unset slot takes 2000 as GALLEFEN.Functions'
+        ' BuildReportTables does. CShort throws an overflow if the setting is above 32767.
+        If AppState.elr(49) > 0 Then window = CShort(AppState.elr(49)) Else window = 2000
 
         Tprogress = StringTable2.awk(858468364)
         If AppState.IsOptionSet(Tprogress) Then
