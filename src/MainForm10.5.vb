@@ -4,11 +4,13 @@ Partial Friend NotInheritable Class MainForm10
     Inherits Form
 
     ''' <summary>
-    ''' This runs on every Resize. It relabels the controls, reloads both tables, rebuilds the
-    ''' chart, maximizes this window and minimizes the main window.
+    ''' This runs on every Resize once Load has set IsInitialized, and from Load for report type 5.
+    ''' It relabels the controls, reloads both tables, rebuilds the chart, maximizes this window
+    ''' and minimizes the main window.
     ''' </summary>
     Private Sub ResetScreen() Handles Me.Resize
         Dim by As String
+        If Not IsInitialized Then Return
         Me.ToolsContextMenu.Items(1).Enabled = False
         TitleLabel.Visible = False
         StatusLabel.Visible = False

@@ -228,6 +228,26 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10 (MainForm8.9's step 6) opens modally: the Resize its InitializeComponent
+        ''' raises leaves ResetScreen to the Resizes after Load, so with no server every failure it
+        ''' raises comes from its close (HandleFormClosing).</summary>
+        <Fact>
+        Public Sub AssociationsWindowOpensThroughItsLoadAndMeetsTheServerAtItsClose()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim failures As New List(Of Exception)
+            Dim record As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
+            AddHandler Application.ThreadException, record
+            Try
+                Using form As New MainForm10()
+                    Assert.Equal("MainForm10", ShownBy(Sub() form.ShowDialog()).First())
+                End Using
+            Finally
+                RemoveHandler Application.ThreadException, record
+            End Try
+            Assert.All(failures, Sub(failure) Assert.Contains("HandleFormClosing", failure.StackTrace))
+            Assert.NotEmpty(failures)
+        End Sub
+
     End Class
 
 End Namespace
