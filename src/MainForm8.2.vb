@@ -59,12 +59,12 @@ Partial Class MainForm8
         '---------------------------------------------------
         'START OF SOLUTION USED : mutex
         '---------------------------------------------------
-        If AppState.AllowMultipleInstances = False Then
+        If AppState.LanguageChanged = False Then
 
             Dim bo As Boolean
-            ' With initiallyOwned True, createdNew is False when another process already holds a
-            ' mutex of this name. In that case the message is shown and End stops the process at
-            ' once, without running form closing events.
+            ' createdNew is False when a mutex of this name exists, this process's own included, so
+            ' the reload after a language change skips this block. When it is False the message is
+            ' shown and End stops the process at once, without running form closing events.
             _singleInstanceMutex = New Mutex(True, StringTable2.GetString(858352032), bo)
             If bo = False Then
                 MessageBox.Show(StringTable2.GetString(858352044))

@@ -60,7 +60,7 @@ Namespace GalleFen.Tests
         Public Sub StartUpOnFirstRunCreatesTheSoftwareKeyAndHoldsTheSingleInstanceLock()
             Dim keyName As String = StringTable2.GetString(858351714)
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(keyName, False)
-            AppState.AllowMultipleInstances = False
+            AppState.LanguageChanged = False
             Using form As MainForm8 = NewMainForm(1)
                 ' The load cannot run to its end here: the hidden registry root and culture names are
                 ' ids in this repository. The rules before them have run by then.
