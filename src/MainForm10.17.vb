@@ -207,7 +207,7 @@ Partial Friend NotInheritable Class MainForm10
         End If
     End Sub
 
-    Private Sub ShowContextMenu(sender As Object, e As MouseEventArgs)
+    Private Sub ShowContextMenu(sender As Object, e As MouseEventArgs) Handles DragHandleButton.MouseClick
         RowContextMenu.Show(DirectCast(sender, Control), e.Location)
     End Sub
 

@@ -248,6 +248,22 @@ Namespace GalleFen.Tests
             Assert.NotEmpty(failures)
         End Sub
 
+        ''' <summary>MainForm10's export button (DragHandleButton) opens its export menu at a left click too.</summary>
+        <Fact>
+        Public Sub AssociationsExportButtonOpensItsExportMenuAtALeftClick()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10()
+            Try
+                ShownBy(Sub() form.Show())
+                form.DragHandleButton.Enabled = True
+                Invoke(form.DragHandleButton, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                Assert.True(form.RowContextMenu.Visible)
+                form.RowContextMenu.Close()
+            Finally
+                form.Dispose()
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
