@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class MainForm6
         End Get
     End Property
 
-    Private Sub OnCancelClick(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click
+    Private Sub OnCancelClick(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click, CancelButton.Click
         Me.Close()
     End Sub
 

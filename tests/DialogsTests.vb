@@ -140,6 +140,15 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The side panel's exit button (the close tooltip, Messages(185)) closes the window.</summary>
+        <Fact>
+        Public Sub CoOccurrenceWindowClosesFromItsExitButton()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Dim form As New MainForm6()
+            ClickOn(form.CancelButton)
+            Assert.True(form.IsDisposed)
+        End Sub
+
         <Fact>
         Public Sub SpecificityTableTurnsCountsIntoSharesOfTheUnits()
             Using form As New AnalysisForm()
