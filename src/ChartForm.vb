@@ -187,9 +187,11 @@ Partial Friend NotInheritable Class ChartForm
 
     ''' <summary>
     ''' InitializeComponent must run before any control field is used, since every WithEvents field
-    ''' below is Nothing until it does.
+    ''' below is Nothing until it does. eky is cleared first, as RunSetupFlow clears it on its other
+    ''' paths: InitializeComponent checks LogRadio, whose handler refreshes the chart when eky is set.
     ''' </summary>
     Public Sub New()
+        AppState.eky = False
         InitializeComponent()
     End Sub
 

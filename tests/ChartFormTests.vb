@@ -307,6 +307,17 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The window is built when an earlier window (MainForm7's pie chart) left eky set:
+        ''' the LogRadio check in InitializeComponent refreshes nothing before Load.</summary>
+        <Fact>
+        Public Sub ChartWindowIsBuiltWhenAnEarlierWindowLeftItsEventsOn()
+            AppState.eky = True
+            Using form As New ChartForm()
+                Assert.True(form.LogRadio.Checked)
+                Assert.False(AppState.eky)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
