@@ -238,13 +238,13 @@ Partial Friend NotInheritable Class MainForm7
             If _dialogResult <> 6 Then Exit Sub
 
             _dialogResult = ProfileComboBox.Items.Count - 1
-            ConfirmButton.Enabled = False
             If _dialogResult >= 0 Then
                 ProfileComboBox.Items.RemoveAt(_dialogResult)
             End If
             ProfileComboBox.Text = String.Empty
             SaveButton.Enabled = False
             ProfileTextBox.Text = String.Empty
+            ConfirmButton.Enabled = False
             ItemsList.Items.Clear()
             PreviewButton.Enabled = True
             AppState.ProfilePending = False

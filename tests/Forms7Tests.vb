@@ -179,6 +179,21 @@ Namespace GalleFen.Tests
             Assert.Equal(0, form.ProfileComboBox.Items.Count)
         End Sub
 
+        ''' <summary>Removing the last profile (answered Yes) empties the name and leaves Confirm off,
+        ''' though clearing the name raises the TextChanged that lights it.</summary>
+        <Fact>
+        Public Sub WordWindowRemovingTheLastProfileLeavesConfirmOff()
+            AppState.UnitIndex = 1 : AppState.IsReady = True
+            Dim form As New MainForm7()
+            form.ProfileComboBox.Items.AddRange({"P01", "P02"})
+            form.ProfileTextBox.Text = "name"
+            form.RemoveLastCheck.Checked = True
+            AnsweringDialogs(Sub() Run(form, "HandleRemoveClick", form.RemoveButton, EventArgs.Empty))
+            Assert.Equal(1, form.ProfileComboBox.Items.Count)
+            Assert.Equal(String.Empty, form.ProfileTextBox.Text)
+            Assert.False(form.ConfirmButton.Enabled)
+        End Sub
+
         ''' <summary>The chart of selected rows takes 3 to 21 rows: 2 do nothing, 22 are refused, 3 and 21 go on to the tables.</summary>
         <Fact>
         Public Sub WordWindowChartsThreeToTwentyOneSelectedRows()
