@@ -177,7 +177,8 @@ Partial Friend NotInheritable Class GalleryForm
     End Sub
 
     ''' <summary>The variables of the chosen table become the items to check, in the one column
-    ''' a details list needs to show them (as wide as the list, as SeriesListView's).</summary>
+    ''' a details list needs to show them (as wide as the list, as SeriesListView's); then the
+    ''' list's check guard is armed, as MainForm7's FillListView arms it after filling its list.</summary>
     Private Sub PrepareGrid()
         ItemsView.Items.Clear()
         ItemsView.Columns.Clear()
@@ -185,6 +186,7 @@ Partial Friend NotInheritable Class GalleryForm
         For Each column As DataColumn In AppState.QueryTable("SELECT TOP 0 * FROM [" & Trim(ThemeComboBox.Text) & "]").Columns
             ItemsView.Items.Add(column.ColumnName)
         Next
+        AppState.ItemCheckEnabled = True
     End Sub
 
     ''' <summary>The first row of the new table becomes the current one.</summary>
