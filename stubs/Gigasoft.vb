@@ -1,8 +1,9 @@
 ' Stands in for Gigasoft ProEssentials (namespace Gigasoft.ProEssentials): the chart controls Pego,
 ' Pesgo, Pe3do and Pepco with their Pe* property groups, and Api. A renderer stand-in: the controls
 ' keep every value the program sets so that it can read them back, and draw only a blank area;
-' PeFunction.Reinitialize/Reset draw nothing. The custom menu opens on a right click or
-' PeFunction.Dialog.PopupMenu and raises PeCustomMenu; the hot-spot events exist for the handlers.
+' PeFunction.Reinitialize draws nothing; PeFunction.Reset puts the Pe* groups but PeSpecial back to
+' their defaults. The custom menu opens on a right click or PeFunction.Dialog.PopupMenu and raises
+' PeCustomMenu; the hot-spot events exist for the handlers.
 Imports Gigasoft.ProEssentials.Enums
 Imports Gigasoft.ProEssentials.EventArg
 
@@ -83,6 +84,15 @@ Namespace Gigasoft.ProEssentials
         Public ReadOnly Property PeString As New PeStringGroup
         Public ReadOnly Property PeTable As New PeTableGroup
         Public ReadOnly Property PeUserInterface As New PeUserInterfaceGroup
+
+        ''' <summary>PeFunction.Reset: the Pe* groups but PeSpecial (handle, DPI) back to their defaults, as on a
+        ''' new control; the late-bound groups are only written, so they stay.</summary>
+        Friend Sub ResetProperties()
+            _PeAnnotation = New PeAnnotationGroup : _PeColor = New PeColorGroup : _PeConfigure = New PeConfigureGroup
+            _PeData = New PeDataGroup : _PeFont = New PeFontGroup : _PeGrid = New PeGridGroup : _PeLegend = New PeLegendGroup
+            _PePlot = New PePlotGroup : _PeString = New PeStringGroup : _PeTable = New PeTableGroup
+            _PeUserInterface = New PeUserInterfaceGroup
+        End Sub
 
         ' Reached late-bound (through Object) by ChartConfigurator.ApplyChartDefaults and
         ' ChartForm.ConfigureSeriesColors; Text and Font shadow the Control members of those names.
@@ -256,6 +266,7 @@ Namespace Gigasoft.ProEssentials
         Public Sub ReinitializeResetImage()
         End Sub
         Public Sub Reset()
+            _chart.ResetProperties()
         End Sub
         Public Sub ResetImage(ByVal width As Integer, ByVal height As Integer)
         End Sub
