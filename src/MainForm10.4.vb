@@ -44,7 +44,6 @@ Partial Friend NotInheritable Class MainForm10
         AppState.LoadStopped = False
         Me.Icon = FormHost.Current.MainWindow.Icon
         AppState.AnalysisLevel = 3
-        IsInitialized = True
         AppState.VerifyInstallation()
         ' UnitIndex 1 to 4 select the remove-button tooltip and captions. Any other value reuses
         ' the unit 1 strings, but that branch does not upper-case RemoveButton.Text.
@@ -70,6 +69,9 @@ Partial Friend NotInheritable Class MainForm10
                 RemoveButton.Text = StringTable2.GetString(858423904)
                 ButtonCaption = UCase(StringTable2.GetString(858423922))
         End Select
+        ' Set only now that RemoveButton.Text and ButtonCaption are: ResetScreen (Resize) waits for it and adds
+        ' both to FilterComboBox, and VerifyInstallation's message boxes let Resizes through.
+        IsInitialized = True
         LanguageComboBox.Items.Clear()
         LanguageComboBox.Items.Add(UCase(AppState.Messages(499)))
         LanguageComboBox.Items.Add(Temp)

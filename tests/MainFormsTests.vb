@@ -248,6 +248,35 @@ Namespace GalleFen.Tests
             Assert.NotEmpty(failures)
         End Sub
 
+        ''' <summary>In the unregistered state with a profile chosen and no file path, MainForm10's load
+        ''' checks the file (VerifyInstallation) and shows its failures in message boxes; a Resize while
+        ''' one is open (Mono sends them) leaves ResetScreen to the Resizes after Load has set its captions.</summary>
+        <Fact>
+        Public Sub AssociationsWindowResizedDuringItsLoadMessageWaitsForTheLoad()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.HasError = True : AppState.ProfileName = "corpus" : AppState.FilePath = Nothing
+            Dim resized As Exception = Nothing, closing As New List(Of Exception)
+            Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) closing.Add(a.Exception)
+            AddHandler Application.ThreadException, onFailure
+            Try
+                Using form As New MainForm10(), closer As New Timer With {.Interval = 150}
+                    AddHandler closer.Tick, Sub()
+                                                For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Modal).ToList()
+                                                    If f IsNot form Then resized = Record.Exception(Sub() Invoke(form, "OnResize", EventArgs.Empty))
+                                                    f.Close()
+                                                Next
+                                            End Sub
+                    closer.Start()
+                    form.ShowDialog()
+                End Using
+            Finally
+                RemoveHandler Application.ThreadException, onFailure
+                AppState.ProfileName = String.Empty
+            End Try
+            Assert.Null(resized)
+            Assert.All(closing, Sub(failure) Assert.Contains("HandleFormClosing", failure.StackTrace))
+        End Sub
+
         ''' <summary>MainForm10's export button (DragHandleButton) opens its export menu at a left click too.</summary>
         <Fact>
         Public Sub AssociationsExportButtonOpensItsExportMenuAtALeftClick()
