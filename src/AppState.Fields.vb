@@ -1506,7 +1506,16 @@ Partial Module AppState
     Public TitleSuffix As String
     Public tl_window As Integer
     Public TlFname As String
-    Public ToggleEnabled As Boolean
+    ' ChartForm.29's name for ComboReady: ChartForm.2 and ChartForm.15 clear it while they reset the
+    ' data-view radios and set it once FirstRadioButton is checked, and ToggleDataRefresh waits for it.
+    Public Property ToggleEnabled As Boolean
+        Get
+            Return ComboReady
+        End Get
+        Set(value As Boolean)
+            ComboReady = value
+        End Set
+    End Property
     Public TopFrequencyText As Object
     Public TopicCount As Integer
     Public topicmodeling_export As Integer
