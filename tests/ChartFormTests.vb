@@ -212,7 +212,7 @@ Namespace GalleFen.Tests
                 Assert.False(form.GraphMenu.Visible)
                 Assert.Equal(0.5, CDbl(form.GraphControl.PeData.Z(0, 0)))
                 Assert.Equal(0.5, CDbl(form.GraphControl.PeData.Z(0, 1)))
-                Assert.Equal("A: 50.00%", form.GraphControl.PeAnnotation.Graph.Text(0))
+                Assert.Equal("A: " & Format(50, "0.00") & "%", form.GraphControl.PeAnnotation.Graph.Text(0))
             End Using
         End Sub
 
