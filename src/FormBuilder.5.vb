@@ -163,13 +163,22 @@ Partial Public Class FormBuilder
         For n As Integer = 1 To gvSelCols.ColumnCount - 1
             If Convert.ToString(gvSelCols.Rows(0).Cells(n).Value) = StringLookup.awk(858274897) Then lbVars.Items.Add(gvExcel.Columns(n).Name)
         Next
-        m_ExcelTableVariables = If(lbVars.Items.Count = 0, New DataTable, m_ExcelTable.DefaultView.ToTable(False, lbVars.Items.Cast(Of String)().ToArray()))
+        ' One row per value of a variable, holding that variable only, as the variable manager's scheme
+        ' loaders and its add-value button keep them (its delete takes out one row per click).
+        m_ExcelTableVariables = New DataTable
+        For Each name As String In lbVars.Items
+            m_ExcelTableVariables.Merge(m_ExcelTable.DefaultView.ToTable(True, name))
+        Next
     End Sub
 
     ''' <summary>Lists the distinct values (modes) of the chosen variable.</summary>
     Private Sub lbVars_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lbVars.SelectedIndexChanged
         If lbVars.SelectedIndex < 0 OrElse m_ExcelTableVariables Is Nothing OrElse Not m_ExcelTableVariables.Columns.Contains(lbVars.Text) Then Return
         m_MyModesTable = m_ExcelTableVariables.DefaultView.ToTable(True, lbVars.Text)
+        ' Rows that hold values of other variables are blank here: they are dropped, as the variable
+        ' manager's list drops them.
+        Dim values = m_MyModesTable.AsEnumerable().Where(Function(line) Convert.ToString(line(0)).Trim <> String.Empty)
+        If values.Any() Then m_MyModesTable = values.CopyToDataTable()
         m_MyModesTable.DefaultView.Sort = lbVars.Text
         lbModes.DataSource = m_MyModesTable
         lbModes.DisplayMember = lbVars.Text

@@ -140,6 +140,9 @@ Namespace GalleFen.Tests
             Assert.Contains("Region", builder.lbVars.Items.Cast(Of String)())
             Assert.Equal(4, builder.gvSelCols.ColumnCount)
             Assert.Equal(VariableRole, builder.gvSelCols.Rows(0).Cells(3).Value)
+            ' The values of Sex come back without the blank of the rows that hold Region's values.
+            builder.lbVars.SelectedItem = "Sex"
+            Assert.Equal({"F", "M"}, builder.lbModes.Items.Cast(Of Object)().Select(Function(v) builder.lbModes.GetItemText(v)))
             builder.Close()
         End Sub
 
@@ -572,9 +575,10 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
-        ''' <summary>Deleting a value of a new variable takes it out of the manager's list; the list stays sorted.</summary>
+        ''' <summary>Deleting a value of a new variable, or of a variable of the file (F on three rows), takes it out of the
+        ''' manager's list at one confirmation; the list stays sorted.</summary>
         <Fact>
-        Public Sub VariableManagerDeletesTheChosenValueOfANewVariable()
+        Public Sub VariableManagerDeletesTheChosenValueOfANewOrAFileVariable()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             Dim manager As VariableManagerForm = ManagerOn(builder)
             Dim values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
@@ -582,6 +586,10 @@ Namespace GalleFen.Tests
             values.SelectedIndex = values.FindStringExact("South")
             AnsweringDialogs(Sub() CType(Member(manager, "btnDelMode"), Button).PerformClick())
             Assert.Equal({"East", "North"}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
+            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Sex"
+            values.SelectedIndex = values.FindStringExact("F")
+            AnsweringDialogs(Sub() CType(Member(manager, "btnDelMode"), Button).PerformClick())
+            Assert.Equal({"M"}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
             manager.Close()
             builder.Close()
         End Sub
