@@ -607,6 +607,44 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>Deleting a variable added in the manager (confirmed) takes it out of the list;
+        ''' a variable of the builder's file is refused.</summary>
+        <Fact>
+        Public Sub VariableManagerDeletesANewVariableAndRefusesAFileVariable()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Dim manager As VariableManagerForm = ManagerOn(builder)
+            Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
+            Dim delete As Button = CType(Member(manager, "btnDelVar"), Button)
+            AddVariable(manager, "Region", "North")
+            names.SelectedItem = "Sex"
+            Assert.Single(ShownBy(Sub() delete.PerformClick()))
+            names.SelectedItem = "Region"
+            AnsweringDialogs(Sub() delete.PerformClick())
+            Assert.Equal({"Sex"}, names.Items.Cast(Of String)())
+            manager.Close()
+            builder.Close()
+        End Sub
+
+        ''' <summary>Widening a column of the data grid widens the role cell above it.</summary>
+        <Fact>
+        Public Sub WideningADataColumnWidensItsRoleCell()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            builder.gvExcel.Columns(2).Width = 240
+            Assert.Equal(240, builder.gvSelCols.Columns(2).Width)
+            builder.Close()
+        End Sub
+
+        ''' <summary>The chart window's gallery switch turns the gallery off and on in turn.</summary>
+        <Fact>
+        Public Sub ChartWindowGallerySwitchTurnsTheGalleryOffAndOn()
+            Dim form As New MainForm9()
+            Dim before As Boolean = form.GalleryPanel.Enabled
+            Run(form.GalleryPicture, "OnClick", EventArgs.Empty)
+            Assert.NotEqual(before, form.GalleryPanel.Enabled)
+            Run(form.GalleryPicture, "OnClick", EventArgs.Empty)
+            Assert.Equal(before, form.GalleryPanel.Enabled)
+        End Sub
+
     End Class
 
 End Namespace

@@ -111,9 +111,10 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Outside the filter mode a checked word becomes the first token; with only one
-        ''' word checked no report runs and the list stays open for the second.</summary>
+        ''' word checked no report runs and the list stays open for the second. The list's cancel
+        ''' takes the word back: the token and the tick are cleared and the list waits for its OK.</summary>
         <Fact>
-        Public Sub OneCheckedWordWaitsForTheSecond()
+        Public Sub OneCheckedWordWaitsForTheSecondAndCancelTakesItBack()
             Using form As New GalleryForm()
                 AppState.Tokens = New String(16) {}
                 form.GetRadioSlot04.Checked = False
@@ -124,6 +125,11 @@ Namespace GalleFen.Tests
                 Assert.Equal("beta", AppState.Tokens(1))
                 Assert.Null(AppState.Tokens(2))
                 Assert.True(form.ItemsView.Enabled)
+                Run(form.CancelButton2, GetType(Control), "OnClick", EventArgs.Empty)
+                Assert.Equal(String.Empty, AppState.Tokens(1))
+                Assert.False(form.ItemsView.Items(1).Checked)
+                Assert.False(form.ItemsView.Enabled)
+                Assert.True(AppState.ItemCheckEnabled)
             End Using
         End Sub
 
@@ -183,6 +189,36 @@ Namespace GalleFen.Tests
             Finally
                 AppState.nTM = 0 : AppState.bModAbb = 0
             End Try
+        End Sub
+
+        ''' <summary>The word list's OK opens the list again with no word ticked.</summary>
+        <Fact>
+        Public Sub WordListOkOpensTheListAgainWithNoTicks()
+            Using form As New GalleryForm()
+                AppState.Tokens = New String(16) {}
+                AppState.ItemCheckEnabled = False
+                form.ItemsView.Items.Add("alpha").Checked = True
+                form.ItemsView.Enabled = False
+                Run(form.OkButton, GetType(Control), "OnClick", EventArgs.Empty)
+                Assert.True(form.ItemsView.Enabled)
+                Assert.False(form.ItemsView.Items(0).Checked)
+                Assert.True(AppState.ItemCheckEnabled)
+            End Using
+        End Sub
+
+        ''' <summary>The arrow beside the gallery folds its content panel away and back.</summary>
+        <Fact>
+        Public Sub GalleryArrowFoldsAndUnfoldsTheContentPanel()
+            Using form As New GalleryForm()
+                RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "OnFormLoad"), EventHandler)
+                RemoveHandler form.Shown, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "SelectDefaultItem"), EventHandler)
+                form.Show()
+                Dim before As Boolean = form.ContentPanel.Visible
+                Run(form.ThumbnailBox, GetType(Control), "OnClick", EventArgs.Empty)
+                Assert.NotEqual(before, form.ContentPanel.Visible)
+                Run(form.ThumbnailBox, GetType(Control), "OnClick", EventArgs.Empty)
+                Assert.Equal(before, form.ContentPanel.Visible)
+            End Using
         End Sub
 
     End Class

@@ -270,13 +270,6 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        <Fact>
-        Public Sub ConcordanceStepsItemWithoutACorpusOnlyWarns()
-            Using form As MainForm8 = NewMainForm(1)
-                Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.SetMenuItem04.PerformClick()).ToArray())
-            End Using
-        End Sub
-
         ' The first-load window's trimming tool rewrites the corpus its caller is importing.
         <Fact>
         Public Sub FirstLoadWindowTrimsTheLinesOfTheCorpusBeingImported()
@@ -335,6 +328,93 @@ Namespace GalleFen.Tests
                 OpenedBy(Sub() builder.btnExportExcel.PerformClick())
                 Assert.StartsWith("858276012text " & token, builder.txtOutput.Text)
                 builder.Close()
+            End Using
+        End Sub
+
+        ''' <summary>The window shown as the user sees it, without its Load (the hidden registry root
+        ''' stops it here).</summary>
+        Private Shared Function ShownWithoutLoad(unit As Short) As MainForm8
+            Dim form As MainForm8 = NewMainForm(unit)
+            RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "OnFormLoad"), EventHandler)
+            form.Show()
+            Return form
+        End Function
+
+        ''' <summary>A click on a row of the document grid opens the document menu there.</summary>
+        <Fact>
+        Public Sub DocumentGridClickOpensTheDocumentMenu()
+            Using form As MainForm8 = ShownWithoutLoad(1)
+                form.ResultsGrid.Columns.Add("name", "name")
+                form.ResultsGrid.Rows.Add("doc")
+                GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.ResultsGrid, {New DataGridViewCellEventArgs(0, 0)})
+                Assert.True(form.ItemContextMenu.Visible)
+                form.ItemContextMenu.Close()
+                form.Hide()
+            End Using
+        End Sub
+
+        ''' <summary>The author and run-information items of the help menu show the panels the designer hides.</summary>
+        <Fact>
+        Public Sub HelpMenuItemsShowTheAuthorAndRunPanels()
+            Using form As MainForm8 = ShownWithoutLoad(1)
+                Assert.False(form.GetGroupBox18.Visible)
+                form.TopMenu4Item2.PerformClick()
+                Assert.True(form.GetGroupBox18.Visible)
+                Assert.False(form.RunInfoGroupBox.Visible)
+                form.GetRenewMenuItem.PerformClick()
+                Assert.True(form.RunInfoGroupBox.Visible)
+                form.Hide()
+            End Using
+        End Sub
+
+        ''' <summary>The concordance steps item, the concordance item of the graph menu and the concordance
+        ''' histogram item (mode six's step) need a corpus: without one each only warns.</summary>
+        <Fact>
+        Public Sub ConcordanceItemsWithoutACorpusOnlyWarn()
+            Using form As MainForm8 = NewMainForm(1)
+                Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.SetMenuItem02.PerformClick()))
+                Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.GetMenuItem03.PerformClick()))
+                Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.SetMenuItem04.PerformClick()).ToArray())
+            End Using
+        End Sub
+
+        ''' <summary>The exit item asks first; answering anything but Yes keeps the window open.</summary>
+        <Fact>
+        Public Sub ExitItemAsksAndStaysOpenUnlessConfirmed()
+            Using form As MainForm8 = ShownWithoutLoad(1)
+                Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.TopMenu1Item3.PerformClick()).ToArray())
+                Assert.True(AppState.CloseCancelled)
+                Assert.False(form.IsDisposed)
+                AppState.CloseCancelled = False
+                form.Hide()
+            End Using
+        End Sub
+
+        ''' <summary>Without a corpus, the graph menu's text item opens the concordance window on an
+        ''' empty text to edit (mode five's first option), and the mode is put back.</summary>
+        <Fact>
+        Public Sub GraphTextItemWithoutACorpusOpensTheConcordanceWindowToEdit()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetLabMenu1Button)
+                Dim editing As Boolean
+                Assert.Equal({"ConfigForm"}, OpenedBy(Sub() form.TopMenu2Item2.PerformClick(), Sub(f) editing = AppState.IsEditing).ToArray())
+                Assert.True(editing)
+                Assert.False(AppState.IsEditing)
+                Assert.Equal(1, CInt(AppState.FormNumber))
+            End Using
+        End Sub
+
+        ''' <summary>The graph menu's entry item opens the entry dialog in edit mode 3 (mode five's
+        ''' fourth option), and the mode is put back.</summary>
+        <Fact>
+        Public Sub GraphEntryItemOpensTheEntryDialogInEditModeThree()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetLabMenu1Button)
+                Dim mode As Integer = -1
+                Assert.Equal({"AddEntryDialog"}, OpenedBy(Sub() form.TopMenu2Item5.PerformClick(), Sub(f) mode = AppState.EditMode).ToArray())
+                Assert.Equal(3, mode)
+                Assert.Equal(0, CInt(AppState.EditMode))
+                Assert.Equal(1, CInt(AppState.FormNumber))
             End Using
         End Sub
 

@@ -293,6 +293,43 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>Once the record grid tracks edits, changing a cell warns with the value it had
+        ''' when entered and the new one.</summary>
+        <Fact>
+        Public Sub RecordCellChangeWarnsWithTheOldAndNewValue()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm5()
+                Dim grid As DataGridView = form.SecondDataGrid
+                form.Show()
+                grid.DataSource = Nothing
+                grid.Columns.Add("Title", "Title")
+                grid.Rows.Add("Ulysses")
+                grid.CurrentCell = grid.Rows(0).Cells(0)
+                Invoke(grid, "OnCellEnter", New DataGridViewCellEventArgs(0, 0))
+                AppState.TrackCellEdits = True : AppState.ViewMode = 3
+                Try
+                    Dim shown As String() = ShownBy(Sub() grid.Rows(0).Cells(0).Value = "Dubliners")
+                    Assert.Equal({StringTable2.GetString(858559249) & "Ulysses" & StringTable2.GetString(858559459) & "Dubliners"}, shown)
+                Finally
+                    AppState.TrackCellEdits = False : AppState.ViewMode = 0
+                End Try
+                form.Close()
+            End Using
+        End Sub
+
+        ''' <summary>MainForm10's toolbar fold button opens the information strip (60 high) and closes it again (20).</summary>
+        <Fact>
+        Public Sub AssociationsToolbarFoldButtonOpensAndClosesTheInformationStrip()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm10()
+                form.ToolStripOpenButton.Height = 20
+                form.ToolStripSaveButton.PerformClick()
+                Assert.Equal(60, form.ToolStripOpenButton.Height)
+                form.ToolStripSaveButton.PerformClick()
+                Assert.Equal(20, form.ToolStripOpenButton.Height)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
