@@ -119,9 +119,10 @@ Namespace GalleFen.Tests
         Public Sub RecurrenceMeasuresFollowTheThresholdAndTheWritersOrder()
             ' Items a-b-c-d in a chain: a~b, b~c, c~d recur at 0.5 (c~d just reaches it); a~c only at 0.3.
             Dim pairs As New DataTable
-            pairs.Columns.Add("i") : pairs.Columns.Add("j") : pairs.Columns.Add("s", GetType(Double))
-            pairs.Rows.Add("a", "b", 0.9) : pairs.Rows.Add("b", "c", 0.8)
-            pairs.Rows.Add("c", "d", 0.5) : pairs.Rows.Add("a", "c", 0.3)
+            ' The similarity is text in the machine's culture, as DataImportModule.3's writers Format it.
+            pairs.Columns.Add("i") : pairs.Columns.Add("j") : pairs.Columns.Add("s")
+            pairs.Rows.Add("a", "b", CStr(0.9)) : pairs.Rows.Add("b", "c", CStr(0.8))
+            pairs.Rows.Add("c", "d", CStr(0.5)) : pairs.Rows.Add("a", "c", CStr(0.3))
             Using form As New FormRQA
                 form.FillFrom(pairs)
                 ' 6 recurrent cells of 12 off the diagonal, all on lines of two or more.
@@ -136,8 +137,8 @@ Namespace GalleFen.Tests
                 ' leaves out a pair of no similarity (here a~b and a~d), so the table starts with a~c
                 ' although b comes before c; MainForm10.41's option hands that table to FillFrom.
                 pairs.Rows.Clear()
-                pairs.Rows.Add("a", "c", 0.9) : pairs.Rows.Add("b", "c", 0.9)
-                pairs.Rows.Add("b", "d", 0.9) : pairs.Rows.Add("c", "d", 0.9)
+                pairs.Rows.Add("a", "c", CStr(0.9)) : pairs.Rows.Add("b", "c", CStr(0.9))
+                pairs.Rows.Add("b", "d", CStr(0.9)) : pairs.Rows.Add("c", "d", CStr(0.9))
                 form.FillFrom(pairs)
                 ' In the order a, b, c, d: a~c and b~d lie on one diagonal, b~c and c~d on the next, so all
                 ' 8 recurrent cells of 12 are on lines of two (in the order a, c, b, d only 6 of them were).
@@ -146,7 +147,7 @@ Namespace GalleFen.Tests
                 ' Items a, b, X, Y with the pairs a~Y, b~X, b~Y kept: X comes before Y (same i, j ascending),
                 ' and no recurrent cell then lies on a diagonal line.
                 pairs.Rows.Clear()
-                pairs.Rows.Add("a", "Y", 0.9) : pairs.Rows.Add("b", "X", 0.9) : pairs.Rows.Add("b", "Y", 0.9)
+                pairs.Rows.Add("a", "Y", CStr(0.9)) : pairs.Rows.Add("b", "X", CStr(0.9)) : pairs.Rows.Add("b", "Y", CStr(0.9))
                 form.FillFrom(pairs)
                 Assert.Equal(6 / 12, form.RecurrenceRate, 6)
                 Assert.Equal(0.0, form.Determinism, 6)
