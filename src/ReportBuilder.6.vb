@@ -71,7 +71,7 @@ Partial Module ReportBuilder
             sequence(i) = xIntMatr(i)
         Next
 
-        seqLast = seqLength - 1
+        seqLast = seqLength
 
         For i = 1 To dimens
             predFreq(i) = 0
@@ -80,8 +80,8 @@ Partial Module ReportBuilder
             Next
         Next
 
-        ' Pairs are taken for positions 2 to seqLength - 1; with seqLength 5, the pairs ending at
-        ' positions 2, 3 and 4 are counted.
+        ' Pairs are taken for positions 2 to seqLength; with seqLength 5, the pairs ending at
+        ' positions 2, 3, 4 and 5 are counted.
         For i = 2 To seqLast
             ' Rows are the current word and columns its predecessor, so obsXY(a, b) counts how
             ' often b came right before a. Every code must lie between 1 and wordCount or the
