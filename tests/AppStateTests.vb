@@ -40,18 +40,6 @@ Public Class AppStateTests
     ' --- numbers ---
 
     <Fact>
-    Public Sub ColorizeZScoreCells_PaintsTheHighestScoreDarkest()
-        Dim grid As New DataGridView With {.AllowUserToAddRows = False}
-        grid.Columns.Add("label", "label") : grid.Columns.Add("a", "a") : grid.Columns.Add("b", "b")
-        grid.Rows.Add("x", 1.0, 2.0) : grid.Rows.Add("y", DBNull.Value, 2.0) : grid.Rows.Add("z", 1.0, 20.0)
-        AppState.ColorizeZScoreCells(grid)
-        Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(2).Style.BackColor)
-        ' The lowest band and a null cell (counted as 0) keep their own colour.
-        Assert.True(grid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
-        Assert.True(grid.Rows(1).Cells(1).Style.BackColor.IsEmpty)
-    End Sub
-
-    <Fact>
     Public Sub ApplyTheme_DarkThemeGreysTheWindowAndKeepsInputBoxesWhite()
         Dim savedDark As Boolean = AppState.DarkModeEnabled, savedTheme As Short = AppState.ThemeIndex
         Using window As New Form

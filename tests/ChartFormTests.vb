@@ -307,25 +307,17 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>The window is built when earlier windows left eky (MainForm7's pie chart) and
+        ''' <summary>The window is built quietly when earlier windows left eky (MainForm7's pie chart) and
         ''' ComboReady (an earlier chart window) set: the LogRadio and FirstRadioButton checks in
-        ''' InitializeComponent refresh and load nothing before Load.</summary>
-        <Fact>
-        Public Sub ChartWindowIsBuiltWhenAnEarlierWindowLeftItsEventsOn()
-            AppState.eky = True : AppState.ComboReady = True : AppState.SuppressToggle = False
-            Using form As New ChartForm()
-                Assert.True(form.LogRadio.Checked)
-                Assert.True(form.FirstRadioButton.Checked)
-                Assert.False(AppState.eky Or AppState.ComboReady)
-            End Using
-        End Sub
-
-        ''' <summary>Once the window has reset its data-view radios (ComboReady set, as ChartForm.2 and
-        ''' ChartForm.15 leave it), the second radio opens the original-data view's choice (InputForm);
-        ''' with no variable chosen the first view stays.</summary>
+        ''' InitializeComponent refresh and open nothing before Load. Once the window has reset its data-view
+        ''' radios (ComboReady set, as ChartForm.2 and ChartForm.15 leave it), the second radio opens the
+        ''' original-data view's choice (InputForm); with no variable chosen the first view stays.</summary>
         <Fact>
         Public Sub ChartWindowDataViewRadioOpensTheOriginalDataChoice()
-            Using form As New ChartForm()
+            AppState.eky = True : AppState.ComboReady = True : AppState.SuppressToggle = False
+            Dim built As ChartForm = Nothing
+            Assert.Empty(ShownBy(Sub() built = New ChartForm()))
+            Using form As ChartForm = built
                 AppState.ComboReady = True : AppState.SuppressToggle = False : AppState.ekz(2) = String.Empty
                 Assert.Equal({"InputForm"}, ShownBy(Sub() form.SecondRadioButton.Checked = True))
                 Assert.True(form.FirstRadioButton.Checked)

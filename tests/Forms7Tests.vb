@@ -301,17 +301,26 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>The word table's z-score colours span its own values: no empty row for typing counts as zeros.</summary>
+        ''' <summary>The word table's z-score colours span its own values: no empty row for typing counts as
+        ''' zeros; the highest score is darkest, and the lowest band and a null cell (counted as 0) keep their colour.</summary>
         <Fact>
         Public Sub WordWindowWordTableColoursSpanItsOwnValues()
             Using form As New MainForm7()
-                Dim words As New DataTable()
-                words.Columns.Add("word") : words.Columns.Add("a", GetType(Double)) : words.Columns.Add("b", GetType(Double))
-                words.Rows.Add("x", 10, 11) : words.Rows.Add("y", 12, 13) : words.Rows.Add("z", 14, 15)
-                form.WordsGrid.DataSource = words   ' as BuildGridView binds it before colouring
-                AppState.ColorizeZScoreCells(form.WordsGrid)
-                Assert.True(form.WordsGrid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
-                Assert.Equal(Color.RoyalBlue, form.WordsGrid.Rows(2).Cells(2).Style.BackColor)
+                Dim colour = Function(rows As Object()()) As DataGridView
+                                 Dim words As New DataTable()
+                                 words.Columns.Add("word") : words.Columns.Add("a", GetType(Double)) : words.Columns.Add("b", GetType(Double))
+                                 For Each row As Object() In rows : words.Rows.Add(row) : Next
+                                 form.WordsGrid.DataSource = words   ' as BuildGridView binds it before colouring
+                                 AppState.ColorizeZScoreCells(form.WordsGrid)
+                                 Return form.WordsGrid
+                             End Function
+                Dim grid As DataGridView = colour({New Object() {"x", 10, 11}, New Object() {"y", 12, 13}, New Object() {"z", 14, 15}})
+                Assert.True(grid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
+                Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(2).Style.BackColor)
+                grid = colour({New Object() {"x", 1, 2}, New Object() {"y", DBNull.Value, 2}, New Object() {"z", 1, 20}})
+                Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(2).Style.BackColor)
+                Assert.True(grid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
+                Assert.True(grid.Rows(1).Cells(1).Style.BackColor.IsEmpty)
             End Using
         End Sub
 

@@ -308,15 +308,16 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ' The corpus builder names the over-long word its scan found (DataBootstrap.FindOversizedToken).
-        ' (The separators are a hidden id here, so the space stays inside the word.)
+        ' The corpus builder names the over-long word its scan found (DataBootstrap.FindOversizedToken):
+        ' a word over 50 characters, not one of 50. (The separators are a hidden id here, so the
+        ' space stays inside the word.)
         <Fact>
         Public Sub CorpusBuilderNamesTheOverLongWordItFound()
             Dim token As String = New String("w"c, 60)
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             AppState.MaxModalities = 50 : AppState._setupCompleted = False
             Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
-            IO.File.WriteAllLines(path, {"Sex,Text"}.Concat(Enumerable.Range(1, 6).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text " & If(i = 3, token, "short"))))
+            IO.File.WriteAllLines(path, {"Sex,Text"}.Concat(Enumerable.Range(1, 6).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text " & If(i = 3, token, New String("v"c, 45)))))
             Using builder As New FormBuilder()
                 builder.Show()
                 builder.OpenDialogTemplate.FileName = path

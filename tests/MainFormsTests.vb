@@ -192,19 +192,8 @@ Namespace GalleFen.Tests
                 form.MainTabControl.SelectedIndex = 2
                 Assert.Equal(1, form.ChangeList.Items.Count)
                 Assert.True(form.ChangeList.Visible)
-                form.Close()
-            End Using
-        End Sub
-
-        ''' <summary>The lock stays within reach on the criteria tab, which disables the groups the
-        ''' lock keeps, so it can be lifted there.</summary>
-        <Fact>
-        Public Sub LockStaysWithinReachOnTheCriteriaTab()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Using form As New MainForm5()
-                form.Show()
-                form.LockCheckBox.Checked = True
-                form.MainTabControl.SelectedIndex = 2
+                ' It disables the group the lock keeps; the lock stays within reach, to be lifted there.
+                Assert.False(form.ThirdGroupBox.Enabled)
                 Assert.True(form.LockCheckBox.Enabled)
                 form.Close()
             End Using
@@ -240,6 +229,8 @@ Namespace GalleFen.Tests
             Try
                 Using form As New MainForm10()
                     Assert.Equal("MainForm10", ShownBy(Sub() form.ShowDialog()).First())
+                    ' The load has run: it lists its unit caption.
+                    Assert.Contains(UCase(StringTable2.GetString(858423922)), form.LanguageComboBox.Items.Cast(Of Object)().Select(Function(item) CStr(item)))
                 End Using
             Finally
                 RemoveHandler Application.ThreadException, record
@@ -255,14 +246,14 @@ Namespace GalleFen.Tests
         Public Sub AssociationsWindowResizedDuringItsLoadMessageWaitsForTheLoad()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             AppState.HasError = True : AppState.ProfileName = "corpus" : AppState.FilePath = Nothing
-            Dim resized As Exception = Nothing, closing As New List(Of Exception)
+            Dim resized As Exception = Nothing, closing As New List(Of Exception), messages As Integer = 0
             Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) closing.Add(a.Exception)
             AddHandler Application.ThreadException, onFailure
             Try
                 Using form As New MainForm10(), closer As New Timer With {.Interval = 150}
                     AddHandler closer.Tick, Sub()
                                                 For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Modal).ToList()
-                                                    If f IsNot form Then resized = Record.Exception(Sub() Invoke(form, "OnResize", EventArgs.Empty))
+                                                    If f IsNot form Then messages += 1 : resized = Record.Exception(Sub() Invoke(form, "OnResize", EventArgs.Empty))
                                                     f.Close()
                                                 Next
                                             End Sub
@@ -273,6 +264,7 @@ Namespace GalleFen.Tests
                 RemoveHandler Application.ThreadException, onFailure
                 AppState.ProfileName = String.Empty
             End Try
+            Assert.NotEqual(0, messages)
             Assert.Null(resized)
             Assert.All(closing, Sub(failure) Assert.Contains("HandleFormClosing", failure.StackTrace))
         End Sub

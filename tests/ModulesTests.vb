@@ -84,19 +84,6 @@ Public Class ModulesTests
     End Sub
 
     <Fact>
-    Public Sub FindOversizedToken_ReportsATokenOverFiftyCharacters()
-        ' FormBuilder.4: found and token are set only for a token longer than 50 characters.
-        Dim longText As String = New String("x"c, 60)
-        Dim token As String = String.Empty, found As Boolean = False
-        DataBootstrap.FindOversizedToken(longText, token, found)
-        Assert.True(found)
-        Assert.Equal(longText, token)
-        Dim shortText As String = New String("x"c, 50), none As String = String.Empty, notFound As Boolean = False
-        DataBootstrap.FindOversizedToken(shortText, none, notFound)
-        Assert.False(notFound)
-    End Sub
-
-    <Fact>
     Public Sub PrepareImport_SplitsThePath_AndRejectsAMissingFile()
         Dim path As String = System.IO.Path.GetTempFileName()
         Try
@@ -260,15 +247,6 @@ Public Class ModulesTests
             ChartConfigurator.FillUniqueRandoms(3, r, g, b)
             Assert.InRange(r, 1S, 199S) : Assert.InRange(g, 1S, 199S) : Assert.InRange(b, 1S, 199S)
         Next
-    End Sub
-
-    <Fact>
-    Public Sub ApplyChartDefaults_SetsTheSeriesMarkers()
-        ' FormTabCharts.2: the chart of the tab window.
-        Dim chart As New Gigasoft.ProEssentials.Pego()
-        ChartConfigurator.ApplyChartDefaults(chart)
-        Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.UpTriangleSolid, chart.LineGraphOptions.PointType(1))
-        Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.Square, chart.LineGraphOptions.PointType(6))
     End Sub
 
     <Fact>

@@ -58,6 +58,9 @@ Namespace GalleFen.Tests
                 Assert.Equal(Color.FromArgb(255, 124, 252, 34), chart.PeColor.PointColors(0, 0))
                 Assert.Equal(Color.FromArgb(255, 255, 0, 0), chart.PeColor.PointColors(0, 1))
                 Assert.Equal(Color.FromArgb(255, 192, 192, 192), chart.PeColor.PointColors(0, 2))
+                ' The series markers of the chart defaults (ChartConfigurator.ApplyChartDefaults).
+                Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.UpTriangleSolid, chart.LineGraphOptions.PointType(1))
+                Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.Square, chart.LineGraphOptions.PointType(6))
             End Using
         End Sub
 
