@@ -278,7 +278,7 @@ Partial Module DataImportModule
         Try
 
             objStreamReader = New StreamReader(myFileUTF8, System.Text.Encoding.UTF8)
-            myDataLine = objStreamReader.ReadLine()
+            myDataLine = Trim(objStreamReader.ReadLine())
 
             dataArray = myDataLine.Split(";"c)
             DATAcases = New DataTable
@@ -296,7 +296,7 @@ Partial Module DataImportModule
             Do
                 myNewRow = DATAcases.NewRow()
 
-                myDataLine = objStreamReader.ReadLine()
+                myDataLine = Trim(objStreamReader.ReadLine())
                 If myDataLine <> String.Empty Then
                     myNewRow = DATAcases.NewRow()
                     myNewRow.ItemArray = myDataLine.Split(";"c)
