@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class GalleryForm
                     ' Square root of the variance, for example 4 gives 2. This value is what gets
                     ' written into the next statement.
                     variance = Math.Sqrt(variance)
-                    AppState.ProbePath = StringTable2.GetString(858326062) & Val(CStr(variance)) & ""
+                    AppState.ProbePath = StringTable2.GetString(858326062) & Str(variance) & ""
                     AppState.ExecuteSql(AppState.ProbePath)
                     AppState.ProbePath = StringTable2.GetString(858326241)
                     AppState.ExecuteSql(AppState.ProbePath)
@@ -493,7 +493,7 @@ Partial Friend NotInheritable Class GalleryForm
                                 End If
 
                                 variance = Math.Sqrt(variance)
-                                AppState.ProbePath = StringTable2.GetString(858326062) & Val(CStr(variance)) & ""
+                                AppState.ProbePath = StringTable2.GetString(858326062) & Str(variance) & ""
                                 AppState.ExecuteSql(AppState.ProbePath)
                                 AppState.ProbePath = StringTable2.GetString(858326241)
                                 AppState.ExecuteSql(AppState.ProbePath)
