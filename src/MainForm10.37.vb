@@ -283,6 +283,7 @@ Partial Friend NotInheritable Class MainForm10
                     minValue = CSng(weights(_rowIndex))
                 End If
             Next
+            If maxValue = minValue Then maxValue = maxValue + 5
 
             ' Rnd(-1) followed by Randomize(0) reseeds Rnd to a fixed value, so any later Rnd
             ' sequence repeats on every run.
@@ -465,8 +466,8 @@ Partial Friend NotInheritable Class MainForm10
                 PrimaryChart.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
 
                 ' This maps the weight range onto font sizes from 1.2 to 3.0. With min 10, max 50
-                ' and weight 30: 0.5 × 1.8 + 1.2 = 2.1. If all weights are equal, the divisor is
-                ' zero and the result is NaN.
+                ' and weight 30: 0.5 × 1.8 + 1.2 = 2.1. If all weights are equal, max was raised
+                ' by 5 above, so every label gets 1.2.
                 fontSize = (weights(_rowIndex) - minValue) / (maxValue - minValue) * 1.8 + 1.2
                 PrimaryChart.PeAnnotation.Graph.FontSize(_rowIndex - 1) = CSng(fontSize)
 
