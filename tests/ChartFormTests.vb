@@ -133,10 +133,13 @@ Namespace GalleFen.Tests
         ''' a choice.</summary>
         <Fact>
         Public Sub SlideshowPanelOpensWithItsKeywordListToChoose()
-            Using form As New ChartForm()
+            Using form As ChartForm = ShownWithoutLoad()
+                form.ExitButton.Visible = True   ' as the load shows it (ChartForm.4)
                 GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ExitButton, {EventArgs.Empty})
 
                 Assert.True(form.LegendCombo.Enabled)
+                Assert.True(form.LegendGroup.Visible)
+                Assert.False(form.ExitButton.Visible)
             End Using
         End Sub
 

@@ -136,7 +136,15 @@ Namespace GalleFen.Tests
                 ShownBy(Sub() choose(form.CellMenu, form.CellMenu.Items(1)))
                 Assert.True(AppState.CellMenuOption)
                 Assert.Equal(caption("normal"), form.CellMenu.Items(1).Text)
-                Assert.Equal("ALPHA - WORD: ALPHA", CType(GetType(MainForm6).GetMethod("GetToolStripTextBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), ToolStripTextBox).Text)
+                Dim cellText = Function() CType(GetType(MainForm6).GetMethod("GetToolStripTextBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), ToolStripTextBox).Text
+                Assert.Equal("ALPHA - WORD: ALPHA", cellText())
+                ' A click on another column's cell names that column; the normal display clears the text.
+                form.ResultsGrid.Columns.Add("n", "n") : form.ResultsGrid.Rows(0).Cells(1).Value = 3
+                GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.ResultsGrid, New Object() {New DataGridViewCellEventArgs(1, 0)})
+                Assert.Equal("ALPHA - N: 3", cellText())
+                ShownBy(Sub() choose(form.CellMenu, form.CellMenu.Items(1)))
+                Assert.False(AppState.CellMenuOption)
+                Assert.Equal(String.Empty, cellText())
             End Using
         End Sub
 

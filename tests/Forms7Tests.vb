@@ -54,20 +54,26 @@ Namespace GalleFen.Tests
 
         <Fact>
         Public Sub ReadingACsvGivesEveryColumnARoleAndTheChosenRolesGiveTextsVariablesAndModes()
-            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            ' The file gives M before F.
+            Dim builder As FormBuilder = BuilderOf({"Sex,Text"}.Concat(Enumerable.Range(1, 6).Select(Function(i) If(i Mod 2 = 0, "F", "M") & ",text number " & i)).ToArray())
             Assert.Equal(3, builder.gvExcel.ColumnCount)
             Assert.Equal(Marker, builder.gvSelCols.Rows(0).Cells(1).Value)
+            Assert.True(builder.SplitContainerSlot6.Panel2Collapsed)
             SetRoles(builder, VariableRole)
             Assert.Equal(Enumerable.Range(1, 6).Select(Function(i) "text number " & i), builder.m_MyTextStrings)
-            ' A column given the text role and then another role gives the texts back to the text column left.
+            ' Of two text columns, the texts are those of the column of lowest index, as the export keeps it;
+            ' a column given the text role and then another role gives the texts back to the text column left.
             builder.gvSelCols.Rows(0).Cells(1).Value = TextRole
+            Assert.Equal({"M", "F", "M", "F", "M", "F"}, builder.m_MyTextStrings)
             builder.gvSelCols.Rows(0).Cells(1).Value = VariableRole
             Assert.Equal(Enumerable.Range(1, 6).Select(Function(i) "text number " & i), builder.m_MyTextStrings)
             Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
             builder.lbVars.SelectedIndex = 0
             Assert.Equal(2, builder.lbModes.Items.Count)
+            ' The values are listed sorted: the second is M, whose texts show in the opened detail panel.
             builder.lbModes.SelectedIndex = 1
-            Assert.Equal({"text number 2", "text number 4", "text number 6"}, builder.txtCorpusDetail.Lines)
+            Assert.Equal({"text number 1", "text number 3", "text number 5"}, builder.txtCorpusDetail.Lines)
+            Assert.False(builder.SplitContainerSlot6.Panel2Collapsed)
             builder.Close()
         End Sub
 
@@ -271,6 +277,17 @@ Namespace GalleFen.Tests
             Dim listHandle As IntPtr = form.ItemsList.Handle
             Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
             Assert.Equal({"alpha", "beta", "gamma"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+            Assert.Equal(StringTable2.GetText(858447806) & "word", form.ItemsList.Columns(0).Text)
+            ' A second click on the column reverses the order and its mark.
+            Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
+            Assert.Equal({"gamma", "beta", "alpha"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+            Assert.Equal(StringTable2.GetText(858464935) & "word", form.ItemsList.Columns(0).Text)
+            Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
+            Assert.Equal(StringTable2.GetText(858447806) & "word", form.ItemsList.Columns(0).Text)
+            ' Counts sort as numbers.
+            form.ItemsList.Items(0).SubItems(1).Text = "10" : form.ItemsList.Items(1).SubItems(1).Text = "9" : form.ItemsList.Items(2).SubItems(1).Text = "100"
+            Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(1))
+            Assert.Equal({"9", "10", "100"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text))
         End Sub
 
         ''' <summary>The grids' menu: its second item saves the data grid under its own file name, not the first item's.</summary>
@@ -614,6 +631,14 @@ Namespace GalleFen.Tests
             ' The export never started: it would have coloured the text column before its own checks.
             Assert.Equal(Color.Empty, builder.gvExcel.Columns(3).DefaultCellStyle.BackColor)
             builder.Close()
+            ' The first column left without a role stops it too, at the same message.
+            AppState.MaxModalities = 50
+            builder = BuilderOf("Note,Sex,Text", "n,M,t1", "n,F,t2")
+            builder.gvSelCols.Rows(0).Cells(3).Value = TextRole
+            builder.gvSelCols.Rows(0).Cells(2).Value = VariableRole
+            Assert.Equal({"858278054"}, ShownBy(Sub() builder.btnExportExcel.PerformClick()))
+            Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            builder.Close()
         End Sub
 
         ''' <summary>Deleting a variable added in the manager (confirmed) takes it out of the list;
@@ -641,6 +666,27 @@ Namespace GalleFen.Tests
             builder.gvExcel.Columns(2).Width = 240
             Assert.Equal(240, builder.gvSelCols.Columns(2).Width)
             builder.Close()
+        End Sub
+
+        ''' <summary>The builder opens at the size it had when it was last closed.</summary>
+        <Fact>
+        Public Sub TheBuilderOpensAtTheSizeItWasLastClosedAt()
+            For Each size As Size In {New Size(900, 640), New Size(901, 641)}
+                Dim builder As New FormBuilder()
+                builder.Show()
+                builder.Size = size
+                ' Mono's window takes the new size from the X server a moment later.
+                For wait As Integer = 1 To 50
+                    Application.DoEvents()
+                    If builder.RestoreBounds.Size = size Then Exit For
+                    Threading.Thread.Sleep(20)
+                Next
+                builder.Close()
+                builder = New FormBuilder()
+                builder.Show()
+                Assert.Equal(size, builder.Size)
+                builder.Close()
+            Next
         End Sub
 
         ''' <summary>The chart window's gallery switch turns the gallery off and on in turn.</summary>

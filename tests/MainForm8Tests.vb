@@ -213,14 +213,21 @@ Namespace GalleFen.Tests
             Try
                 Using form As MainForm8 = NewMainForm(1)
                     ClickOn(form.GetButton15)
-                    Dim shown As String = Nothing
+                    Dim shown As String = Nothing, afterMissing As String = Nothing
                     Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel),
                                                              Sub(f)
                                                                  Dim segmenter As FormSegmenter = TryCast(f, FormSegmenter)
-                                                                 If segmenter IsNot Nothing Then segmenter.FileBox.Text = corpus : segmenter.OkButton.PerformClick()
+                                                                 If segmenter IsNot Nothing Then
+                                                                     ' A file that is not there is not taken: the window waits for another.
+                                                                     AppState.FilePath = String.Empty
+                                                                     segmenter.FileBox.Text = corpus & ".missing" : segmenter.OkButton.PerformClick()
+                                                                     afterMissing = AppState.FilePath
+                                                                     segmenter.FileBox.Text = corpus : segmenter.OkButton.PerformClick()
+                                                                 End If
                                                                  If TypeOf f Is MainForm3 Then shown = DirectCast(f, MainForm3).NoteLabel.Text
                                                              End Sub)
                     Assert.Equal({"FormSegmenter", "MainForm3"}, opened.ToArray())
+                    Assert.Equal(String.Empty, afterMissing)
                     ' The first-load window shows the corpus size in KB that MainForm8.10 measured
                     ' (Counters(1), its elr(1)): 400 lines of 20 characters and 399 line ends, 8 whole KB.
                     Assert.Equal(" 8" & StringTable2.GetString(858769070), shown)

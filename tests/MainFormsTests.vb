@@ -190,7 +190,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(String.Empty, form.FilterBox.Text)
                 ' The criteria tab hides the panel of the other tabs and loads the list for itself.
                 form.MainTabControl.SelectedIndex = 2
-                Assert.Equal(1, form.ChangeList.Items.Count)
+                Assert.Equal({"Ulysses858559468Joyce"}, form.ChangeList.Items.Cast(Of String)())
                 Assert.True(form.ChangeList.Visible)
                 ' It disables the group the lock keeps; the lock stays within reach, to be lifted there.
                 Assert.False(form.ThirdGroupBox.Enabled)
