@@ -328,6 +328,43 @@ Namespace GalleFen.Tests
             AppState.ComboReady = False : AppState.SuppressToggle = False
         End Sub
 
+        ''' <summary>With the result grid shown, the save button opens the grid's export menu.</summary>
+        <Fact>
+        Public Sub SaveButtonOverTheGridOpensItsExportMenu()
+            Using form As ChartForm = ShownWithoutLoad()
+                ShowTwoTerms(form)
+                form.RichTextBox.Visible = False : form.GridView.Visible = True   ' as a grid load leaves them
+                Assert.Empty(ShownBy(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.RotateButton, {EventArgs.Empty})))
+                Assert.True(form.FirstContextMenu.Visible)
+                form.FirstContextMenu.Close()
+            End Using
+        End Sub
+
+        ''' <summary>The toolbar's fold button opens the information strip (60 high) and closes it again (20).</summary>
+        <Fact>
+        Public Sub ToolbarFoldButtonOpensAndClosesTheInformationStrip()
+            Using form As New ChartForm()
+                Dim strip As ToolStripButton = form.FirstToolStripButton
+                strip.Height = 20
+                form.SecondToolStripButton.PerformClick()
+                Assert.Equal(60, strip.Height)
+                form.SecondToolStripButton.PerformClick()
+                Assert.Equal(20, strip.Height)
+            End Using
+        End Sub
+
+        ''' <summary>The gallery picture shows and hides the gallery panel in turn.</summary>
+        <Fact>
+        Public Sub GalleryPictureShowsAndHidesTheGalleryPanel()
+            Using form As ChartForm = ShownWithoutLoad()
+                Dim before As Boolean = form.FifthPanel.Visible
+                GetType(Control).GetMethod("OnClick", Flags).Invoke(form.PictGallery, {EventArgs.Empty})
+                Assert.NotEqual(before, form.FifthPanel.Visible)
+                GetType(Control).GetMethod("OnClick", Flags).Invoke(form.PictGallery, {EventArgs.Empty})
+                Assert.Equal(before, form.FifthPanel.Visible)
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -246,6 +246,52 @@ Namespace GalleFen.Tests
             Assert.True(dialog.IsDisposed)
         End Sub
 
+        ''' <summary>In the word-pair format, picking the source (a mouse pick) once the word and the
+        ''' target are given enables both run buttons.</summary>
+        <Fact>
+        Public Sub CoOccurrenceSourcePickEnablesTheRunButtons()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Using form As New MainForm6()
+                Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                Dim word As ComboBox = CType(GetType(MainForm6).GetProperty("term1_GW", flags).GetValue(form), ComboBox)
+                Dim run As Control = CType(GetType(MainForm6).GetProperty("ExecuteButton", flags).GetValue(form), Control)
+                Dim tool As ToolStripButton = CType(GetType(MainForm6).GetProperty("ExecuteToolButton", flags).GetValue(form), ToolStripButton)
+                form.FormatRadioOne.Checked = True
+                run.Enabled = False : tool.Enabled = False
+                For Each list As ComboBox In {word, form.TargetCombo, form.SourceCombo}
+                    list.Items.Add("word") : list.SelectedIndex = 0
+                Next
+                GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.SourceCombo, {EventArgs.Empty})
+                Assert.True(run.Enabled)
+                Assert.True(tool.Enabled)
+            End Using
+        End Sub
+
+        ''' <summary>The export button (a left click) opens the row menu of exports.</summary>
+        <Fact>
+        Public Sub CoOccurrenceExportButtonOpensTheRowMenu()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Using form As New MainForm6()
+                GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.ActionButton, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                Assert.True(form.RowMenu.Visible)
+                form.RowMenu.Close()
+            End Using
+        End Sub
+
+        ''' <summary>Cancel in the output-mode choice tells its caller to stop (ReadMode 3) and closes.</summary>
+        <Fact>
+        Public Sub OutputChoiceCancelStopsTheCaller()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.UnitIndex = 1 : AppState.AnalysisMode = 0 : AppState.LabelOutput = 0 : AppState.ReadMode = 0
+            AppState.TextRowCount = 5
+            Dim form As New OptionsDialog2()
+            form.Show()
+            ClickOn(form.Annulla)
+            Assert.Equal(3, CInt(AppState.ReadMode))
+            Assert.True(form.IsDisposed)
+            AppState.ReadMode = 0
+        End Sub
+
     End Class
 
 End Namespace

@@ -155,19 +155,20 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub WordWindowMultiSelectRadioLetsSeveralRowsGoToTheChart()
             AppState.UnitIndex = 0 : AppState.IsReady = True : AppState.ColumnCounter = 0
-            Dim form As New MainForm7()
-            form.DisabledRadio.Checked = True
-            form.EnabledRadio.Checked = True
-            Assert.True(form.ResultsGrid.MultiSelect)
-            Assert.True(form.NextButton.Enabled)
-            Assert.True(AppState.IsMultiSelect)
-            form.DisabledRadio.Checked = True
-            Assert.False(form.ResultsGrid.MultiSelect)
-            Assert.False(AppState.IsMultiSelect)
-            ' The word mode (the run reads it, MainForm7.6) is a choice of its own.
-            form.SingleWordsMenuItem.Checked = True
-            form.CoOccurrenceMenuItem.Checked = True
-            Assert.False(form.SingleWordsMenuItem.Checked)
+            Using form As New MainForm7()
+                form.DisabledRadio.Checked = True
+                form.EnabledRadio.Checked = True
+                Assert.True(form.ResultsGrid.MultiSelect)
+                Assert.True(form.NextButton.Enabled)
+                Assert.True(AppState.IsMultiSelect)
+                form.DisabledRadio.Checked = True
+                Assert.False(form.ResultsGrid.MultiSelect)
+                Assert.False(AppState.IsMultiSelect)
+                ' The word mode (the run reads it, MainForm7.6) is a choice of its own.
+                form.SingleWordsMenuItem.Checked = True
+                form.CoOccurrenceMenuItem.Checked = True
+                Assert.False(form.SingleWordsMenuItem.Checked)
+            End Using
         End Sub
 
         ''' <summary>The word window's run button starts the job its caption names (the single-word
@@ -175,17 +176,18 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub WordWindowRunButtonStartsTheChosenModeAndAProfileChoiceDoesNot()
             AppState.UnitIndex = 0 : AppState.IsReady = True
-            Dim form As New MainForm7()
-            form.PreviewButton.Text = UCase(AppState.Messages(1516))
-            form.ProfileComboBox.Items.AddRange({"one", "two"})
-            form.ProfileComboBox.SelectedIndex = 1
-            Assert.Equal(2, form.ProfileComboBox.Items.Count)
-            Try
-                ShownBy(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.PreviewButton, {EventArgs.Empty}))
-            Catch ex As Exception
-                ' The import goes on to the missing database.
-            End Try
-            Assert.Equal(0, form.ProfileComboBox.Items.Count)
+            Using form As New MainForm7()
+                form.PreviewButton.Text = UCase(AppState.Messages(1516))
+                form.ProfileComboBox.Items.AddRange({"one", "two"})
+                form.ProfileComboBox.SelectedIndex = 1
+                Assert.Equal(2, form.ProfileComboBox.Items.Count)
+                Try
+                    ShownBy(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.PreviewButton, {EventArgs.Empty}))
+                Catch ex As Exception
+                    ' The import goes on to the missing database.
+                End Try
+                Assert.Equal(0, form.ProfileComboBox.Items.Count)
+            End Using
         End Sub
 
         ''' <summary>Removing the last profile (answered Yes) empties the name and leaves Confirm off,
@@ -193,34 +195,36 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub WordWindowRemovingTheLastProfileLeavesConfirmOff()
             AppState.UnitIndex = 1 : AppState.IsReady = True
-            Dim form As New MainForm7()
-            form.ProfileComboBox.Items.AddRange({"P01", "P02"})
-            form.ProfileTextBox.Text = "name"
-            form.RemoveLastCheck.Checked = True
-            AnsweringDialogs(Sub() Run(form, "HandleRemoveClick", form.RemoveButton, EventArgs.Empty))
-            Assert.Equal(1, form.ProfileComboBox.Items.Count)
-            Assert.Equal(String.Empty, form.ProfileTextBox.Text)
-            Assert.False(form.ConfirmButton.Enabled)
+            Using form As New MainForm7()
+                form.ProfileComboBox.Items.AddRange({"P01", "P02"})
+                form.ProfileTextBox.Text = "name"
+                form.RemoveLastCheck.Checked = True
+                AnsweringDialogs(Sub() Run(form, "HandleRemoveClick", form.RemoveButton, EventArgs.Empty))
+                Assert.Equal(1, form.ProfileComboBox.Items.Count)
+                Assert.Equal(String.Empty, form.ProfileTextBox.Text)
+                Assert.False(form.ConfirmButton.Enabled)
+            End Using
         End Sub
 
         ''' <summary>The chart of selected rows takes 3 to 21 rows: 2 do nothing, 22 are refused, 3 and 21 go on to the tables.</summary>
         <Fact>
         Public Sub WordWindowChartsThreeToTwentyOneSelectedRows()
             AppState.IsReady = True : AppState.ColumnCounter = 0
-            Dim form As New MainForm7()
-            ShownBy(Sub()
-                        form.DisabledRadio.Checked = True : form.EnabledRadio.Checked = True
-                    End Sub)
-            form.ResultsGrid.ColumnCount = 2 : form.ResultsGrid.RowCount = 22
-            Dim choose = Sub(count As Integer)
-                             form.ResultsGrid.ClearSelection()
-                             For i As Integer = 0 To count - 1 : form.ResultsGrid.Rows(i).Selected = True : Next
-                         End Sub
-            Dim click As Action = Sub() Run(form.NextButton, "OnClick", EventArgs.Empty)
-            choose(2) : Assert.Empty(ShownBy(click))
-            choose(22) : Assert.Equal({StringTable2.GetString(858640610)}, ShownBy(click))
-            choose(3) : Assert.Contains("DropTable", FailureWithoutServer(click).StackTrace)
-            choose(21) : Assert.Contains("DropTable", FailureWithoutServer(click).StackTrace)
+            Using form As New MainForm7()
+                ShownBy(Sub()
+                            form.DisabledRadio.Checked = True : form.EnabledRadio.Checked = True
+                        End Sub)
+                form.ResultsGrid.ColumnCount = 2 : form.ResultsGrid.RowCount = 22
+                Dim choose = Sub(count As Integer)
+                                 form.ResultsGrid.ClearSelection()
+                                 For i As Integer = 0 To count - 1 : form.ResultsGrid.Rows(i).Selected = True : Next
+                             End Sub
+                Dim click As Action = Sub() Run(form.NextButton, "OnClick", EventArgs.Empty)
+                choose(2) : Assert.Empty(ShownBy(click))
+                choose(22) : Assert.Equal({StringTable2.GetString(858640610)}, ShownBy(click))
+                choose(3) : Assert.Contains("DropTable", FailureWithoutServer(click).StackTrace)
+                choose(21) : Assert.Contains("DropTable", FailureWithoutServer(click).StackTrace)
+            End Using
         End Sub
 
         ''' <summary>Narrowed, the word, co-occurrence and cluster chart windows fold their logo as the
@@ -231,24 +235,25 @@ Namespace GalleFen.Tests
             AppState.IsReady = True
             Try
                 AppState.UiReady = True
-                Dim form As New MainForm7()
-                Assert.True(form.ToolStripButton1.Available)
-                form.WindowState = FormWindowState.Normal
-                form.Width = 1000
-                Assert.False(form.ToolStripButton1.Available)
-                Assert.True(form.ToolStripButton2.Available)
-                AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
-                Using cooccurrence As New MainForm6()
-                    AppState.FormReady = True
-                    cooccurrence.WindowState = FormWindowState.Normal
-                    cooccurrence.Width = 1000
-                    Assert.False(cooccurrence.ToolStripButton1.Available)
-                End Using
-                Using clusters As New MainForm()
-                    AppState.Flag_Excel = True   ' as MainForm's load leaves it
-                    clusters.WindowState = FormWindowState.Normal
-                    clusters.Width = 1000
-                    Assert.False(clusters.ToolbarButton.Available)
+                Using form As New MainForm7()
+                    Assert.True(form.ToolStripButton1.Available)
+                    form.WindowState = FormWindowState.Normal
+                    form.Width = 1000
+                    Assert.False(form.ToolStripButton1.Available)
+                    Assert.True(form.ToolStripButton2.Available)
+                    AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+                    Using cooccurrence As New MainForm6()
+                        AppState.FormReady = True
+                        cooccurrence.WindowState = FormWindowState.Normal
+                        cooccurrence.Width = 1000
+                        Assert.False(cooccurrence.ToolStripButton1.Available)
+                    End Using
+                    Using clusters As New MainForm()
+                        AppState.Flag_Excel = True   ' as MainForm's load leaves it
+                        clusters.WindowState = FormWindowState.Normal
+                        clusters.Width = 1000
+                        Assert.False(clusters.ToolbarButton.Available)
+                    End Using
                 End Using
             Finally
                 AppState.UiReady = False : AppState.FormReady = False : AppState.Flag_Excel = False
@@ -258,36 +263,38 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub WordWindowFallsBackToTheDataTabUntilClusteringHasRun()
             AppState.IsReady = True : AppState.ClusterDone = False
-            Dim form As New MainForm7()
-            ShownBy(Sub()
-                              form.NTabContr.SelectedIndex = 1
-                              Run(form, "ToggleTabRenderer", form.NTabContr, EventArgs.Empty)
-                          End Sub)
-            Assert.Equal(0, form.NTabContr.SelectedIndex)
-            Assert.Equal(1, form.NTabPage2.ImageIndex)
+            Using form As New MainForm7()
+                ShownBy(Sub()
+                                  form.NTabContr.SelectedIndex = 1
+                                  Run(form, "ToggleTabRenderer", form.NTabContr, EventArgs.Empty)
+                              End Sub)
+                Assert.Equal(0, form.NTabContr.SelectedIndex)
+                Assert.Equal(1, form.NTabPage2.ImageIndex)
+            End Using
         End Sub
 
         <Fact>
         Public Sub WordWindowListSortsByTheClickedColumn()
-            Dim form As New MainForm7()
-            form.ItemsList.Columns.Add("word") : form.ItemsList.Columns.Add("count")
-            For Each w As String In {"beta", "alpha", "gamma"}
-                form.ItemsList.Items.Add(New ListViewItem({w, "1"}))
-            Next
-            Dim listHandle As IntPtr = form.ItemsList.Handle
-            Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
-            Assert.Equal({"alpha", "beta", "gamma"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
-            Assert.Equal(StringTable2.GetText(858447806) & "word", form.ItemsList.Columns(0).Text)
-            ' A second click on the column reverses the order and its mark.
-            Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
-            Assert.Equal({"gamma", "beta", "alpha"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
-            Assert.Equal(StringTable2.GetText(858464935) & "word", form.ItemsList.Columns(0).Text)
-            Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
-            Assert.Equal(StringTable2.GetText(858447806) & "word", form.ItemsList.Columns(0).Text)
-            ' Counts sort as numbers.
-            form.ItemsList.Items(0).SubItems(1).Text = "10" : form.ItemsList.Items(1).SubItems(1).Text = "9" : form.ItemsList.Items(2).SubItems(1).Text = "100"
-            Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(1))
-            Assert.Equal({"9", "10", "100"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text))
+            Using form As New MainForm7()
+                form.ItemsList.Columns.Add("word") : form.ItemsList.Columns.Add("count")
+                For Each w As String In {"beta", "alpha", "gamma"}
+                    form.ItemsList.Items.Add(New ListViewItem({w, "1"}))
+                Next
+                Dim listHandle As IntPtr = form.ItemsList.Handle
+                Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
+                Assert.Equal({"alpha", "beta", "gamma"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                Assert.Equal(StringTable2.GetText(858447806) & "word", form.ItemsList.Columns(0).Text)
+                ' A second click on the column reverses the order and its mark.
+                Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
+                Assert.Equal({"gamma", "beta", "alpha"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                Assert.Equal(StringTable2.GetText(858464935) & "word", form.ItemsList.Columns(0).Text)
+                Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
+                Assert.Equal(StringTable2.GetText(858447806) & "word", form.ItemsList.Columns(0).Text)
+                ' Counts sort as numbers.
+                form.ItemsList.Items(0).SubItems(1).Text = "10" : form.ItemsList.Items(1).SubItems(1).Text = "9" : form.ItemsList.Items(2).SubItems(1).Text = "100"
+                Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(1))
+                Assert.Equal({"9", "10", "100"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text))
+            End Using
         End Sub
 
         ''' <summary>The grids' menu: its second item saves the data grid under its own file name, not the first item's.</summary>
@@ -344,19 +351,20 @@ Namespace GalleFen.Tests
         ''' <summary>In single-select mode a click on a result row opens the chart window with that row: one point per value column.</summary>
         <Fact>
         Public Sub WordWindowRowClickChartsTheRowInTheChartWindow()
-            Dim form As New MainForm7()
-            form.ResultsGrid.Columns.Add("word", "word") : form.ResultsGrid.Columns.Add("a", "a") : form.ResultsGrid.Columns.Add("b", "b")
-            form.ResultsGrid.Rows.Add("alpha", "2.5", "-3")
-            form.NextButton.Enabled = False
-            AppState.ReadMode = 0 : AppState.PointCount = 0
-            Dim points As Integer = -1, label As String = Nothing
-            ReadChartOpenedBy(Sub() Run(form, "OnGridCellClick", form.ResultsGrid, New DataGridViewCellEventArgs(0, 0)),
-                              Sub(chart)
-                                  points = chart.GetPegoControl().PeData.Points
-                                  label = chart.GetPegoControl().PeString.PointLabels(1)
-                              End Sub)
-            Assert.Equal(2, points)
-            Assert.Equal("b", label)
+            Using form As New MainForm7()
+                form.ResultsGrid.Columns.Add("word", "word") : form.ResultsGrid.Columns.Add("a", "a") : form.ResultsGrid.Columns.Add("b", "b")
+                form.ResultsGrid.Rows.Add("alpha", "2.5", "-3")
+                form.NextButton.Enabled = False
+                AppState.ReadMode = 0 : AppState.PointCount = 0
+                Dim points As Integer = -1, label As String = Nothing
+                ReadChartOpenedBy(Sub() Run(form, "OnGridCellClick", form.ResultsGrid, New DataGridViewCellEventArgs(0, 0)),
+                                  Sub(chart)
+                                      points = chart.GetPegoControl().PeData.Points
+                                      label = chart.GetPegoControl().PeString.PointLabels(1)
+                                  End Sub)
+                Assert.Equal(2, points)
+                Assert.Equal("b", label)
+            End Using
         End Sub
 
         <Fact>
@@ -364,31 +372,33 @@ Namespace GalleFen.Tests
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             AppState.Messages(672) = "words"
             AppState.bRSC = False : AppState.nModality = 0 : AppState.EventsEnabled = False
-            Dim form As New MainForm9()
-            form.SecondaryComboBox.Items.Add("words")
-            Run(form, "RebuildGalleryItems")
-            Assert.Equal(9, form.GalleryPanel.Items.Count)
-            Assert.Same(form.GalleryItem10, form.GalleryPanel.Items(0))
-            Dim item As Nevron.UI.WinForm.Controls.NGalleryItem = form.GalleryPanel.Items(4)
-            Run(form, "OnGalleryItemSelectionChanged", form.GalleryPanel, New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(item, Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Selected))
-            Assert.Equal("words", form.SecondaryComboBox.Text)
+            Using form As New MainForm9()
+                form.SecondaryComboBox.Items.Add("words")
+                Run(form, "RebuildGalleryItems")
+                Assert.Equal(9, form.GalleryPanel.Items.Count)
+                Assert.Same(form.GalleryItem10, form.GalleryPanel.Items(0))
+                Dim item As Nevron.UI.WinForm.Controls.NGalleryItem = form.GalleryPanel.Items(4)
+                Run(form, "OnGalleryItemSelectionChanged", form.GalleryPanel, New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(item, Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Selected))
+                Assert.Equal("words", form.SecondaryComboBox.Text)
+            End Using
         End Sub
 
         ''' <summary>After the plain start (MainForm8.9 sets open mode 1) the chart window's setup resets the crossing total before the analysis, as in open mode.</summary>
         <Fact>
         Public Sub ChartWindowSetupRunsInOpenModeAfterThePlainStart()
-            Dim form As New MainForm9()
-            form.ExtraComboBox.Text = "words"
-            AppState.AvailableCrossings = 7 : AppState.CrossingTotal = 0
-            AppState.OpenModeActive = 1   ' as MainForm8.9:65
-            AppState.EventsEnabled = True
-            Try
-                ' The analysis that follows reads the database, which fails here.
-                FailureWithoutServer(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty))
-                Assert.Equal(7, CInt(AppState.CrossingTotal))
-            Finally
-                AppState.OpenModeActive = 0 : AppState.EventsEnabled = False
-            End Try
+            Using form As New MainForm9()
+                form.ExtraComboBox.Text = "words"
+                AppState.AvailableCrossings = 7 : AppState.CrossingTotal = 0
+                AppState.OpenModeActive = 1   ' as MainForm8.9:65
+                AppState.EventsEnabled = True
+                Try
+                    ' The analysis that follows reads the database, which fails here.
+                    FailureWithoutServer(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty))
+                    Assert.Equal(7, CInt(AppState.CrossingTotal))
+                Finally
+                    AppState.OpenModeActive = 0 : AppState.EventsEnabled = False
+                End Try
+            End Using
         End Sub
 
         ''' <summary>The chart window's OK counts the rows of its word query before it opens anything (MainForm9.7); the mode
@@ -398,8 +408,9 @@ Namespace GalleFen.Tests
         Public Sub ChartWindowOkCountsTheRowsOfTheWordQuery()
             AppState.emu = 1 : AppState.AnalysisMode = 10
             Try
-                Dim form As New MainForm9()
-                Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty)).StackTrace)
+                Using form As New MainForm9()
+                    Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty)).StackTrace)
+                End Using
             Finally
                 AppState.emu = 0 : AppState.AnalysisMode = 0
             End Try
@@ -407,12 +418,13 @@ Namespace GalleFen.Tests
 
         <Fact>
         Public Sub ChartWindowToolbarButtonShowsAndHidesTheSearchBox()
-            Dim form As New MainForm9()
-            form.SecondToolbarButton.PerformClick()
-            Assert.Equal(20, form.ToolbarButton.Height)
-            Assert.Equal(String.Empty, form.SearchBox.TextBox.Text)
-            form.SecondToolbarButton.PerformClick()
-            Assert.Equal(60, form.ToolbarButton.Height)
+            Using form As New MainForm9()
+                form.SecondToolbarButton.PerformClick()
+                Assert.Equal(20, form.ToolbarButton.Height)
+                Assert.Equal(String.Empty, form.SearchBox.TextBox.Text)
+                form.SecondToolbarButton.PerformClick()
+                Assert.Equal(60, form.ToolbarButton.Height)
+            End Using
         End Sub
 
         <Fact>
@@ -455,13 +467,14 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ChartWindowRowMenuExportsTheResultGrid()
             Dim folder As String = ExportFolder()
-            Dim form As New MainForm9()
-            form.ResultsGrid.Columns.Add("mode", "mode") : form.ResultsGrid.Columns.Add("total", "total")
-            form.ResultsGrid.Rows.Add("M", "4")
-            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
-            AppState.Messages(1737) = form.ViewMenuItem.Text
-            AnsweringDialogs(Sub() Run(form, "OnToolStripItemClicked", form.RowContextMenu, New ToolStripItemClickedEventArgs(form.ViewMenuItem)))
-            Assert.Equal({"mode" & vbTab & "total", "M" & vbTab & "4"}, File.ReadAllLines(IO.Path.Combine(folder, "858412929")))
+            Using form As New MainForm9()
+                form.ResultsGrid.Columns.Add("mode", "mode") : form.ResultsGrid.Columns.Add("total", "total")
+                form.ResultsGrid.Rows.Add("M", "4")
+                AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+                AppState.Messages(1737) = form.ViewMenuItem.Text
+                AnsweringDialogs(Sub() Run(form, "OnToolStripItemClicked", form.RowContextMenu, New ToolStripItemClickedEventArgs(form.ViewMenuItem)))
+                Assert.Equal({"mode" & vbTab & "total", "M" & vbTab & "4"}, File.ReadAllLines(IO.Path.Combine(folder, "858412929")))
+            End Using
         End Sub
 
         <Fact>
@@ -692,12 +705,40 @@ Namespace GalleFen.Tests
         ''' <summary>The chart window's gallery switch turns the gallery off and on in turn.</summary>
         <Fact>
         Public Sub ChartWindowGallerySwitchTurnsTheGalleryOffAndOn()
-            Dim form As New MainForm9()
-            Dim before As Boolean = form.GalleryPanel.Enabled
-            Run(form.GalleryPicture, "OnClick", EventArgs.Empty)
-            Assert.NotEqual(before, form.GalleryPanel.Enabled)
-            Run(form.GalleryPicture, "OnClick", EventArgs.Empty)
-            Assert.Equal(before, form.GalleryPanel.Enabled)
+            Using form As New MainForm9()
+                Dim before As Boolean = form.GalleryPanel.Enabled
+                Run(form.GalleryPicture, "OnClick", EventArgs.Empty)
+                Assert.NotEqual(before, form.GalleryPanel.Enabled)
+                Run(form.GalleryPicture, "OnClick", EventArgs.Empty)
+                Assert.Equal(before, form.GalleryPanel.Enabled)
+            End Using
+        End Sub
+
+        ''' <summary>The bubble chart's picture button saves the chart as a PNG file where the user chooses.</summary>
+        <Fact>
+        Public Sub BubbleChartPictureButtonSavesThePicture()
+            AppState.BubbleX = New Double() {0, 1}
+            AppState.BubbleY = New Double() {0, 3}
+            AppState.BubbleZ = New Double() {0, 4}
+            AppState.BubbleSizes = New Double() {4}
+            AppState.BubbleLabels = New String() {"", "a"}
+            Dim picture As String = IO.Path.Combine(ExportFolder(), "chart.png")
+            Using form As New Form3Dbubble()
+                form.Show()
+                Application.DoEvents()
+                Using answer As New Timer With {.Interval = 200}
+                    AddHandler answer.Tick, Sub()
+                                                Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                                If dialog Is Nothing Then Return
+                                                answer.Stop()
+                                                dialog.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(c.Controls.Cast(Of Control)())).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = picture
+                                                dialog.AcceptButton.PerformClick()
+                                            End Sub
+                    answer.Start()
+                    CType(Member(form, "ApplyButton"), Button).PerformClick()
+                End Using
+            End Using
+            Assert.Equal(New Byte() {&H89, &H50, &H4E, &H47}, File.ReadAllBytes(picture).Take(4))
         End Sub
 
     End Class

@@ -223,7 +223,7 @@ Namespace GalleFen.Tests
             AppState.elr(13) = 3
             AppState._isLocked = False
             Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
-                Raise(form, "OnFormLoad", form, EventArgs.Empty)
+                form.Show()
 
                 Assert.Same(form.GetTabPage2(), form.GetTabControl1().SelectedTab)
                 Assert.False(form.GetDataGridView2().Visible)
