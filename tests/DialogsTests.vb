@@ -195,8 +195,9 @@ Namespace GalleFen.Tests
             Assert.False(stillShown)
         End Sub
 
+        ''' <summary>OK with one row stores the row number; Cancel tells the caller to stop (ReadMode 3). Both close.</summary>
         <Fact>
-        Public Sub OutputChoiceOfOneRowStoresTheRowNumber()
+        Public Sub OutputChoiceOfOneRowStoresTheRowNumberAndCancelStopsTheCaller()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             AppState.UnitIndex = 1 : AppState.AnalysisMode = 0 : AppState.LabelOutput = 0 : AppState.ReadMode = 0
             AppState.TextRowCount = 5
@@ -208,6 +209,12 @@ Namespace GalleFen.Tests
             Assert.Equal(3, AppState.LabelCount)
             Assert.Equal(2, CInt(AppState.ReadMode))
             Assert.True(form.IsDisposed)
+            form = New OptionsDialog2()
+            form.Show()
+            ClickOn(form.Annulla)
+            Assert.Equal(3, CInt(AppState.ReadMode))
+            Assert.True(form.IsDisposed)
+            AppState.ReadMode = 0
         End Sub
 
         <Fact>
@@ -276,20 +283,6 @@ Namespace GalleFen.Tests
                 Assert.True(form.RowMenu.Visible)
                 form.RowMenu.Close()
             End Using
-        End Sub
-
-        ''' <summary>Cancel in the output-mode choice tells its caller to stop (ReadMode 3) and closes.</summary>
-        <Fact>
-        Public Sub OutputChoiceCancelStopsTheCaller()
-            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
-            AppState.UnitIndex = 1 : AppState.AnalysisMode = 0 : AppState.LabelOutput = 0 : AppState.ReadMode = 0
-            AppState.TextRowCount = 5
-            Dim form As New OptionsDialog2()
-            form.Show()
-            ClickOn(form.Annulla)
-            Assert.Equal(3, CInt(AppState.ReadMode))
-            Assert.True(form.IsDisposed)
-            AppState.ReadMode = 0
         End Sub
 
     End Class

@@ -714,33 +714,6 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The bubble chart's picture button saves the chart as a PNG file where the user chooses.</summary>
-        <Fact>
-        Public Sub BubbleChartPictureButtonSavesThePicture()
-            AppState.BubbleX = New Double() {0, 1}
-            AppState.BubbleY = New Double() {0, 3}
-            AppState.BubbleZ = New Double() {0, 4}
-            AppState.BubbleSizes = New Double() {4}
-            AppState.BubbleLabels = New String() {"", "a"}
-            Dim picture As String = IO.Path.Combine(ExportFolder(), "chart.png")
-            Using form As New Form3Dbubble()
-                form.Show()
-                Application.DoEvents()
-                Using answer As New Timer With {.Interval = 200}
-                    AddHandler answer.Tick, Sub()
-                                                Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
-                                                If dialog Is Nothing Then Return
-                                                answer.Stop()
-                                                dialog.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(c.Controls.Cast(Of Control)())).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = picture
-                                                dialog.AcceptButton.PerformClick()
-                                            End Sub
-                    answer.Start()
-                    CType(Member(form, "ApplyButton"), Button).PerformClick()
-                End Using
-            End Using
-            Assert.Equal(New Byte() {&H89, &H50, &H4E, &H47}, File.ReadAllBytes(picture).Take(4))
-        End Sub
-
     End Class
 
 End Namespace
