@@ -615,9 +615,10 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Deleting a value of a new variable, or of a variable of the file (F on three rows), takes it out of the
-        ''' manager's list at one confirmation; the list stays sorted.</summary>
+        ''' manager's list at one confirmation; the list stays sorted. Deleting a variable added in the manager (confirmed)
+        ''' takes it out of the list; a variable of the builder's file is refused.</summary>
         <Fact>
-        Public Sub VariableManagerDeletesTheChosenValueOfANewOrAFileVariable()
+        Public Sub VariableManagerDeletesValuesAndNewVariablesAndRefusesAFileVariable()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             Dim manager As VariableManagerForm = ManagerOn(builder)
             Dim values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
@@ -629,6 +630,13 @@ Namespace GalleFen.Tests
             values.SelectedIndex = values.FindStringExact("F")
             AnsweringDialogs(Sub() CType(Member(manager, "btnDelMode"), Button).PerformClick())
             Assert.Equal({"M"}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
+            Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
+            Dim delete As Button = CType(Member(manager, "btnDelVar"), Button)
+            names.SelectedItem = "Sex"
+            Assert.Single(ShownBy(Sub() delete.PerformClick()))
+            names.SelectedItem = "Region"
+            AnsweringDialogs(Sub() delete.PerformClick())
+            Assert.Equal({"Sex"}, names.Items.Cast(Of String)())
             manager.Close()
             builder.Close()
         End Sub
@@ -651,24 +659,6 @@ Namespace GalleFen.Tests
             builder.gvSelCols.Rows(0).Cells(2).Value = VariableRole
             Assert.Equal({"858278054"}, ShownBy(Sub() builder.btnExportExcel.PerformClick()))
             Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
-            builder.Close()
-        End Sub
-
-        ''' <summary>Deleting a variable added in the manager (confirmed) takes it out of the list;
-        ''' a variable of the builder's file is refused.</summary>
-        <Fact>
-        Public Sub VariableManagerDeletesANewVariableAndRefusesAFileVariable()
-            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
-            Dim manager As VariableManagerForm = ManagerOn(builder)
-            Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
-            Dim delete As Button = CType(Member(manager, "btnDelVar"), Button)
-            AddVariable(manager, "Region", "North")
-            names.SelectedItem = "Sex"
-            Assert.Single(ShownBy(Sub() delete.PerformClick()))
-            names.SelectedItem = "Region"
-            AnsweringDialogs(Sub() delete.PerformClick())
-            Assert.Equal({"Sex"}, names.Items.Cast(Of String)())
-            manager.Close()
             builder.Close()
         End Sub
 
