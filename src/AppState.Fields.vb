@@ -1180,7 +1180,6 @@ Partial Module AppState
     Public ReportStep As Integer
     Public ReportTitle As String
     Public ReportType As Integer
-    Public RequestedMode As Integer
     Public ReservedCount As Integer
     Public ResetCode As Integer
     Public ResetPending As Boolean

@@ -58,17 +58,17 @@ Partial Friend NotInheritable Class MainForm8
         objReader.Dispose()
 
 
-        ' The mode is chosen only when none is set. Requests 1 to 6 are copied as they are, and
-        ' anything else, including 0, becomes 7. The request is always cleared afterwards.
-        If AppState.AnalysisMode = Nothing Then
-            Select Case AppState.RequestedMode
-                Case 1 : AppState.AnalysisMode = 1 : AppState.RequestedMode = 0
-                Case 2 : AppState.AnalysisMode = 2 : AppState.RequestedMode = 0
-                Case 3 : AppState.AnalysisMode = 3 : AppState.RequestedMode = 0
-                Case 4 : AppState.AnalysisMode = 4 : AppState.RequestedMode = 0
-                Case 5 : AppState.AnalysisMode = 5 : AppState.RequestedMode = 0
-                Case 6 : AppState.AnalysisMode = 6 : AppState.RequestedMode = 0
-                Case Else : AppState.AnalysisMode = 7 : AppState.RequestedMode = 0
+        ' The language is chosen only when none is set. Choices 1 to 6 are copied as they are, and
+        ' anything else, including 0, becomes 7. The choice is always cleared afterwards.
+        If AppState.LanguageId = Nothing Then
+            Select Case AppState.LanguageChoice
+                Case 1 : AppState.LanguageId = 1 : AppState.LanguageChoice = 0
+                Case 2 : AppState.LanguageId = 2 : AppState.LanguageChoice = 0
+                Case 3 : AppState.LanguageId = 3 : AppState.LanguageChoice = 0
+                Case 4 : AppState.LanguageId = 4 : AppState.LanguageChoice = 0
+                Case 5 : AppState.LanguageId = 5 : AppState.LanguageChoice = 0
+                Case 6 : AppState.LanguageId = 6 : AppState.LanguageChoice = 0
+                Case Else : AppState.LanguageId = 7 : AppState.LanguageChoice = 0
             End Select
         End If
 
@@ -269,9 +269,8 @@ Partial Friend NotInheritable Class MainForm8
                 oSG.ShowDialog()
                 AppState.SegmenterOpen = False
                 If AppState.FilePath <> String.Empty And AppState.SegmentCount > 0 Then
-                    ' RequestedMode 7 is what ValidateAndOpenFile uses if no analysis mode is set
-                    ' yet.
-                    AppState.RequestedMode = 7
+                    ' LanguageChoice 7 is what ValidateAndOpenFile uses if no language is set yet.
+                    AppState.LanguageChoice = 7
                     ' SegmentMode 1 goes through the full name and format checks. Other modes go
                     ' straight to the size check and the pipeline.
                     If AppState.SegmentMode = 1 Then ValidateAndOpenFile() : Exit Sub

@@ -209,7 +209,7 @@ Namespace GalleFen.Tests
             IO.Directory.CreateDirectory(folder)
             Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
             IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text", 400)))
-            AppState.elr(1) = 40000 : AppState.elw = Nothing
+            AppState.elr(1) = 40000 : AppState.elw = Nothing : AppState.LanguageId = 0 : AppState.AnalysisMode = 0
             Try
                 Using form As MainForm8 = NewMainForm(1)
                     ClickOn(form.GetButton15)
@@ -237,6 +237,10 @@ Namespace GalleFen.Tests
                     ' Closing the first-load window ends the import before its first step.
                     Assert.Null(form.ThumbnailPictureBox.Image)
                     Assert.Equal(0, CInt(AppState.ReadMode))
+                    ' The segmenter's choice 7 settles the corpus language the import reads (elt), as the
+                    ' demo corpus option does (MainForm8.6), and leaves the analysis mode step 2 reads.
+                    Assert.Equal(7, CInt(AppState.elt))
+                    Assert.Equal(0, CInt(AppState.AnalysisMode))
                     ' Mode one's own-corpus option asks for the file in FormTabDemo and goes on the same way.
                     ClickOn(form.GetLabMenu1Button)
                     opened = OpenedBy(Sub() ClickOn(form.ResetLabel),
@@ -247,6 +251,7 @@ Namespace GalleFen.Tests
                     Assert.Equal({"FormTabDemo", "MainForm3"}, opened.ToArray())
                 End Using
             Finally
+                AppState.LanguageId = 0
                 IO.Directory.Delete(folder, True)
             End Try
         End Sub
