@@ -356,13 +356,14 @@ Partial Friend NotInheritable Class MainForm8
         AppState.SetStep(AppState.StepIndex)
         DataBootstrap.ImportFile()
 
-        ' ReadMode 991 after the import is reset to 0, and the grid is shown again in place of the
-        ' toolbar.
+        ' ReadMode 991 after the import is reset to 0, and the step header and the grid are shown
+        ' again in place of the toolbar, as after a failed setup below.
         If AppState.ReadMode = 991 Then
             AppState.ReadMode = 0
             Dim gClose As New MainForm3
             gClose.Close()
             Me.ToolbarPanel.Visible = False
+            Me.HeaderPanel.Visible = True
             Me.CategoryCaption.Visible = True
             Me.ResultsGrid.Visible = True
             Me.GridPanel.Visible = True
