@@ -1,8 +1,9 @@
 ' Chooses the corpus file and its language (the same items as MainForm8's language list).
 ' Opened as a dialog of its own (DialogOpen, set by MainForm8.9; MainForm8.6 clears it as
-' FromDemo), OK leaves the file in AppState.FilePath and answers ReadMode 131; else (MainForm8.6)
-' it leaves the language in ekz(19), the file name in ekz(20) (MainForm8.6 finds it in that
-' language's folder) and answers 55.
+' FromDemo), OK leaves the file in AppState.FilePath, the language as LanguageChoice 1 to 6
+' (MainForm8.7 reads it; MainForm8.6 numbers these items alike) and answers ReadMode 131; else
+' (MainForm8.6) it leaves the language in ekz(19), the file name in ekz(20) (MainForm8.6 finds it
+' in that language's folder) and answers 55.
 Partial Class FormTabDemo
 
     Private Sub FormTabDemo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -24,6 +25,7 @@ Partial Class FormTabDemo
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         If AppState.DialogOpen Then
             AppState.FilePath = FileBox.Text
+            AppState.LanguageChoice = DemoCombo.SelectedIndex + 1
             AppState.ReadMode = 131
         Else
             AppState.ekz(19) = DemoCombo.Text

@@ -241,14 +241,16 @@ Namespace GalleFen.Tests
                     ' demo corpus option does (MainForm8.6), and leaves the analysis mode step 2 reads.
                     Assert.Equal(7, CInt(AppState.elt))
                     Assert.Equal(0, CInt(AppState.AnalysisMode))
-                    ' Mode one's own-corpus option asks for the file in FormTabDemo and goes on the same way.
+                    ' Mode one's own-corpus option asks for the file and its language in FormTabDemo and goes on the same way.
+                    AppState.LanguageId = 0
                     ClickOn(form.GetLabMenu1Button)
                     opened = OpenedBy(Sub() ClickOn(form.ResetLabel),
                                       Sub(f)
                                           Dim demo As FormTabDemo = TryCast(f, FormTabDemo)
-                                          If demo IsNot Nothing Then demo.FileBox.Text = corpus : demo.OkButton.PerformClick()
+                                          If demo IsNot Nothing Then demo.FileBox.Text = corpus : demo.DemoCombo.SelectedIndex = 2 : demo.OkButton.PerformClick()
                                       End Sub)
                     Assert.Equal({"FormTabDemo", "MainForm3"}, opened.ToArray())
+                    Assert.Equal(3, CInt(AppState.elt))
                 End Using
             Finally
                 AppState.LanguageId = 0
