@@ -373,9 +373,10 @@ Friend NotInheritable Partial Class GalleryForm
             PrepareGrid()
             RunReport()
             ' RunReport uses 1999 to ask the form to close. It is reset to 0 first so the next
-            ' opening does not close at once.
+            ' opening does not close at once, and events are enabled again as at the load's end.
             If AppState.ReadMode = 1999 Then
                 AppState.ReadMode = 0
+                AppState.EventsEnabled = True
                 Close()
                 Exit Sub
             End If
