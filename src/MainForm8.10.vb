@@ -259,6 +259,7 @@ Partial Friend NotInheritable Class MainForm8
             End If
 
             If AppState.CheckFileSize(AppState.FilePath) = False Then
+                AppState.ReadMode = 999
                 Exit Sub
             End If
 

@@ -258,6 +258,25 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The import's size check refuses a corpus over the 93.5 MB limit with ReadMode 999, as it
+        ''' refuses an empty one, so the caller stops before the import.</summary>
+        <Fact>
+        Public Sub SizeCheckStopsTheImportOfACorpusOverTheLimit()
+            Dim corpus As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+            Try
+                Using file As New IO.FileStream(corpus, IO.FileMode.Create) : file.SetLength(93500001L) : End Using
+                Using form As MainForm8 = NewMainForm(1)
+                    AppState.FilePath = corpus : AppState.ReadMode = 0
+                    Dim check As MethodInfo = GetType(MainForm8).GetMethod("ValidateFileSize", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Assert.Single(ShownBy(Sub() check.Invoke(form, New Object() {IO.Path.GetFileName(corpus), IO.Path.GetTempPath()})))
+                    Assert.Equal(999, CInt(AppState.ReadMode))
+                End Using
+            Finally
+                AppState.ReadMode = 0 : AppState.FilePath = String.Empty
+                IO.File.Delete(corpus)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub GraphStepsItemOpensTheEntryDialogInModeFiveAndPutsTheModeBack()
             Using form As MainForm8 = NewMainForm(1)
