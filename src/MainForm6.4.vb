@@ -224,11 +224,13 @@ Partial Friend NotInheritable Class MainForm6
                     MsgBox(StringTable2.GetString(858601595))
                     Me.StemPanel.Enabled = False
                     Me.StemmingCBtn.Enabled = False
+                    Exit Sub
                 End If
                 If Me.TbxWordSel.Text = String.Empty Or Me.TargetCombo.Text = String.Empty Or Me.SourceCombo.Text = String.Empty Then
                     MsgBox(StringTable2.GetString(858601595))
                     Me.StemPanel.Enabled = False
                     Me.StemmingCBtn.Enabled = False
+                    Exit Sub
                 End If
                 If Me.ModeRadioTwo.Checked Then
                     dotType = StringTable2.GetString(858261368)
@@ -300,11 +302,13 @@ Partial Friend NotInheritable Class MainForm6
                 If Not Me.TbxWordSel.Enabled Or Not Me.TargetCombo.Enabled Then
                     MsgBox(StringTable2.GetString(858601595))
                     Me.StemPanel.Enabled = Not Me.StemmingCBtn.Enabled
+                    Exit Sub
                 End If
                 If Me.TbxWordSel.Text = String.Empty Or Me.TargetCombo.Text = String.Empty Then
                     MsgBox(StringTable2.GetString(858601595))
                     Me.StemPanel.Enabled = False
                     Me.StemmingCBtn.Enabled = False
+                    Exit Sub
                 End If
                 If Me.ModeRadioTwo.Checked Then
                     dotType = StringTable2.GetString(858601700)

@@ -105,9 +105,12 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The matrix format's search with no word and the word-pair format's with no target are refused
+        ''' alike: one message and no query.</summary>
         <Fact>
-        Public Sub CoOccurrenceSearchWithoutAWordStopsBeforeTheQuery()
+        Public Sub CoOccurrenceSearchWithoutAWordOrATargetStopsBeforeTheQuery()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.FormReady = False
             Using form As New MainForm6()
                 ' The designer's choice: association table (second scope) of the second format.
                 Assert.True(form.ScopeRadioTwo.Checked And form.FormatRadioTwo.Checked)
@@ -117,6 +120,29 @@ Namespace GalleFen.Tests
                 Assert.Single(shown)
                 Assert.False(form.StemPanel.Enabled)
                 Assert.Null(form.ResultsGrid.DataSource)
+                form.ScopeRadioOne.Checked = True : form.FormatRadioOne.Checked = True
+                Dim word As ComboBox = CType(GetType(MainForm6).GetProperty("term1_GW", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ComboBox)
+                word.Items.Add("alpha") : word.SelectedIndex = 0
+                AppState.ekz(2) = String.Empty
+                Dim failure As Exception = Nothing
+                shown = ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run)))
+                Assert.Null(failure)
+                Assert.Single(shown)
+                Assert.Equal(String.Empty, AppState.ekz(2))
+                Assert.Null(form.ResultsGrid.DataSource)
+                ' The same refusals with the target list off, and in the first format of the second scope
+                ' (ValidationCode 3): the lists off, or on with nothing chosen.
+                form.TargetCombo.Enabled = False
+                Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
+                Assert.Null(failure)
+                form.ScopeRadioTwo.Checked = True
+                form.SourceCombo.Enabled = False
+                Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
+                Assert.Null(failure)
+                form.TargetCombo.Enabled = True : form.SourceCombo.Enabled = True
+                Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
+                Assert.Null(failure)
+                Assert.Equal(String.Empty, AppState.ekz(2))
             End Using
         End Sub
 
