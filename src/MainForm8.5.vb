@@ -106,6 +106,7 @@ Partial Friend NotInheritable Class MainForm8
 
 
       Case 2
+        If AppState.ResultText = String.Empty Then MsgBox(StringTable2.GetString(858362213)) : Exit Sub
         AppState.EmptyGraphFolder() : AppState.ReportOR = 0
         AppState.Continuous_Variable_Thresholds = 3
         AppState.UsingDictionaryWin = False
@@ -266,6 +267,7 @@ Partial Friend NotInheritable Class MainForm8
         RefreshForm()
 
       Case 3
+        If AppState.ResultText = String.Empty Then MsgBox(StringTable2.GetString(858362213)) : Exit Sub
         AppState.UsingDictionaryWin = False
         AppState.AutomaticFileStoring = False
 

@@ -127,6 +127,12 @@ Namespace GalleFen.Tests
                     Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() ClickOn(mode)).ToArray())
                     Assert.False(form.LegendLabel.Enabled Or form.ResetLabel.Enabled Or form.ToggleLabel.Enabled Or form.SelectLabel.Enabled Or form.HoverLabel.Enabled)
                 Next
+                ' A fourth option left on by a corpus that a refused document pick then cleared only warns, as the other options do.
+                For Each mode As Short In {2S, 3S}
+                    AppState.FormNumber = mode : AppState.ResultText = String.Empty
+                    form.SelectLabel.Enabled = True
+                    Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.SelectLabel)))
+                Next
             End Using
         End Sub
 
