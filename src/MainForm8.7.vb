@@ -58,19 +58,18 @@ Partial Friend NotInheritable Class MainForm8
         objReader.Dispose()
 
 
-        ' The language is chosen only when none is set. Choices 1 to 6 are copied as they are, and
-        ' anything else, including 0, becomes 7. The choice is always cleared afterwards.
-        If AppState.LanguageId = Nothing Then
-            Select Case AppState.LanguageChoice
-                Case 1 : AppState.LanguageId = 1 : AppState.LanguageChoice = 0
-                Case 2 : AppState.LanguageId = 2 : AppState.LanguageChoice = 0
-                Case 3 : AppState.LanguageId = 3 : AppState.LanguageChoice = 0
-                Case 4 : AppState.LanguageId = 4 : AppState.LanguageChoice = 0
-                Case 5 : AppState.LanguageId = 5 : AppState.LanguageChoice = 0
-                Case 6 : AppState.LanguageId = 6 : AppState.LanguageChoice = 0
-                Case Else : AppState.LanguageId = 7 : AppState.LanguageChoice = 0
-            End Select
-        End If
+        ' The language is settled at each open (this route has no path markers to defer to, as the
+        ' demo route's twin block does). Choices 1 to 6 are copied as they are, and anything else,
+        ' including 0, becomes 7. The choice is always cleared afterwards.
+        Select Case AppState.LanguageChoice
+            Case 1 : AppState.LanguageId = 1 : AppState.LanguageChoice = 0
+            Case 2 : AppState.LanguageId = 2 : AppState.LanguageChoice = 0
+            Case 3 : AppState.LanguageId = 3 : AppState.LanguageChoice = 0
+            Case 4 : AppState.LanguageId = 4 : AppState.LanguageChoice = 0
+            Case 5 : AppState.LanguageId = 5 : AppState.LanguageChoice = 0
+            Case 6 : AppState.LanguageId = 6 : AppState.LanguageChoice = 0
+            Case Else : AppState.LanguageId = 7 : AppState.LanguageChoice = 0
+        End Select
 
         If AppState.FilePath = String.Empty Then Exit Sub
 

@@ -247,8 +247,8 @@ Namespace GalleFen.Tests
                     ' demo corpus option does (MainForm8.6), and leaves the analysis mode step 2 reads.
                     Assert.Equal(7, CInt(AppState.elt))
                     Assert.Equal(0, CInt(AppState.AnalysisMode))
-                    ' Mode one's own-corpus option asks for the file and its language in FormTabDemo and goes on the same way.
-                    AppState.LanguageId = 0
+                    ' Mode one's own-corpus option asks for the file and its language in FormTabDemo and goes on the
+                    ' same way; this later open in the session settles the language again from the new choice.
                     ClickOn(form.GetLabMenu1Button)
                     opened = OpenedBy(Sub() ClickOn(form.ResetLabel),
                                       Sub(f)
