@@ -68,6 +68,7 @@ Partial Friend NotInheritable Class MainForm8
                     AppState.TlFname = fileName
 
                     RunImportPipeline(fileName, folderPath)
+                    If AppState.ReadMode = 999 Or AppState.ReadMode = 3 Then AppState.ReadMode = 0
                 End If
 
             Case 2

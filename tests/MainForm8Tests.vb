@@ -179,12 +179,29 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The build option opens the corpus builder; its corpus goes on to the first-load window, whose
+        ''' cancel leaves no stop code behind for the next step, as on the other import routes.</summary>
         <Fact>
         Public Sub BuildOptionOfModeOneOpensTheCorpusBuilder()
-            Using form As MainForm8 = NewMainForm(1)
-                ClickOn(form.GetLabMenu1Button)
-                Assert.Contains("FormBuilder", OpenedBy(Sub() ClickOn(form.ToggleLabel)))
-            End Using
+            Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+            IO.Directory.CreateDirectory(folder)
+            Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
+            IO.File.WriteAllText(corpus, String.Join(" ", Enumerable.Repeat("word", 3000)))
+            Try
+                Using form As MainForm8 = NewMainForm(1)
+                    ClickOn(form.GetLabMenu1Button)
+                    Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.ToggleLabel),
+                                                             Sub(f)
+                                                                 If TypeOf f Is FormBuilder Then AppState.FilePaths(19) = corpus : GetType(FormBuilder).GetMethod("ProcessFollowUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                                                                 If TypeOf f Is MainForm3 Then ClickOn(DirectCast(f, MainForm3).ResetButton)
+                                                             End Sub)
+                    Assert.Equal({"FormBuilder", "MainForm3"}, opened.ToArray())
+                    Assert.Equal(0, CInt(AppState.ReadMode))
+                End Using
+            Finally
+                AppState.ReadMode = 0
+                IO.Directory.Delete(folder, True)
+            End Try
         End Sub
 
         <Fact>
