@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class MainForm8
                 oSG.ShowDialog()
                 AppState.SegmenterOpen = False
                 If AppState.FilePath <> String.Empty And AppState.SegmentCount > 0 Then
-                    ' LanguageChoice 7 is what ValidateAndOpenFile uses if no language is set yet.
+                    ' LanguageChoice 7 (no language named) is the language ValidateAndOpenFile settles.
                     AppState.LanguageChoice = 7
                     ' SegmentMode 1 goes through the full name and format checks. Other modes go
                     ' straight to the size check and the pipeline.
