@@ -179,31 +179,6 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The build option opens the corpus builder; its corpus goes on to the first-load window, whose
-        ''' cancel leaves no stop code behind for the next step, as on the other import routes.</summary>
-        <Fact>
-        Public Sub BuildOptionOfModeOneOpensTheCorpusBuilder()
-            Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-            IO.Directory.CreateDirectory(folder)
-            Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
-            IO.File.WriteAllText(corpus, String.Join(" ", Enumerable.Repeat("word", 3000)))
-            Try
-                Using form As MainForm8 = NewMainForm(1)
-                    ClickOn(form.GetLabMenu1Button)
-                    Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.ToggleLabel),
-                                                             Sub(f)
-                                                                 If TypeOf f Is FormBuilder Then AppState.FilePaths(19) = corpus : GetType(FormBuilder).GetMethod("ProcessFollowUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
-                                                                 If TypeOf f Is MainForm3 Then ClickOn(DirectCast(f, MainForm3).ResetButton)
-                                                             End Sub)
-                    Assert.Equal({"FormBuilder", "MainForm3"}, opened.ToArray())
-                    Assert.Equal(0, CInt(AppState.ReadMode))
-                End Using
-            Finally
-                AppState.ReadMode = 0
-                IO.Directory.Delete(folder, True)
-            End Try
-        End Sub
-
         <Fact>
         Public Sub FourthOptionOfModeSixOpensTheConfigurationWindow()
             Using form As MainForm8 = NewMainForm(1)
@@ -227,7 +202,7 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
-        Public Sub SegmenterOfModeFiveAndOwnCorpusOfModeOneOpenTheFirstLoadWindowForTheChosenFile()
+        Public Sub SegmenterOfModeFiveAndOwnCorpusAndBuilderOfModeOneOpenTheFirstLoadWindowForTheChosenFile()
             Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
             IO.Directory.CreateDirectory(folder)
             Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
@@ -274,9 +249,18 @@ Namespace GalleFen.Tests
                                       End Sub)
                     Assert.Equal({"FormTabDemo", "MainForm3"}, opened.ToArray())
                     Assert.Equal(3, CInt(AppState.elt))
+                    ' The build option opens the corpus builder, whose corpus goes on to the first-load window; its
+                    ' cancel leaves no stop code behind for the next step, as on the two routes above.
+                    opened = OpenedBy(Sub() ClickOn(form.ToggleLabel),
+                                      Sub(f)
+                                          If TypeOf f Is FormBuilder Then AppState.FilePaths(19) = corpus : GetType(FormBuilder).GetMethod("ProcessFollowUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                                          If TypeOf f Is MainForm3 Then ClickOn(DirectCast(f, MainForm3).ResetButton)
+                                      End Sub)
+                    Assert.Equal({"FormBuilder", "MainForm3"}, opened.ToArray())
+                    Assert.Equal(0, CInt(AppState.ReadMode))
                 End Using
             Finally
-                AppState.LanguageId = 0
+                AppState.LanguageId = 0 : AppState.ReadMode = 0
                 IO.Directory.Delete(folder, True)
             End Try
         End Sub
