@@ -319,7 +319,7 @@ Partial Friend NotInheritable Class MainForm8
                 oFU.ProgressIndicator.Visible = False
                 oFU.ShowDialog(Me)
 
-                If AppState.ReadMode = 3 Then MainForm2.Close() : Exit Sub
+                If AppState.ReadMode = 3 Then AppState.ReadMode = 0 : MainForm2.Close() : Exit Sub
 
                 If AppState.ReadMode = 1 Then 'open variables 
                     Dim sWb As String = StringTable2.GetString(858363666)
