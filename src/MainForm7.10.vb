@@ -211,6 +211,7 @@ Partial Friend NotInheritable Class MainForm7
         saveaFileDialogg.Filter = StringTable2.GetString(858468505)
         saveaFileDialogg.Title = StringTable2.GetString(858469232)
         If ((saveaFileDialogg.ShowDialog() <> DialogResult.OK) Or (saveaFileDialogg.FileName = String.Empty)) Then
+            WorkButton.Visible = True
             Exit Sub
         End If
         Cursor.Current = Cursors.WaitCursor
