@@ -66,8 +66,10 @@ Partial Friend NotInheritable Class ChartForm
 
             My.Forms.MainForm2.ShowDialog()
 
-            ' A ReadMode of 3 after the dialog ends the export with nothing opened or written.
+            ' A ReadMode of 3 after the dialog ends the export with nothing opened or written, and is
+            ' reset to 0 as in ApplySettings.
             If AppState.ReadMode = 3 Then
+                AppState.ReadMode = 0
                 My.Forms.MainForm2.Close()
                 Exit Sub
             End If

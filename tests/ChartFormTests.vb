@@ -174,6 +174,26 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The print button over a table of 40 matches or more (the slideshow's count) asks
+        ''' what to do with it; the back answer ends the export and leaves no back code behind, which the
+        ''' next step 2 would read as its own back answer (MainForm8.6).</summary>
+        <Fact>
+        Public Sub PrintButtonBackAnswerLeavesNoBackCode()
+            Using form As New ChartForm(), answer As New Timer With {.Interval = 150}
+                SetField(form, "MatchCount", 40) : AppState.ReadMode = 2   ' as RunSetupFlow leaves it before the chart
+                AddHandler answer.Tick, Sub()
+                                            Dim choice = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault(Function(f) f.Modal)
+                                            If choice Is Nothing Then Return
+                                            answer.Stop()
+                                            choice.ThirdOption.PerformClick() : choice.OkButton.PerformClick()   ' OK is hidden after the slideshow's BuildPlot2
+                                        End Sub
+                answer.Start()
+                GetType(Button).GetMethod("OnClick", Flags).Invoke(form.BrowseButton, {EventArgs.Empty})
+
+                Assert.Equal(0S, AppState.ReadMode)
+            End Using
+        End Sub
+
         ''' <summary>A loaded result table is laid out: the label column takes 30 % of the grid, the
         ''' figures are right-aligned and the labels upper-cased.</summary>
         <Fact>
