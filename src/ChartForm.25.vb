@@ -612,6 +612,7 @@ Partial Friend NotInheritable Class ChartForm
     Private Sub ExitFromToolbar() Handles ResizeButton.Click
 
         'da toolbar, esce saltando TUTTO
+        Me.RefreshTimer.Enabled = False
         AppState.ClearResults() 'ripulire
         AppState.ReadMode = 2222
         Me.Close()

@@ -144,14 +144,25 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The toolbar's close button, the one with the close tooltip, leaves the window
-        ''' with the code that tells its caller to skip the rest.</summary>
+        ''' with the code that tells its caller to skip the rest, and stops a running slideshow: the
+        ''' callers open the window modally and keep it, so its timer would go on behind them.</summary>
         <Fact>
         Public Sub CloseButtonLeavesWithTheSkipCode()
-            Using form As New ChartForm()
+            Using form As New ChartForm(), click As New Timer With {.Interval = 150}
+                RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "HandleFormLoad"), EventHandler)
+                RemoveHandler form.Shown, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "OnSelectGalleryItem"), EventHandler)
                 AppState.ReadMode = 0
-                GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ResizeButton, {EventArgs.Empty})
+                AddHandler click.Tick, Sub()
+                                           If Not form.Visible Then Return
+                                           click.Stop()
+                                           form.RefreshTimer.Enabled = True   ' the slideshow HandleReset starts
+                                           GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ResizeButton, {EventArgs.Empty})
+                                       End Sub
+                click.Start()
+                form.ShowDialog()   ' as MainForm8.6 and AnalysisForm.2 open it
 
                 Assert.Equal(2222, AppState.ReadMode)
+                Assert.False(form.RefreshTimer.Enabled)
             End Using
         End Sub
 
