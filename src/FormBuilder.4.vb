@@ -225,6 +225,7 @@ Partial Public Class FormBuilder
                 _workingForm = New frmWorking(Me)
                 _workingForm.Show(Me)
                 GetStartControl().Enabled = False
+                btnExportExcel.Enabled = False
 
                 hasVariables = False
                 ' Reaching here means the role check at the top passed, so the role cells read
@@ -648,6 +649,7 @@ Partial Public Class FormBuilder
             If _workingForm IsNot Nothing Then _workingForm.Close()
             _workingForm = Nothing
             GetStartControl().Enabled = True
+            btnExportExcel.Enabled = True
         End Try
     End Sub
 

@@ -79,18 +79,25 @@ Namespace GalleFen.Tests
 
         <Fact>
         Public Sub ExportWritesTheCorpusNextToTheFileAndEnablesScreening()
-            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            ' The 3001st row reaches the export loop's DoEvents, where a second click on Export waits: it starts no second export.
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 3001)
             SetRoles(builder, VariableRole)
             AppState._setupCompleted = True : AppState.HasError = True
+            builder.BeginInvoke(New MethodInvoker(Sub() builder.btnExportExcel.PerformClick()))
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Dim corpus As String = builder.OpenDialogTemplate.FileName & "858279705"
             Assert.Equal(corpus, AppState.FilePaths(19))
             Dim written As String = File.ReadAllText(corpus)
+            Assert.Equal(3001, written.Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries).Length)
             Assert.Contains("text number 6", written)
             Assert.Contains("SEX", written)
             ' The import reads a corpus without a byte-order mark as Windows-1252 (DataBootstrap).
             Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, File.ReadAllBytes(corpus).Take(3))
             Assert.True(builder.btnScreening.Enabled)
+            ' An export that fails (the corpus cannot be written) gives the open and export buttons back.
+            File.Delete(corpus) : Directory.CreateDirectory(corpus)
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.True(builder.BtnPrimary.Enabled And builder.btnExportExcel.Enabled)
             builder.Close()
         End Sub
 
