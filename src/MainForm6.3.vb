@@ -167,8 +167,8 @@ Partial Friend NotInheritable Class MainForm6
             ScopeRadioTwo.Checked = False
             WarningLabel.Visible = False
             Cmb_SingleTexts_Semantic.Visible = False
-            ' With 5000 or more contexts, the first mode option is disabled.
-            If n_contexts >= 5000 Then
+            ' With more than 5000 contexts, the first mode option is disabled.
+            If n_contexts > 5000 Then
                 ModeRadioOne.Enabled = False
             End If
 
