@@ -117,7 +117,7 @@ Partial Friend NotInheritable Class MainForm9
             ' After the loop, _rowIndex is the row count plus one, so 100 or more rows are
             ' refused.
             If _rowIndex > 100 Then
-                MsgBox(AppState.Messages(1745) & StringTable2.GetString(858414259) & Str(_rowIndex) & StringTable2.GetString(858414269))
+                MsgBox(AppState.Messages(1745) & StringTable2.GetString(858414259) & Str(_rowIndex - 1) & StringTable2.GetString(858414269))
                 FileClose(2) : Return
             End If
 
