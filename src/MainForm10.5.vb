@@ -204,6 +204,9 @@ Partial Friend NotInheritable Class MainForm10
         Dim bvs(50) As Single
         Dim bvt As Single
 
+        For _rowIndex = 1 To 50
+            _itemLabels(_rowIndex) = String.Empty
+        Next _rowIndex
         _rowIndex = 0
 
         ' The loop tests after its body, so at least one row is read even when the table is empty;
