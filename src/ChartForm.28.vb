@@ -464,6 +464,7 @@ Partial Friend NotInheritable Class ChartForm
         GetGridView.Refresh()
 
         '----
+        RefreshTimer.Enabled = False
         ResetColorButton.Enabled = False
         ColorButton.Enabled = False
         FontButton.Enabled = False
