@@ -179,6 +179,7 @@ Partial Friend NotInheritable Class ChartForm
         GetGridView.DataSource = Nothing
         GetGridView.Rows.Clear()
         GetGridView.Visible = False
+        RefreshTimer.Enabled = False
         ResetColorButton.Enabled = False
         ColorButton.Enabled = False
         FontButton.Enabled = False
