@@ -262,9 +262,10 @@ Partial Friend NotInheritable Class MainForm8
     ''' </summary>
     Private Sub ShowItemDialog(ByRef title As String)
         AppState.StartupState = DataImportModule.ResolveStartupState()
-        ' ExitCode is cleared here so the ExitCode = 3 check after this dialog sees only this
-        ' run's result.
+        ' ExitCode and ReadMode are cleared here so the ExitCode = 3 and ReadMode = 3 checks after
+        ' this dialog see only this run's result.
         AppState.ExitCode = 0
+        AppState.ReadMode = 0
         Dim dialog As MainForm2
 
         ' An unregistered copy never sees the choice dialog. It gets ReadMode 1 and an empty
