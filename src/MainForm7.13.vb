@@ -1,9 +1,12 @@
 Partial Friend NotInheritable Class MainForm7
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>The three word modes are one choice, as HandleModeChange reads them and ReloadSelection checks the last one again: checking one clears the other two.</summary>
+    ''' <summary>The three word modes are one choice, as HandleModeChange reads them and ReloadSelection checks the last one again: checking one clears the other two, and clicking the checked one keeps it checked (the run reads the three, MainForm7.6).</summary>
     Private Sub KeepOneWordMode(ByVal sender As Object, ByVal e As System.EventArgs) Handles SingleWordsMenuItem.CheckedChanged, CoOccurrenceMenuItem.CheckedChanged, ContextWordsMenuItem.CheckedChanged
-        If Not CType(sender, ToolStripMenuItem).Checked Then Return
+        If Not CType(sender, ToolStripMenuItem).Checked Then
+            If Not (SingleWordsMenuItem.Checked Or CoOccurrenceMenuItem.Checked Or ContextWordsMenuItem.Checked) Then CType(sender, ToolStripMenuItem).Checked = True
+            Return
+        End If
         For Each item As ToolStripMenuItem In {SingleWordsMenuItem, CoOccurrenceMenuItem, ContextWordsMenuItem}
             If item IsNot sender Then item.Checked = False
         Next

@@ -175,6 +175,9 @@ Namespace GalleFen.Tests
                 form.SingleWordsMenuItem.Checked = True
                 form.CoOccurrenceMenuItem.Checked = True
                 Assert.False(form.SingleWordsMenuItem.Checked)
+                ' Clicking the checked mode again leaves it checked: with none, the run took the last job's mode.
+                form.CoOccurrenceMenuItem.PerformClick()
+                Assert.True(form.CoOccurrenceMenuItem.Checked)
             End Using
         End Sub
 
