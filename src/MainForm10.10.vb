@@ -157,6 +157,10 @@ Partial Friend NotInheritable Class MainForm10
                         DeleteButton2.Text = String.Empty
                         AppState.SelectionStep = 0
                         System.Windows.Forms.Cursor.Current = Cursors.Default
+                        ClearButton.Enabled = True
+                        CategoryCombo.Enabled = True
+                        CloseButton.Enabled = True
+                        BrowseButton.Enabled = True
                         Exit Sub
                     Else
                         AppState.ProbePath = StringTable2.GetString(858437601)
@@ -168,6 +172,10 @@ Partial Friend NotInheritable Class MainForm10
                             DeleteButton2.Text = String.Empty
                             AppState.SelectionStep = 0
                             System.Windows.Forms.Cursor.Current = Cursors.Default
+                            ClearButton.Enabled = True
+                            CategoryCombo.Enabled = True
+                            CloseButton.Enabled = True
+                            BrowseButton.Enabled = True
                             Exit Sub
                         End If
                     End If
@@ -253,6 +261,10 @@ Partial Friend NotInheritable Class MainForm10
                         DeleteButton2.Text = String.Empty
                         AppState.SelectionStep = 0
                         System.Windows.Forms.Cursor.Current = Cursors.Default
+                        ClearButton.Enabled = True
+                        CategoryCombo.Enabled = True
+                        CloseButton.Enabled = True
+                        BrowseButton.Enabled = True
                     Else
                         AppState.ProbePath = StringTable2.GetString(858443118)
                         AppState.ExecuteSql(AppState.ProbePath)
