@@ -45,6 +45,7 @@ Partial Friend NotInheritable Class MainForm10
 
         '------------------------------------------------------ reset global variables, tables
         AppState.CurrentStep = 0
+        AppState.SelectionStep = 0
         AppState.ResetPending = True
         AppState.IsAnalysisLoaded = False
         AppState.IsClosing = True

@@ -226,6 +226,9 @@ Namespace GalleFen.Tests
             Dim failures As New List(Of Exception)
             Dim record As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
             AddHandler Application.ThreadException, record
+            ' A word pair half picked (ProcessEntry's first word) ends with the window: the next
+            ' window's first word was taken as the second.
+            AppState.SelectionStep = 1
             Try
                 Using form As New MainForm10()
                     Assert.Equal("MainForm10", ShownBy(Sub() form.ShowDialog()).First())
@@ -237,6 +240,7 @@ Namespace GalleFen.Tests
             End Try
             Assert.All(failures, Sub(failure) Assert.Contains("HandleFormClosing", failure.StackTrace))
             Assert.NotEmpty(failures)
+            Assert.Equal(0, AppState.SelectionStep)
         End Sub
 
         ''' <summary>In the unregistered state with a profile chosen and no file path, MainForm10's load
