@@ -63,6 +63,7 @@ Partial Public Class FormBuilder
             corpusText = New StringBuilder()
             BtnTenth.Enabled = False
             BtnEleventh.Enabled = False
+            btnScreening.Enabled = False
             lbModes.DataSource = Nothing
             lbVars.ClearSelected()
             gvSelCols.ClearSelection()

@@ -651,6 +651,28 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>Screening is offered only for the corpus of the export just made: an export refused for an empty value, or another file opened, takes it back.</summary>
+        <Fact>
+        Public Sub ScreeningIsTakenBackByARefusedExportAndByAnotherFile()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            SetRoles(builder, VariableRole)
+            AppState._setupCompleted = True : AppState.HasError = True
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.True(builder.btnScreening.Enabled)
+            builder.gvExcel.Rows(2).Cells(1).Value = ""
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.Contains("858279445", builder.txtOutput.Text)
+            Assert.False(builder.btnScreening.Enabled)
+            builder.gvExcel.Rows(2).Cells(1).Value = "M"
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.True(builder.btnScreening.Enabled)
+            Dim other As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+            File.WriteAllLines(other, {"first text", "second text"})
+            Run(builder, "LoadFile", other)
+            Assert.False(builder.btnScreening.Enabled)
+            builder.Close()
+        End Sub
+
         ''' <summary>A column among the first five left without a role stops the export at a message: no corpus is written.</summary>
         <Fact>
         Public Sub AColumnLeftWithoutARoleStopsTheExport()
