@@ -94,7 +94,7 @@ Partial Public Class FormBuilder
 
         Try
             OpenDialogTemplate.Filter = DecodeText(StringLookup.awk(858278207), StringLookup.awk(858278378)) & StringLookup.awk(858278393)
-            OpenDialogTemplate.FileName = String.Empty
+            OpenDialogTemplate.FileName = _currentFilePath
             If OpenDialogTemplate.ShowDialog() = DialogResult.OK Then
                 ' Reset before loading so the column check does not act on the previous file's
                 ' selection state.
