@@ -45,6 +45,8 @@ Partial Friend NotInheritable Class MainForm6
                     AppState.ekz(2) = ""
                     AppState.ekz(3) = ""
                     SourceCombo.Enabled = False
+                    Me.ExecuteButton.Enabled = False
+                    ExecuteToolButton.Enabled = False
                     Exit Sub
                 End If
             End If
