@@ -263,6 +263,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' only while its dialog is shown.
                 AppState.SegmentsReady = False
                 AppState.SegmentList.Clear()
+                AppState.SegmentCount = 0
                 AppState.SegmenterOpen = True
                 Dim oSG As New GalleFen.FormSegmenter()
                 oSG.ShowDialog()

@@ -239,6 +239,9 @@ Namespace GalleFen.Tests
                     ' demo corpus option does (MainForm8.6), and leaves the analysis mode step 2 reads.
                     Assert.Equal(7, CInt(AppState.elt))
                     Assert.Equal(0, CInt(AppState.AnalysisMode))
+                    ' The segmenter closed with no answer (Alt+F4; it has no close box) opens nothing: the
+                    ' earlier choice's segments are discarded with their count.
+                    Assert.Equal({"FormSegmenter"}, OpenedBy(Sub() ClickOn(form.HoverLabel)).ToArray())
                     ' Mode one's own-corpus option asks for the file and its language in FormTabDemo and goes on the
                     ' same way; this later open in the session settles the language again from the new choice.
                     ClickOn(form.GetLabMenu1Button)
