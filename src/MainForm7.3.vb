@@ -114,6 +114,7 @@ Partial Friend NotInheritable Class MainForm7
         If AppState.ReadMode = 1144 Then Exit Sub
 
         ReloadSelection()
+        Me.DisabledRadio.Checked = True
         Me.EnabledRadio.Enabled = False
         Me.DisabledRadio.Enabled = False
         Me.NextButton.Enabled = False

@@ -178,7 +178,18 @@ Namespace GalleFen.Tests
                 ' Clicking the checked mode again leaves it checked: with none, the run took the last job's mode.
                 form.CoOccurrenceMenuItem.PerformClick()
                 Assert.True(form.CoOccurrenceMenuItem.Checked)
+                ' A mode change (HandleModeChange) takes multi-select back with the radios and Next it turns off.
+                form.EnabledRadio.Checked = True
+                AppState.UiReady = True : AppState.ResetCode = 41 : AppState.ReadMode = 0 : AppState.LastKey = 0
+                Try
+                    ShownBy(Sub() form.SingleWordsMenuItem.PerformClick())
+                Catch ex As Exception
+                    ' Its second ReloadSelection goes on to the missing database.
+                End Try
+                Assert.True(form.DisabledRadio.Checked)
+                Assert.False(AppState.IsMultiSelect)
             End Using
+            AppState.UiReady = False : AppState.ResetCode = 0
         End Sub
 
         ''' <summary>The word window's run button starts the job its caption names (the single-word
