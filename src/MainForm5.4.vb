@@ -6,12 +6,17 @@ Partial Friend NotInheritable Class MainForm5
 
     '========================================================================================
     Private Sub OnModeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MainTabControl.SelectedIndexChanged
-        ' The groups are re-enabled only when the lock is off. Tab 2 disables them again below
-        ' regardless of the lock.
+        ' The groups, and the controls tab 1 disables under the lock, are re-enabled only when the
+        ' lock is off. Tab 2 disables the groups again below regardless of the lock.
         If (GetLockCheckBox().Checked = False) Then
             GetPathGroup().Enabled = True
             GetButtonOne().Enabled = True
             GetFilterGroup().Enabled = True
+            GetSecondOptionRadio().Enabled = True
+            GetFirstOptionRadio().Enabled = True
+            GetFileListBox().Enabled = True
+            GetSearchTextBox().Enabled = True
+            GetNextButton().Enabled = True
         End If
 
         ' Only tabs 0 to 2 are handled; any other index changes nothing below.
