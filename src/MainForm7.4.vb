@@ -151,6 +151,7 @@ Partial Friend NotInheritable Class MainForm7
     End Sub
 
     Private Sub HandleFormStateChanged(sender As Object, e As EventArgs) Handles PreviewButton.Click
+        DisabledRadio.Checked = True
         EnabledRadio.Enabled = False
         DisabledRadio.Enabled = False
         NextButton.Enabled = False

@@ -188,6 +188,15 @@ Namespace GalleFen.Tests
                 End Try
                 Assert.True(form.DisabledRadio.Checked)
                 Assert.False(AppState.IsMultiSelect)
+                ' So does the run button the mode change turns on (HandleFormStateChanged).
+                form.EnabledRadio.Checked = True
+                Try
+                    ShownBy(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.PreviewButton, {EventArgs.Empty}))
+                Catch ex As Exception
+                    ' The import goes on to the missing database.
+                End Try
+                Assert.True(form.DisabledRadio.Checked)
+                Assert.False(AppState.IsMultiSelect)
             End Using
             AppState.UiReady = False : AppState.ResetCode = 0
         End Sub
