@@ -163,6 +163,7 @@ Public NotInheritable Class VariableManagerForm
                 Me.pnlAddMode.Visible = False
             End If
         Catch ex As Exception
+            Me.lbModesManager.DataSource = Nothing
             MessageBox.Show(StringTable2.awk(857894322) & ex.Message)
         End Try
         For i As Integer = 0 To Me.lbModesManager.Items.Count - 1

@@ -618,6 +618,25 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>A variable blank on every row, picked after another, shows none of the other's values (the add-value
+        ''' check reads the list).</summary>
+        <Fact>
+        Public Sub VariableManagerShowsNoValuesOfTheLastVariableForABlankOne()
+            Dim builder As FormBuilder = BuilderOf("Sex,Empty,Text", "M,,t1", "F,,t2", "M,,t3", "F,,t4")
+            builder.gvSelCols.Rows(0).Cells(3).Value = TextRole
+            builder.gvSelCols.Rows(0).Cells(2).Value = VariableRole
+            builder.gvSelCols.Rows(0).Cells(1).Value = VariableRole
+            Dim manager As New VariableManagerForm(builder)
+            manager.Show() : Application.DoEvents()
+            Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox), values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
+            names.SelectedItem = "Sex"
+            Assert.Equal(2, values.Items.Count)
+            ShownBy(Sub() names.SelectedItem = "Empty")
+            Assert.Empty(values.Items.Cast(Of Object)())
+            manager.Close()
+            builder.Close()
+        End Sub
+
         ''' <summary>Applying a new variable that has a single value asks first; cancelling leaves the builder's variables as they were.</summary>
         <Fact>
         Public Sub VariableManagerAsksBeforeApplyingAVariableWithOneValue()
