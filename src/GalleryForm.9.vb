@@ -388,13 +388,15 @@ Partial Friend NotInheritable Class GalleryForm
             AppState.ProbeLength = 0
             AppState.ChkXYNumerical(AppState.ProbePath, AppState.ProbeLength)
 
-            ' With fewer than 3 matching cases, the query parts are cleared and no table opens.
+            ' With fewer than 3 matching cases, the query parts are cleared, the list is unticked as
+            ' at the other exits (EnableSelection) and no table opens.
             If AppState.ProbeLength < 3 Then
 
                 MsgBox("No case satisfies the filter " & UCase(AppState.ekz(3)) & vbCr & AppState.Messages(672) & " n° = " & (Str(AppState.ProbeLength) + " " + AppState.Messages(542)), 48, "")
 
                 AppState.ekz(2) = String.Empty
                 AppState.ekz(3) = String.Empty
+                EnableSelection(Me, New System.EventArgs())
 
                 Return
             End If
