@@ -159,6 +159,8 @@ Partial Public Class FormBuilder
         m_iTextColIndexArray = m_iTextColIndex - 1
         m_MyTextStrings = If(m_iTextColIndex < 1, New List(Of String), (From row As DataGridViewRow In gvExcel.Rows Select Convert.ToString(row.Cells(m_iTextColIndex).Value)).ToList())
         _lastSelectedIndex = CShort(e.ColumnIndex)
+        lbModes.DataSource = Nothing
+        txtCorpusDetail.Text = String.Empty
         lbVars.Items.Clear()
         For n As Integer = 1 To gvSelCols.ColumnCount - 1
             If Convert.ToString(gvSelCols.Rows(0).Cells(n).Value) = StringLookup.awk(858274897) Then lbVars.Items.Add(gvExcel.Columns(n).Name)

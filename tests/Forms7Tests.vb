@@ -74,6 +74,10 @@ Namespace GalleFen.Tests
             builder.lbModes.SelectedIndex = 1
             Assert.Equal({"text number 1", "text number 3", "text number 5"}, builder.txtCorpusDetail.Lines)
             Assert.False(builder.SplitContainerSlot6.Panel2Collapsed)
+            ' A role changed afterwards takes the picked variable's values and texts back with the list.
+            builder.gvSelCols.Rows(0).Cells(1).Value = OtherRole
+            Assert.Empty(builder.lbModes.Items.Cast(Of Object)())
+            Assert.Equal(String.Empty, builder.txtCorpusDetail.Text)
             builder.Close()
         End Sub
 
