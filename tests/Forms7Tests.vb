@@ -98,10 +98,12 @@ Namespace GalleFen.Tests
             ' The import reads a corpus without a byte-order mark as Windows-1252 (DataBootstrap).
             Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, File.ReadAllBytes(corpus).Take(3))
             Assert.True(builder.btnScreening.Enabled)
-            ' An export that fails (the corpus cannot be written) gives the open and export buttons back.
+            ' An export that fails (the corpus cannot be written) gives the open and export buttons back, and
+            ' its message shows in the output box the demo copy's export turned off.
             File.Delete(corpus) : Directory.CreateDirectory(corpus)
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Assert.True(builder.BtnPrimary.Enabled And builder.btnExportExcel.Enabled)
+            Assert.True(builder.txtOutput.Enabled)
             builder.Close()
         End Sub
 
@@ -118,8 +120,19 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ScreeningOfALicensedCopyHandsTheCorpusToTheMainWindow()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
-            SetRoles(builder, OtherRole)
+            SetRoles(builder, VariableRole)
             AppState._setupCompleted = True : AppState.HasError = True
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            ' Screening is offered only for the corpus of the export just made: an export refused at its checks takes it
+            ' back, and shows its errors in the output box the demo copy's export turned off.
+            Assert.True(builder.btnScreening.Enabled)
+            Assert.False(builder.txtOutput.Enabled)
+            AppState.MaxModalities = 0
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            AppState.MaxModalities = 50
+            Assert.Contains("858278479", builder.txtOutput.Text)
+            Assert.True(builder.txtOutput.Enabled)
+            Assert.False(builder.btnScreening.Enabled)
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             ' MainForm8 opens the builder with ekz(20) empty; the builder names the corpus folder there itself.
             AppState.ekz(20) = String.Empty : AppState.ReadMode = 0
@@ -488,7 +501,10 @@ Namespace GalleFen.Tests
             File.WriteAllLines(path, {"first text", "", "second text"})
             Dim builder As New FormBuilder()
             builder.Show()
+            ' Screening of an earlier file's corpus (as an export leaves it) is taken back by the file opened.
+            builder.btnScreening.Enabled = True
             Run(builder, "LoadFile", path)
+            Assert.False(builder.btnScreening.Enabled)
             builder.BtnSixth.Enabled = True
             builder.BtnSixth.PerformClick()
             Assert.Equal(2, builder.gvExcel.ColumnCount)
@@ -691,28 +707,6 @@ Namespace GalleFen.Tests
             AnsweringDialogs(Sub() delete.PerformClick())
             Assert.Equal({"Sex"}, names.Items.Cast(Of String)())
             manager.Close()
-            builder.Close()
-        End Sub
-
-        ''' <summary>Screening is offered only for the corpus of the export just made: an export refused for an empty value, or another file opened, takes it back.</summary>
-        <Fact>
-        Public Sub ScreeningIsTakenBackByARefusedExportAndByAnotherFile()
-            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
-            SetRoles(builder, VariableRole)
-            AppState._setupCompleted = True : AppState.HasError = True
-            ShownBy(Sub() builder.btnExportExcel.PerformClick())
-            Assert.True(builder.btnScreening.Enabled)
-            builder.gvExcel.Rows(2).Cells(1).Value = ""
-            ShownBy(Sub() builder.btnExportExcel.PerformClick())
-            Assert.Contains("858279445", builder.txtOutput.Text)
-            Assert.False(builder.btnScreening.Enabled)
-            builder.gvExcel.Rows(2).Cells(1).Value = "M"
-            ShownBy(Sub() builder.btnExportExcel.PerformClick())
-            Assert.True(builder.btnScreening.Enabled)
-            Dim other As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
-            File.WriteAllLines(other, {"first text", "second text"})
-            Run(builder, "LoadFile", other)
-            Assert.False(builder.btnScreening.Enabled)
             builder.Close()
         End Sub
 
