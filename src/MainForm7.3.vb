@@ -348,7 +348,7 @@ Partial Friend NotInheritable Class MainForm7
             AppState.FilterIndex = 0
             Me.GenderPicture.Visible = False
             Me.GenderLabel.Visible = False
-            Me.InfoTextBox.Text = String.Empty
+            Me.InfoLabel.Text = String.Empty
             Dim klm As Integer
             For klm = 1 To 50
 
@@ -513,7 +513,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.TypesMenuItem.Checked = True
         Me.TypesMenuItem.Enabled = True
         Me.MultiwordMenuItem.Enabled = False
-        Me.InfoTextBox.Text = UCase(AppState.Messages(1520)) & StringTable2.GetText(858392945) & UCase(AppState.Messages(1427))
+        Me.InfoLabel.Text = UCase(AppState.Messages(1520)) & StringTable2.GetText(858392945) & UCase(AppState.Messages(1427))
         Me.FindTextBox.Visible = False
         _minSteps = 3
         Me.MoveDownButton.Enabled = True
