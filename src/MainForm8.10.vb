@@ -365,6 +365,7 @@ Partial Friend NotInheritable Class MainForm8
             gClose.Close()
             Me.ToolbarPanel.Visible = False
             Me.HeaderPanel.Visible = True
+            Me.ContentPanel.Visible = True
             Me.CategoryCaption.Visible = True
             Me.ResultsGrid.Visible = True
             Me.GridPanel.Visible = True
