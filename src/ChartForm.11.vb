@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl().PeFont.SubTitle.Bold = True
         GraphControl().PeFunction.ReinitializeResetImage()
         GraphControl().PePlot.PointSize = PointSize.Large
-        GraphControl().Visible = True : MainGraph().Visible = False : GraphMenu().Visible = False
+        GraphControl().Visible = True : MainGraph().Visible = False : GraphMenu().Visible = False : GetChartControl().Visible = False
         GraphControl().PeString.SubTitle = StringTable2.awk(858403443) + Str(CDbl(GetTertiaryComboBox().Text)) + StringTable2.awk(858403395) + Str(CDbl(GetQuaternaryComboBox().Text)) + StringTable2.awk(858397869)
         GraphControl().PeFont.SubTitle.Font = StringTable2.awk(858395664)
         GraphControl().PeColor.Desk = Color.FromArgb(255, 255, 255, 204)
