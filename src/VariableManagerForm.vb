@@ -621,8 +621,9 @@ Public NotInheritable Class VariableManagerForm
                             Me.m_VarsTable.Merge(dt_T)
                         End If
                     Next
-                    ' The shown values belong to the earlier selection, so they are cleared.
+                    ' The shown values belong to the earlier selection, so they are cleared with it.
                     If Not Me.m_ModesTable Is Nothing Then
+                        Me.lbVarsManager.SelectedIndex = -1
                         Me.m_ModesTable.Clear()
                     End If
 
@@ -675,6 +676,7 @@ Public NotInheritable Class VariableManagerForm
                     End If
                 Next
                 If Not Me.m_ModesTable Is Nothing Then
+                    Me.lbVarsManager.SelectedIndex = -1
                     Me.m_ModesTable.Clear()
                 End If
             Else
