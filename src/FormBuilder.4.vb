@@ -71,6 +71,7 @@ Partial Public Class FormBuilder
             txtCorpusDetail.Text = String.Empty
             GetButtonSlot28().Visible = False
             txtOutput.ReadOnly = True
+            txtOutput.Enabled = True
             txtOutput.Text = String.Empty
             hasErrors = False
             g_sErrors = String.Empty
@@ -213,7 +214,6 @@ Partial Public Class FormBuilder
                 ' Every check up to here runs before any file is touched, so a failed run leaves
                 ' earlier output files in place.
                 If hasErrors Then
-                    txtOutput.Enabled = True
                     MessageBox.Show(DecodeText(StringLookup.GetString(858279779), StringLookup.GetString(858279804)), DecodeText(StringLookup.GetString(858279727), StringLookup.GetString(858279684)), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtOutput.ForeColor = Color.Red
                     txtOutput.Text = g_sErrors
@@ -295,7 +295,6 @@ Partial Public Class FormBuilder
                             btnExportExcel.Enabled = True
                             GetStartControl().Enabled = True
                             If hasErrors Then
-                                txtOutput.Enabled = True
                                 txtOutput.ForeColor = Color.Red
                                 txtOutput.Text = g_sErrors
                                 GetSplitContainerSlot6().Panel2Collapsed = False
@@ -646,7 +645,6 @@ Partial Public Class FormBuilder
             ' Any exception ends here, including the overflow from the base name length, and its
             ' message goes to txtOutput.
             MessageBox.Show(DecodeText(StringLookup.GetString(858275668), StringLookup.GetString(858275643)), StringLookup.GetString(858274964), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            txtOutput.Enabled = True
             txtOutput.ForeColor = Color.Red
             txtOutput.Text = ex.Message
             GetSplitContainerSlot6().Panel2Collapsed = False
