@@ -29,7 +29,6 @@ Partial Friend NotInheritable Class MainForm9
         FormHost.glu.gpb.Close()
         ' A ReadMode of 3 after the dialog closes ends the routine before any analysis runs.
         If AppState.ReadMode = 3 Then
-            AppState.ReadMode = 0
             Exit Sub
         Else
             pColOffset = AppState.eqh
