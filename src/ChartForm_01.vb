@@ -208,6 +208,7 @@ Partial Friend NotInheritable Class ChartForm
         '----------------------- reset 
         ExportPdfButton.Enabled = True
         ResetColorButton.Enabled = True
+        If BaseValue = 0 Then BaseValue = 200
         ' The timer is turned back on only after the charts and the matrix have been reset.
         IsComplete = False : RefreshTimer.Enabled = True
     End Sub

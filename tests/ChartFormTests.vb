@@ -129,6 +129,24 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The slideshow's start button pressed before a keyword is drawn gives the timer
+        ''' the step the keyword's drawing gives it (ChartConfigurator.6, 200 ms): the first tick ends
+        ''' the empty series instead of setting a zero interval, which the timer refuses.</summary>
+        <Fact>
+        Public Sub SlideshowStartBeforeAKeywordGivesTheTimerItsStep()
+            Using form As New ChartForm()
+                AppState.VarLoaded(13) = ""
+                SetField(form, "SelectionState", 1)
+                Raise(form, "HandleReset", form.ExportPdfButton, EventArgs.Empty)
+
+                Dim shown = ShownBy(Sub() Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty))
+
+                form.RefreshTimer.Enabled = False
+                Assert.Equal(200, form.RefreshTimer.Interval)
+                Assert.Single(shown)
+            End Using
+        End Sub
+
         ''' <summary>The slideshow panel opens in place of its button, with its keyword list open to
         ''' a choice.</summary>
         <Fact>
