@@ -216,6 +216,7 @@ Public NotInheritable Class VariableManagerForm
                         Me.m_Builder.lbModes.DataSource = Nothing
                         Me.m_Builder.lbModes.Items.Clear()
                         Me.m_Builder.lbVars.SelectedIndex = -1
+                        Me.m_Builder.txtCorpusDetail.Text = String.Empty
                         Me.txtAddMode.Text = String.Empty
                     Else
                         MessageBox.Show(Me.Translate(StringTable2.awk(857893990), StringTable2.awk(858283034)) & txtAddMode.Text & StringTable2.awk(858397869) & Me.Translate(StringTable2.awk(857892909), StringTable2.awk(858283207)))

@@ -623,6 +623,22 @@ Namespace GalleFen.Tests
             Next
         End Sub
 
+        ''' <summary>A value added in the variable manager takes the builder's value list, its variable pick and the texts shown for the picked value back together.</summary>
+        <Fact>
+        Public Sub VariableManagerNewValueTakesBackTheBuilderDetailWithItsLists()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Dim manager As VariableManagerForm = ManagerOn(builder)
+            builder.lbVars.SelectedItem = "Sex"
+            builder.lbModes.SelectedIndex = 1
+            Assert.Equal({"text number 2", "text number 4", "text number 6"}, builder.txtCorpusDetail.Lines)
+            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Sex"
+            CType(Member(manager, "txtAddMode"), TextBox).Text = "X"
+            CType(Member(manager, "btnAddMode"), Button).PerformClick()
+            Assert.Equal(String.Empty, builder.txtCorpusDetail.Text)
+            manager.Close()
+            builder.Close()
+        End Sub
+
         ''' <summary>The variable manager refuses a name already listed in another case and a name over 25 characters.</summary>
         <Fact>
         Public Sub VariableManagerRefusesAListedNameInAnotherCaseAndAnOverlongName()
