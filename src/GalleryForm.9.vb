@@ -367,6 +367,7 @@ Partial Friend NotInheritable Class GalleryForm
             If Xt = 1 Then
                 AppState.Tokens(1) = String.Empty
                 AppState.Tokens(2) = String.Empty
+                CancelButton.Enabled = False
             End If
         End If
 

@@ -133,6 +133,27 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>After a pair's report its export stays on for the pair's two words; a new
+        ''' first word clears both tokens, and the export goes off with them, as the list's cancel
+        ''' turns it off when it clears them, so it cannot run for the new word and an empty one.</summary>
+        <Fact>
+        Public Sub ANewFirstWordAfterAPairTurnsThePairExportOff()
+            Using form As New GalleryForm()
+                AppState.Tokens = New String(16) {}
+                form.GetRadioSlot04.Checked = False
+                form.GetRadioSlot03.Checked = True
+                form.ItemsView.Items.Add("alpha")
+                form.ItemsView.Items.Add("beta")
+                form.ItemsView.Items.Add("gamma")
+                AppState.Tokens(1) = "alpha"
+                AppState.Tokens(2) = "beta"
+                form.CancelButton.Enabled = True
+                AppState.ItemCheckEnabled = True
+                form.ItemsView.Items(2).Checked = True
+                Assert.False(form.CancelButton.Enabled)
+            End Using
+        End Sub
+
         ''' <summary>Choosing a series option, or a view, in the gallery's lists runs the change the
         ''' gallery's own code runs after filling them: the series choice sets UseSeries and goes on
         ''' to the view change.</summary>
