@@ -195,6 +195,7 @@ Partial Friend NotInheritable Class MainForm7
 
         If AppState.ValidationCode = 1 Then
             _minSteps = 1
+            _groupIndex = 0
             AppState.ProbePath = StringTable2.GetString(858307234)
             table = AppState.LoadTable(AppState.ProbePath)
             For i = 0 To table.Rows.Count - 1
