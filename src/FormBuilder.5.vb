@@ -78,6 +78,7 @@ Partial Public Class FormBuilder
         m_iTextColIndexArray = -1
         txtCorpusDetail.Text = String.Empty
         btnExportExcel.Enabled = False
+        btnScreening.Enabled = False
         btnVarManager.Enabled = False
     End Sub
 

@@ -501,12 +501,15 @@ Namespace GalleFen.Tests
             File.WriteAllLines(path, {"first text", "", "second text"})
             Dim builder As New FormBuilder()
             builder.Show()
-            ' Screening of an earlier file's corpus (as an export leaves it) is taken back by the file opened.
+            ' Screening of an earlier file's or table's corpus (as an export leaves it) is taken back by the file opened
+            ' and by the table loaded again.
             builder.btnScreening.Enabled = True
             Run(builder, "LoadFile", path)
             Assert.False(builder.btnScreening.Enabled)
             builder.BtnSixth.Enabled = True
+            builder.btnScreening.Enabled = True
             builder.BtnSixth.PerformClick()
+            Assert.False(builder.btnScreening.Enabled)
             Assert.Equal(2, builder.gvExcel.ColumnCount)
             Assert.Equal(IO.Path.GetFileNameWithoutExtension(path), builder.gvExcel.Columns(1).Name)
             Assert.Equal({"first text", "second text"}, builder.gvExcel.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value)))
