@@ -210,6 +210,6 @@ Partial Friend NotInheritable Class ChartForm
         ResetColorButton.Enabled = True
         If BaseValue = 0 Then BaseValue = 200
         ' The timer is turned back on only after the charts and the matrix have been reset.
-        IsComplete = False : RefreshTimer.Enabled = True
+        IsBusy = False : IsComplete = False : RefreshTimer.Enabled = True
     End Sub
 End Class

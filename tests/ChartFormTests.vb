@@ -129,6 +129,37 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The slideshow's start button pressed again after a keyword's series ended clears
+        ''' the counts and the matrix and runs the series again from its first document, as the
+        ''' keyword's drawing starts it: it does not end at once on the old position.</summary>
+        <Fact>
+        Public Sub SlideshowStartedAgainAfterItsEndRunsTheKeywordFromItsFirstDocument()
+            Using form As ChartForm = ShownWithoutLoad()
+                AppState.VarLoaded(13) = ""
+                AppState.NumberOfSubsets = 2
+                form.LegendCombo.Items.Add("KW")
+                form.LegendCombo.SelectedIndex = form.LegendCombo.Items.Count - 1
+                SetField(form, "SelectionState", 1)
+                ' The steps show the log view, so the 2-D chart (whose caption reset reads the database) is hidden.
+                form.GraphControl.Visible = False
+                For run = 1 To 2
+                    Raise(form, "HandleReset", form.ExportPdfButton, EventArgs.Empty)
+                    ShownBy(Sub()
+                                For k = 1 To 3
+                                    SlideshowStep(form, form.LogRadio)
+                                Next
+                            End Sub)
+                Next
+                form.RefreshTimer.Enabled = False
+
+                Dim counts = DirectCast(Field(form, "Counts"), Integer())
+                Dim transitions = DirectCast(Field(form, "DataGrid"), Double(,))
+                Assert.Equal(1, counts(1))
+                Assert.Equal(1, counts(2))
+                Assert.Equal(1.0, transitions(1, 2))
+            End Using
+        End Sub
+
         ''' <summary>The slideshow's start button pressed before a keyword is drawn gives the timer
         ''' the step the keyword's drawing gives it (ChartConfigurator.6, 200 ms): the first tick ends
         ''' the empty series instead of setting a zero interval, which the timer refuses.</summary>
