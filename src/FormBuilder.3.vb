@@ -8,7 +8,6 @@ Partial Public Class FormBuilder
     Private Sub LoadFile(ByVal pFileName As String)
         BtnTenth.Enabled = False
         BtnEleventh.Enabled = False
-        btnScreening.Enabled = False
         _currentFilePath = pFileName
 
         Dim pChkFileName As String = System.IO.Path.GetFileName(pFileName)

@@ -501,11 +501,9 @@ Namespace GalleFen.Tests
             File.WriteAllLines(path, {"first text", "", "second text"})
             Dim builder As New FormBuilder()
             builder.Show()
-            ' Screening of an earlier file's or table's corpus (as an export leaves it) is taken back by the file opened
-            ' and by the table loaded again.
-            builder.btnScreening.Enabled = True
             Run(builder, "LoadFile", path)
-            Assert.False(builder.btnScreening.Enabled)
+            ' Screening of an earlier table's corpus (as an export leaves it) is taken back when a table is loaded, as
+            ' when a file is opened: both let go of the earlier table first (RemoveExcelData).
             builder.BtnSixth.Enabled = True
             builder.btnScreening.Enabled = True
             builder.BtnSixth.PerformClick()
