@@ -63,6 +63,7 @@ Partial Friend NotInheritable Class MainForm7
                 AppState.elj = savedPhase
                 savedPhase = 0
                 AppState.ReadMode = 0
+                AppState.ValidationCode = 0                           ' 0 = Default
                 StartButton.Enabled = True
                 ExportButton.Enabled = True
                 CreateDatabaseButton.Enabled = True
@@ -188,6 +189,7 @@ Partial Friend NotInheritable Class MainForm7
                     If AppState.elj = 99 Then
                         Cursor.Current = Cursors.Default
                         AppState.elj = 0
+                        AppState.ValidationCode = 0                           ' 0 = Default
                         Exit Sub
                     End If
                 End If
