@@ -79,8 +79,8 @@ Partial Friend NotInheritable Class MainForm8
             Dim ck As String = String.Empty
 
             Dim R As StreamReader = New StreamReader(SS)
-            Dim index As Integer = 0, WhereInFile As Integer = 0
-            ' WhereInFile keeps the zero-based index of the first line starting with A1, and stays
+            Dim index As Integer = 1, WhereInFile As Integer = 0
+            ' WhereInFile keeps the one-based number of the first line starting with A1, and stays
             ' 0 when nothing matches.
             Do While R.Peek() <> -1
               ck = R.ReadLine()
@@ -89,8 +89,7 @@ Partial Friend NotInheritable Class MainForm8
             Loop
             R.Close() : R.Dispose()
 
-            ' An entry is appended whenever WhereInFile is 0, which covers both no matching line
-            ' and a match on the first line.
+            ' An entry is appended only when WhereInFile is 0, that is when no line matches.
             If WhereInFile = 0 Then
               ' String.Format receives Environment.NewLine as its only argument, so any {0} in the
               ' text becomes a line break.
