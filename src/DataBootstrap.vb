@@ -27,13 +27,13 @@ Module DataBootstrap
     Public Sub LoadTableNames()
 
         Dim listPath As String = StringTable2.awk(858363666)
+        ' The previous list is discarded before reloading, so the list mirrors the file
+        ' exactly, and is empty when there is no file.
+        Call AppState.eqt.Clear()
         If AppState.gle(listPath) Then
             'conversion from table to list of words
             AppState.ProbePath = StringTable2.awk(857758716)
             Dim table As DataTable = AppState.glf(AppState.ProbePath)
-            ' The previous list is discarded before reloading, so the list mirrors the file
-            ' exactly.
-            Call AppState.eqt.Clear()
             For row As Integer = 0 To table.Rows.Count - 1
                 Call AppState.eqt.Add(CStr(table.Rows(row).Item(0)))
             Next

@@ -462,6 +462,24 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Mode two (its button, and the document pick of MainForm8.8) reloads the item labels
+        ''' of the working document: the list is emptied before the labels table is looked for, so a
+        ''' document without one keeps none of the document picked before (with no server here, the
+        ''' look fails).</summary>
+        <Fact>
+        Public Sub ModeTwoKeepsNoLabelsOfThePreviousDocument()
+            Using form As MainForm8 = NewMainForm(1)
+                AppState.ResultText = "bravo"
+                AppState.eqt.Clear() : AppState.eqt.AddRange({"alpha-one", "alpha-two", "alpha-three"})
+                Try
+                    Assert.Contains("LoadTableNames", FailureWithoutServer(Sub() ClickOn(form.GetLabMenu2Button)).StackTrace)
+                    Assert.Empty(AppState.eqt)
+                Finally
+                    AppState.eqt.Clear() : AppState.ResultText = String.Empty
+                End Try
+            End Using
+        End Sub
+
     End Class
 
 End Namespace
