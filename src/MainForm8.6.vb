@@ -427,6 +427,10 @@ Partial Friend NotInheritable Class MainForm8
 
                 Dim dbPath As String = Strings.Left(AppState.FilePath, Len(AppState.FilePath) - 4) & StringTable2.GetString(858363910)
                 If File.Exists(dbPath) Then
+                    If dbPath = AppState.ResultText Then
+                        MsgBox(StringTable2.GetString(858369374) & dbPath & StringTable2.GetString(858369343))
+                        Exit Sub
+                    End If
                     Dim answer As Integer
                     ' DefaultButton2 makes No the default answer, so pressing Enter does not
                     ' delete the dataset files.

@@ -268,6 +268,38 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>Mode one's demo option asks before deleting the demo's existing dataset, but refuses it while
+        ''' it is the working document, as the document list's delete does (MainForm8.8), with the same message.</summary>
+        <Fact>
+        Public Sub DemoOptionRefusesToDeleteTheWorkingDocument()
+            Dim personal As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+            Dim workFolder As String = personal & StringTable2.GetString(858362245)
+            Dim made As Boolean = Not IO.Directory.Exists(workFolder)
+            Dim corpus As String = personal & StringTable2.GetString(858362104) & StringTable2.GetString(858362062) & "demo.txt"
+            Dim dataset As String = Strings.Left(corpus, Len(corpus) - 4) & StringTable2.GetString(858363910)
+            IO.Directory.CreateDirectory(workFolder)
+            IO.File.WriteAllText(corpus, "text") : IO.File.WriteAllText(dataset, "data")
+            Try
+                Using form As MainForm8 = NewMainForm(1)
+                    AppState.FormNumber = 1 : AppState.ResultText = dataset   ' the demo's dataset is the working document
+                    Dim shown As String = Nothing
+                    OpenedBy(Sub() ClickOn(form.LegendLabel),
+                             Sub(f)
+                                 Dim demo As FormTabDemo = TryCast(f, FormTabDemo)
+                                 If demo IsNot Nothing Then demo.FileBox.Text = "demo.txt" : demo.OkButton.PerformClick() : Return
+                                 shown = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                                 f.DialogResult = DialogResult.No
+                             End Sub)
+                    Assert.Equal(StringTable2.GetString(858369374) & dataset & StringTable2.GetString(858369343), shown)
+                    Assert.True(IO.File.Exists(dataset))
+                End Using
+            Finally
+                AppState.ResultText = String.Empty : AppState.FormNumber = 0
+                IO.File.Delete(dataset) : IO.File.Delete(corpus)
+                If made Then IO.Directory.Delete(workFolder)
+            End Try
+        End Sub
+
         ''' <summary>The import's size check refuses a corpus over the 93.5 MB limit with ReadMode 999, as it
         ''' refuses an empty one, so the caller stops before the import.</summary>
         <Fact>
