@@ -283,7 +283,7 @@ Partial Friend NotInheritable Class GalleryForm
                 Exit Sub
             End If
 
-            Dim cn(250) As Integer
+            Dim cn(columnsNumber) As Integer
             Dim dgd(columnsNumber, rowsNumber) As Single
 
             For CurrentIndex = 0 To o_new.Rows.Count - 1
