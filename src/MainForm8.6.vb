@@ -596,6 +596,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' RunSetupFlow leaves elj at 99 when its calculation or setup workflow fails.
                 If AppState.elj = 99 Then
                     AppState._isLocked = False
+                    AppState.elj = 0
                     Exit Sub
                 End If
 
