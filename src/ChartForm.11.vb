@@ -47,8 +47,8 @@ Partial Friend NotInheritable Class ChartForm
             ' need at least Limit + 1 elements. The chart point labels stay 0-based, hence the
             ' _rowIndex - 1.
             For Me._rowIndex = 1 To Limit
-                ' Rows with an empty third column are skipped, so their Heights and Offsets slots
-                ' keep whatever they held before this call.
+                ' Rows with an empty third column are not read; their Heights and Offsets slots
+                ' are set to 0, as BuildPlot2 clears them.
                 If aTab.Rows(_rowIndex - 1)(2).ToString <> String.Empty Then
                     Heights(_rowIndex) = CSng(aTab.Rows(_rowIndex - 1)(2))
                     Offsets(_rowIndex) = CSng(aTab.Rows(_rowIndex - 1)(3))
@@ -59,6 +59,9 @@ Partial Friend NotInheritable Class ChartForm
                     ' axis.
                     If Heights(_rowIndex) = 0 Then Heights(_rowIndex) = 0.001
                     If Offsets(_rowIndex) = 0 Then Offsets(_rowIndex) = 0.001
+                Else
+                    Heights(_rowIndex) = 0.0F
+                    Offsets(_rowIndex) = 0.0F
                 End If
             Next
         Else
