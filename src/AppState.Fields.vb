@@ -932,7 +932,8 @@ Partial Module AppState
     Public MatrixPending As Boolean
     Public MaxClusters As Integer
     Public MaxCodes As Integer
-    Public MaxItems As Integer
+    ' MainForm7's load sets the same 50 (MainForm7.vb:280); DataImportModule.5 reads it from mode two's run without that window.
+    Public MaxItems As Integer = 50
     Public MaxLevels As Integer
     Public MaxModalities As Integer
     ' BuildChart's name (ChartForm.18) for FactorCount, the last axis ChartForm.17 accepts.
