@@ -197,6 +197,7 @@ Partial Module DataImportModule
 
             End If
         Loop Until myLine = String.Empty
+        myFileStreamReader.Close()
 
         '-----------------------------------------------------------------------
 
@@ -304,6 +305,7 @@ Partial Module DataImportModule
 
                 End If
             Loop Until myDataLine = String.Empty
+            objStreamReader.Close()
 
             ' loads from matrix of strings to DATA
             For A = 0 To DATAcases.Rows.Count - 1
