@@ -69,13 +69,16 @@ Partial Friend NotInheritable Class MainForm3
     ''' 200 to 400 characters, 3 paragraphs of 1600 to 2000. Counters(5) is the lemma choice
     ''' (1 yes, 2 no, as the load records No) and Counters(11) the keyword criterion (2 for the
     ''' chi-square and occurrence keys, which ValidateSetup takes, as the load records key 2; 1
-    ''' for the tf key, which builds the IDF table).
+    ''' for the tf key, which builds the IDF table). Counters(7) is 3 for the multiword No, which
+    ''' PatchDatabaseScript takes to skip the word table and the load forces above 30000 KB; base
+    ''' and advanced leave it 0, as no reader tells them apart.
     ''' </summary>
     Private Sub AcceptAndClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         AppState.ReadMode = 999
         If ThirdOptionRadio.Checked Then AppState.Counters(6) = 2 Else If FifthOptionRadio.Checked Then AppState.Counters(6) = 3 Else AppState.Counters(6) = 1
         If TwelfthOptionRadio.Checked Then AppState.Counters(5) = 2 Else AppState.Counters(5) = 1
         If GetOptionKey0.Checked Then AppState.Counters(11) = 1 Else AppState.Counters(11) = 2
+        If NinthOptionRadio.Checked Then AppState.Counters(7) = 3
         Me.Close()
     End Sub
 End Class

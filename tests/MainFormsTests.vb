@@ -115,19 +115,20 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The dialog's OK lets the import go on (Counters(10) not 2) with the checked segment, lemma and keyword choices; closing it otherwise, or its reset, stops it.</summary>
+        ''' <summary>The dialog's OK lets the import go on (Counters(10) not 2) with the checked segment, lemma, keyword and multiword-No choices; closing it otherwise, or its reset, stops it.</summary>
         <Fact>
         Public Sub CorpusDialogOkGoesOnAndCloseOrResetStopsTheImport()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             AppState.ReadMode = 0 : AppState.SelectionType = 1 : AppState.CategoriesEdited = True
-            AppState.Counters(10) = 0
+            AppState.Counters(10) = 0 : AppState.Counters(7) = 0
             Dim form As New MainForm3()
             form.Show()
             form.ThirdOptionRadio.Checked = True : form.TwelfthOptionRadio.Checked = True : form.GetOptionKey0.Checked = True
+            form.NinthOptionRadio.Checked = True
             form.CancelButton.PerformClick()
             Assert.True(form.IsDisposed)
             Assert.Equal(0, AppState.Counters(10))
-            Assert.Equal({2, 2, 1}, {AppState.Counters(6), AppState.Counters(5), AppState.Counters(11)})
+            Assert.Equal({2, 2, 1, 3}, {AppState.Counters(6), AppState.Counters(5), AppState.Counters(11), AppState.Counters(7)})
             Assert.Equal(0, AppState.ReadMode)
             form = New MainForm3()
             form.Show()
