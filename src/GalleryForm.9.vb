@@ -216,7 +216,6 @@ Partial Friend NotInheritable Class GalleryForm
         Using sw As New StreamWriter(SD.FileName, True, Encoding.UTF8)
 
             FileClose(1)
-            FileOpen(1, outName, OpenMode.Output)
 
             Dim threshold As Single
 
