@@ -190,7 +190,8 @@ Partial Module AppState
     Public ChartValues() As String
     Public ChartVarCount As Integer
     Public ChartVarNames() As String
-    Public ChartVisible As Boolean
+    ' True, the only value MainForm10.9's LoadChartData writes, so its first chart in a session is shown as later ones are.
+    Public ChartVisible As Boolean = True
     Public CheckResult As String
     Public Choices_Counter As Integer
     Public Choosing_Repetitions As Integer

@@ -371,8 +371,8 @@ Partial Friend NotInheritable Class MainForm10
         PrimaryChart.PeGrid.Option.ShowYAxis = 5
         PrimaryChart.PePlot.Method = 1
         PrimaryChart.Refresh()
-        ' This reads ChartVisible before the flag is set to True below. The chart stays hidden
-        ' unless an earlier run already set the flag.
+        ' ChartVisible starts True and is only ever set True below, so the chart is shown on
+        ' every run, the first one included.
         If AppState.ChartVisible Then PrimaryChart.Visible = True Else PrimaryChart.Visible = False
         If AppState.DarkModeEnabled Then
             PrimaryChart.PeColor.Desk = Color.White
