@@ -301,7 +301,9 @@ uscita:
         GetSearchTextBox().Text = String.Empty
         GetFileListBox().Items.Clear() ' ListCriteria
         ' The DataSource is detached before Rows.Clear, because a DataGridView refuses to clear
-        ' rows while it is data-bound.
+        ' rows while it is data-bound. Edit tracking is off until the grid is bound again, as
+        ' around the header below, so an edit the unbinding commits is not warned of again.
+        AppState.TrackCellEdits = False
         GetSecondaryGrid().DataSource = Nothing
         GetSecondaryGrid().Rows.Clear()
         '===================================================================================================================================

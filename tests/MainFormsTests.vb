@@ -314,6 +314,32 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>An edit typed into the record grid warns once, and the reload that follows
+        ''' (outside the verified view, ViewMode 3) does not take its own unbinding for another edit.</summary>
+        <Fact>
+        Public Sub RecordCellEditWarnsOnceBeforeTheGridReloads()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm5()
+                Dim grid As DataGridView = form.SecondDataGrid
+                form.Show()
+                Dim records As New DataTable()
+                records.Columns.Add("Title") : records.Rows.Add("Ulysses")
+                grid.DataSource = records
+                grid.CurrentCell = grid.Rows(0).Cells(0)
+                Invoke(grid, "OnCellEnter", New DataGridViewCellEventArgs(0, 0))
+                AppState.TrackCellEdits = True : AppState.ViewMode = 0
+                Try
+                    grid.BeginEdit(True)
+                    grid.EditingControl.Text = "Dubliners"
+                    Dim shown As String() = ShownBy(Sub() Record.Exception(Sub() grid.EndEdit()))
+                    Assert.Equal({StringTable2.GetString(858559249) & "Ulysses" & StringTable2.GetString(858559459) & "Dubliners"}, shown)
+                Finally
+                    AppState.TrackCellEdits = False
+                End Try
+                form.Close()
+            End Using
+        End Sub
+
         ''' <summary>MainForm10's toolbar fold button opens the information strip (60 high) and closes it again (20).</summary>
         <Fact>
         Public Sub AssociationsToolbarFoldButtonOpensAndClosesTheInformationStrip()
