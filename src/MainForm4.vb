@@ -232,6 +232,9 @@ Partial Friend NotInheritable Class MainForm4
     Private Sub RestoreButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RestoreButton.Click
         AppState.erw(VariabileChiave)
         Dim found As Short
+        If VariabileChiave = StringTable2.awk(858405609) Then
+            AppState.eng = False
+        End If
         If AppState.eng Then
             If AppState.elz Then
                 If AppState.gle(StringTable2.awk(858405910)) Then
