@@ -194,7 +194,9 @@ Partial Friend Class MainForm7
             Next
             If checkedCount < 5 Then
                 ShowStepMessage(5)
+                AppState.ItemCheckEnabled = False
                 item.Checked = True
+                AppState.ItemCheckEnabled = True
             Else
                 AppState.ProbePath = StringTable2.GetString(858647370) & UCase(TextBox8.Text) & StringTable2.GetString(858647502) & UCase(item.Text) & StringTable2.GetString(858392976)
                 AppState.ProbeLength = 0
