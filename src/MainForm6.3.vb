@@ -465,8 +465,10 @@ Partial Friend NotInheritable Class MainForm6
             ' options on.
             If kb_selezione > 5000 And selezione = 1 Then
 
+                AppState.FormReady = False
                 FormatRadioTwo.Checked = True
                 ScopeRadioTwo.Checked = True
+                AppState.FormReady = True
                 completo = AppState.Messages(284) & StringTable2.GetText(858772959) _
                            & Str(selezione) _
                            & AppState.Messages(148) & Str(kb_selezione) _
