@@ -344,6 +344,26 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A word checked with fewer than five occurrences is refused with one message.</summary>
+        <Fact>
+        Public Sub WordWindowRefusesARareWordOnce()
+            AppState.UnitIndex = 1 : AppState.WordMode = False
+            Using form As New MainForm7()
+                form.ItemsList.CheckBoxes = True
+                form.ItemsList.Columns.Add("word") : form.ItemsList.Columns.Add("count")
+                Dim listHandle As IntPtr = form.ItemsList.Handle
+                AppState.ItemCheckEnabled = False
+                form.ItemsList.Items.Add(New ListViewItem({"rare", "1"}))
+                form.RadioButton1.Checked = True
+                AppState.ItemCheckEnabled = True
+                Try
+                    Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(0).Checked = True))
+                Finally
+                    AppState.ItemCheckEnabled = False
+                End Try
+            End Using
+        End Sub
+
         ''' <summary>The grids' menu: its second item saves the data grid under its own file name, not the first item's.</summary>
         <Fact>
         Public Sub WordWindowGridMenuSavesUnderTheNameOfTheChosenItem()
