@@ -291,33 +291,10 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Once the record grid tracks edits, changing a cell warns with the value it had
-        ''' when entered and the new one.</summary>
+        ''' when entered and the new one; outside the verified view (ViewMode 3) an edit typed in
+        ''' warns once, and the reload that follows does not take its own unbinding for another edit.</summary>
         <Fact>
         Public Sub RecordCellChangeWarnsWithTheOldAndNewValue()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Using form As New MainForm5()
-                Dim grid As DataGridView = form.SecondDataGrid
-                form.Show()
-                grid.DataSource = Nothing
-                grid.Columns.Add("Title", "Title")
-                grid.Rows.Add("Ulysses")
-                grid.CurrentCell = grid.Rows(0).Cells(0)
-                Invoke(grid, "OnCellEnter", New DataGridViewCellEventArgs(0, 0))
-                AppState.TrackCellEdits = True : AppState.ViewMode = 3
-                Try
-                    Dim shown As String() = ShownBy(Sub() grid.Rows(0).Cells(0).Value = "Dubliners")
-                    Assert.Equal({StringTable2.GetString(858559249) & "Ulysses" & StringTable2.GetString(858559459) & "Dubliners"}, shown)
-                Finally
-                    AppState.TrackCellEdits = False : AppState.ViewMode = 0
-                End Try
-                form.Close()
-            End Using
-        End Sub
-
-        ''' <summary>An edit typed into the record grid warns once, and the reload that follows
-        ''' (outside the verified view, ViewMode 3) does not take its own unbinding for another edit.</summary>
-        <Fact>
-        Public Sub RecordCellEditWarnsOnceBeforeTheGridReloads()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             Using form As New MainForm5()
                 Dim grid As DataGridView = form.SecondDataGrid
@@ -327,14 +304,18 @@ Namespace GalleFen.Tests
                 grid.DataSource = records
                 grid.CurrentCell = grid.Rows(0).Cells(0)
                 Invoke(grid, "OnCellEnter", New DataGridViewCellEventArgs(0, 0))
-                AppState.TrackCellEdits = True : AppState.ViewMode = 0
+                AppState.TrackCellEdits = True : AppState.ViewMode = 3
                 Try
-                    grid.BeginEdit(True)
-                    grid.EditingControl.Text = "Dubliners"
-                    Dim shown As String() = ShownBy(Sub() Record.Exception(Sub() grid.EndEdit()))
+                    Dim shown As String() = ShownBy(Sub() grid.Rows(0).Cells(0).Value = "Dubliners")
                     Assert.Equal({StringTable2.GetString(858559249) & "Ulysses" & StringTable2.GetString(858559459) & "Dubliners"}, shown)
+                    Invoke(grid, "OnCellEnter", New DataGridViewCellEventArgs(0, 0))
+                    AppState.ViewMode = 0
+                    grid.BeginEdit(True)
+                    grid.EditingControl.Text = "Emma"
+                    shown = ShownBy(Sub() Record.Exception(Sub() grid.EndEdit()))
+                    Assert.Equal({StringTable2.GetString(858559249) & "Dubliners" & StringTable2.GetString(858559459) & "Emma"}, shown)
                 Finally
-                    AppState.TrackCellEdits = False
+                    AppState.TrackCellEdits = False : AppState.ViewMode = 0
                 End Try
                 form.Close()
             End Using
