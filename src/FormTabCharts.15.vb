@@ -271,7 +271,7 @@ Partial Public Class FormTabCharts
     ''' Appends a summary per row label to the chosen log file and opens it. Cancelling the dialog
     ''' writes nothing.
     ''' </summary>
-    Private Sub WriteSummaryReport(ByVal sender As Object, ByVal e As TitleHotSpotEventArgs) Handles Pego1.PeTitleHotSpot
+    Private Sub WriteSummaryReport(ByVal sender As Object, ByVal e As TitleHotSpotEventArgs)
 
         Dim diac As String = UCase(AppState.Messages(785)) ' Log   
 

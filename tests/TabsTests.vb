@@ -117,6 +117,18 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A click on the word chart's title (BuildChart3, the only reachable chart with a
+        ''' hot title) runs the statistics writer alone: the percentage chart's summary writer
+        ''' opened a second save dialog and wrote another analysis's table.</summary>
+        <Fact>
+        Public Sub TitleClickRunsOnlyTheStatisticsWriter()
+            Using form As New FormTabCharts()
+                Dim field = GetType(Gigasoft.ProEssentials.PeChart).GetField("PeTitleHotSpotEvent", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim handlers = CType(field.GetValue(form.Pego1), [Delegate])
+                Assert.Equal({"WriteStatisticsReport"}, handlers.GetInvocationList().Select(Function(d) d.Method.Name).ToArray())
+            End Using
+        End Sub
+
         ''' <summary>A negative frequency stops the pie: the window warns and draws the target
         ''' chart instead.</summary>
         <Fact>
