@@ -57,10 +57,9 @@ Partial Friend NotInheritable Class MainForm10
         ' reported.
         totalCount = CInt(AppState.ProbeLength)
         profileName = AppState.ProfileName
-        ' This drops the last four characters of the profile name and upper-cases the rest. For
-        ' example, "study.dat" becomes "STUDY". A name shorter than four characters makes Left
-        ' throw.
-        docName = UCase(Strings.Left(profileName, Len(profileName) - 4))
+        ' The profile name is the document name without its suffix, upper-cased whole as its
+        ' twin ExportReport2 (MainForm10.26) uses it.
+        docName = UCase(profileName)
         baseName = docName & StringTable2.awk(858476575) & Trim(Str(totalCount))
         defaultName = baseName
 

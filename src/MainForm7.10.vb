@@ -198,12 +198,11 @@ Partial Friend NotInheritable Class MainForm7
 
         Dim savefile As String
         If AppState.ekz(1) = StringTable2.GetString(858647247) Then
-            ' Drops the last four characters of ProfileName. A 10-character name keeps 6. Names
-            ' shorter than 4 characters make Left throw.
-            savefile = UCase(Strings.Left(AppState.ProfileName, (Len(AppState.ProfileName) - 4)))
+            ' ProfileName is the document name without its suffix, upper-cased whole.
+            savefile = UCase(AppState.ProfileName)
             savefile = savefile & StringTable2.GetString(858392686) & AppState.ekz(3)
         Else
-            savefile = UCase(Strings.Left(AppState.ProfileName, Len(AppState.ProfileName) - 4))
+            savefile = UCase(AppState.ProfileName)
         End If
         Dim filenamePivot As String = savefile & StringTable2.GetString(858392686) & UCase(AppState.ekz(9)) & StringTable2.GetString(857869257)
         Dim saveaFileDialogg = New SaveFileDialog()

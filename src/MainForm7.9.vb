@@ -144,14 +144,13 @@ Partial Friend NotInheritable Class MainForm7
                 If wordCount > 1 Then
                     If AppState.ekz(1) = StringTable2.GetString(858647247) Then
                         profileName = AppState.ProfileName
-                        ' This drops the last four characters of the profile name, so "corpus.ext"
-                        ' becomes "CORPUS". A name shorter than four characters gives Strings.Left
-                        ' a negative length, and that throws.
-                        baseName = UCase(Strings.Left(profileName, Len(profileName) - 4))
+                        ' The profile name is the document name without its suffix (MainForm8.5,
+                        ' .8 and .10 store it so), upper-cased whole as MainForm10.26 does.
+                        baseName = UCase(profileName)
                         baseName = baseName & StringTable2.GetString(858392686) & AppState.ekz(3)
                     Else
                         profileName = AppState.ProfileName
-                        baseName = UCase(Strings.Left(profileName, Len(profileName) - 4))
+                        baseName = UCase(profileName)
                     End If
                     defaultName = baseName & StringTable2.GetString(858392686) & UCase(AppState.ekz(9)) & StringTable2.GetString(857869257)
                     fileName = defaultName
