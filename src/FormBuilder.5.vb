@@ -183,8 +183,9 @@ Partial Public Class FormBuilder
         Dim values = m_MyModesTable.AsEnumerable().Where(Function(line) Convert.ToString(line(0)).Trim <> String.Empty)
         If values.Any() Then m_MyModesTable = values.CopyToDataTable()
         m_MyModesTable.DefaultView.Sort = lbVars.Text
-        lbModes.DataSource = m_MyModesTable
+        lbModes.DataSource = Nothing
         lbModes.DisplayMember = lbVars.Text
+        lbModes.DataSource = m_MyModesTable
     End Sub
 
     ''' <summary>Shows the texts of the rows whose chosen variable has the chosen mode.</summary>

@@ -70,6 +70,8 @@ Namespace GalleFen.Tests
             Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
             builder.lbVars.SelectedIndex = 0
             Assert.Equal(2, builder.lbModes.Items.Count)
+            Assert.Equal(0, builder.lbModes.SelectedIndex)
+            Assert.Equal({"text number 2", "text number 4", "text number 6"}, builder.txtCorpusDetail.Lines)
             ' The values are listed sorted: the second is M, whose texts show in the opened detail panel.
             builder.lbModes.SelectedIndex = 1
             Assert.Equal({"text number 1", "text number 3", "text number 5"}, builder.txtCorpusDetail.Lines)
