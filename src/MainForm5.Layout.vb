@@ -195,9 +195,11 @@ Partial Friend NotInheritable Class MainForm5
     End Function
 
     ''' <summary>Both openers create the window minimized (MainForm8.9, MainForm8.10); it maximizes
-    ''' itself on load, as the other windows they open minimized do.</summary>
+    ''' itself on load, as the other windows they open minimized do, and sets up the tab it opens on,
+    ''' which raises no tab change (as MainForm.3:508 runs its chart type handler in its load).</summary>
     Private Sub MainForm5_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         WindowState = FormWindowState.Maximized
+        OnModeChanged(Me, New EventArgs)
     End Sub
 
     ''' <summary>Loads the records grid again, keeping the sort order last chosen.</summary>

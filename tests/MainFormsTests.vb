@@ -166,6 +166,34 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Shows the records window; its load's record read, with no server, fails into the
+        ''' thread-exception handler instead of closing the window.</summary>
+        Private Shared Function ShowWithoutServer(form As MainForm5) As List(Of Exception)
+            Dim failures As New List(Of Exception)
+            Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
+            AddHandler Application.ThreadException, onFailure
+            Try
+                form.Show()
+            Finally
+                RemoveHandler Application.ThreadException, onFailure
+            End Try
+            Return failures
+        End Function
+
+        ''' <summary>The records window opens on its first tab as a switch back to it leaves it: its
+        ''' status caption is set and its load reads the records (no server here: the read fails).</summary>
+        <Fact>
+        Public Sub RecordsWindowOpensOnItsFirstTabSetUp()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm5()
+                Dim failures As List(Of Exception) = ShowWithoutServer(form)
+                Assert.Equal(StringTable2.GetString(858412948), form.FirstLabel.Text)
+                Assert.False(form.FirstActionButton.Enabled)
+                Assert.Contains("LoadRecordsGrid", Assert.Single(failures).StackTrace)
+                form.Close()
+            End Using
+        End Sub
+
         ''' <summary>Clicking a record puts its title and author in the criteria list once; the
         ''' list menu's remove entry takes the selected one out again.</summary>
         <Fact>
@@ -175,7 +203,7 @@ Namespace GalleFen.Tests
                 Dim records As New DataTable()
                 records.Columns.Add("Title") : records.Columns.Add("Author")
                 records.Rows.Add("Ulysses", "Joyce")
-                form.Show()
+                ShowWithoutServer(form)
                 form.SecondDataGrid.DataSource = records
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(1)
                 Dim click As New DataGridViewCellEventArgs(1, 0)
@@ -298,7 +326,7 @@ Namespace GalleFen.Tests
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             Using form As New MainForm5()
                 Dim grid As DataGridView = form.SecondDataGrid
-                form.Show()
+                ShowWithoutServer(form)
                 Dim records As New DataTable()
                 records.Columns.Add("Title") : records.Rows.Add("Ulysses")
                 grid.DataSource = records
