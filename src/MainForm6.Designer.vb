@@ -3,6 +3,7 @@ Partial Friend NotInheritable Class MainForm6
     Inherits System.Windows.Forms.Form
 
     Public Sub New()
+        AppState.FormReady = False
         InitializeComponent()
     End Sub
 

@@ -174,6 +174,22 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A second co-occurrence window starts as the first: its designer's option choices run no option
+        ''' handler while it is built, though the first window's load (or MainForm10) left FormReady set.</summary>
+        <Fact>
+        Public Sub CoOccurrenceWindowBuiltAgainRunsNoOptionHandler()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.FormReady = True
+            AppState.ReadMode = 42
+            Dim form As MainForm6 = Nothing
+            Dim shown As String() = ShownBy(Sub() form = New MainForm6())
+            Assert.Empty(shown)
+            Assert.Equal(42, AppState.ReadMode)
+            Assert.True(form.ScopeRadioTwo.Checked And form.FormatRadioTwo.Checked)
+            form.Dispose()
+            AppState.ReadMode = 0
+        End Sub
+
         ''' <summary>The side panel's exit button (the close tooltip, Messages(185)) closes the window.</summary>
         <Fact>
         Public Sub CoOccurrenceWindowClosesFromItsExitButton()
