@@ -241,7 +241,7 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
 
 
-    Private Sub DrawMatrixToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstButton.Click
+    Private Sub DrawMatrixToolClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If Not AppState.ProjectOpen Then
             Exit Sub

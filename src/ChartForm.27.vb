@@ -420,7 +420,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' <summary>
     ''' MENU - EXPORT AS TXT
     ''' </summary>
-    Private Sub SaveDisplayedContent(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateButton.Click
+    Private Sub SaveDisplayedContent(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateButton.Click, FirstButton.Click
 
         ' What is saved depends on which view is visible. With text showing, it is saved as a
         ' file. With neither text nor grid showing, nothing happens. With the grid showing, the

@@ -408,13 +408,18 @@ Namespace GalleFen.Tests
             AppState.ComboReady = False : AppState.SuppressToggle = False
         End Sub
 
-        ''' <summary>With the result grid shown, the save button opens the grid's export menu.</summary>
+        ''' <summary>With the result grid shown, the save button and the button with the export tooltip and
+        ''' menu (FirstButton, which a grid load enables) open the grid's export menu.</summary>
         <Fact>
         Public Sub SaveButtonOverTheGridOpensItsExportMenu()
             Using form As ChartForm = ShownWithoutLoad()
                 ShowTwoTerms(form)
                 form.RichTextBox.Visible = False : form.GridView.Visible = True   ' as a grid load leaves them
                 Assert.Empty(ShownBy(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.RotateButton, {EventArgs.Empty})))
+                Assert.True(form.FirstContextMenu.Visible)
+                form.FirstContextMenu.Close()
+                form.FirstButton.Enabled = True
+                Assert.Empty(ShownBy(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.FirstButton, {EventArgs.Empty})))
                 Assert.True(form.FirstContextMenu.Visible)
                 form.FirstContextMenu.Close()
             End Using
