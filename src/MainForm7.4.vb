@@ -461,6 +461,7 @@ Partial Friend NotInheritable Class MainForm7
             AppState.SaveTable(table, tableName)
 
             ProfileTextBox.Text = String.Empty
+            ConfirmButton.Enabled = False
             ItemsList.Items.Clear()
             ItemsList.Refresh()
             ItemsList.Columns.Clear()
