@@ -155,8 +155,9 @@ Public NotInheritable Class VariableManagerForm
                 ' The list binds to the table's DefaultView, so this sort orders the shown values.
                 Me.m_ModesTable.DefaultView.Sort = Me.lbVarsManager.SelectedItem.ToString
                 If Me.m_ModesTable.Rows.Count > 0 Then
-                    Me.lbModesManager.DataSource = Me.m_ModesTable
+                    Me.lbModesManager.DataSource = Nothing
                     Me.lbModesManager.DisplayMember = Me.lbVarsManager.SelectedItem.ToString
+                    Me.lbModesManager.DataSource = Me.m_ModesTable
                 End If
             Else
                 Me.btnDelVar.Visible = False

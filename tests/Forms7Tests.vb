@@ -696,6 +696,20 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>A variable picked in the manager has its first value picked, as the builder's value list has it, so a value
+        ''' outside ASCII is refused there as a name is.</summary>
+        <Fact>
+        Public Sub VariableManagerPicksTheFirstValueOfTheChosenVariable()
+            Dim builder As FormBuilder = BuilderOf("Sex,Text", "M" & ChrW(233) & ",t1", "F" & ChrW(233) & ",t2")
+            SetRoles(builder, VariableRole)
+            Dim manager As New VariableManagerForm(builder)
+            manager.Show() : Application.DoEvents()
+            Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox), values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
+            Assert.Equal({"858277000F" & ChrW(233) & "858447982"}, ShownBy(Sub() names.SelectedItem = "Sex"))
+            Assert.True(manager.IsDisposed)
+            builder.Close()
+        End Sub
+
         ''' <summary>Applying a new variable that has a single value asks first; cancelling leaves the builder's variables as they were.</summary>
         <Fact>
         Public Sub VariableManagerAsksBeforeApplyingAVariableWithOneValue()
