@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' Bounds and cycle count are reset to 10, 10 and 500 on every click, before the optional
     ''' dialog runs.
     ''' </summary>
-    Private Sub RunAnalysisClick(sender As Object, e As EventArgs) Handles FooterButton.Click
+    Private Sub RunAnalysisClick(sender As Object, e As EventArgs)
         Dim Xmin, Xmax, Ymin, Ymax As Single
         AppState.ResultsGraphic = True
         AppState.TASW_HighBound = 10.0

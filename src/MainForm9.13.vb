@@ -180,6 +180,12 @@ Partial Friend NotInheritable Class MainForm9
         ApplySelection(Me, EventArgs.Empty)
     End Sub
 
+    ''' <summary>The footer's close button (the close ids, image and tooltip Messages(185) of ChartForm's ResizeButton
+    ''' and MainForm10's CloseButton) closes the window, as theirs do and as its close box does.</summary>
+    Private Sub FooterButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles FooterButton.Click
+        Me.Close()
+    End Sub
+
     Private Sub OnFormActivated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
         ResizeContent(sender, e)
     End Sub
