@@ -881,8 +881,9 @@ Partial Module AppState
     Public Sub SortExchangeTable(ByVal table As DataTable, ByVal name As String)
         ExportTableToFile(table, name)
     End Sub
+    ''' <summary>Shows the table as a page, as ExportForm.5's twin picture box calls ExportTableToPage.</summary>
     Public Sub ASW_ApriSchermData(ByVal table As DataTable, ByVal name As String)
-        ExportTableToFile(table, name)
+        ExportTableToPage(table, name)
     End Sub
 
     ''' <summary>erq with only a name (MainForm8.8's working document, once connected) is a step no

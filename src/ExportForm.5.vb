@@ -416,7 +416,7 @@ Partial Friend NotInheritable Class ExportForm
         ' Cursor.Current lasts only until the form next processes messages, so it is set just
         ' before the long export.
         Cursor.Current = Cursors.WaitCursor
-        AppState.ExportTableToFile(Tabella, Param)
+        AppState.ExportTableToPage(Tabella, Param)
     End Sub
 
 End Class
