@@ -139,6 +139,12 @@ Partial Friend NotInheritable Class GalleryForm
         ImportNewCorpus()
     End Sub
 
+    ''' <summary>The toolbar's close button (ResetButton: the close ids, image and tooltip Messages(185) of ChartForm's
+    ''' ResizeButton) closes the window, as MainForm10's CloseButton does and as its close box does.</summary>
+    Private Sub ResetButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ResetButton.Click
+        Me.Close()
+    End Sub
+
     ''' <summary>The 3-D button: the bubble chart of the chosen periods.</summary>
     Private Sub GalleryResetButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles GalleryResetButton.Click
         ShowBubbleChart()

@@ -143,6 +143,12 @@ Partial Friend NotInheritable Class MainForm
 
     End Sub
 
+    ''' <summary>The toolbar's close button (SeptenaryButton: the close slot and tooltip Messages(185) of ChartForm's
+    ''' ResizeButton) closes the window, as MainForm10's CloseButton does and as its close box does.</summary>
+    Private Sub SeptenaryButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SeptenaryButton.Click
+        Me.Close()
+    End Sub
+
     Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor

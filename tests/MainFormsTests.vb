@@ -34,6 +34,17 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The cluster window's toolbar close button (same slot, tooltip Messages(185)) closes it, as the close box does.</summary>
+        <Fact>
+        Public Sub ClusterWindowToolbarCloseButtonClosesIt()
+            Dim form As New MainForm()
+            ' The closing handlers drop the worksheet tables and show the main window again: not run here.
+            RemoveHandler form.FormClosing, DirectCast([Delegate].CreateDelegate(GetType(FormClosingEventHandler), form, "HandleFormClosing"), FormClosingEventHandler)
+            RemoveHandler form.FormClosed, DirectCast([Delegate].CreateDelegate(GetType(FormClosedEventHandler), form, "HandleFormClosed"), FormClosedEventHandler)
+            GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.SeptenaryButton, {EventArgs.Empty})
+            Assert.True(form.IsDisposed)
+        End Sub
+
         ''' <summary>The factor graph's third menu switches between point and bubble plots.</summary>
         <Fact>
         Public Sub GraphMenuSwitchesBetweenPointAndBubblePlots()
