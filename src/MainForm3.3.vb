@@ -81,4 +81,11 @@ Partial Friend NotInheritable Class MainForm3
         If NinthOptionRadio.Checked Then AppState.Counters(7) = 3
         Me.Close()
     End Sub
+
+    ''' <summary>The close button (ApplyButton: the first commit's TastoHelp, the close slot's font and
+    ''' tooltip Messages(185) of ChartForm's ResizeButton) closes the dialog as its close box does,
+    ''' so CleanUpOnClosing stops the import.</summary>
+    Private Sub ApplyButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
+        Me.Close()
+    End Sub
 End Class

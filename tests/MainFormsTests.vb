@@ -126,7 +126,7 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The dialog's OK lets the import go on (Counters(10) not 2) with the checked segment, lemma, keyword and multiword-No choices; closing it otherwise, or its reset, stops it.</summary>
+        ''' <summary>The dialog's OK lets the import go on (Counters(10) not 2) with the checked segment, lemma, keyword and multiword-No choices; closing it otherwise, by the close box or the close button, or its reset, stops it.</summary>
         <Fact>
         Public Sub CorpusDialogOkGoesOnAndCloseOrResetStopsTheImport()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -153,6 +153,13 @@ Namespace GalleFen.Tests
             Assert.Equal(2, AppState.Counters(10))
             Assert.Equal(0, AppState.ReadMode)
             Assert.True(form.IsDisposed)
+            ' The close button (ApplyButton, tooltip Messages(185)) closes as the close box does: the import stops.
+            AppState.Counters(10) = 0 : AppState.ReadMode = 0
+            form = New MainForm3()
+            form.Show()
+            form.ApplyButton.PerformClick()
+            Assert.True(form.IsDisposed)
+            Assert.Equal(2, AppState.Counters(10))
         End Sub
 
         ''' <summary>The dialog's one-text tool rewrites the corpus file as one line, each line
