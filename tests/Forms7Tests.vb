@@ -496,18 +496,6 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The footer's close button (the close slot of ChartForm's and MainForm10's toolbars, tooltip
-        ''' Messages(185)) closes the chart window, as the close box does.</summary>
-        <Fact>
-        Public Sub ChartWindowFooterCloseButtonClosesIt()
-            Dim form As New MainForm9()
-            ' The closing handlers drop the work tables and show the main window again: not run here.
-            RemoveHandler form.FormClosing, DirectCast([Delegate].CreateDelegate(GetType(FormClosingEventHandler), form, "HandleFormClosing"), FormClosingEventHandler)
-            RemoveHandler form.FormClosed, DirectCast([Delegate].CreateDelegate(GetType(FormClosedEventHandler), form, "HandleFormClosed"), FormClosedEventHandler)
-            GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.FooterButton, {EventArgs.Empty})
-            Assert.True(form.IsDisposed)
-        End Sub
-
         <Fact>
         Public Sub BubbleChartShowsTheCallersPointsAndRedrawsWithTheChosenScale()
             AppState.BubbleX = New Double() {0, 1, 2}

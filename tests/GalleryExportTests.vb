@@ -16,18 +16,6 @@ Namespace GalleFen.Tests
             type.GetMethod(name, Flags).Invoke(target, args)
         End Sub
 
-        ''' <summary>The gallery toolbar's close button (the close slot of ChartForm's and MainForm10's toolbars, tooltip
-        ''' Messages(185)) closes the gallery, as the close box does.</summary>
-        <Fact>
-        Public Sub GalleryToolbarCloseButtonClosesIt()
-            Dim form As New GalleryForm()
-            ' The closing handlers check registry entries and show the map window: not run here.
-            RemoveHandler form.FormClosing, DirectCast([Delegate].CreateDelegate(GetType(FormClosingEventHandler), form, "HandleFormClosing"), FormClosingEventHandler)
-            RemoveHandler form.FormClosed, DirectCast([Delegate].CreateDelegate(GetType(FormClosedEventHandler), form, "HandleFormClosed"), FormClosedEventHandler)
-            GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ResetButton, {EventArgs.Empty})
-            Assert.True(form.IsDisposed)
-        End Sub
-
         ''' <summary>Outside mode 2, a click on the eighth gallery item shows the corpus file in
         ''' place of the grid and the charts.</summary>
         <Fact>

@@ -34,15 +34,19 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The cluster window's toolbar close button (same slot, tooltip Messages(185)) closes it, as the close box does.</summary>
+        ''' <summary>The toolbars' close buttons (the close slot of ChartForm's and MainForm10's toolbars, tooltip
+        ''' Messages(185)) close the chart, gallery and cluster windows, as their close boxes do.</summary>
         <Fact>
-        Public Sub ClusterWindowToolbarCloseButtonClosesIt()
-            Dim form As New MainForm()
-            ' The closing handlers drop the worksheet tables and show the main window again: not run here.
-            RemoveHandler form.FormClosing, DirectCast([Delegate].CreateDelegate(GetType(FormClosingEventHandler), form, "HandleFormClosing"), FormClosingEventHandler)
-            RemoveHandler form.FormClosed, DirectCast([Delegate].CreateDelegate(GetType(FormClosedEventHandler), form, "HandleFormClosed"), FormClosedEventHandler)
-            GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.SeptenaryButton, {EventArgs.Empty})
-            Assert.True(form.IsDisposed)
+        Public Sub ToolbarCloseButtonsCloseTheirWindows()
+            Dim chart As New MainForm9(), gallery As New GalleryForm(), cluster As New MainForm()
+            For Each pair In {Tuple.Create(Of Form, Button)(chart, chart.FooterButton), Tuple.Create(Of Form, Button)(gallery, gallery.ResetButton), Tuple.Create(Of Form, Button)(cluster, cluster.SeptenaryButton)}
+                Dim form As Form = pair.Item1
+                ' The closing handlers drop work tables and show the main window again: not run here.
+                RemoveHandler form.FormClosing, DirectCast([Delegate].CreateDelegate(GetType(FormClosingEventHandler), form, "HandleFormClosing"), FormClosingEventHandler)
+                RemoveHandler form.FormClosed, DirectCast([Delegate].CreateDelegate(GetType(FormClosedEventHandler), form, "HandleFormClosed"), FormClosedEventHandler)
+                GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pair.Item2, {EventArgs.Empty})
+                Assert.True(form.IsDisposed, form.GetType().Name)
+            Next
         End Sub
 
         ''' <summary>The factor graph's third menu switches between point and bubble plots.</summary>
