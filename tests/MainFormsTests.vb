@@ -35,15 +35,15 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The toolbars' close buttons (the close slot of ChartForm's and MainForm10's toolbars, tooltip
-        ''' Messages(185)) close the chart, gallery and cluster windows, as their close boxes do.</summary>
+        ''' Messages(185)) close the chart, gallery, cluster and word windows, as their close boxes do.</summary>
         <Fact>
         Public Sub ToolbarCloseButtonsCloseTheirWindows()
-            Dim chart As New MainForm9(), gallery As New GalleryForm(), cluster As New MainForm()
-            For Each pair In {Tuple.Create(Of Form, Button)(chart, chart.FooterButton), Tuple.Create(Of Form, Button)(gallery, gallery.ResetButton), Tuple.Create(Of Form, Button)(cluster, cluster.SeptenaryButton)}
+            Dim chart As New MainForm9(), gallery As New GalleryForm(), cluster As New MainForm(), words As New MainForm7()
+            For Each pair In {Tuple.Create(Of Form, Button)(chart, chart.FooterButton), Tuple.Create(Of Form, Button)(gallery, gallery.ResetButton), Tuple.Create(Of Form, Button)(cluster, cluster.SeptenaryButton), Tuple.Create(Of Form, Button)(words, words.CancelButton)}
                 Dim form As Form = pair.Item1
                 ' The closing handlers drop work tables and show the main window again: not run here.
                 RemoveHandler form.FormClosing, DirectCast([Delegate].CreateDelegate(GetType(FormClosingEventHandler), form, "HandleFormClosing"), FormClosingEventHandler)
-                RemoveHandler form.FormClosed, DirectCast([Delegate].CreateDelegate(GetType(FormClosedEventHandler), form, "HandleFormClosed"), FormClosedEventHandler)
+                RemoveHandler form.FormClosed, DirectCast([Delegate].CreateDelegate(GetType(FormClosedEventHandler), form, "HandleFormClosed", False, False), FormClosedEventHandler)
                 GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pair.Item2, {EventArgs.Empty})
                 Assert.True(form.IsDisposed, form.GetType().Name)
             Next
