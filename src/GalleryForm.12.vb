@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class GalleryForm
     End Function
 
     Private Function NButtonCorpusSave() As Button
-        Return ResetButton
+        Return DiscardButton
     End Function
 
     Private Function NButtonSeeDictionary() As ComboBox

@@ -32,6 +32,7 @@ Namespace GalleFen.Tests
                 Run(panel, GetType(Control), "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 45, 7 * 90 + 45, 0))
                 Assert.Equal("first line of the corpus", form.NotesTextBox.Text.TrimEnd())
                 Assert.True(form.ExportButton.Enabled)
+                Assert.True(form.ResetButton.Enabled)   ' the toolbar's close button stays on
             End Using
             File.Delete(path)
         End Sub
