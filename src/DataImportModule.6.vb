@@ -380,6 +380,11 @@ Partial Module DataImportModule
         '# Make the matrix symmetric
         For symCol = 1 To labelCount
             For symRow = 1 To labelCount
+                crosstable(symCol, symRow) = crosstable(symCol, symRow) + crosstable(symRow, symCol)
+            Next
+        Next
+        For symCol = 1 To labelCount
+            For symRow = 1 To labelCount
                 crosstable(symRow, symCol) = crosstable(symCol, symRow)
             Next
         Next
