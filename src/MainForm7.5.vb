@@ -60,7 +60,7 @@ Partial Friend NotInheritable Class MainForm7
     End Sub
 
 
-    Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click, CancelButton.Click
+    Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         Me.Close()
     End Sub
 

@@ -239,7 +239,7 @@ Partial Friend Class MainForm7
 #End Region
 
 #Region " Save Checked Words as Excel sheet"
-    Private Sub ExportListViewToCsv(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ExportListViewToCsv(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         If ItemsList.Visible = False OrElse ItemsList.Enabled = False OrElse ItemsList.Items.Count < 1 Then Exit Sub
         Dim baseName As String
         If ComboBox13.Text = UCase(AppState.Messages(1520)) & StringTable2.GetString(858392945) & UCase(AppState.Messages(1427)) Then

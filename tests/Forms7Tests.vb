@@ -394,6 +394,31 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The button under the list's save button saves the word list (it turns on and off with
+        ''' the list): a click goes on to the save dialog and the window stays open.</summary>
+        <Fact>
+        Public Sub WordWindowListButtonSavesTheListAndLeavesTheWindowOpen()
+            AppState.HasError = False
+            Dim form As New MainForm7()
+            Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
+                                                                   End Sub
+            AddHandler Application.ThreadException, stopped
+            Try
+                form.Show()
+                Application.DoEvents()
+                form.ItemsList.Columns.Add("word") : form.ItemsList.Items.Add("alpha")
+                form.ItemsList.Enabled = True : form.CloseButton.Enabled = True
+                ' Mono rejects the dialog's hidden filter, so going on shows as that failure.
+                Dim failure As Exception = Record.Exception(Sub() GetType(Control).GetMethod("OnClick", Flags).Invoke(form.CloseButton, {EventArgs.Empty}))?.InnerException
+                Assert.IsType(Of ArgumentException)(failure)
+                Assert.Contains("set_Filter", failure.StackTrace)
+                Assert.False(form.IsDisposed)
+            Finally
+                form.Hide() : form.Dispose()
+                RemoveHandler Application.ThreadException, stopped
+            End Try
+        End Sub
+
         ''' <summary>The word table's z-score colours span its own values: no empty row for typing counts as
         ''' zeros; the highest score is darkest, and the lowest band and a null cell (counted as 0) keep their colour.</summary>
         <Fact>
