@@ -122,6 +122,11 @@ Partial Friend NotInheritable Class MainForm6
             Next
         Next
 
+        For _rowIndex = 1 To ColumnCount
+            For _colIndex = _rowIndex + 1 To ColumnCount
+                Matrix(_rowIndex, _colIndex) = Matrix(_rowIndex, _colIndex) + Matrix(_colIndex, _rowIndex)
+            Next
+        Next
         ' COPY THE (TRIANGULAR RECTTANGLE) UP SIDE DOWN
         For _rowIndex = 1 To ColumnCount
             For _colIndex = 1 To ColumnCount
