@@ -54,6 +54,7 @@ Partial Friend NotInheritable Class MainForm5
         Me.FirstPanel.Size = New System.Drawing.Size(560, 280)
         Me.SecondDataGrid.ContextMenuStrip = Me.FourthContextMenu
         Me.SecondDataGrid.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SecondDataGrid.AllowUserToAddRows = False
         Me.SecondPanel.Location = New System.Drawing.Point(8, 264)
         Me.SecondPanel.Size = New System.Drawing.Size(560, 280)
         Me.SecondPanel.Visible = False

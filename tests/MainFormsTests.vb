@@ -250,6 +250,27 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The records grid offers no blank row to type into: moving to its last row and back
+        ''' keeps each cell's value (RememberCellValue takes it as text).</summary>
+        <Fact>
+        Public Sub RecordsGridLastRowIsARecord()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm5()
+                Dim records As New DataTable()
+                records.Columns.Add("Title") : records.Columns.Add("Author")
+                records.Rows.Add("Ulysses", "Joyce") : records.Rows.Add("Emma", "Austen")
+                ShowWithoutServer(form)
+                Dim grid As DataGridView = form.SecondDataGrid
+                grid.DataSource = records
+                Assert.Null(Record.Exception(Sub()
+                                                 grid.CurrentCell = grid.Rows(grid.Rows.Count - 1).Cells(1)
+                                                 grid.CurrentCell = grid.Rows(0).Cells(1)
+                                             End Sub))
+                Assert.Equal(2, records.Rows.Count)
+                form.Close()
+            End Using
+        End Sub
+
         ''' <summary>MainForm10.41's third option opens the RQA window (CanRun set) right after
         ''' ReportBuilder.BuildReport has left its measures in ekz(21..32): the window shows them.</summary>
         <Fact>
