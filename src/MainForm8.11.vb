@@ -501,6 +501,17 @@ Partial Friend NotInheritable Class MainForm8
 
     End Sub
 
+    Private Sub btnPltConcordCommand_Click(sender As System.Object, e As System.EventArgs) Handles GetMenuItem46.Click
+
+        Dim locfrmNum As Short = AppState.FormNumber
+        AppState.FormNumber = 6
+        Cursor.Current = Cursors.WaitCursor
+        HandleMenuCommand(Me, New System.EventArgs())
+        AppState.FormNumber = locfrmNum
+        Cursor.Current = Cursors.Default
+
+    End Sub
+
 #End Region
 
 End Class
