@@ -306,6 +306,7 @@ Partial Friend NotInheritable Class MainForm7
         Me.ItemsList.Size = New System.Drawing.Size(420, 300)
         Me.ResultsGrid.Size = New System.Drawing.Size(600, 300)
         Me.ResultsGrid.AllowUserToAddRows = False
+        Me.ResultsGrid.AllowUserToDeleteRows = False
         Me.WordsGrid.Size = New System.Drawing.Size(600, 300)
         Me.WordsGrid.AllowUserToAddRows = False
         Me.DataGridView_codified_0.Size = New System.Drawing.Size(300, 150)

@@ -394,10 +394,8 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>The button under the list's save button saves the word list (it turns on and off with
-        ''' the list): a click goes on to the save dialog and the window stays open.</summary>
-        <Fact>
-        Public Sub WordWindowListButtonSavesTheListAndLeavesTheWindowOpen()
+        ''' <summary>Shows a word window, whose load stops at the missing database, and runs the action on it.</summary>
+        Private Shared Sub WithShownWordWindow(action As Action(Of MainForm7))
             AppState.HasError = False
             Dim form As New MainForm7()
             Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
@@ -406,17 +404,42 @@ Namespace GalleFen.Tests
             Try
                 form.Show()
                 Application.DoEvents()
-                form.ItemsList.Columns.Add("word") : form.ItemsList.Items.Add("alpha")
-                form.ItemsList.Enabled = True : form.CloseButton.Enabled = True
-                ' Mono rejects the dialog's hidden filter, so going on shows as that failure.
-                Dim failure As Exception = Record.Exception(Sub() GetType(Control).GetMethod("OnClick", Flags).Invoke(form.CloseButton, {EventArgs.Empty}))?.InnerException
-                Assert.IsType(Of ArgumentException)(failure)
-                Assert.Contains("set_Filter", failure.StackTrace)
-                Assert.False(form.IsDisposed)
+                action(form)
             Finally
                 form.Hide() : form.Dispose()
                 RemoveHandler Application.ThreadException, stopped
             End Try
+        End Sub
+
+        ''' <summary>The button under the list's save button saves the word list (it turns on and off with
+        ''' the list): a click goes on to the save dialog and the window stays open.</summary>
+        <Fact>
+        Public Sub WordWindowListButtonSavesTheListAndLeavesTheWindowOpen()
+            WithShownWordWindow(Sub(form)
+                                    form.ItemsList.Columns.Add("word") : form.ItemsList.Items.Add("alpha")
+                                    form.ItemsList.Enabled = True : form.CloseButton.Enabled = True
+                                    ' Mono rejects the dialog's hidden filter, so going on shows as that failure.
+                                    Dim failure As Exception = Record.Exception(Sub() GetType(Control).GetMethod("OnClick", Flags).Invoke(form.CloseButton, {EventArgs.Empty}))?.InnerException
+                                    Assert.IsType(Of ArgumentException)(failure)
+                                    Assert.Contains("set_Filter", failure.StackTrace)
+                                    Assert.False(form.IsDisposed)
+                                End Sub)
+        End Sub
+
+        ''' <summary>The Delete key leaves the result grid's rows in place: the chart and table jobs read
+        ''' every row of the table it shows.</summary>
+        <Fact>
+        Public Sub WordWindowResultRowsStayWhenDeleteIsPressed()
+            WithShownWordWindow(Sub(form)
+                                    Dim results As New DataTable()
+                                    results.Columns.Add("word") : results.Columns.Add("a", GetType(Integer))
+                                    For Each word As String In {"alpha", "beta", "gamma"} : results.Rows.Add(word, 1) : Next
+                                    results.AcceptChanges()
+                                    form.ResultsGrid.DataSource = results
+                                    form.ResultsGrid.ClearSelection() : form.ResultsGrid.Rows(1).Selected = True
+                                    GetType(Control).GetMethod("OnKeyDown", Flags).Invoke(form.ResultsGrid, {New KeyEventArgs(Keys.Delete)})
+                                    Assert.All(results.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(DataRowState.Unchanged, r.RowState))
+                                End Sub)
         End Sub
 
         ''' <summary>The word table's z-score colours span its own values: no empty row for typing counts as
