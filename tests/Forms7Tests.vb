@@ -370,32 +370,22 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub WordWindowGridMenuSavesUnderTheNameOfTheChosenItem()
             Dim folder As String = ExportFolder()
-            ' Unregistered, as the builder tests before may leave it otherwise: the load's installation check then asks nothing.
-            AppState.HasError = False
-            Dim form As New MainForm7()
-            ' The load stops at the missing database; the grids are shown by then.
-            Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
-                                                                   End Sub
-            AddHandler Application.ThreadException, stopped
-            Try
-                form.Show()
-                Application.DoEvents()
-                form.ResultsGrid.DataSource = Nothing : form.ResultsGrid.Columns.Clear()
-                form.ResultsGrid.Columns.Add("word", "word") : form.ResultsGrid.Columns.Add("count", "count")
-                form.ResultsGrid.Rows.Add("alpha", "3") : form.ResultsGrid.Rows.Add("beta", "2")
-                AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
-                Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3"}, File.ReadAllLines(IO.Path.Combine(folder, "858322129")).Take(2))
-                Assert.False(File.Exists(IO.Path.Combine(folder, "858412929")))
-                ' The menu's handler exports the grid of the chosen tab: each of the three grids offers it.
-                Assert.All({form.ResultsGrid, form.DataGridView2, form.DataGridView3}, Sub(g) Assert.Same(form.ContextMenu1, g.ContextMenuStrip))
-            Finally
-                form.Hide() : form.Dispose()
-                RemoveHandler Application.ThreadException, stopped
-            End Try
+            WithShownWordWindow(Sub(form)
+                                    form.ResultsGrid.DataSource = Nothing : form.ResultsGrid.Columns.Clear()
+                                    form.ResultsGrid.Columns.Add("word", "word") : form.ResultsGrid.Columns.Add("count", "count")
+                                    form.ResultsGrid.Rows.Add("alpha", "3") : form.ResultsGrid.Rows.Add("beta", "2")
+                                    AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
+                                    Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3"}, File.ReadAllLines(IO.Path.Combine(folder, "858322129")).Take(2))
+                                    Assert.False(File.Exists(IO.Path.Combine(folder, "858412929")))
+                                    ' The menu's handler exports the grid of the chosen tab: each of the three grids offers it.
+                                    Assert.All({form.ResultsGrid, form.DataGridView2, form.DataGridView3}, Sub(g) Assert.Same(form.ContextMenu1, g.ContextMenuStrip))
+                                End Sub)
         End Sub
 
-        ''' <summary>Shows a word window, whose load stops at the missing database, and runs the action on it.</summary>
+        ''' <summary>Shows a word window, whose load stops at the missing database (the grids are shown by
+        ''' then), and runs the action on it.</summary>
         Private Shared Sub WithShownWordWindow(action As Action(Of MainForm7))
+            ' Unregistered, as the builder tests before may leave it otherwise: the load's installation check then asks nothing.
             AppState.HasError = False
             Dim form As New MainForm7()
             Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)

@@ -216,8 +216,8 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>Clicking a record puts its title and author in the criteria list once; the
-        ''' list menu's remove entry takes the selected one out again.</summary>
+        ''' <summary>The records grid has no blank row; clicking a record puts its title and author in the
+        ''' criteria list once; the list menu's remove entry takes the selected one out again.</summary>
         <Fact>
         Public Sub RecordClickFillsTheCriteriaListAndTheMenuRemovesIt()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -227,6 +227,8 @@ Namespace GalleFen.Tests
                 records.Rows.Add("Ulysses", "Joyce")
                 ShowWithoutServer(form)
                 form.SecondDataGrid.DataSource = records
+                ' The grid's last row is the record: a blank row's nulls threw on the move back (RememberCellValue).
+                form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(form.SecondDataGrid.Rows.Count - 1).Cells(1)
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(1)
                 Dim click As New DataGridViewCellEventArgs(1, 0)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
@@ -246,27 +248,6 @@ Namespace GalleFen.Tests
                 ' It disables the group the lock keeps; the lock stays within reach, to be lifted there.
                 Assert.False(form.ThirdGroupBox.Enabled)
                 Assert.True(form.LockCheckBox.Enabled)
-                form.Close()
-            End Using
-        End Sub
-
-        ''' <summary>The records grid offers no blank row to type into: moving to its last row and back
-        ''' keeps each cell's value (RememberCellValue takes it as text).</summary>
-        <Fact>
-        Public Sub RecordsGridLastRowIsARecord()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Using form As New MainForm5()
-                Dim records As New DataTable()
-                records.Columns.Add("Title") : records.Columns.Add("Author")
-                records.Rows.Add("Ulysses", "Joyce") : records.Rows.Add("Emma", "Austen")
-                ShowWithoutServer(form)
-                Dim grid As DataGridView = form.SecondDataGrid
-                grid.DataSource = records
-                Assert.Null(Record.Exception(Sub()
-                                                 grid.CurrentCell = grid.Rows(grid.Rows.Count - 1).Cells(1)
-                                                 grid.CurrentCell = grid.Rows(0).Cells(1)
-                                             End Sub))
-                Assert.Equal(2, records.Rows.Count)
                 form.Close()
             End Using
         End Sub
