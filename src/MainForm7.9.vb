@@ -8,7 +8,7 @@ Partial Friend NotInheritable Class MainForm7
     ''' tables, asks for a file, writes at most 100 contexts with marked keywords, mirrors them in
     ''' reportTextBox and opens the file.
     ''' </summary>
-    Private Sub ExportReport() Handles ReportButton.Click
+    Private Sub ExportReport() Handles ReportButton.Click, HelpButton.Click
         Dim recordCount As Integer
         Dim position As Integer
         Dim wordCount As Integer

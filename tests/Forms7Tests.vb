@@ -416,6 +416,17 @@ Namespace GalleFen.Tests
                                 End Sub)
         End Sub
 
+        ''' <summary>The contexts button (the old block's SaveContext, which the contexts report greys when
+        ''' it finds none) runs that report: a click reaches its first read and the window stays open.</summary>
+        <Fact>
+        Public Sub WordWindowContextsButtonRunsTheContextsReport()
+            WithShownWordWindow(Sub(form)
+                                    Dim failure As Exception = Record.Exception(Sub() GetType(Control).GetMethod("OnClick", Flags).Invoke(form.HelpButton, {EventArgs.Empty}))?.InnerException
+                                    Assert.Contains("ExportReport", failure?.StackTrace)
+                                    Assert.False(form.IsDisposed)
+                                End Sub)
+        End Sub
+
         ''' <summary>The Delete key leaves the result grid's rows in place: the chart and table jobs read
         ''' every row of the table it shows.</summary>
         <Fact>
