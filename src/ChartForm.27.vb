@@ -29,6 +29,7 @@ Partial Friend NotInheritable Class ChartForm
 
         If AppState.eky = False Then Exit Sub
 
+        RefreshTimer.Enabled = False
         ResetColorButton.Enabled = False
         ColorButton.Enabled = False
         FontButton.Enabled = False

@@ -215,6 +215,25 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The text view the tab combo and gallery item 13 open stops a running slideshow before it
+        ''' turns the slideshow's buttons off, as the grid and report views do: its ticks no longer bring
+        ''' the chart back over the text.</summary>
+        <Fact>
+        Public Sub TextViewStopsTheSlideshow()
+            Dim path As String = IO.Path.GetTempFileName()
+            IO.File.WriteAllText(path, "text of the corpus")
+            Using form As New ChartForm()
+                AppState.eky = True : AppState.enh = path
+                form.FontCombo.Items.Add("text") : form.FontCombo.SelectedIndex = 0
+                form.RefreshTimer.Enabled = True
+                Raise(form, "LoadTabData", form.FontCombo, EventArgs.Empty)
+                Assert.Equal("text of the corpus", form.RichTextBox.Text.TrimEnd())
+                Assert.False(form.RefreshTimer.Enabled)
+            End Using
+            AppState.eky = False
+            IO.File.Delete(path)
+        End Sub
+
         ''' <summary>In locked mode the report step a report has just run (GenerateReport leaves 1414)
         ''' is skipped once, closing the progress window the chart's load showed.</summary>
         <Fact>
