@@ -179,6 +179,7 @@ Friend NotInheritable Partial Class GalleryForm
                 ' Outside ViewMode 2, an empty palette list leaves nothing to chart. The form
                 ' closes and then shows the message, and the rest of the load is skipped.
                 If PaletteComboBox.Items.Count < 1 Then
+                    AppState.EventsEnabled = True
                     Close()
                     MsgBox(AppState.Messages(821) & StringTable2.GetString(858402043) & AppState.Messages(951), MsgBoxStyle.Exclamation, StringTable2.GetString(858396743))
                     Exit Sub
