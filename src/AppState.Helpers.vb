@@ -603,9 +603,6 @@ Partial Module AppState
     Public Sub leggoexcel(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub
-    Public Sub readRecordset(ByVal sql As String, ByRef result As Object)
-        ReadScalar(sql, result)
-    End Sub
     Public Sub QueryScalarValue(ByVal sql As String, ByRef result As Object)
         ReadScalar(sql, result)
     End Sub

@@ -144,7 +144,7 @@ Partial Friend NotInheritable Class ExportForm
             AppState.ProbePath = StringTable2.GetString(858762710)
         End If
         AppState.ProbeLength = 0
-        AppState.readRecordset(AppState.ProbePath, AppState.ProbeLength) : Su = AppState.ProbeLength
+        AppState.CountRows(AppState.ProbePath, AppState.ProbeLength) : Su = AppState.ProbeLength
         ' Nothing is exported when this read reports zero records.
         If Su = 0 Then Exit Sub
 
