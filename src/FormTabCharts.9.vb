@@ -89,7 +89,7 @@ Partial Public Class FormTabCharts
         AppState.AssignManyItems(pesgo)
         SetPesgoControl(CType(pesgo, Gigasoft.ProEssentials.Pesgo))
         pesgo = GetPesgoControl()
-        ChartConfigurator.ConfigureChart(pesgo, itemNames_label, items_coord, itemy_coord, totF, s, check, "Global")
+        ChartConfigurator.ConfigureChart(pesgo, tempString, items_coord, itemy_coord, totF, s, check, "Global")
         SetPesgoControl(CType(pesgo, Gigasoft.ProEssentials.Pesgo))
 
         With GetPesgoControl()
