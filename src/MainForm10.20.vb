@@ -653,7 +653,6 @@ Partial Class MainForm10
 
         SetPrimaryChart.PeUserInterface.HotSpot.Data = True
 
-        Dim titleSuffix As Object
         If AnalysisScope = 1 Then
             ' Any dot in the formatted threshold is shown as a comma.
             SetPrimaryChart.PeString.MainTitle = Messages(701) & Replace(Format(ThresholdValue, "....."), ".", ",")
