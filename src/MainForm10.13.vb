@@ -488,8 +488,8 @@ Partial Friend NotInheritable Class MainForm10
                 AppState.ReadProbe(AppState.ProbePath, AppState.ProbeLength)
                 Me.PageOffset = CInt(AppState.ProbeLength)
                 ' The probe length offsets the submenu into the label list. An offset of 10 with
-                ' submenu 1 reads _itemLabels(10).
-                AppState.ekz(8) = _itemLabels(Me.PageOffset + [as].SubmenuIndex - 1)
+                ' submenu 1 reads _itemLabels(11).
+                AppState.ekz(8) = _itemLabels(Me.PageOffset + [as].SubmenuIndex)
                 Me.ConfirmCurrentActionAlt()
 
             End If
