@@ -805,7 +805,7 @@ Partial Module DataImportModule
                 AppState.ProbePath = StringTable2.awk(857858159) & lateResult & StringTable2.awk(857858899)
             End If
             AppState.ProbeLength = 0
-            AppState.err(AppState.ProbePath, AppState.ProbeLength)
+            AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
             hits = CInt(AppState.ProbeLength)
             If hits < 1 Then
                 callArgs = New Object() {keyValue} : copyBack = New Boolean() {True}
