@@ -149,8 +149,8 @@ Partial Module DataImportModule
                                                 Ff = 999
                                             Else
                                                 Ff = Int(Math.Round(Val(fles.Rows(q)(1))))
+                                                If Val(fles.Rows(q)(1)) - Ff >= 0.5 Then Ff += 1
                                             End If
-                                            If Val(fles.Rows(q)(1)) - Ff >= 0.5 Then Ff += 1
                                         Else
                                             Ff = fles.Rows(q)(1)
                                         End If
