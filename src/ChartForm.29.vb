@@ -136,12 +136,17 @@ Partial Friend NotInheritable Class ChartForm
                 CB_UPDATER_Situation.Items.Add(AppState.Messages(1223))
                 CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
                 CB_UPDATER_Situation.Items.Add(AppState.Messages(1248))
-                AppState.ProbePath = StringTable2.GetString(858377782)
-                AppState.ProbeSize = 0
-                AppState.CountRows(AppState.ProbePath, AppState.ProbeSize)
-                ' The extra mode is offered only when the item count is 3000 or less.
-                If AppState.ProbeSize <= 3000 Then
-                    CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
+                If AppState._isLocked = False Then
+                    AppState.ProbePath = StringTable2.GetString(858506473) : AppState.ProbeLength = 0 : AppState.ReadRowCount(AppState.ProbePath, AppState.ProbeLength)
+                    If AppState.ProbeLength <= 3000 And AppState.ekz(1) <> StringTable2.GetString(858377767) Then CB_UPDATER_Situation.Items.Add(AppState.Messages(308))
+                Else
+                    AppState.ProbePath = StringTable2.GetString(858377782)
+                    AppState.ProbeSize = 0
+                    AppState.CountRows(AppState.ProbePath, AppState.ProbeSize)
+                    ' The extra mode is offered only when the item count is 3000 or less.
+                    If AppState.ProbeSize <= 3000 Then
+                        CB_UPDATER_Situation.Items.Add(AppState.Messages(1360))
+                    End If
                 End If
                 CB_UPDATER_Situation.Text = AppState.Messages(266)
 
