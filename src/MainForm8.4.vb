@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class MainForm8
     Private Sub SelectRegion(ByVal sender As Object, ByVal e As EventArgs) Handles SetComboBox29.SelectionChangeCommitted
 
         ' Selection changes are ignored until the application reports that it is ready.
-        If Not AppState.IsReady Then : Exit Sub : End If
+        If Not AppState.EventsEnabled Then : Exit Sub : End If
 
         Select Case Me.SetComboBox29.Text
 

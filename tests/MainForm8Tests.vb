@@ -333,7 +333,7 @@ Namespace GalleFen.Tests
         Public Sub LanguageListSecondEntryChoosesUnitFour()
             Dim culture As String = AppState.CultureName
             Using form As MainForm8 = NewMainForm(1)
-                AppState.IsReady = True
+                AppState.IsReady = False : AppState.EventsEnabled = True
                 Try
                     form.SetComboBox29.Items.AddRange({858351330, 858351340, 858351358, 858351305}.Select(Function(id) CObj(StringTable2.GetString(id))).ToArray())
                     form.SetComboBox29.SelectedIndex = 1
