@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class MainForm9
 
         If Not IsPreloaded Then
             If Val(Trim(LayoutComboBox.Text)) < 1 Or Val(Trim(LayoutComboBox.Text)) > _counterA Then MsgBox(Messages(835)) : LayoutComboBox.Focus() : FileClose(2) : Exit Sub
-            If Val(Trim(ModeComboBox.Text)) < 1 Or Val(Trim(ModeComboBox.Text)) > _counterA Then MsgBox(Messages(919)) : ModeComboBox.Focus() : FileClose(2) : Exit Sub
+            If Val(Trim(ModeComboBox.Text)) < 1 Or Val(Trim(ModeComboBox.Text)) >= _counterA Then MsgBox(Messages(919)) : ModeComboBox.Focus() : FileClose(2) : Exit Sub
         End If
 
         ' For example, lower 1 and upper 2 give cop3 = 1, cop4 = 2, cop5 = 3.
