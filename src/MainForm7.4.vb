@@ -345,6 +345,7 @@ Partial Friend NotInheritable Class MainForm7
 
         ConfirmButton.Enabled = False
         SaveButton.Enabled = True
+        HelpButton.Enabled = True
         InfoLabel.Text = UCase(AppState.Messages(1520)) & StringTable2.GetString(858392945) & UCase(AppState.Messages(1427))
         HintLabel.Visible = False
         SaveButton.BackColor = Color.Gold
