@@ -167,7 +167,11 @@ Partial Friend NotInheritable Class ChartForm
         Dim labelFlag As Short = 0
         If AppState.FileExists(_filePaths(1)) Then labelFlag = 1
         If labelFlag = 1 Then
-            AppState.ProbePath = StringTable2.GetString(858690426)
+            If Not AppState._isLocked Then
+                AppState.ProbePath = StringTable2.GetString(858690426)
+            Else
+                AppState.ProbePath = StringTable2.GetString(858691355)
+            End If
             Dim labelTable As DataTable = AppState.GetTable(AppState.ProbePath)
             For _rowIndex = 1 To labelTable.Rows.Count
                 Labels(_rowIndex) = CType(labelTable.Rows(_rowIndex - 1).Item(1), String)
