@@ -531,9 +531,10 @@ Partial Public Class FormBuilder
                 Else
                     txtOutput.ForeColor = Color.Black
                     corpusLength = corpusText.Length
-                    ' When this check fails, the method returns before the progress bar and export
-                    ' button are reset at the end.
+                    ' When this check fails, the method returns before the progress bar is reset at
+                    ' the end; the export button comes back on, as at the export's other exits.
                     If Not AppState.CheckLengthLimit(corpusLength) Then
+                        btnExportExcel.Enabled = True
                         Exit Sub
                     End If
 
