@@ -386,6 +386,9 @@ Partial Friend NotInheritable Class MainForm8
             AppState.ReadMode = 0
             Me.ToolbarPanel.Visible = False
             Me.ContentPanel.Visible = True
+            Me.CategoryCaption.Visible = True
+            Me.ResultsGrid.Visible = True
+            Me.GridPanel.Visible = True
             Me.ToolbarPanel.Refresh()
             System.Windows.Forms.Cursor.Current = Cursors.Default
             Me.HeaderPanel.Visible = True
