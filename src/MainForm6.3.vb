@@ -505,7 +505,7 @@ Partial Friend NotInheritable Class MainForm6
 
             ' GetFormCountBox holds a value written with Str, which has a leading space. Val
             ' ignores it, so " 6200" reads as 6200.
-            If ScopeRadioOne.Checked And Val(GetFormCountBox.Text) > 5000 Then
+            If ScopeRadioOne.Checked And ModeRadioOne.Checked And Val(GetFormCountBox.Text) > 5000 Then
                 ScopeRadioTwo.Checked = True
                 ' Returning early skips the resets at the end of this handler.
                 Exit Sub
