@@ -150,9 +150,10 @@ Partial Friend NotInheritable Class GalleryForm
         ShowBubbleChart()
     End Sub
 
-    ''' <summary>Shows the word list of the chosen table again.</summary>
+    ''' <summary>Shows the word list of the chosen table again; with the table list off (no database), the
+    ''' load's list stays.</summary>
     Private Sub NButtonSeeDictionary_Click(ByVal sender As Object, ByVal e As EventArgs)
-        OnPaletteSelected(PaletteComboBox, e)
+        If PaletteComboBox.Enabled Then OnPaletteSelected(PaletteComboBox, e)
     End Sub
 
     ''' <summary>Opens the selected word of the list for editing.</summary>

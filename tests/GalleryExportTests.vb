@@ -37,6 +37,31 @@ Namespace GalleFen.Tests
             File.Delete(path)
         End Sub
 
+        ''' <summary>Without a database the load shows the analysis's words with the table list, the list
+        ''' and the confirm button off (GalleryForm.3:148-151, 209-247); the fourth item keeps those words
+        ''' and leaves the analysis items free.</summary>
+        <Fact>
+        Public Sub SeeDictionaryKeepsTheWordsWithoutATableList()
+            Using form As New GalleryForm()
+                AppState.CorpusMode = 0
+                Run(form, GetType(GalleryForm), "RebuildGalleryItems")
+                Dim confirm As Control = DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control)
+                confirm.Enabled = False
+                form.PaletteComboBox.Enabled = False
+                form.SeriesListView.Columns.Add("w")
+                For Each word In {"alpha", "beta", "gamma"}
+                    form.SeriesListView.Items.Add(word)
+                Next
+                form.SeriesListView.Enabled = False
+                AppState.EventsEnabled = True
+                Dim panel As Nevron.UI.WinForm.Controls.NGalleryPanel = form.GetGalleryPanel
+                panel.Size = New Size(90, 90 * panel.Items.Count)
+                Run(panel, GetType(Control), "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 45, 3 * 90 + 45, 0))
+                Assert.Equal(3, form.SeriesListView.Items.Count)
+                Assert.False(confirm.Enabled)
+            End Using
+        End Sub
+
         ''' <summary>The import's analysis mode 2 gives the nine items of the corpus gallery.</summary>
         <Fact>
         Public Sub AnalysisModeTwoGivesTheCorpusGallery()
