@@ -469,6 +469,7 @@ Partial Friend NotInheritable Class GalleryForm
 
                 AppState.SelectionLevel = 3
                 AppState.SelectionFlags(1) = 2
+                AppState.ViewMode = 2
 
                 RunReport()
 
