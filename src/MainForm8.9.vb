@@ -338,6 +338,7 @@ Partial Friend NotInheritable Class MainForm8
                         ' SaveState, so the view reflects the saved state.
                         RefreshForm()
                         Me.WindowState = FormWindowState.Maximized
+                        AppState.ImportState = 0
                         Me.Refresh()
                         AppState.AnalysisActive = 0
                         AppState.SaveState()
