@@ -177,15 +177,20 @@ Partial Public Class FormBuilder
     ''' <summary>Lists the distinct values (modes) of the chosen variable.</summary>
     Private Sub lbVars_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lbVars.SelectedIndexChanged
         If lbVars.SelectedIndex < 0 OrElse m_ExcelTableVariables Is Nothing OrElse Not m_ExcelTableVariables.Columns.Contains(lbVars.Text) Then Return
-        m_MyModesTable = m_ExcelTableVariables.DefaultView.ToTable(True, lbVars.Text)
-        ' Rows that hold values of other variables are blank here: they are dropped, as the variable
-        ' manager's list drops them.
-        Dim values = m_MyModesTable.AsEnumerable().Where(Function(line) Convert.ToString(line(0)).Trim <> String.Empty)
-        If values.Any() Then m_MyModesTable = values.CopyToDataTable()
-        m_MyModesTable.DefaultView.Sort = lbVars.Text
-        lbModes.DataSource = Nothing
-        lbModes.DisplayMember = lbVars.Text
-        lbModes.DataSource = m_MyModesTable
+        Try
+            m_MyModesTable = m_ExcelTableVariables.DefaultView.ToTable(True, lbVars.Text)
+            ' Rows that hold values of other variables are blank here: they are dropped, as the variable
+            ' manager's list drops them.
+            Dim values = m_MyModesTable.AsEnumerable().Where(Function(line) Convert.ToString(line(0)).Trim <> String.Empty)
+            If values.Any() Then m_MyModesTable = values.CopyToDataTable()
+            m_MyModesTable.DefaultView.Sort = lbVars.Text
+            lbModes.DataSource = Nothing
+            lbModes.DisplayMember = lbVars.Text
+            lbModes.DataSource = m_MyModesTable
+        Catch ex As Exception
+            lbModes.DataSource = Nothing
+            MessageBox.Show(StringLookup.awk(857894322) & ex.Message)
+        End Try
     End Sub
 
     ''' <summary>Shows the texts of the rows whose chosen variable has the chosen mode.</summary>

@@ -615,6 +615,22 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A variable whose column name holds a comma (a quoted CSV header field) is listed by the value
+        ''' list as the variable manager lists it: a failure shows message 857894322 and leaves the list unbound.</summary>
+        <Fact>
+        Public Sub AVariableNamedWithACommaDoesNotThrowFromTheValueList()
+            Dim builder As FormBuilder = BuilderOf("""city, state"",Text", """Rome, RM"",t1", """Milan, MI"",t2", """Rome, RM"",t3")
+            Assert.Equal("city, state", builder.gvExcel.Columns(1).Name)
+            builder.gvSelCols.Rows(0).Cells(2).Value = TextRole
+            builder.gvSelCols.Rows(0).Cells(1).Value = VariableRole
+            Assert.Equal({"city, state"}, builder.lbVars.Items.Cast(Of String)())
+            Dim shown = ShownBy(Sub() builder.lbVars.SelectedIndex = 0)
+            Assert.Single(shown)
+            Assert.StartsWith("857894322", shown(0))
+            Assert.Null(builder.lbModes.DataSource)
+            builder.Close()
+        End Sub
+
         ''' <summary>A builder showing a CSV of the given lines (the first names the columns), the file named in OpenDialogTemplate.</summary>
         Private Shared Function BuilderOf(ParamArray lines() As String) As FormBuilder
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
