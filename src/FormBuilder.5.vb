@@ -91,29 +91,35 @@ Partial Public Class FormBuilder
     Private Sub LoadSelectedTable(ByVal sender As Object, ByVal e As EventArgs) Handles BtnSixth.Click
         Dim ext As String = System.IO.Path.GetExtension(_currentFilePath).ToUpper
         Dim table As New DataTable
-        If ext = ".TXT" Then
-            table.Columns.Add(System.IO.Path.GetFileNameWithoutExtension(_currentFilePath))
-            For Each line As String In System.IO.File.ReadAllLines(_currentFilePath)
-                If line.Trim <> String.Empty Then table.Rows.Add(line)
-            Next
-        ElseIf ext = ".CSV" Then
-            Using parser As New FileIO.TextFieldParser(_currentFilePath)
-                parser.SetDelimiters((",;" & ControlChars.Tab & "|:.").Substring(Math.Max(GetComboBoxSlot42().SelectedIndex, 0), 1))
-                For Each name As String In parser.ReadFields()
-                    table.Columns.Add(name)
+        Try
+            If ext = ".TXT" Then
+                table.Columns.Add(System.IO.Path.GetFileNameWithoutExtension(_currentFilePath))
+                For Each line As String In System.IO.File.ReadAllLines(_currentFilePath)
+                    If line.Trim <> String.Empty Then table.Rows.Add(line)
                 Next
-                While Not parser.EndOfData
-                    table.Rows.Add(parser.ReadFields())
-                End While
-            End Using
-        Else
-            ' The same providers as GetSheetNames.
-            Dim source As String = If(ext = ".XLS", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=", "Provider=Microsoft.Ace.OLEDB.12.0;Data Source=") & _currentFilePath
-            If ext <> ".XLS" AndAlso ext <> ".MDB" Then source &= ";Extended Properties=dBase IV"
-            Using adapter As New OleDb.OleDbDataAdapter("SELECT * FROM [" & GetComboBoxSlot42().Text & "]", source)
-                adapter.Fill(table)
-            End Using
-        End If
+            ElseIf ext = ".CSV" Then
+                Using parser As New FileIO.TextFieldParser(_currentFilePath)
+                    parser.SetDelimiters((",;" & ControlChars.Tab & "|:.").Substring(Math.Max(GetComboBoxSlot42().SelectedIndex, 0), 1))
+                    For Each name As String In parser.ReadFields()
+                        table.Columns.Add(name)
+                    Next
+                    While Not parser.EndOfData
+                        table.Rows.Add(parser.ReadFields())
+                    End While
+                End Using
+            Else
+                ' The same providers as GetSheetNames.
+                Dim source As String = If(ext = ".XLS", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=", "Provider=Microsoft.Ace.OLEDB.12.0;Data Source=") & _currentFilePath
+                If ext <> ".XLS" AndAlso ext <> ".MDB" Then source &= ";Extended Properties=dBase IV"
+                Using adapter As New OleDb.OleDbDataAdapter("SELECT * FROM [" & GetComboBoxSlot42().Text & "]", source)
+                    adapter.Fill(table)
+                End Using
+            End If
+        Catch fileException As Exception
+            RemoveExcelData()
+            MessageBox.Show(DecodeText(StringLookup.awk(858278113), StringLookup.awk(858278081)))
+            Return
+        End Try
 
         RemoveExcelData()
         m_ExcelTable = table

@@ -631,6 +631,27 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>A CSV row with more fields than the header (an unquoted comma in a text) is refused by the table
+        ''' button as the open button refuses a file it cannot read: grids cleared, message.</summary>
+        <Fact>
+        Public Sub ACsvTheTableButtonCannotReadIsRefusedWithoutAThrow()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
+            File.WriteAllLines(path, {"id,Text", "1,The cat sat", "2,The dog, the log"})
+            Dim builder As New FormBuilder()
+            builder.Show()
+            builder.OpenDialogTemplate.FileName = path
+            Run(builder, "LoadFile", path)
+            builder.BtnSixth.Enabled = True
+            Dim shown = ShownBy(Sub() builder.BtnSixth.PerformClick())
+            Assert.Single(shown)
+            Assert.StartsWith("858278081", shown(0))
+            Assert.Equal(0, builder.gvExcel.ColumnCount)
+            Assert.False(builder.btnExportExcel.Enabled)
+            builder.Close()
+            File.Delete(path)
+        End Sub
+
         ''' <summary>A builder showing a CSV of the given lines (the first names the columns), the file named in OpenDialogTemplate.</summary>
         Private Shared Function BuilderOf(ParamArray lines() As String) As FormBuilder
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
