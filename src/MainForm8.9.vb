@@ -332,6 +332,7 @@ Partial Friend NotInheritable Class MainForm8
                             AppState.emu = 2
                         End If
                         AppState.DialogOpen = True : AppState.AnalysisActive = 1 : AppState.IsIdle = False : AppState.ReadMode = 0 : AppState.StopRequested = False
+                        AppState.ImportState = 0
                         Dim cc As New GalleryForm : cc.WindowState = FormWindowState.Minimized
                         cc.ShowDialog(Me)
                         ' RefreshForm runs once right after the gallery closes and again after
