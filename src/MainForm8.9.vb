@@ -454,6 +454,7 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.ekz(1) = String.Empty
                 AppState.MedoidAnalysis = False
                 AppState.IsIdle = False
+                AppState.ImportState = 0
                 Dim helpFrm As New MainForm10 : helpFrm.WindowState = FormWindowState.Minimized : helpFrm.ShowDialog(Me)
                 RefreshForm()
                 Me.WindowState = FormWindowState.Maximized
