@@ -437,6 +437,7 @@ Partial Friend NotInheritable Class MainForm8
                     If ris = vbNo Then Exit Sub
                 End If
                 AppState.IsIdle = False
+                AppState.ImportState = 0
                 AppState.ExportMode = 2
                 ' ExportMode is 2 only while the export form is open modally, and it returns to 0
                 ' as soon as that form closes.
