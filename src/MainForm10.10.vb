@@ -64,8 +64,8 @@ Partial Friend NotInheritable Class MainForm10
                     System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
                     If NewButton.Text = String.Empty Or DeleteButton2.Text = String.Empty Then Exit Sub
                     '----------------------------------------------
-                    Dim p_1 As String = NewButton.Text
-                    Dim p_2 As String = DeleteButton2.Text
+                    Dim p_1 As String = Replace(NewButton.Text, "'", "''")
+                    Dim p_2 As String = Replace(DeleteButton2.Text, "'", "''")
                     Dim pPhrase As String = AppState.ekz(3)
                     '----------------------------------------------
                     AppState.ProbePath = StringTable2.GetString(858438014) + p_1 + StringTable2.GetString(858392976)
