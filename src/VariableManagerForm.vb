@@ -642,10 +642,10 @@ Public NotInheritable Class VariableManagerForm
         Dim dr As DataRow
         Try
             Dim attr As String = String.Empty
-            Dim reader As New XmlTextReader(kk)
+            Dim dt As New DataTable
+            Using reader As New XmlTextReader(kk)
             ' With no resolver, external resources referenced by the file are not fetched.
             reader.XmlResolver = Nothing
-            Dim dt As New DataTable
             ' Each variable element opens a column named by its attribute. Each value element then
             ' adds a row for the most recent column, so values must follow their variable element.
             While reader.Read
@@ -661,7 +661,7 @@ Public NotInheritable Class VariableManagerForm
                     dt.Rows.Add(dr)
                 End If
             End While
-            reader.Close()
+            End Using
 
             If dt.Rows.Count > 0 Then
                 For i_q As Integer = 0 To dt.Columns.Count - 1

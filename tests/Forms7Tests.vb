@@ -796,6 +796,19 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>A file the manager cannot read as a scheme is refused and left closed, so a scheme can be saved over it.</summary>
+        <Fact>
+        Public Sub ASchemeFileThatFailsToLoadIsLeftClosed()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Dim manager As VariableManagerForm = ManagerOn(builder)
+            Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
+            File.WriteAllText(path, "<a><b>unclosed")
+            Assert.Single(ShownBy(Sub() Run(manager, "LoadSchemeFromXml", path)))
+            File.WriteAllText(path, "<a/>")
+            manager.Close()
+            builder.Close()
+        End Sub
+
         ''' <summary>Applying a new variable that has a single value asks first; cancelling leaves the builder's variables as they were.</summary>
         <Fact>
         Public Sub VariableManagerAsksBeforeApplyingAVariableWithOneValue()
