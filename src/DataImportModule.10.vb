@@ -153,6 +153,7 @@ Partial Module DataImportModule
                 MsgBox(StringTable2.GetString(857830126) & Left(myLine, 200), MsgBoxStyle.Critical, StringTable2.GetString(858396743))
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 AppState.ValidationCode = 99
+                myFileStreamReader.Close()
                 Exit Sub
             End If
 
