@@ -91,9 +91,9 @@ Partial Friend NotInheritable Class MainForm8
 
             ' An entry is appended only when WhereInFile is 0, that is when no line matches.
             If WhereInFile = 0 Then
-              ' String.Format receives Environment.NewLine as its only argument, so any {0} in the
-              ' text becomes a line break.
-              File.AppendAllText(SS, String.Format(WorksheetOnly + StringTable2.GetString(858451712) + AppState.ResultText + StringTable2.GetString(858364708), Environment.NewLine))
+              ' String.Format receives Environment.NewLine as its only argument, so the {0} of the
+              ' closing piece becomes a line break; braces in the name and path are doubled to stay text.
+              File.AppendAllText(SS, String.Format(WorksheetOnly.Replace("{", "{{").Replace("}", "}}") + StringTable2.GetString(858451712) + AppState.ResultText.Replace("{", "{{").Replace("}", "}}") + StringTable2.GetString(858364708), Environment.NewLine))
             End If
 
             AppState.Progression()
