@@ -548,6 +548,7 @@ Public NotInheritable Class VariableManagerForm
     Private Sub LoadSchemeFromText(ByVal kk As String)
         Dim temp As String = String.Empty
         Dim isVarName As Boolean = True
+        Try
         ' Encoding.Default reads the file in the system's ANSI code page.
         Using sr As New StreamReader(kk, System.Text.Encoding.Default)
             temp = sr.ReadToEnd
@@ -634,6 +635,10 @@ Public NotInheritable Class VariableManagerForm
                 End If
             End Using
         End Using
+        Catch ex As Exception
+            MessageBox.Show(Me, Me.Translate(StringTable2.awk(857891203), StringTable2.awk(857890921)), _
+                         Me.Translate(StringTable2.awk(857890884), StringTable2.awk(857890854)))
+        End Try
 
     End Sub
 

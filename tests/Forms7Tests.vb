@@ -796,15 +796,18 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
-        ''' <summary>A file the manager cannot read as a scheme is refused and left closed, so a scheme can be saved over it.</summary>
+        ''' <summary>A file the manager cannot read as a scheme, XML or text (a tag line shorter than the cut), is refused with
+        ''' the XML loader's message, leaves the variables as they were and is left closed, so a scheme can be saved over it.</summary>
         <Fact>
-        Public Sub ASchemeFileThatFailsToLoadIsLeftClosed()
+        Public Sub ASchemeFileThatFailsToLoadIsRefusedAndLeftClosed()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             Dim manager As VariableManagerForm = ManagerOn(builder)
             Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
             File.WriteAllText(path, "<a><b>unclosed")
             Assert.Single(ShownBy(Sub() Run(manager, "LoadSchemeFromXml", path)))
-            File.WriteAllText(path, "<a/>")
+            File.WriteAllText(path, "#" & vbLf & "#### *Region_North" & vbLf)
+            Assert.Equal({"857890921"}, ShownBy(Sub() Run(manager, "LoadSchemeFromText", path)))
+            Assert.Equal({"Sex"}, CType(Member(manager, "lbVarsManager"), ListBox).Items.Cast(Of String)())
             manager.Close()
             builder.Close()
         End Sub
