@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
 
         ' This keeps k3 = k2 + 1 within the emq columns.
-        If GetQuaternaryComboBox().Text = AppState.emq Then
+        If Val(Trim(GetQuaternaryComboBox().Text)) = AppState.emq Then
             MsgBox(StringTable2.awk(858416595) & Str(AppState.emq), vbOKOnly)
             Exit Sub
         End If

@@ -16,7 +16,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
         ' The Z coordinate comes from the dimension after the second choice, so that choice must
         ' leave one dimension above it. With 5 dimensions the second choice may be at most 4.
-        If GetQuaternaryComboBox.Text = AppState.DimensionCount Then
+        If Val(Trim(GetQuaternaryComboBox.Text)) = AppState.DimensionCount Then
             MsgBox(StringTable2.GetText(858416595) & Str(AppState.DimensionCount))
             Exit Sub
         End If

@@ -17,8 +17,7 @@ Partial Friend NotInheritable Class GalleryForm
             Exit Sub
         End If
         ' The to period cannot be the last one, because the query also reads the period after it.
-        ' The string is compared to the number through VB's implicit conversion.
-        If MarkerComboBox.Text = AppState.emq Then
+        If Val(Trim(MarkerComboBox.Text)) = AppState.emq Then
             MsgBox(StringTable2.awk(858416595) + Str(AppState.emq))
             Exit Sub
         End If
@@ -151,7 +150,7 @@ Partial Friend NotInheritable Class GalleryForm
         If Val(Trim(LegendComboBox.Text)) >= Val(Trim(MarkerComboBox.Text)) Then
             Exit Sub
         End If
-        If MarkerComboBox.Text = AppState.emq Then
+        If Val(Trim(MarkerComboBox.Text)) = AppState.emq Then
             Exit Sub
         End If
         '

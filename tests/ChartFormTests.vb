@@ -388,6 +388,26 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The bubble chart of two dimensions reads the typed "to" dimension as its range checks do: a number
+        ''' run into another is refused by the range, and the last dimension typed with a comma is refused as the last.</summary>
+        <Fact>
+        Public Sub BubbleChartReadsTheTypedToDimensionAsItsRangeChecksDo()
+            AppState.DimensionCount = 5
+            AppState.Messages = Enumerable.Range(0, 2000).Select(Function(i) "m" & i).ToArray()
+            Try
+                Using form As New ChartForm()
+                    form.CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
+                    form.CB_UPDATER_Situation.SelectedIndex = 0
+                    form.TertiaryComboBox.Text = " 2" : form.QuaternaryComboBox.Text = "3 4"
+                    Assert.Equal({AppState.Messages(919)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    form.QuaternaryComboBox.Text = "5,0"
+                    Assert.Equal({StringTable2.awk(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                End Using
+            Finally
+                AppState.DimensionCount = 0
+            End Try
+        End Sub
+
         ''' <summary>With ALL DATA chosen, the refresh draws one subset and one point per cluster, as
         ''' BuildPlot2 does, and the slideshow's end (Limit) is the number of rows of the cluster
         ''' count's document list, which ExportMatrixReport reads row by row (ChartConfigurator.6); with
