@@ -149,6 +149,13 @@ Partial Public Class FormTabCharts
         GetPepcoControl().Height = Me.Height - GetToolStrip().Height * 2
         GetPegoControl().Height = Me.Height - GetToolStrip().Height * 2
         GetPesgoControl().Height = Me.Height - GetToolStrip().Height * 2
+        ' As after the load's own call above: a shown pie keeps its colours over the white.
+        If GetPepcoControl().Visible = True And GetPieButton().Enabled = True Then
+            GetPepcoControl().PeColor.Desk = Color.FromArgb(255, 102, 153, 255)
+            GetPepcoControl().PeColor.GraphBackground = Color.FromArgb(255, 102, 153, 255)
+            GetPepcoControl().PeColor.GraphForeground = Color.FromArgb(255, 255, 255, 255)
+            GetPepcoControl().Refresh()
+        End If
 
     End Sub
 

@@ -103,6 +103,27 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>In dark mode (set by MainForm8's load) a resized window keeps the pie's blue background under its
+        ''' white text, as the load keeps it after its own resize.</summary>
+        <Fact>
+        Public Sub PieKeepsItsColoursWhenTheWindowIsResized()
+            SetTargetChartInput()
+            AppState.DarkModeEnabled = True
+            AppState.ChartValues = {"", "2", "4", "6"}
+            AppState.ChartVarNames = {"", "a", "b", "c"}
+            Try
+                Using form As New FormTabCharts()
+                    form.Show()
+                    Raise(form, "DispatchChartCommand", form, EventArgs.Empty)
+                    form.Size = New Size(form.Width + 200, form.Height + 100)
+                    Assert.Equal(Color.FromArgb(255, 255, 255, 255), form.GetPepcoControl().PeColor.Text)
+                    Assert.Equal(Color.FromArgb(255, 102, 153, 255), form.GetPepcoControl().PeColor.Desk)
+                End Using
+            Finally
+                AppState.DarkModeEnabled = False
+            End Try
+        End Sub
+
         ''' <summary>The histogram button answers the window's plain section keys: a word-position
         ''' key draws the target chart from the row handed on.</summary>
         <Fact>
