@@ -83,6 +83,8 @@ Partial Friend NotInheritable Class MainForm7
         For i As Integer = 1 To 11 ' reset finestra thesauro
             WindowTexts(i) = String.Empty
         Next
+        ' The start form, taken off the taskbar by the load, is put back, as MainForm9 and MainForm10 do on closing.
+        FormHost.Forms.StartForm.ShowInTaskbar = True
         ' ContextualMode is cleared last, after it has chosen which release branch ran.
         ContextualMode = False ' elimina modalita' contestuale
     End Sub
