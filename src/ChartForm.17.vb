@@ -289,10 +289,10 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl.PeFont.MainTitle.Font = "Times New Roman"
         GraphControl.PeFont.SizeTitleCntl = 1.0F
         ' Each axis title carries the pole taken from [end] at that axis number.
-        GraphControl.PeString.SubTitle = "Coordinates on X: " & Str(CDbl(GetTertiaryComboBox.Text)) & " - pole " _
-            & String.Format(StringTable2.GetText(858409984), AppState.[end](CInt(CDbl(GetTertiaryComboBox.Text)))) _
-            & " , Coordinates on Y: " & Str(CDbl(GetQuaternaryComboBox.Text)) & " - pole " _
-            & String.Format(StringTable2.GetText(858409984), AppState.[end](CInt(CDbl(GetQuaternaryComboBox.Text)))) & "s"
+        GraphControl.PeString.SubTitle = "Coordinates on X: " & Str(Val(Trim(GetTertiaryComboBox.Text))) & " - pole " _
+            & String.Format(StringTable2.GetText(858409984), AppState.[end](CInt(Val(Trim(GetTertiaryComboBox.Text))))) _
+            & " , Coordinates on Y: " & Str(Val(Trim(GetQuaternaryComboBox.Text))) & " - pole " _
+            & String.Format(StringTable2.GetText(858409984), AppState.[end](CInt(Val(Trim(GetQuaternaryComboBox.Text))))) & "s"
 
         kap = 0
         ' Annotation slots are 0-based (kap) while the data arrays are 1-based, so kap always
@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class ChartForm
 
         ' Entries 1 and 2 of custom menu 1 are set to state 1 in three cases: the X axis is not
         ' below the Y axis, Y is the last factor, or there are 50 or more points.
-        If ((Val(Trim(GetTertiaryComboBox.Text)) >= Val(Trim(GetQuaternaryComboBox.Text))) Or (CDbl(GetQuaternaryComboBox.Text) = AppState.FactorCount) Or (RowsCount >= 50)) Then
+        If ((Val(Trim(GetTertiaryComboBox.Text)) >= Val(Trim(GetQuaternaryComboBox.Text))) Or (Val(Trim(GetQuaternaryComboBox.Text)) = AppState.FactorCount) Or (RowsCount >= 50)) Then
             GraphControl.PeUserInterface.Menu.CustomMenu(1, 1) = CType(1, CustomMenu)
             GraphControl.PeUserInterface.Menu.CustomMenu(1, 2) = CType(1, CustomMenu)
         End If
