@@ -443,6 +443,24 @@ Namespace GalleFen.Tests
                                 End Sub)
         End Sub
 
+        ''' <summary>F2 and typing leave the result grid's counts as they are: the chart, table and report
+        ''' buttons read the table it shows.</summary>
+        <Fact>
+        Public Sub WordWindowResultCountsStayWhenTypedOver()
+            WithShownWordWindow(Sub(form)
+                                    Dim results As New DataTable()
+                                    results.Columns.Add("word") : results.Columns.Add("a", GetType(Integer))
+                                    For Each word As String In {"alpha", "beta", "gamma"} : results.Rows.Add(word, 2) : Next
+                                    results.AcceptChanges()
+                                    form.ResultsGrid.DataSource = results
+                                    form.ResultsGrid.CurrentCell = form.ResultsGrid.Rows(1).Cells(1)
+                                    GetType(Control).GetMethod("OnKeyDown", Flags).Invoke(form.ResultsGrid, {New KeyEventArgs(Keys.F2)})
+                                    If form.ResultsGrid.IsCurrentCellInEditMode Then form.ResultsGrid.EditingControl.Text = "40" : form.ResultsGrid.EndEdit()
+                                    Assert.Equal(2, CInt(results.Rows(1)("a")))
+                                    Assert.All(results.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(DataRowState.Unchanged, r.RowState))
+                                End Sub)
+        End Sub
+
         ''' <summary>The word table's z-score colours span its own values: no empty row for typing counts as
         ''' zeros; the highest score is darkest, and the lowest band and a null cell (counted as 0) keep their colour.</summary>
         <Fact>
