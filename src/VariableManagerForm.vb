@@ -197,7 +197,7 @@ Public NotInheritable Class VariableManagerForm
                     For Each it As Object In Me.lbModesManager.Items
                         ' The comparison ignores case, so "male" is rejected when "Male" is
                         ' listed.
-                        If Me.lbModesManager.GetItemText(it).ToUpper = Me.txtAddMode.Text.ToUpper Then
+                        If Me.lbModesManager.GetItemText(it).Trim.ToUpper = Me.txtAddMode.Text.ToUpper Then
                             yes = True
                             Exit For
                         End If

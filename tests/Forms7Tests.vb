@@ -781,6 +781,22 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>The manager refuses a value typed again in another case when the listed one keeps a trailing space (as an
+        ''' Excel cell keeps it), as it refuses names: the corpus trims both into one value.</summary>
+        <Fact>
+        Public Sub VariableManagerRefusesAListedValueWithATrailingSpaceTypedAgain()
+            Dim builder As FormBuilder = BuilderOf("Sex,Text", "Roma,t1", "Milano,t2")
+            builder.m_ExcelTable.Rows(0)("Sex") = "Roma "
+            Dim manager As VariableManagerForm = ManagerOn(builder)
+            Dim values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
+            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Sex"
+            CType(Member(manager, "txtAddMode"), TextBox).Text = "roma"
+            Assert.Single(ShownBy(Sub() CType(Member(manager, "btnAddMode"), Button).PerformClick()))
+            Assert.Equal({"Milano", "Roma "}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
+            manager.Close()
+            builder.Close()
+        End Sub
+
         ''' <summary>A variable blank on every row, picked after another, shows none of the other's values (the add-value
         ''' check reads the list).</summary>
         <Fact>
