@@ -223,7 +223,7 @@ uscita:
         ' the flag only blocks a duplicate title and author pair.
         For _scanIndex = 0 To GetFileListBox().Items.Count - 1
             Dim voce As String = Trim(GetFileListBox().Items(_scanIndex).ToString)
-            Dim chiave As String = Titolo & StringTable2.GetString(858559468) & Autore
+            Dim chiave As String = Trim(Titolo & StringTable2.GetString(858559468) & Autore)
             If voce = chiave Then DdZg = 1
         Next _scanIndex '====================================================================================================
         If DdZg = 0 Then GetFileListBox().Items.Add(Titolo & StringTable2.GetString(858559468) & Autore)

@@ -217,14 +217,14 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The records grid has no blank row; clicking a record puts its title and author in the
-        ''' criteria list once; the list menu's remove entry takes the selected one out again.</summary>
+        ''' criteria list once, an author ending in a blank too; the list menu's remove entry takes the selected one out again.</summary>
         <Fact>
         Public Sub RecordClickFillsTheCriteriaListAndTheMenuRemovesIt()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             Using form As New MainForm5()
                 Dim records As New DataTable()
                 records.Columns.Add("Title") : records.Columns.Add("Author")
-                records.Rows.Add("Ulysses", "Joyce")
+                records.Rows.Add("Ulysses", "Joyce ")
                 ShowWithoutServer(form)
                 form.SecondDataGrid.DataSource = records
                 ' The grid's last row is the record: a blank row's nulls threw on the move back (RememberCellValue).
@@ -234,8 +234,8 @@ Namespace GalleFen.Tests
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
                 Assert.Equal(1, form.ChangeList.Items.Count)
-                Assert.Equal("Ulysses858559468Joyce", form.ChangeList.Items(0))
-                Assert.Equal("Joyce", form.FilterBox.Text)
+                Assert.Equal("Ulysses858559468Joyce ", form.ChangeList.Items(0))
+                Assert.Equal("Joyce ", form.FilterBox.Text)
 
                 form.ChangeList.SelectedIndex = 0
                 Invoke(form.ListContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RemoveMenuItem))
@@ -243,7 +243,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(String.Empty, form.FilterBox.Text)
                 ' The criteria tab hides the panel of the other tabs and loads the list for itself.
                 form.MainTabControl.SelectedIndex = 2
-                Assert.Equal({"Ulysses858559468Joyce"}, form.ChangeList.Items.Cast(Of String)())
+                Assert.Equal({"Ulysses858559468Joyce "}, form.ChangeList.Items.Cast(Of String)())
                 Assert.True(form.ChangeList.Visible)
                 ' It disables the group the lock keeps; the lock stays within reach, to be lifted there.
                 Assert.False(form.ThirdGroupBox.Enabled)
