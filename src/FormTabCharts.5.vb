@@ -111,14 +111,6 @@ Partial Public Class FormTabCharts
         ' Called explicitly so the charts are laid out even when the new size matches the old one
         ' and no Resize fires.
         ResizeGraphs(Me, New System.EventArgs)
-        ' This runs after ResizeGraphs, so these pie colours replace the white that dark mode
-        ' applies there.
-        If GetPepcoControl().Visible = True And GetPieButton().Enabled = True Then
-            GetPepcoControl().PeColor.Desk = Color.FromArgb(255, 102, 153, 255)
-            GetPepcoControl().PeColor.GraphBackground = Color.FromArgb(255, 102, 153, 255)
-            GetPepcoControl().PeColor.GraphForeground = Color.FromArgb(255, 255, 255, 255)
-            GetPepcoControl().Refresh()
-        End If
     End Sub
 
     Private Sub ResizeGraphs(sender As Object, e As EventArgs) Handles Me.Resize
@@ -149,7 +141,8 @@ Partial Public Class FormTabCharts
         GetPepcoControl().Height = Me.Height - GetToolStrip().Height * 2
         GetPegoControl().Height = Me.Height - GetToolStrip().Height * 2
         GetPesgoControl().Height = Me.Height - GetToolStrip().Height * 2
-        ' As after the load's own call above: a shown pie keeps its colours over the white.
+        ' This runs after the dark-mode block, so these pie colours replace the white it applies, at the
+        ' load and on every resize.
         If GetPepcoControl().Visible = True And GetPieButton().Enabled = True Then
             GetPepcoControl().PeColor.Desk = Color.FromArgb(255, 102, 153, 255)
             GetPepcoControl().PeColor.GraphBackground = Color.FromArgb(255, 102, 153, 255)

@@ -427,32 +427,18 @@ Namespace GalleFen.Tests
                                 End Sub)
         End Sub
 
-        ''' <summary>The Delete key leaves the result grid's rows in place: the chart and table jobs read
-        ''' every row of the table it shows.</summary>
+        ''' <summary>The Delete key, F2 and typing leave the result grid's rows and counts in place: the chart, table and
+        ''' report jobs read every row of the table it shows.</summary>
         <Fact>
-        Public Sub WordWindowResultRowsStayWhenDeleteIsPressed()
-            WithShownWordWindow(Sub(form)
-                                    Dim results As New DataTable()
-                                    results.Columns.Add("word") : results.Columns.Add("a", GetType(Integer))
-                                    For Each word As String In {"alpha", "beta", "gamma"} : results.Rows.Add(word, 1) : Next
-                                    results.AcceptChanges()
-                                    form.ResultsGrid.DataSource = results
-                                    form.ResultsGrid.ClearSelection() : form.ResultsGrid.Rows(1).Selected = True
-                                    GetType(Control).GetMethod("OnKeyDown", Flags).Invoke(form.ResultsGrid, {New KeyEventArgs(Keys.Delete)})
-                                    Assert.All(results.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(DataRowState.Unchanged, r.RowState))
-                                End Sub)
-        End Sub
-
-        ''' <summary>F2 and typing leave the result grid's counts as they are: the chart, table and report
-        ''' buttons read the table it shows.</summary>
-        <Fact>
-        Public Sub WordWindowResultCountsStayWhenTypedOver()
+        Public Sub WordWindowResultRowsStayWhenDeleteIsPressedOrTypedOver()
             WithShownWordWindow(Sub(form)
                                     Dim results As New DataTable()
                                     results.Columns.Add("word") : results.Columns.Add("a", GetType(Integer))
                                     For Each word As String In {"alpha", "beta", "gamma"} : results.Rows.Add(word, 2) : Next
                                     results.AcceptChanges()
                                     form.ResultsGrid.DataSource = results
+                                    form.ResultsGrid.ClearSelection() : form.ResultsGrid.Rows(1).Selected = True
+                                    GetType(Control).GetMethod("OnKeyDown", Flags).Invoke(form.ResultsGrid, {New KeyEventArgs(Keys.Delete)})
                                     form.ResultsGrid.CurrentCell = form.ResultsGrid.Rows(1).Cells(1)
                                     GetType(Control).GetMethod("OnKeyDown", Flags).Invoke(form.ResultsGrid, {New KeyEventArgs(Keys.F2)})
                                     If form.ResultsGrid.IsCurrentCellInEditMode Then form.ResultsGrid.EditingControl.Text = "40" : form.ResultsGrid.EndEdit()
