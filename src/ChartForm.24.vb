@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class ChartForm
             GraphMenu.PeAnnotation.Table.Show = True
             GraphMenu.PeAnnotation.Table.BackColor = Color.FromArgb(255, 255, 255, 255)
             GraphMenu.PeAnnotation.Table.ForeColor = Color.FromArgb(255, 0, 0, 0)
-            GraphMenu.PeAnnotation.Table.Color(0, 0) = Color.FromArgb(255, 255, 255, 255)
+            GraphMenu.PeAnnotation.Table.Color(0, 0) = Color.FromArgb(255, 0, 0, 0)
             GraphMenu.PeAnnotation.Table.Color(1, 0) = Color.FromArgb(255, 0, 127, 255)
             GraphMenu.PeAnnotation.Table.Color(2, 0) = Color.FromArgb(255, 229, 43, 80)
             GraphMenu.PeAnnotation.Table.HeaderRows = 1
@@ -122,11 +122,11 @@ Partial Friend NotInheritable Class ChartForm
                 GraphMenu.PeAnnotation.Table.Columns = AppState.eli + 1
                 GraphMenu.PeAnnotation.Table.Show = True
                 GraphMenu.PeAnnotation.Table.BackColor = Color.FromArgb(255, 255, 255, 255)
-                GraphMenu.PeAnnotation.Table.ForeColor = Color.FromArgb(255, 255, 255, 255)
+                GraphMenu.PeAnnotation.Table.ForeColor = Color.FromArgb(255, 0, 0, 0)
 
                 GraphMenu.PeAnnotation.Table.Color(0, 0) = Color.FromArgb(255, 0, 0, 0)
                 GraphMenu.PeAnnotation.Table.Color(1, 0) = Color.FromArgb(255, 0, 127, 255)
-                GraphMenu.PeAnnotation.Table.Color(0, 1) = Color.FromArgb(255, 255, 255, 255)
+                GraphMenu.PeAnnotation.Table.Color(0, 1) = Color.FromArgb(255, 0, 0, 0)
                 GraphMenu.PeAnnotation.Table.HeaderRows = 1
                 GraphMenu.PeAnnotation.Table.Location = CType(4, Gigasoft.ProEssentials.Enums.TALocation)
                 GraphMenu.PeAnnotation.Table.Text(0, 1) = "Sum Change to all other categories: " & Str(total)

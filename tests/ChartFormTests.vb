@@ -74,7 +74,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>A timer tick of the slideshow counts the current document's category and its
-        ''' move to the next document's category, and puts the transition counts on the 3-D bar chart.</summary>
+        ''' move to the next document's category, and puts the transition counts on the 3-D bar chart, whose table of
+        ''' categories and counts is written in black on its white, as the 2-D chart's is.</summary>
         <Fact>
         Public Sub SlideshowTickCountsTheDocumentAndItsTransitionOnThe3DBarChart()
             Using form As New ChartForm()
@@ -87,6 +88,8 @@ Namespace GalleFen.Tests
                 Assert.Equal(1.0, transitions(1, 2))
                 Assert.Equal(1.0, CDbl(form.GraphMenu.PeData.Y(0, 1)))
                 Assert.Equal(250, form.RefreshTimer.Interval)
+                Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.ForeColor)
+                Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 1))
             End Using
         End Sub
 
