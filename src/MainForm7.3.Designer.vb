@@ -308,6 +308,8 @@ Partial Friend NotInheritable Class MainForm7
         Me.ResultsGrid.AllowUserToAddRows = False
         Me.ResultsGrid.AllowUserToDeleteRows = False
         Me.ResultsGrid.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
+        Me.DataGridView2.AllowUserToAddRows = False
+        Me.DataGridView3.AllowUserToAddRows = False
         Me.WordsGrid.Size = New System.Drawing.Size(600, 300)
         Me.WordsGrid.AllowUserToAddRows = False
         Me.DataGridView_codified_0.Size = New System.Drawing.Size(300, 150)

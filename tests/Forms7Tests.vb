@@ -428,9 +428,10 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The Delete key, F2 and typing leave the result grid's rows and counts in place: the chart, table and
-        ''' report jobs read every row of the table it shows.</summary>
+        ''' report jobs read every row of the table it shows; the arrow keys add no blank row to the cluster tables, which
+        ''' the grid menu exports.</summary>
         <Fact>
-        Public Sub WordWindowResultRowsStayWhenDeleteIsPressedOrTypedOver()
+        Public Sub WordWindowTablesKeepTheirRowsAndCounts()
             WithShownWordWindow(Sub(form)
                                     Dim results As New DataTable()
                                     results.Columns.Add("word") : results.Columns.Add("a", GetType(Integer))
@@ -444,6 +445,14 @@ Namespace GalleFen.Tests
                                     If form.ResultsGrid.IsCurrentCellInEditMode Then form.ResultsGrid.EditingControl.Text = "40" : form.ResultsGrid.EndEdit()
                                     Assert.Equal(2, CInt(results.Rows(1)("a")))
                                     Assert.All(results.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(DataRowState.Unchanged, r.RowState))
+                                    For Each grid As DataGridView In {form.DataGridView2, form.DataGridView3}
+                                        Dim table As DataTable = results.Copy()
+                                        grid.DataSource = table
+                                        grid.CurrentCell = grid.Rows(grid.Rows.Count - 1).Cells(1)
+                                        GetType(DataGridView).GetMethod("ProcessDownKey", Flags).Invoke(grid, {Keys.Down})
+                                        GetType(DataGridView).GetMethod("ProcessUpKey", Flags).Invoke(grid, {Keys.Up})
+                                        Assert.Equal(3, table.Rows.Count)
+                                    Next
                                 End Sub)
         End Sub
 
