@@ -63,7 +63,6 @@ Partial Friend NotInheritable Class MainForm8
     End Sub
 
     Private Sub RefreshForm() Handles Me.Resize
-        FormGallefen_Change(AppState.ThemeIndex)
         Me.Refresh()
     End Sub
 

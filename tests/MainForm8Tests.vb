@@ -151,7 +151,8 @@ Namespace GalleFen.Tests
 
         ''' <summary>A theme button sets the theme it stands for, then saves it (the registry key name
         ''' is a hidden string Mono refuses, so the save is seen in the failure). The caption the
-        ''' handler reads is set as the load sets it (MainForm8.2's unit block).</summary>
+        ''' handler reads is set as the load sets it (MainForm8.2's unit block). A resize at the dark scheme keeps the
+        ''' labels' own colours on the window's light background.</summary>
         <Fact>
         Public Sub ThemeButtonSetsItsThemeThenSavesIt()
             Using form As MainForm8 = NewMainForm(1)
@@ -162,6 +163,9 @@ Namespace GalleFen.Tests
                     Dim failure = Assert.Throws(Of TargetInvocationException)(Sub() ClickOn(form.GetRadioButton33))
                     Assert.Contains("SetValue", failure.InnerException.StackTrace)
                     Assert.Equal(1S, AppState.ThemeIndex)
+                    Dim designed As Color = form.HoverLabel.ForeColor
+                    AppState.ThemeIndex = 2 : form.Width += 40
+                    Assert.Equal(designed, form.HoverLabel.ForeColor)
                 Finally
                     AppState.EventsEnabled = False : AppState.DarkModeEnabled = savedDark : AppState.ThemeIndex = savedTheme
                 End Try
