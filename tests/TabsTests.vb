@@ -104,7 +104,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>In dark mode (set by MainForm8's load) a resized window keeps the pie's blue background under its
-        ''' white text, as the load keeps it after its own resize.</summary>
+        ''' white text, as the load's own call to the resize handler does.</summary>
         <Fact>
         Public Sub PieKeepsItsColoursWhenTheWindowIsResized()
             SetTargetChartInput()
