@@ -620,6 +620,15 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
 
     ''' <summary>
+    ''' Every close, the title-bar one too, stops the slideshow as the toolbar exit does and puts the start form,
+    ''' taken off the taskbar by the load, back, as MainForm7, MainForm9 and MainForm10 do on closing.
+    ''' </summary>
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Me.RefreshTimer.Enabled = False
+        FormHost.Forms.StartForm.ShowInTaskbar = True
+    End Sub
+
+    ''' <summary>
     ''' A new grouping choice redraws the current view, as the toolbar restart and refresh do.
     ''' </summary>
     Private Sub LineStyleComboChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LineStyleCombo.SelectionChangeCommitted

@@ -218,6 +218,28 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The title-bar close stops a running slideshow as the toolbar exit does, and gives the main
+        ''' window, which the load took off the taskbar, its place back.</summary>
+        <Fact>
+        Public Sub TitleBarCloseStopsTheSlideshowAndGivesBackTheTaskbar()
+            Using form As New ChartForm(), click As New Timer With {.Interval = 150}
+                RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "HandleFormLoad"), EventHandler)
+                RemoveHandler form.Shown, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "OnSelectGalleryItem"), EventHandler)
+                AddHandler click.Tick, Sub()
+                                           If Not form.Visible Then Return
+                                           click.Stop()
+                                           FormHost.Forms.MainWindow.ShowInTaskbar = False   ' as the load's window swap
+                                           form.RefreshTimer.Enabled = True
+                                           form.Close()
+                                       End Sub
+                click.Start()
+                form.ShowDialog()
+
+                Assert.False(form.RefreshTimer.Enabled)
+                Assert.True(FormHost.Forms.MainWindow.ShowInTaskbar)
+            End Using
+        End Sub
+
         ''' <summary>The text view the tab combo and gallery item 13 open stops a running slideshow before it
         ''' turns the slideshow's buttons off, as the grid and report views do: its ticks no longer bring
         ''' the chart back over the text.</summary>
