@@ -403,8 +403,13 @@ Partial Public Class FormBuilder
                                     corpusText.Append(StringLookup.GetString(858457869) & varName & StringLookup.GetString(858392686) & valueName)
                                     corpusLine = corpusLine & StringLookup.GetString(858457869) & varName & StringLookup.GetString(858392686) & valueName
                                     If writeCsv Then
-                                        csvHeader = csvHeader & varName & StringLookup.GetString(858451712)
-                                        csvLine = csvLine & valueName & StringLookup.GetString(858451712)
+                                        ' A name or value holding the separator is quoted as the text field below is.
+                                        quotedText = varName
+                                        If quotedText.Contains(StringLookup.GetString(858451712)) Then quotedText = StringLookup.GetString(858437401) & quotedText & StringLookup.GetString(858437401)
+                                        csvHeader = csvHeader & quotedText & StringLookup.GetString(858451712)
+                                        quotedText = valueName
+                                        If quotedText.Contains(StringLookup.GetString(858451712)) Then quotedText = StringLookup.GetString(858437401) & quotedText & StringLookup.GetString(858437401)
+                                        csvLine = csvLine & quotedText & StringLookup.GetString(858451712)
                                     End If
                                     ' These value checks run after the pair has been written. The
                                     ' row stays in both files, and the errors show only at the

@@ -109,6 +109,23 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>The CSV written beside the corpus quotes a variable's name or value holding its separator, as it
+        ''' quotes such a text, so every row keeps as many fields as the header.</summary>
+        <Fact>
+        Public Sub TheCsvQuotesANameOrValueHoldingItsSeparator()
+            AppState.MaxModalities = 50
+            Dim builder As FormBuilder = BuilderOf({"Ci858451712ty,Text"}.Concat(Enumerable.Range(1, 20).Select(Function(i) If(i Mod 2 = 0, "ROMA", "NORD858451712EST") & ",text number " & i)).ToArray())
+            SetRoles(builder, VariableRole)
+            builder.CheckBoxSlot35.Checked = False
+            AppState._setupCompleted = False : AppState.KeepRowIds = False : AppState.HasError = False
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Dim name As String = builder.OpenDialogTemplate.FileName
+            Dim lines() As String = File.ReadAllText(Strings.Left(name, Len(name) - 4) & "858279912").Split({"858487285", vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.StartsWith("858437401CI858451712TY858437401858451712", lines(0))
+            Assert.StartsWith("858437401NORD858451712EST858437401858451712text number 1", lines(1))
+            builder.Close()
+        End Sub
+
         <Fact>
         Public Sub AVariableNamedOutsideAsciiIsReportedAndNoCorpusIsWritten()
             Dim builder As FormBuilder = BuilderWith("Città,Text", 6)
