@@ -20,7 +20,7 @@ Partial Friend NotInheritable Class ConfigForm
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         ' at first load the contexts where the word "word" occurs as NGrams 
-        Dim CONTEXTS = New Dictionary(Of String(), Integer)(New AppState.ArrayComparer(Of String))
+        Dim CONTEXTS = New Dictionary(Of String(), Integer)(New AppState.ArrayComparer(Of String)(StringComparer.OrdinalIgnoreCase))
 
         ' Each window of NGramsSize consecutive tokens becomes one key. For example, 10 tokens
         ' with size 3 gives t = 0 to 7, which is 8 windows. With fewer tokens than the size, the

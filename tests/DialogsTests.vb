@@ -31,14 +31,15 @@ Namespace GalleFen.Tests
             Return form
         End Function
 
+        ''' <summary>Pairs are counted ignoring case, as the word list counts words, under the spelling seen first.</summary>
         <Fact>
         Public Sub NGramListShowsThePairsSeenThreeTimes()
-            Using form As ConfigForm = NewConfigForm("the red car and the red car, or the red car? A blue car.")
+            Using form As ConfigForm = NewConfigForm("The red car and the red car, or the red car? A blue car.")
                 form.RadioButton5.Checked = True
                 form.NumericUpDown3.Value = 2
                 ClickOn(form.Button16)
                 Dim rows = form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray()
-                Assert.Equal(New String() {"the red=3", "red car=3"}, rows)
+                Assert.Equal(New String() {"The red=3", "red car=3"}, rows)
             End Using
         End Sub
 
