@@ -144,6 +144,7 @@ Partial Friend NotInheritable Class GalleryForm
                     ' only line up with labels if that order matches the coordinate query.
                     sizes(CurrentIndex + 1) = weightTable.Rows(CurrentIndex)(1) : weight = sizes(CurrentIndex + 1) : minWeight = Min(minWeight, weight) : maxWeight = Max(maxWeight, weight)
                 Next
+                If maxWeight = minWeight Then maxWeight = maxWeight + 5
                 ' The working table is cleared once its weights are held in memory.
                 AppState.ResetTable(StringTable2.GetString(858409556)) : AnnotationIndex = 0
                 For CurrentIndex = 1 To PointCount

@@ -209,6 +209,7 @@ Partial Class MainForm10
             If sizes(_rowIndex) > maxSize Then maxSize = CSng(sizes(_rowIndex))
             If sizes(_rowIndex) < minSize Then minSize = CSng(sizes(_rowIndex))
         Next
+        If maxSize = minSize Then maxSize = maxSize + 5
 
         ' Reseeds the VB random generator so every build draws the same sequence.
         Rnd(-1) : Randomize(0)
@@ -423,7 +424,7 @@ Partial Class MainForm10
 
                     ' Maps the size range linearly onto font sizes 1.2 to 5.0. For example, min
                     ' 10, max 50 and size 30 give 0.5 * 3.8 + 1.2 = 3.1. If all sizes are equal,
-                    ' max - min is 0 and the result is NaN.
+                    ' max was raised by 5 above, so every label gets 1.2.
                     Dim fontSize As Single = CSng((sizes(_rowIndex) - minSize) / (maxSize - minSize) * 3.8 + 1.2)
                     SetPrimaryChart.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
                     SetPrimaryChart.PeAnnotation.Graph.Text(_rowIndex - 1) = labels(_rowIndex).ToUpper
