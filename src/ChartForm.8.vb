@@ -121,6 +121,10 @@ Partial Friend NotInheritable Class ChartForm
                                 End If
                             End If
                         Next
+                        ' A row whose counts sum to zero divides by 1, as in the report below.
+                        If rowTotals(_rowIndex) = 0 Then
+                            rowTotals(_rowIndex) = 1
+                        End If
                     Next
                     If Not AppState._isLocked Then
                         ResetColorButton.Enabled = False
