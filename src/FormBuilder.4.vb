@@ -228,6 +228,8 @@ Partial Public Class FormBuilder
                 _workingForm.Show(Me)
                 GetStartControl().Enabled = False
                 btnExportExcel.Enabled = False
+                BtnSixth.Enabled = False
+                btnVarManager.Enabled = False
 
                 hasVariables = False
                 ' Reaching here means the role check at the top passed, so the role cells read
@@ -294,6 +296,8 @@ Partial Public Class FormBuilder
                             pbOutput.Visible = False
                             btnExportExcel.Enabled = True
                             GetStartControl().Enabled = True
+                            BtnSixth.Enabled = True
+                            btnVarManager.Enabled = True
                             If hasErrors Then
                                 txtOutput.ForeColor = Color.Red
                                 txtOutput.Text = g_sErrors
@@ -513,6 +517,8 @@ Partial Public Class FormBuilder
                     _workingForm.Close()
                     _workingForm = Nothing
                     GetStartControl().Enabled = True
+                    BtnSixth.Enabled = True
+                    btnVarManager.Enabled = True
                 End If
 
                 If writeCsv Then
@@ -657,6 +663,8 @@ Partial Public Class FormBuilder
             If _workingForm IsNot Nothing Then _workingForm.Close()
             _workingForm = Nothing
             GetStartControl().Enabled = True
+            BtnSixth.Enabled = True
+            btnVarManager.Enabled = True
             btnExportExcel.Enabled = True
         End Try
     End Sub

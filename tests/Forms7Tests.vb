@@ -85,10 +85,12 @@ Namespace GalleFen.Tests
 
         <Fact>
         Public Sub ExportWritesTheCorpusNextToTheFileAndEnablesScreening()
-            ' The 3001st row reaches the export loop's DoEvents, where a second click on Export waits: it starts no second export.
+            ' The 3001st row reaches the export loop's DoEvents, where clicks on Table and on Export wait: they reload
+            ' no table under the loop and start no second export.
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 3001)
             SetRoles(builder, VariableRole)
             AppState._setupCompleted = True : AppState.HasError = True
+            builder.BeginInvoke(New MethodInvoker(Sub() builder.BtnSixth.PerformClick()))
             builder.BeginInvoke(New MethodInvoker(Sub() builder.btnExportExcel.PerformClick()))
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Dim corpus As String = builder.OpenDialogTemplate.FileName & "858279705"
