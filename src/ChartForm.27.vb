@@ -334,7 +334,7 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.elp += 1
             Next
             For col As Integer = 1 To GetGridView.ColumnCount - 1
-                AppState.[end](col) = GetGridView.Rows(e.RowIndex).Cells(col).Value
+                AppState.[end](col) = Str(GetGridView.Rows(e.RowIndex).Cells(col).Value)
             Next
             ' FormTabCharts draws the row from ChartVarNames, ChartValues and PointCount, as MainForm10.25 hands them on.
             AppState.ChartVarNames = AppState.emw : AppState.ChartValues = AppState.[end] : AppState.PointCount = AppState.elp

@@ -378,19 +378,29 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>A click on a row's first cell opens the chart window with that row: one point
-        ''' per value column.</summary>
+        ''' per value column, at the row's values also where the culture writes decimals with a comma.</summary>
         <Fact>
         Public Sub RowClickChartsTheRowInTheChartWindow()
-            Using form As ChartForm = ShownWithoutLoad()
-                Dim table As New DataTable()
-                table.Columns.Add("term") : table.Columns.Add("a", GetType(Double)) : table.Columns.Add("b", GetType(Double))
-                table.Rows.Add("alpha", 2.5, -3)
-                form.GridView.DataSource = table
-                Dim points As Integer = -1
-                ReadChartOpenedBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0)),
-                                  Sub(chart) points = chart.GetPegoControl().PeData.Points)
-                Assert.Equal(2, points)
-            End Using
+            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+            Try
+                Using form As ChartForm = ShownWithoutLoad()
+                    Dim table As New DataTable()
+                    table.Columns.Add("term") : table.Columns.Add("a", GetType(Double)) : table.Columns.Add("b", GetType(Double))
+                    table.Rows.Add("alpha", 2.5, -3)
+                    form.GridView.DataSource = table
+                    Dim points As Integer = -1, first As Double
+                    ReadChartOpenedBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0)),
+                                      Sub(chart)
+                                          points = chart.GetPegoControl().PeData.Points
+                                          first = chart.GetPegoControl().PeData.Y(0, 0)
+                                      End Sub)
+                    Assert.Equal(2, points)
+                    Assert.Equal(2.5, first, 3)
+                End Using
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
         End Sub
 
         ''' <summary>The cluster charts take the cluster count their lists are filled to (ChartForm.6):
