@@ -289,6 +289,7 @@ Partial Friend NotInheritable Class MainForm7
         Dim FDn_OPP As New GalleryForm : FDn_OPP.ShowDialog() ' displays
 
         AppState.emd = False
+        AppState.ImportState = 0
 
         ' After the gallery closes, that form is minimized and dropped from the taskbar, and this
         ' form is shown and laid out again.
