@@ -122,6 +122,8 @@ Partial Friend NotInheritable Class MainForm7
         ' IsReady stays False while the form is set up. RefreshListView sets it True again before
         ' the end of this load.
         IsReady = False
+        ' The cluster tab waits for this window's own cluster run (MainForm7.11 ToggleTabRenderer).
+        ClusterDone = False
 
 
         VerifyInstallation()

@@ -328,14 +328,21 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>A word window refuses its cluster tab until its own cluster run, also after an earlier window's run set ClusterDone.</summary>
         <Fact>
         Public Sub WordWindowFallsBackToTheDataTabUntilClusteringHasRun()
-            AppState.IsReady = True : AppState.ClusterDone = False
+            AppState.ClusterDone = True
             Using form As New MainForm7()
-                ShownBy(Sub()
-                                  form.NTabContr.SelectedIndex = 1
-                                  Run(form, "ToggleTabRenderer", form.NTabContr, EventArgs.Empty)
-                              End Sub)
+                form.WindowState = FormWindowState.Minimized
+                Try
+                    ShownBy(Sub()
+                                form.Show() : Application.DoEvents()
+                            End Sub)
+                Catch ex As Exception
+                    ' The load stops at the missing database after it has set its flags.
+                End Try
+                AppState.IsReady = True
+                ShownBy(Sub() form.NTabContr.SelectedIndex = 1)
                 Assert.Equal(0, form.NTabContr.SelectedIndex)
                 Assert.Equal(1, form.NTabPage2.ImageIndex)
             End Using
