@@ -630,7 +630,6 @@ Partial Friend NotInheritable Class ChartForm
         Cursor.Current = Cursors.Default
         ' This is set only on paths that reach the end. Every early Exit Sub skips both this and
         ' the Close below.
-        Me.RefreshTimer.Enabled = False
         AppState.ReadMode = 2222
         ' dismiss this form
         Me.Close()

@@ -612,7 +612,6 @@ Partial Friend NotInheritable Class ChartForm
     Private Sub ExitFromToolbar() Handles ResizeButton.Click
 
         'da toolbar, esce saltando TUTTO
-        Me.RefreshTimer.Enabled = False
         AppState.ClearResults() 'ripulire
         AppState.ReadMode = 2222
         Me.Close()
@@ -620,8 +619,8 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
 
     ''' <summary>
-    ''' Every close, the title-bar one too, stops the slideshow as the toolbar exit does and puts the start form,
-    ''' taken off the taskbar by the load, back, as MainForm7, MainForm9 and MainForm10 do on closing.
+    ''' Every close (the toolbar exit, Run, the title bar) stops the slideshow, which would go on ticking in the kept
+    ''' window, and puts the start form, taken off the taskbar by the load, back, as MainForm7, MainForm9 and MainForm10 do.
     ''' </summary>
     Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.RefreshTimer.Enabled = False
