@@ -398,8 +398,8 @@ Partial Public Class FormBuilder
                                     ' Names and values are upper-cased. The separator placed
                                     ' between them below is stripped from both, so a value can't
                                     ' split the pair.
-                                    varName = gvExcel.Columns(cellIndex).Name.ToUpper()
-                                    valueName = gridRow.Cells(gvExcel.Columns(cellIndex).Name).Value.ToString().Trim().ToUpper()
+                                    varName = gvExcel.Columns(cellIndex).Name.ToUpperInvariant()
+                                    valueName = gridRow.Cells(gvExcel.Columns(cellIndex).Name).Value.ToString().Trim().ToUpperInvariant()
                                     varName = varName.Replace(StringLookup.GetString(858392686), String.Empty)
                                     varName = varName.Replace(StringLookup.GetString(858397869), String.Empty)
                                     valueName = valueName.Replace(StringLookup.GetString(858392686), String.Empty)

@@ -60,7 +60,7 @@ Public NotInheritable Class VariableManagerForm
                     For Each it As Object In Me.lbVarsManager.Items
                         ' Names compare case-insensitively, so "AGE" is rejected when "Age"
                         ' exists.
-                        If Me.lbVarsManager.GetItemText(it).Trim.ToUpper = txtAddVar.Text.ToUpper Then
+                        If Me.lbVarsManager.GetItemText(it).Trim.ToUpperInvariant = txtAddVar.Text.ToUpperInvariant Then
                             yes = True
                             Exit For
                         End If
@@ -197,7 +197,7 @@ Public NotInheritable Class VariableManagerForm
                     For Each it As Object In Me.lbModesManager.Items
                         ' The comparison ignores case, so "male" is rejected when "Male" is
                         ' listed.
-                        If Me.lbModesManager.GetItemText(it).Trim.ToUpper = Me.txtAddMode.Text.ToUpper Then
+                        If Me.lbModesManager.GetItemText(it).Trim.ToUpperInvariant = Me.txtAddMode.Text.ToUpperInvariant Then
                             yes = True
                             Exit For
                         End If

@@ -87,28 +87,35 @@ Namespace GalleFen.Tests
         Public Sub ExportWritesTheCorpusNextToTheFileAndEnablesScreening()
             ' The 3001st row reaches the export loop's DoEvents, where clicks on Table and on Export wait: they reload
             ' no table under the loop and start no second export.
-            Dim builder As FormBuilder = BuilderWith("Sex,Text", 3001)
-            SetRoles(builder, VariableRole)
-            AppState._setupCompleted = True : AppState.HasError = True
-            builder.BeginInvoke(New MethodInvoker(Sub() builder.BtnSixth.PerformClick()))
-            builder.BeginInvoke(New MethodInvoker(Sub() builder.btnExportExcel.PerformClick()))
-            ShownBy(Sub() builder.btnExportExcel.PerformClick())
-            Dim corpus As String = builder.OpenDialogTemplate.FileName & "858279705"
-            Assert.Equal(corpus, AppState.FilePaths(19))
-            Dim written As String = File.ReadAllText(corpus)
-            Assert.Equal(3001, written.Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries).Length)
-            Assert.Contains("text number 6", written)
-            Assert.Contains("SEX", written)
-            ' The import reads a corpus without a byte-order mark as Windows-1252 (DataBootstrap).
-            Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, File.ReadAllBytes(corpus).Take(3))
-            Assert.True(builder.btnScreening.Enabled)
-            ' An export that fails (the corpus cannot be written) gives the open and export buttons back, and
-            ' its message shows in the output box the demo copy's export turned off.
-            File.Delete(corpus) : Directory.CreateDirectory(corpus)
-            ShownBy(Sub() builder.btnExportExcel.PerformClick())
-            Assert.True(builder.BtnPrimary.Enabled And builder.btnExportExcel.Enabled)
-            Assert.True(builder.txtOutput.Enabled)
-            builder.Close()
+            ' On a Turkish system too: the export's capitals of an ASCII name stay ASCII, as its ASCII check wants.
+            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("tr-TR")
+            Try
+                Dim builder As FormBuilder = BuilderWith("City,Text", 3001)
+                SetRoles(builder, VariableRole)
+                AppState._setupCompleted = True : AppState.HasError = True
+                builder.BeginInvoke(New MethodInvoker(Sub() builder.BtnSixth.PerformClick()))
+                builder.BeginInvoke(New MethodInvoker(Sub() builder.btnExportExcel.PerformClick()))
+                ShownBy(Sub() builder.btnExportExcel.PerformClick())
+                Dim corpus As String = builder.OpenDialogTemplate.FileName & "858279705"
+                Assert.Equal(corpus, AppState.FilePaths(19))
+                Dim written As String = File.ReadAllText(corpus)
+                Assert.Equal(3001, written.Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries).Length)
+                Assert.Contains("text number 6", written)
+                Assert.Contains("CITY858392686M", written)
+                ' The import reads a corpus without a byte-order mark as Windows-1252 (DataBootstrap).
+                Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, File.ReadAllBytes(corpus).Take(3))
+                Assert.True(builder.btnScreening.Enabled)
+                ' An export that fails (the corpus cannot be written) gives the open and export buttons back, and
+                ' its message shows in the output box the demo copy's export turned off.
+                File.Delete(corpus) : Directory.CreateDirectory(corpus)
+                ShownBy(Sub() builder.btnExportExcel.PerformClick())
+                Assert.True(builder.BtnPrimary.Enabled And builder.btnExportExcel.Enabled)
+                Assert.True(builder.txtOutput.Enabled)
+                builder.Close()
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
         End Sub
 
         ''' <summary>The CSV written beside the corpus quotes a variable's name or value holding its separator, as it
@@ -787,35 +794,48 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
-        ''' <summary>The variable manager refuses a name already listed in another case and a name over 25 characters.</summary>
+        ''' <summary>The variable manager refuses a name already listed in another case and a name over 25 characters, on a
+        ''' Turkish system too (there ToUpper gave City's i the dotted capital, and CITY went in beside it).</summary>
         <Fact>
         Public Sub VariableManagerRefusesAListedNameInAnotherCaseAndAnOverlongName()
-            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
-            Dim manager As VariableManagerForm = ManagerOn(builder)
-            Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
-            For Each name As String In {"SEX", New String("a"c, 26)}
-                CType(Member(manager, "txtAddVar"), TextBox).Text = name
-                Assert.Single(ShownBy(Sub() CType(Member(manager, "btnAddVar"), Button).PerformClick()))
-            Next
-            Assert.Equal({"Sex"}, names.Items.Cast(Of String)())
-            manager.Close()
-            builder.Close()
+            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("tr-TR")
+            Try
+                Dim builder As FormBuilder = BuilderWith("City,Text", 6)
+                Dim manager As VariableManagerForm = ManagerOn(builder)
+                Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
+                For Each name As String In {"CITY", New String("a"c, 26)}
+                    CType(Member(manager, "txtAddVar"), TextBox).Text = name
+                    Assert.Single(ShownBy(Sub() CType(Member(manager, "btnAddVar"), Button).PerformClick()))
+                Next
+                Assert.Equal({"City"}, names.Items.Cast(Of String)())
+                manager.Close()
+                builder.Close()
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
         End Sub
 
         ''' <summary>The manager refuses a value typed again in another case when the listed one keeps a trailing space (as an
-        ''' Excel cell keeps it), as it refuses names: the corpus trims both into one value.</summary>
+        ''' Excel cell keeps it), as it refuses names: the corpus trims both into one value. So it does on a Turkish system.</summary>
         <Fact>
         Public Sub VariableManagerRefusesAListedValueWithATrailingSpaceTypedAgain()
-            Dim builder As FormBuilder = BuilderOf("Sex,Text", "Roma,t1", "Milano,t2")
-            builder.m_ExcelTable.Rows(0)("Sex") = "Roma "
-            Dim manager As VariableManagerForm = ManagerOn(builder)
-            Dim values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
-            CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Sex"
-            CType(Member(manager, "txtAddMode"), TextBox).Text = "roma"
-            Assert.Single(ShownBy(Sub() CType(Member(manager, "btnAddMode"), Button).PerformClick()))
-            Assert.Equal({"Milano", "Roma "}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
-            manager.Close()
-            builder.Close()
+            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("tr-TR")
+            Try
+                Dim builder As FormBuilder = BuilderOf("Sex,Text", "Lima,t1", "Roma,t2")
+                builder.m_ExcelTable.Rows(0)("Sex") = "Lima "
+                Dim manager As VariableManagerForm = ManagerOn(builder)
+                Dim values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
+                CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Sex"
+                CType(Member(manager, "txtAddMode"), TextBox).Text = "LIMA"
+                Assert.Single(ShownBy(Sub() CType(Member(manager, "btnAddMode"), Button).PerformClick()))
+                Assert.Equal({"Lima ", "Roma"}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
+                manager.Close()
+                builder.Close()
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
         End Sub
 
         ''' <summary>A variable blank on every row, picked after another, shows none of the other's values (the add-value
