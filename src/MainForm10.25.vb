@@ -118,7 +118,7 @@ Partial Friend NotInheritable Class MainForm10
                         AppState.ChartVarCount += 1
                     Next
                     For _columnIndex = 1 To RecordsGrid.ColumnCount - 1
-                        AppState.ChartValues(_columnIndex) = RecordsGrid.Rows(e.RowIndex).Cells(_columnIndex).Value
+                        AppState.ChartValues(_columnIndex) = Str(RecordsGrid.Rows(e.RowIndex).Cells(_columnIndex).Value)
                     Next
                     AppState.PointCount = AppState.ChartVarCount
                     Dim FormGraf As New FormTabCharts
@@ -157,7 +157,7 @@ Partial Friend NotInheritable Class MainForm10
                         AppState.ChartVarCount += 1
                     Next
                     For _columnIndex = 1 To RecordsGrid.ColumnCount - 1
-                        AppState.ChartValues(_columnIndex) = RecordsGrid.Rows(e.RowIndex).Cells(_columnIndex).Value
+                        AppState.ChartValues(_columnIndex) = Str(RecordsGrid.Rows(e.RowIndex).Cells(_columnIndex).Value)
                     Next
                     AppState.PointCount = AppState.ChartVarCount
                     Dim FormGraf As New FormTabCharts

@@ -373,6 +373,37 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>In the fifth mode's per-record list a click on a record opens the chart window with its row, each value
+        ''' where it stands, on an Italian system too (the grid holds the numbers its table read).</summary>
+        <Fact>
+        Public Sub AssociationsRecordClickChartsTheRowInTheChartWindow()
+            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+            AppState.Messages = Enumerable.Range(0, 2000).Select(Function(i) "m" & i).ToArray()
+            AppState.CurrentMode = 5
+            Try
+                Using form As New MainForm10()
+                    Dim table As New DataTable()
+                    table.Columns.Add("word") : table.Columns.Add("a", GetType(Double)) : table.Columns.Add("b", GetType(Double))
+                    table.Rows.Add("alpha", 2.5, -3)
+                    form.RecordsGrid.DataSource = table
+                    form.FilterComboBox.Items.Add(AppState.Messages(672) & StringTable2.awk(858426048) & AppState.Messages(1427))
+                    form.FilterComboBox.SelectedIndex = 0
+                    Dim points As Integer = -1, first As Double
+                    ReadChartOpenedBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 0)),
+                                      Sub(chart)
+                                          points = chart.GetPegoControl().PeData.Points
+                                          first = chart.GetPegoControl().PeData.Y(0, 0)
+                                      End Sub)
+                    Assert.Equal(2, points)
+                    Assert.Equal(2.5, first, 3)
+                End Using
+            Finally
+                AppState.CurrentMode = 0
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's toolbar fold button opens the information strip (60 high) and closes it again (20).</summary>
         <Fact>
         Public Sub AssociationsToolbarFoldButtonOpensAndClosesTheInformationStrip()
