@@ -683,7 +683,7 @@ Partial Friend NotInheritable Class ChartForm
         ' Str adds a leading space before a positive number. [end] is indexed by the
         ' rounded combo value, and the checks at the top keep that index between 1 and
         ' MaxSessionWords for plain numeric text.
-        GraphControl().PeString.SubTitle = StringTable2.GetString(858403443) & Str(CDbl(GetTertiaryComboBox().Text)) & StringTable2.GetString(858410043) & String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(GetTertiaryComboBox().Text)))) & StringTable2.GetString(858410003) & Str(CDbl(GetQuaternaryComboBox().Text)) & StringTable2.GetString(858410043) & String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(GetQuaternaryComboBox().Text)))) & StringTable2.GetString(858410212)
+        GraphControl().PeString.SubTitle = StringTable2.GetString(858403443) & Str(Val(Trim(GetTertiaryComboBox().Text))) & StringTable2.GetString(858410043) & String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(Val(Trim(GetTertiaryComboBox().Text))))) & StringTable2.GetString(858410003) & Str(Val(Trim(GetQuaternaryComboBox().Text))) & StringTable2.GetString(858410043) & String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(Val(Trim(GetQuaternaryComboBox().Text))))) & StringTable2.GetString(858410212)
 
         GraphControl().PeFont.SubTitle.Font = StringTable2.GetString(858395664)
 
@@ -729,7 +729,7 @@ Partial Friend NotInheritable Class ChartForm
         ' Items 1 and 2 of custom menu 1 are hidden when the start is not below the end, or when
         ' the end equals MaxSessionWords. The next check also hides them whenever the facet text
         ' differs from message 672.
-        If Val(Trim(GetTertiaryComboBox().Text)) >= Val(Trim(GetQuaternaryComboBox().Text)) Or GetQuaternaryComboBox().Text = AppState.MaxSessionWords Then
+        If Val(Trim(GetTertiaryComboBox().Text)) >= Val(Trim(GetQuaternaryComboBox().Text)) Or Val(Trim(GetQuaternaryComboBox().Text)) = AppState.MaxSessionWords Then
             GraphControl().PeUserInterface.Menu.CustomMenu(1, 1) = CustomMenu.Hide
             GraphControl().PeUserInterface.Menu.CustomMenu(1, 2) = CustomMenu.Hide
         End If

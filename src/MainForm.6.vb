@@ -308,9 +308,9 @@ Partial Friend NotInheritable Class MainForm
         ' Long subtitles also name each component through [end], indexed by the axis
         ' number.
         If Not AppState.ShortTitles Then
-            GraphControl.PeString.SubTitle = StringTable2.GetString(858403443) + Str(CDbl(AxisComboBox.Text)) + StringTable2.GetString(858410043) + String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(AxisComboBox.Text)))) + StringTable2.GetString(858410003) + Str(CDbl(SecondAxisComboBox.Text)) + StringTable2.GetString(858410043) + String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(CDbl(SecondAxisComboBox.Text)))) + StringTable2.GetString(858410212)
+            GraphControl.PeString.SubTitle = StringTable2.GetString(858403443) + Str(Val(Trim(AxisComboBox.Text))) + StringTable2.GetString(858410043) + String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(Val(Trim(AxisComboBox.Text))))) + StringTable2.GetString(858410003) + Str(Val(Trim(SecondAxisComboBox.Text))) + StringTable2.GetString(858410043) + String.Format(StringTable2.GetString(858409984), AppState.[end](CInt(Val(Trim(SecondAxisComboBox.Text))))) + StringTable2.GetString(858410212)
         Else
-            GraphControl.PeString.SubTitle = StringTable2.GetString(858403443) + Str(CDbl(AxisComboBox.Text)) + StringTable2.GetString(858403395) + Str(CDbl(SecondAxisComboBox.Text))
+            GraphControl.PeString.SubTitle = StringTable2.GetString(858403443) + Str(Val(Trim(AxisComboBox.Text))) + StringTable2.GetString(858403395) + Str(Val(Trim(SecondAxisComboBox.Text)))
         End If
         GraphControl.PeFont.SubTitle.Font = StringTable2.GetString(858395664)
         GraphControl.PeFont.SubTitle.Bold = False
@@ -333,7 +333,7 @@ Partial Friend NotInheritable Class MainForm
         GraphControl.PeUserInterface.Menu.CustomMenuText(1) = FirstMenuText
         ' Menu 1 is hidden when the first axis is not below the second, when the second axis is
         ' the last component, or when there are 50 or more points.
-        If Val(Trim(AxisComboBox.Text)) >= Val(Trim(SecondAxisComboBox.Text)) Or CDbl(SecondAxisComboBox.Text) = AppState.LastComponent Or DataPointCount >= 50 Then
+        If Val(Trim(AxisComboBox.Text)) >= Val(Trim(SecondAxisComboBox.Text)) Or Val(Trim(SecondAxisComboBox.Text)) = AppState.LastComponent Or DataPointCount >= 50 Then
             GraphControl.PeUserInterface.Menu.CustomMenu(1, 1) = CustomMenu.Hide
             GraphControl.PeUserInterface.Menu.CustomMenu(1, 2) = CustomMenu.Hide
         End If
