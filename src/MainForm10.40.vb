@@ -193,6 +193,7 @@ Partial Friend NotInheritable Class MainForm10
             If absol(_rowIndex) > ma Then ma = absol(_rowIndex)
             If absol(_rowIndex) < mi Then mi = absol(_rowIndex)
         Next
+        If ma = mi Then ma = ma + 5
 
         Dim ri1 As Short = 1 : Dim ri2 As Integer = n
 
