@@ -435,14 +435,11 @@ Partial Friend NotInheritable Class ChartForm
                                         frequency = 999
                                     Else
                                         frequency = Int(Math.Round(Val(frequencyTable.Rows(rowIndex).Item(1))))
-                                    End If
-
-                                    ' Math.Round defaults to banker's rounding, so 4.5 comes back
-                                    ' as 4; this step lifts it to 5, which makes halves round up.
-                                    ' For 3.5, Round gives 4 and 3.5 - 4 is below 0.5, so it stays
-                                    ' 4.
-                                    If Val(frequencyTable.Rows(rowIndex).Item(1)) - frequency >= 0.5 Then
-                                        frequency += 1
+                                        ' Math.Round defaults to banker's rounding, so 4.5 comes back
+                                        ' as 4; this step lifts it to 5, which makes halves round up.
+                                        ' For 3.5, Round gives 4 and 3.5 - 4 is below 0.5, so it stays
+                                        ' 4.
+                                        If Val(frequencyTable.Rows(rowIndex).Item(1)) - frequency >= 0.5 Then frequency += 1
                                     End If
 
                                     line = line & Trim(Str(frequency))

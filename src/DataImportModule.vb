@@ -116,8 +116,8 @@ Partial Module DataImportModule
                                 percent = 999
                             Else
                                 percent = CInt(Int(Math.Round(Val(transposed.Rows(rowIndex)(columnIndex)))))
+                                If transposed.Rows(rowIndex)(columnIndex) - percent >= 0.5 Then percent = percent + 1
                             End If
-                            If transposed.Rows(rowIndex)(columnIndex) - percent >= 0.5 Then percent = percent + 1
 
                             newRow = prm_scopri.NewRow()
                             ' Drops the first three characters of the column name and upper-cases
