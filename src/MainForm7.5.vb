@@ -284,6 +284,7 @@ Partial Friend NotInheritable Class MainForm7
 
         ' Any nonzero elj counts as True here; emd stays set only while the gallery is open.
         If AppState.elj Then AppState.emd = True
+        AppState.ImportState = 0
 
         ' DISPLAY *******************************************
         Dim FDn_OPP As New GalleryForm : FDn_OPP.ShowDialog() ' displays
