@@ -465,6 +465,12 @@ Partial Friend NotInheritable Class ConfigForm
 
     End Sub
 
+    ''' <summary>The close button (Button2: the close slot's name and image of ChartForm's ResizeButton) closes the
+    ''' window, as MainForm10's CloseButton does and as its close box does.</summary>
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button2.Click
+        Me.Close()
+    End Sub
+
     Private Sub TogglePanel(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton2.Click
 
         ' The threshold 30 lies between the collapsed height of 20 and the expanded height of 60,

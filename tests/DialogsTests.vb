@@ -89,6 +89,15 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The close button (Button2: the close slot's name and image of ChartForm's ResizeButton) closes the tool.</summary>
+        <Fact>
+        Public Sub CloseButtonClosesTheConcordanceTool()
+            Dim form As ConfigForm = NewConfigForm("a b")
+            Assert.True(form.Button2.Visible)
+            ClickOn(form.Button2)
+            Assert.True(form.IsDisposed)
+        End Sub
+
         ''' <summary>The concordance report is refused without RadioButton4 or over 500 rows; 500 rows go on to the save dialog.</summary>
         <Fact>
         Public Sub ReportIsRefusedWithoutRadioButtonFourAndOverFiveHundredRows()
