@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class MainForm10
   ''' In mode 3 only the words chart gets a menu. In other modes both charts may open one, the
   ''' secondary one after the words chart.
   ''' </summary>
-  Private Sub ShowContextMenu(ByVal e As Object, ByVal as1 As System.EventArgs) Handles MoveUpButton.Click
+  Private Sub ShowContextMenu(ByVal e As Object, ByVal as1 As System.EventArgs) Handles MoveUpButton.Click, ResetButton.Click
     Dim row_number As Integer
     Dim ContextMenuItem As Integer
     Select Case AppState.AnalysisMode

@@ -326,6 +326,28 @@ Namespace GalleFen.Tests
             Assert.All(closing, Sub(failure) Assert.Contains("HandleFormClosing", failure.StackTrace))
         End Sub
 
+        ''' <summary>MainForm10's lower-panel chart-menu button (ResetButton: MoveUpButton's tooltips, enabled with it, shown in
+        ''' the layouts that hide MoveUpButton's panel) opens the menu of the chart on show, as MoveUpButton does.</summary>
+        <Fact>
+        Public Sub AssociationsLowerPanelChartMenuButtonOpensTheChartsMenu()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10()
+            Try
+                ShownBy(Sub() form.Show())
+                form.GetSecondaryChart.Visible = False
+                form.MainPanel.Visible = True : form.SpacerPanel.Visible = True : form.PrimaryChart.Visible = True
+                form.PrimaryChart.PeUserInterface.Menu.CustomMenuText(0) = "chart menu|points"
+                form.ResetButton.Enabled = True
+                Invoke(form.ResetButton, "OnClick", EventArgs.Empty)
+                Dim strips = DirectCast(GetType(ToolStripManager).GetField("toolstrips", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), List(Of WeakReference))
+                Dim shown = strips.Select(Function(w) TryCast(w.Target, ContextMenuStrip)).Where(Function(s) s IsNot Nothing AndAlso s.Visible).ToList()
+                Assert.Contains(shown, Function(s) s.Items.Count > 0 AndAlso s.Items(0).Text = "chart menu")
+                shown.ForEach(Sub(s) s.Close())
+            Finally
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's export button (DragHandleButton) opens its export menu at a left click too.</summary>
         <Fact>
         Public Sub AssociationsExportButtonOpensItsExportMenuAtALeftClick()
