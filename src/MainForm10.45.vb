@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class MainForm10
     Private intFolderLoaded, intMapState As Integer
 
     ' RemoveButton carries the caption of the first command of the type list.
-    Private Sub HandleRemoveClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleRemoveClick(ByVal sender As Object, ByVal e As EventArgs) Handles RemoveButton.Click
         TypeComboBox.Text = RemoveButton.Text
         HandleMenuClick(TypeComboBox, e)
     End Sub

@@ -348,6 +348,27 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's command button in the mode-5 panel (RemoveButton, captioned with the type list's first
+        ''' command) runs that command as the gallery's items 9 and 10 do through HandleRemoveClick: the type list
+        ''' takes its caption and the command goes on to its work table.</summary>
+        <Fact>
+        Public Sub AssociationsCommandButtonRunsTheTypeListsFirstCommand()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10()
+            Try
+                ShownBy(Sub() form.Show())
+                ' The type list the load fills in this mode begins with the button's caption (MainForm10.4:349).
+                form.TypeComboBox.Items.Add(form.RemoveButton.Text)
+                AppState.ShowForm = True : AppState.ViewMode = 0
+                Dim failure = FailureWithoutServer(Sub() Invoke(form.RemoveButton, "OnClick", EventArgs.Empty))
+                Assert.Equal(form.RemoveButton.Text, form.TypeComboBox.Text)
+                Assert.Contains("HandleMenuClick", failure.StackTrace)
+            Finally
+                AppState.ShowForm = False
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's export button (DragHandleButton) opens its export menu at a left click too.</summary>
         <Fact>
         Public Sub AssociationsExportButtonOpensItsExportMenuAtALeftClick()
