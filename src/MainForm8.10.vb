@@ -365,6 +365,8 @@ Partial Friend NotInheritable Class MainForm8
             gClose.Close()
             Me.ToolbarPanel.Visible = False
             Me.HeaderPanel.Visible = True
+            Me.GetPanel27.Visible = True
+            Me.FramePanel.Visible = True
             Me.ContentPanel.Visible = True
             Me.CategoryCaption.Visible = True
             Me.ResultsGrid.Visible = True
@@ -392,6 +394,8 @@ Partial Friend NotInheritable Class MainForm8
             Me.ToolbarPanel.Refresh()
             System.Windows.Forms.Cursor.Current = Cursors.Default
             Me.HeaderPanel.Visible = True
+            Me.GetPanel27.Visible = True
+            Me.FramePanel.Visible = True
             RefreshForm()
             Me.GetProvvCorpusLabel.Text = String.Empty
             AppState.ResultText = String.Empty
