@@ -490,7 +490,7 @@ Partial Friend NotInheritable Class MainForm10
             CollapsePanel(Me, New EventArgs())
             ExpandPanel(Me, New EventArgs())
         End If
-        ' ReportShown limits StyleGrid to one call for this form instance.
+        ' ReportShown limits StyleGrid to one call for each visit of the fifth mode (the second option clears it).
         If AppState.ReportType = 5 And Not ReportShown Then
             StyleGrid()
             ReportShown = True

@@ -277,6 +277,7 @@ Partial Friend NotInheritable Class MainForm10
             End If
             AppState.ViewMode = 3
             AppState.ReportType = 3
+            ReportShown = False
             DataImportModule.RunWithProgress()
             RefreshView()
             HandleFormLoad(Nothing, Nothing)
