@@ -159,6 +159,7 @@ Partial Friend NotInheritable Class MainForm7
                     saveDialog.Filter = StringTable2.GetString(858468505)
                     saveDialog.Title = StringTable2.GetString(858469232)
                     If Not saveDialog.ShowDialog() = DialogResult.OK Or saveDialog.FileName = "" Then
+                        actionPanel.Visible = True
                         Exit Sub
                     End If
                     Cursor.Current = Cursors.WaitCursor
