@@ -126,6 +126,7 @@ Partial Friend NotInheritable Class MainForm10
                 SearchPanel.Visible = False
                 ToolbarPanel.Visible = False
                 HeaderPanel.Visible = False
+                AddButton.Visible = False
                 SpacerPanel.Top = MainLayout.Top
 
                 If Me.Width > 350.0 Then

@@ -385,6 +385,27 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's fifth-mode layout hides the second option's add button (AddButton), as the layout does for
+        ''' every mode but the first and third: after the second option and then the fourth in one window, the button
+        ''' no longer stands over the mode-five panel, where its click ran the first mode's similarity job.</summary>
+        <Fact>
+        Public Sub AssociationsFifthModeLayoutHidesTheSecondOptionsAddButton()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10()
+            Try
+                ShownBy(Sub() form.Show())
+                AppState.FormReady = True : AppState.emn = 3
+                Invoke(form, "HandleFormResize", form, EventArgs.Empty)
+                Assert.True(form.AddButton.Visible)
+                AppState.emn = 5
+                Invoke(form, "HandleFormResize", form, EventArgs.Empty)
+                Assert.False(form.AddButton.Visible)
+            Finally
+                AppState.FormReady = False : AppState.emn = 0
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>Once the record grid tracks edits, changing a cell warns with the value it had
         ''' when entered and the new one; outside the verified view (ViewMode 3) an edit typed in
         ''' warns once, and the reload that follows does not take its own unbinding for another edit.</summary>
