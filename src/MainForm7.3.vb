@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class MainForm7
         End If
 
         If Me.CoOccurrenceMenuItem.Checked = True Then
-            If AppState.ReadMode = 745 Then Exit Sub
+            If AppState.ReadMode = 745 Then AppState.ReadMode = 0 : Exit Sub
             AppState.ReadMode = 0
             Me.PreviewButton.Enabled = True
             Me.PreviewButton.Text = UCase(AppState.Messages(1412)) & StringTable2.GetText(858397869) & UCase(AppState.Messages(1134))
