@@ -216,6 +216,7 @@ Partial Friend NotInheritable Class MainForm10
     Private ButtonCaption As String = Nothing
 
     Public Sub New()
+        AppState.ShowForm = False
         InitializeComponent()
     End Sub
 

@@ -369,6 +369,23 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>A second associations window starts as the first: its designer's fourth option runs no request
+        ''' while it is built, though an earlier window's load left ShowForm set and its first or third option CanRun.</summary>
+        <Fact>
+        Public Sub AssociationsWindowBuiltAgainRunsNoRequest()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.ShowForm = True : AppState.CanRun = True
+            Dim form As MainForm10 = Nothing
+            Try
+                Assert.Null(Record.Exception(Sub() ShownBy(Sub() form = New MainForm10())))
+                Assert.Equal(0, AppState.ReportType)
+            Finally
+                AppState.ShowForm = False : AppState.CanRun = False
+                AppState.ReportType = 0 : AppState.ViewMode = 0 : AppState.emn = 0 : AppState.ekz(35) = String.Empty
+                If form IsNot Nothing Then form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's export button (DragHandleButton) opens its export menu at a left click too.</summary>
         <Fact>
         Public Sub AssociationsExportButtonOpensItsExportMenuAtALeftClick()
