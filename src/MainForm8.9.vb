@@ -456,6 +456,7 @@ Partial Friend NotInheritable Class MainForm8
                 AppState.MedoidAnalysis = False
                 AppState.IsIdle = False
                 AppState.ImportState = 0
+                AppState.ReportType = 0
                 Dim helpFrm As New MainForm10 : helpFrm.WindowState = FormWindowState.Minimized : helpFrm.ShowDialog(Me)
                 RefreshForm()
                 Me.WindowState = FormWindowState.Maximized
