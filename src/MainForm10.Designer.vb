@@ -217,6 +217,7 @@ Partial Friend NotInheritable Class MainForm10
 
     Public Sub New()
         AppState.ShowForm = False
+        AppState.FormReady = False
         InitializeComponent()
     End Sub
 

@@ -386,6 +386,24 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>A second associations window is laid out as the first: an earlier window's fifth mode leaves FormReady
+        ''' set (ResetScreen) and its mode in emn, and the Resize raised while the next window was built laid it out in that
+        ''' mode: the fifth mode's panel (ContentPanel) shown uncaptioned and the header panel hidden, before any option.</summary>
+        <Fact>
+        Public Sub AssociationsWindowOpenedAfterTheFifthModeKeepsTheFirstLayout()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.FormReady = True : AppState.emn = 5
+            Dim form As New MainForm10()
+            Try
+                ShownBy(Sub() form.Show())
+                Assert.True(form.HeaderPanel.Visible)
+                Assert.False(form.ContentPanel.Visible)
+            Finally
+                AppState.FormReady = False : AppState.emn = 0
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's export button (DragHandleButton) opens its export menu at a left click too.</summary>
         <Fact>
         Public Sub AssociationsExportButtonOpensItsExportMenuAtALeftClick()
