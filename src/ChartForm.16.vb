@@ -186,6 +186,7 @@ Partial Friend NotInheritable Class ChartForm
             GraphMenu.PeColor.QuickStyle = 12
             GraphControl.Visible = False
             MainGraph.Visible = False
+            GetChartControl.Visible = False
             GraphMenu.Visible = True
 
         Else                                                             ' show plots on 2d plots
