@@ -102,7 +102,7 @@ Partial Friend NotInheritable Class ChartForm
             End While
             '------------------------------------ READ DATA
             ChartConfigurator.ExportMatrixReport(Me, Labels, Codes, Heights, Offsets, Descriptions, ColumnTitles, BaseValue, IsBusy, IsComplete, AppState.NumberOfSubsets, SelectionState, extraIndex, Is3dEnabled, Limit, DataGrid, MaxValue, IndexGrid, LeftIndices, ColumnMap, CubeData)
-            GetRichTextBox.Visible = False
+            GetRichTextBox.Visible = False : GetGridView.Visible = False
             If Is3dEnabled = True Then
                 GraphMenu.PePlot.PolyMode = PolyMode.ThreeDBar
                 ' Subsets and points are both NumberOfSubsets, giving an item-by-item square. For
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class ChartForm
         DefaultsButton.Enabled = True
         UndoButton.Enabled = True
         FontButton.Enabled = True
-        GetRichTextBox.Visible = False
+        GetRichTextBox.Visible = False : GetGridView.Visible = False
         Dim j As Integer
         ' The flag is cleared first, so the full reinitialize runs only once for each time it is
         ' set.

@@ -181,6 +181,27 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The slideshow started on the window as its load leaves it, with the result grid
+        ''' shown, puts its chart in front: the grid, which fills the chart area in front of the charts,
+        ''' is hidden with the text view, as the other charts hide both (BuildGraph, ChartForm.17).</summary>
+        <Fact>
+        Public Sub SlideshowStartedOverTheResultGridShowsItsChart()
+            Using form As ChartForm = ShownWithoutLoad()
+                AppState.VarLoaded(13) = ""
+                SetField(form, "SelectionState", 1)
+                ' The load shows the grid and hides the charts (ChartForm.3, LoadGrid).
+                form.GridView.Visible = True
+                form.ChartControl.Visible = False : form.MainGraph.Visible = False : form.GraphControl.Visible = False
+
+                Raise(form, "HandleReset", form.ExportPdfButton, EventArgs.Empty)
+                ShownBy(Sub() SlideshowStep(form, form.LogRadio))
+                form.RefreshTimer.Enabled = False
+
+                Dim middle As New Point(form.FirstPanel.ClientSize.Width \ 2, form.FirstPanel.ClientSize.Height \ 2)
+                Assert.Same(form.GraphMenu, form.FirstPanel.Controls.Cast(Of Control)().First(Function(c) c.Visible AndAlso c.Bounds.Contains(middle)))
+            End Using
+        End Sub
+
         ''' <summary>The slideshow panel opens in place of its button, with its keyword list open to
         ''' a choice.</summary>
         <Fact>
