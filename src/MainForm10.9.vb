@@ -34,6 +34,7 @@ Partial Friend NotInheritable Class MainForm10
         ' Closing resets the shared run flags and clears selection slots 1 to 50 before the main
         ' window is shown and put back in the taskbar.
         AppState.ActiveView = 0
+        AppState.emn = 0
         AppState.IsRunning = False
         AppState.IsChartOpen = False
         For _rowIndex = 1 To 50
