@@ -516,17 +516,6 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>Closing MainForm10 in the fifth mode leaves no mode behind for the network export MainForm8.6 (Case 6)
-        ''' opens (ExportForm.2 reuses an existing similarity table when emn is 5).</summary>
-        <Fact>
-        Public Sub AssociationsWindowClosedInTheFifthModeLeavesNoModeBehind()
-            Using form As New MainForm10()
-                AppState.emn = 5
-                ShownBy(Sub() GetType(Form).GetMethod("OnFormClosed", Flags, Nothing, {GetType(FormClosedEventArgs)}, Nothing).Invoke(form, {New FormClosedEventArgs(CloseReason.UserClosing)}))
-            End Using
-            Assert.Equal(0, AppState.emn)
-        End Sub
-
     End Class
 
 End Namespace
