@@ -368,7 +368,7 @@ Partial Friend NotInheritable Class MainForm10
 
         Cursor.Current = Cursors.Default
         GetSecondaryChart.Visible = True
-        SecondaryChart.Visible = False
+        PrimaryChart.Visible = False
 
     End Sub
 
