@@ -54,6 +54,7 @@ Partial Friend NotInheritable Class GalleryForm
             If checkedCount = listCount Then
                 Dim fullTable As DataTable = New DataTable
                 '-----------------------------------------------------
+                AppState.ReadMode = 0
 
                 SeriesListView.Enabled = False
 
