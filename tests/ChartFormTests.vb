@@ -90,6 +90,11 @@ Namespace GalleFen.Tests
                 Assert.Equal(250, form.RefreshTimer.Interval)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.ForeColor)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 1))
+                ' Over 20 categories only the document table is written: its first cell is black too.
+                AppState.eli = 21
+                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+                Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 0))
+                AppState.eli = 2
             End Using
         End Sub
 
@@ -458,6 +463,8 @@ Namespace GalleFen.Tests
                     Assert.Equal({AppState.Messages(919)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     form.QuaternaryComboBox.Text = "5,0"
                     Assert.Equal({StringTable2.awk(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    form.CB_UPDATER_Situation.Items.Add(AppState.Messages(266)) : form.CB_UPDATER_Situation.SelectedIndex = 1
+                    Assert.Equal({StringTable2.GetText(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                 End Using
             Finally
                 AppState.DimensionCount = 0
@@ -514,7 +521,12 @@ Namespace GalleFen.Tests
                 Assert.True(form.FirstContextMenu.Visible)
                 form.FirstContextMenu.Close()
                 form.FirstButton.Enabled = True
-                Assert.Empty(ShownBy(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.FirstButton, {EventArgs.Empty})))
+                AppState.WindowReady = True : form.QuinaryComboBox.Text = "2"
+                Try
+                    Assert.Empty(ShownBy(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.FirstButton, {EventArgs.Empty})))
+                Finally
+                    AppState.WindowReady = False
+                End Try
                 Assert.True(form.FirstContextMenu.Visible)
                 form.FirstContextMenu.Close()
             End Using

@@ -91,7 +91,8 @@ Namespace GalleFen.Tests
             Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
             Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("tr-TR")
             Try
-                Dim builder As FormBuilder = BuilderWith("City,Text", 3001)
+                AppState.MaxModalities = 50
+                Dim builder As FormBuilder = BuilderOf({"City,Text"}.Concat(Enumerable.Range(1, 3001).Select(Function(i) If(i Mod 2 = 0, "Mi", "Fi") & ",text number " & i)).ToArray())
                 SetRoles(builder, VariableRole)
                 AppState._setupCompleted = True : AppState.HasError = True
                 builder.BeginInvoke(New MethodInvoker(Sub() builder.BtnSixth.PerformClick()))
@@ -102,15 +103,16 @@ Namespace GalleFen.Tests
                 Dim written As String = File.ReadAllText(corpus)
                 Assert.Equal(3001, written.Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries).Length)
                 Assert.Contains("text number 6", written)
-                Assert.Contains("CITY858392686M", written)
+                Assert.Contains("CITY858392686MI", written)
                 ' The import reads a corpus without a byte-order mark as Windows-1252 (DataBootstrap).
                 Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, File.ReadAllBytes(corpus).Take(3))
                 Assert.True(builder.btnScreening.Enabled)
+                Assert.True(builder.BtnSixth.Enabled)
                 ' An export that fails (the corpus cannot be written) gives the open and export buttons back, and
                 ' its message shows in the output box the demo copy's export turned off.
                 File.Delete(corpus) : Directory.CreateDirectory(corpus)
                 ShownBy(Sub() builder.btnExportExcel.PerformClick())
-                Assert.True(builder.BtnPrimary.Enabled And builder.btnExportExcel.Enabled)
+                Assert.True(builder.BtnPrimary.Enabled And builder.btnExportExcel.Enabled And builder.BtnSixth.Enabled)
                 Assert.True(builder.txtOutput.Enabled)
                 builder.Close()
             Finally
@@ -445,6 +447,9 @@ Namespace GalleFen.Tests
                                     Dim failure As Exception = Record.Exception(Sub() GetType(Control).GetMethod("OnClick", Flags).Invoke(form.CloseButton, {EventArgs.Empty}))?.InnerException
                                     Assert.IsType(Of ArgumentException)(failure)
                                     Assert.Contains("set_Filter", failure.StackTrace)
+                                    Assert.False(form.IsDisposed)
+                                    form.ItemsList.Items.Clear()
+                                    GetType(Control).GetMethod("OnClick", Flags).Invoke(form.CloseButton, {EventArgs.Empty})
                                     Assert.False(form.IsDisposed)
                                 End Sub)
         End Sub

@@ -92,6 +92,21 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The gallery's bubble chart reads its typed "to" box with Val as the results window's does: "5,0" is
+        ''' the fifth dimension, refused as the last one.</summary>
+        <Fact>
+        Public Sub GalleryBubbleChartReadsTheTypedToDimensionAsItsRangeChecksDo()
+            AppState.DimensionCount = 5
+            Try
+                Using form As New GalleryForm()
+                    form.LegendComboBox.Text = " 2" : form.MarkerComboBox.Text = "5,0"
+                    Assert.Equal({StringTable2.awk(858416595) & Str(5)}, ShownBy(Sub() form.ShowBubbleChart()))
+                End Using
+            Finally
+                AppState.DimensionCount = 0
+            End Try
+        End Sub
+
         ''' <summary>A filter item checked in the fourth mode counts the cases the filter keeps before
         ''' any table opens (fewer than 3 stop it); with no server here the reader that counts is
         ''' seen in the failure.</summary>

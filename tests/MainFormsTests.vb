@@ -496,6 +496,11 @@ Namespace GalleFen.Tests
                                       End Sub)
                     Assert.Equal(2, points)
                     Assert.Equal(2.5, first, 3)
+                    form.FilterComboBox.Items.Add(AppState.Messages(5)) : form.FilterComboBox.SelectedIndex = 1
+                    first = -1
+                    ReadChartOpenedBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 0)),
+                                      Sub(chart) first = chart.GetPegoControl().PeData.Y(0, 0))
+                    Assert.Equal(2.5, first, 3)
                 End Using
             Finally
                 AppState.CurrentMode = 0
