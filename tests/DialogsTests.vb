@@ -226,25 +226,30 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Each language's name (ENGLISH 1, ITALIANO 2, FRANCAIS 3, ESPANOL 4) stands over the button
+        ''' that stores its number; the window closes.</summary>
         <Fact>
         Public Sub LanguageChoiceUnderItsNameStoresTheLanguageNumberAndCloses()
-            AppState.UnitIndex = 0
-            Dim form As New LanguageForm()
-            Dim chosen As Integer, stillShown As Boolean
-            Try
-                form.Show()
-                ' The button the user takes is the one under the language's name.
-                Dim name As Label = AllControls(form).OfType(Of Label)().First(Function(l) l.Text = "ITALIANO")
-                Dim middle As Integer = name.Left + name.Width \ 2
-                AllControls(form).OfType(Of RadioButton)().First(Function(r) r.Left <= middle AndAlso middle < r.Right).Checked = True
-                chosen = AppState.UnitIndex : stillShown = form.Visible
-            Finally
-                ' Closing the form with no language chosen ends the program.
-                If AppState.UnitIndex < 1 Then AppState.UnitIndex = 1
-                form.Dispose()
-            End Try
-            Assert.Equal(2, chosen)
-            Assert.False(stillShown)
+            Dim languages As String() = {"ENG", "ITA", "FRA", "ESP"}
+            For Each language As String In languages
+                AppState.UnitIndex = 0
+                Dim form As New LanguageForm()
+                Dim chosen As Integer, stillShown As Boolean
+                Try
+                    form.Show()
+                    ' The button the user takes is the one under the language's name.
+                    Dim name As Label = AllControls(form).OfType(Of Label)().Single(Function(l) l.Text.StartsWith(language))
+                    Dim middle As Integer = name.Left + name.Width \ 2
+                    AllControls(form).OfType(Of RadioButton)().First(Function(r) r.Left <= middle AndAlso middle < r.Right).Checked = True
+                    chosen = AppState.UnitIndex : stillShown = form.Visible
+                Finally
+                    ' Closing the form with no language chosen ends the program.
+                    If AppState.UnitIndex < 1 Then AppState.UnitIndex = 1
+                    form.Dispose()
+                End Try
+                Assert.Equal(Array.IndexOf(languages, language) + 1, chosen)
+                Assert.False(stillShown)
+            Next
         End Sub
 
         ''' <summary>OK with one row stores the row number; Cancel tells the caller to stop (ReadMode 3). Both close.</summary>

@@ -61,6 +61,7 @@ Namespace GalleFen.Tests
             Dim keyName As String = StringTable2.GetString(858351714)
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(keyName, False)
             AppState.LanguageChanged = False
+            Dim lockField As FieldInfo = GetType(MainForm8).GetField("_singleInstanceMutex", BindingFlags.NonPublic Or BindingFlags.Static)
             Using form As MainForm8 = NewMainForm(1)
                 ' The load cannot run to its end here: the hidden registry root and culture names are
                 ' ids in this repository. The rules before them have run by then.
@@ -73,7 +74,6 @@ Namespace GalleFen.Tests
                 Finally
                     RemoveHandler Application.ThreadException, stopped
                 End Try
-                Dim lockField As FieldInfo = GetType(MainForm8).GetField("_singleInstanceMutex", BindingFlags.NonPublic Or BindingFlags.Static)
                 Dim held As Threading.Mutex = CType(lockField.GetValue(Nothing), Threading.Mutex)
                 Try
                     Assert.NotNull(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(keyName))
@@ -85,6 +85,27 @@ Namespace GalleFen.Tests
                     held.ReleaseMutex() : held.Dispose() : lockField.SetValue(Nothing, Nothing)
                 End Try
             End Using
+            ' The language switch (MainForm8.4) sets LanguageChanged and runs the load again: the load takes
+            ' no second lock, whose createdNew False in the same process would show the message and End.
+            AppState.LanguageChanged = True
+            Try
+                Using form As MainForm8 = NewMainForm(1)
+                    Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
+                                                                           End Sub
+                    AddHandler Application.ThreadException, stopped
+                    Try
+                        form.Show()
+                    Catch ex As Exception
+                    Finally
+                        RemoveHandler Application.ThreadException, stopped
+                    End Try
+                    Assert.Null(lockField.GetValue(Nothing))
+                End Using
+            Finally
+                AppState.LanguageChanged = False
+                Dim taken As Threading.Mutex = CType(lockField.GetValue(Nothing), Threading.Mutex)
+                If taken IsNot Nothing Then taken.ReleaseMutex() : taken.Dispose() : lockField.SetValue(Nothing, Nothing)
+            End Try
         End Sub
 
         <Fact>

@@ -337,12 +337,15 @@ Namespace GalleFen.Tests
                 form.GetSecondaryChart.Visible = False
                 form.MainPanel.Visible = True : form.SpacerPanel.Visible = True : form.PrimaryChart.Visible = True
                 form.PrimaryChart.PeUserInterface.Menu.CustomMenuText(0) = "chart menu|points"
-                form.ResetButton.Enabled = True
-                Invoke(form.ResetButton, "OnClick", EventArgs.Empty)
                 Dim strips = DirectCast(GetType(ToolStripManager).GetField("toolstrips", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), List(Of WeakReference))
-                Dim shown = strips.Select(Function(w) TryCast(w.Target, ContextMenuStrip)).Where(Function(s) s IsNot Nothing AndAlso s.Visible).ToList()
-                Assert.Contains(shown, Function(s) s.Items.Count > 0 AndAlso s.Items(0).Text = "chart menu")
-                shown.ForEach(Sub(s) s.Close())
+                ' MoveUpButton, the upper panel's chart-menu button, opens the same menu.
+                For Each button As Control In {form.ResetButton, form.MoveUpButton}
+                    button.Enabled = True
+                    Invoke(button, "OnClick", EventArgs.Empty)
+                    Dim shown = strips.Select(Function(w) TryCast(w.Target, ContextMenuStrip)).Where(Function(s) s IsNot Nothing AndAlso s.Visible).ToList()
+                    Assert.Contains(shown, Function(s) s.Items.Count > 0 AndAlso s.Items(0).Text = "chart menu")
+                    shown.ForEach(Sub(s) s.Close())
+                Next
             Finally
                 form.Dispose()
             End Try
