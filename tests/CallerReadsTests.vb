@@ -48,17 +48,24 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>MainForm10.26's refresh sets ele, runs the document filter's load and stops on False: going back clears it.</summary>
+        ''' <summary>MainForm10.26's refresh sets ele, runs the document filter's load and stops on False: going back clears it,
+        ''' and the refresh reads nothing after the load (with no server here a read would fail).</summary>
         <Fact>
         Public Sub AssociationsRefreshStopsWhenTheDocumentFilterGoesBack()
             AppState.ekz(19) = String.Empty : AppState.ProceedOk = True   ' as MainForm8.6:75 before the same load
-            Using closer As New Timer With {.Interval = 200}
+            Dim saved = AppState.Connection
+            Using closer As New Timer With {.Interval = 200}, form As New MainForm10()
                 AddHandler closer.Tick, Sub()
                                             Dim filter = Application.OpenForms.OfType(Of DB_Document_Filter_Form)().FirstOrDefault()
                                             If filter IsNot Nothing AndAlso filter.Modal Then filter.BackButton.PerformClick()
                                         End Sub
                 closer.Start()
-                AppState.ele = True : DataImportModule.ValidateAndLoadData()   ' as MainForm10.26:10
+                AppState.Connection = New System.Data.SqlClient.SqlConnection()
+                Try
+                    GetType(MainForm10).GetMethod("ConfirmAndRefresh", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, New Object() {form.RefreshButton, EventArgs.Empty})
+                Finally
+                    AppState.Connection = saved
+                End Try
             End Using
             Assert.False(AppState.ele)
             Assert.False(AppState.ProceedOk)   ' as MainForm8.6:94 reads it

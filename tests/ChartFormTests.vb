@@ -443,6 +443,16 @@ Namespace GalleFen.Tests
                     Assert.Equal(3, form.MainGraph.PeData.Points)
                     form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 3"
                     Assert.Contains("FileOpenByLng", FailureWithoutServer(Sub() Raise(form, "BuildPlot2")).StackTrace)
+                    ' Over 30 clusters the bars warn with the count before they are drawn.
+                    AppState.ClusterCount = 31
+                    Dim saved = AppState.Connection
+                    AppState.Connection = New System.Data.SqlClient.SqlConnection()
+                    Try
+                        Dim shown As String() = ShownBy(Sub() Record.Exception(Sub() Raise(form, "BuildPlot")))
+                        Assert.Contains(shown, Function(text) text.EndsWith(Str(31) & StringTable2.GetString(858672608) & AppState.Messages(527)))
+                    Finally
+                        AppState.Connection = saved
+                    End Try
                 End Using
             Finally
                 AppState.ClusterCount = 0
@@ -483,8 +493,11 @@ Namespace GalleFen.Tests
                     form.LogRadio.Checked = True
                     form.LegendCombo.Items.Add(StringTable2.GetString(858402430))
                     form.LegendCombo.Text = StringTable2.GetString(858402430)
+                    CType(GetType(ChartForm).GetField("IndexGrid", Flags).GetValue(form), Integer(,))(2, 2) = 5
                     Assert.Contains("CountRows", FailureWithoutServer(Sub() Raise(form, "RefreshChart")).StackTrace)
                     Assert.Equal(2, form.GraphMenu.PeData.Subsets)
+                    Assert.Equal(2, form.GraphMenu.PeData.Points)
+                    Assert.Equal(5.0, CDbl(form.GraphMenu.PeData.Y(1, 1)))   ' the last cluster's cell is drawn
                     Assert.Equal(StringTable2.GetString(858689585) & "2" & StringTable2.GetString(858689772), AppState.ProbePath)
                 End Using
             Finally

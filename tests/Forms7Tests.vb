@@ -412,6 +412,10 @@ Namespace GalleFen.Tests
                                     AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
                                     Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3"}, File.ReadAllLines(IO.Path.Combine(folder, "858322129")).Take(2))
                                     Assert.False(File.Exists(IO.Path.Combine(folder, "858412929")))
+                                    ' The result grid hidden, its tab exports nothing.
+                                    File.Delete(IO.Path.Combine(folder, "858322129")) : form.ResultsGrid.Visible = False
+                                    AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
+                                    Assert.False(File.Exists(IO.Path.Combine(folder, "858322129")))
                                     ' The menu's handler exports the grid of the chosen tab: each of the three grids offers it.
                                     Assert.All({form.ResultsGrid, form.DataGridView2, form.DataGridView3}, Sub(g) Assert.Same(form.ContextMenu1, g.ContextMenuStrip))
                                 End Sub)
@@ -575,10 +579,11 @@ Namespace GalleFen.Tests
         ''' counts is seen in the failure.</summary>
         <Fact>
         Public Sub ChartWindowOkCountsTheRowsOfTheWordQuery()
-            AppState.emu = 1 : AppState.AnalysisMode = 10
+            AppState.emu = 1 : AppState.AnalysisMode = 10 : AppState.ProbePath = String.Empty
             Try
                 Using form As New MainForm9()
                     Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty)).StackTrace)
+                    Assert.Equal(StringTable2.GetString(858411850), AppState.ProbePath)   ' mode 1's query is the one counted
                 End Using
             Finally
                 AppState.emu = 0 : AppState.AnalysisMode = 0

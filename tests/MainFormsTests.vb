@@ -245,6 +245,7 @@ Namespace GalleFen.Tests
                 form.MainTabControl.SelectedIndex = 2
                 Assert.Equal({"Ulysses858559468Joyce "}, form.ChangeList.Items.Cast(Of String)())
                 Assert.True(form.ChangeList.Visible)
+                Assert.Equal(form.ThirdPanel.Location, form.ChangeList.Location)   ' in the place of the panel it hides
                 ' It disables the group the lock keeps; the lock stays within reach, to be lifted there.
                 Assert.False(form.ThirdGroupBox.Enabled)
                 Assert.True(form.LockCheckBox.Enabled)
