@@ -164,6 +164,7 @@ Namespace GalleFen.Tests
                 AppState.HasError = False : AppState.PendingCheck = False : AppState.IsVerified = False
                 Try
                     Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.KeyButton.PerformClick()).ToArray())
+                    Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.GetMenuItem48.PerformClick()).ToArray())
                 Finally
                     AppState.HasError = saved
                 End Try
@@ -534,6 +535,120 @@ Namespace GalleFen.Tests
                     Assert.Empty(AppState.eqt)
                 Finally
                     AppState.eqt.Clear() : AppState.ResultText = String.Empty
+                End Try
+            End Using
+        End Sub
+
+        ''' <summary>The help menu's first item starts at mode one, as its button does.</summary>
+        <Fact>
+        Public Sub HelpMenuFirstItemOpensModeOne()
+            Using form As MainForm8 = NewMainForm(2)
+                ClickOn(form.GetButton14)
+                form.TopMenu1Item1.PerformClick()
+                Assert.Equal(1, CInt(AppState.FormNumber))
+                Assert.Equal(ContentAlignment.MiddleRight, form.GetLabMenu1Button.TextAlign)
+            End Using
+        End Sub
+
+        ''' <summary>Mode one's project option opens the project grid; its back answer ends the
+        ''' command and leaves no answer code behind.</summary>
+        <Fact>
+        Public Sub ModeOneProjectOptionOpensTheProjectGridAndItsBackLeavesNoCode()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetLabMenu1Button)
+                AppState.ReadMode = 0
+                Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel), Sub(f) DirectCast(f, FormSelGrid).BackButton.PerformClick())
+                Assert.Equal({"FormSelGrid"}, opened.ToArray())
+                Assert.Equal(0, CInt(AppState.ReadMode))
+            End Using
+        End Sub
+
+        ''' <summary>The graph menu's command item opens the segmenter (mode five's last option), and
+        ''' the mode is put back.</summary>
+        <Fact>
+        Public Sub GraphCommandItemOpensTheSegmenterAndPutsTheModeBack()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetLabMenu1Button)
+                Assert.Equal({"FormSegmenter"}, OpenedBy(Sub() form.TopMenu2Item6.PerformClick()).ToArray())
+                Assert.Equal(1, CInt(AppState.FormNumber))
+            End Using
+        End Sub
+
+        ''' <summary>The concordance menu's configuration item opens the configuration window (mode
+        ''' six's fourth option), and the mode is put back.</summary>
+        <Fact>
+        Public Sub ConcordanceConfigurationItemOpensTheConfigurationWindowAndPutsTheModeBack()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetLabMenu1Button)
+                Assert.Contains("ConfigForm", OpenedBy(Sub() form.GetMenuItem05.PerformClick()))
+                Assert.Equal(1, CInt(AppState.FormNumber))
+            End Using
+        End Sub
+
+        ''' <summary>The two language items of the settings menu each show their own message.</summary>
+        <Fact>
+        Public Sub LanguageItemsShowTheirMessages()
+            Using form As MainForm8 = NewMainForm(1)
+                Assert.Equal({StringTable2.GetString(858370346)}, ShownBy(Sub() form.GetMenuItem07.PerformClick()))
+                Assert.Equal({StringTable2.GetString(858370359)}, ShownBy(Sub() form.GetMenuItem08.PerformClick()))
+            End Using
+        End Sub
+
+        ''' <summary>The document menu's delete item refuses the working document; for another it asks
+        ''' first, and No keeps the document.</summary>
+        <Fact>
+        Public Sub DeleteItemOfTheDocumentMenuRefusesTheWorkingDocumentAndAsksForAnother()
+            Dim working As String = IO.Path.Combine(IO.Path.GetTempPath(), "working.txt")
+            Dim other As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+            IO.File.WriteAllText(other, "data")
+            Try
+                Using form As MainForm8 = NewMainForm(1)
+                    AppState.ResultText = working
+                    form.ItemContextMenu.Items(0).Text = AppState.Messages(1715)
+                    form.ResultsGrid.Columns.Add("name", "name") : form.ResultsGrid.Columns.Add("path", "path")
+                    form.ResultsGrid.Rows.Add("working", working) : form.ResultsGrid.Rows.Add("other", other)
+                    Dim onItemClicked As MethodInfo = GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Dim chosen As New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(0))
+                    form.ResultsGrid.CurrentCell = form.ResultsGrid.Rows(0).Cells(0)
+                    Assert.Equal({StringTable2.GetString(858369374) & working & StringTable2.GetString(858369343)}, ShownBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})))
+                    form.ResultsGrid.CurrentCell = form.ResultsGrid.Rows(1).Cells(0)
+                    Dim asked As String = Nothing
+                    OpenedBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen}),
+                             Sub(f)
+                                 asked = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                                 f.DialogResult = DialogResult.No
+                             End Sub)
+                    Assert.Equal(StringTable2.GetString(858369488), asked)
+                    Assert.True(IO.File.Exists(other))
+                    Assert.Equal(2, form.ResultsGrid.Rows.Count - If(form.ResultsGrid.AllowUserToAddRows, 1, 0))
+                End Using
+            Finally
+                AppState.ResultText = String.Empty
+                IO.File.Delete(other)
+            End Try
+        End Sub
+
+        ''' <summary>The document menu's working-document item refuses a document whose file is gone,
+        ''' before it opens any connection.</summary>
+        <Fact>
+        Public Sub WorkingDocumentItemOfTheDocumentMenuRefusesADocumentWhoseFileIsGone()
+            Dim gone As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName()) & StringTable2.GetString(858363910)
+            Using form As MainForm8 = NewMainForm(1)
+                Dim saved As String = AppState.Messages(1721)
+                AppState.Messages(1721) = "working"
+                Dim connection = AppState.Connection
+                Try
+                    form.ItemContextMenu.Items(1).Text = AppState.Messages(1721)
+                    form.ResultsGrid.Columns.Add("name", "name") : form.ResultsGrid.Columns.Add("path", "path")
+                    form.ResultsGrid.Rows.Add("gone", gone)
+                    form.ResultsGrid.CurrentCell = form.ResultsGrid.Rows(0).Cells(0)
+                    Dim chosen As New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(1))
+                    Dim onItemClicked As MethodInfo = GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Assert.Equal({StringTable2.GetString(858369976)}, ShownBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})))
+                    Assert.Same(connection, AppState.Connection)
+                Finally
+                    AppState.Messages(1721) = saved
+                    AppState.ResultText = String.Empty
                 End Try
             End Using
         End Sub
