@@ -126,6 +126,7 @@ Partial Friend NotInheritable Class MainForm8
                 If AppState.ResultText.Contains(StringTable2.awk(858350940)) Then AppState.ResultText = AppState.ResultText.Replace(StringTable2.awk(858350940), StringTable2.awk(858350890))
                 '                
                 If Not System.IO.File.Exists(AppState.ResultText) Then
+                    AppState.ResultText = String.Empty
                     MsgBox(StringTable2.awk(858369976))
                     Exit Sub
                 End If

@@ -646,6 +646,8 @@ Namespace GalleFen.Tests
                     Dim onItemClicked As MethodInfo = GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
                     Assert.Equal({StringTable2.GetString(858369976)}, ShownBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})))
                     Assert.Same(connection, AppState.Connection)
+                    ' The refused document is not left as the working one: mode two still finds no corpus.
+                    Assert.Equal({StringTable2.GetString(858360849)}, ShownBy(Sub() ClickOn(form.GetLabMenu2Button)))
                 Finally
                     AppState.Messages(1721) = saved
                     AppState.ResultText = String.Empty
