@@ -99,7 +99,10 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Starting the slideshow (its start button) clears the category counts of the
-        ''' clusters the clustering left (ClusterCount) and the transition matrix, and starts the timer.</summary>
+        ''' clusters the clustering left (ClusterCount) and the transition matrix, and starts the timer.
+        ''' Pressed before a keyword is drawn, it gives the timer the step the keyword's drawing gives it
+        ''' (ChartConfigurator.6, 200 ms): the first tick ends the empty series instead of setting a zero
+        ''' interval, which the timer refuses.</summary>
         <Fact>
         Public Sub SlideshowStartClearsTheCountsAndStartsTheTimer()
             Using form As New ChartForm()
@@ -112,6 +115,12 @@ Namespace GalleFen.Tests
 
                 Assert.Equal(0, DirectCast(Field(form, "Counts"), Integer())(1))
                 Assert.True(form.RefreshTimer.Enabled)
+
+                Dim shown = ShownBy(Sub() Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty))
+
+                form.RefreshTimer.Enabled = False
+                Assert.Equal(200, form.RefreshTimer.Interval)
+                Assert.Single(shown)
             End Using
         End Sub
 
@@ -165,24 +174,6 @@ Namespace GalleFen.Tests
                 Assert.Equal(1, counts(1))
                 Assert.Equal(1, counts(2))
                 Assert.Equal(1.0, transitions(1, 2))
-            End Using
-        End Sub
-
-        ''' <summary>The slideshow's start button pressed before a keyword is drawn gives the timer
-        ''' the step the keyword's drawing gives it (ChartConfigurator.6, 200 ms): the first tick ends
-        ''' the empty series instead of setting a zero interval, which the timer refuses.</summary>
-        <Fact>
-        Public Sub SlideshowStartBeforeAKeywordGivesTheTimerItsStep()
-            Using form As New ChartForm()
-                AppState.VarLoaded(13) = ""
-                SetField(form, "SelectionState", 1)
-                Raise(form, "HandleReset", form.ExportPdfButton, EventArgs.Empty)
-
-                Dim shown = ShownBy(Sub() Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty))
-
-                form.RefreshTimer.Enabled = False
-                Assert.Equal(200, form.RefreshTimer.Interval)
-                Assert.Single(shown)
             End Using
         End Sub
 

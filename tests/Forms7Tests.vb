@@ -381,7 +381,8 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>A word checked with fewer than five occurrences is refused with one message.</summary>
+        ''' <summary>A word checked with fewer than five occurrences is refused with one message, and the list goes on
+        ''' answering: the next rare word is refused too.</summary>
         <Fact>
         Public Sub WordWindowRefusesARareWordOnce()
             AppState.UnitIndex = 1 : AppState.WordMode = False
@@ -391,10 +392,12 @@ Namespace GalleFen.Tests
                 Dim listHandle As IntPtr = form.ItemsList.Handle
                 AppState.ItemCheckEnabled = False
                 form.ItemsList.Items.Add(New ListViewItem({"rare", "1"}))
+                form.ItemsList.Items.Add(New ListViewItem({"scarce", "1"}))
                 form.RadioButton1.Checked = True
                 AppState.ItemCheckEnabled = True
                 Try
                     Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(0).Checked = True))
+                    Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(1).Checked = True))
                 Finally
                     AppState.ItemCheckEnabled = False
                 End Try

@@ -237,6 +237,9 @@ Namespace GalleFen.Tests
             Try
                 Using form As MainForm8 = NewMainForm(1)
                     ClickOn(form.GetButton15)
+                    ' A demo pick refused after its language was read (MainForm8.6: the working document's dataset)
+                    ' leaves that language's choice behind; the segmenter names its own.
+                    AppState.LanguageChoice = 1
                     Dim shown As String = Nothing, afterMissing As String = Nothing
                     Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel),
                                                              Sub(f)
