@@ -80,6 +80,9 @@ Namespace GalleFen.Tests
             builder.gvSelCols.Rows(0).Cells(1).Value = OtherRole
             Assert.Empty(builder.lbModes.Items.Cast(Of Object)())
             Assert.Equal(String.Empty, builder.txtCorpusDetail.Text)
+            ' With no text column left there are no texts to export.
+            builder.gvSelCols.Rows(0).Cells(2).Value = OtherRole
+            Assert.Empty(builder.m_MyTextStrings)
             builder.Close()
         End Sub
 
@@ -210,11 +213,14 @@ Namespace GalleFen.Tests
         Public Sub WordWindowMultiSelectRadioLetsSeveralRowsGoToTheChart()
             AppState.UnitIndex = 0 : AppState.IsReady = True : AppState.ColumnCounter = 0
             Using form As New MainForm7()
+                form.OptionRadio2.Checked = True
                 form.DisabledRadio.Checked = True
                 form.EnabledRadio.Checked = True
                 Assert.True(form.ResultsGrid.MultiSelect)
                 Assert.True(form.NextButton.Enabled)
                 Assert.True(AppState.IsMultiSelect)
+                ' The list option (MainForm7.4 reads it) is a choice of its own.
+                Assert.True(form.OptionRadio2.Checked)
                 form.DisabledRadio.Checked = True
                 Assert.False(form.ResultsGrid.MultiSelect)
                 Assert.False(AppState.IsMultiSelect)
@@ -323,6 +329,8 @@ Namespace GalleFen.Tests
                         AppState.FormReady = True
                         cooccurrence.WindowState = FormWindowState.Normal
                         cooccurrence.Width = 1000
+                        ' Its panels sit below its toolbar.
+                        Assert.Equal(cooccurrence.MainToolStrip.Height + 10, cooccurrence.HeaderPanel.Top)
                         Assert.False(cooccurrence.ToolStripButton1.Available)
                     End Using
                     Using clusters As New MainForm()

@@ -61,13 +61,20 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The bar chart's first menu sets the mode its chart is rebuilt in.</summary>
+        ''' <summary>The bar chart's first menu sets the mode its chart is rebuilt in, and once the window's load
+        ''' has set Flag_Excel the rebuild goes on to read the chart's table.</summary>
         <Fact>
         Public Sub BarChartMenuSetsTheRebuildMode()
             Using form As New MainForm()
                 AppState.Flag_Excel = False
                 ChooseMenu(form.ChartControl, 0, 2)
                 Assert.Equal(75, AppState.ReadMode)
+                AppState.Flag_Excel = True : AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()   ' as MainForm's load leaves the flag
+                Try
+                    Assert.Contains("ChartTypeComboBox_SelectedIndexChanged", FailureWithoutServer(Sub() ChooseMenu(form.ChartControl, 0, 2)).StackTrace)
+                Finally
+                    AppState.Flag_Excel = False
+                End Try
             End Using
         End Sub
 
