@@ -89,6 +89,19 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The concordance of a word of the word list goes on to its save dialog (Mono rejects the
+        ''' dialog's hidden filter, so going on shows as that failure), where a phrase is refused.</summary>
+        <Fact>
+        Public Sub ConcordanceOfAListedWordGoesOnToTheSaveDialog()
+            Using form As ConfigForm = NewConfigForm("the red car and the red car.")
+                ClickOn(form.Button16)
+                form.DataGrid2.CurrentCell = form.DataGrid2.Rows(1).Cells(0)
+                Dim failure As Exception = Record.Exception(Sub() ShownBy(Sub() ClickOn(form.Button19)))?.InnerException
+                Assert.IsType(Of ArgumentException)(failure)
+                Assert.Contains("set_Filter", failure.StackTrace)
+            End Using
+        End Sub
+
         ''' <summary>The close button (Button2: the close slot's name and image of ChartForm's ResizeButton) closes the tool.</summary>
         <Fact>
         Public Sub CloseButtonClosesTheConcordanceTool()

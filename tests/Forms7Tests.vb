@@ -961,6 +961,74 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>The manager's cancel asks first: No keeps it open with its new variable; Yes closes it and the builder
+        ''' keeps the variables it had.</summary>
+        <Fact>
+        Public Sub VariableManagerCancelAsksAndOnYesLeavesTheBuilderVariables()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Dim manager As VariableManagerForm = ManagerOn(builder)
+            AddVariable(manager, "Region", "North", "South")
+            Dim cancel As Button = CType(Member(manager, "btnCancelChanges"), Button)
+            Assert.Single(ShownBy(Sub() cancel.PerformClick()))
+            Assert.False(manager.IsDisposed)
+            Using answer As New Timer With {.Interval = 200}
+                AddHandler answer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.DialogResult = DialogResult.Yes)
+                answer.Start()
+                cancel.PerformClick()
+            End Using
+            Assert.True(manager.IsDisposed)
+            Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
+            builder.Close()
+        End Sub
+
+        ''' <summary>The manager's save button writes the scheme file under the name confirmed in its save dialog (here it
+        ''' stays empty: its first write takes a hidden string as white space, which the writer refuses).</summary>
+        <Fact>
+        Public Sub VariableManagerSavesItsSchemeUnderTheConfirmedName()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Dim manager As VariableManagerForm = ManagerOn(builder)
+            AddVariable(manager, "Region", "North", "South")
+            Dim path As String = IO.Path.Combine(ExportFolder(), "scheme.lbl")
+            CType(Member(manager, "saveFileDialog1"), SaveFileDialog).FileName = path
+            AnsweringDialogs(Sub() CType(Member(manager, "btnSaveScheme"), Button).PerformClick())
+            Assert.True(File.Exists(path))
+            manager.Close()
+            builder.Close()
+        End Sub
+
+        ''' <summary>The manager draws its variables in its legend's colours: a variable of the builder's file white, a
+        ''' variable added in the manager yellow.</summary>
+        <Fact>
+        Public Sub VariableManagerDrawsFileAndNewVariablesInTheLegendColours()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Dim manager As VariableManagerForm = ManagerOn(builder)
+            AddVariable(manager, "Region")
+            Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
+            Dim colours As New List(Of Integer)
+            For index As Integer = 0 To 1
+                Using picture As New Bitmap(200, 20), drawing As Graphics = Graphics.FromImage(picture)
+                    Run(names, "OnDrawItem", New DrawItemEventArgs(drawing, names.Font, New Rectangle(0, 0, 200, 20), index, DrawItemState.None))
+                    colours.Add(picture.GetPixel(199, 19).ToArgb())
+                End Using
+            Next
+            Assert.Equal({Color.White.ToArgb(), Color.Yellow.ToArgb()}, colours.ToArray())
+            manager.Close()
+            builder.Close()
+        End Sub
+
+        ''' <summary>The separator picked in the builder's list reads a CSV of semicolons into its columns, which the
+        ''' first entry, the comma, reads as one.</summary>
+        <Fact>
+        Public Sub TheSeparatorPickedInTheListReadsTheCsvIntoItsColumns()
+            Dim builder As FormBuilder = BuilderOf("Sex;Text", "M;t1", "F;t2")
+            Assert.Equal({"Sex;Text"}, builder.m_ExcelTable.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
+            builder.ComboBoxSlot42.SelectedIndex = 1
+            builder.BtnSixth.PerformClick()
+            Assert.Equal({"Sex", "Text"}, builder.m_ExcelTable.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
+            Assert.Equal("t2", builder.m_ExcelTable.Rows(1)("Text"))
+            builder.Close()
+        End Sub
+
         ''' <summary>A column among the first five left without a role stops the export at a message: no corpus is written.</summary>
         <Fact>
         Public Sub AColumnLeftWithoutARoleStopsTheExport()

@@ -260,6 +260,39 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The criteria list menu's concordance entry opens the concordance window on the chosen criterion,
+        ''' whole under the first option, in read mode one for the window's time; its clear entry empties the list.</summary>
+        <Fact>
+        Public Sub CriteriaMenuConcordanceOpensTheConcordanceWindowOnTheCriterionAndClearEmptiesTheList()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm5()
+                ShowWithoutServer(form)
+                form.ChangeList.Items.Add("Ulysses858559468Joyce")
+                form.ChangeList.SelectedIndex = 0
+                form.CorpusRadio.Checked = True : form.SubsetsRadio.Checked = False
+                Dim mode As Integer = -1
+                Dim opened As New List(Of String)
+                Using closer As New Timer With {.Interval = 150}
+                    AddHandler closer.Tick, Sub()
+                                                For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(m) m.Modal).ToList()
+                                                    opened.Add(f.GetType().Name) : mode = AppState.ReadMode
+                                                    f.Close()
+                                                Next
+                                            End Sub
+                    closer.Start()
+                    Invoke(form.ListContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.KwicMenuItem))
+                End Using
+                Assert.Equal({"ConfigForm"}, opened.ToArray())
+                Assert.Equal(1, mode)
+                Assert.Equal(0, CInt(AppState.ReadMode))
+                Assert.Equal("Ulysses858559468Joyce", AppState.ekz(10))
+                Invoke(form.ListContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.FirstMenuItem))
+                Assert.Equal(0, form.ChangeList.Items.Count)
+                Assert.Equal(String.Empty, form.FilterBox.Text)
+                form.Close()
+            End Using
+        End Sub
+
         ''' <summary>MainForm10.41's third option opens the RQA window (CanRun set) right after
         ''' ReportBuilder.BuildReport has left its measures in ekz(21..32): the window shows them.</summary>
         <Fact>
