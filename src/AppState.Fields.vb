@@ -34,7 +34,6 @@ Partial Module AppState
     Public ActiveView As Integer
     Public AdvancedMode As Boolean
     Public allow_keyb_shortcut As Boolean
-    Public AllowMultipleInstances As Boolean
     Public AllVariables As Boolean
     Public AlternateForeColor As Color
     Public AlternateTables As Boolean

@@ -2,7 +2,6 @@
 Partial Class ChoiceDialog
 
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
-        AppState.AllVariables = AllVariablesCheck.Checked
         AppState.ReadMode = 0
         Me.Close()
     End Sub

@@ -75,7 +75,6 @@ Partial Public Class FormBuilder
         m_MyModesTable = Nothing
         m_MyTextStrings = Nothing
         m_iTextColIndex = -1
-        m_iTextColIndexArray = -1
         txtCorpusDetail.Text = String.Empty
         btnExportExcel.Enabled = False
         btnScreening.Enabled = False
@@ -145,7 +144,6 @@ Partial Public Class FormBuilder
         For Each row As DataGridViewRow In gvExcel.Rows
             row.Cells(0).Value = True
         Next
-        _isCorpusLoaded = True
         btnExportExcel.Enabled = True
         btnVarManager.Enabled = True
     End Sub
@@ -163,7 +161,6 @@ Partial Public Class FormBuilder
         For n As Integer = gvSelCols.ColumnCount - 1 To 1 Step -1
             If Convert.ToString(gvSelCols.Rows(0).Cells(n).Value) = StringLookup.awk(858274848) Then m_iTextColIndex = n
         Next
-        m_iTextColIndexArray = m_iTextColIndex - 1
         m_MyTextStrings = If(m_iTextColIndex < 1, New List(Of String), (From row As DataGridViewRow In gvExcel.Rows Select Convert.ToString(row.Cells(m_iTextColIndex).Value)).ToList())
         _lastSelectedIndex = CShort(e.ColumnIndex)
         lbModes.DataSource = Nothing

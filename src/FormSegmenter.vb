@@ -15,7 +15,6 @@ Partial Class FormSegmenter
         AppState.SegmentList.Add(FileBox.Text)
         AppState.SegmentCount = AppState.SegmentList.Count
         AppState.SegmentMode = 1
-        AppState.SegmentsReady = True
         Me.Close()
     End Sub
 

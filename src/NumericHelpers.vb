@@ -416,7 +416,6 @@ End Class
 ''' that shrinks over maxIterations passes.
 ''' </summary>
 Public Class AnalysisData
-    Protected _input()() As Double
     Protected _output()() As Double
     Protected _distances(,) As Double
     Protected ReadOnly _maxIterations As Double
@@ -436,7 +435,6 @@ Public Class AnalysisData
     End Sub
 
     Protected Sub SetPoints(ByVal points()() As Double, ByVal draw As Func(Of Double))
-        _input = points
         Dim n As Integer = points.Length
         ReDim _distances(n - 1, n - 1)
         For i As Integer = 0 To n - 1

@@ -14,7 +14,6 @@ Partial Class OptionsDialog3
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         AppState.elr(16) = 1
         AppState.elr(1) = CInt(ThresholdBox.Value)
-        AppState.CaseMode = If(CaseCheck.Checked, 1, 0)
         AppState.OpenModeActive = If(FilterCheck.Checked, 0, 1)
         AppState.OpenConfirmed = 1
         FormHost.MainForm.OptionsForm.HighThresholdCheckBox.Checked = HighThresholdCheckBox.Checked

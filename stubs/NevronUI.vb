@@ -4,23 +4,17 @@
 
 Namespace Nevron
 
-    ''' <summary>The library's own licence key: kept, never checked.</summary>
+    ''' <summary>The library's own licence key: taken, never checked.</summary>
     Public Class NLicense
-        Private ReadOnly _key As String
-
         Public Sub New(ByVal key As String)
-            _key = key
         End Sub
     End Class
 
     Public Class NLicenseManager
-        Private _license As NLicense
-
         Public Shared ReadOnly Property Instance As New NLicenseManager()
         Public Property LockLicense As Boolean
 
         Public Sub SetLicense(ByVal license As NLicense)
-            _license = license
         End Sub
     End Class
 
@@ -70,11 +64,7 @@ Namespace Nevron.UI
     End Structure
 
     Public Class NTickInfo
-        Private ReadOnly _first, _second As Integer
-        Private ReadOnly _style As TickStyle
-
         Public Sub New(ByVal first As Integer, ByVal second As Integer, ByVal style As TickStyle)
-            _first = first : _second = second : _style = style
         End Sub
     End Class
 
@@ -340,7 +330,6 @@ Namespace Nevron.UI.WinForm.Controls
 
     ''' <summary>Paints one tab of an NTabControl; project classes override the Draw methods.</summary>
     Public Class NTabControlRenderer
-        Protected m_TabControl As NTabControl
         Protected m_Tab As New TabState()
         Protected m_TabBounds As Rectangle
         Protected Brush As New System.Drawing.SolidBrush(SystemColors.Control)
@@ -352,7 +341,6 @@ Namespace Nevron.UI.WinForm.Controls
         End Class
 
         Public Sub New(ByVal tabControl As NTabControl)
-            m_TabControl = tabControl
         End Sub
 
         Friend Sub DrawTab(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal selected As Boolean, ByVal hovered As Boolean)

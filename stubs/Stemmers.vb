@@ -142,16 +142,12 @@ Namespace BulStem
         Level2 = 2
     End Enum
 
-    ''' <summary>Lucene's Bulgarian stemmer has one set of rules; the level is kept as given.</summary>
+    ''' <summary>Lucene's Bulgarian stemmer has one set of rules; the level is taken and not used.</summary>
     Public Class Stemmer
-        Private _level As StemmingLevel
-
         Public Sub New(ByVal level As StemmingLevel)
-            _level = level
         End Sub
 
         Public Sub SetLevel(ByVal level As StemmingLevel)
-            _level = level
         End Sub
 
         Public Function Stem(ByVal word As String) As String
