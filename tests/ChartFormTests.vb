@@ -561,6 +561,21 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The result grid's own right-click menu (SecondContextMenu) saves the grid from its export item, header
+        ''' first, as tab-separated text.</summary>
+        <Fact>
+        Public Sub GridRightClickMenuExportSavesTheResultGrid()
+            Using form As New ChartForm()
+                ShowTwoTerms(form)
+                AppState.Messages(1735) = "export table"
+                form.SecondContextMenu.Items(1).Text = "export table"
+
+                Dim folder As String = Saving(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(form.SecondContextMenu, {New ToolStripItemClickedEventArgs(form.SecondContextMenu.Items(1))}))
+
+                Assert.Equal({"term" & vbTab & "n", "alpha" & vbTab & "3", "beta" & vbTab & "7"}, IO.File.ReadAllLines(IO.Directory.GetFiles(folder).Single()))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -1092,6 +1092,48 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The chart window's simulation button (PrimaryButton, also the gallery's simulation item) refuses the
+        ''' first map kind with its message.</summary>
+        <Fact>
+        Public Sub ChartWindowSimulationButtonRefusesTheFirstMapKind()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.Messages(667) = "first map"
+            Using form As New MainForm9()
+                form.SecondaryComboBox.Items.Add("first map")
+                form.SecondaryComboBox.Text = "first map"
+                Assert.Equal({StringTable2.awk(858416494)}, ShownBy(Sub() Run(form.PrimaryButton, "OnClick", EventArgs.Empty)))
+            End Using
+        End Sub
+
+        ''' <summary>The word window's analysis button first counts the corpus's distinct words (ShowRangeWarning, whose
+        ''' out-of-range count skips the run); with no server here the count is seen in the failure.</summary>
+        <Fact>
+        Public Sub WordWindowAnalysisButtonCountsTheDistinctWordsFirst()
+            Using form As New MainForm7()
+                Assert.Contains("ShowRangeWarning", FailureWithoutServer(Sub() Run(form.AnalysisButton, "OnClick", EventArgs.Empty)).StackTrace)
+            End Using
+        End Sub
+
+        ''' <summary>The word list's save button (SaveButton) keeps the checked words as a profile: with fewer than five
+        ''' checked it says so and stops; with five it asks first, and an answer other than Yes leaves before any read.</summary>
+        <Fact>
+        Public Sub WordWindowSaveButtonWantsFiveCheckedWordsAndAsksFirst()
+            AppState.UnitIndex = 1 : AppState.ItemCheckEnabled = False : AppState.ReadMode = 0
+            Using form As New MainForm7()
+                form.ItemsList.CheckBoxes = True
+                form.ItemsList.Columns.Add("word")
+                Dim listHandle As IntPtr = form.ItemsList.Handle
+                For Each word As String In {"alpha", "beta", "gamma", "delta", "epsilon"}
+                    form.ItemsList.Items.Add(word).Checked = word <> "epsilon"
+                Next
+                Assert.Equal({""}, ShownBy(Sub() Run(form.SaveButton, "OnClick", EventArgs.Empty)))
+                form.ItemsList.Items(4).Checked = True
+                Dim asked As String() = ShownBy(Sub() Run(form.SaveButton, "OnClick", EventArgs.Empty))
+                Assert.StartsWith("Do you want to show or omit", asked.Single())
+                Assert.Equal(0, CInt(AppState.ReadMode))
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

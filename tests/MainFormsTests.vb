@@ -565,6 +565,35 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>MainForm10's first and fifth options (the pair similarities and the 3-D clusters) ask for the selection
+        ''' first; its back answer computes nothing and leaves the option unchecked, to be chosen again.</summary>
+        <Fact>
+        Public Sub AssociationsFirstAndFifthOptionsAskForTheSelectionAndItsBackUnchecksThem()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10()
+            Dim asked As Integer = 0, savedErh As Boolean = AppState.erh, savedErj As Boolean = AppState.erj
+            Try
+                AppState.ShowForm = True : AppState.CanRun = True
+                Using back As New Timer With {.Interval = 200}
+                    AddHandler back.Tick, Sub()
+                                              Dim selection = Application.OpenForms.OfType(Of SelectionDialog)().FirstOrDefault()
+                                              If selection IsNot Nothing AndAlso selection.Modal Then asked += 1 : selection.BackButton.PerformClick()
+                                          End Sub
+                    back.Start()
+                    For Each radio As RadioButton In {form.GetFirstRadio, form.GetFifthRadio}
+                        radio.Checked = True
+                        Assert.False(radio.Checked)
+                    Next
+                End Using
+                Assert.Equal(2, asked)
+                Assert.True(AppState.CanRun)
+            Finally
+                AppState.ShowForm = False : AppState.CanRun = False : AppState.ReadMode = 0
+                AppState.erh = savedErh : AppState.erj = savedErj
+                form.Dispose()
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
