@@ -164,6 +164,18 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Closing the chart window lets go of the row name its caller handed on in ekz(7),
+        ''' which the word charts title themselves by.</summary>
+        <Fact>
+        Public Sub ClosingTheChartWindowClearsTheRowNameItWasHanded()
+            SetTargetChartInput()
+            Dim form As New FormTabCharts()
+            form.Show()
+            form.Close()
+            Assert.True(form.IsDisposed)
+            Assert.Equal(String.Empty, AppState.ekz(7))
+        End Sub
+
         ''' <summary>The save button of the tables window writes the table shown on the second tab
         ''' to the file chosen in the save dialog.</summary>
         <Fact>
@@ -234,6 +246,22 @@ Namespace GalleFen.Tests
                 Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
                 Assert.Equal(5, form.Combo1.Items.Count)
                 Assert.Equal(" 3", form.Combo1.Text)
+            End Using
+        End Sub
+
+        ''' <summary>A number the user picks in the pairing window's list is handed back in elr(16),
+        ''' and the window reloads its tables for it (from the database, which is not here).</summary>
+        <Fact>
+        Public Sub PairingWindowPickHandsTheNumberBackAndReloadsItsTables()
+            AppState.ekz(12) = StringTable2.GetString(858405404)
+            AppState.ReadMode = 0
+            AppState.elr(16) = 3
+            AppState.elr(17) = 5
+            Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
+                Dim failure As Exception = FailureWithoutServer(Sub() form.Combo1.SelectedIndex = 4)
+                Assert.Equal(5, AppState.elr(16))
+                Assert.Contains("LoadGridTables", failure.StackTrace)
             End Using
         End Sub
 
