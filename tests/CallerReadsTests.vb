@@ -101,6 +101,8 @@ Namespace GalleFen.Tests
             AppState.eqb = 10 : AppState.emr = 6 : AppState.eqh = 0
             Dim dialog As New ColumnCountDialog
             dialog.Show()
+            ' No more columns are offered than the table has.
+            Assert.Equal(10, CInt(dialog.ColumnsBox.Maximum))
             dialog.OkButton.PerformClick()
             Assert.Equal(6, AppState.eqh)
         End Sub

@@ -406,14 +406,17 @@ Namespace GalleFen.Tests
                     table.Columns.Add("term") : table.Columns.Add("a", GetType(Double)) : table.Columns.Add("b", GetType(Double))
                     table.Rows.Add("alpha", 2.5, -3)
                     form.GridView.DataSource = table
-                    Dim points As Integer = -1, first As Double
+                    AppState.PointCount = 0   ' as a word window's row chart may leave it
+                    Dim points As Integer = -1, first As Double, label As String = Nothing
                     ReadChartOpenedBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart)
                                           points = chart.GetPegoControl().PeData.Points
                                           first = chart.GetPegoControl().PeData.Y(0, 0)
+                                          label = chart.GetPegoControl().PeString.PointLabels(0)
                                       End Sub)
                     Assert.Equal(2, points)
                     Assert.Equal(2.5, first, 3)
+                    Assert.Equal("a", label)
                 End Using
             Finally
                 Threading.Thread.CurrentThread.CurrentCulture = culture

@@ -36,7 +36,7 @@ Namespace GalleFen.Tests
         Public Sub NGramListShowsThePairsSeenThreeTimes()
             Using form As ConfigForm = NewConfigForm("The red car and the red car, or the red car? A blue car.")
                 form.RadioButton5.Checked = True
-                form.NumericUpDown3.Value = 2
+                form.NumericUpDown3.Value = form.NumericUpDown3.Minimum
                 ClickOn(form.Button16)
                 Dim rows = form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray()
                 Assert.Equal(New String() {"The red=3", "red car=3"}, rows)

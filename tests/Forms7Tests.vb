@@ -100,7 +100,11 @@ Namespace GalleFen.Tests
                 AppState._setupCompleted = True : AppState.HasError = True
                 builder.BeginInvoke(New MethodInvoker(Sub() builder.BtnSixth.PerformClick()))
                 builder.BeginInvoke(New MethodInvoker(Sub() builder.btnExportExcel.PerformClick()))
+                Dim working As String = Nothing
+                builder.BeginInvoke(New MethodInvoker(Sub() working = Application.OpenForms.OfType(Of frmWorking)().Single().Text))
                 ShownBy(Sub() builder.btnExportExcel.PerformClick())
+                ' The working notice the export shows meanwhile is titled with the builder's work type.
+                Assert.Equal(StringTable2.GetString(858270062), working)
                 Dim corpus As String = builder.OpenDialogTemplate.FileName & "858279705"
                 Assert.Equal(corpus, AppState.FilePaths(19))
                 Dim written As String = File.ReadAllText(corpus)
@@ -540,14 +544,16 @@ Namespace GalleFen.Tests
                 form.ResultsGrid.Rows.Add("alpha", "2.5", "-3")
                 form.NextButton.Enabled = False
                 AppState.ReadMode = 0 : AppState.PointCount = 0
-                Dim points As Integer = -1, label As String = Nothing
+                Dim points As Integer = -1, label As String = Nothing, first As Double
                 ReadChartOpenedBy(Sub() Run(form, "OnGridCellClick", form.ResultsGrid, New DataGridViewCellEventArgs(0, 0)),
                                   Sub(chart)
                                       points = chart.GetPegoControl().PeData.Points
                                       label = chart.GetPegoControl().PeString.PointLabels(1)
+                                      first = chart.GetPegoControl().PeData.Y(0, 0)
                                   End Sub)
                 Assert.Equal(2, points)
                 Assert.Equal("b", label)
+                Assert.Equal(2.5, first, 3)
             End Using
         End Sub
 

@@ -303,7 +303,16 @@ Namespace GalleFen.Tests
             AppState.CanRun = True
             Try
                 Using form As New FormRQA()
-                    form.Show()
+                    ' It reads no pair table: its load meets no failure (there is no server here).
+                    Dim failures As New List(Of Exception)
+                    Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
+                    AddHandler Application.ThreadException, onFailure
+                    Try
+                        form.Show()
+                    Finally
+                        RemoveHandler Application.ThreadException, onFailure
+                    End Try
+                    Assert.Empty(failures)
                     Assert.Equal(String.Join(vbCrLf, Enumerable.Range(21, 12).Select(Function(i) "m" & i)), form.MeasuresLabel.Text)
                 End Using
             Finally

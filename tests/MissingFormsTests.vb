@@ -65,6 +65,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(1.5, form.Chart.PeData.Y(0, 1))
                 Assert.Equal(0.0, form.Chart.PeData.Y(1, 1))
                 Assert.Equal("3", form.Chart.PeString.SubsetLabels(2))
+                Assert.Equal("2", form.Chart.PeString.PointLabels(1))
                 Assert.Equal("UNITS", form.Chart.PeString.MainTitle)
             End Using
         End Sub
@@ -77,6 +78,8 @@ Namespace GalleFen.Tests
                 Assert.Equal(3.0, form.Chart.PeData.Y(2, 1))
                 Assert.Equal(2.0, form.Chart.PeData.X(0, 1))
                 Assert.Equal(3.0, form.Chart.PeData.Z(2, 1))
+                Assert.Equal("3", form.Chart.PeString.SubsetLabels(2))
+                Assert.Equal("2", form.Chart.PeString.PointLabels(1))
             End Using
         End Sub
 
@@ -102,6 +105,19 @@ Namespace GalleFen.Tests
                 Assert.Equal("REPORT", form.Text)
                 Assert.Equal("item", form.ItemLabel.Text)
             End Using
+            ' The table window MainForm.3 and MainForm10.41 open under the same title: its load takes the
+            ' title before it reads the table (no server here: the read fails into the thread-exception handler).
+            Dim failures As New List(Of Exception)
+            Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
+            AddHandler Application.ThreadException, onFailure
+            Try
+                Using table As New TableViewerForm
+                    table.Show()
+                    Assert.Equal("REPORT", table.Text)
+                End Using
+            Finally
+                RemoveHandler Application.ThreadException, onFailure
+            End Try
         End Sub
 
         <Fact>

@@ -232,7 +232,7 @@ Public Class ModulesTests
             Next
         Next
         MatrixAnalysis.OptimizeLayout(4, 2, d, coords, StringTable2.getLabel(858424489))
-        Assert.True(AppState.LayoutStress < 0.002)
+        Assert.InRange(AppState.LayoutStress, 0.0000001, 0.002)
         Dim diagonal As Double = Math.Sqrt((coords(1, 1) - coords(3, 1)) ^ 2 + (coords(1, 2) - coords(3, 2)) ^ 2)
         ' The sweep stops once the stress is under its tolerance, so the distances are near, not exact.
         Assert.InRange(diagonal, 1.3, 1.55)
