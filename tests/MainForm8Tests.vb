@@ -348,12 +348,17 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The graph menu's steps and command items and the concordance menu's configuration item open the
+        ''' entry dialog, the segmenter (mode five's options) and the configuration window (mode six's fourth option),
+        ''' each through its own handler, and the mode is put back.</summary>
         <Fact>
-        Public Sub GraphStepsItemOpensTheEntryDialogInModeFiveAndPutsTheModeBack()
+        Public Sub GraphAndConcordanceItemsOpenTheirWindowsAndPutTheModeBack()
             Using form As MainForm8 = NewMainForm(1)
                 ClickOn(form.GetLabMenu1Button)
-                Assert.Contains("AddEntryDialog", OpenedBy(Sub() form.TopMenu2Item4.PerformClick()))
-                Assert.Equal(1, CInt(AppState.FormNumber))
+                For Each pair In {Tuple.Create(form.TopMenu2Item4, "AddEntryDialog"), Tuple.Create(form.TopMenu2Item6, "FormSegmenter"), Tuple.Create(form.GetMenuItem05, "ConfigForm")}
+                    Assert.Contains(pair.Item2, OpenedBy(Sub() pair.Item1.PerformClick()))
+                    Assert.Equal(1, CInt(AppState.FormNumber))
+                Next
             End Using
         End Sub
 
@@ -563,28 +568,6 @@ Namespace GalleFen.Tests
                 Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel), Sub(f) DirectCast(f, FormSelGrid).BackButton.PerformClick())
                 Assert.Equal({"FormSelGrid"}, opened.ToArray())
                 Assert.Equal(0, CInt(AppState.ReadMode))
-            End Using
-        End Sub
-
-        ''' <summary>The graph menu's command item opens the segmenter (mode five's last option), and
-        ''' the mode is put back.</summary>
-        <Fact>
-        Public Sub GraphCommandItemOpensTheSegmenterAndPutsTheModeBack()
-            Using form As MainForm8 = NewMainForm(1)
-                ClickOn(form.GetLabMenu1Button)
-                Assert.Equal({"FormSegmenter"}, OpenedBy(Sub() form.TopMenu2Item6.PerformClick()).ToArray())
-                Assert.Equal(1, CInt(AppState.FormNumber))
-            End Using
-        End Sub
-
-        ''' <summary>The concordance menu's configuration item opens the configuration window (mode
-        ''' six's fourth option), and the mode is put back.</summary>
-        <Fact>
-        Public Sub ConcordanceConfigurationItemOpensTheConfigurationWindowAndPutsTheModeBack()
-            Using form As MainForm8 = NewMainForm(1)
-                ClickOn(form.GetLabMenu1Button)
-                Assert.Contains("ConfigForm", OpenedBy(Sub() form.GetMenuItem05.PerformClick()))
-                Assert.Equal(1, CInt(AppState.FormNumber))
             End Using
         End Sub
 

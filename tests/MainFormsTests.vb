@@ -197,7 +197,7 @@ Namespace GalleFen.Tests
 
         ''' <summary>Shows the records window; its load's record read, with no server, fails into the
         ''' thread-exception handler instead of closing the window.</summary>
-        Private Shared Function ShowWithoutServer(form As MainForm5) As List(Of Exception)
+        Private Shared Function ShowWithoutServer(form As Form) As List(Of Exception)
             Dim failures As New List(Of Exception)
             Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
             AddHandler Application.ThreadException, onFailure
@@ -304,15 +304,7 @@ Namespace GalleFen.Tests
             Try
                 Using form As New FormRQA()
                     ' It reads no pair table: its load meets no failure (there is no server here).
-                    Dim failures As New List(Of Exception)
-                    Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
-                    AddHandler Application.ThreadException, onFailure
-                    Try
-                        form.Show()
-                    Finally
-                        RemoveHandler Application.ThreadException, onFailure
-                    End Try
-                    Assert.Empty(failures)
+                    Assert.Empty(ShowWithoutServer(form))
                     Assert.Equal(String.Join(vbCrLf, Enumerable.Range(21, 12).Select(Function(i) "m" & i)), form.MeasuresLabel.Text)
                 End Using
             Finally

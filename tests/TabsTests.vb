@@ -234,10 +234,11 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Opened as MainForm9.2 opens it for pairing, the window offers the numbers 1 to
-        ''' the list top MainForm9 leaves in elr(17) and shows the chosen one from elr(16); its
-        ''' tables then come from the database, which is not here.</summary>
+        ''' the list top MainForm9 leaves in elr(17) and shows the chosen one from elr(16); a number the
+        ''' user picks is handed back in elr(16) and the window reloads its tables for it (from the
+        ''' database, which is not here).</summary>
         <Fact>
-        Public Sub PairingWindowOffersTheNumberListOfTheMainWindow()
+        Public Sub PairingWindowOffersTheNumberListOfTheMainWindowAndHandsThePickBack()
             AppState.ekz(12) = StringTable2.GetString(858405404)
             AppState.ReadMode = 0
             AppState.elr(16) = 3
@@ -246,19 +247,6 @@ Namespace GalleFen.Tests
                 Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
                 Assert.Equal(5, form.Combo1.Items.Count)
                 Assert.Equal(" 3", form.Combo1.Text)
-            End Using
-        End Sub
-
-        ''' <summary>A number the user picks in the pairing window's list is handed back in elr(16),
-        ''' and the window reloads its tables for it (from the database, which is not here).</summary>
-        <Fact>
-        Public Sub PairingWindowPickHandsTheNumberBackAndReloadsItsTables()
-            AppState.ekz(12) = StringTable2.GetString(858405404)
-            AppState.ReadMode = 0
-            AppState.elr(16) = 3
-            AppState.elr(17) = 5
-            Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
-                Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
                 Dim failure As Exception = FailureWithoutServer(Sub() form.Combo1.SelectedIndex = 4)
                 Assert.Equal(5, AppState.elr(16))
                 Assert.Contains("LoadGridTables", failure.StackTrace)
