@@ -62,18 +62,21 @@ Namespace GalleFen.Tests
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(keyName, False)
             AppState.LanguageChanged = False
             Dim lockField As FieldInfo = GetType(MainForm8).GetField("_singleInstanceMutex", BindingFlags.NonPublic Or BindingFlags.Static)
+            ' The load cannot run to its end here: the hidden registry root and culture names are
+            ' ids in this repository. The rules before them have run by then.
+            Dim showStopped = Sub(shown As MainForm8)
+                                  Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
+                                                                                         End Sub
+                                  AddHandler Application.ThreadException, stopped
+                                  Try
+                                      shown.Show()
+                                  Catch ex As Exception
+                                  Finally
+                                      RemoveHandler Application.ThreadException, stopped
+                                  End Try
+                              End Sub
             Using form As MainForm8 = NewMainForm(1)
-                ' The load cannot run to its end here: the hidden registry root and culture names are
-                ' ids in this repository. The rules before them have run by then.
-                Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
-                                                                       End Sub
-                AddHandler Application.ThreadException, stopped
-                Try
-                    form.Show()
-                Catch ex As Exception
-                Finally
-                    RemoveHandler Application.ThreadException, stopped
-                End Try
+                showStopped(form)
                 Dim held As Threading.Mutex = CType(lockField.GetValue(Nothing), Threading.Mutex)
                 Try
                     Assert.NotNull(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(keyName))
@@ -90,15 +93,7 @@ Namespace GalleFen.Tests
             AppState.LanguageChanged = True
             Try
                 Using form As MainForm8 = NewMainForm(1)
-                    Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
-                                                                           End Sub
-                    AddHandler Application.ThreadException, stopped
-                    Try
-                        form.Show()
-                    Catch ex As Exception
-                    Finally
-                        RemoveHandler Application.ThreadException, stopped
-                    End Try
+                    showStopped(form)
                     Assert.Null(lockField.GetValue(Nothing))
                 End Using
             Finally
