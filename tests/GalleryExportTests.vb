@@ -283,6 +283,24 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The period chart's own menu (SecondaryChart's custom menu) under the trend choice (Messages(672)): its
+        ''' third menu's first item opens the bubble chart, which refuses fewer than three periods; its second item does nothing.</summary>
+        <Fact>
+        Public Sub PeriodChartMenuOpensTheBubbleChartUnderTheTrendChoice()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.DimensionCount = 2
+            Try
+                Using form As New GalleryForm()
+                    form.FormatComboBox.Text = AppState.Messages(672)
+                    Dim handlers = DirectCast(GetType(Gigasoft.ProEssentials.PeChart).GetField("PeCustomMenuEvent", Flags).GetValue(form.SecondaryChart), [Delegate])
+                    Assert.Equal({" ! "}, ShownBy(Sub() handlers.DynamicInvoke(form.SecondaryChart, New Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs(2, 1))))
+                    Assert.Empty(ShownBy(Sub() handlers.DynamicInvoke(form.SecondaryChart, New Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs(2, 2))))
+                End Using
+            Finally
+                AppState.DimensionCount = 0
+            End Try
+        End Sub
+
     End Class
 
 End Namespace

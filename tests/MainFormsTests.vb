@@ -595,6 +595,28 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's sidebar picture (GetClickPicture) folds the window's side: once the window is laid out, a
+        ''' click hides the bottom panel and widens the work panel (SpacerPanel) to four fifths of the width, and a second
+        ''' click narrows it to three quarters and shows the bottom panel beside it again.</summary>
+        <Fact>
+        Public Sub AssociationsSidebarPictureHidesAndShowsTheBottomPanel()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10()
+            Try
+                ShownBy(Sub() form.Show())
+                AppState.FormReady = True
+                Invoke(form.GetClickPicture, "OnClick", EventArgs.Empty)
+                Assert.False(form.GetBottomPanel.Visible)
+                Assert.Equal(CInt((form.Width * 80) / 100), form.SpacerPanel.Width)
+                Invoke(form.GetClickPicture, "OnClick", EventArgs.Empty)
+                Assert.True(form.GetBottomPanel.Visible)
+                Assert.Equal(CInt((form.Width * 75) / 100), form.SpacerPanel.Width)
+            Finally
+                AppState.FormReady = False
+                form.Dispose()
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
