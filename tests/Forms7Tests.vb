@@ -759,6 +759,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AnEmptyOrOverlongValueIsReportedWithItsRow()
             Dim builder As FormBuilder = BuilderOf("Sex,Text", "M,t1", "F,t2", ",t3", "ABCDEFGHIJKLMNOPQRSTUVWXYZ1,t4")
+            AppState.MaxModalities = 50
             AppState._setupCompleted = True : AppState.HasError = True
             SetRoles(builder, VariableRole)
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
