@@ -573,6 +573,25 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>MainForm7's run button and its toolbar export button reach their routines, which read the
+        ''' database first (MainForm7.11), so with no server here each click fails inside its routine.</summary>
+        <Fact>
+        Public Sub WordWindowRunAndToolbarExportButtonsReachTheirRoutines()
+            Using form As New MainForm7()
+                Assert.Contains("OnRunReportClick", FailureWithoutServer(Sub() Run(form.btRun, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Contains("OnExportClick2", FailureWithoutServer(Sub() Run(form.ToolStripButton1, "OnClick", EventArgs.Empty)).StackTrace)
+            End Using
+        End Sub
+
+        ''' <summary>When the chart window is shown its first gallery item is selected (MainForm9.12), like its sibling windows.</summary>
+        <Fact>
+        Public Sub ChartWindowSelectsItsFirstGalleryItemWhenShown()
+            Using form As New MainForm9()
+                Run(form, "OnShown", EventArgs.Empty)
+                Assert.True(form.GalleryItem01.Selected)
+            End Using
+        End Sub
+
         ''' <summary>After the plain start (MainForm8.9 sets open mode 1) the chart window's setup resets the crossing total before the analysis, as in open mode.</summary>
         <Fact>
         Public Sub ChartWindowSetupRunsInOpenModeAfterThePlainStart()

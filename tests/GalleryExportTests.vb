@@ -268,6 +268,15 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>When the gallery is shown its first item is selected (GalleryForm.11), like its sibling windows.</summary>
+        <Fact>
+        Public Sub GallerySelectsItsFirstItemWhenShown()
+            Using form As New GalleryForm()
+                Run(form, GetType(Form), "OnShown", EventArgs.Empty)
+                Assert.True(form.GalleryItemOne.Selected)
+            End Using
+        End Sub
+
         ''' <summary>The arrow beside the gallery folds its content panel away and back.</summary>
         <Fact>
         Public Sub GalleryArrowFoldsAndUnfoldsTheContentPanel()

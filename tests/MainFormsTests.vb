@@ -534,7 +534,7 @@ Namespace GalleFen.Tests
                     form.FilterComboBox.Items.Add(AppState.Messages(672) & StringTable2.awk(858426048) & AppState.Messages(1427))
                     form.FilterComboBox.SelectedIndex = 0
                     Dim points As Integer = -1, first As Double
-                    ReadChartOpenedBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 0)),
+                    ReadChartOpenedBy(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart)
                                           points = chart.GetPegoControl().PeData.Points
                                           first = chart.GetPegoControl().PeData.Y(0, 0)
