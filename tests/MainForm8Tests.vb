@@ -111,6 +111,11 @@ Namespace GalleFen.Tests
                 Assert.Equal(StringTable2.GetString(858354873), form.LegendLabel.Text)
                 Assert.Equal(ContentAlignment.MiddleRight, form.GetLabMenu1Button.TextAlign)
                 Assert.Equal(ContentAlignment.MiddleLeft, form.GetButton15.TextAlign)
+                ' The help menu's first item starts at mode one too.
+                ClickOn(form.GetButton14)
+                form.TopMenu1Item1.PerformClick()
+                Assert.Equal(1, CInt(AppState.FormNumber))
+                Assert.Equal(ContentAlignment.MiddleRight, form.GetLabMenu1Button.TextAlign)
             End Using
         End Sub
 
@@ -539,17 +544,6 @@ Namespace GalleFen.Tests
                 Finally
                     AppState.eqt.Clear() : AppState.ResultText = String.Empty
                 End Try
-            End Using
-        End Sub
-
-        ''' <summary>The help menu's first item starts at mode one, as its button does.</summary>
-        <Fact>
-        Public Sub HelpMenuFirstItemOpensModeOne()
-            Using form As MainForm8 = NewMainForm(2)
-                ClickOn(form.GetButton14)
-                form.TopMenu1Item1.PerformClick()
-                Assert.Equal(1, CInt(AppState.FormNumber))
-                Assert.Equal(ContentAlignment.MiddleRight, form.GetLabMenu1Button.TextAlign)
             End Using
         End Sub
 
