@@ -62,6 +62,45 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>After a subset has taken the unchecked words' columns out of the grid's table (FilterColumns, before its
+        ''' first statement), the back button leaves the list with the table's words, so a next subset gets as far as the
+        ''' first did (with no server here, its first statement) instead of failing on a column already taken out.</summary>
+        <Fact>
+        Public Sub BackAfterASubsetLetsTheNextSubsetRun()
+            AppState.Messages(980) = "words: "
+            Dim saved = AppState.Connection
+            Using closer As New Timer With {.Interval = 150}, form As New GalleryForm()
+                AddHandler closer.Tick, Sub()
+                                            Dim options = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault()
+                                            If options IsNot Nothing AndAlso options.Modal Then options.SecondOption.Checked = True : options.OkButton.PerformClick()
+                                        End Sub
+                Dim words() As String = {"alpha", "beta", "gamma", "delta", "epsilon"}
+                Dim table As New DataTable
+                table.Columns.Add("word")
+                For Each word In words
+                    table.Columns.Add(word, GetType(Integer))
+                    form.SeriesListView.Items.Add(word).Checked = True
+                Next
+                For Each word In words
+                    table.Rows.Add(word, 1, 2, 3, 4, 5)
+                Next
+                form.DataGrid.DataSource = table
+                Dim confirm As Control = DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control)
+                closer.Start()
+                AppState.Connection = New System.Data.SqlClient.SqlConnection()
+                Try
+                    form.SeriesListView.Items(4).Checked = False
+                    Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
+                    Run(form.PreviousButton, GetType(Control), "OnClick", EventArgs.Empty)
+                    form.SeriesListView.Items(3).Checked = False
+                    Dim failure As Exception = Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
+                    Assert.Contains("DropTable", failure.InnerException.StackTrace)
+                Finally
+                    AppState.Connection = saved
+                End Try
+            End Using
+        End Sub
+
         ''' <summary>The import's analysis mode 2 gives the nine items of the corpus gallery.</summary>
         <Fact>
         Public Sub AnalysisModeTwoGivesTheCorpusGallery()
