@@ -626,6 +626,25 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>In mode 10 (the imported table MainForm8.6 opens the window with) the chart window's OK counts no rows
+        ''' and takes the imported table's defaults, method 1, whatever AnalysisMode holds; it goes on into the progress
+        ''' window, whose next step needs the server here, and the test closes that window.</summary>
+        <Fact>
+        Public Sub ChartWindowOkInModeTenGoesOnWithoutACountUnderMethodOne()
+            AppState.emu = 10 : AppState.AnalysisMode = 1 : AppState.ClusterMethod = 0
+            Try
+                Using form As New MainForm9()
+                    Dim failure As Exception = FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty))
+                    Assert.DoesNotContain("CountRows", failure.StackTrace)
+                    Assert.True(FormHost.Current.ProgressWindow.Visible)
+                    Assert.Equal(1, AppState.ClusterMethod)
+                End Using
+            Finally
+                AppState.emu = 0 : AppState.AnalysisMode = 0 : AppState.ClusterMethod = 0
+                FormHost.Current.ProgressWindow.Close()
+            End Try
+        End Sub
+
         <Fact>
         Public Sub ChartWindowToolbarButtonShowsAndHidesTheSearchBox()
             Using form As New MainForm9()
