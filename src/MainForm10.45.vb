@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class MainForm10
 
     Private Function IsValueColumn(ByVal index As Integer) As Boolean
         Dim t As Type = RecordsGrid.Columns(index).ValueType
-        Return t Is GetType(Double) OrElse t Is GetType(Single) OrElse t Is GetType(Decimal)
+        Return t Is GetType(Double) OrElse t Is GetType(Single) OrElse t Is GetType(Decimal) OrElse t Is GetType(Integer)
     End Function
 
     Private Sub FormatGrid(ByVal grid As DataGridView)

@@ -414,6 +414,25 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's grids take count columns as numbers, as decimal ones: ExportReport2 writes the values StyleGrid
+        ''' reads back as Int32 (its Double case, RawValuesMode, is set by no file), so the pivot grid (LoadGrid's FormatGrid)
+        ''' right-aligns an int column, as StyleGrid formats it and greys its zeros.</summary>
+        <Fact>
+        Public Sub AssociationsGridTakesIntegerCountColumnsAsNumbers()
+            Using form As New MainForm10()
+                Dim table As New DataTable()
+                table.Columns.Add("word") : table.Columns.Add("n", GetType(Integer))
+                table.Rows.Add("alpha", 3)
+                form.RecordsGrid.BindingContext = New BindingContext()
+                form.RecordsGrid.DataSource = table
+
+                Invoke(form, "FormatGrid", form.RecordsGrid)
+
+                Assert.Equal(DataGridViewContentAlignment.MiddleRight, form.RecordsGrid.Columns(1).DefaultCellStyle.Alignment)
+                Assert.NotEqual(DataGridViewContentAlignment.MiddleRight, form.RecordsGrid.Columns(0).DefaultCellStyle.Alignment)
+            End Using
+        End Sub
+
         ''' <summary>A second associations window starts as the first: its designer's fourth option runs no request
         ''' while it is built, though an earlier window's load left ShowForm set and its first or third option CanRun.</summary>
         <Fact>
