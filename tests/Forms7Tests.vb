@@ -277,6 +277,22 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The word window speaks the interface language as the language window numbers it (2 Italian,
+        ''' 4 Spanish): turning multi-select on warns an Italian user in Italian.</summary>
+        <Fact>
+        Public Sub WordWindowWarnsInTheChosenInterfaceLanguage()
+            AppState.UnitIndex = 2 : AppState.LoadMessages() : AppState.IsReady = True : AppState.ColumnCounter = 0
+            Try
+                Using form As New MainForm7()
+                    form.DisabledRadio.Checked = True
+                    Dim shown As String() = ShownBy(Sub() form.EnabledRadio.Checked = True)
+                    Assert.Equal({"Almeno una parola della categoria " & UCase(AppState.Messages(714)) & " has all his options empty."}, shown)
+                End Using
+            Finally
+                AppState.UnitIndex = 1 : AppState.LoadMessages() : AppState.ColumnCounter = 0
+            End Try
+        End Sub
+
         ''' <summary>Removing the last profile (answered Yes) empties the name and leaves Confirm off,
         ''' though clearing the name raises the TextChanged that lights it.</summary>
         <Fact>
