@@ -331,6 +331,7 @@ Partial Friend NotInheritable Class GalleryForm
             DataGrid.DataSource = Nothing
             DataGrid.Rows.Clear()
             DataGrid.DataSource = table
+            Call DataGrid_CellStateChanged(Me, New System.EventArgs)
         End If
 
 
