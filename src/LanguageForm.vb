@@ -16,7 +16,7 @@ Friend NotInheritable Class LanguageForm
                 PromptLabel.Text = WORDS.fra108
             Case "IT"
                 PromptLabel.Text = WORDS.ita108
-            Case "PO"
+            Case "PT"
                 PromptLabel.Text = WORDS.por108
             Case Else
                 PromptLabel.Text = WORDS.eng108

@@ -265,6 +265,25 @@ Namespace GalleFen.Tests
             Next
         End Sub
 
+        ''' <summary>The language window asks in the system's language where it has the text: a Portuguese
+        ''' system (culture names pt-BR, pt-PT) reads the Portuguese prompt.</summary>
+        <Fact>
+        Public Sub LanguageChoiceAsksAPortugueseSystemInPortuguese()
+            ' Mono keeps the installed culture in this field.
+            Dim installed As FieldInfo = GetType(Globalization.CultureInfo).GetField("default_current_culture", BindingFlags.Static Or BindingFlags.NonPublic)
+            Dim saved As Object = installed.GetValue(Nothing)
+            AppState.UnitIndex = 1
+            Dim form As New LanguageForm()
+            Try
+                installed.SetValue(Nothing, New Globalization.CultureInfo("pt-BR"))
+                form.Show()
+                Assert.Equal(Global.GalleFen.My.Resources.WORDS.por108, form.PromptLabel.Text)
+            Finally
+                installed.SetValue(Nothing, saved)
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>OK with one row stores the row number; Cancel tells the caller to stop (ReadMode 3). Both close.</summary>
         <Fact>
         Public Sub OutputChoiceOfOneRowStoresTheRowNumberAndCancelStopsTheCaller()
