@@ -393,6 +393,40 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The entry grid's item 1742 outside the word-document view shows the term dialog with the row's entry
+        ''' (the caller leaves it in ekz(12), its mode in ekz(11); the twin branch copies it into ekz(10)), not the term an
+        ''' earlier dialog left in ekz(10).</summary>
+        <Fact>
+        Public Sub AssociationsGridEntryItemShowsTheRowsEntry()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10(), shown As String = Nothing
+            Try
+                ShownBy(Sub() form.Show())
+                Dim table As New DataTable
+                table.Columns.Add("entry") : table.Rows.Add("first") : table.Rows.Add("second")
+                form.EntryGrid.DataSource = table
+                form.EntryGrid.CurrentCell = form.EntryGrid.Rows(1).Cells(0)
+                ' A word picked (MainForm10.11), a variable chosen, and the term an earlier dialog (EditSelectedEntry) left.
+                form.ToolsContextMenu.Items(0).Text &= "WORD"
+                AppState.ekz(2) = "variable" : AppState.AnalysisMode = 1 : AppState.ekz(10) = "first"
+                Using closer As New Timer With {.Interval = 150}
+                    AddHandler closer.Tick, Sub()
+                                                Dim dialog = Application.OpenForms.OfType(Of InputDialog)().FirstOrDefault()
+                                                If dialog Is Nothing Then Return
+                                                closer.Stop()
+                                                shown = dialog.ValueBox.Text
+                                                dialog.BackButton.PerformClick()
+                                            End Sub
+                    closer.Start()
+                    Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1)))
+                End Using
+                Assert.Equal("second", shown)
+            Finally
+                form.Dispose()
+                AppState.AnalysisMode = 0 : AppState.ekz(2) = String.Empty : AppState.ekz(10) = String.Empty
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's command button in the mode-5 panel (RemoveButton, captioned with the type list's first
         ''' command) runs that command as the gallery's items 9 and 10 do through HandleRemoveClick: the type list
         ''' takes its caption and the command goes on to its work table.</summary>
