@@ -360,19 +360,23 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The export item of the grid menu (the save button opens it over the result grid)
-        ''' saves the grid, header first, as tab-separated text.</summary>
+        ''' <summary>The export item of the grid menu (the save button opens it over the result grid) and of the result
+        ''' grid's own right-click menu (SecondContextMenu, another handler) each save the grid, header first, as
+        ''' tab-separated text.</summary>
         <Fact>
-        Public Sub GridMenuExportSavesTheResultGridAsText()
-            Using form As New ChartForm()
-                ShowTwoTerms(form)
-                AppState.Messages(1735) = "export table"
-                form.FirstContextMenu.Items(0).Text = "export table"
+        Public Sub GridMenusExportSaveTheResultGridAsText()
+            For Each item As Integer In {0, 1}
+                Using form As New ChartForm()
+                    ShowTwoTerms(form)
+                    AppState.Messages(1735) = "export table"
+                    Dim menu As ContextMenuStrip = If(item = 0, form.FirstContextMenu, form.SecondContextMenu)
+                    menu.Items(item).Text = "export table"
 
-                Dim folder As String = Saving(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(form.FirstContextMenu, {New ToolStripItemClickedEventArgs(form.FirstContextMenu.Items(0))}))
+                    Dim folder As String = Saving(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(menu, {New ToolStripItemClickedEventArgs(menu.Items(item))}))
 
-                Assert.Equal({"term" & vbTab & "n", "alpha" & vbTab & "3", "beta" & vbTab & "7"}, IO.File.ReadAllLines(IO.Directory.GetFiles(folder).Single()))
-            End Using
+                    Assert.Equal({"term" & vbTab & "n", "alpha" & vbTab & "3", "beta" & vbTab & "7"}, IO.File.ReadAllLines(IO.Directory.GetFiles(folder).Single()))
+                End Using
+            Next
         End Sub
 
         ''' <summary>Once the window's load has shown it, the tables tool stops the slideshow and
@@ -561,21 +565,6 @@ Namespace GalleFen.Tests
                 Assert.NotEqual(before, form.FifthPanel.Visible)
                 GetType(Control).GetMethod("OnClick", Flags).Invoke(form.PictGallery, {EventArgs.Empty})
                 Assert.Equal(before, form.FifthPanel.Visible)
-            End Using
-        End Sub
-
-        ''' <summary>The result grid's own right-click menu (SecondContextMenu) saves the grid from its export item, header
-        ''' first, as tab-separated text.</summary>
-        <Fact>
-        Public Sub GridRightClickMenuExportSavesTheResultGrid()
-            Using form As New ChartForm()
-                ShowTwoTerms(form)
-                AppState.Messages(1735) = "export table"
-                form.SecondContextMenu.Items(1).Text = "export table"
-
-                Dim folder As String = Saving(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(form.SecondContextMenu, {New ToolStripItemClickedEventArgs(form.SecondContextMenu.Items(1))}))
-
-                Assert.Equal({"term" & vbTab & "n", "alpha" & vbTab & "3", "beta" & vbTab & "7"}, IO.File.ReadAllLines(IO.Directory.GetFiles(folder).Single()))
             End Using
         End Sub
 

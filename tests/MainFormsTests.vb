@@ -195,6 +195,14 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>MainForm10 in the first language, shown, with the messages its load gives closed.</summary>
+        Private Shared Function ShownAssociations() As MainForm10
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10()
+            ShownBy(Sub() form.Show())
+            Return form
+        End Function
+
         ''' <summary>Shows the records window; its load's record read, with no server, fails into the
         ''' thread-exception handler instead of closing the window.</summary>
         Private Shared Function ShowWithoutServer(form As Form) As List(Of Exception)
@@ -372,10 +380,8 @@ Namespace GalleFen.Tests
         ''' the layouts that hide MoveUpButton's panel) opens the menu of the chart on show, as MoveUpButton does.</summary>
         <Fact>
         Public Sub AssociationsLowerPanelChartMenuButtonOpensTheChartsMenu()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Dim form As New MainForm10()
+            Dim form As MainForm10 = ShownAssociations()
             Try
-                ShownBy(Sub() form.Show())
                 form.GetSecondaryChart.Visible = False
                 form.MainPanel.Visible = True : form.SpacerPanel.Visible = True : form.PrimaryChart.Visible = True
                 form.PrimaryChart.PeUserInterface.Menu.CustomMenuText(0) = "chart menu|points"
@@ -398,10 +404,8 @@ Namespace GalleFen.Tests
         ''' earlier dialog left in ekz(10).</summary>
         <Fact>
         Public Sub AssociationsGridEntryItemShowsTheRowsEntry()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Dim form As New MainForm10(), shown As String = Nothing
+            Dim form As MainForm10 = ShownAssociations(), shown As String = Nothing
             Try
-                ShownBy(Sub() form.Show())
                 Dim table As New DataTable
                 table.Columns.Add("entry") : table.Rows.Add("first") : table.Rows.Add("second")
                 form.EntryGrid.DataSource = table
@@ -432,10 +436,8 @@ Namespace GalleFen.Tests
         ''' takes its caption and the command goes on to its work table.</summary>
         <Fact>
         Public Sub AssociationsCommandButtonRunsTheTypeListsFirstCommand()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Dim form As New MainForm10()
+            Dim form As MainForm10 = ShownAssociations()
             Try
-                ShownBy(Sub() form.Show())
                 ' The type list the load fills in this mode begins with the button's caption (MainForm10.4:349).
                 form.TypeComboBox.Items.Add(form.RemoveButton.Text)
                 AppState.ShowForm = True : AppState.ViewMode = 0
@@ -505,10 +507,8 @@ Namespace GalleFen.Tests
         ''' <summary>MainForm10's export button (DragHandleButton) opens its export menu at a left click too.</summary>
         <Fact>
         Public Sub AssociationsExportButtonOpensItsExportMenuAtALeftClick()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Dim form As New MainForm10()
+            Dim form As MainForm10 = ShownAssociations()
             Try
-                ShownBy(Sub() form.Show())
                 form.DragHandleButton.Enabled = True
                 Invoke(form.DragHandleButton, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
                 Assert.True(form.RowContextMenu.Visible)
@@ -523,10 +523,8 @@ Namespace GalleFen.Tests
         ''' no longer stands over the mode-five panel, where its click ran the first mode's similarity job.</summary>
         <Fact>
         Public Sub AssociationsFifthModeLayoutHidesTheSecondOptionsAddButton()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Dim form As New MainForm10()
+            Dim form As MainForm10 = ShownAssociations()
             Try
-                ShownBy(Sub() form.Show())
                 AppState.FormReady = True : AppState.emn = 3
                 Invoke(form, "HandleFormResize", form, EventArgs.Empty)
                 Assert.True(form.AddButton.Visible)
@@ -653,10 +651,8 @@ Namespace GalleFen.Tests
         ''' click narrows it to three quarters and shows the bottom panel beside it again.</summary>
         <Fact>
         Public Sub AssociationsSidebarPictureHidesAndShowsTheBottomPanel()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Dim form As New MainForm10()
+            Dim form As MainForm10 = ShownAssociations()
             Try
-                ShownBy(Sub() form.Show())
                 AppState.FormReady = True
                 Invoke(form.GetClickPicture, "OnClick", EventArgs.Empty)
                 Assert.False(form.GetBottomPanel.Visible)
