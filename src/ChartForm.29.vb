@@ -388,6 +388,7 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.SuppressToggle = True
                 Cursor.Current = System.Windows.Forms.Cursors.Default
                 AppState.ShowOriginalData = True
+                ExitButton.Enabled = True
             Else
                 DataProcessor.Process(clone, matrix, labels, labelCount, weights, StringTable2.GetString(858319324), True)
                 AppState.AnalysisRunning = False
