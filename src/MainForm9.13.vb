@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' Lays the window out below the tool strip, whose height follows the search box: the gallery
     ''' at the right edge, the chart panel between the side panel and the gallery.
     ''' </summary>
-    Private Sub ResizeContent(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ResizeContent(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
         Dim top As Integer = MainToolStrip.Bottom + 3
         ContentPanel.SetBounds(ClientSize.Width - ContentPanel.Width, top, ContentPanel.Width, Math.Max(1, ClientSize.Height - top))
         MainPanel.SetBounds(SidePanel.Right + 10, top, Math.Max(1, ContentPanel.Left - SidePanel.Right - 20), Math.Max(1, ClientSize.Height - top))

@@ -1153,6 +1153,21 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The chart window keeps its gallery at its right edge when the user resizes it, as its load lays it out
+        ''' (ResizeContent, called by the load's OnFormActivated and by the search-box switches).</summary>
+        <Fact>
+        Public Sub ChartWindowKeepsItsGalleryAtTheRightEdgeWhenResized()
+            Using form As New MainForm9()
+                ' Shown without its load, which reads the database; its last line lays the window out.
+                RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "InitializeForm"), EventHandler)
+                form.Show()
+                Run(form, "OnFormActivated", form, EventArgs.Empty)
+                form.Size = New Size(1000, 700)
+                Assert.Equal(form.ClientSize.Width, form.ContentPanel.Right)
+                Assert.Equal(form.ClientSize.Height, form.MainPanel.Bottom)
+            End Using
+        End Sub
+
         ''' <summary>The chart window's simulation button (PrimaryButton, also the gallery's simulation item) refuses the
         ''' first map kind with its message.</summary>
         <Fact>
