@@ -180,7 +180,7 @@ Partial Class MainForm10
         Me.StopButton = New System.Windows.Forms.Button()
         Me.ProceedButton = New System.Windows.Forms.Button()
         Me.TableReportButton = New System.Windows.Forms.Button()
-        Me.ExpandToggleButton = New System.Windows.Forms.Button()
+        Me.ExpandToggleButton = Me.GetClickPicture
         Me.FrequencyGroup = New System.Windows.Forms.GroupBox()
         Me.FilterOptionsGroup = New System.Windows.Forms.GroupBox()
         Me.GroupBox6 = New System.Windows.Forms.GroupBox()

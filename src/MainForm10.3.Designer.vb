@@ -167,7 +167,7 @@ Partial Class MainForm10
     Friend WithEvents StopButton As System.Windows.Forms.Button
     Friend WithEvents ProceedButton As System.Windows.Forms.Button
     Friend WithEvents TableReportButton As System.Windows.Forms.Button
-    Friend WithEvents ExpandToggleButton As System.Windows.Forms.Button
+    Friend WithEvents ExpandToggleButton As System.Windows.Forms.PictureBox
     Friend WithEvents FrequencyGroup As System.Windows.Forms.GroupBox
     Friend WithEvents FilterOptionsGroup As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox

@@ -646,6 +646,25 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's sidebar picture (GetClickPicture) is the fold button its layout places 3 px above the footer
+        ''' label and 10 px to its right (ExpandToggleButton, with the expand image while the bottom panel shows): laid out at
+        ''' 1920x1080, it stands in the window clear of the bottom panel, not at its designer place under that panel.</summary>
+        <Fact>
+        Public Sub AssociationsSidebarPictureStandsBesideTheBottomPanel()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10 With {.Size = New Size(1920, 1080)}
+            Try
+                ShownBy(Sub() form.Show())
+                AppState.FormReady = True : AppState.emn = 1
+                Invoke(form, "HandleFormResize", form, EventArgs.Empty)
+                Assert.True(form.ClientRectangle.Contains(form.GetClickPicture.Bounds))
+                Assert.False(form.GetBottomPanel.Bounds.IntersectsWith(form.GetClickPicture.Bounds))
+            Finally
+                AppState.FormReady = False : AppState.emn = 0
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's sidebar picture (GetClickPicture) folds the window's side: once the window is laid out, a
         ''' click hides the bottom panel and widens the work panel (SpacerPanel) to four fifths of the width, and a second
         ''' click narrows it to three quarters and shows the bottom panel beside it again.</summary>
