@@ -464,9 +464,6 @@ Partial Friend NotInheritable Class MainForm10
             Exit Sub
         End If
 
-        ' The secondary chart is hidden before any of the remaining menu actions.
-        GetSecondaryChart.Visible = False
-
         If AppState.ViewMode = 1 And [as].MenuIndex = 0 And CategoryCombo.Text = AppState.Messages(1309) Then
             Me.ShowRecordDialog()
             Exit Sub

@@ -376,6 +376,33 @@ Namespace GalleFen.Tests
             Assert.All(closing, Sub(failure) Assert.Contains("HandleFormClosing", failure.StackTrace))
         End Sub
 
+        ''' <summary>MainForm10's secondary chart lists its bars' labels in its menu 0: picking one asks to confirm it,
+        ''' and a No answer leaves the chart shown (ConfirmCurrentAction reads the chart as shown to redraw it on Yes).</summary>
+        <Fact>
+        Public Sub AssociationsSecondaryChartMenuAnsweredNoKeepsTheChart()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim viewMode As Integer = AppState.ViewMode, analysisType As Integer = AppState.AnalysisType
+            Try
+                AppState.ViewMode = 1 : AppState.AnalysisType = 1
+                DirectCast(GetType(MainForm10).GetField("_itemLabels", Flags).GetValue(form), String())(1) = "ALPHA"
+                form.SpacerPanel.Visible = True : form.PrimaryChart.Visible = False : form.GetSecondaryChart.Visible = True
+                Using answer As New Timer With {.Interval = 150}
+                    AddHandler answer.Tick, Sub()
+                                                Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                                If box Is Nothing Then Return
+                                                answer.Stop()
+                                                box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "No").PerformClick()
+                                            End Sub
+                    answer.Start()
+                    ChooseMenu(form.GetSecondaryChart, 0, 1)
+                End Using
+                Assert.True(form.GetSecondaryChart.Visible)
+            Finally
+                AppState.ViewMode = viewMode : AppState.AnalysisType = analysisType
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's lower-panel chart-menu button (ResetButton: MoveUpButton's tooltips, enabled with it, shown in
         ''' the layouts that hide MoveUpButton's panel) opens the menu of the chart on show, as MoveUpButton does.</summary>
         <Fact>
