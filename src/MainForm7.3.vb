@@ -234,7 +234,6 @@ Partial Friend NotInheritable Class MainForm7
                 Me.TokensComboBox.Visible = False
                 Me.ResetButton.Enabled = False
                 AppState.ContextActive = False
-                AppState.LastKey = 112
             End If
 
             If Me.ContextWordsMenuItem.Checked = False Then ReloadSelection()

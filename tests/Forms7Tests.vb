@@ -258,6 +258,30 @@ Namespace GalleFen.Tests
             AppState.UiReady = False : AppState.ResetCode = 0
         End Sub
 
+        ''' <summary>The word window leaves context words at the first click on another word mode: the mode
+        ''' is set up (its run-button caption) at once.</summary>
+        <Fact>
+        Public Sub WordWindowLeavesContextWordsAtTheFirstModeClick()
+            AppState.UnitIndex = 1 : AppState.LoadMessages() : AppState.IsReady = True : AppState.ColumnCounter = 0
+            Try
+                Using form As New MainForm7()
+                    ' ResetCode 41, as a refused question or the context set-up's ReloadSelection leaves it, keeps each first ReloadSelection off the missing database.
+                    AppState.UiReady = True : AppState.ResetCode = 41 : AppState.ReadMode = 0 : AppState.LastKey = 0
+                    ShownBy(Sub() form.ContextWordsMenuItem.PerformClick())
+                    Assert.Equal(UCase(AppState.Messages(1518)), form.PreviewButton.Text)
+                    AppState.ResetCode = 41
+                    Try
+                        ShownBy(Sub() form.SingleWordsMenuItem.PerformClick())
+                    Catch ex As Exception
+                        ' Its second ReloadSelection goes on to the missing database.
+                    End Try
+                    Assert.Equal(UCase(AppState.Messages(1516)), form.PreviewButton.Text)
+                End Using
+            Finally
+                AppState.UiReady = False : AppState.ResetCode = 0 : AppState.ReadMode = 0 : AppState.LastKey = 0
+            End Try
+        End Sub
+
         ''' <summary>The word window's run button starts the job its caption names (the single-word
         ''' import begins by emptying the profile list); choosing a profile starts nothing.</summary>
         <Fact>
