@@ -175,7 +175,7 @@ Partial Friend NotInheritable Class MainForm8
         Me.LicenseInfoLabel = New System.Windows.Forms.Label()
         Me.KeyButton = New System.Windows.Forms.Button()
         Me.ContinueButton = New System.Windows.Forms.Button()
-        Me.Export_i = New System.Windows.Forms.Label()
+        Me.Export_i = Me.StepLabel
         Me.New_dim = New System.Windows.Forms.Label()
         Me.Descriptor_check = New System.Windows.Forms.Label()
         Me.coding = New System.Windows.Forms.Label()
