@@ -221,8 +221,8 @@ Partial Friend NotInheritable Class MainForm10
                     HandleCellClick(Me, aa)
 
                 ElseIf as1.Item.Index = 5 Then
-                    HandleActionClick(CategoryCombo, New EventArgs)
                     CategoryCombo.Text = UCase(xTrad(1079))
+                    HandleActionClick(CategoryCombo, New EventArgs)
 
                 ElseIf as1.Item.Index = 6 Then
                     OnActionClick(Nothing, Nothing)

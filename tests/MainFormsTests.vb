@@ -376,6 +376,28 @@ Namespace GalleFen.Tests
             Assert.All(closing, Sub(failure) Assert.Contains("HandleFormClosing", failure.StackTrace))
         End Sub
 
+        ''' <summary>MainForm10's third-mode gallery item 5 puts its entry in the category combo and then runs the combo's
+        ''' job, as every other gallery item that runs HandleActionClick does: the entry the combo held before (here
+        ''' Messages(1309), whose job reads its table) is not the one that runs.</summary>
+        <Fact>
+        Public Sub AssociationsGalleryItemRunsTheCategoryItPuts()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim reportType As Integer = AppState.ReportType, mode As Integer = AppState.emn, eky As Boolean = AppState.eky, erj As Boolean = AppState.erj
+            Try
+                AppState.ReportType = 3 : AppState.eky = True : AppState.erj = False
+                Invoke(form, "ModificaGallery")
+                form.CategoryCombo.Items.AddRange({AppState.Messages(1309), UCase(xTrad(1079))})
+                form.CategoryCombo.Text = AppState.Messages(1309)
+                Dim picked As New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(form.GalleryPanel.Items(5), Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Select)
+                Dim failure As Exception = FailureWithoutServer(Sub() Invoke(form, "HandleGalleryItemSelection", form.GalleryPanel, picked))
+                Assert.Contains("HandleActionClick", failure.StackTrace)
+                Assert.Equal(UCase(xTrad(1079)), form.CategoryCombo.Text)
+            Finally
+                AppState.ReportType = reportType : AppState.emn = mode : AppState.eky = eky : AppState.erj = erj
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's secondary chart lists its bars' labels in its menu 0: picking one asks to confirm it,
         ''' and a No answer leaves the chart shown (ConfirmCurrentAction reads the chart as shown to redraw it on Yes).</summary>
         <Fact>
