@@ -177,7 +177,7 @@ Partial Class MainForm10
         Me.GetLogoPicture = New System.Windows.Forms.PictureBox()
         Me.GetRefreshTimer = New System.Windows.Forms.Timer(Me._components)
         Me.GetFooterLabel = New System.Windows.Forms.Label()
-        Me.StopButton = New System.Windows.Forms.Button()
+        Me.StopButton = Me.AddGroupButton
         Me.ProceedButton = New System.Windows.Forms.Button()
         Me.TableReportButton = New System.Windows.Forms.Button()
         Me.ExpandToggleButton = Me.GetClickPicture

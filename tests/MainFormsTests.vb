@@ -695,6 +695,21 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10 opened as MainForm8's menu opens it (report type 0) shows, in its left column's slot
+        ''' between the filter group and the submit button, the button its load captions in place of the footer group
+        ''' (StopButton, shown for every type but 1, with the footer group's caption), not its designer text.</summary>
+        <Fact>
+        Public Sub AssociationsLeftColumnButtonTakesTheFooterGroupCaption()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.ReportType = 0
+            Using form As New MainForm10()
+                ShownBy(Sub() form.Show())
+                Assert.False(form.FooterGroup.Visible)
+                Assert.True(form.AddGroupButton.Visible)
+                Assert.Equal(AppState.Messages(1016), form.AddGroupButton.Text)
+            End Using
+        End Sub
+
         ''' <summary>MainForm10's sidebar picture (GetClickPicture) is the fold button its layout places 3 px above the footer
         ''' label and 10 px to its right (ExpandToggleButton, with the expand image while the bottom panel shows): laid out at
         ''' 1920x1080, it stands in the window clear of the bottom panel, not at its designer place under that panel.</summary>
