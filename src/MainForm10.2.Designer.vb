@@ -181,7 +181,7 @@ Partial Class MainForm10
         Me.ProceedButton = New System.Windows.Forms.Button()
         Me.TableReportButton = New System.Windows.Forms.Button()
         Me.ExpandToggleButton = Me.GetClickPicture
-        Me.FrequencyGroup = New System.Windows.Forms.GroupBox()
+        Me.FrequencyGroup = Me.SortGroup
         Me.FilterOptionsGroup = New System.Windows.Forms.GroupBox()
         Me.GroupBox6 = New System.Windows.Forms.GroupBox()
         Me.ContextsLabel = New System.Windows.Forms.Label()

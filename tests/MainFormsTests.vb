@@ -710,6 +710,20 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>MainForm10's second option (report type 3) refreshes its view with RefreshView, which captions the group it
+        ''' stacks above the browse button with the caption the load gives the twin panel's first group (ToolbarGroup): the
+        ''' left column's first group (SortGroup, whose combo that view fills) takes it, not its designer text.</summary>
+        <Fact>
+        Public Sub AssociationsSecondOptionViewCaptionsTheSortGroup()
+            Dim form As MainForm10 = ShownAssociations()
+            Try
+                Assert.Contains("RefreshView", FailureWithoutServer(Sub() Invoke(form, "RefreshView")).StackTrace)
+                Assert.Equal(AppState.Messages(1016), form.SortGroup.Text)
+            Finally
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's sidebar picture (GetClickPicture) is the fold button its layout places 3 px above the footer
         ''' label and 10 px to its right (ExpandToggleButton, with the expand image while the bottom panel shows): laid out at
         ''' 1920x1080, it stands in the window clear of the bottom panel, not at its designer place under that panel.</summary>
