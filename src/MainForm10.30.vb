@@ -175,7 +175,7 @@ Partial Friend NotInheritable Class MainForm10
         End If
     End Sub
 
-    Private Sub RefreshDisplay()
+    Private Sub RefreshDisplay() Handles FilterComboBox.SelectionChangeCommitted
         Cursor.Current = Cursors.WaitCursor
         Dim strForm As String = _selectedName
         HandleFormResize(Me, New System.EventArgs)

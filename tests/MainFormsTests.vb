@@ -499,6 +499,22 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's options list in the mode-5 panel (FilterComboBox) answers a pick as the gallery's items 0, 2
+        ''' and 6 do after setting it (the first commit's HandleFilterApply(FilterComboBox), the build's RefreshDisplay): its
+        ''' first entry opens the tables window.</summary>
+        <Fact>
+        Public Sub AssociationsOptionsListPickRunsTheChosenView()
+            Dim form As MainForm10 = ShownAssociations()
+            Try
+                form.FilterComboBox.Items.Add(AppState.Messages(1009) & StringTable2.GetString(858426080))
+                form.FilterComboBox.SelectedIndex = 0
+                Dim failure = FailureWithoutServer(Sub() Invoke(form.FilterComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))
+                Assert.Contains("ShowTabTables", failure.StackTrace)
+            Finally
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's grids take count columns as numbers, as decimal ones: ExportReport2 writes the values StyleGrid
         ''' reads back as Int32 (its Double case, RawValuesMode, is set by no file), so the pivot grid (LoadGrid's FormatGrid)
         ''' right-aligns an int column, as StyleGrid formats it and greys its zeros.</summary>
