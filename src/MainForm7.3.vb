@@ -178,14 +178,14 @@ Partial Friend NotInheritable Class MainForm7
 
             Else
                 MsgBox(AppState.Messages(571), , Nothing)
-                Me.SingleWordsMenuItem.Checked = True
+                Me.SingleWordsMenuItem.PerformClick()
                 Exit Sub
             End If
 
             If AppState.Selections(2) = String.Empty Then
 
                 AppState.ReadMode = 8754
-                Me.SingleWordsMenuItem.Checked = True
+                Me.SingleWordsMenuItem.PerformClick()
                 Me.ItemsList.Enabled = True
                 Me.TokensComboBox.Visible = True
 
@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class MainForm7
                 If _dialogResult <> 6 Then
 
                     CType(Me.WordFreqPanel, Control).Enabled = False
-                    Me.SingleWordsMenuItem.Checked = True
+                    Me.SingleWordsMenuItem.PerformClick()
                     AppState.Selections(2) = String.Empty
                     Me.ItemsList.Enabled = True
                     Exit Sub
