@@ -218,7 +218,7 @@ Partial Module AppState
             ' The text is read from the copy using the system ANSI code page, so the original can
             ' be deleted and rewritten. Encoding.UTF8 writes a BOM, so HasUnicodeBom returns True
             ' for the result. The copy is left in place after success.
-            Dim read As String = File.ReadAllText(copypath, System.Text.Encoding.Default)
+            Dim read As String = File.ReadAllText(copypath, System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
             buffer2 = readpath
             DeleteFile(buffer2)
             File.WriteAllText(writepath, read, System.Text.Encoding.UTF8)

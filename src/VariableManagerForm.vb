@@ -550,7 +550,7 @@ Public NotInheritable Class VariableManagerForm
         Dim isVarName As Boolean = True
         Try
         ' Encoding.Default reads the file in the system's ANSI code page.
-        Using sr As New StreamReader(kk, System.Text.Encoding.Default)
+        Using sr As New StreamReader(kk, System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
             temp = sr.ReadToEnd
             Dim temp1() As String = temp.Split(ControlChars.Lf)
             Dim dt_ As New DataTable

@@ -23,6 +23,15 @@ Public Class AppStateTests
         Assert.Equal("abc" & vbCrLf & "def", File.ReadAllText(path))
     End Sub
 
+    <Fact>
+    Public Sub ConvertFileToUtf8_KeepsTheAccentsOfAWindows1252File()
+        ' A corpus without byte-order mark is ANSI (the import reads it as Windows-1252): the
+        ' rewrite keeps its accented letters, where Mono's Encoding.Default (UTF-8) made them U+FFFD.
+        Dim path As String = TempFile(Text.Encoding.GetEncoding(1252).GetBytes("citt" & ChrW(224) & " Forl" & ChrW(236)))
+        Assert.True(AppState.ConvertFileToUtf8(path))
+        Assert.Equal("citt" & ChrW(224) & " Forl" & ChrW(236), File.ReadAllText(path))
+    End Sub
+
     ' --- tables from and to files ---
 
     <Fact>
