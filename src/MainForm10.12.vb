@@ -310,7 +310,7 @@ Partial Friend NotInheritable Class MainForm10
 
     End Sub
 
-    Private Sub HandleCommandClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleCommandClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SortCombo.SelectionChangeCommitted
 
         Dim skipFlag As Short
         Dim totalWeight As Single

@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class MainForm10
     End Sub
 
     Private Sub HandleActionClick(ByVal sender As Object, _
-                        ByVal e As System.EventArgs)
+                        ByVal e As System.EventArgs) Handles CategoryCombo.SelectionChangeCommitted
 
         ' When eky is False the click does nothing, and the cursor is left unchanged.
         If cv.eky = False Then Return

@@ -4,7 +4,7 @@ Partial Friend NotInheritable Class MainForm10
     Inherits Form
 
     ' *******************************************************
-    Private Sub OnRunButtonClick(sender As Object, e As EventArgs)
+    Private Sub OnRunButtonClick(sender As Object, e As EventArgs) Handles SortComboBox.SelectionChangeCommitted
         ' *******************************************************
 
         Dim All_Words As Boolean = False

@@ -515,6 +515,63 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's category list (CategoryCombo, in the first three modes' header panel) answers a pick as the
+        ''' gallery's items do after setting it (HandleActionClick(CategoryCombo)): in the first mode its first entry (the
+        ''' load's Messages(363)) loads the chart data.</summary>
+        <Fact>
+        Public Sub AssociationsCategoryListPickRunsTheChosenChart()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim mode As Integer = AppState.emn, eky As Boolean = AppState.eky
+            Try
+                AppState.emn = 1 : AppState.eky = True
+                form.CategoryCombo.Items.Add(AppState.Messages(363))
+                form.CategoryCombo.SelectedIndex = 0
+                Dim failure = FailureWithoutServer(Sub() Invoke(form.CategoryCombo, "OnSelectionChangeCommitted", EventArgs.Empty))
+                Assert.Contains("LoadChartData", failure.StackTrace)
+            Finally
+                AppState.emn = mode : AppState.eky = eky
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's sort list (SortCombo, above the category list) answers a pick as the third mode's gallery
+        ''' items 9 and 10 do after setting it (HandleCommandClick(SortCombo)): the category list is refilled with the
+        ''' picked sort and the data reloaded.</summary>
+        <Fact>
+        Public Sub AssociationsSortListPickRefillsTheCategoryList()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim ready As Boolean = AppState.ComboReady
+            Try
+                AppState.ComboReady = True
+                form.SortCombo.Items.Add(UCase(AppState.Messages(364)))
+                form.SortCombo.SelectedIndex = 0
+                Dim failure = FailureWithoutServer(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty))
+                Assert.Contains(UCase(AppState.Messages(364)), form.CategoryCombo.Items.Cast(Of String)())
+                Assert.Contains("LoadData", failure.StackTrace)
+            Finally
+                AppState.ComboReady = ready
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's sort list in the mode-5 panel (SortComboBox, beside the options list) answers a pick as the
+        ''' gallery's items 1 and 5 do after setting it (OnRunButtonClick(SortComboBox)): its first entry builds the chart.</summary>
+        <Fact>
+        Public Sub AssociationsFifthModeSortListPickBuildsTheChart()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim ready As Boolean = AppState.IsReady
+            Try
+                AppState.IsReady = True
+                form.SortComboBox.Items.Add(AppState.Messages(595) & StringTable2.GetString(858426080))
+                form.SortComboBox.SelectedIndex = 0
+                Dim failure = FailureWithoutServer(Sub() Invoke(form.SortComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))
+                Assert.Contains("BuildChart", failure.StackTrace)
+            Finally
+                AppState.IsReady = ready
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's grids take count columns as numbers, as decimal ones: ExportReport2 writes the values StyleGrid
         ''' reads back as Int32 (its Double case, RawValuesMode, is set by no file), so the pivot grid (LoadGrid's FormatGrid)
         ''' right-aligns an int column, as StyleGrid formats it and greys its zeros.</summary>
