@@ -419,9 +419,9 @@ Partial Friend NotInheritable Class ChartForm
                     LoadAndReport()
                     GetActionButton().Enabled = False
                     ColorButton.Enabled = False
-                    ' IsReady stays False while the mode list and radio buttons are rebuilt, and
+                    ' ComboReady stays False while the mode list and radio buttons are rebuilt, and
                     ' becomes True only once they are set.
-                    AppState.IsReady = False
+                    AppState.ComboReady = False
 
                     ' The list always starts with the same four entries. A fifth is added only
                     ' when the count check below passes.
@@ -448,7 +448,7 @@ Partial Friend NotInheritable Class ChartForm
                     GetSecondRadioButton().ForeColor = Color.White
                     GetFirstRadioButton().ForeColor = Color.Yellow
                     GetFirstRadioButton().Checked = True
-                    AppState.IsReady = True
+                    AppState.ComboReady = True
 
                 End If
 
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.elr(13) = 3
                 ' ViewCode is set to 987 only on the locked Yes path.
                 AppState.ViewCode = 987
-                AppState.IsReady = False
+                AppState.ComboReady = False
 
                 GetModeComboBox().Items.Clear()
                 GetModeComboBox().Items.Add(AppState.Messages(266))
@@ -529,9 +529,9 @@ Partial Friend NotInheritable Class ChartForm
                 GetSecondRadioButton().ForeColor = Color.White
                 GetFirstRadioButton().ForeColor = Color.Yellow
                 GetFirstRadioButton().Checked = True
-                AppState.IsReady = True
+                AppState.ComboReady = True
 
-                ' Here LoadAndReport runs after the mode list is rebuilt and IsReady is True. On
+                ' Here LoadAndReport runs after the mode list is rebuilt and ComboReady is True. On
                 ' the unlocked path it runs before the rebuild.
                 LoadAndReport()
                 GetActionButton().Enabled = False
