@@ -369,6 +369,7 @@ Partial Friend NotInheritable Class MainForm7
     Private Sub RefreshListView()
 
         IsReady = False
+        ListReady = False
         If Not ContextualMode Then
             ProbePath = StringTable2.GetText(858624732)
         Else
@@ -417,6 +418,7 @@ Partial Friend NotInheritable Class MainForm7
         ItemsList.Enabled = True
         CloseButton.Enabled = True
 
+        ListReady = True
         IsReady = True
     End Sub
 
