@@ -1506,7 +1506,7 @@ Partial Module AppState
     Public TitleSuffix As String
     Public tl_window As Integer
     Public TlFname As String
-    ' ChartForm.29's name for ComboReady: ChartForm.2 and ChartForm.15 clear it while they reset the
+    ' ChartForm.29's name for ComboReady: ChartForm.2, ChartForm.10 and ChartForm.15 clear it while they reset the
     ' data-view radios and set it once FirstRadioButton is checked, and ToggleDataRefresh waits for it.
     Public Property ToggleEnabled As Boolean
         Get

@@ -499,6 +499,13 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>A user's pick of the item in a MainForm10 list: the failure of the job it runs without a server.</summary>
+        Private Shared Function PickFailure(list As ComboBox, item As String) As Exception
+            list.Items.Add(item)
+            list.SelectedIndex = list.Items.Count - 1
+            Return FailureWithoutServer(Sub() Invoke(list, "OnSelectionChangeCommitted", EventArgs.Empty))
+        End Function
+
         ''' <summary>MainForm10's options list in the mode-5 panel (FilterComboBox) answers a pick as the gallery's items 0, 2
         ''' and 6 do after setting it (the first commit's HandleFilterApply(FilterComboBox), the build's RefreshDisplay): its
         ''' first entry opens the tables window.</summary>
@@ -506,9 +513,7 @@ Namespace GalleFen.Tests
         Public Sub AssociationsOptionsListPickRunsTheChosenView()
             Dim form As MainForm10 = ShownAssociations()
             Try
-                form.FilterComboBox.Items.Add(AppState.Messages(1009) & StringTable2.GetString(858426080))
-                form.FilterComboBox.SelectedIndex = 0
-                Dim failure = FailureWithoutServer(Sub() Invoke(form.FilterComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))
+                Dim failure = PickFailure(form.FilterComboBox, AppState.Messages(1009) & StringTable2.GetString(858426080))
                 Assert.Contains("ShowTabTables", failure.StackTrace)
             Finally
                 form.Dispose()
@@ -524,9 +529,7 @@ Namespace GalleFen.Tests
             Dim mode As Integer = AppState.emn, eky As Boolean = AppState.eky
             Try
                 AppState.emn = 1 : AppState.eky = True
-                form.CategoryCombo.Items.Add(AppState.Messages(363))
-                form.CategoryCombo.SelectedIndex = 0
-                Dim failure = FailureWithoutServer(Sub() Invoke(form.CategoryCombo, "OnSelectionChangeCommitted", EventArgs.Empty))
+                Dim failure = PickFailure(form.CategoryCombo, AppState.Messages(363))
                 Assert.Contains("LoadChartData", failure.StackTrace)
             Finally
                 AppState.emn = mode : AppState.eky = eky
@@ -543,9 +546,7 @@ Namespace GalleFen.Tests
             Dim ready As Boolean = AppState.ComboReady
             Try
                 AppState.ComboReady = True
-                form.SortCombo.Items.Add(UCase(AppState.Messages(364)))
-                form.SortCombo.SelectedIndex = 0
-                Dim failure = FailureWithoutServer(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty))
+                Dim failure = PickFailure(form.SortCombo, UCase(AppState.Messages(364)))
                 Assert.Contains(UCase(AppState.Messages(364)), form.CategoryCombo.Items.Cast(Of String)())
                 Assert.Contains("LoadData", failure.StackTrace)
             Finally
@@ -562,9 +563,7 @@ Namespace GalleFen.Tests
             Dim ready As Boolean = AppState.IsReady
             Try
                 AppState.IsReady = True
-                form.SortComboBox.Items.Add(AppState.Messages(595) & StringTable2.GetString(858426080))
-                form.SortComboBox.SelectedIndex = 0
-                Dim failure = FailureWithoutServer(Sub() Invoke(form.SortComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))
+                Dim failure = PickFailure(form.SortComboBox, AppState.Messages(595) & StringTable2.GetString(858426080))
                 Assert.Contains("BuildChart", failure.StackTrace)
             Finally
                 AppState.IsReady = ready
