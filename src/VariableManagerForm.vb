@@ -549,7 +549,7 @@ Public NotInheritable Class VariableManagerForm
         Dim temp As String = String.Empty
         Dim isVarName As Boolean = True
         Try
-        ' Encoding.Default reads the file in the system's ANSI code page.
+        ' The file is read in the culture's ANSI code page (Encoding.Default is UTF-8 under Mono).
         Using sr As New StreamReader(kk, System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
             temp = sr.ReadToEnd
             Dim temp1() As String = temp.Split(ControlChars.Lf)

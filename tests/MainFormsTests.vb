@@ -520,17 +520,17 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>MainForm10's category list (CategoryCombo, in the first three modes' header panel) answers a pick as the
-        ''' gallery's items do after setting it (HandleActionClick(CategoryCombo)): in the first mode its first entry (the
-        ''' load's Messages(363)) loads the chart data.</summary>
+        ''' <summary>MainForm10's category list (CategoryCombo, in the third mode's header panel, which the second option
+        ''' opens) answers a pick as the gallery's items do after setting it (HandleActionClick(CategoryCombo)): its
+        ''' Messages(1309) entry reads the variables for the map.</summary>
         <Fact>
         Public Sub AssociationsCategoryListPickRunsTheChosenChart()
             Dim form As MainForm10 = ShownAssociations()
             Dim mode As Integer = AppState.emn, eky As Boolean = AppState.eky
             Try
-                AppState.emn = 1 : AppState.eky = True
-                Dim failure = PickFailure(form.CategoryCombo, AppState.Messages(363))
-                Assert.Contains("LoadChartData", failure.StackTrace)
+                AppState.emn = 3 : AppState.eky = True
+                Dim failure = PickFailure(form.CategoryCombo, AppState.Messages(1309))
+                Assert.Contains("HandleActionClick", failure.StackTrace)
             Finally
                 AppState.emn = mode : AppState.eky = eky
                 form.Dispose()
