@@ -162,8 +162,10 @@ Partial Friend NotInheritable Class GalleryForm
     End Sub
 
     ''' <summary>Back one step: the word list and the confirm button are free again; the words whose columns a subset
-    ''' took out of the grid's table (FilterColumns) leave the list, so the next subset starts from the table's words.</summary>
+    ''' took out of the grid's table (FilterColumns) leave the list, so the next subset starts from the table's words;
+    ''' it runs only while the button is on (after a subset), as the button itself can raise it.</summary>
     Private Sub PreviousButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PreviousButton.Click
+        If Not PreviousButton.Enabled Then Exit Sub
         Dim table As DataTable = TryCast(DataGrid.DataSource, DataTable)
         For index As Integer = SeriesListView.Items.Count - 1 To 0 Step -1
             If table IsNot Nothing AndAlso Not table.Columns.Contains(SeriesListView.Items(index).Text) Then SeriesListView.Items.RemoveAt(index)

@@ -62,6 +62,25 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Without a subset the back button is off; the gallery's export item, which runs the back button's
+        ''' handler, then leaves the confirm button and the word list off as the load left them, so the analysis items
+        ''' stay free instead of each answering that the confirm button waits.</summary>
+        <Fact>
+        Public Sub ExportItemLeavesTheConfirmButtonOffWithoutASubset()
+            Using form As New GalleryForm()
+                AppState.CorpusMode = 0
+                Run(form, GetType(GalleryForm), "RebuildGalleryItems")
+                Dim confirm As Control = DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control)
+                confirm.Enabled = False
+                form.SeriesListView.Enabled = False
+                Dim panel As Nevron.UI.WinForm.Controls.NGalleryPanel = form.GetGalleryPanel
+                panel.Size = New Size(90, 90 * panel.Items.Count)
+                Run(panel, GetType(Control), "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 45, 8 * 90 + 45, 0))
+                Assert.False(confirm.Enabled)
+                Assert.False(form.SeriesListView.Enabled)
+            End Using
+        End Sub
+
         ''' <summary>After a subset has taken the unchecked words' columns out of the grid's table (FilterColumns, before its
         ''' first statement), the back button leaves the list with the table's words, so a next subset gets as far as the
         ''' first did (with no server here, its first statement) instead of failing on a column already taken out.</summary>
@@ -91,6 +110,7 @@ Namespace GalleFen.Tests
                 Try
                     form.SeriesListView.Items(4).Checked = False
                     Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
+                    form.PreviousButton.Enabled = True   ' as the subset's end turns it on (GalleryForm.5), past the server here
                     Run(form.PreviousButton, GetType(Control), "OnClick", EventArgs.Empty)
                     form.SeriesListView.Items(3).Checked = False
                     Dim failure As Exception = Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
