@@ -154,10 +154,9 @@ Partial Friend NotInheritable Class MainForm9
 
     ''' <summary>
     ''' Draws the word map of the kind chosen in SecondaryComboBox (Messages(1247) the second map,
-    ''' any other the first), also when ScaleComboBox changes. Nothing is drawn while events are
-    ''' off.
+    ''' any other the first). Nothing is drawn while events are off.
     ''' </summary>
-    Private Sub ApplySelection(ByVal sender As Object, ByVal e As EventArgs) Handles ScaleComboBox.SelectedIndexChanged
+    Private Sub ApplySelection(ByVal sender As Object, ByVal e As EventArgs)
         If AppState.EventsEnabled = False Then Exit Sub
         If SecondaryComboBox.Text = AppState.Messages(1247) Then
             BuildChart2()

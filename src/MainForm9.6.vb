@@ -10,7 +10,7 @@ Imports System.Data.OleDb
 Partial Friend NotInheritable Class MainForm9
 	Inherits System.Windows.Forms.Form
 
-    Public Sub ValidateAndShowBubbleChart()
+    Public Sub ValidateAndShowBubbleChart() Handles ScaleComboBox.SelectedIndexChanged
         Dim k As Short
         Dim summaryTable As DataTable
         Dim testo As String

@@ -1192,6 +1192,26 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A pick in the chart window's ScaleComboBox goes through the bubble chart's case check
+        ''' (ValidateAndShowBubbleChart, which the first commit's case-box handlers call with ScaleComboBox as sender), not
+        ''' the word map: with x below y it goes on to read the category table, which needs the server here.</summary>
+        <Fact>
+        Public Sub ChartWindowScalePickRunsTheBubbleChartCaseCheck()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Using form As New MainForm9()
+                GetType(MainForm9).GetField("_baseLimit", Flags).SetValue(form, 10S)   ' as the load sets it in open mode
+                form.LayoutComboBox.Items.AddRange({" 1", " 2"}) : form.LayoutComboBox.SelectedIndex = 0
+                form.ModeComboBox.Items.AddRange({" 1", " 2"}) : form.ModeComboBox.SelectedIndex = 1
+                form.ScaleComboBox.Items.AddRange({"first", "second"})
+                AppState.EventsEnabled = True
+                Try
+                    Assert.Contains("ValidateAndShowBubbleChart", FailureWithoutServer(Sub() form.ScaleComboBox.SelectedIndex = 1).StackTrace)
+                Finally
+                    AppState.EventsEnabled = False
+                End Try
+            End Using
+        End Sub
+
         ''' <summary>The chart window's simulation button (PrimaryButton, also the gallery's simulation item) refuses the
         ''' first map kind with its message.</summary>
         <Fact>
