@@ -202,7 +202,7 @@ Partial Friend NotInheritable Class MainForm10
                     HandleProceed(ProceedButton, New EventArgs)
 
                 ElseIf as1.Item.Index = 2 Then
-                    SortCombo.Text = _labels(15)
+                    CategoryCombo.Text = _labels(15)
                     CheckTrialRegistry(xTrad(1075))
                     bolScarUse = False
                     BuildGraph()

@@ -398,6 +398,29 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's third-mode gallery item 2 draws the map of the category list's entry _labels(15) (the job
+        ''' HandleActionClick runs for that entry) and puts that entry in the category list, which the chart's point clicks
+        ''' and menus read (OnHotSpotClick): the list no longer shows the chart drawn before.</summary>
+        <Fact>
+        Public Sub AssociationsGalleryMapItemPutsItsEntryInTheCategoryList()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim reportType As Integer = AppState.ReportType, mode As Integer = AppState.emn, erj As Boolean = AppState.erj
+            Try
+                AppState.ReportType = 3 : AppState.erj = False
+                Invoke(form, "ModificaGallery")
+                DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(15) = "MAP"
+                form.CategoryCombo.Items.AddRange({UCase(AppState.Messages(796)), "MAP"})
+                form.CategoryCombo.Text = UCase(AppState.Messages(796))
+                Dim picked As New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(form.GalleryPanel.Items(2), Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Select)
+                Dim failure As Exception = FailureWithoutServer(Sub() Invoke(form, "HandleGalleryItemSelection", form.GalleryPanel, picked))
+                Assert.Contains("DropTable", failure.StackTrace)
+                Assert.Equal("MAP", form.CategoryCombo.Text)
+            Finally
+                AppState.ReportType = reportType : AppState.emn = mode : AppState.erj = erj
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's secondary chart lists its bars' labels in its menu 0: picking one asks to confirm it,
         ''' and a No answer leaves the chart shown (ConfirmCurrentAction reads the chart as shown to redraw it on Yes).</summary>
         <Fact>
