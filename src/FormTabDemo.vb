@@ -7,6 +7,8 @@
 Partial Class FormTabDemo
 
     Private Sub FormTabDemo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Closed with no answer (Alt+F4), it answers 0 as back does, not a 131 an open refused after it left.
+        AppState.ReadMode = 0
         DemoCombo.Items.Add(StringTable2.GetString(858351330))
         DemoCombo.Items.Add(StringTable2.GetString(858351305))
         DemoCombo.Items.Add(StringTable2.GetString(858351358))

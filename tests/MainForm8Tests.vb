@@ -329,6 +329,31 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>Mode one's own-corpus dialog closed with no answer (Alt+F4; it has no close box) opens nothing, also
+        ''' after an open refused past the dialog (the corpus's dataset was there) left its answer behind.</summary>
+        <Fact>
+        Public Sub OwnCorpusDialogClosedWithoutAnswerOpensNothingAfterARefusedOpen()
+            Dim corpus As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName, "corpus.txt")
+            Dim dataset As String = Strings.Left(corpus, Len(corpus) - 4) & StringTable2.GetString(858363910)
+            IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text", 400)))
+            IO.File.WriteAllText(dataset, "data")
+            Try
+                Using form As MainForm8 = NewMainForm(1)
+                    ClickOn(form.GetLabMenu1Button)
+                    Assert.Equal({"FormTabDemo", "MessageBoxForm"}, OpenedBy(Sub() ClickOn(form.ResetLabel),
+                                                                             Sub(f)
+                                                                                 Dim demo As FormTabDemo = TryCast(f, FormTabDemo)
+                                                                                 If demo IsNot Nothing Then demo.FileBox.Text = corpus : demo.OkButton.PerformClick()
+                                                                             End Sub).ToArray())
+                    IO.File.Delete(dataset)
+                    Assert.Equal({"FormTabDemo"}, OpenedBy(Sub() ClickOn(form.ResetLabel)).ToArray())
+                End Using
+            Finally
+                AppState.ReadMode = 0 : AppState.FormNumber = 0 : AppState.LanguageId = 0
+                IO.Directory.Delete(IO.Path.GetDirectoryName(corpus), True)
+            End Try
+        End Sub
+
         ''' <summary>The import's size check refuses a corpus over the 93.5 MB limit with ReadMode 999, as it
         ''' refuses an empty one, so the caller stops before the import.</summary>
         <Fact>
