@@ -156,7 +156,7 @@ Partial Friend NotInheritable Class MainForm9
     ''' Draws the word map of the kind chosen in SecondaryComboBox (Messages(1247) the second map,
     ''' any other the first). Nothing is drawn while events are off.
     ''' </summary>
-    Private Sub ApplySelection(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ApplySelection(ByVal sender As Object, ByVal e As EventArgs) Handles SecondaryComboBox.SelectionChangeCommitted
         If AppState.EventsEnabled = False Then Exit Sub
         If SecondaryComboBox.Text = AppState.Messages(1247) Then
             BuildChart2()

@@ -1212,6 +1212,25 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A user's pick in the chart window's map-kind list (SecondaryComboBox) draws the map of that kind, as the
+        ''' gallery's map items do after setting the list (the first commit calls ApplySelection with it as sender): the
+        ''' second map's first step, its range check, answers here.</summary>
+        <Fact>
+        Public Sub ChartWindowMapKindPickDrawsThatMap()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.Messages(1247) = "second map" : AppState.Messages(835) = "out of range"
+            Using form As New MainForm9()
+                form.SecondaryComboBox.Items.AddRange({"first map", "second map"})
+                form.SecondaryComboBox.SelectedIndex = 1
+                AppState.EventsEnabled = True
+                Try
+                    Assert.Equal({"out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty)))
+                Finally
+                    AppState.EventsEnabled = False
+                End Try
+            End Using
+        End Sub
+
         ''' <summary>The chart window's simulation button (PrimaryButton, also the gallery's simulation item) refuses the
         ''' first map kind with its message.</summary>
         <Fact>
