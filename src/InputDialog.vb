@@ -4,6 +4,8 @@
 Partial Class InputDialog
 
     Private Sub InputDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Closed with no answer (Alt+F4), it answers 3 as back does, not a 622 an earlier edit left.
+        AppState.ReadMode = 3
         ValueBox.Text = AppState.ekz(10)
         ' MainForm10Tables' grid item in these two modes (ekz(11)) leaves its entry in ekz(12), as its twin copies it into ekz(10).
         If AppState.ekz(11) = StringTable2.GetString(858460071) Or AppState.ekz(11) = StringTable2.GetString(858460085) Then ValueBox.Text = AppState.ekz(12)

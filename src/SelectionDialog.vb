@@ -1,6 +1,11 @@
 ' Two-way choice: ReadMode 1 or 2 for the option taken; back gives ReadMode 3 and ExitCode 3.
 Partial Class SelectionDialog
 
+    Private Sub SelectionDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Closed with no answer (Alt+F4), it answers 3 as back does, not the pick an earlier ask left.
+        AppState.ReadMode = 3
+    End Sub
+
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         If SecondOption.Checked Then
             AppState.ReadMode = 2

@@ -790,6 +790,55 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's first option asked again and its selection closed with no answer (Alt+F4; it has no close
+        ''' box) computes nothing and leaves the option unchecked, as back does, though the pick of the first ask (the cosine
+        ''' pairs, looked up with no server here) was left behind.</summary>
+        <Fact>
+        Public Sub AssociationsFirstOptionClosedWithoutAnswerComputesNothingAfterAnEarlierPick()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim form As New MainForm10()
+            Try
+                AppState.ShowForm = True : AppState.CanRun = True
+                Using answer As New Timer With {.Interval = 50}
+                    AddHandler answer.Tick, Sub()
+                                                Dim selection = Application.OpenForms.OfType(Of SelectionDialog)().FirstOrDefault()
+                                                If selection IsNot Nothing AndAlso selection.Modal Then answer.Stop() : selection.OkButton.PerformClick()
+                                            End Sub
+                    answer.Start()
+                    Assert.Contains("ProcessRequest", FailureWithoutServer(Sub() form.GetFirstRadio.Checked = True).StackTrace)
+                End Using
+                form.GetFirstRadio.Checked = False : AppState.CanRun = True
+                Dim shown As String() = Nothing
+                Assert.Null(Record.Exception(Sub() shown = ShownBy(Sub() form.GetFirstRadio.Checked = True)))
+                Assert.Equal({"SelectionDialog"}, shown)
+                Assert.False(form.GetFirstRadio.Checked)
+            Finally
+                AppState.ShowForm = False : AppState.CanRun = False : AppState.ReadMode = 0
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's third-mode chart menu 1 (the details of a file's contexts) asks to confirm the file, and its
+        ''' dialog closed with no answer (Alt+F4; it has no close box) plots nothing, as back does, though an earlier confirmed
+        ''' edit left its 622 behind (the gallery item 6's detail dialog, whose record count reads the server first).</summary>
+        <Fact>
+        Public Sub AssociationsChartMenuDialogClosedWithoutAnswerPlotsNothingAfterAnEarlierEdit()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim viewMode As Integer = AppState.ViewMode
+            Try
+                AppState.ViewMode = 3 : AppState.ReadMode = 622
+                form.CategoryCombo.Items.Add(AppState.Messages(1309)) : form.CategoryCombo.Text = AppState.Messages(1309)
+                GetType(MainForm10).GetField("_fileNames", Flags).SetValue(form, New String() {String.Empty, "doc1"})
+                Dim shown As String() = Nothing
+                Assert.Null(Record.Exception(Sub() shown = ShownBy(Sub() ChooseMenu(form.PrimaryChart, 1, 1))))
+                Assert.Equal({"InputDialog"}, shown)
+            Finally
+                AppState.ViewMode = viewMode : AppState.ReadMode = 0 : AppState.ActionCode = 0
+                AppState.ekz(4) = String.Empty : AppState.ekz(8) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(11) = String.Empty
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10 opened as MainForm8's menu opens it (report type 0) shows, in its left column's slot
         ''' between the filter group and the submit button, the button its load captions in place of the footer group
         ''' (StopButton, shown for every type but 1, with the footer group's caption), not its designer text.</summary>
