@@ -16,6 +16,18 @@ Namespace GalleFen.Tests
             type.GetMethod(name, Flags).Invoke(target, args)
         End Sub
 
+        ''' <summary>The gallery's confirm button (GalleryButton).</summary>
+        Private Shared Function ConfirmButton(ByVal form As GalleryForm) As Control
+            Return DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control)
+        End Function
+
+        ''' <summary>A user's click on the gallery item at the given position.</summary>
+        Private Shared Sub ClickItem(ByVal form As GalleryForm, ByVal index As Integer)
+            Dim panel As Nevron.UI.WinForm.Controls.NGalleryPanel = form.GetGalleryPanel
+            panel.Size = New Size(90, 90 * panel.Items.Count)
+            Run(panel, GetType(Control), "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 45, index * 90 + 45, 0))
+        End Sub
+
         ''' <summary>Outside mode 2, a click on the eighth gallery item shows the corpus file in
         ''' place of the grid and the charts.</summary>
         <Fact>
@@ -26,10 +38,8 @@ Namespace GalleFen.Tests
                 AppState.CorpusMode = 1
                 AppState.CorpusFilePath = path
                 Run(form, GetType(GalleryForm), "RebuildGalleryItems")
-                DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control).Enabled = False
-                Dim panel As Nevron.UI.WinForm.Controls.NGalleryPanel = form.GetGalleryPanel
-                panel.Size = New Size(90, 90 * panel.Items.Count)
-                Run(panel, GetType(Control), "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 45, 7 * 90 + 45, 0))
+                ConfirmButton(form).Enabled = False
+                ClickItem(form, 7)
                 Assert.Equal("first line of the corpus", form.NotesTextBox.Text.TrimEnd())
                 Assert.True(form.ExportButton.Enabled)
                 Assert.True(form.ResetButton.Enabled)   ' the toolbar's close button stays on
@@ -45,7 +55,7 @@ Namespace GalleFen.Tests
             Using form As New GalleryForm()
                 AppState.CorpusMode = 0
                 Run(form, GetType(GalleryForm), "RebuildGalleryItems")
-                Dim confirm As Control = DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control)
+                Dim confirm As Control = ConfirmButton(form)
                 confirm.Enabled = False
                 form.PaletteComboBox.Enabled = False
                 form.SeriesListView.Columns.Add("w")
@@ -54,9 +64,7 @@ Namespace GalleFen.Tests
                 Next
                 form.SeriesListView.Enabled = False
                 AppState.EventsEnabled = True
-                Dim panel As Nevron.UI.WinForm.Controls.NGalleryPanel = form.GetGalleryPanel
-                panel.Size = New Size(90, 90 * panel.Items.Count)
-                Run(panel, GetType(Control), "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 45, 3 * 90 + 45, 0))
+                ClickItem(form, 3)
                 Assert.Equal(3, form.SeriesListView.Items.Count)
                 Assert.False(confirm.Enabled)
             End Using
@@ -70,12 +78,10 @@ Namespace GalleFen.Tests
             Using form As New GalleryForm()
                 AppState.CorpusMode = 0
                 Run(form, GetType(GalleryForm), "RebuildGalleryItems")
-                Dim confirm As Control = DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control)
+                Dim confirm As Control = ConfirmButton(form)
                 confirm.Enabled = False
                 form.SeriesListView.Enabled = False
-                Dim panel As Nevron.UI.WinForm.Controls.NGalleryPanel = form.GetGalleryPanel
-                panel.Size = New Size(90, 90 * panel.Items.Count)
-                Run(panel, GetType(Control), "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 45, 8 * 90 + 45, 0))
+                ClickItem(form, 8)
                 Assert.False(confirm.Enabled)
                 Assert.False(form.SeriesListView.Enabled)
             End Using
@@ -104,7 +110,7 @@ Namespace GalleFen.Tests
                     table.Rows.Add(word, 1, 2, 3, 4, 5)
                 Next
                 form.DataGrid.DataSource = table
-                Dim confirm As Control = DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control)
+                Dim confirm As Control = ConfirmButton(form)
                 closer.Start()
                 AppState.Connection = New System.Data.SqlClient.SqlConnection()
                 Try
