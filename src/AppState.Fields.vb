@@ -204,10 +204,10 @@ Partial Module AppState
     Public ClusterLabels() As String
     Public ClusterLevels As Integer
     Public ClusterMethod As Integer
-    ' The cluster count MainForm10.26 leaves in ParamValues(1) before RunStartup reaches BuildSimilarityTables.
+    ' The level MainForm10.26 and its twin MainForm8.9 leave in elr(1) before RunStartup reaches BuildSimilarityTables.
     Public ReadOnly Property ClusterParameters As Integer()
         Get
-            Return ParamValues
+            Return elr
         End Get
     End Property
     Public ClusterResult As Integer
@@ -1052,7 +1052,6 @@ Partial Module AppState
     Public PageIndex As Integer
     Public PanelColor As Color
     Public ParameterLabels() As String
-    Public ParamValues(1) As Integer
     Public PareggiaAdesso As Boolean
     Public PendingCount As Integer
     Public PendingUpdate As Boolean

@@ -18,13 +18,13 @@ Partial Friend NotInheritable Class MainForm10
         ' first branch is taken.
         AppState.ReadValue(AppState.ProbePath, AppState.ValueCode) : ir = AppState.ValueCode
 
-        ' Up to 100, ir is stored in ParamValues(1) as it is. Above 100, GetTierScore(ir) is
+        ' Up to 100, ir is stored in elr(1) as it is. Above 100, GetTierScore(ir) is
         ' stored instead. elr(16) keeps the value 2 only if it already had it.
         If ir <= 100 Then
 
             ' Str puts a leading space before non-negative numbers, so Str(42) gives " 42".
             Ans = MsgBox(AppState.Messages(1558) & StringTable2.GetText(858405921) & AppState.ekz(3) & StringTable2.GetText(858447982) & AppState.Messages(1559) & StringTable2.GetText(858474969) & Str(ir) & StringTable2.GetText(858447982) & AppState.Messages(1584) & StringTable2.GetText(858474918) & AppState.Messages(1583) & StringTable2.GetText(858474918) & AppState.Messages(1582), MsgBoxStyle.Question + MsgBoxStyle.YesNo)
-            AppState.ParamValues(1) = ir : AppState.elr(16) = 1
+            AppState.elr(1) = ir : AppState.elr(16) = 1
 
         Else
 
@@ -40,7 +40,7 @@ Partial Friend NotInheritable Class MainForm10
 
             End If
 
-            AppState.ParamValues(1) = ReportBuilder.GetTierScore(ir)
+            AppState.elr(1) = ReportBuilder.GetTierScore(ir)
 
         End If
 
