@@ -412,7 +412,6 @@ Partial Module AppState
     Public DisplaySubMode As Integer
     Public DisplayValue As Double
     Public DistanceMatrix(,) As Double
-    Public DocKind As Integer
     Public DocumentCount As Integer
     Public DocumentCounter As Integer
     Public DocumentNames As String
@@ -1036,7 +1035,6 @@ Partial Module AppState
     Public OptionCode As Integer
     Public opzGui_MultiColorConteggio As Boolean
     Public OutputIndex As Integer
-    Public OutputKind As Integer
     Public OutputMode As Integer
     Public OutputName As String
     ' The elr slots: RunAnalysis reads slot 16 in the run where RunStartup branches on elr(16).

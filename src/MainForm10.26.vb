@@ -44,10 +44,10 @@ Partial Friend NotInheritable Class MainForm10
 
         End If
 
-        ' Answering No leaves OutputKind, DocKind and the chart untouched.
+        ' Answering No leaves emu, MenuState and the chart untouched.
         If Ans = vbNo Then Exit Sub
 
-        AppState.OutputKind = 7 : AppState.DocKind = 4
+        AppState.emu = 7 : AppState.MenuState = 4
 
         ' In a one-line If, both the reset and the Exit Sub run only when ReadMode is 999. The
         ' reset keeps the 999 from reaching the next call.
