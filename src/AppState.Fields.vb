@@ -507,7 +507,15 @@ Partial Module AppState
     Public eoo As String
     Public eor As Integer
     Public eos As Boolean
-    Public eoy As Integer
+    ' ExportPcaTables' and BuildAnalysisReport's name for ComponentCount: ExportPcaTables sets it where its twin RunAnalysis sets ComponentCount, and MainForm.6 takes its axes up to it.
+    Public Property eoy As Integer
+        Get
+            Return ComponentCount
+        End Get
+        Set(value As Integer)
+            ComponentCount = value
+        End Set
+    End Property
     Public eoz As Boolean
     Public epb As Integer
     Public epc As Boolean

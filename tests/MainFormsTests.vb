@@ -94,6 +94,23 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>After a decomposition that keeps its count as eoy (ExportPcaTables, twin of RunAnalysis), the
+        ''' factor graph takes axes 1 and 2 and goes on to read its tables.</summary>
+        <Fact>
+        Public Sub FactorGraphTakesTheAxesOfTheLastDecomposition()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.ComponentCount = 0
+            Dim pairs As New DataTable
+            pairs.Columns.Add("group", GetType(Integer)) : pairs.Columns.Add("column", GetType(Integer)) : pairs.Columns.Add("value", GetType(Double))
+            For i = 0 To 5 : pairs.Rows.Add(i Mod 3 + 1, i Mod 2 + 1, 1.0 + i) : Next
+            FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 3, True))
+            Using form As New MainForm()
+                form.AxisComboBox.Text = " 1" : form.LegendComboBox.Text = " 2"
+                Assert.Contains("RefreshGraph", FailureWithoutServer(Sub() form.RefreshGraph()).StackTrace)
+            End Using
+            AppState.ComponentCount = 0
+        End Sub
+
         ''' <summary>Opening the corpus dialog shows the corpus summary: size, texts, variables, name and path.</summary>
         <Fact>
         Public Sub CorpusDialogShowsTheCorpusSummary()
