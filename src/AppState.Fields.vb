@@ -441,7 +441,15 @@ Partial Module AppState
             Return elr
         End Get
     End Property
-    Public eli As Integer
+    ' LoadChartData's and RefreshGraph's name for ClusterCount: the slideshow BuildPlot2 labels and HandleReset clears for ClusterCount counts up to it.
+    Public Property eli As Integer
+        Get
+            Return ClusterCount
+        End Get
+        Set(value As Integer)
+            ClusterCount = value
+        End Set
+    End Property
     Public elj As Integer
     ' The elr slots: FormTabTables' number box shows elr(16) and hands the choice back in slot 16.
     Public ReadOnly Property elk As Integer()

@@ -98,6 +98,28 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The slideshow's tick counts the documents of the clusters the clustering left
+        ''' (ClusterCount, ChartForm.4), the clusters its start clears and its drawing labels.</summary>
+        <Fact>
+        Public Sub SlideshowTickCountsTheClustersTheClusteringLeft()
+            Using form As New ChartForm()
+                AppState.eli = 0
+                AppState.ClusterCount = 2
+                form.LogRadio.Checked = True
+                Dim labels = DirectCast(Field(form, "Labels"), String())
+                Dim codes = DirectCast(Field(form, "Codes"), String())
+                labels(1) = "A" : labels(2) = "B"
+                codes(1) = "B" : codes(2) = "A"
+                SetField(form, "Limit", 2)
+                SetField(form, "BaseValue", 250.0F)
+                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+
+                Assert.Equal(1, DirectCast(Field(form, "Counts"), Integer())(2))
+                Assert.Equal(1.0, DirectCast(Field(form, "DataGrid"), Double(,))(2, 1))
+                AppState.ClusterCount = 0
+            End Using
+        End Sub
+
         ''' <summary>Starting the slideshow (its start button) clears the category counts of the
         ''' clusters the clustering left (ClusterCount) and the transition matrix, and starts the timer.
         ''' Pressed before a keyword is drawn, it gives the timer the step the keyword's drawing gives it
