@@ -51,9 +51,9 @@ Namespace GalleFen.Tests
         End Function
 
         ''' <summary>One slideshow step (the timer's tick) over two documents of categories A and B,
-        ''' with the given view chosen.</summary>
+        ''' with the given view chosen, after a clustering that left two clusters (ClusterCount, ChartForm.4).</summary>
         Private Shared Sub SlideshowStep(form As ChartForm, view As RadioButton)
-            AppState.eli = 2
+            AppState.ClusterCount = 2
             view.Checked = True
             Dim labels = DirectCast(Field(form, "Labels"), String())
             Dim codes = DirectCast(Field(form, "Codes"), String())
@@ -91,32 +91,10 @@ Namespace GalleFen.Tests
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.ForeColor)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 1))
                 ' Over 20 categories only the document table is written: its first cell is black too.
-                AppState.eli = 21
+                AppState.ClusterCount = 21
                 Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 0))
-                AppState.eli = 2
-            End Using
-        End Sub
-
-        ''' <summary>The slideshow's tick counts the documents of the clusters the clustering left
-        ''' (ClusterCount, ChartForm.4), the clusters its start clears and its drawing labels.</summary>
-        <Fact>
-        Public Sub SlideshowTickCountsTheClustersTheClusteringLeft()
-            Using form As New ChartForm()
-                AppState.eli = 0
                 AppState.ClusterCount = 2
-                form.LogRadio.Checked = True
-                Dim labels = DirectCast(Field(form, "Labels"), String())
-                Dim codes = DirectCast(Field(form, "Codes"), String())
-                labels(1) = "A" : labels(2) = "B"
-                codes(1) = "B" : codes(2) = "A"
-                SetField(form, "Limit", 2)
-                SetField(form, "BaseValue", 250.0F)
-                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
-
-                Assert.Equal(1, DirectCast(Field(form, "Counts"), Integer())(2))
-                Assert.Equal(1.0, DirectCast(Field(form, "DataGrid"), Double(,))(2, 1))
-                AppState.ClusterCount = 0
             End Using
         End Sub
 
