@@ -35,6 +35,16 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Runs the action with the program's events on, as a loaded window has them.</summary>
+        Private Shared Sub WithEventsOn(action As Action)
+            AppState.EventsEnabled = True
+            Try
+                action()
+            Finally
+                AppState.EventsEnabled = False
+            End Try
+        End Sub
+
         ''' <summary>A fresh folder the export dialogs open in.</summary>
         Private Shared Function ExportFolder() As String
             AppState.DefaultExportFolder = Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
@@ -1203,12 +1213,7 @@ Namespace GalleFen.Tests
                 form.LayoutComboBox.Items.AddRange({" 1", " 2"}) : form.LayoutComboBox.SelectedIndex = 0
                 form.ModeComboBox.Items.AddRange({" 1", " 2"}) : form.ModeComboBox.SelectedIndex = 1
                 form.ScaleComboBox.Items.AddRange({"first", "second"})
-                AppState.EventsEnabled = True
-                Try
-                    Assert.Contains("ValidateAndShowBubbleChart", FailureWithoutServer(Sub() form.ScaleComboBox.SelectedIndex = 1).StackTrace)
-                Finally
-                    AppState.EventsEnabled = False
-                End Try
+                WithEventsOn(Sub() Assert.Contains("ValidateAndShowBubbleChart", FailureWithoutServer(Sub() form.ScaleComboBox.SelectedIndex = 1).StackTrace))
             End Using
         End Sub
 
@@ -1222,12 +1227,7 @@ Namespace GalleFen.Tests
             Using form As New MainForm9()
                 form.SecondaryComboBox.Items.AddRange({"first map", "second map"})
                 form.SecondaryComboBox.SelectedIndex = 1
-                AppState.EventsEnabled = True
-                Try
-                    Assert.Equal({"out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty)))
-                Finally
-                    AppState.EventsEnabled = False
-                End Try
+                WithEventsOn(Sub() Assert.Equal({"out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
             End Using
         End Sub
 
