@@ -179,7 +179,7 @@ Partial Friend NotInheritable Class MainForm10
         ' When label 16 does not match, bars are drawn only in analysis mode 3 with the sort combo
         ' showing label 4.
         If _labels(16) <> StringTable2.GetString(858457882) Then
-            If AppState.AnalysisMode <> 3 Then Exit Sub
+            If AppState.emn <> 3 Then Exit Sub
             If SortCombo.Text <> _labels(4) Then Exit Sub
         End If
         If e.RowIndex < 0 Then Exit Sub
@@ -217,7 +217,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim resultTable As DataTable
         Dim tableName As String
 
-        If AppState.AnalysisMode = 3 Then
+        If AppState.emn = 3 Then
             If AppState.ekz(1) = String.Empty Then
                 AppState.ReportTitle = StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858458087) & AppState.ekz(4)
             Else
@@ -285,8 +285,8 @@ Partial Friend NotInheritable Class MainForm10
         Dim entryTable As DataTable
 
         If AppState.AnalysisMode = 2 Then Exit Sub
-        If AppState.AnalysisMode = 3 And (CategoryCombo.Text = StringTable2.GetString(858425909) Or CategoryCombo.Text = _labels(15)) Then Exit Sub
-        If AppState.AnalysisMode = 3 And CategoryCombo.Text = AppState.Messages(1309) Then Exit Sub
+        If AppState.emn = 3 And (CategoryCombo.Text = StringTable2.GetString(858425909) Or CategoryCombo.Text = _labels(15)) Then Exit Sub
+        If AppState.emn = 3 And CategoryCombo.Text = AppState.Messages(1309) Then Exit Sub
         If AppState.AnalysisMode = 5 Then Exit Sub
 
         If AppState.AnalysisMode = 4 And Not _isBusy Then
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class MainForm10
         Else
             AppState.ekz(4) = _annotationTexts(e.AnnotationIndex)
             If e.DoubleClick Then
-                Select Case AppState.AnalysisMode
+                Select Case AppState.emn
                     Case Is < 3
                         ' ActionCode 88 stays set only while the title edit runs.
                         AppState.ActionCode = 88

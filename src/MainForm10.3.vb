@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class MainForm10
         ' Index 0 of the first dimension is never written; rows 1 and 2 hold x and y. Outside
         ' modes 3 and 4 every coordinate stays 0.
         Dim MatrizResultados(2, ix) As Double
-        If AppState.AnalysisMode = 3 Or AppState.AnalysisMode = 4 Then
+        If AppState.emn = 3 Or AppState.emn = 4 Then
             Dim PrimeraColumna = New Double(ix) {}
             Dim SegundaColumna = New Double(ix) {}
             For i = 0 To ix

@@ -346,7 +346,7 @@ Partial Friend NotInheritable Class MainForm10
       AppState.CountRows(AppState.ProbePath, whatchoice)
     End If
 
-    If AppState.AnalysisMode = 3 Then
+    If AppState.emn = 3 Then
       RecordsGrid.Columns(0).HeaderText = StringTable2.GetString(858456167)
     Else
       RecordsGrid.Columns(0).HeaderText = StringTable2.GetString(858456185)

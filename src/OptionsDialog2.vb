@@ -12,7 +12,7 @@ Partial Friend Class OptionsDialog2
 
         ComboInput.Visible = True
 
-        If AppState.AnalysisMode = 3 Then
+        If AppState.emn = 3 Then
             ComboInput.Width = 100
             AppState.ProbePath = StringTable2.GetString(858743439)
             Dim table_T_cat = AppState.GetDistinctValues(AppState.ProbePath)
@@ -22,7 +22,7 @@ Partial Friend Class OptionsDialog2
             ' Assumes the table has at least one distinct value; with none, Rows(0) throws before
             ' the dialog appears.
             ComboInput.Text = CStr(table_T_cat.Rows(0).Item(0))
-        ElseIf AppState.AnalysisMode = 5 Then
+        ElseIf AppState.emn = 5 Then
             ' The whole-set option is offered in this mode only when ReadMode is 544.
             If AppState.ReadMode = 544 Then : _Option1_0.Enabled = True : Else : _Option1_0.Enabled = False : End If
             ComboInput.Width = 110
@@ -53,28 +53,28 @@ Partial Friend Class OptionsDialog2
 
         Select Case AppState.UnitIndex
             Case 1
-                If AppState.AnalysisMode = 3 Then
+                If AppState.emn = 3 Then
                     _Option1_0.Text = StringTable2.GetString(858744116)
                 Else
                     _Option1_0.Text = StringTable2.GetString(858744093)
                 End If
                 _Option1_1.Text = StringTable2.GetString(858744318)
             Case 2
-                If AppState.AnalysisMode = 3 Then
+                If AppState.emn = 3 Then
                     _Option1_0.Text = StringTable2.GetString(858744239)
                 Else
                     _Option1_0.Text = StringTable2.GetString(858743905)
                 End If
                 _Option1_1.Text = StringTable2.GetString(858743872)
             Case 3
-                If AppState.AnalysisMode = 3 Then
+                If AppState.emn = 3 Then
                     _Option1_0.Text = StringTable2.GetString(858743863)
                 Else
                     _Option1_0.Text = StringTable2.GetString(858744041)
                 End If
                 _Option1_1.Text = StringTable2.GetString(858744008)
             Case 4
-                If AppState.AnalysisMode = 3 Then
+                If AppState.emn = 3 Then
                     _Option1_0.Text = StringTable2.GetString(858743994)
                 Else
                     _Option1_0.Text = StringTable2.GetString(858744686)
@@ -82,7 +82,7 @@ Partial Friend Class OptionsDialog2
                 _Option1_1.Text = StringTable2.GetString(858744655)
         End Select
 
-        If AppState.AnalysisMode = 3 And AppState.LabelOutput = 335 Then
+        If AppState.emn = 3 And AppState.LabelOutput = 335 Then
             Text = StringTable2.GetString(858744633)
             Select Case AppState.UnitIndex
                 Case 1
@@ -106,7 +106,7 @@ Partial Friend Class OptionsDialog2
             ' 10 = 114.
             ComboInput.Left = _Option1_1.Left + _Option1_1.Width + 10
 
-        ElseIf AppState.AnalysisMode = 3 And AppState.LabelOutput = 331 Then
+        ElseIf AppState.emn = 3 And AppState.LabelOutput = 331 Then
             Text = StringTable2.GetString(858744633)
             ' This also raises CheckedChanged, but that handler returns at once in analysis mode
             ' 3.
@@ -134,7 +134,7 @@ Partial Friend Class OptionsDialog2
             ComboInput.Left = _Option1_1.Left + _Option1_1.Width + 10
 
         Else
-            If AppState.AnalysisMode = 3 And AppState.LabelOutput = 332 Then
+            If AppState.emn = 3 And AppState.LabelOutput = 332 Then
                 Text = StringTable2.GetString(858743478)
                 _Option1_0.Enabled = True
                 _Option1_1.Checked = True
@@ -168,7 +168,7 @@ Partial Friend Class OptionsDialog2
 
             End If
 
-            If AppState.AnalysisMode = 3 And AppState.LabelOutput = 333 Then
+            If AppState.emn = 3 And AppState.LabelOutput = 333 Then
                 Text = StringTable2.GetString(858749343)
                 _Option1_1.Checked = True
                 _Option1_0.Enabled = True
@@ -209,7 +209,7 @@ Partial Friend Class OptionsDialog2
 
             End If
 
-            If AppState.AnalysisMode = 5 And AppState.ReadMode = 544 Then
+            If AppState.emn = 5 And AppState.ReadMode = 544 Then
                 Text = AppState.Messages(1410)
                 _Option1_1.Text = StringTable2.GetString(858749163)
                 _Option1_0.Text = StringTable2.GetString(858749151) & nrow & StringTable2.GetString(858749109)
@@ -221,7 +221,7 @@ Partial Friend Class OptionsDialog2
             ' disabled.
             If AppState.RestrictedMode Then _Option1_0.Enabled = False
 
-            If AppState.AnalysisMode = 5 And AppState.ReadMode = 544 Then
+            If AppState.emn = 5 And AppState.ReadMode = 544 Then
                 ' Both options were shifted 10 px left in this mode, and the combo sits flush
                 ' against the option with no gap.
                 ComboInput.Left = _Option1_1.Left + _Option1_1.Width
@@ -241,7 +241,7 @@ Partial Friend Class OptionsDialog2
     Private Sub TastoAbilita_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TastoAbilita.Click
         ' This must be checked before the mode 3/5 branch below, which would also catch mode 5 and
         ' always set ReadMode 2.
-        If AppState.AnalysisMode = 5 And AppState.ReadMode = 544 Then
+        If AppState.emn = 5 And AppState.ReadMode = 544 Then
             ' The ReadMode values are reversed here: the single-item option gives 1 and the whole
             ' set gives 2, the opposite of the general case at the end.
             If _Option1_1.Checked Then
@@ -253,7 +253,7 @@ Partial Friend Class OptionsDialog2
             Me.Close() : Me.Dispose() : Exit Sub
         End If
 
-        If AppState.AnalysisMode = 3 Or AppState.AnalysisMode = 5 Then
+        If AppState.emn = 3 Or AppState.emn = 5 Then
             ' LabelOutput is cleared on confirm, so the next load takes the default branch unless
             ' it is set again.
             AppState.LabelOutput = 0
@@ -297,7 +297,7 @@ Partial Friend Class OptionsDialog2
     ''' option becomes checked. Nothing is undone here; the confirm button enforces the same rule.
     ''' </summary>
     Private Sub Option1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _Option1_0.CheckedChanged
-        If AppState.AnalysisMode = 3 Then
+        If AppState.emn = 3 Then
             Exit Sub
         End If
         If _Option1_0.Checked Then

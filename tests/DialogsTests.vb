@@ -325,6 +325,27 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>In MainForm10's third mode (emn 3), which opens the dialog for its map (MainForm10.2, elp 335), OK hands
+        ''' the entry chosen in the list on in ekz(19), which the map reads (RunSammonMapping), instead of asking for a row
+        ''' number the map never reads.</summary>
+        <Fact>
+        Public Sub OutputChoiceInTheThirdModeHandsTheChosenEntryOn()
+            AppState.UnitIndex = 1 : AppState.AnalysisMode = 0 : AppState.LabelOutput = 335 : AppState.ReadMode = 0 : AppState.ekz(19) = String.Empty
+            Dim mode As Integer = AppState.emn
+            Try
+                AppState.emn = 3
+                Dim form As New OptionsDialog2()
+                form.ComboInput.Items.Add("AGE") : form.ComboInput.SelectedIndex = 0
+                form._Option1_1.Checked = True
+                ClickOn(form.TastoAbilita)
+                Assert.Equal("AGE", AppState.ekz(19))
+                Assert.Equal(2, CInt(AppState.ReadMode))
+                Assert.True(form.IsDisposed)
+            Finally
+                AppState.emn = mode : AppState.LabelOutput = 0 : AppState.ReadMode = 0 : AppState.ekz(19) = String.Empty
+            End Try
+        End Sub
+
         ''' <summary>MainForm10.42 and its twins show OK with the three options: the pick the user
         ''' makes last, confirmed with OK, is the answer.</summary>
         <Fact>

@@ -438,6 +438,76 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's third-mode gallery item 6 (OnActionClick) runs the window mode's branch its caller is in
+        ''' (emn 3, as HandleGalleryItemSelection and the map's RunSammonMapping test it): it titles the chart options and
+        ''' looks for their table, instead of counting the word-pair rows of the other modes' detail window.</summary>
+        <Fact>
+        Public Sub AssociationsThirdModeGalleryItemSixOpensTheChartOptions()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim reportType As Integer = AppState.ReportType, mode As Integer = AppState.emn, erj As Boolean = AppState.erj
+            Try
+                AppState.ReportType = 3 : AppState.erj = False
+                Invoke(form, "ModificaGallery")
+                Dim picked As New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(form.GalleryPanel.Items(6), Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Select)
+                Dim failure As Exception = FailureWithoutServer(Sub() Invoke(form, "HandleGalleryItemSelection", form.GalleryPanel, picked))
+                Assert.Contains("TableExists", failure.StackTrace)
+            Finally
+                AppState.ReportType = reportType : AppState.emn = mode : AppState.erj = erj
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's third-mode label clicks follow the window mode (emn), as the map's caller does: a click on a
+        ''' label of the map (category Messages(1309), whose labels LoadChart makes clickable) is left alone, and a double
+        ''' click on a label of the contexts chart (UCase(Messages(796))) redraws it (RenderChart).</summary>
+        <Fact>
+        Public Sub AssociationsThirdModeLabelClicksFollowTheWindowMode()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim mode As Integer = AppState.emn
+            Dim click As New GraphAnnotHotSpotEventArgs()
+            Dim raise As Action = Sub() DirectCast(GetType(PeChart).GetField("PeGraphAnnotationEvent", Flags).GetValue(form.PrimaryChart), [Delegate]).DynamicInvoke(form.PrimaryChart, click)
+            Try
+                AppState.emn = 3
+                form.CategoryCombo.Items.AddRange({AppState.Messages(1309), UCase(AppState.Messages(796))})
+                form.CategoryCombo.Text = AppState.Messages(1309)
+                Assert.Null(Record.Exception(raise))
+                form.CategoryCombo.Text = UCase(AppState.Messages(796))
+                GetType(MainForm10).GetField("_annotationTexts", Flags).SetValue(form, New String() {"LABEL"})
+                GetType(GraphAnnotHotSpotEventArgs).GetField("_DoubleClick", Flags).SetValue(click, True)
+                Assert.Contains("RenderChart", FailureWithoutServer(raise).StackTrace)
+            Finally
+                AppState.emn = mode
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's word grid, which the third mode's sort entry _labels(4) fills (RefreshGridAndSelect, run
+        ''' under ViewMode 3), draws the bars of its ratio column in that mode of the window (emn 3).</summary>
+        <Fact>
+        Public Sub AssociationsThirdModeWordGridDrawsItsRatioBars()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim mode As Integer = AppState.emn
+            Try
+                AppState.emn = 3
+                DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(4) = "RATIO"
+                form.SortCombo.Items.Add("RATIO") : form.SortCombo.Text = "RATIO"
+                Dim table As New DataTable()
+                table.Columns.Add("n", GetType(Integer)) : table.Columns.Add(StringTable2.GetString(858456531))
+                table.Rows.Add(10, "0.1") : table.Rows.Add(30, "0.3")
+                form.RecordsGrid.DataSource = table
+                Using bitmap As New Drawing.Bitmap(120, 20), graphics As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
+                    Dim bounds As New Drawing.Rectangle(0, 0, 120, 20)
+                    Dim painting As New DataGridViewCellPaintingEventArgs(form.RecordsGrid, graphics, bounds, bounds, 0, 1, DataGridViewElementStates.None,
+                        Nothing, Nothing, String.Empty, form.RecordsGrid.DefaultCellStyle, New DataGridViewAdvancedBorderStyle(), DataGridViewPaintParts.All)
+                    Invoke(form, "OnCellPainting", form.RecordsGrid, painting)
+                    Assert.True(painting.Handled)
+                End Using
+            Finally
+                AppState.emn = mode
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's secondary chart lists its bars' labels in its menu 0: picking one asks to confirm it,
         ''' and a No answer leaves the chart shown (ConfirmCurrentAction reads the chart as shown to redraw it on Yes).</summary>
         <Fact>
