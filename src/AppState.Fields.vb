@@ -429,7 +429,15 @@ Partial Module AppState
     Public ekp As String
     Public eku As String
     Public ekw As Integer
-    Public eky As Boolean
+    ' The category list's and chart radios' name for DialogsEnabled: MainForm9's twin clustering routes clear and set it around the results window, one as eky (MainForm9.9), one as DialogsEnabled (MainForm9.7).
+    Public Property eky As Boolean
+        Get
+            Return DialogsEnabled
+        End Get
+        Set(value As Boolean)
+            DialogsEnabled = value
+        End Set
+    End Property
     Public ekz(62) As String
     Public ela As Integer
     Public ElabCharts As Boolean
