@@ -40,7 +40,7 @@ Partial Public Class FormTabTables
 
         ' Any mode other than 1 shows the frequency and TF-IDF tables for the document chosen in
         ' the combo.
-        If Not AnalysisMode = 1 Then
+        If Not emn = 1 Then
 
             ' When IntSettings(15) is 1, grids 4 and 5 on the second page are filled. Otherwise
             ' grids 2 and 3 on the first page are filled.

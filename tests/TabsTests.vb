@@ -253,6 +253,25 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Opened for pairing or for the matrix (MainForm9.2, ChartForm.25) after a corpus import, which leaves
+        ''' AnalysisMode 1, the window still loads the tables of the picked number (PRIMAPARTE of document elr(16)), as it
+        ''' does before any import: its other branch is MainForm10's first mode (emn 1, as ExportTables tests it).</summary>
+        <Fact>
+        Public Sub PairingWindowLoadsThePickedNumbersTablesAfterAnImport()
+            AppState.ekz(12) = StringTable2.GetString(858405404)
+            AppState.ReadMode = 0 : AppState.elr(15) = 1 : AppState.elr(16) = 3 : AppState.elr(17) = 5
+            Dim mode As Integer = AppState.AnalysisMode
+            Try
+                AppState.AnalysisMode = 1
+                Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                    Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
+                    Assert.Contains("PRIMAPARTE", AppState.ProbePath)
+                End Using
+            Finally
+                AppState.AnalysisMode = mode
+            End Try
+        End Sub
+
         ''' <summary>The tool strip's Close button closes the tables window.</summary>
         <Fact>
         Public Sub CloseButtonClosesTheTablesWindow()
