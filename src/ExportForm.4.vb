@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class ExportForm
         ' Analysis mode 5 with chart 1 or 2 skips the SourceKind-based preparation. Chart 1 then
         ' gets its nodes and edges from the block after that preparation. Both sides of And are
         ' always evaluated.
-        If AppState.AnalysisMode = 5 And (AppState.ChartType = 1 Or AppState.ChartType = 2) Then
+        If AppState.emn = 5 And (AppState.ChartType = 1 Or AppState.ChartType = 2) Then
             skipPreparation = True
         End If
         If Not skipPreparation Then
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class ExportForm
                     End If
                 End If
             End If
-            If AppState.ChartType = 1 And AppState.AnalysisMode = 5 Then
+            If AppState.ChartType = 1 And AppState.emn = 5 Then
                 exportFlag = True
                 ReportBuilder.ExportSimilarities(exportFlag)
                 sql = StringTable2.awk(858765539)
@@ -706,7 +706,7 @@ Partial Friend NotInheritable Class ExportForm
                     ' Chart 2 is built here only for SourceKind 0 or 8. For any other kind, html
                     ' keeps the page built in the SourceKind branch above, if there was one.
                     If AppState.SourceKind = 0 Or AppState.SourceKind = 8 Then
-                        If Not (AppState.AnalysisMode = 5) Then
+                        If Not (AppState.emn = 5) Then
                             If AppState.AnalysisMode = 3 Then
                                 tableName = StringTable2.awk(858766709)
                                 AppState.DropTable(tableName)
