@@ -83,7 +83,7 @@ Partial Friend NotInheritable Class MainForm10
             indexSelected = 1
         End If
 
-        If AppState.AnalysisMode = 0 And indexSelected = 1 Then
+        If AppState.RestrictedMode = 0 And indexSelected = 1 Then
             ' The list holds four items at this point, so these five are added and the list grows
             ' to nine.
             If SortCombo.Items.Count < 5 Then
