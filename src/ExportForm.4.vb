@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class ExportForm
             End If
         End If
         skipPreparation = False
-        ' Analysis mode 5 with chart 1 or 2 skips the SourceKind-based preparation. Chart 1 then
+        ' MainForm10's mode 5 with chart 1 or 2 skips the SourceKind-based preparation. Chart 1 then
         ' gets its nodes and edges from the block after that preparation. Both sides of And are
         ' always evaluated.
         If AppState.emn = 5 And (AppState.ChartType = 1 Or AppState.ChartType = 2) Then

@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim barBounds As Rectangle
         Dim cellValue As Integer
 
-        ' When label 16 does not match, bars are drawn only in analysis mode 3 with the sort combo
+        ' When label 16 does not match, bars are drawn only in the window's mode 3 with the sort combo
         ' showing label 4.
         If _labels(16) <> StringTable2.GetString(858457882) Then
             If AppState.emn <> 3 Then Exit Sub

@@ -108,8 +108,8 @@ Partial Friend Class OptionsDialog2
 
         ElseIf AppState.emn = 3 And AppState.LabelOutput = 331 Then
             Text = StringTable2.GetString(858744633)
-            ' This also raises CheckedChanged, but that handler returns at once in analysis mode
-            ' 3.
+            ' This also raises CheckedChanged, but that handler returns at once in MainForm10's
+            ' mode 3.
             _Option1_0.Checked = True
             Select Case AppState.UnitIndex
                 Case 1
