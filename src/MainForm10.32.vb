@@ -154,6 +154,7 @@ Partial Friend NotInheritable Class MainForm10
                 AppState.ExtendedOutput = False
                 Dim FormGlobal As New GalleryForm
                 FormGlobal.ShowDialog()
+                AppState.ViewMode = AppState.ReportType
                 ' flag that specifies that this module has been visited
                 AppState.ModuleVisited = True
                 AppState.CrossTableMode = False
@@ -321,6 +322,7 @@ Partial Friend NotInheritable Class MainForm10
                     AppState.ExtendedOutput = False
                     Dim FormGlobal As New GalleryForm
                     FormGlobal.ShowDialog()
+                    AppState.ViewMode = AppState.ReportType
                     AppState.DropTable(StringTable2.GetText(858431817))
                     AppState.DropTable(StringTable2.GetText(858435292))
                     AppState.DropTable(StringTable2.GetText(858493047))

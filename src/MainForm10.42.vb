@@ -236,6 +236,7 @@ Partial Friend NotInheritable Class MainForm10
                 '------------------------------------------------------------------------------------------
                 Dim gallery As New GalleryForm
                 gallery.ShowDialog()
+                AppState.ViewMode = AppState.ReportType
                 AppState.IsReady = True
                 AppState.GroupMode = False
                 ' These are the four working tables built above. They are dropped once the gallery
@@ -403,6 +404,7 @@ Partial Friend NotInheritable Class MainForm10
                 AppState.IsFiltered = False
                 Dim gallery As New GalleryForm
                 gallery.ShowDialog()
+                AppState.ViewMode = AppState.ReportType
                 AppState.DropTable(StringTable2.GetText(858431817))
                 AppState.DropTable(StringTable2.GetText(858435292))
                 AppState.DropTable(StringTable2.GetText(858493047))
