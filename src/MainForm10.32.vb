@@ -155,6 +155,7 @@ Partial Friend NotInheritable Class MainForm10
                 Dim FormGlobal As New GalleryForm
                 FormGlobal.ShowDialog()
                 AppState.ViewMode = AppState.ReportType
+                AppState.AnalysisType = Nothing
                 ' flag that specifies that this module has been visited
                 AppState.ModuleVisited = True
                 AppState.CrossTableMode = False
@@ -323,6 +324,7 @@ Partial Friend NotInheritable Class MainForm10
                     Dim FormGlobal As New GalleryForm
                     FormGlobal.ShowDialog()
                     AppState.ViewMode = AppState.ReportType
+                    AppState.AnalysisType = Nothing
                     AppState.DropTable(StringTable2.GetText(858431817))
                     AppState.DropTable(StringTable2.GetText(858435292))
                     AppState.DropTable(StringTable2.GetText(858493047))

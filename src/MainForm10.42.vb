@@ -237,6 +237,7 @@ Partial Friend NotInheritable Class MainForm10
                 Dim gallery As New GalleryForm
                 gallery.ShowDialog()
                 AppState.ViewMode = AppState.ReportType
+                AppState.BinCount = Nothing
                 AppState.IsReady = True
                 AppState.GroupMode = False
                 ' These are the four working tables built above. They are dropped once the gallery
@@ -405,6 +406,7 @@ Partial Friend NotInheritable Class MainForm10
                 Dim gallery As New GalleryForm
                 gallery.ShowDialog()
                 AppState.ViewMode = AppState.ReportType
+                AppState.BinCount = Nothing
                 AppState.DropTable(StringTable2.GetText(858431817))
                 AppState.DropTable(StringTable2.GetText(858435292))
                 AppState.DropTable(StringTable2.GetText(858493047))
