@@ -399,18 +399,17 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AssociationsGalleryItemRunsTheCategoryItPuts()
             Dim form As MainForm10 = ShownAssociations()
-            Dim reportType As Integer = AppState.ReportType, mode As Integer = AppState.emn, eky As Boolean = AppState.eky, erj As Boolean = AppState.erj
+            Dim eky As Boolean = AppState.eky
             Try
-                AppState.ReportType = 3 : AppState.eky = True : AppState.erj = False
-                Invoke(form, "ModificaGallery")
-                form.CategoryCombo.Items.AddRange({AppState.Messages(1309), UCase(xTrad(1079))})
-                form.CategoryCombo.Text = AppState.Messages(1309)
-                Dim picked As New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(form.GalleryPanel.Items(5), Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Select)
-                Dim failure As Exception = FailureWithoutServer(Sub() Invoke(form, "HandleGalleryItemSelection", form.GalleryPanel, picked))
+                AppState.eky = True
+                Dim failure As Exception = ThirdModeItemFailure(form, 5, Sub()
+                                                                              form.CategoryCombo.Items.AddRange({AppState.Messages(1309), UCase(xTrad(1079))})
+                                                                              form.CategoryCombo.Text = AppState.Messages(1309)
+                                                                          End Sub)
                 Assert.Contains("HandleActionClick", failure.StackTrace)
                 Assert.Equal(UCase(xTrad(1079)), form.CategoryCombo.Text)
             Finally
-                AppState.ReportType = reportType : AppState.emn = mode : AppState.eky = eky : AppState.erj = erj
+                AppState.eky = eky
                 form.Dispose()
             End Try
         End Sub
@@ -421,19 +420,15 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AssociationsGalleryMapItemPutsItsEntryInTheCategoryList()
             Dim form As MainForm10 = ShownAssociations()
-            Dim reportType As Integer = AppState.ReportType, mode As Integer = AppState.emn, erj As Boolean = AppState.erj
             Try
-                AppState.ReportType = 3 : AppState.erj = False
-                Invoke(form, "ModificaGallery")
-                DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(15) = "MAP"
-                form.CategoryCombo.Items.AddRange({UCase(AppState.Messages(796)), "MAP"})
-                form.CategoryCombo.Text = UCase(AppState.Messages(796))
-                Dim picked As New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(form.GalleryPanel.Items(2), Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Select)
-                Dim failure As Exception = FailureWithoutServer(Sub() Invoke(form, "HandleGalleryItemSelection", form.GalleryPanel, picked))
+                Dim failure As Exception = ThirdModeItemFailure(form, 2, Sub()
+                                                                              DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(15) = "MAP"
+                                                                              form.CategoryCombo.Items.AddRange({UCase(AppState.Messages(796)), "MAP"})
+                                                                              form.CategoryCombo.Text = UCase(AppState.Messages(796))
+                                                                          End Sub)
                 Assert.Contains("DropTable", failure.StackTrace)
                 Assert.Equal("MAP", form.CategoryCombo.Text)
             Finally
-                AppState.ReportType = reportType : AppState.emn = mode : AppState.erj = erj
                 form.Dispose()
             End Try
         End Sub
@@ -444,15 +439,9 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AssociationsThirdModeGalleryItemSixOpensTheChartOptions()
             Dim form As MainForm10 = ShownAssociations()
-            Dim reportType As Integer = AppState.ReportType, mode As Integer = AppState.emn, erj As Boolean = AppState.erj
             Try
-                AppState.ReportType = 3 : AppState.erj = False
-                Invoke(form, "ModificaGallery")
-                Dim picked As New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(form.GalleryPanel.Items(6), Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Select)
-                Dim failure As Exception = FailureWithoutServer(Sub() Invoke(form, "HandleGalleryItemSelection", form.GalleryPanel, picked))
-                Assert.Contains("TableExists", failure.StackTrace)
+                Assert.Contains("TableExists", ThirdModeItemFailure(form, 6).StackTrace)
             Finally
-                AppState.ReportType = reportType : AppState.emn = mode : AppState.erj = erj
                 form.Dispose()
             End Try
         End Sub
@@ -614,6 +603,21 @@ Namespace GalleFen.Tests
             list.Items.Add(item)
             list.SelectedIndex = list.Items.Count - 1
             Return FailureWithoutServer(Sub() Invoke(list, "OnSelectionChangeCommitted", EventArgs.Empty))
+        End Function
+
+        ''' <summary>Builds MainForm10's third-mode gallery (ReportType 3, so ModificaGallery puts emn 3), runs prepare, picks
+        ''' the item at index and gives the failure the missing server raises; the window's mode globals are put back.</summary>
+        Private Shared Function ThirdModeItemFailure(form As MainForm10, index As Integer, Optional prepare As Action = Nothing) As Exception
+            Dim reportType As Integer = AppState.ReportType, mode As Integer = AppState.emn, erj As Boolean = AppState.erj
+            Try
+                AppState.ReportType = 3 : AppState.erj = False
+                Invoke(form, "ModificaGallery")
+                If prepare IsNot Nothing Then prepare()
+                Dim picked As New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(form.GalleryPanel.Items(index), Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Select)
+                Return FailureWithoutServer(Sub() Invoke(form, "HandleGalleryItemSelection", form.GalleryPanel, picked))
+            Finally
+                AppState.ReportType = reportType : AppState.emn = mode : AppState.erj = erj
+            End Try
         End Function
 
         ''' <summary>MainForm10's options list in the mode-5 panel (FilterComboBox) answers a pick as the gallery's items 0, 2
