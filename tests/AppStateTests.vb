@@ -15,21 +15,13 @@ Public Class AppStateTests
 
     <Fact>
     Public Sub ConvertFileToUtf8_GivesAFileWithAByteOrderMark()
-        ' The import path: a file without a byte-order mark is rewritten as UTF-8.
-        Dim path As String = TempFile(Text.Encoding.Default.GetBytes("abc" & vbCrLf & "def"))
+        ' The import path: a file without a byte-order mark is ANSI (Windows-1252 here) and is rewritten as UTF-8
+        ' with its accented letters, where Mono's Encoding.Default (UTF-8) made them U+FFFD.
+        Dim path As String = TempFile(Text.Encoding.GetEncoding(1252).GetBytes("citt" & ChrW(224) & vbCrLf & "Forl" & ChrW(236)))
         Assert.False(AppState.HasUnicodeBom(path))
         Assert.True(AppState.ConvertFileToUtf8(path))
         Assert.True(AppState.HasUnicodeBom(path))
-        Assert.Equal("abc" & vbCrLf & "def", File.ReadAllText(path))
-    End Sub
-
-    <Fact>
-    Public Sub ConvertFileToUtf8_KeepsTheAccentsOfAWindows1252File()
-        ' A corpus without byte-order mark is ANSI (the import reads it as Windows-1252): the
-        ' rewrite keeps its accented letters, where Mono's Encoding.Default (UTF-8) made them U+FFFD.
-        Dim path As String = TempFile(Text.Encoding.GetEncoding(1252).GetBytes("citt" & ChrW(224) & " Forl" & ChrW(236)))
-        Assert.True(AppState.ConvertFileToUtf8(path))
-        Assert.Equal("citt" & ChrW(224) & " Forl" & ChrW(236), File.ReadAllText(path))
+        Assert.Equal("citt" & ChrW(224) & vbCrLf & "Forl" & ChrW(236), File.ReadAllText(path))
     End Sub
 
     ' --- tables from and to files ---

@@ -463,7 +463,8 @@ Namespace GalleFen.Tests
                 form.CategoryCombo.Text = UCase(AppState.Messages(796))
                 GetType(MainForm10).GetField("_annotationTexts", Flags).SetValue(form, New String() {"LABEL"})
                 GetType(GraphAnnotHotSpotEventArgs).GetField("_DoubleClick", Flags).SetValue(click, True)
-                Assert.Contains("RenderChart", FailureWithoutServer(raise).StackTrace)
+                Dim stack As String = FailureWithoutServer(raise).StackTrace
+                Assert.Contains("RenderChart", stack) : Assert.DoesNotContain("OnTitleEdit", stack)
             Finally
                 AppState.emn = mode
                 form.Dispose()
