@@ -451,47 +451,48 @@ Namespace GalleFen.Tests
         ''' click on a label of the contexts chart (UCase(Messages(796))) redraws it (RenderChart).</summary>
         <Fact>
         Public Sub AssociationsThirdModeLabelClicksFollowTheWindowMode()
-            Dim form As MainForm10 = ShownAssociations()
-            Dim mode As Integer = AppState.emn
-            Dim click As New GraphAnnotHotSpotEventArgs()
-            Dim raise As Action = Sub() DirectCast(GetType(PeChart).GetField("PeGraphAnnotationEvent", Flags).GetValue(form.PrimaryChart), [Delegate]).DynamicInvoke(form.PrimaryChart, click)
-            Try
-                AppState.emn = 3
-                form.CategoryCombo.Items.AddRange({AppState.Messages(1309), UCase(AppState.Messages(796))})
-                form.CategoryCombo.Text = AppState.Messages(1309)
-                Assert.Null(Record.Exception(raise))
-                form.CategoryCombo.Text = UCase(AppState.Messages(796))
-                GetType(MainForm10).GetField("_annotationTexts", Flags).SetValue(form, New String() {"LABEL"})
-                GetType(GraphAnnotHotSpotEventArgs).GetField("_DoubleClick", Flags).SetValue(click, True)
-                Dim stack As String = FailureWithoutServer(raise).StackTrace
-                Assert.Contains("RenderChart", stack) : Assert.DoesNotContain("OnTitleEdit", stack)
-            Finally
-                AppState.emn = mode
-                form.Dispose()
-            End Try
+            InThirdMode(Sub(form)
+                            Dim click As New GraphAnnotHotSpotEventArgs()
+                            Dim raise As Action = Sub() DirectCast(GetType(PeChart).GetField("PeGraphAnnotationEvent", Flags).GetValue(form.PrimaryChart), [Delegate]).DynamicInvoke(form.PrimaryChart, click)
+                            form.CategoryCombo.Items.AddRange({AppState.Messages(1309), UCase(AppState.Messages(796))})
+                            form.CategoryCombo.Text = AppState.Messages(1309)
+                            Assert.Null(Record.Exception(raise))
+                            form.CategoryCombo.Text = UCase(AppState.Messages(796))
+                            GetType(MainForm10).GetField("_annotationTexts", Flags).SetValue(form, New String() {"LABEL"})
+                            GetType(GraphAnnotHotSpotEventArgs).GetField("_DoubleClick", Flags).SetValue(click, True)
+                            Dim stack As String = FailureWithoutServer(raise).StackTrace
+                            Assert.Contains("RenderChart", stack) : Assert.DoesNotContain("OnTitleEdit", stack)
+                        End Sub)
         End Sub
 
         ''' <summary>MainForm10's word grid, which the third mode's sort entry _labels(4) fills (RefreshGridAndSelect, run
         ''' under ViewMode 3), draws the bars of its ratio column in that mode of the window (emn 3).</summary>
         <Fact>
         Public Sub AssociationsThirdModeWordGridDrawsItsRatioBars()
+            InThirdMode(Sub(form)
+                            DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(4) = "RATIO"
+                            form.SortCombo.Items.Add("RATIO") : form.SortCombo.Text = "RATIO"
+                            Dim table As New DataTable()
+                            table.Columns.Add("n", GetType(Integer)) : table.Columns.Add(StringTable2.GetString(858456531))
+                            table.Rows.Add(10, "0.1") : table.Rows.Add(30, "0.3")
+                            form.RecordsGrid.DataSource = table
+                            Using bitmap As New Drawing.Bitmap(120, 20), graphics As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
+                                Dim bounds As New Drawing.Rectangle(0, 0, 120, 20)
+                                Dim painting As New DataGridViewCellPaintingEventArgs(form.RecordsGrid, graphics, bounds, bounds, 0, 1, DataGridViewElementStates.None,
+                                    Nothing, Nothing, String.Empty, form.RecordsGrid.DefaultCellStyle, New DataGridViewAdvancedBorderStyle(), DataGridViewPaintParts.All)
+                                Invoke(form, "OnCellPainting", form.RecordsGrid, painting)
+                                Assert.True(painting.Handled)
+                            End Using
+                        End Sub)
+        End Sub
+
+        ''' <summary>Runs test on a shown MainForm10 in its third window mode (emn 3), then puts the mode back and disposes it.</summary>
+        Private Shared Sub InThirdMode(test As Action(Of MainForm10))
             Dim form As MainForm10 = ShownAssociations()
             Dim mode As Integer = AppState.emn
             Try
                 AppState.emn = 3
-                DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(4) = "RATIO"
-                form.SortCombo.Items.Add("RATIO") : form.SortCombo.Text = "RATIO"
-                Dim table As New DataTable()
-                table.Columns.Add("n", GetType(Integer)) : table.Columns.Add(StringTable2.GetString(858456531))
-                table.Rows.Add(10, "0.1") : table.Rows.Add(30, "0.3")
-                form.RecordsGrid.DataSource = table
-                Using bitmap As New Drawing.Bitmap(120, 20), graphics As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
-                    Dim bounds As New Drawing.Rectangle(0, 0, 120, 20)
-                    Dim painting As New DataGridViewCellPaintingEventArgs(form.RecordsGrid, graphics, bounds, bounds, 0, 1, DataGridViewElementStates.None,
-                        Nothing, Nothing, String.Empty, form.RecordsGrid.DefaultCellStyle, New DataGridViewAdvancedBorderStyle(), DataGridViewPaintParts.All)
-                    Invoke(form, "OnCellPainting", form.RecordsGrid, painting)
-                    Assert.True(painting.Handled)
-                End Using
+                test(form)
             Finally
                 AppState.emn = mode
                 form.Dispose()
