@@ -6,7 +6,7 @@ Imports System.Drawing.Printing
 Partial Friend NotInheritable Class MainForm
     Inherits Form
 
-    Private Sub ChartTypeComboBox_SelectedIndexChanged(ByVal e As Object, ByVal [as] As System.EventArgs) Handles ChartTypeComboBox.SelectedIndexChanged
+    Private Sub ChartTypeComboBox_SelectedIndexChanged(ByVal e As Object, ByVal [as] As System.EventArgs) Handles ChartTypeComboBox.SelectedIndexChanged, ExportFormatComboBox.SelectionChangeCommitted
         Dim Long1 As Integer
         Dim jk() As Integer
         Dim MColonne, MRighe As Integer

@@ -62,7 +62,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The bar chart's first menu sets the mode its chart is rebuilt in, and once the window's load
-        ''' has set Flag_Excel the rebuild goes on to read the chart's table.</summary>
+        ''' has set Flag_Excel the rebuild, as a pick in its database list, goes on to read the chart's table.</summary>
         <Fact>
         Public Sub BarChartMenuSetsTheRebuildMode()
             Using form As New MainForm()
@@ -72,6 +72,8 @@ Namespace GalleFen.Tests
                 AppState.Flag_Excel = True : AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()   ' as MainForm's load leaves the flag
                 Try
                     Assert.Contains("ChartTypeComboBox_SelectedIndexChanged", FailureWithoutServer(Sub() ChooseMenu(form.ChartControl, 0, 2)).StackTrace)
+                    form.ExportFormatComboBox.Items.Add("novels") : form.ExportFormatComboBox.SelectedIndex = 0
+                    Assert.Contains("ChartTypeComboBox_SelectedIndexChanged", FailureWithoutServer(Sub() Invoke(form.ExportFormatComboBox, "OnSelectionChangeCommitted", EventArgs.Empty)).StackTrace)
                 Finally
                     AppState.Flag_Excel = False
                 End Try
