@@ -4,8 +4,6 @@
 ' PeFunction.Reinitialize draws nothing; PeFunction.Reset puts the Pe* groups but PeSpecial back to
 ' their defaults. The custom menu opens on a right click or PeFunction.Dialog.PopupMenu and raises
 ' PeCustomMenu; the hot-spot events exist for the handlers.
-Imports Gigasoft.ProEssentials.Enums
-Imports Gigasoft.ProEssentials.EventArg
 
 Namespace Gigasoft.ProEssentials
 

@@ -3,12 +3,6 @@
 '   which that file names unqualified with only Iveonik.Stemmers imported), MyArabic.ArabicStemmer,
 '   BulStem.Stemmer, TurkishStemmer.TurkishStemmer and IndonesianStem.Indo.
 ' Each hands the word on to the Snowball and language stemmers of Lucene.Net.Analysis.Common.
-Imports System.IO
-Imports Lucene.Net.Analysis
-Imports Lucene.Net.Analysis.Core
-Imports Lucene.Net.Analysis.Snowball
-Imports Lucene.Net.Analysis.TokenAttributes
-Imports Lucene.Net.Util
 
 Friend Module LuceneStemming
     Friend Const Version As LuceneVersion = LuceneVersion.LUCENE_48

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ' Tests of the shared module AppState: the file, table and number rules the jobs rest on.
 ' StringTable2 hands back each id as text here, so where a member splits on one of its hidden
 ' strings the input below uses that text (for example the characters of "857883449").

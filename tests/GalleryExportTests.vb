@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-
 Namespace GalleFen.Tests
 
     ''' <summary>

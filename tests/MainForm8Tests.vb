@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Namespace GalleFen.Tests
 
     ''' <summary>

@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports Gigasoft.ProEssentials
-Imports Gigasoft.ProEssentials.EventArg
-
 Namespace GalleFen.Tests
 
     ''' <summary>
