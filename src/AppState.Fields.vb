@@ -726,7 +726,6 @@ Partial Module AppState
     Public fullpath_tm As String
     Public FullTextQuery As Boolean
     Public GalleryOpen As Boolean
-    Public Graphic3D As Boolean
     Public GraphMode As Integer
     Public GraphSettings(7) As String
     Public GraphType As Integer
