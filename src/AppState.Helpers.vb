@@ -1195,7 +1195,7 @@ Partial Module AppState
     End Sub
 
     Public Function StringaIsNumber(ByVal text As String) As Boolean
-        Return IsNumeric(text)
+        Return TableExists(text)
     End Function
 
     ''' <summary>Notes which procedure runs, in the trace output.</summary>

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class ExportForm
                 ' call leaves it unchanged.
                 AppState.LibAssegnaDimensioni(AppState.ProbePath, AppState.ProbeLength)
             Else
-                ' A non-numeric entry counts as zero items, so the minimum check below always
+                ' With no item table the count is zero, so the minimum check below always
                 ' rejects it.
                 AppState.ProbeLength = 0
             End If
@@ -254,7 +254,7 @@ Partial Friend NotInheritable Class ExportForm
         Else
             AppState.ProbeLength = 0
         End If
-        ' For LangUsed 3 there is no lower bound, so a count of 0 from a non-numeric entry still
+        ' For LangUsed 3 there is no lower bound, so a count of 0 with no item table still
         ' reaches ExportReport. The upper bound of 100 applies to every language.
         If AppState.LangUsed <> 3 Then
             If AppState.ProbeLength < 10 Then
@@ -276,8 +276,8 @@ Partial Friend NotInheritable Class ExportForm
         Dim Infe As GalleFen.ExportForm
         Dim Abilita As Boolean = True
         Dim Param As String
-        ' LangUsed 4 is always refused here. LangUsed 3 is refused unless the second string-table
-        ' entry is not numeric.
+        ' LangUsed 4 is always refused here. LangUsed 3 is refused unless the table of the second
+        ' string-table entry does not exist.
         If AppState.LangUsed = 3 Or AppState.LangUsed = 4 Then Abilita = False
         Param = StringTable2.Frase(CType(858428896, Integer))
         If AppState.StringaIsNumber(Param) = False And AppState.LangUsed = 3 Then Abilita = True
@@ -331,7 +331,7 @@ Partial Friend NotInheritable Class ExportForm
         Dim NomeArchivio As String = StringTable2.Frase(CType(858429882, Integer)), wrkColLeft As String, wrkColRight As String
         Dim Tabella As DataTable
         Dim Param As String
-        ' A numeric archive entry blocks LangUsed 3 only. Other languages go on to the count
+        ' An existing archive table blocks LangUsed 3 only. Other languages go on to the count
         ' check.
         If AppState.StringaIsNumber(NomeArchivio) = True Then
             If AppState.LangUsed = 3 Then

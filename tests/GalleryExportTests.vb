@@ -315,6 +315,15 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The cluster analysis picture box, like the network check, asks whether the item table exists
+        ''' before it counts the table's items.</summary>
+        <Fact>
+        Public Sub ClusterAnalysisChecksTheItemTableBeforeItCountsIt()
+            Using form As New ExportForm()
+                Assert.Contains("TableExists", FailureWithoutServer(Sub() Run(form.firstPictureBox2, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+            End Using
+        End Sub
+
         ''' <summary>The word list's OK opens the list again with no word ticked.</summary>
         <Fact>
         Public Sub WordListOkOpensTheListAgainWithNoTicks()
