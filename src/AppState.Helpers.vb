@@ -1314,7 +1314,7 @@ Partial Module AppState
     End Property
 
     Public Function VerificaPathFileCorpus(ByVal path As String) As Boolean
-        Return File.Exists(path)
+        Return TableExists(path)
     End Function
 
     ' ---- members whose work the repository does not show ----------------------------------
