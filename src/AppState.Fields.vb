@@ -1014,7 +1014,6 @@ Partial Module AppState
     Public NextAction As Integer
     Public NextStep As Integer
     Public nLingua As Integer
-    Public nModality As Integer
     Public NodeMode As Integer
     Public NofCllsSpred As Integer
     Public NoTitle As Boolean

@@ -60,15 +60,15 @@ Partial Friend NotInheritable Class MainForm9
             .Items.Remove(GalleryItem45)
         End With
 
-        ' These lists set the positions the selection handler depends on. Modality 10 adds eight
-        ' items and every other modality adds nine, with GetGalleryItem09 last.
+        ' These lists set the positions the selection handler depends on. Mode 10 (emu, as MainForm8.6's
+        ' dataset step leaves it) adds eight items and every other mode adds nine, with GetGalleryItem09 last.
         If AppState.bRSC Then
             With GalleryPanel.Items
                 .AddRange(New NGalleryItem() {GetGalleryItem21, GetGalleryItem37, GalleryItem26, GetGalleryItem03, GalleryItem27, GetGalleryItem36, GetGalleryItem30, GetGalleryItem15})
             End With
         Else
             With GalleryPanel.Items
-                Select Case AppState.nModality
+                Select Case AppState.emu
                     Case 10
                         .AddRange(New NGalleryItem() {GetGalleryItem10, GetGalleryItem04, GetGalleryItem03, GetGalleryItem21, GetGalleryItem31, GalleryItem26, GalleryItem27, GetGalleryItem15})
                     Case Else
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class MainForm9
             GetGalleryItem30.Label.TooltipText = StringTable2.GetString(858422159)
             GetGalleryItem15.Label.TooltipText = StringTable2.GetString(858421839)
         Else
-            Select Case AppState.nModality
+            Select Case AppState.emu
                 Case 10
                     GetGalleryItem10.Label.TooltipText = StringTable2.GetString(858421804)
                     GetGalleryItem04.Label.TooltipText = StringTable2.GetString(858421785)
@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class MainForm9
 
                 ' This test and the one on bRSC above must match the branches in
                 ' RebuildGalleryItems. Otherwise positions map to the wrong items.
-                If AppState.nModality = 10 Then
+                If AppState.emu = 10 Then
                     If e.Item.Index = 0 Then
                         ShowSetupDialog(GetComboBox, New EventArgs)
                     ElseIf e.Item.Index = 1 Then

@@ -608,16 +608,28 @@ Namespace GalleFen.Tests
         Public Sub ChartWindowGalleryFollowsTheModeAndAnItemRunsItsAction()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             AppState.Messages(672) = "words"
-            AppState.bRSC = False : AppState.nModality = 0 : AppState.EventsEnabled = False
-            Using form As New MainForm9()
-                form.SecondaryComboBox.Items.Add("words")
-                Run(form, "RebuildGalleryItems")
-                Assert.Equal(9, form.GalleryPanel.Items.Count)
-                Assert.Same(form.GalleryItem10, form.GalleryPanel.Items(0))
-                Dim item As Nevron.UI.WinForm.Controls.NGalleryItem = form.GalleryPanel.Items(4)
-                Run(form, "OnGalleryItemSelectionChanged", form.GalleryPanel, New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(item, Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Selected))
-                Assert.Equal("words", form.SecondaryComboBox.Text)
-            End Using
+            AppState.Messages(1149) = "first view"
+            AppState.bRSC = False : AppState.emu = 0 : AppState.EventsEnabled = False
+            Try
+                Using form As New MainForm9()
+                    form.SecondaryComboBox.Items.AddRange({"words", "first view"})
+                    Run(form, "RebuildGalleryItems")
+                    Assert.Equal(9, form.GalleryPanel.Items.Count)
+                    Assert.Same(form.GalleryItem10, form.GalleryPanel.Items(0))
+                    Dim item As Nevron.UI.WinForm.Controls.NGalleryItem = form.GalleryPanel.Items(4)
+                    Run(form, "OnGalleryItemSelectionChanged", form.GalleryPanel, New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(item, Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Selected))
+                    Assert.Equal("words", form.SecondaryComboBox.Text)
+                    ' MainForm8.6's dataset step leaves mode 10 in emu (its TaskCode): eight items, the second picks the first view.
+                    AppState.emu = 10
+                    Run(form, "RebuildGalleryItems")
+                    Assert.Equal(8, form.GalleryPanel.Items.Count)
+                    item = form.GalleryPanel.Items(1)
+                    Run(form, "OnGalleryItemSelectionChanged", form.GalleryPanel, New Nevron.UI.WinForm.Controls.NGalleryItemSelectionChangedEventArgs(item, Nevron.UI.WinForm.Controls.GalleryItemSelectionChange.Selected))
+                    Assert.Equal("first view", form.SecondaryComboBox.Text)
+                End Using
+            Finally
+                AppState.emu = 0
+            End Try
         End Sub
 
         ''' <summary>MainForm7's run button and its toolbar export button reach their routines, which read the
