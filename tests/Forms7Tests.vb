@@ -135,7 +135,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The CSV written beside the corpus quotes a variable's name or value holding its separator, as it
-        ''' quotes such a text, so every row keeps as many fields as the header.</summary>
+        ''' quotes such a text, so every row keeps as many fields as the header; with text numbering off the header
+        ''' names each variable once.</summary>
         <Fact>
         Public Sub TheCsvQuotesANameOrValueHoldingItsSeparator()
             AppState.MaxModalities = 50
@@ -146,7 +147,7 @@ Namespace GalleFen.Tests
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Dim name As String = builder.OpenDialogTemplate.FileName
             Dim lines() As String = File.ReadAllText(Strings.Left(name, Len(name) - 4) & "858279912").Split({"858487285", vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
-            Assert.StartsWith("858437401CI858451712TY858437401858451712", lines(0))
+            Assert.Equal("858437401CI858451712TY858437401858451712858276177", lines(0))
             Assert.StartsWith("858437401NORD858451712EST858437401858451712text number 1", lines(1))
             builder.Close()
         End Sub
@@ -1022,19 +1023,6 @@ Namespace GalleFen.Tests
             Assert.Equal({"Sex"}, builder.lbVars.Items.Cast(Of String)())
             Assert.False(manager.IsDisposed)
             manager.Close()
-            builder.Close()
-        End Sub
-
-        ''' <summary>The CSV written beside a corpus of 20 texts names each variable once in its header, with text numbering off too.</summary>
-        <Fact>
-        Public Sub TheCsvHeaderNamesEachVariableOnceWithoutNumbering()
-            Dim builder As FormBuilder = BuilderWith("Sex,Text", 20)
-            SetRoles(builder, VariableRole)
-            builder.CheckBoxSlot35.Checked = False
-            AppState._setupCompleted = False : AppState.KeepRowIds = False
-            ShownBy(Sub() builder.btnExportExcel.PerformClick())
-            Dim name As String = builder.OpenDialogTemplate.FileName
-            Assert.Equal("SEX858451712858276177", File.ReadAllLines(Strings.Left(name, Len(name) - 4) & "858279912")(0))
             builder.Close()
         End Sub
 

@@ -135,6 +135,8 @@ Namespace GalleFen.Tests
                 Assert.Equal(6, CInt(AppState.FormNumber))
                 Assert.True(form.SelectLabel.Enabled)
                 Assert.False(form.LegendLabel.Enabled Or form.ResetLabel.Enabled Or form.ToggleLabel.Enabled Or form.HoverLabel.Enabled)
+                ' The fourth option opens the configuration window.
+                Assert.Contains("ConfigForm", OpenedBy(Sub() ClickOn(form.SelectLabel)))
             End Using
         End Sub
 
@@ -200,14 +202,6 @@ Namespace GalleFen.Tests
                 Assert.False(AppState.IsLicensed)
                 Assert.Equal(StringTable2.GetString(858367762), form.GetLabel21.Text)
                 Assert.False(form.RefreshTimer.Enabled)
-            End Using
-        End Sub
-
-        <Fact>
-        Public Sub FourthOptionOfModeSixOpensTheConfigurationWindow()
-            Using form As MainForm8 = NewMainForm(1)
-                ClickOn(form.GetButton14)
-                Assert.Contains("ConfigForm", OpenedBy(Sub() ClickOn(form.SelectLabel)))
             End Using
         End Sub
 

@@ -233,28 +233,11 @@ Namespace GalleFen.Tests
         ''' <summary>Opened as MainForm9.2 opens it for pairing, the window offers the numbers 1 to
         ''' the list top MainForm9 leaves in elr(17) and shows the chosen one from elr(16); a number the
         ''' user picks is handed back in elr(16) and the window reloads its tables for it (from the
-        ''' database, which is not here).</summary>
+        ''' database, which is not here). After a corpus import, which leaves AnalysisMode 1, the load
+        ''' still reads the tables of the picked number (PRIMAPARTE of document elr(16)), as it does before
+        ''' any import: its other branch is MainForm10's first mode (emn 1, as ExportTables tests it).</summary>
         <Fact>
         Public Sub PairingWindowOffersTheNumberListOfTheMainWindowAndHandsThePickBack()
-            AppState.ekz(12) = StringTable2.GetString(858405404)
-            AppState.ReadMode = 0
-            AppState.elr(16) = 3
-            AppState.elr(17) = 5
-            Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
-                Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
-                Assert.Equal(5, form.Combo1.Items.Count)
-                Assert.Equal(" 3", form.Combo1.Text)
-                Dim failure As Exception = FailureWithoutServer(Sub() form.Combo1.SelectedIndex = 4)
-                Assert.Equal(5, AppState.elr(16))
-                Assert.Contains("LoadGridTables", failure.StackTrace)
-            End Using
-        End Sub
-
-        ''' <summary>Opened for pairing or for the matrix (MainForm9.2, ChartForm.25) after a corpus import, which leaves
-        ''' AnalysisMode 1, the window still loads the tables of the picked number (PRIMAPARTE of document elr(16)), as it
-        ''' does before any import: its other branch is MainForm10's first mode (emn 1, as ExportTables tests it).</summary>
-        <Fact>
-        Public Sub PairingWindowLoadsThePickedNumbersTablesAfterAnImport()
             AppState.ekz(12) = StringTable2.GetString(858405404)
             AppState.ReadMode = 0 : AppState.elr(15) = 1 : AppState.elr(16) = 3 : AppState.elr(17) = 5
             Dim mode As Integer = AppState.AnalysisMode
@@ -263,6 +246,11 @@ Namespace GalleFen.Tests
                 Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
                     Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
                     Assert.Contains("PRIMAPARTE", AppState.ProbePath)
+                    Assert.Equal(5, form.Combo1.Items.Count)
+                    Assert.Equal(" 3", form.Combo1.Text)
+                    Dim failure As Exception = FailureWithoutServer(Sub() form.Combo1.SelectedIndex = 4)
+                    Assert.Equal(5, AppState.elr(16))
+                    Assert.Contains("LoadGridTables", failure.StackTrace)
                 End Using
             Finally
                 AppState.AnalysisMode = mode
