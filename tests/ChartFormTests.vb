@@ -377,22 +377,45 @@ Namespace GalleFen.Tests
             Next
         End Sub
 
-        ''' <summary>Once the window's load has shown it, the tables tool stops the slideshow and
-        ''' turns off the style buttons before it rebuilds the tables (which need the database).</summary>
+        ''' <summary>Once the window's load has shown it, the tables tool (a pick in the mode list, or in the line-style
+        ''' list, which hands it on) stops the slideshow and turns off the style buttons before it rebuilds the tables
+        ''' (which need the database).</summary>
         <Fact>
         Public Sub TablesToolWorksOnceTheWindowIsShown()
             Using form As ChartForm = ShownWithoutLoad(), closer As New Timer With {.Interval = 150}
                 AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
                 closer.Start()
-                AppState.WindowReady = True : AppState._isLocked = False : AppState.elr(13) = 0
-                form.RefreshTimer.Enabled = True
+                For Each list As ComboBox In {form.CB_UPDATER_Situation, form.LineStyleCombo}
+                    AppState.WindowReady = True : AppState._isLocked = False : AppState.elr(13) = 0
+                    form.RefreshTimer.Enabled = True : form.ApplyButton.Enabled = True
+                    Try
+                        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(list, {EventArgs.Empty})
+                    Catch ex As TargetInvocationException
+                    End Try
+                    AppState.WindowReady = False
+                    Assert.False(form.RefreshTimer.Enabled)
+                    Assert.False(form.ApplyButton.Enabled)
+                Next
+            End Using
+        End Sub
+
+        ''' <summary>The run button, the themes export (ColorButton) and a pick in the chart-type list each start from
+        ''' the work tables (the list first stops the slideshow), so with no server here each failure names its routine.</summary>
+        <Fact>
+        Public Sub RunThemesAndChartTypeStartFromTheWorkTables()
+            Using form As New ChartForm()
+                GetType(ChartForm).GetField("_filePaths", Flags).SetValue(form, New String() {"", "labels"})
+                AppState._isLocked = False
+                Assert.Contains("RunWorkflow", FailureWithoutServer(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.RunButton, {EventArgs.Empty})).StackTrace)
+                Assert.Contains("ExportThemesClick", FailureWithoutServer(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ColorButton, {EventArgs.Empty})).StackTrace)
+                AppState.IsReady = True : form.RefreshTimer.Enabled = True
+                form.ChartTypeCombo.Items.Add("table") : form.ChartTypeCombo.SelectedIndex = 0
                 Try
-                    Raise(form, "TablesToolClick", form, EventArgs.Empty)
-                Catch ex As TargetInvocationException
+                    Assert.Contains("OnExportClick", FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.ChartTypeCombo, {EventArgs.Empty})).StackTrace)
+                Finally
+                    AppState.IsReady = False
                 End Try
-                AppState.WindowReady = False
                 Assert.False(form.RefreshTimer.Enabled)
-                Assert.False(form.ApplyButton.Enabled)
             End Using
         End Sub
 

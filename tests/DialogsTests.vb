@@ -393,6 +393,30 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A word picked in the word list (LimitCombo) in the second format empties and turns off the source list
+        ''' and enables both run buttons; once the window is ready, a change of the mode radios runs their option handler,
+        ''' whose first read asks the radio through a hidden member name, so here its failure names that handler.</summary>
+        <Fact>
+        Public Sub CoOccurrenceWordPickAndModeRadiosRunTheirJobs()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Using form As New MainForm6()
+                Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                Dim run As Control = CType(GetType(MainForm6).GetProperty("ExecuteButton", flags).GetValue(form), Control)
+                form.SourceCombo.Items.Add("source") : form.SourceCombo.Enabled = True : run.Enabled = False
+                form.LimitCombo.Items.Add("alpha") : form.LimitCombo.SelectedIndex = 0
+                GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.LimitCombo, {EventArgs.Empty})
+                Assert.Empty(form.SourceCombo.Items)
+                Assert.False(form.SourceCombo.Enabled)
+                Assert.True(run.Enabled)
+                AppState.FormReady = True
+                Try
+                    Assert.Contains("OnOptionChecked", Record.Exception(Sub() form.ModeRadioOne.Checked = True).StackTrace)
+                Finally
+                    AppState.FormReady = False
+                End Try
+            End Using
+        End Sub
+
     End Class
 
 End Namespace

@@ -633,13 +633,41 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>MainForm7's run button and its toolbar export button reach their routines, which read the
-        ''' database first (MainForm7.11), so with no server here each click fails inside its routine.</summary>
+        ''' <summary>MainForm7's run button, its toolbar export button, its chart, table and variables buttons reach their
+        ''' routines, which read the database first (MainForm7.11, .5, .7), so with no server here each click fails inside
+        ''' its routine; the chart button, whose list step fails inside its Try, still turns multiple selection off and opens
+        ''' the chart window before its cleanup fails. A new choice in ComboBox5 lets ComboBox4 be used when it holds items.</summary>
         <Fact>
-        Public Sub WordWindowRunAndToolbarExportButtonsReachTheirRoutines()
+        Public Sub WordWindowButtonsReachTheirRoutines()
             Using form As New MainForm7()
                 Assert.Contains("OnRunReportClick", FailureWithoutServer(Sub() Run(form.btRun, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("OnExportClick2", FailureWithoutServer(Sub() Run(form.ToolStripButton1, "OnClick", EventArgs.Empty)).StackTrace)
+                ' The chart window (FormTabCharts) the chart button opens stops in its load; its failure is taken here.
+                Dim chartLoad As New List(Of Exception)
+                Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) chartLoad.Add(a.Exception)
+                AddHandler Application.ThreadException, onFailure
+                Try
+                    form.DisabledRadio.Checked = False
+                    Assert.Contains("BuildSummaryTable", FailureWithoutServer(Sub() Run(form.ChartButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Finally
+                    RemoveHandler Application.ThreadException, onFailure
+                End Try
+                Assert.True(form.DisabledRadio.Checked)
+                Assert.Contains("FormTabCharts.ApplyTabSelection", chartLoad.Single().StackTrace)
+                Assert.Contains("RunCalculation_Click", FailureWithoutServer(Sub() Run(form.TableButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Contains("OnLoadItemsClick", FailureWithoutServer(Sub() Run(form.VariablesButton, "OnClick", EventArgs.Empty)).StackTrace)
+                form.ComboBox4.Items.Add("cluster") : form.ComboBox4.Enabled = False
+                form.ComboBox5.Items.Add("words") : form.ComboBox5.SelectedIndex = 0
+                Assert.True(form.ComboBox4.Enabled)
+            End Using
+        End Sub
+
+        ''' <summary>The chart window's print button (the side panel's text button) builds the report grid, which reads the
+        ''' table of fixed totals first (MainForm9.9), so with no server here its failure names that routine.</summary>
+        <Fact>
+        Public Sub ChartWindowPrintButtonBuildsTheReportGrid()
+            Using form As New MainForm9()
+                Assert.Contains("BuildReportGrid", FailureWithoutServer(Sub() Run(form.PrintButton, "OnClick", EventArgs.Empty)).StackTrace)
             End Using
         End Sub
 
@@ -1009,6 +1037,19 @@ Namespace GalleFen.Tests
             File.WriteAllText(path, "#" & vbLf & "#### *Region_North" & vbLf)
             Assert.Equal({"857890921"}, ShownBy(Sub() Run(manager, "LoadSchemeFromText", path)))
             Assert.Equal({"Sex"}, CType(Member(manager, "lbVarsManager"), ListBox).Items.Cast(Of String)())
+            manager.Close()
+            builder.Close()
+        End Sub
+
+        ''' <summary>The manager's load button for a scheme first sets its open dialog's filter, which is hidden strings here
+        ''' and which Mono refuses, so the click fails in that routine before the dialog opens.</summary>
+        <Fact>
+        Public Sub VariableManagerLoadButtonSetsItsOpenDialogFirst()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Dim manager As VariableManagerForm = ManagerOn(builder)
+            Dim failure As Exception = Record.Exception(Sub() CType(Member(manager, "btnLoadVarFromCorpus"), Button).PerformClick())
+            Assert.IsType(Of ArgumentException)(failure)
+            Assert.Contains("btnLoadVarFromCorpus_Click", failure.StackTrace)
             manager.Close()
             builder.Close()
         End Sub

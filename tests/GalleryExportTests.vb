@@ -324,6 +324,21 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The export window's other commands each start from the work tables (the save button first sets its file
+        ''' dialog's filter, a hidden string here), so with no server each click's failure names the routine it runs.</summary>
+        <Fact>
+        Public Sub ExportWindowCommandsRunTheirOwnRoutines()
+            Using form As New ExportForm()
+                For Each job In {Tuple.Create(Of Control, String)(form.primaryButton, "ExportData"), Tuple.Create(Of Control, String)(form.secondaryButton, "OnExportClick"),
+                                     Tuple.Create(Of Control, String)(form.thirdButton, "ReloadChecklist"), Tuple.Create(Of Control, String)(form.secondPictureBox2, "RunDatasetAnalysis"),
+                                     Tuple.Create(Of Control, String)(form.thirdPictureBox2, "RunSecondaryAnalysis"), Tuple.Create(Of Control, String)(form.fourthPictureBox2, "OpenDendrogramTab"),
+                                     Tuple.Create(Of Control, String)(form.fifthPictureBox2, "RunQuickAnalysis"), Tuple.Create(Of Control, String)(form.sixthPictureBox, "OpenDendrogramWithFlag"),
+                                     Tuple.Create(Of Control, String)(form.seventhPictureBox, "ShowReportTable"), Tuple.Create(Of Control, String)(form.eighthPictureBox, "ShowReportTableWaiting")}
+                    Assert.Contains(job.Item2, FailureWithoutServer(Sub() Run(job.Item1, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+                Next
+            End Using
+        End Sub
+
         ''' <summary>The word list's OK opens the list again with no word ticked.</summary>
         <Fact>
         Public Sub WordListOkOpensTheListAgainWithNoTicks()
@@ -364,7 +379,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The period chart's own menu (SecondaryChart's custom menu) under the trend choice (Messages(672)): its
-        ''' third menu's first item opens the bubble chart, which refuses fewer than three periods; its second item does nothing.</summary>
+        ''' third menu's first item opens the bubble chart, which refuses fewer than three periods, as the 3-D button
+        ''' (GalleryResetButton) does; its second item does nothing.</summary>
         <Fact>
         Public Sub PeriodChartMenuOpensTheBubbleChartUnderTheTrendChoice()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -375,6 +391,7 @@ Namespace GalleFen.Tests
                     Dim handlers = DirectCast(GetType(Gigasoft.ProEssentials.PeChart).GetField("PeCustomMenuEvent", Flags).GetValue(form.SecondaryChart), [Delegate])
                     Assert.Equal({" ! "}, ShownBy(Sub() handlers.DynamicInvoke(form.SecondaryChart, New Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs(2, 1))))
                     Assert.Empty(ShownBy(Sub() handlers.DynamicInvoke(form.SecondaryChart, New Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs(2, 2))))
+                    Assert.Equal({" ! "}, ShownBy(Sub() Run(GetType(GalleryForm).GetProperty("GalleryResetButton", Flags).GetValue(form), GetType(Control), "OnClick", EventArgs.Empty)))
                 End Using
             Finally
                 AppState.DimensionCount = 0

@@ -495,12 +495,14 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The concordance steps item, the concordance item of the graph menu, the concordance
-        ''' histogram item (mode six's step) and its command item need a corpus: without one each only warns.</summary>
+        ''' histogram item (mode six's step), its graph twin (mode five's) and its command item need a corpus:
+        ''' without one each only warns.</summary>
         <Fact>
         Public Sub ConcordanceItemsWithoutACorpusOnlyWarn()
             Using form As MainForm8 = NewMainForm(1)
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.SetMenuItem02.PerformClick()))
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.GetMenuItem03.PerformClick()))
+                Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.TopMenu2Item3.PerformClick()))
                 Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.SetMenuItem04.PerformClick()).ToArray())
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.GetMenuItem46.PerformClick()))
             End Using

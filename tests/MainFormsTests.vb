@@ -598,6 +598,36 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's refresh button redraws the graph from its table (LoadGraphData) and its results button
+        ''' builds the reports from the work tables (RunReportQuery): with no server here each failure names that routine.
+        ''' Its print button, with the second option off, opens the table report's options (OptionsDialog2).</summary>
+        <Fact>
+        Public Sub AssociationsRefreshResultsAndPrintButtonsRunTheirJobs()
+            Using form As New MainForm10()
+                Assert.Contains("LoadGraphData", FailureWithoutServer(Sub() Invoke(form.RefreshButton2, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Contains("RunReportQuery", FailureWithoutServer(Sub() Invoke(form.DeleteButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.False(form.GetSecondRadio.Checked)
+                Assert.Equal("OptionsDialog2", ShownBy(Sub() Record.Exception(Sub() Invoke(form.PrintButton, "OnClick", EventArgs.Empty))).First())
+            End Using
+        End Sub
+
+        ''' <summary>The table window MainForm4 (GalleryForm's options, MainForm's information box): its load captions the
+        ''' window before it reads the tables; its analysis, coordinates, clear and restore buttons and its exit (which runs
+        ''' the restore) each start from the work tables, so with no server here each failure names its routine.</summary>
+        <Fact>
+        Public Sub TableWindowLoadAndButtonsRunTheirJobs()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm4()
+                FailureWithoutServer(Sub() Invoke(form, "OnLoad", EventArgs.Empty))
+                Assert.Equal(AppState.Messages(1101), form.Text)
+                For Each job In {Tuple.Create(Of Control, String)(form.AnalysisButton, "AnalysisButton_Click"), Tuple.Create(Of Control, String)(form.CoordinateButton, "CoordinateButton_Click"),
+                                 Tuple.Create(Of Control, String)(form.ClearButton, "ClearButton_Click"), Tuple.Create(Of Control, String)(form.RestoreButton, "RestoreButton_Click"),
+                                 Tuple.Create(Of Control, String)(form.Esci, "Esci_Click")}
+                    Assert.Contains(job.Item2, FailureWithoutServer(Sub() Invoke(job.Item1, "OnClick", EventArgs.Empty)).StackTrace)
+                Next
+            End Using
+        End Sub
+
         ''' <summary>A user's pick of the item in a MainForm10 list: the failure of the job it runs without a server.</summary>
         Private Shared Function PickFailure(list As ComboBox, item As String) As Exception
             list.Items.Add(item)

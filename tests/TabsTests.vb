@@ -147,6 +147,29 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The save button opens the popup menu of the chart on show; the scatter chart's menu 0 (Pesgo1's custom
+        ''' menu) turns the map flag elz on with its submenu 1 and off with any other, then redraws the correspondence map
+        ''' (BuildChart2), which reads the database.</summary>
+        <Fact>
+        Public Sub SaveButtonOpensTheChartMenuAndTheScatterMenuRedrawsTheMap()
+            Using form As New FormTabCharts()
+                RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "ApplyTabSelection"), EventHandler)
+                form.Show()
+                form.Pego1.Visible = True
+                form.Pego1.PeUserInterface.Menu.CustomMenuText(0) = "chart menu"
+                form.btnSave.PerformClick()
+                Dim strips = DirectCast(GetType(ToolStripManager).GetField("toolstrips", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), List(Of WeakReference))
+                Dim shown = strips.Select(Function(w) TryCast(w.Target, ContextMenuStrip)).Where(Function(s) s IsNot Nothing AndAlso s.Visible).ToList()
+                Assert.Contains(shown, Function(s) s.Items.Count > 0 AndAlso s.Items(0).Text = "chart menu")
+                shown.ForEach(Sub(s) s.Close())
+                Dim menu = DirectCast(GetType(PeChart).GetField("PeCustomMenuEvent", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form.Pesgo1), [Delegate])
+                For Each submenu As Integer In {1, 2}
+                    Assert.Contains("BuildChart2", FailureWithoutServer(Sub() menu.DynamicInvoke(form.Pesgo1, New CustomMenuEventArgs(0, submenu))).StackTrace)
+                    Assert.Equal(submenu = 1, AppState.elz)
+                Next
+            End Using
+        End Sub
+
         ''' <summary>A negative frequency stops the pie: the window warns and draws the target
         ''' chart instead.</summary>
         <Fact>
