@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class ChartForm
     Dim TavUni As Integer
     Dim TavUnis As Integer
 
-    ' In locked mode, the 1414 (or 228) that GenerateReport leaves in elm is reset to 0 and the
+    ' In locked mode, an elm of 1414 (which GenerateReport leaves) or 228 is reset to 0 and the
     ' method returns before any control changes, closing the progress form as its other exits do.
     If AppState._isLocked = True Then
       If AppState.elm = 1414 Or AppState.elm = 228 Then
