@@ -633,6 +633,49 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>A user's click on the chart window's gallery item at the given position.</summary>
+        Private Shared Sub ClickGalleryItem(form As MainForm9, index As Integer)
+            form.GalleryPanel.Size = New Size(90, 90 * form.GalleryPanel.Items.Count)
+            Run(form.GalleryPanel, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 45, index * 90 + 45, 0))
+        End Sub
+
+        ''' <summary>A click on each of the chart window's other gallery items runs the job its position maps to
+        ''' (MainForm9.12), in the nine-item layout MainForm8.9 opens it with (mode 3) and the eight-item layout of the
+        ''' dataset step's mode 10: the setup, preview, simulation, OK, report and second-map jobs read the database
+        ''' first, so with no server here each failure names its routine; the items without a job say so.</summary>
+        <Fact>
+        Public Sub ChartWindowGalleryItemsRunTheirJobs()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.Messages(672) = "words" : AppState.Messages(1247) = "second map"
+            AppState.bRSC = False : AppState.ChangeRadius = 10 : AppState.Limit_of_number_of_words_in_cluster_analysis = 10
+            Try
+                Using form As New MainForm9()
+                    form.SecondaryComboBox.Items.AddRange({"words", "second map"})
+                    form.ExtraComboBox.Text = "words" : form.LayoutComboBox.Text = " 1" : form.ModeComboBox.Text = " 2"
+                    For Each job In {Tuple.Create(3, 0, "ShowSetupDialog"), Tuple.Create(3, 1, "HandlePreviewClick"), Tuple.Create(3, 2, "HandleActionClick"),
+                                     Tuple.Create(3, 3, "HandleSubmitClick"), Tuple.Create(3, 5, "858422560"), Tuple.Create(3, 6, "HandlePrintClick"),
+                                     Tuple.Create(3, 7, "BuildChart2"), Tuple.Create(3, 8, "858422560"),
+                                     Tuple.Create(10, 0, "ShowSetupDialog"), Tuple.Create(10, 2, "HandleActionClick"), Tuple.Create(10, 3, "HandlePreviewClick"),
+                                     Tuple.Create(10, 4, "HandleSubmitClick"), Tuple.Create(10, 5, "ApplySelection"), Tuple.Create(10, 6, "858422560"),
+                                     Tuple.Create(10, 7, "HandlePrintClick")}
+                        AppState.emu = job.Item1
+                        Run(form, "RebuildGalleryItems")
+                        form.SecondaryComboBox.SelectedIndex = 0
+                        WithEventsOn(Sub()
+                                         If job.Item3.StartsWith("858") Then
+                                             Assert.Equal({job.Item3}, ShownBy(Sub() ClickGalleryItem(form, job.Item2)))
+                                         Else
+                                             Assert.Contains(job.Item3, FailureWithoutServer(Sub() ClickGalleryItem(form, job.Item2)).StackTrace)
+                                         End If
+                                     End Sub)
+                    Next
+                End Using
+            Finally
+                AppState.emu = 0 : AppState.ChangeRadius = 0 : AppState.Limit_of_number_of_words_in_cluster_analysis = 0
+                FormHost.Current.ProgressWindow.Close()
+            End Try
+        End Sub
+
         ''' <summary>MainForm7's run button, its toolbar export button, its chart, table and variables buttons reach their
         ''' routines, which read the database first (MainForm7.11, .5, .7), so with no server here each click fails inside
         ''' its routine; the chart button, whose list step fails inside its Try, still turns multiple selection off and opens
@@ -795,6 +838,10 @@ Namespace GalleFen.Tests
                 AppState.Messages(1737) = form.ViewMenuItem.Text
                 AnsweringDialogs(Sub() Run(form, "OnToolStripItemClicked", form.RowContextMenu, New ToolStripItemClickedEventArgs(form.ViewMenuItem)))
                 Assert.Equal({"mode" & vbTab & "total", "M" & vbTab & "4"}, File.ReadAllLines(IO.Path.Combine(folder, "858412929")))
+                ' Its second item exports the grid under its own name.
+                AppState.Messages(1736) = form.EditMenuItem.Text
+                AnsweringDialogs(Sub() Run(form, "OnToolStripItemClicked", form.RowContextMenu, New ToolStripItemClickedEventArgs(form.EditMenuItem)))
+                Assert.Equal({"mode" & vbTab & "total", "M" & vbTab & "4"}, File.ReadAllLines(IO.Path.Combine(folder, "858418190")))
             End Using
         End Sub
 

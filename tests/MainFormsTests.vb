@@ -30,6 +30,27 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The cluster window's charts button (SecondaryButton, HandleActionClick) opens the chart window for the
+        ''' clusters (ShowChartsForm, ekz(12) 858280660): p_Flag_T_Format_START, which would ask OptionsDialog2 first, is
+        ''' set only to 0.</summary>
+        <Fact>
+        Public Sub ClusterChartsButtonOpensTheChartWindow()
+            Using form As New MainForm()
+                Dim kind As String = Nothing
+                ' The chart window's load reads the work tables, which fails here; its failure is taken here.
+                Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a)
+                                                                         End Sub
+                AddHandler Application.ThreadException, onFailure
+                Try
+                    ReadChartOpenedBy(Sub() Invoke(form.SecondaryButton, "OnClick", EventArgs.Empty), Sub(chart) kind = AppState.ekz(12))
+                Finally
+                    RemoveHandler Application.ThreadException, onFailure
+                    AppState.ekz(12) = String.Empty
+                End Try
+                Assert.Equal("858280660", kind)
+            End Using
+        End Sub
+
         ''' <summary>The toolbars' close buttons (the close slot of ChartForm's and MainForm10's toolbars, tooltip
         ''' Messages(185)) close the chart, gallery, cluster and word windows, as their close boxes do.</summary>
         <Fact>
