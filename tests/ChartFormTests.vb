@@ -358,23 +358,91 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The export item of the grid menu (the save button opens it over the result grid) and of the result
-        ''' grid's own right-click menu (SecondContextMenu, another handler) each save the grid, header first, as
-        ''' tab-separated text.</summary>
+        ''' <summary>The two export items (Messages 1735 and 1734) of the grid menu (the save button opens it over the result
+        ''' grid) and of the result grid's own right-click menu (SecondContextMenu, another handler) each save the grid,
+        ''' header first, as tab-separated text, under their own file names.</summary>
         <Fact>
         Public Sub GridMenusExportSaveTheResultGridAsText()
-            For Each item As Integer In {0, 1}
-                Using form As New ChartForm()
-                    ShowTwoTerms(form)
-                    AppState.Messages(1735) = "export table"
-                    Dim menu As ContextMenuStrip = If(item = 0, form.FirstContextMenu, form.SecondContextMenu)
-                    menu.Items(item).Text = "export table"
+            For Each second As Boolean In {False, True}
+                For Each word As Boolean In {False, True}
+                    Using form As New ChartForm()
+                        ShowTwoTerms(form)
+                        AppState.Messages(1735) = "export table" : AppState.Messages(1734) = "word table"
+                        Dim menu As ContextMenuStrip = If(second, form.SecondContextMenu, form.FirstContextMenu)
+                        Dim item As Integer = If(second, 1, 0) + If(word, 1, 0)
+                        menu.Items(item).Text = If(word, "word table", "export table")
 
-                    Dim folder As String = Saving(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(menu, {New ToolStripItemClickedEventArgs(menu.Items(item))}))
+                        Dim folder As String = Saving(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(menu, {New ToolStripItemClickedEventArgs(menu.Items(item))}))
 
-                    Assert.Equal({"term" & vbTab & "n", "alpha" & vbTab & "3", "beta" & vbTab & "7"}, IO.File.ReadAllLines(IO.Directory.GetFiles(folder).Single()))
-                End Using
+                        Assert.Equal({"term" & vbTab & "n", "alpha" & vbTab & "3", "beta" & vbTab & "7"}, IO.File.ReadAllLines(IO.Directory.GetFiles(folder).Single()))
+                        Assert.Equal(If(word, "858322129", "858412929"), IO.Path.GetFileName(IO.Directory.GetFiles(folder).Single()))
+                    End Using
+                Next
             Next
+        End Sub
+
+        ''' <summary>Over the tables ChartForm.22 builds (first header 858417779) the first item of the result grid's menu
+        ''' turns its caption for the way back and reloads the grid (LoadGrid), from the work tables.</summary>
+        <Fact>
+        Public Sub GridMenuFirstItemReloadsTheGridOverTheBuiltTables()
+            Using form As New ChartForm()
+                Dim table As New DataTable()
+                table.Columns.Add(StringTable2.GetString(858417779)) : table.Rows.Add("alpha")
+                form.GridView.BindingContext = New BindingContext()
+                form.GridView.DataSource = table
+                form.SecondContextMenu.Items(0).Text = "back"
+                Dim failure As Exception = FailureWithoutServer(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(form.SecondContextMenu, {New ToolStripItemClickedEventArgs(form.SecondContextMenu.Items(0))}))
+                Assert.Contains("LoadGrid", failure.StackTrace)
+                Assert.Equal(StringTable2.GetString(858715289), form.SecondContextMenu.Items(0).Text)
+            End Using
+        End Sub
+
+        ''' <summary>The gallery's fourteen items (GalleryPanel1, ChartForm.30) each run their job: the tables tool (the first
+        ''' under the counts view, from the work tables; the twelfth puts the trend view, Messages(672), in the mode list
+        ''' and draws its chart, which refuses an empty period), the grid's reload, the mode button's trend run (refused
+        ''' below three dimensions), the report, the matrix, the chart type's first entry, the tabs' import and dictionary
+        ''' views, the report export (refused without its table; the tenth refuses under elr(13) 3), the export button, the
+        ''' generated report and the run (refused while locked); each reads the work tables or stops at its refusal.</summary>
+        <Fact>
+        Public Sub GalleryItemsRunTheirJobs()
+            AppState.Messages(1477) = "import" : AppState.Messages(1013) = "dictionary" : AppState.Messages(672) = "words"
+            AppState.Messages(266) = "counts" : AppState.Messages(1223) = "shares" : AppState.Messages(835) = "from"
+            Using form As ChartForm = ShownWithoutLoad()
+                Dim click As Action(Of Integer) = Sub(index)
+                                                      form.GalleryPanel1.Size = New Size(90, 90 * form.GalleryPanel1.Items.Count)
+                                                      GetType(Control).GetMethod("OnMouseClick", Flags).Invoke(form.GalleryPanel1, {New MouseEventArgs(MouseButtons.Left, 1, 45, index * 90 + 45, 0)})
+                                                  End Sub
+                SetField(form, "_filePaths", New String() {"", "labels"})
+                form.ChartTypeCombo.Items.Add("table") : form.QuinaryComboBox.Text = "3"
+                form.FontCombo.Items.AddRange({"dictionary", "IMPORT"})
+                form.CB_UPDATER_Situation.Items.AddRange({"counts", "words"}) : form.CB_UPDATER_Situation.Text = "counts"
+                AppState.WindowReady = True : AppState.eky = True : AppState.IsReady = True : AppState._isLocked = False : AppState.elr(13) = 0
+                Try
+                    form.RefreshTimer.Enabled = True
+                    Assert.Contains("TablesToolClick", FailureWithoutServer(Sub() click(0)).StackTrace)
+                    Assert.False(form.RefreshTimer.Enabled)
+                    form.RefreshTimer.Enabled = True
+                    Assert.Equal({"from"}, ShownBy(Sub() click(11)))
+                    Assert.False(form.RefreshTimer.Enabled)
+                    Assert.Equal("words", form.CB_UPDATER_Situation.Text)
+                    Assert.Equal({StringTable2.GetString(858289580)}, ShownBy(Sub() click(2)))
+                    For Each job In {Tuple.Create(1, "LoadGrid"), Tuple.Create(3, "BuildReport"), Tuple.Create(4, "DrawMatrix"), Tuple.Create(5, "OnExportClick"),
+                                     Tuple.Create(8, "ExportButtonClick"), Tuple.Create(10, "GenerateReport"), Tuple.Create(12, "RunWorkflow")}
+                        Assert.Contains(job.Item2, FailureWithoutServer(Sub() click(job.Item1)).StackTrace)
+                    Next
+                    Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(6)).StackTrace)
+                    Assert.Equal("IMPORT", form.FontCombo.Text)
+                    Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(13)).StackTrace)
+                    Assert.Equal("dictionary", form.FontCombo.Text)
+                    Assert.Equal({StringTable2.GetString(858296046)}, ShownBy(Sub() click(7)))
+                    AppState.elr(13) = 3
+                    Assert.Equal({StringTable2.GetString(858380605)}, ShownBy(Sub() click(9)))
+                    AppState._isLocked = True
+                    Assert.Equal({StringTable2.GetString(858720878)}, ShownBy(Sub() click(12)))
+                Finally
+                    AppState.WindowReady = False : AppState.eky = False : AppState.IsReady = False : AppState._isLocked = False : AppState.elr(13) = 0
+                End Try
+            End Using
         End Sub
 
         ''' <summary>Once the window's load has shown it, the tables tool (a pick in the mode list, or in the line-style

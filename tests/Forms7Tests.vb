@@ -464,7 +464,7 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The grids' menu: its second item saves the data grid under its own file name, not the first item's.</summary>
+        ''' <summary>The grids' menu: each of its two items saves the data grid under its own file name, not the other item's.</summary>
         <Fact>
         Public Sub WordWindowGridMenuSavesUnderTheNameOfTheChosenItem()
             Dim folder As String = ExportFolder()
@@ -475,6 +475,8 @@ Namespace GalleFen.Tests
                                     AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))
                                     Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3"}, File.ReadAllLines(IO.Path.Combine(folder, "858322129")).Take(2))
                                     Assert.False(File.Exists(IO.Path.Combine(folder, "858412929")))
+                                    AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableInxlsFormatToolStripMenuItem)))
+                                    Assert.Equal({"word" & vbTab & "count", "alpha" & vbTab & "3"}, File.ReadAllLines(IO.Path.Combine(folder, "858412929")).Take(2))
                                     ' The result grid hidden, its tab exports nothing.
                                     File.Delete(IO.Path.Combine(folder, "858322129")) : form.ResultsGrid.Visible = False
                                     AnsweringDialogs(Sub() Run(form, "OnExportMenuItemClicked", form.ContextMenu1, New ToolStripItemClickedEventArgs(form.ExportTableIncsvFormatToolStripMenuItem)))

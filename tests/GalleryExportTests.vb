@@ -84,6 +84,32 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Outside mode 2 the other gallery items run their jobs (GalleryForm.11): while the confirm button waits
+        ''' each answers with its message; then the first item runs the first view (which reads the work tables), the
+        ''' sixth the trend view (the analysis list's caption set first), the third the bubble chart (which refuses fewer
+        ''' than three periods), and the save and text-export items start from the work tables.</summary>
+        <Fact>
+        Public Sub GalleryItemsRunTheirJobs()
+            AppState.Messages(1149) = "first view" : AppState.Messages(1247) = "second view" : AppState.Messages(672) = "words" : AppState.Messages(667) = "other"
+            AppState.DimensionCount = 0 : AppState.EditionLevel = 0
+            Using form As New GalleryForm()
+                AppState.CorpusMode = 0
+                Run(form, GetType(GalleryForm), "RebuildGalleryItems")
+                Dim confirm As Control = ConfirmButton(form)
+                confirm.Enabled = True
+                Assert.Equal({StringTable2.GetString(858329104)}, ShownBy(Sub() ClickItem(form, 0)))
+                confirm.Enabled = False
+                Assert.Contains("OnViewChanged", FailureWithoutServer(Sub() ClickItem(form, 0)).StackTrace)
+                Assert.Equal({" ! "}, ShownBy(Sub() ClickItem(form, 2)))
+                AppState.SelectionActive = True
+                ClickItem(form, 5)
+                Assert.False(AppState.SelectionActive)
+                Assert.Equal("words", form.FormatComboBox.Text)
+                Assert.Contains("DataImportModule.ExportReport ", FailureWithoutServer(Sub() ClickItem(form, 6)).StackTrace)
+                Assert.Contains("ExportToTextFile", FailureWithoutServer(Sub() ClickItem(form, 9)).StackTrace)
+            End Using
+        End Sub
+
         ''' <summary>After a subset has taken the unchecked words' columns out of the grid's table (FilterColumns, before its
         ''' first statement), the back button leaves the list with the table's words, so a next subset gets as far as the
         ''' first did (with no server here, its first statement) instead of failing on a column already taken out.</summary>
@@ -184,22 +210,32 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The grid menu's second item switches between the expanded and the normal display
-        ''' and changes its own caption for the next click.</summary>
+        ''' and changes its own caption for the next click, which switches back in the per-variable table (its first
+        ''' item's caption holds the radio's label); that first item switches to the general table, read from the work
+        ''' tables.</summary>
         <Fact>
         Public Sub GridMenuSwitchesTheDisplay()
             Using form As New GalleryForm()
                 AppState.Messages(744) = "normal"
                 AppState.Messages(953) = "expanded"
                 AppState.ExpandedView = True
+                form.ItemContextMenu.Items(0).Text = UCase(form.GetRadioSlot01.Text & form.GetRadioSlot02.Text)
                 form.ItemContextMenu.Items(1).Text = "[ normal ]"
                 Run(form.ItemContextMenu, GetType(ToolStrip), "OnItemClicked", New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(1)))
                 Assert.Equal("[ expanded ]", form.ItemContextMenu.Items(1).Text)
                 Assert.False(AppState.ExpandedView)
                 Assert.Equal(DataGridViewAutoSizeColumnsMode.None, form.DataGrid.AutoSizeColumnsMode)
+                Run(form.ItemContextMenu, GetType(ToolStrip), "OnItemClicked", New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(1)))
+                Assert.Equal("[ normal ]", form.ItemContextMenu.Items(1).Text)
+                Assert.True(AppState.ExpandedView)
+                Assert.Equal(DataGridViewAutoSizeColumnsMode.AllCells, form.DataGrid.AutoSizeColumnsMode)
+                AppState.NofCllsSpred = 0
+                Assert.Contains("ChiSquared", FailureWithoutServer(Sub() Run(form.ItemContextMenu, GetType(ToolStrip), "OnItemClicked", New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(0)))).StackTrace)
+                Assert.True(AppState.IsGeneralView)
             End Using
         End Sub
 
-        ''' <summary>The export button's menu copies the result grid, as the grid's own menu does.</summary>
+        ''' <summary>The export button's menu copies the result grid, as the grid's own menu does, and saves it.</summary>
         <Fact>
         Public Sub ExportButtonMenuCopiesTheResultGrid()
             Using form As New GalleryForm()
@@ -210,6 +246,10 @@ Namespace GalleFen.Tests
                 Clipboard.Clear()
                 Run(form.RowContextMenu, GetType(ToolStrip), "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(0)))
                 Assert.Equal({"term", "alpha"}, Clipboard.GetText().Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+                ' Its second item asks where to save the grid.
+                AppState.Messages(1734) = "save"
+                form.RowContextMenu.Items(1).Text = "save"
+                Assert.Equal({"DialogForm"}, ShownBy(Sub() Run(form.RowContextMenu, GetType(ToolStrip), "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(1)))))
             End Using
         End Sub
 
@@ -380,7 +420,7 @@ Namespace GalleFen.Tests
 
         ''' <summary>The period chart's own menu (SecondaryChart's custom menu) under the trend choice (Messages(672)): its
         ''' third menu's first item opens the bubble chart, which refuses fewer than three periods, as the 3-D button
-        ''' (GalleryResetButton) does; its second item does nothing.</summary>
+        ''' (GalleryResetButton) does; its second item does nothing; its second menu redraws the period chart.</summary>
         <Fact>
         Public Sub PeriodChartMenuOpensTheBubbleChartUnderTheTrendChoice()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -390,11 +430,14 @@ Namespace GalleFen.Tests
                     form.FormatComboBox.Text = AppState.Messages(672)
                     Dim handlers = DirectCast(GetType(Gigasoft.ProEssentials.PeChart).GetField("PeCustomMenuEvent", Flags).GetValue(form.SecondaryChart), [Delegate])
                     Assert.Equal({" ! "}, ShownBy(Sub() handlers.DynamicInvoke(form.SecondaryChart, New Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs(2, 1))))
+                    ' Its second menu redraws the period chart (BuildGraph, which refuses an empty from period) with epo on for its first item.
+                    Assert.Equal({AppState.Messages(835)}, ShownBy(Sub() handlers.DynamicInvoke(form.SecondaryChart, New Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs(1, 1))))
+                    Assert.True(AppState.epo)
                     Assert.Empty(ShownBy(Sub() handlers.DynamicInvoke(form.SecondaryChart, New Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs(2, 2))))
                     Assert.Equal({" ! "}, ShownBy(Sub() Run(GetType(GalleryForm).GetProperty("GalleryResetButton", Flags).GetValue(form), GetType(Control), "OnClick", EventArgs.Empty)))
                 End Using
             Finally
-                AppState.DimensionCount = 0
+                AppState.DimensionCount = 0 : AppState.epo = False
             End Try
         End Sub
 
