@@ -195,6 +195,44 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>With the captions the load gives them, the cell menu's first item formats the count columns, right-aligned,
+        ''' and its two export items, like the row menu's, save the grid under the name each offers.</summary>
+        <Fact>
+        Public Sub CoOccurrenceMenusFormatTheCountsAndSaveTheGrid()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.Messages(1743) = "format" : AppState.Messages(1735) = "text file" : AppState.Messages(1734) = "workbook"
+            Dim folder As String = Path.Combine(Path.GetTempPath(), "cooc-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(folder)
+            Dim savedFolder As String = AppState.DefaultExportFolder
+            ' Chooses the item, saving under the name offered; gives the files written, then removes them.
+            Dim saved = Function(menu As ToolStrip, item As ToolStripItem) As String()
+                            AppState.DefaultExportFolder = folder
+                            Using answer As New Timer With {.Interval = 150}
+                                AddHandler answer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.AcceptButton IsNot Nothing).ToList().ForEach(Sub(f) f.AcceptButton.PerformClick())
+                                answer.Start()
+                                GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(menu, New Object() {New ToolStripItemClickedEventArgs(item)})
+                            End Using
+                            Dim files As String() = Directory.GetFiles(folder)
+                            Array.ForEach(files, AddressOf File.Delete)
+                            Return files.Select(AddressOf Path.GetFileName).ToArray()
+                        End Function
+            Using form As New MainForm6()
+                form.CellMenu.Items(0).Text = AppState.Messages(1743) : form.CellMenu.Items(2).Text = AppState.Messages(1735) : form.CellMenu.Items(3).Text = AppState.Messages(1734)
+                form.RowMenu.Items(0).Text = AppState.Messages(1735) : form.RowMenu.Items(1).Text = AppState.Messages(1734)
+                form.ResultsGrid.Columns.Add("word", "word") : form.ResultsGrid.Columns.Add("n", "n") : form.ResultsGrid.Rows.Add("alpha", 3)
+                Assert.Empty(saved(form.CellMenu, form.CellMenu.Items(0)))
+                Assert.Equal(StringTable2.GetString(858327331), form.ResultsGrid.Columns(1).DefaultCellStyle.Format)
+                Assert.Equal(DataGridViewContentAlignment.MiddleRight, form.ResultsGrid.Columns(1).DefaultCellStyle.Alignment)
+                For Each menu As ToolStrip In {form.CellMenu, form.RowMenu}
+                    Dim first As Integer = If(menu Is form.CellMenu, 2, 0)
+                    Assert.Equal({StringTable2.GetString(858322164)}, saved(menu, menu.Items(first)))
+                    Assert.Equal({StringTable2.GetString(858322129)}, saved(menu, menu.Items(first + 1)))
+                Next
+            End Using
+            Directory.Delete(folder)
+            AppState.DefaultExportFolder = savedFolder
+        End Sub
+
         ''' <summary>A second co-occurrence window starts as the first: its designer's option choices run no option
         ''' handler while it is built, though the first window's load (or MainForm10) left FormReady set.</summary>
         <Fact>
@@ -379,6 +417,23 @@ Namespace GalleFen.Tests
                 GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.SourceCombo, {EventArgs.Empty})
                 Assert.True(run.Enabled)
                 Assert.True(tool.Enabled)
+            End Using
+        End Sub
+
+        ''' <summary>In the word-pair format, picking the target (a mouse pick) once the word is given runs the search,
+        ''' which first counts the pair's records (no server here: the count fails in RunSearch).</summary>
+        <Fact>
+        Public Sub CoOccurrenceTargetPickRunsTheSearch()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Using form As New MainForm6()
+                Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                Dim word As ComboBox = CType(GetType(MainForm6).GetProperty("term1_GW", flags).GetValue(form), ComboBox)
+                form.FormatRadioOne.Checked = True
+                For Each list As ComboBox In {word, form.TargetCombo}
+                    list.Items.Add("word") : list.SelectedIndex = 0
+                Next
+                Dim failure As Exception = FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty}))
+                Assert.Contains("RunSearch", failure.StackTrace)
             End Using
         End Sub
 

@@ -304,6 +304,32 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The records tab's header click picks the query of the sorted column and direction for the next reload
+        ''' (its read fails here, the query taken); the second tab captions its status and first drops the import table.</summary>
+        <Fact>
+        Public Sub RecordsHeaderSortPicksTheReloadQueryAndTheSecondTabDropsTheImportTable()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm5()
+                ShowWithoutServer(form)
+                Dim records As New DataTable()
+                For Each column As String In {"Title", "Author", "Year", "Pages"}
+                    records.Columns.Add(column)
+                Next
+                records.Rows.Add("Ulysses", "Joyce", "1922", "730")
+                form.SecondDataGrid.DataSource = records
+                form.SecondDataGrid.Sort(form.SecondDataGrid.Columns(0), System.ComponentModel.ListSortDirection.Descending)
+                Invoke(form.SecondDataGrid, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(0, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
+                Dim expected As String = StringTable2.GetString(If(form.SecondDataGrid.SortOrder = SortOrder.Ascending, 858559483, 858559008))
+                form.MainTabControl.SelectedIndex = 2
+                Assert.NotNull(Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0))
+                Assert.Equal(expected, AppState.ProbePath)
+                Dim failure As Exception = FailureWithoutServer(Sub() form.MainTabControl.SelectedIndex = 1)
+                Assert.Equal(AppState.Messages(1746), form.FirstLabel.Text)
+                Assert.Contains("DropTable", failure.StackTrace)
+                form.Close()
+            End Using
+        End Sub
+
         ''' <summary>The criteria list menu's concordance entry opens the concordance window on the chosen criterion,
         ''' whole under the first option, in read mode one for the window's time; its clear entry empties the list.</summary>
         <Fact>
