@@ -467,8 +467,9 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The run button, the themes export (ColorButton) and a pick in the chart-type list each start from
-        ''' the work tables (the list first stops the slideshow), so with no server here each failure names its routine.</summary>
+        ''' <summary>The run button, the themes export (ColorButton), the options group's files button and a pick in the
+        ''' chart-type list each start from the work tables (the list first stops the slideshow), so with no server here
+        ''' each failure names its routine.</summary>
         <Fact>
         Public Sub RunThemesAndChartTypeStartFromTheWorkTables()
             Using form As New ChartForm()
@@ -476,6 +477,7 @@ Namespace GalleFen.Tests
                 AppState._isLocked = False
                 Assert.Contains("RunWorkflow", FailureWithoutServer(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.RunButton, {EventArgs.Empty})).StackTrace)
                 Assert.Contains("ExportThemesClick", FailureWithoutServer(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ColorButton, {EventArgs.Empty})).StackTrace)
+                Assert.Contains("ChartForm.RunAnalysis ", FailureWithoutServer(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.Btn_Files_Select, {EventArgs.Empty})).StackTrace)
                 AppState.IsReady = True : form.RefreshTimer.Enabled = True
                 form.ChartTypeCombo.Items.Add("table") : form.ChartTypeCombo.SelectedIndex = 0
                 Try
@@ -654,6 +656,70 @@ Namespace GalleFen.Tests
                 Assert.NotEqual(before, form.FifthPanel.Visible)
                 GetType(Control).GetMethod("OnClick", Flags).Invoke(form.PictGallery, {EventArgs.Empty})
                 Assert.Equal(before, form.FifthPanel.Visible)
+            End Using
+        End Sub
+
+        ''' <summary>Opening the window marks the first gallery item once it is
+        ''' shown; its load starts from the work tables, so with no server here the failure names it.</summary>
+        <Fact>
+        Public Sub OpeningTheWindowReadsTheWorkTablesAndMarksTheFirstGalleryItem()
+            Using form As New ChartForm()
+                RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "HandleFormLoad"), EventHandler)
+                form.Show()
+                Application.DoEvents()
+                Assert.True(form.FirstGalleryItem.Selected)
+            End Using
+            Dim failures As New List(Of Exception)
+            Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
+            Dim saved = AppState.Connection
+            AddHandler Application.ThreadException, onFailure
+            AppState.Connection = New System.Data.SqlClient.SqlConnection()
+            Using form As New ChartForm()
+                Try
+                    failures.Add(Record.Exception(Sub() form.Show()))
+                Finally
+                    RemoveHandler Application.ThreadException, onFailure
+                    AppState.Connection = saved
+                End Try
+            End Using
+            Assert.Contains("HandleFormLoad", failures.Single(Function(f) f IsNot Nothing).StackTrace)
+        End Sub
+
+        ''' <summary>A pick in the legend list draws the plot, ALL DATA in 3-D; the plot first checks the typed "from"
+        ''' dimension and refuses an empty one.</summary>
+        <Fact>
+        Public Sub LegendPickDrawsThePlotInThreeDForAllData()
+            AppState.Messages(835) = "from"
+            Using form As New ChartForm()
+                form.LegendCombo.Items.Add("ALL DATA") : form.LegendCombo.SelectedIndex = 0
+                form.TertiaryComboBox.Text = String.Empty
+                Assert.Equal({"from"}, ShownBy(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.LegendCombo, {EventArgs.Empty})))
+                Assert.True(CBool(Field(form, "Is3dEnabled")))
+            End Using
+        End Sub
+
+        ''' <summary>A click on a figure of the result grid (third column on) shows its row's and column's names in the tooltip.</summary>
+        <Fact>
+        Public Sub GridFigureClickShowsItsRowAndColumnInTheTooltip()
+            Using form As ChartForm = ShownWithoutLoad()
+                Dim table As New DataTable()
+                table.Columns.Add("term") : table.Columns.Add("n") : table.Columns.Add("genre")
+                table.Rows.Add("alpha", "1", "3")
+                form.GridView.DataSource = table
+                AppState.epm = False : AppState._isLocked = False
+                GetType(DataGridView).GetMethod("OnCellMouseClick", Flags).Invoke(form.GridView, {New DataGridViewCellMouseEventArgs(2, 0, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))})
+                Dim tip = DirectCast(GetType(ToolTip).GetField("tooltip_window", Flags).GetValue(form.HelpToolTip), Control)
+                Assert.Equal("ALPHA" & StringTable2.awk(858392945) & "GENRE" & StringTable2.awk(858322501), tip.Text)
+            End Using
+        End Sub
+
+        ''' <summary>The wheel over the mode list is taken by the window (Handled), as Windows passes it.</summary>
+        <Fact>
+        Public Sub WheelOverTheModeListIsTakenByTheWindow()
+            Using form As New ChartForm()
+                Dim wheel As New HandledMouseEventArgs(MouseButtons.None, 0, 0, 0, -120)
+                GetType(Control).GetMethod("OnMouseWheel", Flags).Invoke(form.CB_UPDATER_Situation, {wheel})
+                Assert.True(wheel.Handled)
             End Using
         End Sub
 

@@ -258,6 +258,23 @@ Namespace GalleFen.Tests
             Assert.True(form.IsDisposed)
         End Sub
 
+        ''' <summary>Once closed (its load and its table-dropping closing step, which read the server, taken out),
+        ''' the co-occurrence window shows MainForm8's progress bar again.</summary>
+        <Fact>
+        Public Sub CoOccurrenceWindowClosedShowsTheProgressBarAgain()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Dim bar As ProgressBar = FormHost.form_1_T.barra
+            bar.Visible = False
+            Dim shownAgain As Boolean = False
+            AddHandler bar.VisibleChanged, Sub() shownAgain = True
+            Dim form As New MainForm6()
+            RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "OnFormLoad"), EventHandler)
+            RemoveHandler form.FormClosing, DirectCast([Delegate].CreateDelegate(GetType(FormClosingEventHandler), form, "OnFormClosing"), FormClosingEventHandler)
+            form.Show()
+            form.Close()
+            Assert.True(shownAgain)
+        End Sub
+
         <Fact>
         Public Sub SpecificityTableTurnsCountsIntoSharesOfTheUnits()
             Using form As New AnalysisForm()

@@ -379,6 +379,20 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>Shown, the export window clears the read mode its caller left; its close button closes it.</summary>
+        <Fact>
+        Public Sub ExportWindowShownClearsTheReadModeAndItsCloseButtonClosesIt()
+            Using form As New ExportForm()
+                RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "ReloadChecklist"), EventHandler)   ' it reads the work tables
+                AppState.ReadMode = 2
+                form.Show()
+                Application.DoEvents()
+                Assert.Equal(0S, AppState.ReadMode)
+                Run(form.actionButton, GetType(Control), "OnClick", EventArgs.Empty)
+                Assert.True(form.IsDisposed)
+            End Using
+        End Sub
+
         ''' <summary>The word list's OK opens the list again with no word ticked.</summary>
         <Fact>
         Public Sub WordListOkOpensTheListAgainWithNoTicks()
@@ -439,6 +453,34 @@ Namespace GalleFen.Tests
             Finally
                 AppState.DimensionCount = 0 : AppState.epo = False
             End Try
+        End Sub
+
+        ''' <summary>A click in the gallery's grid makes the clicked cell current; a pick in its table list (PaletteComboBox)
+        ''' loads that table's columns into the word list and the export button (CancelButton) starts from the work tables,
+        ''' so with no server here each failure names its routine.</summary>
+        <Fact>
+        Public Sub GalleryGridClickTableListAndExportButtonRunTheirJobs()
+            Using form As New GalleryForm()
+                form.DataGrid.Columns.Add("a", "a") : form.DataGrid.Columns.Add("b", "b")
+                form.DataGrid.Rows.Add(1, 2) : form.DataGrid.Rows.Add(3, 4)
+                Run(form.DataGrid, GetType(DataGridView), "OnCellClick", New DataGridViewCellEventArgs(1, 1))
+                Assert.Same(form.DataGrid.Rows(1).Cells(1), form.DataGrid.CurrentCell)
+                AppState.EventsEnabled = True
+                form.PaletteComboBox.Items.Add("novels")
+                Assert.Contains("OnPaletteSelected", FailureWithoutServer(Sub() form.PaletteComboBox.SelectedIndex = 0).StackTrace)
+                Assert.Contains("ExportClick", FailureWithoutServer(Sub() Run(form.CancelButton, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+            End Using
+        End Sub
+
+        ''' <summary>The gallery's load (OnFormLoad, as its openers show it) and its close (HandleFormClosing, which first
+        ''' asks for the import table) read the work tables: with no server here each failure names its routine.</summary>
+        <Fact>
+        Public Sub GalleryLoadAndCloseReadTheWorkTables()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New GalleryForm()
+                Assert.Contains("OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
+            End Using
         End Sub
 
     End Class

@@ -66,6 +66,17 @@ Namespace GalleFen.Tests
             Next
         End Sub
 
+        ''' <summary>The cluster window's load (HandleFormLoad, as MainForm9 opens it) and its close (HandleFormClosing, which
+        ''' first drops the temporary worksheet tables) read the work tables: with no server here each failure names its routine.</summary>
+        <Fact>
+        Public Sub ClusterWindowLoadAndCloseReadTheWorkTables()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Using form As New MainForm()
+                Assert.Contains("HandleFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
+            End Using
+        End Sub
+
         ''' <summary>The factor graph's third menu switches between point and bubble plots.</summary>
         <Fact>
         Public Sub GraphMenuSwitchesBetweenPointAndBubblePlots()
@@ -228,6 +239,21 @@ Namespace GalleFen.Tests
                 ' Read as the import reads it: Windows-1252 unless the file has a byte-order mark.
                 Assert.Equal(ChrW(224) & "b" & sep & "cd" & sep, IO.File.ReadAllText(corpus, Text.Encoding.GetEncoding(1252)))
                 Assert.True(form.FifthOptionRadio.Checked)
+            End Using
+        End Sub
+
+        ''' <summary>The dialog's trailing-blank tool (GetHyperlinkButton) rewrites the corpus file with each line's trailing
+        ''' blanks taken off, then turns itself off.</summary>
+        <Fact>
+        Public Sub TrailingBlankToolTrimsTheCorpusLines()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+            AppState.FilePath = IO.Path.Combine(folder, "corpus.txt")
+            IO.File.WriteAllLines(AppState.FilePath, {"ab  ", "c d "})
+            Using form As New MainForm3()
+                ShownBy(Sub() Invoke(form.GetHyperlinkButton, "OnClick", EventArgs.Empty))
+                Assert.Equal({"ab", "c d"}, IO.File.ReadAllLines(IO.Path.Combine(folder, "corpus" & StringTable2.GetString(858469974))))
+                Assert.False(form.GetHyperlinkButton.Enabled)
             End Using
         End Sub
 
@@ -675,6 +701,27 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The table window's grid: a click on a row's check box adds its variable to the work tables
+        ''' (DataGrid_CellClick) and a sort switches the table read (eng) and reloads the grid (DataGrid_Sorted): with no
+        ''' server here each failure names its routine. Closed after ShowDialog, as its openers show it, the window is
+        ''' disposed (MainForm4_FormClosed), so the next opening makes a new one.</summary>
+        <Fact>
+        Public Sub TableWindowGridAndCloseRunTheirJobs()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            Dim eng As Boolean = AppState.eng
+            Using form As New MainForm4()
+                form.DataGrid.Columns.Add(New DataGridViewCheckBoxColumn()) : form.DataGrid.Columns.Add("name", "name")
+                form.DataGrid.Rows.Add(True, "age")
+                Assert.Contains("DataGrid_CellClick", FailureWithoutServer(Sub() Invoke(form.DataGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))).StackTrace)
+                Assert.Contains("DataGrid_Sorted", FailureWithoutServer(Sub() Invoke(form.DataGrid, "OnSorted", EventArgs.Empty)).StackTrace)
+                Assert.NotEqual(eng, AppState.eng)
+                AppState.eng = eng
+            End Using
+            Dim dialog As New MainForm4()
+            WindowFailureWithoutServer(Sub() dialog.ShowDialog())
+            Assert.True(dialog.IsDisposed)
+        End Sub
+
         ''' <summary>A user's pick of the item in a MainForm10 list: the failure of the job it runs without a server.</summary>
         Private Shared Function PickFailure(list As ComboBox, item As String) As Exception
             list.Items.Add(item)
@@ -1071,6 +1118,90 @@ Namespace GalleFen.Tests
                 Assert.Equal(CInt((form.Width * 75) / 100), form.SpacerPanel.Width)
             Finally
                 AppState.FormReady = False
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's clicks on a point of its chart (PrimaryChart, labels _pointLabels), a bar of its secondary
+        ''' chart (_itemLabels) and a row of its entry grid take the clicked entry (the labels are 1-based) into ekz(4) and
+        ''' load its data (LoadData, for the point through OnTitleEdit), which reads the server first; the row also names
+        ''' its entry in the tools menu.</summary>
+        <Fact>
+        Public Sub AssociationsChartAndEntryClicksLoadTheClickedEntry()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim viewMode As Integer = AppState.ViewMode
+            Try
+                AppState.ViewMode = 1
+                Dim raise = Function(chart As PeChart, name As String, args As EventArgs) New Action(Sub() DirectCast(GetType(PeChart).GetField(name & "Event", Flags).GetValue(chart), [Delegate]).DynamicInvoke(chart, args))
+                DirectCast(GetType(MainForm10).GetField("_pointLabels", Flags).GetValue(form), String())(1) = "POINT"
+                Assert.Contains("OnHotSpotClick", FailureWithoutServer(raise(form.PrimaryChart, "PeDataHotSpot", New DataHotSpotEventArgs())).StackTrace)
+                Assert.Equal("POINT", AppState.ekz(4))
+                DirectCast(GetType(MainForm10).GetField("_itemLabels", Flags).GetValue(form), String())(1) = "BAR"
+                Assert.Contains("HandlePointHotSpot", FailureWithoutServer(raise(form.GetSecondaryChart, "PePointHotSpot", New PointHotSpotEventArgs())).StackTrace)
+                Assert.Equal("BAR", AppState.ekz(4))
+                Dim table As New DataTable
+                table.Columns.Add("entry") : table.Columns.Add("n") : table.Rows.Add("row", "1")
+                form.EntryGrid.DataSource = table
+                form.EntryGrid.CurrentCell = form.EntryGrid.Rows(0).Cells(0)
+                Assert.Contains("HandleGridCellClick", FailureWithoutServer(Sub() Invoke(form.EntryGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))).StackTrace)
+                Assert.Equal("row", AppState.ekz(4))
+                Assert.EndsWith("ROW", form.ToolsContextMenu.Items(0).Text)
+            Finally
+                AppState.ViewMode = viewMode : AppState.ActionCode = 0 : AppState.ekz(4) = String.Empty
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's export menu (RowContextMenu, which DragHandleButton opens) refuses the entry grid with
+        ''' fewer than ten rows; the records grid's menu (RowContextMenu2) saves that grid under its first item.</summary>
+        <Fact>
+        Public Sub AssociationsGridMenusRefuseAShortEntryListAndSaveTheRecordsGrid()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim folder As String = Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+            Try
+                Dim table As New DataTable
+                table.Columns.Add("entry") : table.Columns.Add("n") : table.Rows.Add("row", "1")
+                form.EntryGrid.DataSource = table
+                form.EntryGrid.CurrentCell = form.EntryGrid.Rows(0).Cells(0)
+                Assert.Equal({StringTable2.GetString(858451410)}, ShownBy(Sub() Invoke(form.RowContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(0)))))
+                form.RecordsGrid.DataSource = table
+                AppState.DefaultExportFolder = folder
+                Using answer As New Timer With {.Interval = 150}
+                    AddHandler answer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.AcceptButton IsNot Nothing).ToList().ForEach(Sub(f) f.AcceptButton.PerformClick())
+                    answer.Start()
+                    Invoke(form.RowContextMenu2, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu2.Items(0)))
+                End Using
+                Assert.Equal({"entry" & vbTab & "n", "row" & vbTab & "1"}, File.ReadAllLines(IO.Path.Combine(folder, "858412929")))
+            Finally
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's toolbar close button (CloseButton) closes the window, whose close meets the server here
+        ''' (HandleFormClosing); once closed (FormClosed) it clears the window mode, the run flag and the selection slots
+        ''' and shows the main window again.</summary>
+        <Fact>
+        Public Sub AssociationsCloseButtonClosesAndTheClosedWindowClearsItsState()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim main As MainForm8 = FormHost.Forms.MainWindow
+            Dim failures As New List(Of Exception)
+            Dim record As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
+            AddHandler Application.ThreadException, record
+            Try
+                Invoke(form.CloseButton, "OnClick", EventArgs.Empty)
+                Assert.Contains("HandleFormClosing", Assert.Single(failures).StackTrace)
+                ' The main window's load (the hidden registry root stops it here) is left out.
+                RemoveHandler main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), main, "OnFormLoad"), EventHandler)
+                AppState.emn = 3 : AppState.IsRunning = True : AppState.Selections(1) = "x"
+                GetType(Form).GetMethod("OnFormClosed", Flags, Nothing, {GetType(FormClosedEventArgs)}, Nothing).Invoke(form, {New FormClosedEventArgs(CloseReason.UserClosing)})
+                Assert.Equal(0, AppState.emn)
+                Assert.False(AppState.IsRunning)
+                Assert.Equal(String.Empty, AppState.Selections(1))
+                Assert.True(main.Visible)
+            Finally
+                RemoveHandler Application.ThreadException, record
+                main.Dispose()   ' the program's default instance, made anew when next asked for
+                AppState.emn = 0 : AppState.IsRunning = False
                 form.Dispose()
             End Try
         End Sub

@@ -144,6 +144,8 @@ Namespace GalleFen.Tests
                 Dim field = GetType(Gigasoft.ProEssentials.PeChart).GetField("PeTitleHotSpotEvent", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Dim handlers = CType(field.GetValue(form.Pego1), [Delegate])
                 Assert.Equal({"WriteStatisticsReport"}, handlers.GetInvocationList().Select(Function(d) d.Method.Name).ToArray())
+                ' It first asks whether the genre choice is on, from the work tables.
+                Assert.Contains("WriteStatisticsReport", FailureWithoutServer(Sub() handlers.DynamicInvoke(form.Pego1, New TitleHotSpotEventArgs())).StackTrace)
             End Using
         End Sub
 

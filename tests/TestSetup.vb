@@ -43,6 +43,22 @@ Namespace GalleFen.Tests
             End Using
         End Function
 
+        ''' <summary>As FailureWithoutServer, for a window's own load or close: a failure Mono meets while the window
+        ''' handles its messages goes to Application.ThreadException, and is taken here as the step's failure.</summary>
+        Friend Function WindowFailureWithoutServer(action As Action) As Exception
+            Dim caught As Exception = Nothing
+            Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) caught = If(caught, a.Exception)
+            AddHandler Application.ThreadException, onFailure
+            Try
+                Return FailureWithoutServer(Sub()
+                                                action()
+                                                If caught IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(caught).Throw()
+                                            End Sub)
+            Finally
+                RemoveHandler Application.ThreadException, onFailure
+            End Try
+        End Function
+
     End Module
 
     Friend Module MessageBoxes
