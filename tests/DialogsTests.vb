@@ -258,6 +258,22 @@ Namespace GalleFen.Tests
             Assert.True(form.IsDisposed)
         End Sub
 
+        ''' <summary>The co-occurrence window's load (OnFormLoad, as MainForm8.6 and MainForm8.7 show it) reads the
+        ''' work tables; its close (OnFormClosing) turns the module off and clears ReadMode and StopListChanged before it
+        ''' drops its work tables: with no server here each failure names its routine.</summary>
+        <Fact>
+        Public Sub CoOccurrenceWindowLoadAndCloseReadTheWorkTables()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Using form As New MainForm6()
+                Assert.Contains("MainForm6.OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                AppState.ModuleActive = True : AppState.ReadMode = 42 : AppState.StopListChanged = True
+                Assert.Contains("MainForm6.OnFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
+                Assert.False(AppState.ModuleActive)
+                Assert.Equal(0, CInt(AppState.ReadMode))
+                Assert.False(AppState.StopListChanged)
+            End Using
+        End Sub
+
         ''' <summary>Once closed (its load and its table-dropping closing step, which read the server, taken out),
         ''' the co-occurrence window shows MainForm8's progress bar again.</summary>
         <Fact>
