@@ -669,20 +669,9 @@ Namespace GalleFen.Tests
                 Application.DoEvents()
                 Assert.True(form.FirstGalleryItem.Selected)
             End Using
-            Dim failures As New List(Of Exception)
-            Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
-            Dim saved = AppState.Connection
-            AddHandler Application.ThreadException, onFailure
-            AppState.Connection = New System.Data.SqlClient.SqlConnection()
             Using form As New ChartForm()
-                Try
-                    failures.Add(Record.Exception(Sub() form.Show()))
-                Finally
-                    RemoveHandler Application.ThreadException, onFailure
-                    AppState.Connection = saved
-                End Try
+                Assert.Contains("HandleFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
             End Using
-            Assert.Contains("HandleFormLoad", failures.Single(Function(f) f IsNot Nothing).StackTrace)
         End Sub
 
         ''' <summary>A pick in the legend list draws the plot, ALL DATA in 3-D; the plot first checks the typed "from"
