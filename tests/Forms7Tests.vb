@@ -1232,12 +1232,41 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
-        ''' <summary>Widening a column of the data grid widens the role cell above it.</summary>
+        ''' <summary>Widening a column of the data grid widens the role cell above it, and scrolling the data grid sideways
+        ''' scrolls the role and name rows with it.</summary>
         <Fact>
-        Public Sub WideningADataColumnWidensItsRoleCell()
+        Public Sub WideningOrScrollingTheDataGridMovesItsRoleCells()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
-            builder.gvExcel.Columns(2).Width = 240
-            Assert.Equal(240, builder.gvSelCols.Columns(2).Width)
+            builder.gvExcel.Columns(2).Width = 2400
+            Assert.Equal(2400, builder.gvSelCols.Columns(2).Width)
+            Run(builder.gvExcel, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, 0, 40, ScrollOrientation.HorizontalScroll))
+            Assert.Equal({40, 40}, {builder.gvSelCols.HorizontalScrollingOffset, builder.gvSelNameCol.HorizontalScrollingOffset})
+            builder.Close()
+        End Sub
+
+        ''' <summary>The builder's open button first sets its open dialog's filter, which is hidden strings here and which Mono
+        ''' refuses: the button then lets go of the table shown and says so, as for a file it cannot read.</summary>
+        <Fact>
+        Public Sub TheOpenButtonThatCannotOpenItsDialogClearsTheTable()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Assert.Equal({"858278081"}, ShownBy(Sub() builder.BtnPrimary.PerformClick()))
+            Assert.Equal(0, builder.gvExcel.ColumnCount)
+            Assert.False(builder.btnExportExcel.Enabled)
+            builder.Close()
+        End Sub
+
+        ''' <summary>The corpus button opens the corpus the export wrote, which needs xdg-open, not installed here: the
+        ''' failure names the button's routine.</summary>
+        <Fact>
+        Public Sub TheCorpusButtonOpensTheExportedCorpus()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            SetRoles(builder, VariableRole)
+            AppState._setupCompleted = True : AppState.HasError = True
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.True(File.Exists(AppState.FilePaths(19)))
+            Dim failure As Exception = Record.Exception(Sub() builder.TastoCorpusDis.PerformClick())
+            Assert.IsType(Of ComponentModel.Win32Exception)(failure)
+            Assert.Contains("TastoCorpusDis_Click", failure.StackTrace)
             builder.Close()
         End Sub
 
