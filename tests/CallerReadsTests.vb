@@ -69,6 +69,27 @@ Namespace GalleFen.Tests
             Assert.False(AppState.ProceedOk)   ' as MainForm8.6:94 reads it
         End Sub
 
+        ''' <summary>The document filter's OK hands MainForm10.26's refresh the variable and value typed (ekz(2), ekz(3)):
+        ''' a pick other than the one before goes on to the work tables, so with no server here the load's failure names it.</summary>
+        <Fact>
+        Public Sub AssociationsRefreshGoesOnWithTheDocumentFilterPick()
+            AppState.ekz(19) = String.Empty : AppState.ekz(2) = "sex" : AppState.ekz(3) = "F"
+            Using answer As New Timer With {.Interval = 10}, form As New MainForm10()
+                AddHandler answer.Tick, Sub()
+                                            Dim filter = Application.OpenForms.OfType(Of DB_Document_Filter_Form)().FirstOrDefault()
+                                            If filter IsNot Nothing AndAlso filter.Modal Then
+                                                filter.VariableBox.Text = "sex" : filter.ValueBox.Text = " M "
+                                                filter.OkButton.PerformClick()
+                                            End If
+                                        End Sub
+                answer.Start()
+                Dim refresh As MethodInfo = GetType(MainForm10).GetMethod("ConfirmAndRefresh", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Assert.Contains("ValidateAndLoadData", FailureWithoutServer(Sub() refresh.Invoke(form, New Object() {form.RefreshButton, EventArgs.Empty})).StackTrace)
+            End Using
+            Assert.Equal({"sex", "M"}, {AppState.ekz(2), AppState.ekz(3)})
+            AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty
+        End Sub
+
         <Fact>
         Public Sub HigherSignificanceChosenInTheOpenOptionsReachesTheReportsReader()
             ' MainForm8.9 opens a new OptionsDialog3; DataImportModule.2 reads FormHost's OptionsForm.
@@ -93,7 +114,7 @@ Namespace GalleFen.Tests
         End Sub
 
         <Fact>
-        Public Sub ColumnCountOfferedByMainFormNineIsTakenWhenConfirmed()
+        Public Sub ColumnCountOfferedByMainFormNineIsTakenWhenConfirmedAndBackEndsTheReport()
             ' MainForm9.9 leaves the table's columns in eqb and the count it proposes (6) in emr, and
             ' clears eqh; OK hands the count back in eqh.
             AppState.eqb = 10 : AppState.emr = 6 : AppState.eqh = 0
@@ -103,6 +124,29 @@ Namespace GalleFen.Tests
             Assert.Equal(10, CInt(dialog.ColumnsBox.Maximum))
             dialog.OkButton.PerformClick()
             Assert.Equal(6, AppState.eqh)
+            ' Back answers ReadMode 3, with which MainForm9.9 leaves before any analysis.
+            AppState.ReadMode = 0
+            dialog = New ColumnCountDialog
+            dialog.Show()
+            dialog.BackButton.PerformClick()
+            Assert.Equal(3, CInt(AppState.ReadMode))
+            AppState.ReadMode = 0
+        End Sub
+
+        ''' <summary>MainForm7.6's run reads the choice window's answer: OK answers ReadMode 0 (a new run), back 3 (the
+        ''' run is given up and the window's buttons put back).</summary>
+        <Fact>
+        Public Sub WordRunChoiceAnswersANewRunOrBack()
+            AppState.ReadMode = 3
+            Dim dialog As New ChoiceDialog
+            dialog.Show()
+            dialog.OkButton.PerformClick()
+            Assert.Equal(0, CInt(AppState.ReadMode))
+            dialog = New ChoiceDialog
+            dialog.Show()
+            dialog.BackButton.PerformClick()
+            Assert.Equal(3, CInt(AppState.ReadMode))
+            AppState.ReadMode = 0
         End Sub
 
     End Class

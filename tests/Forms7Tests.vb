@@ -847,6 +847,8 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The bubble chart's clipboard button (ResetButton) puts the chart picture on the clipboard; its close
+        ''' button (CloseButton) closes it.</summary>
         <Fact>
         Public Sub BubbleChartResetButtonPutsTheChartPictureOnTheClipboard()
             AppState.BubbleX = New Double() {0, 1}
@@ -860,6 +862,8 @@ Namespace GalleFen.Tests
                 Clipboard.Clear()
                 CType(Member(form, "ResetButton"), Button).PerformClick()
                 Assert.True(Clipboard.ContainsImage())
+                form.CloseButton.PerformClick()
+                Assert.True(form.IsDisposed)
             End Using
         End Sub
 

@@ -205,17 +205,31 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The about item opens the about window, whose OK closes it.</summary>
         <Fact>
         Public Sub AboutItemOpensTheAboutWindow()
             Using form As MainForm8 = NewMainForm(1)
-                Assert.Contains("AboutForm", OpenedBy(Sub() form.SetMenuItem09.PerformClick()))
+                Dim closed As Boolean
+                Assert.Contains("AboutForm", OpenedBy(Sub() form.SetMenuItem09.PerformClick(),
+                                                      Sub(f)
+                                                          DirectCast(f, AboutForm).OkButton.PerformClick()
+                                                          closed = Not f.Visible
+                                                      End Sub))
+                Assert.True(closed)
             End Using
         End Sub
 
+        ''' <summary>The projects item opens the project grid, whose OK closes it.</summary>
         <Fact>
         Public Sub ProjectsItemOpensTheProjectGrid()
             Using form As MainForm8 = NewMainForm(1)
-                Assert.Contains("FormSelGrid", OpenedBy(Sub() form.TopMenu1Item2.PerformClick()))
+                Dim closed As Boolean
+                Assert.Contains("FormSelGrid", OpenedBy(Sub() form.TopMenu1Item2.PerformClick(),
+                                                        Sub(f)
+                                                            DirectCast(f, FormSelGrid).OkButton.PerformClick()
+                                                            closed = Not f.Visible
+                                                        End Sub))
+                Assert.True(closed)
             End Using
         End Sub
 
@@ -263,6 +277,14 @@ Namespace GalleFen.Tests
                     ' The segmenter closed with no answer (Alt+F4; it has no close box) opens nothing: the
                     ' earlier choice's segments are discarded with their count.
                     Assert.Equal({"FormSegmenter"}, OpenedBy(Sub() ClickOn(form.HoverLabel)).ToArray())
+                    ' Its back button closes it the same way.
+                    Dim closed As Boolean
+                    Assert.Equal({"FormSegmenter"}, OpenedBy(Sub() ClickOn(form.HoverLabel),
+                                                             Sub(f)
+                                                                 DirectCast(f, FormSegmenter).BackButton.PerformClick()
+                                                                 closed = Not f.Visible
+                                                             End Sub).ToArray())
+                    Assert.True(closed)
                     ' Mode one's own-corpus option asks for the file and its language in FormTabDemo and goes on the
                     ' same way; this later open in the session settles the language again from the new choice.
                     ClickOn(form.GetLabMenu1Button)
@@ -322,7 +344,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Mode one's own-corpus dialog closed with no answer (Alt+F4; it has no close box) opens nothing, also
-        ''' after an open refused past the dialog (the corpus's dataset was there) left its answer behind.</summary>
+        ''' after an open refused past the dialog (the corpus's dataset was there) left its answer behind; its back button
+        ''' closes it the same way.</summary>
         <Fact>
         Public Sub OwnCorpusDialogClosedWithoutAnswerOpensNothingAfterARefusedOpen()
             Dim corpus As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName, "corpus.txt")
@@ -339,6 +362,13 @@ Namespace GalleFen.Tests
                                                                              End Sub).ToArray())
                     IO.File.Delete(dataset)
                     Assert.Equal({"FormTabDemo"}, OpenedBy(Sub() ClickOn(form.ResetLabel)).ToArray())
+                    Dim closed As Boolean
+                    Assert.Equal({"FormTabDemo"}, OpenedBy(Sub() ClickOn(form.ResetLabel),
+                                                           Sub(f)
+                                                               DirectCast(f, FormTabDemo).BackButton.PerformClick()
+                                                               closed = Not f.Visible
+                                                           End Sub).ToArray())
+                    Assert.True(closed)
                 End Using
             Finally
                 AppState.ReadMode = 0 : AppState.FormNumber = 0 : AppState.LanguageId = 0
@@ -535,16 +565,30 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The graph menu's entry item opens the entry dialog in edit mode 3 (mode five's
-        ''' fourth option), and the mode is put back.</summary>
+        ''' fourth option), and the mode is put back. The dialog's OK closes it; its back closes it
+        ''' answering ReadMode 564, with which the corpus set-up skips its step (DataBootstrap.2).</summary>
         <Fact>
         Public Sub GraphEntryItemOpensTheEntryDialogInEditModeThree()
             Using form As MainForm8 = NewMainForm(1)
                 ClickOn(form.GetLabMenu1Button)
-                Dim mode As Integer = -1
-                Assert.Equal({"AddEntryDialog"}, OpenedBy(Sub() form.TopMenu2Item5.PerformClick(), Sub(f) mode = AppState.EditMode).ToArray())
+                Dim mode As Integer = -1, closed As Boolean
+                Assert.Equal({"AddEntryDialog"}, OpenedBy(Sub() form.TopMenu2Item5.PerformClick(),
+                                                          Sub(f)
+                                                              mode = AppState.EditMode
+                                                              DirectCast(f, AddEntryDialog).OkButton.PerformClick()
+                                                              closed = Not f.Visible
+                                                          End Sub).ToArray())
                 Assert.Equal(3, mode)
+                Assert.True(closed)
                 Assert.Equal(0, CInt(AppState.EditMode))
                 Assert.Equal(1, CInt(AppState.FormNumber))
+                AppState.ReadMode = 0
+                Try
+                    OpenedBy(Sub() form.TopMenu2Item5.PerformClick(), Sub(f) DirectCast(f, AddEntryDialog).BackButton.PerformClick())
+                    Assert.Equal(564, CInt(AppState.ReadMode))
+                Finally
+                    AppState.ReadMode = 0
+                End Try
             End Using
         End Sub
 
@@ -567,15 +611,16 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Mode one's project option opens the project grid; its back answer ends the
-        ''' command and leaves no answer code behind.</summary>
+        ''' command before its last step (IsIdle) and leaves no answer code behind.</summary>
         <Fact>
         Public Sub ModeOneProjectOptionOpensTheProjectGridAndItsBackLeavesNoCode()
             Using form As MainForm8 = NewMainForm(1)
                 ClickOn(form.GetLabMenu1Button)
-                AppState.ReadMode = 0
+                AppState.ReadMode = 0 : AppState.IsIdle = False
                 Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel), Sub(f) DirectCast(f, FormSelGrid).BackButton.PerformClick())
                 Assert.Equal({"FormSelGrid"}, opened.ToArray())
                 Assert.Equal(0, CInt(AppState.ReadMode))
+                Assert.False(AppState.IsIdle)
             End Using
         End Sub
 

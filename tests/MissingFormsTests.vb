@@ -19,6 +19,19 @@ Namespace GalleFen.Tests
             Assert.True(dialog.IsDisposed)
         End Sub
 
+        ''' <summary>The machine-code window (MainForm8.2's trial start opens it) shows the code the start computed,
+        ''' read-only, and its OK closes it.</summary>
+        <Fact>
+        Public Sub MachineCodeWindowShowsTheComputedCodeAndOkClosesIt()
+            AppState.MachineCode = "1234-5678"
+            Dim dialog As New DialogForm
+            dialog.Show()
+            Assert.Equal("1234-5678", dialog.MachineCodeBox.Text)
+            Assert.True(dialog.MachineCodeBox.ReadOnly)
+            dialog.OkButton.PerformClick()
+            Assert.True(dialog.IsDisposed)
+        End Sub
+
         <Fact>
         Public Sub TermDialogGivesBackTheEditedTerm()
             AppState.ekz(8) = "other mode"
