@@ -678,9 +678,10 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>MainForm7's run button, its toolbar export button, its chart, table and variables buttons reach their
-        ''' routines, which read the database first (MainForm7.11, .5, .7), so with no server here each click fails inside
-        ''' its routine; the chart button, whose list step fails inside its Try, still turns multiple selection off and opens
+        ''' <summary>MainForm7's run button, its toolbar export button, its chart, table and variables buttons, its work
+        ''' (a typed query), grid, list refresh, profile confirm, word table and export buttons and its data item reach their
+        ''' routines, which read the database first (MainForm7.11, .5, .7, .10, .4, .6), so with no server here each click
+        ''' fails inside its routine; the chart button, whose list step fails inside its Try, still turns multiple selection off and opens
         ''' the chart window before its cleanup fails. A new choice in ComboBox5 lets ComboBox4 be used when it holds items.</summary>
         <Fact>
         Public Sub WordWindowButtonsReachTheirRoutines()
@@ -701,6 +702,14 @@ Namespace GalleFen.Tests
                 Assert.Contains("FormTabCharts.ApplyTabSelection", chartLoad.Single().StackTrace)
                 Assert.Contains("RunCalculation_Click", FailureWithoutServer(Sub() Run(form.TableButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("OnLoadItemsClick", FailureWithoutServer(Sub() Run(form.VariablesButton, "OnClick", EventArgs.Empty)).StackTrace)
+                form.QueryTextBox.Text = "word"
+                Assert.Contains("GenerateReport", FailureWithoutServer(Sub() Run(form.WorkButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Contains("LoadGrid", FailureWithoutServer(Sub() Run(form.GridButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Contains("LoadGrid", FailureWithoutServer(Sub() form.ComputeDataMenuItem.PerformClick()).StackTrace)
+                Assert.Contains("FillListView", FailureWithoutServer(Sub() Run(form.RefreshButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Contains("HandleAddClick", FailureWithoutServer(Sub() Run(form.ConfirmButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Contains("BuildGridView", FailureWithoutServer(Sub() Run(form.UndoButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Contains("ExportDataTable", FailureWithoutServer(Sub() Run(form.ExportButton, "OnClick", EventArgs.Empty)).StackTrace)
                 form.ComboBox4.Items.Add("cluster") : form.ComboBox4.Enabled = False
                 form.ComboBox5.Items.Add("words") : form.ComboBox5.SelectedIndex = 0
                 Assert.True(form.ComboBox4.Enabled)
@@ -714,6 +723,33 @@ Namespace GalleFen.Tests
             Using form As New MainForm9()
                 Assert.Contains("BuildReportGrid", FailureWithoutServer(Sub() Run(form.PrintButton, "OnClick", EventArgs.Empty)).StackTrace)
             End Using
+        End Sub
+
+        ''' <summary>The chart window's load (InitializeForm, as MainForm8.6 opens it) and its close (HandleFormClosing, which
+        ''' first marks the window closed and leaves module 0) read the work tables: with no server here each failure names
+        ''' its routine; once closed (FormClosed) it shows the main window again and turns the program's events back on.</summary>
+        <Fact>
+        Public Sub ChartWindowLoadAndCloseReadTheWorkTablesAndTheClosedWindowShowsTheMainWindow()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Dim main As MainForm8 = FormHost.Forms.MainWindow
+            ' The main window's load (the hidden registry root stops it here) is left out.
+            RemoveHandler main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), main, "OnFormLoad"), EventHandler)
+            Try
+                Using form As New MainForm9()
+                    Assert.Contains("InitializeForm", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                    AppState.FormOpen = True : AppState.ModuleNumber = 1
+                    Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
+                    Assert.False(AppState.FormOpen)
+                    Assert.Equal(0, AppState.ModuleNumber)
+                    AppState.EventsEnabled = False
+                    Run(form, "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
+                    Assert.True(AppState.EventsEnabled)
+                    Assert.True(main.Visible)
+                End Using
+            Finally
+                main.Dispose()   ' the program's default instance, made anew when next asked for
+                AppState.EventsEnabled = False
+            End Try
         End Sub
 
         ''' <summary>When the chart window is shown its first gallery item is selected (MainForm9.12), like its sibling windows.</summary>
@@ -1307,15 +1343,16 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The chart window keeps its gallery at its right edge when the user resizes it, as its load lays it out
-        ''' (ResizeContent, called by the load's OnFormActivated and by the search-box switches).</summary>
+        ''' <summary>The chart window lays itself out when activated (OnFormActivated, which its load's last line also calls) and
+        ''' keeps its gallery at its right edge when the user resizes it (ResizeContent, called by both and by the search-box switches).</summary>
         <Fact>
         Public Sub ChartWindowKeepsItsGalleryAtTheRightEdgeWhenResized()
             Using form As New MainForm9()
-                ' Shown without its load, which reads the database; its last line lays the window out.
+                ' Shown without its load, which reads the database.
                 RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "InitializeForm"), EventHandler)
                 form.Show()
-                Run(form, "OnFormActivated", form, EventArgs.Empty)
+                Run(form, "OnActivated", EventArgs.Empty)
+                Assert.Equal(form.ClientSize.Width, form.ContentPanel.Right)
                 form.Size = New Size(1000, 700)
                 Assert.Equal(form.ClientSize.Width, form.ContentPanel.Right)
                 Assert.Equal(form.ClientSize.Height, form.MainPanel.Bottom)
@@ -1334,6 +1371,14 @@ Namespace GalleFen.Tests
                 form.ModeComboBox.Items.AddRange({" 1", " 2"}) : form.ModeComboBox.SelectedIndex = 1
                 form.ScaleComboBox.Items.AddRange({"first", "second"})
                 WithEventsOn(Sub() Assert.Contains("ValidateAndShowBubbleChart", FailureWithoutServer(Sub() form.ScaleComboBox.SelectedIndex = 1).StackTrace))
+                ' With a chart on show (the window shown without its load, which reads the database), a new case in either
+                ' case box (RefreshStatus, RefreshMessages) first clears the chart's stored setting, which needs the server here.
+                RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "InitializeForm"), EventHandler)
+                form.Show() : form.AnnotatedChart.Visible = True
+                WithEventsOn(Sub()
+                                 Assert.Contains("RefreshStatus", FailureWithoutServer(Sub() form.LayoutComboBox.SelectedIndex = 1).StackTrace)
+                                 Assert.Contains("RefreshMessages", FailureWithoutServer(Sub() form.ModeComboBox.SelectedIndex = 0).StackTrace)
+                             End Sub)
             End Using
         End Sub
 
