@@ -102,10 +102,17 @@ Namespace GalleFen.Tests
             Assert.True(FormHost.MainForm.OptionsForm.HighThresholdCheckBox.Checked)
         End Sub
 
+        ''' <summary>OK takes the dictionary picked (BestDictionary, which MainForm8.5 reads: 2 the personal one).</summary>
         <Fact>
-        Public Sub PathDialogBackCancelsUnderTheNamesEveryCallerTests()
-            AppState.DialogCode = 0 : AppState.StepCode = 0 : AppState.ReportOR = 0 : AppState.StatusCode = 0
+        Public Sub PathDialogOkTakesThePickedDictionaryAndBackCancelsUnderTheNamesEveryCallerTests()
+            AppState.BestDictionary = 0
             Dim dialog As New PathDialog
+            dialog.Show()
+            dialog.SecondOption.Checked = True
+            dialog.OkButton.PerformClick()
+            Assert.Equal(2, AppState.BestDictionary)
+            AppState.DialogCode = 0 : AppState.StepCode = 0 : AppState.ReportOR = 0 : AppState.StatusCode = 0
+            dialog = New PathDialog
             dialog.Show()
             dialog.BackButton.PerformClick()
             Assert.Equal(15, AppState.DialogCode)
@@ -147,6 +154,66 @@ Namespace GalleFen.Tests
             dialog.BackButton.PerformClick()
             Assert.Equal(3, CInt(AppState.ReadMode))
             AppState.ReadMode = 0
+        End Sub
+
+        ''' <summary>MainForm7.7's list options: ReadMode is 31 while the dialog is open (its load); OK closes it there, and
+        ''' the caller reloads its list; back leaves 35, on which the caller keeps it.</summary>
+        <Fact>
+        Public Sub ListOptionsOkReloadsTheListAndBackKeepsIt()
+            AppState.ReadMode = 0
+            Dim dialog As New OptionsDialog
+            dialog.Show()
+            Assert.Equal(31S, AppState.ReadMode)
+            dialog.OkButton.PerformClick()
+            Assert.True(dialog.IsDisposed) : Assert.Equal(31S, AppState.ReadMode)
+            dialog = New OptionsDialog
+            dialog.Show()
+            dialog.BackButton.PerformClick()
+            Assert.Equal(35S, AppState.ReadMode)
+            AppState.ReadMode = 0
+        End Sub
+
+        ''' <summary>MainForm8.6's profile dialog shows the profile name; OK takes the name typed, back answers ExitCode 4,
+        ''' on which the caller stops.</summary>
+        <Fact>
+        Public Sub ProfileDialogOkTakesTheNameAndBackStopsTheCaller()
+            Dim saved As String = AppState.ProfileName
+            AppState.ProfileName = "first" : AppState.ExitCode = 0
+            Try
+                Dim dialog As New ProfileDialog
+                dialog.Show()
+                Assert.Equal("first", dialog.ProfileBox.Text)
+                dialog.ProfileBox.Text = " second "
+                dialog.OkButton.PerformClick()
+                Assert.Equal("second", AppState.ProfileName) : Assert.Equal(0, AppState.ExitCode)
+                dialog = New ProfileDialog
+                dialog.Show()
+                dialog.BackButton.PerformClick()
+                Assert.Equal(4, AppState.ExitCode)
+            Finally
+                AppState.ProfileName = saved : AppState.ExitCode = 0
+            End Try
+        End Sub
+
+        ''' <summary>DataImportModule.7's settings dialog shows DialogMode; OK closes it, and the caller drops its working
+        ''' tables; back answers ReadMode 999, on which the caller keeps them.</summary>
+        <Fact>
+        Public Sub SettingsDialogOkDropsTheWorkingTablesAndBackKeepsThem()
+            Dim mode As Integer = AppState.DialogMode
+            AppState.DialogMode = 51 : AppState.ReadMode = 0
+            Try
+                Dim dialog As New SettingsDialog
+                dialog.Show()
+                Assert.Equal("51", dialog.ModeLabel.Text)
+                dialog.OkButton.PerformClick()
+                Assert.True(dialog.IsDisposed) : Assert.Equal(0S, AppState.ReadMode)
+                dialog = New SettingsDialog
+                dialog.Show()
+                dialog.BackButton.PerformClick()
+                Assert.Equal(999S, AppState.ReadMode)
+            Finally
+                AppState.DialogMode = mode : AppState.ReadMode = 0
+            End Try
         End Sub
 
     End Class

@@ -598,18 +598,46 @@ Namespace GalleFen.Tests
         ''' ComboReady (an earlier chart window) set: the LogRadio and FirstRadioButton checks in
         ''' InitializeComponent refresh and open nothing before Load. Once the window has reset its data-view
         ''' radios (ComboReady set, as ChartForm.2 and ChartForm.15 leave it), the second radio opens the
-        ''' original-data view's choice (InputForm); with no variable chosen the first view stays.</summary>
+        ''' original-data view's choice (InputForm), which shows the variable ekz(2) holds: its back clears it, and
+        ''' with no variable chosen the first view stays; its OK takes the variable typed, and the view reads it
+        ''' from the work tables (LoadData; no server here).</summary>
         <Fact>
         Public Sub ChartWindowDataViewRadioOpensTheOriginalDataChoice()
             AppState.eky = True : AppState.ComboReady = True : AppState.SuppressToggle = False
             Dim built As ChartForm = Nothing
             Assert.Empty(ShownBy(Sub() built = New ChartForm()))
             Using form As ChartForm = built
-                AppState.ComboReady = True : AppState.SuppressToggle = False : AppState.ekz(2) = String.Empty
-                Assert.Equal({"InputForm"}, ShownBy(Sub() form.SecondRadioButton.Checked = True))
+                AppState.ComboReady = True : AppState.SuppressToggle = False : AppState.ekz(2) = "earlier"
+                Dim shown As String = Nothing
+                Answering(Function(input) input.BackButton, Sub(input) shown = input.ValueBox.Text, Sub() form.SecondRadioButton.Checked = True)
+                Assert.Equal("earlier", shown)
+                Assert.Equal(String.Empty, AppState.ekz(2))
                 Assert.True(form.FirstRadioButton.Checked)
+                AppState.ComboReady = True : AppState.SuppressToggle = False
+                Dim failure As Exception = Nothing
+                Answering(Function(input) input.OkButton, Sub(input) input.ValueBox.Text = " age ",
+                          Sub() failure = FailureWithoutServer(Sub() form.SecondRadioButton.Checked = True))
+                Assert.Equal("age", AppState.ekz(2))
+                Assert.Contains("LoadData", failure.StackTrace)
             End Using
-            AppState.ComboReady = False : AppState.SuppressToggle = False
+            AppState.ComboReady = False : AppState.SuppressToggle = False : AppState.ekz(2) = String.Empty
+        End Sub
+
+        ''' <summary>Runs the action, answering the InputForm it opens (after before has acted on it) through the button
+        ''' given; a window that button leaves open is closed.</summary>
+        Private Shared Sub Answering(button As Func(Of InputForm, Button), before As Action(Of InputForm), action As Action)
+            Using answer As New Timer With {.Interval = 50}
+                AddHandler answer.Tick, Sub()
+                                            Dim input = Application.OpenForms.OfType(Of InputForm)().FirstOrDefault()
+                                            If input Is Nothing Then Return
+                                            answer.Stop()
+                                            before(input)
+                                            button(input).PerformClick()
+                                            If Not input.IsDisposed AndAlso input.Visible Then input.Close()
+                                        End Sub
+                answer.Start()
+                action()
+            End Using
         End Sub
 
         ''' <summary>With the result grid shown, the save button and the button with the export tooltip and

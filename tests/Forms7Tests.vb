@@ -134,6 +134,23 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The working notice's stop button (frmWorking) stops the export at its next row: the 3001st row reaches the
+        ''' loop's DoEvents, where the click waits, so the corpus keeps the 3000 texts written before it and the notice closes.</summary>
+        <Fact>
+        Public Sub WorkingNoticeStopButtonStopsTheExport()
+            AppState.MaxModalities = 50
+            Dim builder As FormBuilder = BuilderOf({"City,Text"}.Concat(Enumerable.Range(1, 3001).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text number " & i)).ToArray())
+            SetRoles(builder, VariableRole)
+            AppState._setupCompleted = True : AppState.HasError = True
+            builder.BeginInvoke(New MethodInvoker(Sub() Application.OpenForms.OfType(Of frmWorking)().Single().StopButton.PerformClick()))
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Dim written As String = File.ReadAllText(builder.OpenDialogTemplate.FileName & "858279705")
+            Assert.Equal(3000, written.Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries).Length)
+            Assert.Empty(Application.OpenForms.OfType(Of frmWorking)())
+            Assert.True(builder.btnExportExcel.Enabled)
+            builder.Close()
+        End Sub
+
         ''' <summary>The CSV written beside the corpus quotes a variable's name or value holding its separator, as it
         ''' quotes such a text, so every row keeps as many fields as the header; with text numbering off the header
         ''' names each variable once.</summary>

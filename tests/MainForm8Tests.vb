@@ -171,6 +171,28 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>With neither key file (their names are ids here, so neither exists), the start-up licence check shows
+        ''' the setup notice (SetupForm, which has no control box): its OK closes it, and the copy stays unregistered.</summary>
+        <Fact>
+        Public Sub LicenceCheckWithoutKeyFilesShowsTheSetupNoticeThatOkCloses()
+            Dim saved As Boolean = AppState.HasError, completed As Boolean = AppState._setupCompleted
+            Dim closedByOk As Boolean = False
+            Try
+                Dim opened = OpenedBy(Sub() AppState.CheckLicenseOnStartup(Nothing),
+                                      Sub(f)
+                                          Dim notice = TryCast(f, SetupForm)
+                                          If notice Is Nothing Then Return
+                                          notice.OkButton.PerformClick()
+                                          closedByOk = Not notice.Visible
+                                      End Sub)
+                Assert.Equal({"SetupForm"}, opened.ToArray())
+                Assert.True(closedByOk)
+                Assert.True(AppState.HasError)
+            Finally
+                AppState.HasError = saved : AppState._setupCompleted = completed
+            End Try
+        End Sub
+
         ''' <summary>A theme button sets the theme it stands for, then saves it (the registry key name
         ''' is a hidden string Mono refuses, so the save is seen in the failure). The caption the
         ''' handler reads is set as the load sets it (MainForm8.2's unit block). A resize at the dark scheme keeps the

@@ -684,6 +684,31 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>With the second option on (its own run reads the server first), MainForm10's print button opens the print
+        ''' window (PrintForm), which shows the title the button builds in PrintTitle; the window's OK closes it.</summary>
+        <Fact>
+        Public Sub AssociationsPrintButtonWithTheSecondOptionOpensThePrintWindow()
+            Using form As New MainForm10()
+                FailureWithoutServer(Sub() form.GetSecondRadio.Checked = True)
+                Dim title As String = Nothing, closedByOk As Boolean = False
+                Using answer As New Timer With {.Interval = 150}
+                    AddHandler answer.Tick, Sub()
+                                                Dim printWindow = Application.OpenForms.OfType(Of PrintForm)().FirstOrDefault(Function(f) f.Modal)
+                                                If printWindow Is Nothing Then Return
+                                                answer.Stop()
+                                                title = printWindow.TitleLabel.Text
+                                                printWindow.OkButton.PerformClick()
+                                                closedByOk = Not printWindow.Visible
+                                                If printWindow.Visible Then printWindow.Close()
+                                            End Sub
+                    answer.Start()
+                    Invoke(form.PrintButton, "OnClick", EventArgs.Empty)
+                End Using
+                Assert.Equal(AppState.PrintTitle, title)
+                Assert.True(closedByOk)
+            End Using
+        End Sub
+
         ''' <summary>The table window MainForm4 (GalleryForm's options, MainForm's information box): its load captions the
         ''' window before it reads the tables; its analysis, coordinates, clear and restore buttons and its exit (which runs
         ''' the restore) each start from the work tables, so with no server here each failure names its routine.</summary>

@@ -119,7 +119,7 @@ Namespace GalleFen.Tests
                 Assert.Equal("item", form.ItemLabel.Text)
             End Using
             ' The table window MainForm.3 and MainForm10.41 open under the same title: its load takes the
-            ' title before it reads the table (no server here: the read fails into the thread-exception handler).
+            ' title before it reads the table (no server here: the read fails into the thread-exception handler); its OK closes it.
             Dim failures As New List(Of Exception)
             Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
             AddHandler Application.ThreadException, onFailure
@@ -127,10 +127,22 @@ Namespace GalleFen.Tests
                 Using table As New TableViewerForm
                     table.Show()
                     Assert.Equal("REPORT", table.Text)
+                    table.OkButton.PerformClick()
+                    Assert.True(table.IsDisposed)
                 End Using
             Finally
                 RemoveHandler Application.ThreadException, onFailure
             End Try
+        End Sub
+
+        ''' <summary>The print window's print button (PrintForm, which MainForm10.42 opens) asks for the printer: it opens the
+        ''' print dialog (Mono's DialogForm; closed here, so nothing is printed).</summary>
+        <Fact>
+        Public Sub PrintWindowPrintButtonOpensThePrintDialog()
+            Using form As New PrintForm
+                form.Show()
+                Assert.Equal({"DialogForm"}, ShownBy(Sub() form.PrintButton.PerformClick()))
+            End Using
         End Sub
 
         <Fact>
