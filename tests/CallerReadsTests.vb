@@ -112,9 +112,7 @@ Namespace GalleFen.Tests
             dialog.OkButton.PerformClick()
             Assert.Equal(2, AppState.BestDictionary)
             AppState.DialogCode = 0 : AppState.StepCode = 0 : AppState.ReportOR = 0 : AppState.StatusCode = 0
-            dialog = New PathDialog
-            dialog.Show()
-            dialog.BackButton.PerformClick()
+            Answer(Of PathDialog)(Function(d) d.BackButton)
             Assert.Equal(15, AppState.DialogCode)
             Assert.Equal(15, AppState.StepCode)
             Assert.Equal(15, AppState.ReportOR) : Assert.Equal(15, AppState.StatusCode)
@@ -133,9 +131,7 @@ Namespace GalleFen.Tests
             Assert.Equal(6, AppState.eqh)
             ' Back answers ReadMode 3, with which MainForm9.9 leaves before any analysis.
             AppState.ReadMode = 0
-            dialog = New ColumnCountDialog
-            dialog.Show()
-            dialog.BackButton.PerformClick()
+            Answer(Of ColumnCountDialog)(Function(d) d.BackButton)
             Assert.Equal(3, CInt(AppState.ReadMode))
             AppState.ReadMode = 0
         End Sub
@@ -145,13 +141,9 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub WordRunChoiceAnswersANewRunOrBack()
             AppState.ReadMode = 3
-            Dim dialog As New ChoiceDialog
-            dialog.Show()
-            dialog.OkButton.PerformClick()
+            Answer(Of ChoiceDialog)(Function(d) d.OkButton)
             Assert.Equal(0, CInt(AppState.ReadMode))
-            dialog = New ChoiceDialog
-            dialog.Show()
-            dialog.BackButton.PerformClick()
+            Answer(Of ChoiceDialog)(Function(d) d.BackButton)
             Assert.Equal(3, CInt(AppState.ReadMode))
             AppState.ReadMode = 0
         End Sub
@@ -166,9 +158,7 @@ Namespace GalleFen.Tests
             Assert.Equal(31S, AppState.ReadMode)
             dialog.OkButton.PerformClick()
             Assert.True(dialog.IsDisposed) : Assert.Equal(31S, AppState.ReadMode)
-            dialog = New OptionsDialog
-            dialog.Show()
-            dialog.BackButton.PerformClick()
+            Answer(Of OptionsDialog)(Function(d) d.BackButton)
             Assert.Equal(35S, AppState.ReadMode)
             AppState.ReadMode = 0
         End Sub
@@ -186,9 +176,7 @@ Namespace GalleFen.Tests
                 dialog.ProfileBox.Text = " second "
                 dialog.OkButton.PerformClick()
                 Assert.Equal("second", AppState.ProfileName) : Assert.Equal(0, AppState.ExitCode)
-                dialog = New ProfileDialog
-                dialog.Show()
-                dialog.BackButton.PerformClick()
+                Answer(Of ProfileDialog)(Function(d) d.BackButton)
                 Assert.Equal(4, AppState.ExitCode)
             Finally
                 AppState.ProfileName = saved : AppState.ExitCode = 0
@@ -207,13 +195,18 @@ Namespace GalleFen.Tests
                 Assert.Equal("51", dialog.ModeLabel.Text)
                 dialog.OkButton.PerformClick()
                 Assert.True(dialog.IsDisposed) : Assert.Equal(0S, AppState.ReadMode)
-                dialog = New SettingsDialog
-                dialog.Show()
-                dialog.BackButton.PerformClick()
+                Answer(Of SettingsDialog)(Function(d) d.BackButton)
                 Assert.Equal(999S, AppState.ReadMode)
             Finally
                 AppState.DialogMode = mode : AppState.ReadMode = 0
             End Try
+        End Sub
+
+        ''' <summary>Shows a new dialog of the type and answers it through the button picked.</summary>
+        Private Shared Sub Answer(Of T As {Form, New})(button As Func(Of T, Button))
+            Dim dialog As New T
+            dialog.Show()
+            button(dialog).PerformClick()
         End Sub
 
     End Class

@@ -748,23 +748,21 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ChartWindowLoadAndCloseReadTheWorkTablesAndTheClosedWindowShowsTheMainWindow()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
-            Dim main As MainForm8 = FormHost.Forms.MainWindow
-            ' The main window's load (the hidden registry root stops it here) is left out.
-            RemoveHandler main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), main, "OnFormLoad"), EventHandler)
             Try
-                Using form As New MainForm9()
-                    Assert.Contains("InitializeForm", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
-                    AppState.FormOpen = True : AppState.ModuleNumber = 1
-                    Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
-                    Assert.False(AppState.FormOpen)
-                    Assert.Equal(0, AppState.ModuleNumber)
-                    AppState.EventsEnabled = False
-                    Run(form, "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
-                    Assert.True(AppState.EventsEnabled)
-                    Assert.True(main.Visible)
-                End Using
+                WithMainWindowWithoutLoad(Sub(main)
+                                              Using form As New MainForm9()
+                                                  Assert.Contains("InitializeForm", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                                                  AppState.FormOpen = True : AppState.ModuleNumber = 1
+                                                  Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
+                                                  Assert.False(AppState.FormOpen)
+                                                  Assert.Equal(0, AppState.ModuleNumber)
+                                                  AppState.EventsEnabled = False
+                                                  Run(form, "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
+                                                  Assert.True(AppState.EventsEnabled)
+                                                  Assert.True(main.Visible)
+                                              End Using
+                                          End Sub)
             Finally
-                main.Dispose()   ' the program's default instance, made anew when next asked for
                 AppState.EventsEnabled = False
             End Try
         End Sub

@@ -67,14 +67,19 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The cluster window's load (HandleFormLoad, as MainForm9 opens it) and its close (HandleFormClosing, which
-        ''' first drops the temporary worksheet tables) read the work tables: with no server here each failure names its routine.</summary>
+        ''' first drops the temporary worksheet tables) read the work tables: with no server here each failure names its routine;
+        ''' once closed (HandleFormClosed) it shows the hidden main window again.</summary>
         <Fact>
-        Public Sub ClusterWindowLoadAndCloseReadTheWorkTables()
+        Public Sub ClusterWindowLoadAndCloseReadTheWorkTablesAndTheClosedWindowShowsTheMainWindow()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
-            Using form As New MainForm()
-                Assert.Contains("HandleFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
-                Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
-            End Using
+            WithMainWindowWithoutLoad(Sub(main)
+                                          Using form As New MainForm()
+                                              Assert.Contains("HandleFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                                              Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
+                                              Invoke(form, "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
+                                              Assert.True(main.Visible)
+                                          End Using
+                                      End Sub)
         End Sub
 
         ''' <summary>The factor graph's third menu switches between point and bubble plots.</summary>

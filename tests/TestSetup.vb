@@ -59,6 +59,18 @@ Namespace GalleFen.Tests
             End Try
         End Function
 
+        ''' <summary>Runs the step with the program's main window (MainForm8's default instance, handed to it) made without
+        ''' its load, which the hidden registry root stops here; the window is let go after.</summary>
+        Friend Sub WithMainWindowWithoutLoad(action As Action(Of MainForm8))
+            Dim main As MainForm8 = FormHost.Forms.MainWindow
+            RemoveHandler main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), main, "OnFormLoad"), EventHandler)
+            Try
+                action(main)
+            Finally
+                main.Dispose()   ' the program's default instance, made anew when next asked for
+            End Try
+        End Sub
+
     End Module
 
     Friend Module MessageBoxes
