@@ -154,6 +154,12 @@ Namespace GalleFen.Tests
                     form.SelectLabel.Enabled = True
                     Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.SelectLabel)))
                 Next
+                ' So does the fifth option of modes two to four.
+                For Each mode As Short In {2S, 3S, 4S}
+                    AppState.FormNumber = mode : AppState.ResultText = String.Empty
+                    form.HoverLabel.Enabled = True
+                    Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.HoverLabel)))
+                Next
             End Using
         End Sub
 
@@ -363,6 +369,46 @@ Namespace GalleFen.Tests
                 IO.File.Delete(dataset) : IO.File.Delete(corpus)
                 If made Then IO.Directory.Delete(workFolder)
             End Try
+        End Sub
+
+        ''' <summary>Mode one's demo option looks for the named corpus in the folder of the language picked in the demo
+        ''' dialog, and names the path it did not find.</summary>
+        <Fact>
+        Public Sub DemoOptionLooksForTheCorpusInTheFolderOfThePickedLanguage()
+            Dim personal As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+            Dim workFolder As String = personal & StringTable2.GetString(858362245)
+            Dim made As Boolean = Not IO.Directory.Exists(workFolder)
+            IO.Directory.CreateDirectory(workFolder)
+            Try
+                Using form As MainForm8 = NewMainForm(1)
+                    ClickOn(form.GetLabMenu1Button)
+                    Dim folders As Integer() = {858362062, 858362078, 858362030, 858362046, 858361998, 858362014}
+                    For pick As Integer = 0 To 5
+                        Dim shown As String = Nothing
+                        OpenedBy(Sub() ClickOn(form.LegendLabel),
+                                 Sub(f)
+                                     Dim demo As FormTabDemo = TryCast(f, FormTabDemo)
+                                     If demo IsNot Nothing Then demo.FileBox.Text = "missing.txt" : demo.DemoCombo.SelectedIndex = pick : demo.OkButton.PerformClick() : Return
+                                     shown = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                                 End Sub)
+                        Assert.Equal(StringTable2.GetString(858362734) & personal & StringTable2.GetString(858362104) & StringTable2.GetString(folders(pick)) & "missing.txt", shown)
+                    Next
+                End Using
+            Finally
+                AppState.FormNumber = 0 : AppState.LanguageChoice = 0 : AppState.FilePath = String.Empty
+                If made Then IO.Directory.Delete(workFolder)
+            End Try
+        End Sub
+
+        ''' <summary>Mode one's data option asks for the dataset to open (its file filter is a hidden string Mono
+        ''' refuses when the dialog's Filter is set, so the ask is seen in the failure).</summary>
+        <Fact>
+        Public Sub ModeOneDataOptionAsksForTheDatasetFile()
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetLabMenu1Button)
+                Dim failure = Assert.Throws(Of TargetInvocationException)(Sub() ClickOn(form.SelectLabel))
+                Assert.Contains("OpenFile", failure.InnerException.StackTrace)
+            End Using
         End Sub
 
         ''' <summary>Mode one's own-corpus dialog closed with no answer (Alt+F4; it has no close box) opens nothing, also
