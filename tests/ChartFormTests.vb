@@ -467,6 +467,32 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The tables tool's other views, picked in the mode list: the shares view (Messages(1223)) clears the old
+        ''' co-word flag before it asks for its table, the period view (Messages(1248)) leaves the tables and draws the chart
+        ''' (which refuses an empty "from" dimension), and the tables view (Messages(308), unlocked) counts its lines first.</summary>
+        <Fact>
+        Public Sub TablesToolPicksRunTheirViews()
+            AppState.Messages(266) = "counts" : AppState.Messages(1223) = "shares" : AppState.Messages(672) = "words"
+            AppState.Messages(1248) = "periods" : AppState.Messages(308) = "tables" : AppState.Messages(835) = "from"
+            Using form As New ChartForm()
+                Dim pick = Sub(item As String)
+                               form.CB_UPDATER_Situation.Items.Add(item)
+                               form.CB_UPDATER_Situation.SelectedIndex = form.CB_UPDATER_Situation.Items.Count - 1
+                               GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.CB_UPDATER_Situation, {EventArgs.Empty})
+                           End Sub
+                AppState.WindowReady = True : AppState._isLocked = False : AppState.UseOldCoWord = True : AppState.TablesActive = True
+                Try
+                    Assert.Contains("TablesToolClick", FailureWithoutServer(Sub() pick("shares")).StackTrace)
+                    Assert.False(AppState.UseOldCoWord)
+                    Assert.Equal({"from"}, ShownBy(Sub() pick("periods")))
+                    Assert.False(AppState.TablesActive)
+                    Assert.Contains("CountLines", FailureWithoutServer(Sub() pick("tables")).StackTrace)
+                Finally
+                    AppState.WindowReady = False : AppState.UseOldCoWord = False : AppState.TablesActive = False
+                End Try
+            End Using
+        End Sub
+
         ''' <summary>The run button, the themes export (ColorButton), the options group's files button and a pick in the
         ''' chart-type list each start from the work tables (the list first stops the slideshow), so with no server here
         ''' each failure names its routine.</summary>
@@ -702,8 +728,8 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>A pick in the legend list draws the plot, ALL DATA in 3-D; the plot first checks the typed "from"
-        ''' dimension and refuses an empty one.</summary>
+        ''' <summary>A pick in the legend list draws the plot, ALL DATA in 3-D and a cluster in 2-D; the plot first checks the
+        ''' typed "from" dimension and refuses an empty one.</summary>
         <Fact>
         Public Sub LegendPickDrawsThePlotInThreeDForAllData()
             AppState.Messages(835) = "from"
@@ -712,6 +738,9 @@ Namespace GalleFen.Tests
                 form.TertiaryComboBox.Text = String.Empty
                 Assert.Equal({"from"}, ShownBy(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.LegendCombo, {EventArgs.Empty})))
                 Assert.True(CBool(Field(form, "Is3dEnabled")))
+                form.LegendCombo.Items.Add("cluster 1") : form.LegendCombo.SelectedIndex = 1
+                Assert.Equal({"from"}, ShownBy(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.LegendCombo, {EventArgs.Empty})))
+                Assert.False(CBool(Field(form, "Is3dEnabled")))
             End Using
         End Sub
 

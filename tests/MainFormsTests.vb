@@ -336,7 +336,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The records tab's header click picks the query of the sorted column and direction for the next reload
-        ''' (its read fails here, the query taken); the second tab captions its status and first drops the import table.</summary>
+        ''' (its read fails here, the query taken), for each of the first three columns and the fourth (the first query);
+        ''' the second tab captions its status and first drops the import table.</summary>
         <Fact>
         Public Sub RecordsHeaderSortPicksTheReloadQueryAndTheSecondTabDropsTheImportTable()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -347,13 +348,17 @@ Namespace GalleFen.Tests
                     records.Columns.Add(column)
                 Next
                 records.Rows.Add("Ulysses", "Joyce", "1922", "730")
-                form.SecondDataGrid.DataSource = records
-                form.SecondDataGrid.Sort(form.SecondDataGrid.Columns(0), System.ComponentModel.ListSortDirection.Descending)
-                Invoke(form.SecondDataGrid, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(0, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
-                Dim expected As String = StringTable2.GetString(If(form.SecondDataGrid.SortOrder = SortOrder.Ascending, 858559483, 858559008))
-                form.MainTabControl.SelectedIndex = 2
-                Assert.NotNull(Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0))
-                Assert.Equal(expected, AppState.ProbePath)
+                ' Two queries for each of the first three columns, ascending first; any other sortable column takes the first.
+                Dim queries As Integer() = {858559483, 858559008, 858559118, 858559991, 858559581, 858559620}
+                For Each column As Integer In {0, 1, 2, 3}
+                    form.SecondDataGrid.DataSource = records
+                    form.SecondDataGrid.Sort(form.SecondDataGrid.Columns(column), System.ComponentModel.ListSortDirection.Descending)
+                    Invoke(form.SecondDataGrid, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(column, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
+                    Dim expected As String = StringTable2.GetString(If(column = 3, queries(0), queries(2 * column + If(form.SecondDataGrid.SortOrder = SortOrder.Ascending, 0, 1))))
+                    form.MainTabControl.SelectedIndex = 2
+                    Assert.NotNull(Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0))
+                    Assert.Equal(expected, AppState.ProbePath)
+                Next
                 Dim failure As Exception = FailureWithoutServer(Sub() form.MainTabControl.SelectedIndex = 1)
                 Assert.Equal(AppState.Messages(1746), form.FirstLabel.Text)
                 Assert.Contains("DropTable", failure.StackTrace)
@@ -524,7 +529,8 @@ Namespace GalleFen.Tests
 
         ''' <summary>MainForm10's third-mode label clicks follow the window mode (emn), as the map's caller does: a click on a
         ''' label of the map (category Messages(1309), whose labels LoadChart makes clickable) is left alone, and a double
-        ''' click on a label of the contexts chart (UCase(Messages(796))) redraws it (RenderChart).</summary>
+        ''' click on a label of the contexts chart (UCase(Messages(796))) redraws it (RenderChart); in the window's first mode
+        ''' (emn 0) the double click edits the title (OnTitleEdit).</summary>
         <Fact>
         Public Sub AssociationsThirdModeLabelClicksFollowTheWindowMode()
             InThirdMode(Sub(form)
@@ -538,6 +544,8 @@ Namespace GalleFen.Tests
                             GetType(GraphAnnotHotSpotEventArgs).GetField("_DoubleClick", Flags).SetValue(click, True)
                             Dim stack As String = FailureWithoutServer(raise).StackTrace
                             Assert.Contains("RenderChart", stack) : Assert.DoesNotContain("OnTitleEdit", stack)
+                            AppState.emn = 0
+                            Assert.Contains("OnTitleEdit", FailureWithoutServer(raise).StackTrace)
                         End Sub)
         End Sub
 
@@ -799,6 +807,35 @@ Namespace GalleFen.Tests
                 AppState.emn = 3 : AppState.eky = True
                 Dim failure = PickFailure(form.CategoryCombo, AppState.Messages(1309))
                 Assert.Contains("HandleActionClick", failure.StackTrace)
+            Finally
+                AppState.emn = mode : AppState.eky = eky
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's category list in the window's first mode (emn 0, as its load leaves it) runs the chart of
+        ''' the picked entry (HandleActionClick): the list entry Messages(363) loads its chart (LoadChartData, chart type 1),
+        ''' the sort pick's entry and UCase(Messages(322)) reload it as types 2 and 3 (ReloadChart), the contexts entries
+        ''' UCase(Messages(796)) and (890) draw load stages 1 and 2 (RenderChart), and the map entries RefreshView puts
+        ''' (858425909, 858425867) first drop their table; each reads the server, which is not here.</summary>
+        <Fact>
+        Public Sub AssociationsFirstModeCategoryPicksRunTheirCharts()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim mode As Integer = AppState.emn, eky As Boolean = AppState.eky
+            Try
+                AppState.emn = 0 : AppState.eky = True
+                form.SortCombo.Items.Add("SORTED") : form.SortCombo.SelectedIndex = form.SortCombo.Items.Count - 1
+                For Each pick In {Tuple.Create(AppState.Messages(363), "_chartType", 1, "LoadChartData"), Tuple.Create("SORTED", "_chartType", 2, "ReloadChart"),
+                                  Tuple.Create(UCase(AppState.Messages(322)), "_chartType", 3, "ReloadChart"), Tuple.Create(UCase(AppState.Messages(796)), "_loadStage", 1, "RenderChart"),
+                                  Tuple.Create(UCase(AppState.Messages(890)), "_loadStage", 2, "RenderChart")}
+                    Dim state = GetType(MainForm10).GetField(pick.Item2, Flags)
+                    state.SetValue(form, 0S)
+                    Assert.Contains(pick.Item4, PickFailure(form.CategoryCombo, pick.Item1).StackTrace)
+                    Assert.Equal(pick.Item3, CInt(state.GetValue(form)))
+                Next
+                For Each entry As String In {StringTable2.GetString(858425909), StringTable2.GetString(858425867)}
+                    Assert.Contains("DropTable", PickFailure(form.CategoryCombo, entry).StackTrace)
+                Next
             Finally
                 AppState.emn = mode : AppState.eky = eky
                 form.Dispose()
@@ -1183,7 +1220,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>MainForm10's export menu (RowContextMenu, which DragHandleButton opens) refuses the entry grid with
-        ''' fewer than ten rows; the records grid's menu (RowContextMenu2) saves that grid under its first item.</summary>
+        ''' fewer than ten rows; the records grid's menu (RowContextMenu2) saves that grid under its first and second items,
+        ''' and the entry grid's tools menu (ToolsContextMenu) saves the entry grid under its third and fourth.</summary>
         <Fact>
         Public Sub AssociationsGridMenusRefuseAShortEntryListAndSaveTheRecordsGrid()
             Dim form As MainForm10 = ShownAssociations()
@@ -1199,9 +1237,13 @@ Namespace GalleFen.Tests
                 Using answer As New Timer With {.Interval = 150}
                     AddHandler answer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.AcceptButton IsNot Nothing).ToList().ForEach(Sub(f) f.AcceptButton.PerformClick())
                     answer.Start()
-                    Invoke(form.RowContextMenu2, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu2.Items(0)))
+                    For Each save In {Tuple.Create(form.RowContextMenu2, 0, "858412929"), Tuple.Create(form.RowContextMenu2, 1, "858418190"),
+                                      Tuple.Create(form.ToolsContextMenu, 2, "858451948"), Tuple.Create(form.ToolsContextMenu, 3, "858418190")}
+                        Invoke(save.Item1, "OnItemClicked", New ToolStripItemClickedEventArgs(save.Item1.Items(save.Item2)))
+                        Assert.Equal({"entry" & vbTab & "n", "row" & vbTab & "1"}, File.ReadAllLines(IO.Path.Combine(folder, save.Item3)))
+                        File.Delete(IO.Path.Combine(folder, save.Item3))
+                    Next
                 End Using
-                Assert.Equal({"entry" & vbTab & "n", "row" & vbTab & "1"}, File.ReadAllLines(IO.Path.Combine(folder, "858412929")))
             Finally
                 form.Dispose()
             End Try
