@@ -626,7 +626,7 @@ Namespace GalleFen.Tests
         ''' radios (ComboReady set, as ChartForm.2 and ChartForm.15 leave it), the second radio opens the
         ''' original-data view's choice (InputForm), which shows the variable ekz(2) holds: its back clears it, and
         ''' with no variable chosen the first view stays; its OK takes the variable typed, and the view reads it
-        ''' from the work tables (LoadData; no server here).</summary>
+        ''' from the work tables (LoadData; no server here). The first radio goes back to the report's table (LoadReportTable).</summary>
         <Fact>
         Public Sub ChartWindowDataViewRadioOpensTheOriginalDataChoice()
             AppState.eky = True : AppState.ComboReady = True : AppState.SuppressToggle = False
@@ -645,6 +645,8 @@ Namespace GalleFen.Tests
                           Sub() failure = FailureWithoutServer(Sub() form.SecondRadioButton.Checked = True))
                 Assert.Equal("age", AppState.ekz(2))
                 Assert.Contains("LoadData", failure.StackTrace)
+                AppState.ComboReady = True : AppState.SuppressToggle = False
+                Assert.Contains("LoadReportTable", FailureWithoutServer(Sub() form.FirstRadioButton.Checked = True).StackTrace)
             End Using
             AppState.ComboReady = False : AppState.SuppressToggle = False : AppState.ekz(2) = String.Empty
         End Sub
@@ -729,7 +731,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>A pick in the legend list draws the plot, ALL DATA in 3-D and a cluster in 2-D; the plot first checks the
-        ''' typed "from" dimension and refuses an empty one.</summary>
+        ''' typed "from" dimension and refuses an empty one. The slideshow started over ALL DATA starts from no document,
+        ''' its title NO.</summary>
         <Fact>
         Public Sub LegendPickDrawsThePlotInThreeDForAllData()
             AppState.Messages(835) = "from"
@@ -741,6 +744,11 @@ Namespace GalleFen.Tests
                 form.LegendCombo.Items.Add("cluster 1") : form.LegendCombo.SelectedIndex = 1
                 Assert.Equal({"from"}, ShownBy(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.LegendCombo, {EventArgs.Empty})))
                 Assert.False(CBool(Field(form, "Is3dEnabled")))
+                form.LegendCombo.SelectedIndex = 0 : AppState.VarLoaded(13) = "" : SetField(form, "SelectionState", 1)
+                Raise(form, "HandleReset", form.ExportPdfButton, EventArgs.Empty)
+                form.RefreshTimer.Enabled = False
+                Assert.Equal(0, CInt(Field(form, "SelectionState")))
+                Assert.Equal(ChrW(78) & ChrW(79), form.GraphControl.PeString.MainTitle)
             End Using
         End Sub
 

@@ -127,7 +127,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The matrix format's search with no word and the word-pair format's with no target are refused
-        ''' alike: one message and no query.</summary>
+        ''' alike: one message and no query; so is the first scope's whole matrix with a word list on.</summary>
         <Fact>
         Public Sub CoOccurrenceSearchWithoutAWordOrATargetStopsBeforeTheQuery()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -151,6 +151,11 @@ Namespace GalleFen.Tests
                 Assert.Single(shown)
                 Assert.Equal(String.Empty, AppState.ekz(2))
                 Assert.Null(form.ResultsGrid.DataSource)
+                ' The whole matrix (the second format of the first scope) is refused while a word list is on.
+                form.FormatRadioTwo.Checked = True
+                Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
+                Assert.Null(failure)
+                form.FormatRadioOne.Checked = True
                 ' The same refusals with the target list off, and in the first format of the second scope
                 ' (ValidationCode 3): the lists off, or on with nothing chosen.
                 form.TargetCombo.Enabled = False
@@ -416,7 +421,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>MainForm10.42 and its twins show OK with the three options: the pick the user
-        ''' makes last, confirmed with OK, is the answer.</summary>
+        ''' makes last, confirmed with OK, is the answer (the first option answers 1).</summary>
         <Fact>
         Public Sub ChoiceWindowWithOkShownAnswersTheLastPickOnOk()
             Dim dialog As New MainForm2
@@ -430,6 +435,12 @@ Namespace GalleFen.Tests
             dialog.OkButton.PerformClick()
             Assert.Equal(2, CInt(AppState.ReadMode))
             Assert.True(dialog.IsDisposed)
+            dialog = New MainForm2
+            dialog.OkButton.Visible = True
+            dialog.Show()
+            dialog.FirstOption.PerformClick()
+            dialog.OkButton.PerformClick()
+            Assert.Equal(1, CInt(AppState.ReadMode))
         End Sub
 
         ''' <summary>In the word-pair format, picking the source (a mouse pick) once the word and the
@@ -482,8 +493,10 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>A word picked in the word list (LimitCombo) in the second format empties and turns off the source list
-        ''' and enables both run buttons; once the window is ready, a change of the mode radios runs their option handler,
-        ''' whose first read asks the radio through a hidden member name, so here its failure names that handler.</summary>
+        ''' and enables both run buttons, and in the first format empties the target list to look up the word's targets
+        ''' (no server here: the failure names the pick's handler); once the window is ready, a change of the mode radios
+        ''' runs their option handler, whose first read asks the radio through a hidden member name, so here its failure
+        ''' names that handler.</summary>
         <Fact>
         Public Sub CoOccurrenceWordPickAndModeRadiosRunTheirJobs()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -496,6 +509,9 @@ Namespace GalleFen.Tests
                 Assert.Empty(form.SourceCombo.Items)
                 Assert.False(form.SourceCombo.Enabled)
                 Assert.True(run.Enabled)
+                form.FormatRadioOne.Checked = True : form.TargetCombo.Items.Add("old")
+                Assert.Contains("UpdateSuggestions", FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.LimitCombo, {EventArgs.Empty})).StackTrace)
+                Assert.Empty(form.TargetCombo.Items)
                 AppState.FormReady = True
                 Try
                     Assert.Contains("OnOptionChecked", Record.Exception(Sub() form.ModeRadioOne.Checked = True).StackTrace)

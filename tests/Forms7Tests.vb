@@ -284,7 +284,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The word window leaves context words at the first click on another word mode: the mode
-        ''' is set up (its run-button caption) at once.</summary>
+        ''' is set up (its run-button caption) at once, the co-occurrences' too.</summary>
         <Fact>
         Public Sub WordWindowLeavesContextWordsAtTheFirstModeClick()
             AppState.UnitIndex = 1 : AppState.LoadMessages() : AppState.IsReady = True : AppState.ColumnCounter = 0
@@ -301,6 +301,13 @@ Namespace GalleFen.Tests
                         ' Its second ReloadSelection goes on to the missing database.
                     End Try
                     Assert.Equal(UCase(AppState.Messages(1516)), form.PreviewButton.Text)
+                    AppState.UiReady = True : AppState.ResetCode = 41
+                    Try
+                        ShownBy(Sub() form.CoOccurrenceMenuItem.PerformClick())
+                    Catch ex As Exception
+                        ' Its second ReloadSelection goes on to the missing database.
+                    End Try
+                    Assert.Equal(UCase(AppState.Messages(1412)) & StringTable2.GetText(858397869) & UCase(AppState.Messages(1134)), form.PreviewButton.Text)
                 End Using
             Finally
                 AppState.UiReady = False : AppState.ResetCode = 0 : AppState.ReadMode = 0 : AppState.LastKey = 0

@@ -87,7 +87,8 @@ Namespace GalleFen.Tests
         ''' <summary>Outside mode 2 the other gallery items run their jobs (GalleryForm.11): while the confirm button waits
         ''' each answers with its message; then the first item runs the first view (which reads the work tables), the
         ''' sixth the trend view (the analysis list's caption set first), the third the bubble chart (which refuses fewer
-        ''' than three periods), and the save and text-export items start from the work tables.</summary>
+        ''' than three periods), and the save and text-export items start from the work tables; with the selection option
+        ''' (RadioSlot05) on, the text export saves the grid through the save dialog instead.</summary>
         <Fact>
         Public Sub GalleryItemsRunTheirJobs()
             AppState.Messages(1149) = "first view" : AppState.Messages(1247) = "second view" : AppState.Messages(672) = "words" : AppState.Messages(667) = "other"
@@ -107,6 +108,8 @@ Namespace GalleFen.Tests
                 Assert.Equal("words", form.FormatComboBox.Text)
                 Assert.Contains("DataImportModule.ExportReport ", FailureWithoutServer(Sub() ClickItem(form, 6)).StackTrace)
                 Assert.Contains("ExportToTextFile", FailureWithoutServer(Sub() ClickItem(form, 9)).StackTrace)
+                form.GetRadioSlot05.Checked = True
+                Assert.Equal({"DialogForm"}, ShownBy(Sub() ClickItem(form, 9)))   ' Mono's save dialog (CommonDialog.DialogForm)
             End Using
         End Sub
 

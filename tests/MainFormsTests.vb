@@ -635,7 +635,7 @@ Namespace GalleFen.Tests
 
         ''' <summary>The entry grid's item 1742 outside the word-document view shows the term dialog with the row's entry
         ''' (the caller leaves it in ekz(12), its mode in ekz(11); the twin branch copies it into ekz(10)), not the term an
-        ''' earlier dialog left in ekz(10).</summary>
+        ''' earlier dialog left in ekz(10); with no word picked yet it refuses with message 1739.</summary>
         <Fact>
         Public Sub AssociationsGridEntryItemShowsTheRowsEntry()
             Dim form As MainForm10 = ShownAssociations(), shown As String = Nothing
@@ -644,6 +644,7 @@ Namespace GalleFen.Tests
                 table.Columns.Add("entry") : table.Rows.Add("first") : table.Rows.Add("second")
                 form.EntryGrid.DataSource = table
                 form.EntryGrid.CurrentCell = form.EntryGrid.Rows(1).Cells(0)
+                Assert.Equal({AppState.Messages(1739)}, ShownBy(Sub() Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1)))))
                 ' A word picked (MainForm10.11), a variable chosen, and the term an earlier dialog (EditSelectedEntry) left.
                 form.ToolsContextMenu.Items(0).Text &= "WORD"
                 AppState.ekz(2) = "variable" : AppState.AnalysisMode = 1 : AppState.ekz(10) = "first"
@@ -995,7 +996,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>In the fifth mode's per-record list a click on a record opens the chart window with its row, each value
-        ''' where it stands, on an Italian system too (the grid holds the numbers its table read).</summary>
+        ''' where it stands, on an Italian system too (the grid holds the numbers its table read); under the list's fourth
+        ''' entry the window is asked for its other chart kind.</summary>
         <Fact>
         Public Sub AssociationsRecordClickChartsTheRowInTheChartWindow()
             Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
@@ -1023,6 +1025,9 @@ Namespace GalleFen.Tests
                     ReadChartOpenedBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart) first = chart.GetPegoControl().PeData.Y(0, 0))
                     Assert.Equal(2.5, first, 3)
+                    form.FilterComboBox.Items.Add(StringTable2.GetString(858426093)) : form.FilterComboBox.SelectedIndex = 2
+                    Dim failure As Exception = WindowFailureWithoutServer(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0)))
+                    Assert.Contains("RenderDataChart", failure.ToString())
                 End Using
             Finally
                 AppState.CurrentMode = 0
@@ -1073,8 +1078,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>MainForm10's first option asked again and its selection closed with no answer (Alt+F4; it has no close
-        ''' box) computes nothing and leaves the option unchecked, as back does, though the pick of the first ask (the cosine
-        ''' pairs, looked up with no server here) was left behind.</summary>
+        ''' box) computes nothing and leaves the option unchecked, as back does, though the pick of an earlier ask (the cosine
+        ''' pairs, or under the selection's second option the pairs, looked up with no server here) was left behind.</summary>
         <Fact>
         Public Sub AssociationsFirstOptionClosedWithoutAnswerComputesNothingAfterAnEarlierPick()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -1082,20 +1087,24 @@ Namespace GalleFen.Tests
             Try
                 AppState.ShowForm = True : AppState.CanRun = True
                 Using answer As New Timer With {.Interval = 50}
+                    Dim pairs As Boolean
                     AddHandler answer.Tick, Sub()
                                                 Dim selection = Application.OpenForms.OfType(Of SelectionDialog)().FirstOrDefault()
-                                                If selection IsNot Nothing AndAlso selection.Modal Then answer.Stop() : selection.OkButton.PerformClick()
+                                                If selection IsNot Nothing AndAlso selection.Modal Then answer.Stop() : selection.SecondOption.Checked = pairs : selection.OkButton.PerformClick()
                                             End Sub
-                    answer.Start()
-                    Assert.Contains("ProcessRequest", FailureWithoutServer(Sub() form.GetFirstRadio.Checked = True).StackTrace)
+                    For Each pairs In {False, True}
+                        answer.Start()
+                        Assert.Contains("ProcessRequest", FailureWithoutServer(Sub() form.GetFirstRadio.Checked = True).StackTrace)
+                        Assert.Equal(pairs, AppState.UsePairMode)
+                        form.GetFirstRadio.Checked = False : AppState.CanRun = True
+                    Next
                 End Using
-                form.GetFirstRadio.Checked = False : AppState.CanRun = True
                 Dim shown As String() = Nothing
                 Assert.Null(Record.Exception(Sub() shown = ShownBy(Sub() form.GetFirstRadio.Checked = True)))
                 Assert.Equal({"SelectionDialog"}, shown)
                 Assert.False(form.GetFirstRadio.Checked)
             Finally
-                AppState.ShowForm = False : AppState.CanRun = False : AppState.ReadMode = 0
+                AppState.ShowForm = False : AppState.CanRun = False : AppState.ReadMode = 0 : AppState.UsePairMode = False
                 form.Dispose()
             End Try
         End Sub
