@@ -184,6 +184,7 @@ Namespace GalleFen.Tests
             Dim saved As Boolean = AppState.HasError, completed As Boolean = AppState._setupCompleted
             Dim closedByOk As Boolean = False
             Try
+                AppState.HasError = False   ' the export tests leave it set
                 Dim opened = OpenedBy(Sub() AppState.CheckLicenseOnStartup(Nothing),
                                       Sub(f)
                                           Dim notice = TryCast(f, SetupForm)
@@ -385,7 +386,8 @@ Namespace GalleFen.Tests
                 Using form As MainForm8 = NewMainForm(1)
                     ClickOn(form.GetLabMenu1Button)
                     Dim folders As Integer() = {858362062, 858362078, 858362030, 858362046, 858361998, 858362014}
-                    For pick As Integer = 0 To 5
+                    ' The first language's folder: CallerReadsTests.DemoCorpusChosenInMainFormEightIsLookedForInItsLanguageFolder.
+                    For pick As Integer = 1 To 5
                         Dim shown As String = Nothing
                         OpenedBy(Sub() ClickOn(form.LegendLabel),
                                  Sub(f)
