@@ -38,6 +38,17 @@ Namespace GalleFen.Tests
             Return opened
         End Function
 
+        ' As OpenedBy, answering the window through the button picked, which must close it.
+        Private Shared Function ClosedThrough(action As Action, button As Func(Of Form, Button)) As List(Of String)
+            Dim closed As Boolean
+            Dim opened As List(Of String) = OpenedBy(action, Sub(f)
+                                                                 button(f).PerformClick()
+                                                                 closed = Not f.Visible
+                                                             End Sub)
+            Assert.True(closed)
+            Return opened
+        End Function
+
         ''' <summary>The analysis entry (FormNumber 4) counts the rows of the query of the chosen analysis
         ''' type before it goes on (fewer than 20 stop it), as the chart window's OK counts the same four
         ''' queries (MainForm9.7); with no server here the reader that counts is seen in the failure.</summary>
@@ -240,13 +251,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AboutItemOpensTheAboutWindow()
             Using form As MainForm8 = NewMainForm(1)
-                Dim closed As Boolean
-                Assert.Contains("AboutForm", OpenedBy(Sub() form.SetMenuItem09.PerformClick(),
-                                                      Sub(f)
-                                                          DirectCast(f, AboutForm).OkButton.PerformClick()
-                                                          closed = Not f.Visible
-                                                      End Sub))
-                Assert.True(closed)
+                Assert.Contains("AboutForm", ClosedThrough(Sub() form.SetMenuItem09.PerformClick(), Function(f) DirectCast(f, AboutForm).OkButton))
             End Using
         End Sub
 
@@ -254,13 +259,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ProjectsItemOpensTheProjectGrid()
             Using form As MainForm8 = NewMainForm(1)
-                Dim closed As Boolean
-                Assert.Contains("FormSelGrid", OpenedBy(Sub() form.TopMenu1Item2.PerformClick(),
-                                                        Sub(f)
-                                                            DirectCast(f, FormSelGrid).OkButton.PerformClick()
-                                                            closed = Not f.Visible
-                                                        End Sub))
-                Assert.True(closed)
+                Assert.Contains("FormSelGrid", ClosedThrough(Sub() form.TopMenu1Item2.PerformClick(), Function(f) DirectCast(f, FormSelGrid).OkButton))
             End Using
         End Sub
 
@@ -309,13 +308,7 @@ Namespace GalleFen.Tests
                     ' earlier choice's segments are discarded with their count.
                     Assert.Equal({"FormSegmenter"}, OpenedBy(Sub() ClickOn(form.HoverLabel)).ToArray())
                     ' Its back button closes it the same way.
-                    Dim closed As Boolean
-                    Assert.Equal({"FormSegmenter"}, OpenedBy(Sub() ClickOn(form.HoverLabel),
-                                                             Sub(f)
-                                                                 DirectCast(f, FormSegmenter).BackButton.PerformClick()
-                                                                 closed = Not f.Visible
-                                                             End Sub).ToArray())
-                    Assert.True(closed)
+                    Assert.Equal({"FormSegmenter"}, ClosedThrough(Sub() ClickOn(form.HoverLabel), Function(f) DirectCast(f, FormSegmenter).BackButton).ToArray())
                     ' Mode one's own-corpus option asks for the file and its language in FormTabDemo and goes on the
                     ' same way; this later open in the session settles the language again from the new choice.
                     ClickOn(form.GetLabMenu1Button)
@@ -434,13 +427,7 @@ Namespace GalleFen.Tests
                                                                              End Sub).ToArray())
                     IO.File.Delete(dataset)
                     Assert.Equal({"FormTabDemo"}, OpenedBy(Sub() ClickOn(form.ResetLabel)).ToArray())
-                    Dim closed As Boolean
-                    Assert.Equal({"FormTabDemo"}, OpenedBy(Sub() ClickOn(form.ResetLabel),
-                                                           Sub(f)
-                                                               DirectCast(f, FormTabDemo).BackButton.PerformClick()
-                                                               closed = Not f.Visible
-                                                           End Sub).ToArray())
-                    Assert.True(closed)
+                    Assert.Equal({"FormTabDemo"}, ClosedThrough(Sub() ClickOn(form.ResetLabel), Function(f) DirectCast(f, FormTabDemo).BackButton).ToArray())
                 End Using
             Finally
                 AppState.ReadMode = 0 : AppState.FormNumber = 0 : AppState.LanguageId = 0
@@ -643,15 +630,13 @@ Namespace GalleFen.Tests
         Public Sub GraphEntryItemOpensTheEntryDialogInEditModeThree()
             Using form As MainForm8 = NewMainForm(1)
                 ClickOn(form.GetLabMenu1Button)
-                Dim mode As Integer = -1, closed As Boolean
-                Assert.Equal({"AddEntryDialog"}, OpenedBy(Sub() form.TopMenu2Item5.PerformClick(),
-                                                          Sub(f)
-                                                              mode = AppState.EditMode
-                                                              DirectCast(f, AddEntryDialog).OkButton.PerformClick()
-                                                              closed = Not f.Visible
-                                                          End Sub).ToArray())
+                Dim mode As Integer = -1
+                Assert.Equal({"AddEntryDialog"}, ClosedThrough(Sub() form.TopMenu2Item5.PerformClick(),
+                                                               Function(f)
+                                                                   mode = AppState.EditMode
+                                                                   Return DirectCast(f, AddEntryDialog).OkButton
+                                                               End Function).ToArray())
                 Assert.Equal(3, mode)
-                Assert.True(closed)
                 Assert.Equal(0, CInt(AppState.EditMode))
                 Assert.Equal(1, CInt(AppState.FormNumber))
                 AppState.ReadMode = 0

@@ -797,34 +797,21 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>MainForm10's category list (CategoryCombo, in the third mode's header panel, which the second option
-        ''' opens) answers a pick as the gallery's items do after setting it (HandleActionClick(CategoryCombo)): its
-        ''' Messages(1309) entry reads the variables for the map.</summary>
-        <Fact>
-        Public Sub AssociationsCategoryListPickRunsTheChosenChart()
-            Dim form As MainForm10 = ShownAssociations()
-            Dim mode As Integer = AppState.emn, eky As Boolean = AppState.eky
-            Try
-                AppState.emn = 3 : AppState.eky = True
-                Dim failure = PickFailure(form.CategoryCombo, AppState.Messages(1309))
-                Assert.Contains("HandleActionClick", failure.StackTrace)
-            Finally
-                AppState.emn = mode : AppState.eky = eky
-                form.Dispose()
-            End Try
-        End Sub
-
-        ''' <summary>MainForm10's category list in the window's first mode (emn 0, as its load leaves it) runs the chart of
-        ''' the picked entry (HandleActionClick): the list entry Messages(363) loads its chart (LoadChartData, chart type 1),
+        ''' <summary>MainForm10's category list (CategoryCombo) answers a pick as the gallery's items do after setting it
+        ''' (HandleActionClick(CategoryCombo)): in the third mode's header panel, which the second option opens, its
+        ''' Messages(1309) entry reads the variables for the map; in the window's first mode (emn 0, as its load leaves it)
+        ''' it runs the chart of the picked entry: the list entry Messages(363) loads its chart (LoadChartData, chart type 1),
         ''' the sort pick's entry and UCase(Messages(322)) reload it as types 2 and 3 (ReloadChart), the contexts entries
         ''' UCase(Messages(796)) and (890) draw load stages 1 and 2 (RenderChart), and the map entries RefreshView puts
         ''' (858425909, 858425867) first drop their table; each reads the server, which is not here.</summary>
         <Fact>
-        Public Sub AssociationsFirstModeCategoryPicksRunTheirCharts()
+        Public Sub AssociationsCategoryPicksRunTheirCharts()
             Dim form As MainForm10 = ShownAssociations()
             Dim mode As Integer = AppState.emn, eky As Boolean = AppState.eky
             Try
-                AppState.emn = 0 : AppState.eky = True
+                AppState.emn = 3 : AppState.eky = True
+                Assert.Contains("HandleActionClick", PickFailure(form.CategoryCombo, AppState.Messages(1309)).StackTrace)
+                AppState.emn = 0
                 form.SortCombo.Items.Add("SORTED") : form.SortCombo.SelectedIndex = form.SortCombo.Items.Count - 1
                 For Each pick In {Tuple.Create(AppState.Messages(363), "_chartType", 1, "LoadChartData"), Tuple.Create("SORTED", "_chartType", 2, "ReloadChart"),
                                   Tuple.Create(UCase(AppState.Messages(322)), "_chartType", 3, "ReloadChart"), Tuple.Create(UCase(AppState.Messages(796)), "_loadStage", 1, "RenderChart"),
