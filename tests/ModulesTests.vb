@@ -212,13 +212,14 @@ Public Class ModulesTests
     <Fact>
     Public Sub StandardizeAndClassify_SpreadsTheSevenBandsOverTheWholeRange()
         ' ChartForm.28 / ChartConfigurator.6: an ItemCount x ItemCount matrix, seven bands.
-        AppState.ItemCount = 2
-        Dim x(2, 2) As Double, y(2, 2) As Double, z(2, 2) As Short, upper(7) As Double, lower(7) As Double
-        x(1, 1) = 0 : x(1, 2) = 1 : x(2, 1) = 2 : x(2, 2) = 3
+        ' Values 0 to 6 fall one in each band, top band coded 1.
+        AppState.ItemCount = 3
+        Dim x(3, 3) As Double, y(3, 3) As Double, z(3, 3) As Short, upper(7) As Double, lower(7) As Double
+        x(1, 1) = 0 : x(1, 2) = 1 : x(1, 3) = 2 : x(2, 1) = 3 : x(2, 2) = 4 : x(2, 3) = 5 : x(3, 1) = 6 : x(3, 2) = 3 : x(3, 3) = 3
         ReportBuilder.StandardizeAndClassify(x, 1.0, y, 7S, upper, lower, z, 0.0)
-        Assert.Equal(y(2, 2), upper(7), 10)
-        Assert.Equal(3 / Math.Sqrt(5), upper(7), 10)
-        Assert.Equal(New Short() {7, 5, 3, 1}, New Short() {z(1, 1), z(1, 2), z(2, 1), z(2, 2)})
+        Assert.Equal(y(3, 1), upper(7), 10)
+        Assert.Equal(3 / Math.Sqrt(28 / 9), upper(7), 10)
+        Assert.Equal(New Short() {7, 6, 5, 4, 3, 2, 1, 4, 4}, New Short() {z(1, 1), z(1, 2), z(1, 3), z(2, 1), z(2, 2), z(2, 3), z(3, 1), z(3, 2), z(3, 3)})
     End Sub
 
     <Fact>
@@ -271,9 +272,9 @@ Public Class ModulesTests
     <Fact>
     Public Sub CosineSimilarity_UsesTheSharedElements_AndPercentileRankCountsTiesHalf()
         ' AnalysisForm / MainForm10.36.
-        Assert.Equal(1 / Math.Sqrt(2), ReportBuilder.CosineSimilarity(New List(Of Double) From {1, 0, 5}, New List(Of Double) From {1, 1}), 10)
+        Assert.Equal(2 / Math.Sqrt(5), ReportBuilder.CosineSimilarity(New List(Of Double) From {1, 0, 5}, New List(Of Double) From {2, 1}), 10)
         Assert.True(Double.IsNaN(ReportBuilder.CosineSimilarity(New List(Of Double) From {0, 0}, New List(Of Double) From {1, 1})))
-        Assert.Equal(50D, ReportBuilder.PercentileRank(New Integer() {1, 2, 2, 3}, 2))
+        Assert.Equal(40D, ReportBuilder.PercentileRank(New Integer() {1, 2, 2, 3, 4}, 2))
     End Sub
 
     <Fact>
@@ -296,11 +297,13 @@ Public Class ModulesTests
         AppState.UseDotProduct = False
         ReportBuilder.ComputeCrossProducts(2, 2, x, r)
         Assert.Equal(1 / Math.Sqrt(2), r(1, 2), 10)
+        ' The diagonal stays 0, so MainForm9.8's nearest rows never list a row as its own.
+        Assert.Equal(0.0, r(1, 1))
         Dim dot(2, 2) As Double
         AppState.UseDotProduct = True
         ReportBuilder.ComputeCrossProducts(2, 2, x, dot)
         AppState.UseDotProduct = False
-        Assert.Equal(2.0, dot(1, 2))
+        Assert.Equal(2.0, dot(1, 2)) : Assert.Equal(0.0, dot(1, 1))
         Dim p(2, 2) As Double, dist(2, 2) As Double
         p(1, 1) = 1 : p(1, 2) = 2 : p(2, 1) = 4 : p(2, 2) = 6
         ReportBuilder.EuclideanDistanceMatrix(2, 2, p, dist)
@@ -339,11 +342,16 @@ Public Class ModulesTests
         ' DataBootstrap.5: when ResolveName leaves the word whole, ResolveLongName with its length.
         Dim st As StringTable = Stemmer(New Dictionary(Of String, String()) From {
             {"s_Main", {"es"}}, {"s_Affixes", {"#a", "#b", "#c", "#d", "#e", "#f", "#g", "#h", "#i", "#j", "ita"}},
-            {"s_Separators", {"-"}}, {"s_Grade3", {"xy"}}})
+            {"s_Separators", {"-"}}, {"s_Grade8", {"pq"}}, {"s_Grade7", {"rs"}}, {"s_Grade6", {"tu"}}, {"s_Grade5", {"vw"}},
+            {"s_Grade4", {"yz"}}, {"s_Grade3", {"xy"}}, {"s_Grade2", {"kl"}}})
         Dim stem As String = Nothing
         st.ResolveLongName("cases", 5, stem) : Assert.Equal("cas", stem)
         st.ResolveLongName("bonita", 6, stem) : Assert.Equal("bon-", stem)
         st.ResolveLongName("abcxy", 3, stem) : Assert.Equal("abc", stem)
+        ' Grade 8 tries every table from the eighth down to the second.
+        For Each ending As String In {"pq", "rs", "tu", "vw", "yz", "xy", "kl"}
+            st.ResolveLongName("abcdef" & ending, 8, stem) : Assert.Equal("abcdef", stem)
+        Next
         ' A grade below 1 skips the grade tables.
         st.ResolveLongName("abcxy", 0, stem) : Assert.Equal("abcxy", stem)
     End Sub
@@ -372,6 +380,25 @@ Public Class ModulesTests
         ' Turned back: each word loads on one axis only.
         Assert.True(Math.Min(Math.Abs(m(1, 1)), Math.Abs(m(1, 2))) < 0.01)
         Assert.True(Math.Min(Math.Abs(m(3, 1)), Math.Abs(m(3, 2))) < 0.01)
+        ' Words at uneven angles: no grid angle gives the rows, at unit length, a higher varimax
+        ' criterion than the turn found.
+        Dim uneven(,) As Double = {{0, 0, 0}, {0, 1, 0.2}, {0, 0.8, 0.3}, {0, 0.1, 0.9}, {0, 0.3, 1}, {0, 0.6, 0.5}}
+        Dim turned(5, 2) As Double
+        Array.Copy(uneven, turned, uneven.Length)
+        ReportBuilder.Varimax(2, 5, turned)
+        Dim criterion As Func(Of Double(,), Double, Double) =
+            Function(a, angle)
+                Dim fourth As Double = 0, first As Double = 0, second As Double = 0
+                For r As Integer = 1 To 5
+                    Dim length As Double = Math.Sqrt(a(r, 1) ^ 2 + a(r, 2) ^ 2)
+                    Dim p As Double = (a(r, 1) * Math.Cos(angle) + a(r, 2) * Math.Sin(angle)) / length
+                    Dim q As Double = (a(r, 2) * Math.Cos(angle) - a(r, 1) * Math.Sin(angle)) / length
+                    fourth += p ^ 4 + q ^ 4 : first += p ^ 2 : second += q ^ 2
+                Next
+                Return 5 * fourth - first ^ 2 - second ^ 2
+            End Function
+        Dim best As Double = Enumerable.Range(0, 15708).Max(Function(t) criterion(uneven, t / 10000.0))
+        Assert.True(criterion(turned, 0) >= best - 0.000000001, $"{criterion(turned, 0)} < {best}")
     End Sub
 
     <Fact>
