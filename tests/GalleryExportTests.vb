@@ -113,7 +113,8 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>After a subset has taken the unchecked words' columns out of the grid's table (FilterColumns, before its
+        ''' <summary>After a subset has taken the unchecked words' columns out of the grid's table, and the rows left with
+        ''' no word, but not one that keeps a single occurrence (FilterColumns, before its
         ''' first statement), the back button leaves the list with the table's words, so a next subset gets as far as the
         ''' first did (with no server here, its first statement) instead of failing on a column already taken out.</summary>
         <Fact>
@@ -135,6 +136,7 @@ Namespace GalleFen.Tests
                 For Each word In words
                     table.Rows.Add(word, 1, 2, 3, 4, 5)
                 Next
+                table.Rows.Add("only epsilon", 0, 0, 0, 0, 7) : table.Rows.Add("one alpha", 1, 0, 0, 0, 0)
                 form.DataGrid.DataSource = table
                 Dim confirm As Control = ConfirmButton(form)
                 closer.Start()
@@ -142,6 +144,7 @@ Namespace GalleFen.Tests
                 Try
                     form.SeriesListView.Items(4).Checked = False
                     Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
+                    Assert.Equal(words.Concat({"one alpha"}), table.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row(0))))
                     form.PreviousButton.Enabled = True   ' as the subset's end turns it on (GalleryForm.5), past the server here
                     Run(form.PreviousButton, GetType(Control), "OnClick", EventArgs.Empty)
                     form.SeriesListView.Items(3).Checked = False

@@ -331,6 +331,14 @@ Namespace GalleFen.Tests
                 ' It disables the group the lock keeps; the lock stays within reach, to be lifted there.
                 Assert.False(form.ThirdGroupBox.Enabled)
                 Assert.True(form.LockCheckBox.Enabled)
+                ' Another tab enables it again only with the lock lifted (the first tab's own steps then read the tables).
+                form.LockCheckBox.Checked = True
+                Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0)
+                Assert.False(form.ThirdGroupBox.Enabled)
+                form.LockCheckBox.Checked = False
+                form.MainTabControl.SelectedIndex = 2
+                Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0)
+                Assert.True(form.ThirdGroupBox.Enabled)
                 form.Close()
             End Using
         End Sub

@@ -304,6 +304,7 @@ Namespace GalleFen.Tests
                 form.Show()
 
                 Assert.Same(form.GetTabPage2(), form.GetTabControl1().SelectedTab)
+                Assert.Equal(2, form.GetTabControl1().TabPages.Count)   ' the third tab is for the locked analysis only
                 Assert.False(form.GetDataGridView2().Visible)
                 Assert.False(form.GetDataGridView3().Visible)
             End Using
