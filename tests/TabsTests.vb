@@ -80,21 +80,21 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The pie button of that window turns the row its caller handed on into a pie of
-        ''' shares of the row's total.</summary>
+        ''' shares of the row's total, a category with no occurrence among them.</summary>
         <Fact>
         Public Sub PieButtonShowsTheFrequenciesAsShares()
             SetTargetChartInput()
             AppState.InputKind = 0
-            AppState.ChartValues = {"", "2", "3", "5"}
+            AppState.ChartValues = {"", "2", "0", "8"}
             AppState.ChartVarNames = {"", "a", "b", "c"}
             AppState.ekz(7) = "genres"
-            Using form As New FormTabCharts()
+            Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
                 form.CmdPie.PerformClick()
 
                 Dim pie = form.GetPepcoControl()
                 Assert.Equal(3, pie.PeData.Points)
                 Assert.Equal(0.2, pie.PeData.X(0, 0), 6)
-                Assert.Equal(0.5, pie.PeData.X(0, 2), 6)
+                Assert.Equal(0.8, pie.PeData.X(0, 2), 6)
                 Assert.Equal("c", pie.PeString.PointLabels(2))
                 Assert.Equal("GENRES", pie.PeString.MainTitle)
             End Using
