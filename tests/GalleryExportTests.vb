@@ -168,14 +168,14 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The facet chart and the word map accept positions up to the factor count their boxes are filled to
+        ''' <summary>The facet chart and the word map accept positions from 1 up to the factor count their boxes are filled to
         ''' (GalleryForm.5) and goes on to its statements, as ChartForm.18's twin checks the same boxes.</summary>
         <Fact>
         Public Sub FacetChartAcceptsPositionsUpToTheFactorCount()
             AppState.FactorCount = 3
             Try
                 Using form As New GalleryForm()
-                    form.LegendComboBox.Text = "2" : form.MarkerComboBox.Text = "3"
+                    form.LegendComboBox.Text = "1" : form.MarkerComboBox.Text = "3"
                     Assert.Contains("ExecuteSql", FailureWithoutServer(Sub() Run(form, GetType(GalleryForm), "BuildGraph")).StackTrace)
                     ' The word map of the same boxes (PlotResults, which GalleryForm.5 runs right after filling them) goes on too.
                     AppState.CustomModeEnabled = True
