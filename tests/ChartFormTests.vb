@@ -588,6 +588,12 @@ Namespace GalleFen.Tests
                     Assert.Equal({AppState.Messages(919)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     form.QuaternaryComboBox.Text = "5,0"
                     Assert.Equal({StringTable2.awk(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    ' "From" must be below "to"; from the first dimension it goes on to read its table.
+                    form.TertiaryComboBox.Text = "2" : form.QuaternaryComboBox.Text = "2"
+                    Assert.Equal({StringTable2.awk(858416618)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    form.TertiaryComboBox.Text = "1"
+                    Assert.Contains("StartBubbleSort", FailureWithoutServer(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)).StackTrace)
+                    form.QuaternaryComboBox.Text = "5,0"
                     form.CB_UPDATER_Situation.Items.Add(AppState.Messages(266)) : form.CB_UPDATER_Situation.SelectedIndex = 1
                     Assert.Equal({StringTable2.GetText(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                 End Using
