@@ -543,6 +543,7 @@ Namespace GalleFen.Tests
                 builder.gvSelCols.Rows(0).Cells(1).Value = "858274867"
                 OpenedBy(Sub() builder.btnExportExcel.PerformClick())
                 Assert.StartsWith("858276012text " & token, builder.txtOutput.Text)
+                Assert.False(builder.BtnEleventh.Enabled)   ' screening waits until the word is accepted
                 builder.Close()
             End Using
         End Sub
