@@ -343,7 +343,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>With the linear view chosen, each slideshow step shows each category's share of the
-        ''' documents counted so far on the 2-D chart, in place of the 3-D bars.</summary>
+        ''' documents counted so far on the 2-D chart, in place of the 3-D bars, and underlines the category the step counted.</summary>
         <Fact>
         Public Sub SlideshowTickInTheLinearViewShowsEachCategorysShareOnThe2DChart()
             Using form As ChartForm = ShownWithoutLoad()
@@ -355,6 +355,8 @@ Namespace GalleFen.Tests
                 Assert.Equal(0.5, CDbl(form.GraphControl.PeData.Z(0, 0)))
                 Assert.Equal(0.5, CDbl(form.GraphControl.PeData.Z(0, 1)))
                 Assert.Equal("A: " & Format(50, "0.00") & "%", form.GraphControl.PeAnnotation.Graph.Text(0))
+                Assert.False(form.GraphControl.PeAnnotation.Graph.Underline(0))
+                Assert.True(form.GraphControl.PeAnnotation.Graph.Underline(1))   ' B, counted in this step
             End Using
         End Sub
 
@@ -398,8 +400,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The gallery's fourteen items (GalleryPanel1, ChartForm.30) each run their job: the tables tool (the first
-        ''' under the counts view, from the work tables; the twelfth puts the trend view, Messages(672), in the mode list
-        ''' and draws its chart, which refuses an empty period), the grid's reload, the mode button's trend run (refused
+        ''' under the counts view, from the work tables, the save button left on; the twelfth puts the trend view, Messages(672),
+        ''' in the mode list and draws its chart, which refuses an empty period), the grid's reload, the mode button's trend run (refused
         ''' below three dimensions), the report, the matrix, the chart type's first entry, the tabs' import and dictionary
         ''' views, the report export (refused without its table; the tenth refuses under elr(13) 3), the export button, the
         ''' generated report and the run (refused while locked); each reads the work tables or stops at its refusal.</summary>
@@ -421,6 +423,7 @@ Namespace GalleFen.Tests
                     form.RefreshTimer.Enabled = True
                     Assert.Contains("TablesToolClick", FailureWithoutServer(Sub() click(0)).StackTrace)
                     Assert.False(form.RefreshTimer.Enabled)
+                    Assert.True(form.SaveButton.Enabled)
                     form.RefreshTimer.Enabled = True
                     Assert.Equal({"from"}, ShownBy(Sub() click(11)))
                     Assert.False(form.RefreshTimer.Enabled)
@@ -575,7 +578,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The bubble chart of two dimensions reads the typed "to" dimension as its range checks do: a number
-        ''' run into another is refused by the range, and the last dimension typed with a comma is refused as the last.</summary>
+        ''' run into another is refused by the range, and the last dimension typed with a comma is refused as the last; the
+        ''' counts view's bubble chart (RunBubbleAnalysis) refuses the last too, and a "to" equal to the "from".</summary>
         <Fact>
         Public Sub BubbleChartReadsTheTypedToDimensionAsItsRangeChecksDo()
             AppState.DimensionCount = 5
@@ -596,6 +600,8 @@ Namespace GalleFen.Tests
                     form.QuaternaryComboBox.Text = "5,0"
                     form.CB_UPDATER_Situation.Items.Add(AppState.Messages(266)) : form.CB_UPDATER_Situation.SelectedIndex = 1
                     Assert.Equal({StringTable2.GetText(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    form.QuaternaryComboBox.Text = "1"
+                    Assert.Equal({StringTable2.GetText(858416618)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                 End Using
             Finally
                 AppState.DimensionCount = 0

@@ -180,6 +180,9 @@ Namespace GalleFen.Tests
                     ' The word map of the same boxes (PlotResults, which GalleryForm.5 runs right after filling them) goes on too.
                     AppState.CustomModeEnabled = True
                     Assert.Contains("TableExists", FailureWithoutServer(Sub() form.PlotResults()).StackTrace)
+                    form.LegendComboBox.Text = "3" : form.MarkerComboBox.Text = "1"
+                    Assert.Contains("ExecuteSql", FailureWithoutServer(Sub() Run(form, GetType(GalleryForm), "BuildGraph")).StackTrace)
+                    Assert.Contains("TableExists", FailureWithoutServer(Sub() form.PlotResults()).StackTrace)
                 End Using
             Finally
                 AppState.FactorCount = 0 : AppState.CustomModeEnabled = False
@@ -187,7 +190,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The gallery's bubble chart reads its typed "to" box with Val as the results window's does: "5,0" is
-        ''' the fifth dimension, refused as the last one.</summary>
+        ''' the fifth dimension, refused as the last one; a "to" equal to the "from" is refused too.</summary>
         <Fact>
         Public Sub GalleryBubbleChartReadsTheTypedToDimensionAsItsRangeChecksDo()
             AppState.DimensionCount = 5
@@ -195,6 +198,8 @@ Namespace GalleFen.Tests
                 Using form As New GalleryForm()
                     form.LegendComboBox.Text = " 2" : form.MarkerComboBox.Text = "5,0"
                     Assert.Equal({StringTable2.awk(858416595) & Str(5)}, ShownBy(Sub() form.ShowBubbleChart()))
+                    form.MarkerComboBox.Text = "2"   ' "from" must be below "to"
+                    Assert.Equal({" !"}, ShownBy(Sub() form.ShowBubbleChart()))
                 End Using
             Finally
                 AppState.DimensionCount = 0
@@ -279,6 +284,27 @@ Namespace GalleFen.Tests
                 Assert.False(form.ItemsView.Items(1).Checked)
                 Assert.False(form.ItemsView.Enabled)
                 Assert.True(AppState.ItemCheckEnabled)
+            End Using
+        End Sub
+
+        ''' <summary>A second checked word makes the pair, whose tokens are its two words in the list's order, and runs the
+        ''' pair's report (with no server here, its reader is seen in the failure), the list locked while it runs.</summary>
+        <Fact>
+        Public Sub SecondCheckedWordRunsThePairsReport()
+            Using form As New GalleryForm()
+                AppState.Tokens = New String(16) {}
+                form.GetRadioSlot04.Checked = False
+                form.ItemsView.Items.Add("alpha")
+                form.ItemsView.Items.Add("beta")
+                AppState.ItemCheckEnabled = True
+                form.ItemsView.Items(1).Checked = True
+                Try
+                    Assert.Contains("RunReport", FailureWithoutServer(Sub() form.ItemsView.Items(0).Checked = True).StackTrace)
+                    Assert.Equal({"alpha", "beta"}, {AppState.Tokens(1), AppState.Tokens(2)})
+                    Assert.False(form.ItemsView.Enabled)
+                Finally
+                    AppState.ViewMode = 0   ' put back, as the program does before MainForm10 takes input again
+                End Try
             End Using
         End Sub
 
