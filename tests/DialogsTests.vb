@@ -127,7 +127,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The matrix format's search with no word and the word-pair format's with no target are refused
-        ''' alike: one message and no query; so is the first scope's whole matrix with a word list on.</summary>
+        ''' alike: one message and no query; so is the first scope's whole matrix with a word list on. With all given it goes on.</summary>
         <Fact>
         Public Sub CoOccurrenceSearchWithoutAWordOrATargetStopsBeforeTheQuery()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -169,6 +169,18 @@ Namespace GalleFen.Tests
                 Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
                 Assert.Null(failure)
                 Assert.Equal(String.Empty, AppState.ekz(2))
+                ' With the target and the source chosen too it goes on to its query (no server here); the first scope
+                ' refuses it while the target list is off, and its whole matrix while the word list alone is on.
+                For Each list As ComboBox In {form.TargetCombo, form.SourceCombo}
+                    list.Items.Add("word") : list.SelectedIndex = 0
+                Next
+                Assert.Contains("LoadTable", FailureWithoutServer(Sub() ClickOn(run)).StackTrace)
+                form.ScopeRadioOne.Checked = True : form.TargetCombo.Enabled = False
+                Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
+                Assert.Null(failure)
+                form.SourceCombo.Enabled = False : form.FormatRadioTwo.Checked = True
+                Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
+                Assert.Null(failure)
             End Using
         End Sub
 
@@ -358,7 +370,7 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>OK with one row stores the row number; Cancel tells the caller to stop (ReadMode 3). Both close.</summary>
+        ''' <summary>OK with one row stores the row number, the first one the dialog offers too; Cancel tells the caller to stop (ReadMode 3). All close.</summary>
         <Fact>
         Public Sub OutputChoiceOfOneRowStoresTheRowNumberAndCancelStopsTheCaller()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -371,6 +383,11 @@ Namespace GalleFen.Tests
             ClickOn(form.TastoAbilita)
             Assert.Equal(3, AppState.LabelCount)
             Assert.Equal(2, CInt(AppState.ReadMode))
+            Assert.True(form.IsDisposed)
+            form = New OptionsDialog2()
+            form.Show()
+            ClickOn(form.TastoAbilita)
+            Assert.Equal(1, AppState.LabelCount)
             Assert.True(form.IsDisposed)
             form = New OptionsDialog2()
             form.Show()
@@ -388,7 +405,7 @@ Namespace GalleFen.Tests
             Try
                 Using form As New OptionsDialog2()
                     form.Show()
-                    ShownBy(Sub() form._Option1_0.Checked = True)
+                    Assert.Single(ShownBy(Sub() form._Option1_0.Checked = True))
                     Dim shown As String() = ShownBy(Sub() ClickOn(form.TastoAbilita))
                     Assert.Single(shown)
                     Assert.Equal(0, CInt(AppState.ReadMode))

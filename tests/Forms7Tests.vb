@@ -153,11 +153,11 @@ Namespace GalleFen.Tests
 
         ''' <summary>The CSV written beside the corpus quotes a variable's name or value holding its separator, as it
         ''' quotes such a text, so every row keeps as many fields as the header; with text numbering off the header
-        ''' names each variable once.</summary>
+        ''' names each variable once. A text of 30000 characters, the longest the CSV takes, keeps it.</summary>
         <Fact>
         Public Sub TheCsvQuotesANameOrValueHoldingItsSeparator()
             AppState.MaxModalities = 50
-            Dim builder As FormBuilder = BuilderOf({"Ci858451712ty,Text"}.Concat(Enumerable.Range(1, 20).Select(Function(i) If(i Mod 2 = 0, "ROMA", "NORD858451712EST") & ",text number " & i)).ToArray())
+            Dim builder As FormBuilder = BuilderOf({"Ci858451712ty,Text"}.Concat(Enumerable.Range(1, 20).Select(Function(i) If(i Mod 2 = 0, "ROMA", "NORD858451712EST") & "," & If(i < 20, "text number " & i, New String("t"c, 30000)))).ToArray())
             SetRoles(builder, VariableRole)
             builder.CheckBoxSlot35.Checked = False
             AppState._setupCompleted = False : AppState.KeepRowIds = False : AppState.HasError = False
@@ -181,7 +181,8 @@ Namespace GalleFen.Tests
 
         <Fact>
         Public Sub ScreeningOfALicensedCopyHandsTheCorpusToTheMainWindow()
-            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            ' Two texts, the fewest the export takes.
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 2)
             SetRoles(builder, VariableRole)
             AppState._setupCompleted = True : AppState.HasError = True
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
@@ -466,7 +467,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>A word checked with fewer than five occurrences is refused with one message, and the list goes on
-        ''' answering: the next rare word is refused too.</summary>
+        ''' answering: the next rare word is refused too; one with five goes on to its query (no server here).</summary>
         <Fact>
         Public Sub WordWindowRefusesARareWordOnce()
             AppState.UnitIndex = 1 : AppState.WordMode = False
@@ -477,9 +478,11 @@ Namespace GalleFen.Tests
                 AppState.ItemCheckEnabled = False
                 form.ItemsList.Items.Add(New ListViewItem({"rare", "1"}))
                 form.ItemsList.Items.Add(New ListViewItem({"scarce", "1"}))
+                form.ItemsList.Items.Add(New ListViewItem({"common", "5"}))
                 form.RadioButton1.Checked = True
                 AppState.ItemCheckEnabled = True
                 Try
+                    Assert.Contains("HandleItemCheck", FailureWithoutServer(Sub() form.ItemsList.Items(2).Checked = True).StackTrace)
                     Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(0).Checked = True))
                     Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(1).Checked = True))
                 Finally
@@ -992,16 +995,17 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
-        ''' <summary>A value left empty or longer than 25 characters is reported with its row number.</summary>
+        ''' <summary>A value left empty or longer than 25 characters is reported with its row number; one of 25 is not.</summary>
         <Fact>
         Public Sub AnEmptyOrOverlongValueIsReportedWithItsRow()
-            Dim builder As FormBuilder = BuilderOf("Sex,Text", "M,t1", "F,t2", ",t3", "ABCDEFGHIJKLMNOPQRSTUVWXYZ1,t4")
+            Dim builder As FormBuilder = BuilderOf("Sex,Text", "M,t1", "F,t2", ",t3", "ABCDEFGHIJKLMNOPQRSTUVWXYZ1,t4", "ABCDEFGHIJKLMNOPQRSTUVWXY,t5")
             AppState.MaxModalities = 50
             AppState._setupCompleted = True : AppState.HasError = True
             SetRoles(builder, VariableRole)
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Assert.Contains("8582794708583978693858397344858278910Sex858397344858279445", builder.txtOutput.Text)
             Assert.Contains("8582794708583978694858397344858278910Sex858397344858279628", builder.txtOutput.Text)
+            Assert.DoesNotContain("8582794708583978695", builder.txtOutput.Text)
             Assert.False(builder.btnScreening.Enabled)
             builder.Close()
         End Sub
@@ -1393,10 +1397,10 @@ Namespace GalleFen.Tests
                 form.ModeComboBox.Items.AddRange({" 1", " 2"}) : form.ModeComboBox.SelectedIndex = 1
                 form.ScaleComboBox.Items.AddRange({"first", "second"})
                 WithEventsOn(Sub() Assert.Contains("ValidateAndShowBubbleChart", FailureWithoutServer(Sub() form.ScaleComboBox.SelectedIndex = 1).StackTrace))
-                ' With a chart on show (the window shown without its load, which reads the database), a new case in either
+                ' With one chart on show (the window shown without its load, which reads the database), a new case in either
                 ' case box (RefreshStatus, RefreshMessages) first clears the chart's stored setting, which needs the server here.
                 RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "InitializeForm"), EventHandler)
-                form.Show() : form.AnnotatedChart.Visible = True
+                form.Show() : form.AnnotatedChart.Visible = True : form.AlternateChart.Visible = False
                 WithEventsOn(Sub()
                                  Assert.Contains("RefreshStatus", FailureWithoutServer(Sub() form.LayoutComboBox.SelectedIndex = 1).StackTrace)
                                  Assert.Contains("RefreshMessages", FailureWithoutServer(Sub() form.ModeComboBox.SelectedIndex = 0).StackTrace)
@@ -1405,14 +1409,17 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>A user's pick in the chart window's map-kind list (SecondaryComboBox) draws the map of that kind, as the
-        ''' gallery's map items do after setting the list (the first commit calls ApplySelection with it as sender): the
-        ''' second map's first step, its range check, answers here.</summary>
+        ''' gallery's map items do after setting the list (the first commit calls ApplySelection with it as sender): each
+        ''' map's first step, its range check, answers here (its bound, set by no file, refuses even position 1).</summary>
         <Fact>
         Public Sub ChartWindowMapKindPickDrawsThatMap()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             AppState.Messages(1247) = "second map" : AppState.Messages(835) = "out of range"
             Using form As New MainForm9()
                 form.SecondaryComboBox.Items.AddRange({"first map", "second map"})
+                form.LayoutComboBox.Text = "1" : form.ModeComboBox.Text = "1"
+                form.SecondaryComboBox.SelectedIndex = 0
+                WithEventsOn(Sub() Assert.Equal({"out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
                 form.SecondaryComboBox.SelectedIndex = 1
                 WithEventsOn(Sub() Assert.Equal({"out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
             End Using

@@ -436,7 +436,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The import's size check refuses a corpus over the 93.5 MB limit with ReadMode 999, as it
-        ''' refuses an empty one, so the caller stops before the import.</summary>
+        ''' refuses an empty one, so the caller stops before the import; one of 5,000 bytes passes unasked.</summary>
         <Fact>
         Public Sub SizeCheckStopsTheImportOfACorpusOverTheLimit()
             Dim corpus As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
@@ -447,6 +447,10 @@ Namespace GalleFen.Tests
                     Dim check As MethodInfo = GetType(MainForm8).GetMethod("ValidateFileSize", BindingFlags.NonPublic Or BindingFlags.Instance)
                     Assert.Single(ShownBy(Sub() check.Invoke(form, New Object() {IO.Path.GetFileName(corpus), IO.Path.GetTempPath()})))
                     Assert.Equal(999, CInt(AppState.ReadMode))
+                    Using file As New IO.FileStream(corpus, IO.FileMode.Create) : file.SetLength(5000L) : End Using
+                    AppState.ReadMode = 0
+                    Assert.Empty(ShownBy(Sub() check.Invoke(form, New Object() {IO.Path.GetFileName(corpus), IO.Path.GetTempPath()})))
+                    Assert.Equal(0, CInt(AppState.ReadMode))
                 End Using
             Finally
                 AppState.ReadMode = 0 : AppState.FilePath = String.Empty
@@ -541,7 +545,8 @@ Namespace GalleFen.Tests
                 builder.BtnSixth.PerformClick()
                 builder.gvSelCols.Rows(0).Cells(2).Value = "858274848"
                 builder.gvSelCols.Rows(0).Cells(1).Value = "858274867"
-                OpenedBy(Sub() builder.btnExportExcel.PerformClick())
+                ' The word's question is the only message: the offer to go on (ProcessFollowUp) waits for the word too.
+                Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() builder.btnExportExcel.PerformClick()).ToArray())
                 Assert.StartsWith("858276012text " & token, builder.txtOutput.Text)
                 Assert.False(builder.BtnEleventh.Enabled)   ' screening waits until the word is accepted
                 builder.Close()

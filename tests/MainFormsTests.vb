@@ -248,13 +248,14 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The dialog's trailing-blank tool (GetHyperlinkButton) rewrites the corpus file with each line's trailing
-        ''' blanks taken off, then turns itself off.</summary>
+        ''' blanks taken off, over the files an earlier run left, then turns itself off.</summary>
         <Fact>
         Public Sub TrailingBlankToolTrimsTheCorpusLines()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
             AppState.FilePath = IO.Path.Combine(folder, "corpus.txt")
             IO.File.WriteAllLines(AppState.FilePath, {"ab  ", "c d "})
+            For Each id As Integer In {858774894, 858469974} : IO.File.WriteAllText(IO.Path.Combine(folder, "corpus" & StringTable2.GetString(id)), "old") : Next
             Using form As New MainForm3()
                 ShownBy(Sub() Invoke(form.GetHyperlinkButton, "OnClick", EventArgs.Empty))
                 Assert.Equal({"ab", "c d"}, IO.File.ReadAllLines(IO.Path.Combine(folder, "corpus" & StringTable2.GetString(858469974))))
@@ -298,21 +299,21 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The records grid has no blank row; clicking a record puts its title and author in the
+        ''' <summary>The records grid has no blank row; clicking a record (in its third column too) puts its title and author in the
         ''' criteria list once, an author ending in a blank too; the list menu's remove entry takes the selected one out again.</summary>
         <Fact>
         Public Sub RecordClickFillsTheCriteriaListAndTheMenuRemovesIt()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             Using form As New MainForm5()
                 Dim records As New DataTable()
-                records.Columns.Add("Title") : records.Columns.Add("Author")
-                records.Rows.Add("Ulysses", "Joyce ")
+                records.Columns.Add("Title") : records.Columns.Add("Author") : records.Columns.Add("Year")
+                records.Rows.Add("Ulysses", "Joyce ", "1922")
                 ShowWithoutServer(form)
                 form.SecondDataGrid.DataSource = records
                 ' The grid's last row is the record: a blank row's nulls threw on the move back (RememberCellValue).
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(form.SecondDataGrid.Rows.Count - 1).Cells(1)
-                form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(1)
-                Dim click As New DataGridViewCellEventArgs(1, 0)
+                form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(2)
+                Dim click As New DataGridViewCellEventArgs(2, 0)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
                 Assert.Equal(1, form.ChangeList.Items.Count)
@@ -441,8 +442,9 @@ Namespace GalleFen.Tests
             Try
                 Using form As New MainForm10()
                     Assert.Equal("MainForm10", ShownBy(Sub() form.ShowDialog()).First())
-                    ' The load has run: it lists its unit caption.
+                    ' The load has run: it lists its unit caption, and outside the five modes (ReportType 0) its gallery is empty.
                     Assert.Contains(UCase(StringTable2.GetString(858423922)), form.LanguageComboBox.Items.Cast(Of Object)().Select(Function(item) CStr(item)))
+                    Assert.Equal(0, form.GalleryPanel.Items.Count)
                 End Using
             Finally
                 RemoveHandler Application.ThreadException, record
@@ -591,26 +593,31 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>MainForm10's secondary chart lists its bars' labels in its menu 0: picking one asks to confirm it,
-        ''' and a No answer leaves the chart shown (ConfirmCurrentAction reads the chart as shown to redraw it on Yes).</summary>
+        ''' <summary>MainForm10's secondary chart lists its bars' labels in its menu 0: picking one asks to confirm it (in the
+        ''' window's view 0 under the category Messages(1309) too), and a No answer leaves the chart shown
+        ''' (ConfirmCurrentAction reads the chart as shown to redraw it on Yes).</summary>
         <Fact>
         Public Sub AssociationsSecondaryChartMenuAnsweredNoKeepsTheChart()
             Dim form As MainForm10 = ShownAssociations()
-            Dim viewMode As Integer = AppState.ViewMode, analysisType As Integer = AppState.AnalysisType
+            Dim viewMode As Integer = AppState.ViewMode, analysisType As Integer = AppState.AnalysisType, asked As Boolean = False
             Try
-                AppState.ViewMode = 1 : AppState.AnalysisType = 1
+                AppState.ViewMode = 0 : AppState.AnalysisType = 1
                 DirectCast(GetType(MainForm10).GetField("_itemLabels", Flags).GetValue(form), String())(1) = "ALPHA"
+                form.CategoryCombo.Items.Add(AppState.Messages(1309)) : form.CategoryCombo.Text = AppState.Messages(1309)
                 form.SpacerPanel.Visible = True : form.PrimaryChart.Visible = False : form.GetSecondaryChart.Visible = True
                 Using answer As New Timer With {.Interval = 150}
                     AddHandler answer.Tick, Sub()
                                                 Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
                                                 If box Is Nothing Then Return
                                                 answer.Stop()
-                                                box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "No").PerformClick()
+                                                Dim no = box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "No")
+                                                asked = no IsNot Nothing
+                                                If asked Then no.PerformClick() Else box.Close()
                                             End Sub
                     answer.Start()
                     ChooseMenu(form.GetSecondaryChart, 0, 1)
                 End Using
+                Assert.True(asked)
                 Assert.True(form.GetSecondaryChart.Visible)
             Finally
                 AppState.ViewMode = viewMode : AppState.AnalysisType = analysisType
@@ -619,7 +626,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>MainForm10's lower-panel chart-menu button (ResetButton: MoveUpButton's tooltips, enabled with it, shown in
-        ''' the layouts that hide MoveUpButton's panel) opens the menu of the chart on show, as MoveUpButton does.</summary>
+        ''' the layouts that hide MoveUpButton's panel) opens the menu of the chart on show, not the hidden one's, as
+        ''' MoveUpButton does.</summary>
         <Fact>
         Public Sub AssociationsLowerPanelChartMenuButtonOpensTheChartsMenu()
             Dim form As MainForm10 = ShownAssociations()
@@ -627,6 +635,7 @@ Namespace GalleFen.Tests
                 form.GetSecondaryChart.Visible = False
                 form.MainPanel.Visible = True : form.SpacerPanel.Visible = True : form.PrimaryChart.Visible = True
                 form.PrimaryChart.PeUserInterface.Menu.CustomMenuText(0) = "chart menu|points"
+                form.GetSecondaryChart.PeUserInterface.Menu.CustomMenuText(0) = "hidden chart menu|bars"
                 Dim strips = DirectCast(GetType(ToolStripManager).GetField("toolstrips", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), List(Of WeakReference))
                 ' MoveUpButton, the upper panel's chart-menu button, opens the same menu.
                 For Each button As Control In {form.ResetButton, form.MoveUpButton}
@@ -634,6 +643,7 @@ Namespace GalleFen.Tests
                     Invoke(button, "OnClick", EventArgs.Empty)
                     Dim shown = strips.Select(Function(w) TryCast(w.Target, ContextMenuStrip)).Where(Function(s) s IsNot Nothing AndAlso s.Visible).ToList()
                     Assert.Contains(shown, Function(s) s.Items.Count > 0 AndAlso s.Items(0).Text = "chart menu")
+                    Assert.DoesNotContain(shown, Function(s) s.Items.Count > 0 AndAlso s.Items(0).Text = "hidden chart menu")
                     shown.ForEach(Sub(s) s.Close())
                 Next
             Finally
@@ -694,13 +704,15 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>MainForm10's refresh button redraws the graph from its table (LoadGraphData) and its results button
-        ''' builds the reports from the work tables (RunReportQuery): with no server here each failure names that routine.
-        ''' Its print button, with the second option off, opens the table report's options (OptionsDialog2).</summary>
+        ''' builds the reports from the work tables (RunReportQuery, asking first for its table): with no server here each
+        ''' failure names that routine. Its print button, with the second option off, opens the table report's options
+        ''' (OptionsDialog2).</summary>
         <Fact>
         Public Sub AssociationsRefreshResultsAndPrintButtonsRunTheirJobs()
             Using form As New MainForm10()
                 Assert.Contains("LoadGraphData", FailureWithoutServer(Sub() Invoke(form.RefreshButton2, "OnClick", EventArgs.Empty)).StackTrace)
-                Assert.Contains("RunReportQuery", FailureWithoutServer(Sub() Invoke(form.DeleteButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Dim results As String = FailureWithoutServer(Sub() Invoke(form.DeleteButton, "OnClick", EventArgs.Empty)).StackTrace
+                Assert.Contains("RunReportQuery", results) : Assert.Contains("TableExists", results)
                 Assert.False(form.GetSecondRadio.Checked)
                 Assert.Equal("OptionsDialog2", ShownBy(Sub() Record.Exception(Sub() Invoke(form.PrintButton, "OnClick", EventArgs.Empty))).First())
             End Using
@@ -1224,8 +1236,9 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>MainForm10's export menu (RowContextMenu, which DragHandleButton opens) refuses the entry grid with
-        ''' fewer than ten rows; the records grid's menu (RowContextMenu2) saves that grid under its first and second items,
-        ''' and the entry grid's tools menu (ToolsContextMenu) saves the entry grid under its third and fourth.</summary>
+        ''' fewer than ten rows and saves it from ten; the records grid's menu (RowContextMenu2) saves that grid under its
+        ''' first and second items, and the entry grid's tools menu (ToolsContextMenu) saves the entry grid under its third
+        ''' and fourth.</summary>
         <Fact>
         Public Sub AssociationsGridMenusRefuseAShortEntryListAndSaveTheRecordsGrid()
             Dim form As MainForm10 = ShownAssociations()
@@ -1247,6 +1260,9 @@ Namespace GalleFen.Tests
                         Assert.Equal({"entry" & vbTab & "n", "row" & vbTab & "1"}, File.ReadAllLines(IO.Path.Combine(folder, save.Item3)))
                         File.Delete(IO.Path.Combine(folder, save.Item3))
                     Next
+                    For i As Integer = 2 To 10 : table.Rows.Add("row", CStr(i)) : Next
+                    Invoke(form.RowContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(0)))
+                    Assert.Equal(11, File.ReadAllLines(IO.Path.Combine(folder, "858451948")).Length)
                 End Using
             Finally
                 form.Dispose()
