@@ -73,10 +73,11 @@ Namespace GalleFen.Tests
 
         ''' <summary>A timer tick of the slideshow counts the current document's category and its
         ''' move to the next document's category, and puts the transition counts on the 3-D bar chart, whose table of
-        ''' categories and counts is written in black on its white, as the 2-D chart's is.</summary>
+        ''' categories and counts is written in black on its white, as the 2-D chart's is; its axis runs to twice the largest count.</summary>
         <Fact>
         Public Sub SlideshowTickCountsTheDocumentAndItsTransitionOnThe3DBarChart()
             Using form As New ChartForm()
+                SetField(form, "MaxValue", 3)   ' the largest transition count, as the slideshow's start finds it
                 SlideshowStep(form, form.LogRadio)
 
                 Dim counts = DirectCast(Field(form, "Counts"), Integer())
@@ -86,6 +87,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(1.0, transitions(1, 2))
                 Assert.Equal(1.0, CDbl(form.GraphMenu.PeData.Y(0, 1)))
                 Assert.Equal(250, form.RefreshTimer.Interval)
+                Assert.Equal(6.0, form.GraphMenu.PeGrid.Configure.ManualMaxY)   ' the axis keeps twice that height
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.ForeColor)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 1))
                 ' Over 20 categories only the document table is written: its first cell is black too.

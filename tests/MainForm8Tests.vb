@@ -458,6 +458,27 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The corpus opened needs a name of 3 to 25 characters: a shorter or a longer one is refused with its
+        ''' own message before the other checks; 3 and 25 go on to them (here to the size of a file that is not there).</summary>
+        <Fact>
+        Public Sub CorpusNameOfThreeToTwentyFiveCharactersGoesOn()
+            Dim open As MethodInfo = GetType(MainForm8).GetMethod("ValidateAndOpenFile", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Using form As MainForm8 = NewMainForm(1)
+                Try
+                    For Each name In {"ab", "abc", New String("a"c, 25), New String("a"c, 26)}
+                        AppState.FilePath = IO.Path.Combine(IO.Path.GetTempPath(), name & ".txt")
+                        Dim failure As Exception = Nothing
+                        Dim shown As String() = ShownBy(Sub() failure = Record.Exception(Sub() open.Invoke(form, Nothing)))
+                        If name.Length = 2 Then Assert.Equal({StringTable2.GetString(858363188)}, shown)
+                        If name.Length = 26 Then Assert.Equal({StringTable2.GetString(858282521)}, shown)
+                        If name.Length = 3 OrElse name.Length = 25 Then Assert.Contains("CheckFileSize", failure.InnerException.StackTrace)
+                    Next
+                Finally
+                    AppState.FilePath = String.Empty
+                End Try
+            End Using
+        End Sub
+
         ''' <summary>The graph menu's steps and command items and the concordance menu's configuration item open the
         ''' entry dialog, the segmenter (mode five's options) and the configuration window (mode six's fourth option),
         ''' each through its own handler, and the mode is put back.</summary>
