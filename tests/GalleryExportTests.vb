@@ -264,17 +264,24 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The gallery with its word list holding the given words, outside the filter mode, with no token set.</summary>
+        Private Shared Function WithWords(ParamArray words() As String) As GalleryForm
+            Dim form As New GalleryForm()
+            AppState.Tokens = New String(16) {}
+            form.GetRadioSlot04.Checked = False
+            For Each word In words
+                form.ItemsView.Items.Add(word)
+            Next
+            AppState.ItemCheckEnabled = True
+            Return form
+        End Function
+
         ''' <summary>Outside the filter mode a checked word becomes the first token; with only one
         ''' word checked no report runs and the list stays open for the second. The list's cancel
         ''' takes the word back: the token and the tick are cleared and the list waits for its OK.</summary>
         <Fact>
         Public Sub OneCheckedWordWaitsForTheSecondAndCancelTakesItBack()
-            Using form As New GalleryForm()
-                AppState.Tokens = New String(16) {}
-                form.GetRadioSlot04.Checked = False
-                form.ItemsView.Items.Add("alpha")
-                form.ItemsView.Items.Add("beta")
-                AppState.ItemCheckEnabled = True
+            Using form As GalleryForm = WithWords("alpha", "beta")
                 form.ItemsView.Items(1).Checked = True
                 Assert.Equal("beta", AppState.Tokens(1))
                 Assert.Null(AppState.Tokens(2))
@@ -291,12 +298,7 @@ Namespace GalleFen.Tests
         ''' pair's report (with no server here, its reader is seen in the failure), the list locked while it runs.</summary>
         <Fact>
         Public Sub SecondCheckedWordRunsThePairsReport()
-            Using form As New GalleryForm()
-                AppState.Tokens = New String(16) {}
-                form.GetRadioSlot04.Checked = False
-                form.ItemsView.Items.Add("alpha")
-                form.ItemsView.Items.Add("beta")
-                AppState.ItemCheckEnabled = True
+            Using form As GalleryForm = WithWords("alpha", "beta")
                 form.ItemsView.Items(1).Checked = True
                 Try
                     Assert.Contains("RunReport", FailureWithoutServer(Sub() form.ItemsView.Items(0).Checked = True).StackTrace)
