@@ -70,7 +70,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The document filter's OK hands MainForm10.26's refresh the variable and value typed (ekz(2), ekz(3)):
-        ''' a pick other than the one before goes on to the work tables, so with no server here the load's failure names it.</summary>
+        ''' a pick other than the one before goes on to the work tables, so with no server here the load's failure names it; the
+        ''' pick loaded before (ekz(9), ekz(10)) loads nothing again.</summary>
         <Fact>
         Public Sub AssociationsRefreshGoesOnWithTheDocumentFilterPick()
             AppState.ekz(19) = String.Empty : AppState.ekz(2) = "sex" : AppState.ekz(3) = "F"
@@ -85,9 +86,12 @@ Namespace GalleFen.Tests
                 answer.Start()
                 Dim refresh As MethodInfo = GetType(MainForm10).GetMethod("ConfirmAndRefresh", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Assert.Contains("ValidateAndLoadData", FailureWithoutServer(Sub() refresh.Invoke(form, New Object() {form.RefreshButton, EventArgs.Empty})).StackTrace)
+                Assert.Equal({"sex", "M"}, {AppState.ekz(2), AppState.ekz(3)})
+                AppState.ekz(9) = "sex" : AppState.ekz(10) = "M"
+                Assert.Empty(ShownBy(Sub() refresh.Invoke(form, New Object() {form.RefreshButton, EventArgs.Empty})))
+                Assert.False(AppState.ele)
             End Using
-            Assert.Equal({"sex", "M"}, {AppState.ekz(2), AppState.ekz(3)})
-            AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty
+            AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty : AppState.ekz(9) = String.Empty : AppState.ekz(10) = String.Empty
         End Sub
 
         <Fact>

@@ -142,6 +142,10 @@ Namespace GalleFen.Tests
                 click(form.UndoButton)
                 click(form.UndoButton)
                 Assert.Equal(250.0F, CSng(Field(form, "BaseValue")))
+                ' The step never gets shorter than 50.
+                SetField(form, "BaseValue", 50.0F)
+                click(form.DefaultsButton)
+                Assert.Equal(50.0F, CSng(Field(form, "BaseValue")))
                 form.RefreshTimer.Enabled = False
             End Using
         End Sub
@@ -561,7 +565,7 @@ Namespace GalleFen.Tests
                     GetType(ChartForm).GetField("_filePaths", Flags).SetValue(form, New String() {"", "labels"})
                     FailureWithoutServer(Sub() Raise(form, "BuildPlot"))
                     Assert.Equal(3, form.MainGraph.PeData.Points)
-                    form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 3"
+                    form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 1"
                     Assert.Contains("FileOpenByLng", FailureWithoutServer(Sub() Raise(form, "BuildPlot2")).StackTrace)
                     ' Over 30 clusters the bars warn with the count before they are drawn.
                     AppState.ClusterCount = 31

@@ -446,16 +446,17 @@ Namespace GalleFen.Tests
         Public Sub WordWindowListSortsByTheClickedColumn()
             Using form As New MainForm7()
                 form.ItemsList.Columns.Add("word") : form.ItemsList.Columns.Add("count")
-                For Each w As String In {"beta", "alpha", "gamma"}
+                ' A word that is a number sorts among the others as text.
+                For Each w As String In {"beta", "1999", "gamma"}
                     form.ItemsList.Items.Add(New ListViewItem({w, "1"}))
                 Next
                 Dim listHandle As IntPtr = form.ItemsList.Handle
                 Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
-                Assert.Equal({"alpha", "beta", "gamma"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                Assert.Equal({"1999", "beta", "gamma"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
                 Assert.Equal(StringTable2.GetText(858447806) & "word", form.ItemsList.Columns(0).Text)
                 ' A second click on the column reverses the order and its mark.
                 Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
-                Assert.Equal({"gamma", "beta", "alpha"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                Assert.Equal({"gamma", "beta", "1999"}, form.ItemsList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
                 Assert.Equal(StringTable2.GetText(858464935) & "word", form.ItemsList.Columns(0).Text)
                 Run(form, "SortByColumn", form.ItemsList, New ColumnClickEventArgs(0))
                 Assert.Equal(StringTable2.GetText(858447806) & "word", form.ItemsList.Columns(0).Text)
@@ -754,14 +755,19 @@ Namespace GalleFen.Tests
 
         ''' <summary>The chart window's load (InitializeForm, as MainForm8.6 opens it) and its close (HandleFormClosing, which
         ''' first marks the window closed and leaves module 0) read the work tables: with no server here each failure names
-        ''' its routine; once closed (FormClosed) it shows the main window again and turns the program's events back on.</summary>
+        ''' its routine; once closed (FormClosed) it shows the main window again and turns the program's events back on. Loaded in
+        ''' open mode, as after the plain start, it takes that mode's title and lists first.</summary>
         <Fact>
         Public Sub ChartWindowLoadAndCloseReadTheWorkTablesAndTheClosedWindowShowsTheMainWindow()
-            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.Messages = Enumerable.Range(0, 2000).Select(Function(i) "text" & i).ToArray()
+            AppState.OpenModeActive = "1"   ' as after the plain start (MainForm8.9)
             Try
                 WithMainWindowWithoutLoad(Sub(main)
                                               Using form As New MainForm9()
                                                   Assert.Contains("InitializeForm", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                                                  ' The open mode's title and its second list.
+                                                  Assert.Equal("text1027", form.Text)
+                                                  Assert.Equal("text1247", form.SecondaryComboBox.Items(1))
                                                   AppState.FormOpen = True : AppState.ModuleNumber = 1
                                                   Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                                                   Assert.False(AppState.FormOpen)
@@ -773,7 +779,7 @@ Namespace GalleFen.Tests
                                               End Using
                                           End Sub)
             Finally
-                AppState.EventsEnabled = False
+                AppState.EventsEnabled = False : AppState.OpenModeActive = "0"
             End Try
         End Sub
 
@@ -786,7 +792,8 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>After the plain start (MainForm8.9 sets open mode 1) the chart window's setup resets the crossing total before the analysis, as in open mode.</summary>
+        ''' <summary>After the plain start (MainForm8.9 sets open mode 1) the chart window's setup resets the crossing total before the analysis, as in open mode;
+        ''' outside open mode, with the annotated chart hidden, the analysis runs with the total kept.</summary>
         <Fact>
         Public Sub ChartWindowSetupRunsInOpenModeAfterThePlainStart()
             Using form As New MainForm9()
@@ -796,8 +803,11 @@ Namespace GalleFen.Tests
                 AppState.EventsEnabled = True
                 Try
                     ' The analysis that follows reads the database, which fails here.
-                    FailureWithoutServer(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty))
+                    Assert.Contains("RunAnalysis", FailureWithoutServer(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty)).StackTrace)
                     Assert.Equal(7, CInt(AppState.CrossingTotal))
+                    AppState.OpenModeActive = 0 : AppState.CrossingTotal = 3
+                    Assert.Contains("RunAnalysis", FailureWithoutServer(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty)).StackTrace)
+                    Assert.Equal(3, CInt(AppState.CrossingTotal))
                 Finally
                     AppState.OpenModeActive = 0 : AppState.EventsEnabled = False
                 End Try
@@ -1396,7 +1406,10 @@ Namespace GalleFen.Tests
                 form.LayoutComboBox.Items.AddRange({" 1", " 2"}) : form.LayoutComboBox.SelectedIndex = 0
                 form.ModeComboBox.Items.AddRange({" 1", " 2"}) : form.ModeComboBox.SelectedIndex = 1
                 form.ScaleComboBox.Items.AddRange({"first", "second"})
+                AppState.emu = 0 : AppState.BubbleActive = False
                 WithEventsOn(Sub() Assert.Contains("ValidateAndShowBubbleChart", FailureWithoutServer(Sub() form.ScaleComboBox.SelectedIndex = 1).StackTrace))
+                ' Outside modes 3 and 10 the check leaves the bubble chart unmarked.
+                Assert.False(AppState.BubbleActive)
                 ' With one chart on show (the window shown without its load, which reads the database), a new case in either
                 ' case box (RefreshStatus, RefreshMessages) first clears the chart's stored setting, which needs the server here.
                 RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "InitializeForm"), EventHandler)

@@ -497,8 +497,8 @@ Namespace GalleFen.Tests
             Using form As New GalleryForm()
                 form.DataGrid.Columns.Add("a", "a") : form.DataGrid.Columns.Add("b", "b")
                 form.DataGrid.Rows.Add(1, 2) : form.DataGrid.Rows.Add(3, 4)
-                Run(form.DataGrid, GetType(DataGridView), "OnCellClick", New DataGridViewCellEventArgs(1, 1))
-                Assert.Same(form.DataGrid.Rows(1).Cells(1), form.DataGrid.CurrentCell)
+                Run(form.DataGrid, GetType(DataGridView), "OnCellClick", New DataGridViewCellEventArgs(1, 0))
+                Assert.Same(form.DataGrid.Rows(0).Cells(1), form.DataGrid.CurrentCell)
                 AppState.EventsEnabled = True
                 form.PaletteComboBox.Items.Add("novels")
                 Assert.Contains("OnPaletteSelected", FailureWithoutServer(Sub() form.PaletteComboBox.SelectedIndex = 0).StackTrace)

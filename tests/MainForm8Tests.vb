@@ -459,18 +459,21 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The corpus opened needs a name of 3 to 25 characters: a shorter or a longer one is refused with its
-        ''' own message before the other checks; 3 and 25 go on to them (here to the size of a file that is not there).</summary>
+        ''' own message before the other checks; 3 and 25 go on to them (here to the size of a file that is not there).
+        ''' A name holding a forbidden character (the list is a hidden string, here its id's digits), even as its first,
+        ''' is refused with the character named.</summary>
         <Fact>
-        Public Sub CorpusNameOfThreeToTwentyFiveCharactersGoesOn()
+        Public Sub CorpusNameOfThreeToTwentyFiveCharactersWithNoForbiddenOneGoesOn()
             Dim open As MethodInfo = GetType(MainForm8).GetMethod("ValidateAndOpenFile", BindingFlags.NonPublic Or BindingFlags.Instance)
             Using form As MainForm8 = NewMainForm(1)
                 Try
-                    For Each name In {"ab", "abc", New String("a"c, 25), New String("a"c, 26)}
+                    For Each name In {"ab", "abc", New String("a"c, 25), New String("a"c, 26), "0bc"}
                         AppState.FilePath = IO.Path.Combine(IO.Path.GetTempPath(), name & ".txt")
                         Dim failure As Exception = Nothing
                         Dim shown As String() = ShownBy(Sub() failure = Record.Exception(Sub() open.Invoke(form, Nothing)))
                         If name.Length = 2 Then Assert.Equal({StringTable2.GetString(858363188)}, shown)
                         If name.Length = 26 Then Assert.Equal({StringTable2.GetString(858282521)}, shown)
+                        If name = "0bc" Then Assert.Equal({StringTable2.GetString(858282534) & "0"}, shown) : Continue For
                         If name.Length = 3 OrElse name.Length = 25 Then Assert.Contains("CheckFileSize", failure.InnerException.StackTrace)
                     Next
                 Finally
@@ -695,16 +698,29 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Mode one's project option opens the project grid; its back answer ends the
-        ''' command before its last step (IsIdle) and leaves no answer code behind.</summary>
+        ''' command before its last step (IsIdle) and leaves no answer code behind. With a result loaded it keeps
+        ''' the session, which any other mode's option resets first (here stopping at the missing server).</summary>
         <Fact>
         Public Sub ModeOneProjectOptionOpensTheProjectGridAndItsBackLeavesNoCode()
             Using form As MainForm8 = NewMainForm(1)
                 ClickOn(form.GetLabMenu1Button)
                 AppState.ReadMode = 0 : AppState.IsIdle = False
-                Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel), Sub(f) DirectCast(f, FormSelGrid).BackButton.PerformClick())
-                Assert.Equal({"FormSelGrid"}, opened.ToArray())
-                Assert.Equal(0, CInt(AppState.ReadMode))
-                Assert.False(AppState.IsIdle)
+                AppState.ResultText = "result" : AppState.ekz(1) = "session"
+                Try
+                    Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel), Sub(f) DirectCast(f, FormSelGrid).BackButton.PerformClick())
+                    Assert.Equal({"FormSelGrid"}, opened.ToArray())
+                    Assert.Equal(0, CInt(AppState.ReadMode))
+                    Assert.False(AppState.IsIdle)
+                    Assert.Equal("session", AppState.ekz(1))
+                    AppState.FormNumber = 2
+                    Assert.Contains("ResetSession", FailureWithoutServer(Sub() ClickOn(form.HoverLabel)).StackTrace)
+                    Assert.Equal(String.Empty, AppState.ekz(1))
+                    AppState.ekz(1) = "session"
+                    Assert.Contains("ResetSession", FailureWithoutServer(Sub() ClickOn(form.SelectLabel)).StackTrace)
+                    Assert.Equal(String.Empty, AppState.ekz(1))
+                Finally
+                    AppState.ResultText = String.Empty : AppState.ekz(1) = String.Empty : AppState.FormNumber = 1
+                End Try
             End Using
         End Sub
 

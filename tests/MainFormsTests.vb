@@ -171,6 +171,35 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The corpus dialog's limits hold at their bounds: keyword criterion 0 from 50 texts and 1 up to 500, the
+        ''' fifth option forced above 5,000 KB, the third off above 15,000 KB and the ninth fixed above 30,000 KB; with elr(2)
+        ''' at 2 the caption stays.</summary>
+        <Fact>
+        Public Sub CorpusDialogLimitsHoldAtTheirBounds()
+            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.ReadMode = 0 : AppState.SelectionType = 1 : AppState.CategoriesEdited = True
+            Dim saved() As Integer = {AppState.elr(1), AppState.elr(2), AppState.elr(3)}
+            Try
+                AppState.elr(2) = 2
+                For Each bound In {Tuple.Create(50, 5000), Tuple.Create(49, 5001), Tuple.Create(500, 15000), Tuple.Create(501, 15001), Tuple.Create(2, 30000), Tuple.Create(3, 30001)}
+                    AppState.elr(3) = bound.Item1 : AppState.elr(1) = bound.Item2
+                    Using form As New MainForm3()
+                        form.Show()
+                        If bound.Item1 < 500 Then Assert.Equal(bound.Item1 >= 50, form.GetOptionKey0.Enabled)
+                        Assert.Equal(bound.Item1 <= 500, form.GetOptionKey1.Enabled)
+                        Assert.Equal(bound.Item2 > 5000, form.FifthOptionRadio.Checked)
+                        Assert.Equal(bound.Item2 <= 15000, form.ThirdOptionRadio.Enabled)
+                        Assert.Equal(bound.Item2 > 30000, form.NoticeLabel.Text.EndsWith(StringTable2.GetString(858495649)))
+                        Assert.Equal(bound.Item2 <= 30000, form.NinthOptionRadio.Enabled)
+                        Assert.NotEqual(AppState.Messages(1292), form.InfoLabel.Text)
+                        form.Close()
+                    End Using
+                Next
+            Finally
+                AppState.elr(1) = saved(0) : AppState.elr(2) = saved(1) : AppState.elr(3) = saved(2)
+            End Try
+        End Sub
+
         ''' <summary>A corpus of one text offers the one-text option and keeps only the third keyword criterion.</summary>
         <Fact>
         Public Sub SingleTextCorpusOffersOnlyTheThirdKeywordCriterion()
@@ -665,7 +694,7 @@ Namespace GalleFen.Tests
                 Assert.Equal({AppState.Messages(1739)}, ShownBy(Sub() Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1)))))
                 ' A word picked (MainForm10.11), a variable chosen, and the term an earlier dialog (EditSelectedEntry) left.
                 form.ToolsContextMenu.Items(0).Text &= "WORD"
-                AppState.ekz(2) = "variable" : AppState.AnalysisMode = 1 : AppState.ekz(10) = "first"
+                AppState.ekz(2) = "variable" : AppState.AnalysisMode = 1 : AppState.ekz(10) = "first" : AppState.ekz(6) = String.Empty
                 Using closer As New Timer With {.Interval = 150}
                     AddHandler closer.Tick, Sub()
                                                 Dim dialog = Application.OpenForms.OfType(Of InputDialog)().FirstOrDefault()
@@ -678,6 +707,8 @@ Namespace GalleFen.Tests
                     Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1)))
                 End Using
                 Assert.Equal("second", shown)
+                ' Outside mode four the entry is only shown: mode four's edit would move it into ekz(6).
+                Assert.Equal(String.Empty, AppState.ekz(6))
             Finally
                 form.Dispose()
                 AppState.AnalysisMode = 0 : AppState.ekz(2) = String.Empty : AppState.ekz(10) = String.Empty

@@ -36,9 +36,13 @@ Namespace GalleFen.Tests
         Public Sub TermDialogGivesBackTheEditedTerm()
             AppState.ekz(8) = "other mode"
             AppState.ekz(10) = "word"
+            ' Outside the grid item's two modes it shows the earlier term, not the grid's entry.
+            AppState.ekz(11) = String.Empty : AppState.ekz(12) = "entry"
             Dim dialog As New InputDialog
             dialog.Height = 250 : dialog.DetailPanel.Height = 200   ' as MainForm10.17 sizes it
             dialog.Show()
+            Assert.Equal("word", dialog.ValueBox.Text)
+            AppState.ekz(12) = String.Empty
             Dim okCentre As New Drawing.Point(dialog.OkButton.Left + 5, dialog.OkButton.Top + 5)
             Assert.Same(dialog.OkButton, dialog.GetChildAtPoint(okCentre))
             dialog.ValueBox.Text = " words "

@@ -16,6 +16,8 @@ Public Class ModulesTests
         Assert.Equal(0.0, euclidean(1, 2), 5)
         Assert.True(cosine(1, 3) < 0.5)
         Assert.Equal(cosine(1, 3), cosine(3, 1), 10)
+        ' The diagonal is left at 0: a column is not paired with itself.
+        Assert.Equal(0.0, cosine(2, 2))
         Assert.Equal(Math.Sqrt(2 - 2 * cosine(1, 3)), euclidean(1, 3), 5)
     End Sub
 
@@ -40,12 +42,12 @@ Public Class ModulesTests
 
     <Fact>
     Public Sub ComputeWeights_SumsToTheInertiaOfTheTable()
-        ' ChartForm.LoadReportTable: matrix(group, term), one weight per term.
-        Dim m(2, 3) As Single
+        ' ChartForm.LoadReportTable: matrix(group, term), one weight per term; a third group with no counts changes nothing.
+        Dim m(3, 3) As Single
         m(1, 1) = 10 : m(1, 2) = 20 : m(1, 3) = 2
         m(2, 1) = 10 : m(2, 2) = 20 : m(2, 3) = 30
         Dim weights(3) As Single
-        ReportBuilder.ComputeWeights(3, 2, weights, m, 2)
+        ReportBuilder.ComputeWeights(3, 3, weights, m, 2)
         Dim total As Double = 92, chi2 As Double = 0
         Dim rowSum() As Double = {0, 32, 60}, colSum() As Double = {0, 20, 40, 32}
         For r As Integer = 1 To 2
@@ -80,6 +82,7 @@ Public Class ModulesTests
     Public Sub StandardDeviation_IsTheSampleDeviation_AndZeroForOneValue()
         Assert.Equal(Math.Sqrt(32.0 / 7), ReportBuilder.StandardDeviation(New List(Of Double) From {2, 4, 4, 4, 5, 5, 7, 9}), 10)
         Assert.Equal(0.0, ReportBuilder.StandardDeviation(New List(Of Double) From {3}))
+        Assert.Equal(Math.Sqrt(2), ReportBuilder.StandardDeviation(New List(Of Double) From {1, 3}), 10)
         Assert.Equal(3.0, ReportBuilder.SimilarityDenominator(3, 5))
     End Sub
 
@@ -109,12 +112,26 @@ Public Class ModulesTests
         Assert.Equal(1.0, s(1), 6)
         Assert.Equal(Math.Sqrt(0.5), Math.Abs(u(0, 0)), 6)
         Assert.Equal(Math.Abs(u(0, 0)), Math.Abs(u(0, 1)), 6)
+        ' Singular values 1 and 0.999, which the iteration leaves mixed: the last step separates them.
+        Calculator.SparseSvd(2, 2, 4, New Integer() {0, 1, 0, 1}, New Integer() {0, 2, 4}, New Double() {0.9995, 0.0005, 0.0005, 0.9995}, s, u)
+        Assert.Equal(1.0, s(0), 9)
+        Assert.Equal(0.999, s(1), 9)
+        Assert.Equal(Math.Sqrt(0.5), Math.Abs(u(1, 0)), 6)
+        Assert.Equal(-u(1, 0), u(1, 1), 6)
+        ' Fewer axes than columns: the iteration finds the largest, [[1, 0, 0], [0, 3, 0], [0, 0, 2]] giving 3 and 2.
+        Dim two(1, 2) As Double
+        Calculator.SparseSvd(3, 3, 3, New Integer() {0, 1, 2}, New Integer() {0, 1, 2, 3}, New Double() {1, 3, 2}, s, two)
+        Assert.Equal(3.0, s(0), 6)
+        Assert.Equal(2.0, s(1), 6)
+        Assert.Equal(1.0, two(0, 1), 6)
+        Assert.Equal(1.0, two(1, 2), 6)
     End Sub
 
     <Fact>
     Public Sub ChiSquareTail_MatchesKnownQuantiles()
         Assert.Equal(0.05, Calculator2.ChiSquareTail(1, 3.841458820694124), 6)
         Assert.Equal(Math.Exp(-1), Calculator2.ChiSquareTail(2, 2), 8)
+        Assert.Equal(0.8012519569012008, Calculator2.ChiSquareTail(3, 1), 8)
         Assert.Equal(1.0, Calculator2.ChiSquareTail(3, 0))
     End Sub
 
@@ -127,7 +144,15 @@ Public Class ModulesTests
         Assert.Equal(Clusterer.Membership(3), Clusterer.Membership(4))
         Assert.NotEqual(Clusterer.Membership(1), Clusterer.Membership(3))
         Assert.Equal(0.1, Clusterer.MergeHeight(1), 10)
+        Assert.Equal(0.2, Clusterer.MergeHeight(2), 10)
+        ' The last join is at the mean of the four distances between the two pairs (average linkage).
+        Assert.Equal(0.875, Clusterer.MergeHeight(3), 10)
         AppState.ReadMode = 0
+        ' Two cases are joined, and cut into two groups; a single one is refused.
+        Clusterer.BuildClusters(2, 2, 2, New Double() {0, 0.3})
+        Assert.Equal(0, CInt(AppState.ReadMode))
+        Assert.Equal(0.3, Clusterer.MergeHeight(1), 10)
+        Assert.NotEqual(Clusterer.Membership(1), Clusterer.Membership(2))
         Clusterer.RunClustering(1, 1, 11, New Double(1) {})
         Assert.Equal(77, CInt(AppState.ReadMode))
         AppState.ReadMode = 0
@@ -172,9 +197,9 @@ Public Class ModulesTests
 
     <Fact>
     Public Sub WeightCalculator_SeparatesDocumentsWithDisjointTerms()
-        Dim assignments(4) As Integer, pairCounts(10, 10) As Integer, pairScores(10, 10) As Double, centroids(10, 10) As Double
-        ' Terms 0 and 1 in documents 0 and 1, terms 2 and 3 in documents 2 and 3.
-        WeightCalculator.ComputeClusters(10, assignments, 4, 4, 8, New Integer() {0, 2, 4, 6, 8}, New Integer() {0, 1, 0, 1, 2, 3, 2, 3},
+        Dim assignments(5) As Integer, pairCounts(10, 10) As Integer, pairScores(10, 10) As Double, centroids(10, 10) As Double
+        ' Terms 0 and 1 in documents 0 and 1, terms 2 and 3 in documents 2 and 3; document 4 has no term and no class.
+        WeightCalculator.ComputeClusters(10, assignments, 5, 4, 8, New Integer() {0, 2, 4, 6, 8}, New Integer() {0, 1, 0, 1, 2, 3, 2, 3},
                                          New Double() {1, 1, 1, 1, 1, 1, 1, 1}, pairCounts, pairScores, centroids)
         Assert.Equal(2, CInt(AppState.ClusterResult))
         Assert.Equal(assignments(1), assignments(2))
@@ -182,6 +207,10 @@ Public Class ModulesTests
         Assert.NotEqual(assignments(1), assignments(3))
         Assert.Equal(0.0, pairScores(1, 2), 10)
         Assert.Equal(1.0, pairScores(1, 1), 10)
+        Assert.Equal(0, assignments(5))
+        ' A class of two documents with no term in common is split too.
+        WeightCalculator.ComputeClusters(10, assignments, 2, 2, 2, New Integer() {0, 1, 2}, New Integer() {0, 1}, New Double() {1, 1}, pairCounts, pairScores, centroids)
+        Assert.Equal(2, CInt(AppState.ClusterResult))
     End Sub
 
     <Fact>
@@ -189,9 +218,12 @@ Public Class ModulesTests
         Dim table As New DataTable
         table.Columns.Add("w") : table.Columns.Add("a", GetType(Double)) : table.Columns.Add("b", GetType(Double))
         table.Rows.Add("x", 10, 1) : table.Rows.Add("y", 1, 10) : table.Rows.Add("z", 10, 1)
+        ' A row with no counts stays at the origin and leaves the others as they are.
+        table.Rows.Add("o", 0, 0)
         Dim coordinates(,) As Double = DataProcessor.RowCoordinates(table, 2)
         Assert.Equal(coordinates(0, 0), coordinates(2, 0), 10)
         Assert.True(Math.Sign(coordinates(0, 0)) <> Math.Sign(coordinates(1, 0)))
+        Assert.Equal(0.0, coordinates(3, 0))
     End Sub
 
     <Fact>
