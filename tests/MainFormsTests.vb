@@ -68,13 +68,15 @@ Namespace GalleFen.Tests
 
         ''' <summary>The cluster window's load (HandleFormLoad, as MainForm9 opens it) and its close (HandleFormClosing, which
         ''' first drops the temporary worksheet tables) read the work tables: with no server here each failure names its routine;
-        ''' once closed (HandleFormClosed) it shows the hidden main window again.</summary>
+        ''' once closed (HandleFormClosed) it shows the hidden main window again. Outside the documents mode (ekz(11)) the load
+        ''' turns the tertiary button off first.</summary>
         <Fact>
         Public Sub ClusterWindowLoadAndCloseReadTheWorkTablesAndTheClosedWindowShowsTheMainWindow()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.UnitIndex = 1 : AppState.LoadMessages() : AppState.ekz(11) = String.Empty
             WithMainWindowWithoutLoad(Sub(main)
                                           Using form As New MainForm()
                                               Assert.Contains("HandleFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                                              Assert.False(form.TertiaryButton.Enabled)
                                               Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                                               Invoke(form, "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
                                               Assert.True(main.Visible)

@@ -211,6 +211,14 @@ Public Class ModulesTests
         ' A class of two documents with no term in common is split too.
         WeightCalculator.ComputeClusters(10, assignments, 2, 2, 2, New Integer() {0, 1, 2}, New Integer() {0, 1}, New Double() {1, 1}, pairCounts, pairScores, centroids)
         Assert.Equal(2, CInt(AppState.ClusterResult))
+        ' Documents at 0, 44.9, 46, 47, 48 and 90 degrees over two terms: the split starts from the farthest two (0 and 90),
+        ' then moves the one at 44.9 to the nearer centre, leaving the first alone.
+        Dim angles() As Double = {0, 44.9, 46, 47, 48, 90}, six(6) As Integer
+        WeightCalculator.ComputeClusters(2, six, 6, 2, 10, New Integer() {0, 5, 10}, New Integer() {0, 1, 2, 3, 4, 1, 2, 3, 4, 5},
+                                         angles.Take(5).Select(Function(a) Math.Cos(a * Math.PI / 180)).Concat(angles.Skip(1).Select(Function(a) Math.Sin(a * Math.PI / 180))).ToArray(),
+                                         pairCounts, pairScores, centroids)
+        Assert.NotEqual(six(1), six(2))
+        Assert.True(six.Skip(2).All(Function(c) c = six(2)))
     End Sub
 
     <Fact>
