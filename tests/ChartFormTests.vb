@@ -608,6 +608,9 @@ Namespace GalleFen.Tests
                     Assert.Equal({StringTable2.GetText(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     form.QuaternaryComboBox.Text = "1"
                     Assert.Equal({StringTable2.GetText(858416618)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    ' Another view runs neither bubble chart.
+                    form.CB_UPDATER_Situation.Items.Add("other") : form.CB_UPDATER_Situation.SelectedIndex = 2
+                    Assert.Empty(ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                 End Using
             Finally
                 AppState.DimensionCount = 0

@@ -165,11 +165,12 @@ Namespace GalleFen.Tests
                     form.SelectLabel.Enabled = True
                     Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.SelectLabel)))
                 Next
-                ' So does the fifth option of modes two to four.
+                ' So do the first and fifth options of modes two to four.
                 For Each mode As Short In {2S, 3S, 4S}
                     AppState.FormNumber = mode : AppState.ResultText = String.Empty
                     form.HoverLabel.Enabled = True
                     Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.HoverLabel)))
+                    Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.LegendLabel)))
                 Next
             End Using
         End Sub

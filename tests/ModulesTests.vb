@@ -70,6 +70,11 @@ Public Class ModulesTests
         Assert.Equal(0.25F, m(1, 1), 5)
         Assert.Equal(0.75F, m(1, 2), 5)
         Assert.Equal(1, CInt(AppState.emr))
+        ' With the flag off the counts stay.
+        Dim counts(1, 2) As Single
+        counts(1, 1) = 1 : counts(1, 2) = 3
+        ReportBuilder.NormalizePercentage_MEANS_FREQ_ITEMS_STDEV(New Integer(1) {}, counts, 2, 1, False)
+        Assert.Equal(1.0F, counts(1, 1))
         Dim smoothed(1, 1) As Single
         smoothed(1, 1) = 4
         AppState.ReadMode = 1988
@@ -140,13 +145,14 @@ Public Class ModulesTests
         ' Condensed distances, column by column: (2,1) (3,1) (4,1) (3,2) (4,2) (4,3).
         Dim d() As Double = {0, 0.1, 0.9, 0.8, 0.85, 0.95, 0.2}
         Clusterer.BuildClusters(4, 4, 2, d)
-        Assert.Equal(Clusterer.Membership(1), Clusterer.Membership(2))
-        Assert.Equal(Clusterer.Membership(3), Clusterer.Membership(4))
-        Assert.NotEqual(Clusterer.Membership(1), Clusterer.Membership(3))
+        Assert.Equal({1, 1, 2, 2}, Clusterer.Membership.Skip(1))
         Assert.Equal(0.1, Clusterer.MergeHeight(1), 10)
         Assert.Equal(0.2, Clusterer.MergeHeight(2), 10)
         ' The last join is at the mean of the four distances between the two pairs (average linkage).
         Assert.Equal(0.875, Clusterer.MergeHeight(3), 10)
+        ' Ward's linkage (code 1) joins the same pairs, the two last at 1.6 after its updates.
+        Clusterer.RunClustering(4, 4, 1, d)
+        Assert.Equal(1.6, Clusterer.MergeHeight(3), 10)
         AppState.ReadMode = 0
         ' Two cases are joined, and cut into two groups; a single one is refused.
         Clusterer.BuildClusters(2, 2, 2, New Double() {0, 0.3})
@@ -162,13 +168,14 @@ Public Class ModulesTests
     Public Sub Optimizer_FindsTheMixtureThatExplainsTheCounts()
         Dim profiles(2, 2) As Double
         profiles(1, 1) = 0.9 : profiles(1, 2) = 0.1 : profiles(2, 1) = 0.1 : profiles(2, 2) = 0.9
-        Dim results(2, 2) As Double
-        ' Case 1: item 1 nine times, item 2 once. Case 2: each item five times.
-        Optimizer.Solve(2, New Single() {0, 1, 1}, profiles, results, 2, 2, New Single() {0, 1, 3, 5},
-                        New Single() {0, 1, 2, 1, 2}, New Single() {0, 9, 1, 5, 5}, New Integer() {0, 10, 10})
+        Dim results(3, 2) As Double
+        ' Case 1: item 1 nine times, item 2 once. Case 2: each item five times. Case 3, of one entry: item 2 four times.
+        Optimizer.Solve(2, New Single() {0, 1, 1, 1}, profiles, results, 3, 2, New Single() {0, 1, 3, 5, 6},
+                        New Single() {0, 1, 2, 1, 2, 2}, New Single() {0, 9, 1, 5, 5, 4}, New Integer() {0, 10, 10, 4})
         Assert.True(results(1, 1) > 0.99)
         Assert.Equal(0.5, results(2, 1), 6)
         Assert.Equal(1.0, results(2, 1) + results(2, 2), 6)
+        Assert.True(results(3, 2) > 0.99)
     End Sub
 
     <Fact>
