@@ -123,6 +123,7 @@ Public Class ModulesTests
         Assert.Equal(0.999, s(1), 9)
         Assert.Equal(Math.Sqrt(0.5), Math.Abs(u(1, 0)), 6)
         Assert.Equal(-u(1, 0), u(1, 1), 6)
+        Assert.Equal(u(0, 0), u(0, 1), 6)
         ' Fewer axes than columns: the iteration finds the largest, [[1, 0, 0], [0, 3, 0], [0, 0, 2]] giving 3 and 2.
         Dim two(1, 2) As Double
         Calculator.SparseSvd(3, 3, 3, New Integer() {0, 1, 2}, New Integer() {0, 1, 2, 3}, New Double() {1, 3, 2}, s, two)
@@ -238,6 +239,8 @@ Public Class ModulesTests
         Dim coordinates(,) As Double = DataProcessor.RowCoordinates(table, 2)
         Assert.Equal(coordinates(0, 0), coordinates(2, 0), 10)
         Assert.True(Math.Sign(coordinates(0, 0)) <> Math.Sign(coordinates(1, 0)))
+        ' The row's profile less the mean profile, over the deviation of the column masses (21/33 and 12/33).
+        Assert.Equal(0.5669467095138407, Math.Abs(coordinates(0, 0)), 6)
         Assert.Equal(0.0, coordinates(3, 0))
     End Sub
 
