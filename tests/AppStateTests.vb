@@ -67,11 +67,20 @@ Public Class AppStateTests
     ' --- size limits ---
 
     <Fact>
-    Public Sub CheckLengthLimit_RefusesACorpusOver93Point5MillionCharacters()
+    Public Sub CheckLengthLimitAndCheckFileSize_RefuseACorpusOver93Point5MillionCharacters()
         ' FormBuilder.4 stops the build when this gives False.
         Assert.True(AppState.CheckLengthLimit(93500000L))
         CloseNextMessage()
         Assert.False(AppState.CheckLengthLimit(93500001L))
+        ' MainForm8.7 opens a file through CheckFileSize, the same limit on its length on disk.
+        Dim path As String = IO.Path.GetTempFileName()
+        Try
+            Using stream As New IO.FileStream(path, IO.FileMode.Open) : stream.SetLength(93500000L) : End Using
+            CloseNextMessage()
+            Assert.True(AppState.CheckFileSize(path))
+        Finally
+            IO.File.Delete(path)
+        End Try
     End Sub
 
     ''' <summary>Closes the message box the next call shows, once it is open.</summary>

@@ -605,8 +605,9 @@ Namespace GalleFen.Tests
                                  Return form.WordsGrid
                              End Function
                 Dim grid As DataGridView = colour({New Object() {"x", 10, 11}, New Object() {"y", 12, 13}, New Object() {"z", 14, 15}})
-                Assert.True(grid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
-                Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(2).Style.BackColor)
+                ' Seven equal bands over the scores' range: 10 to 15 fall in bands 1, 2, 3, 5, 6 and 7, and band 1 stays unpainted.
+                Assert.Equal(New Color() {Color.Empty, Color.FromArgb(217, 247, 247), Color.PaleTurquoise, Color.DeepSkyBlue, Color.DodgerBlue, Color.RoyalBlue},
+                             grid.Rows.Cast(Of DataGridViewRow)().SelectMany(Function(row) {row.Cells(1).Style.BackColor, row.Cells(2).Style.BackColor}).ToArray())
                 grid = colour({New Object() {"x", 1, 2}, New Object() {"y", DBNull.Value, 2}, New Object() {"z", 1, 20}})
                 Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(2).Style.BackColor)
                 Assert.True(grid.Rows(0).Cells(1).Style.BackColor.IsEmpty)

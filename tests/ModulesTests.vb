@@ -270,6 +270,13 @@ Public Class ModulesTests
         Assert.Equal(y(3, 1), upper(7), 10)
         Assert.Equal(3 / Math.Sqrt(28 / 9), upper(7), 10)
         Assert.Equal(New Short() {7, 6, 5, 4, 3, 2, 1, 4, 4}, New Short() {z(1, 1), z(1, 2), z(1, 3), z(2, 1), z(2, 2), z(2, 3), z(3, 1), z(3, 2), z(3, 3)})
+        ' Equal values with no total (n = 0): nothing is divided, every score stays 0 and every cell codes 7.
+        Dim equal(3, 3) As Double, codes(3, 3) As Short
+        For i As Integer = 1 To 3
+            For j As Integer = 1 To 3 : equal(i, j) = 2 : Next
+        Next
+        ReportBuilder.StandardizeAndClassify(equal, 0.0, y, 7S, upper, lower, codes, 0.0)
+        Assert.True(Enumerable.Range(1, 3).All(Function(i) Enumerable.Range(1, 3).All(Function(j) codes(i, j) = 7)))
     End Sub
 
     <Fact>
@@ -288,6 +295,17 @@ Public Class ModulesTests
         ' The sweep stops once the stress is under its tolerance, so the distances are near, not exact.
         Assert.InRange(diagonal, 1.3, 1.55)
         Assert.InRange(Math.Sqrt((coords(1, 1) - coords(2, 1)) ^ 2 + (coords(1, 2) - coords(2, 2)) ^ 2), 0.9, 1.1)
+        ' Any other type (ReportBuilder.10 passes "viewclu") places the rows at the distances between
+        ' them: points at 0, 1 and 3 on a line give rows √3, √12 and √19 apart.
+        Dim line(3, 3) As Single, placed(3, 2) As Single, at() As Double = {0, 0, 1, 3}
+        For i As Integer = 1 To 3
+            For j As Integer = 1 To 3
+                line(i, j) = CSng(Math.Abs(at(i) - at(j)))
+            Next
+        Next
+        MatrixAnalysis.OptimizeLayout(3, 2, line, placed, "viewclu")
+        Dim apart = Function(a As Integer, b As Integer) Math.Sqrt((placed(a, 1) - placed(b, 1)) ^ 2 + (placed(a, 2) - placed(b, 2)) ^ 2)
+        Assert.InRange(apart(1, 2), 1.45, 2.0) : Assert.InRange(apart(2, 3), 2.95, 4.0) : Assert.InRange(apart(1, 3), 3.7, 5.0)
     End Sub
 
     <Fact>
@@ -331,29 +349,30 @@ Public Class ModulesTests
     Public Sub CircleAndEllipsePoints_GoRoundTheirCentres()
         ' MainForm10.36 / MainForm10.37: index 0 unused, point n at angle 0.
         Dim xs(4) As Double, ys(4) As Double
+        Dim rounded = Function(values() As Double) values.Skip(1).Select(Function(v) Math.Round(v, 6)).ToArray()
         ReportBuilder.ComputeCirclePoints(4, 200, xs, ys)
-        Assert.Equal(210.0, xs(4), 6) : Assert.Equal(10.0, ys(4), 6)
-        Assert.Equal(210.0, ys(1), 6)
-        ReportBuilder.ComputeEllipsePoints(4, xs, ys)
-        Assert.Equal(210.0, xs(4), 6) : Assert.Equal(110.0, ys(1), 6)
+        Assert.Equal(New Double() {10, -190, 10, 210}, rounded(xs)) : Assert.Equal(New Double() {210, 10, -190, 10}, rounded(ys))
+        Dim ex(4) As Double, ey(4) As Double
+        ReportBuilder.ComputeEllipsePoints(4, ex, ey)
+        Assert.Equal(New Double() {10, -190, 10, 210}, rounded(ex)) : Assert.Equal(New Double() {110, 10, -90, 10}, rounded(ey))
     End Sub
 
     <Fact>
     Public Sub CrossProducts_AreCosinesOrDotProducts_AndDistancesEuclidean()
         ' MainForm9.8 and ExportForm.4: rows 1..num, columns 1..off, upper triangle filled.
         Dim x(2, 2) As Double
-        x(1, 1) = 2 : x(1, 2) = 0 : x(2, 1) = 1 : x(2, 2) = 1
+        x(1, 1) = 2 : x(1, 2) = 1 : x(2, 1) = 2 : x(2, 2) = 2
         Dim r(2, 2) As Double
         AppState.UseDotProduct = False
         ReportBuilder.ComputeCrossProducts(2, 2, x, r)
-        Assert.Equal(1 / Math.Sqrt(2), r(1, 2), 10)
+        Assert.Equal(6 / Math.Sqrt(40), r(1, 2), 10)
         ' The diagonal stays 0, so MainForm9.8's nearest rows never list a row as its own.
         Assert.Equal(0.0, r(1, 1))
         Dim dot(2, 2) As Double
         AppState.UseDotProduct = True
         ReportBuilder.ComputeCrossProducts(2, 2, x, dot)
         AppState.UseDotProduct = False
-        Assert.Equal(2.0, dot(1, 2)) : Assert.Equal(0.0, dot(1, 1))
+        Assert.Equal(6.0, dot(1, 2)) : Assert.Equal(0.0, dot(1, 1))
         Dim p(2, 2) As Double, dist(2, 2) As Double
         p(1, 1) = 1 : p(1, 2) = 2 : p(2, 1) = 4 : p(2, 2) = 6
         ReportBuilder.EuclideanDistanceMatrix(2, 2, p, dist)
@@ -436,19 +455,34 @@ Public Class ModulesTests
         Dim turned(5, 2) As Double
         Array.Copy(uneven, turned, uneven.Length)
         ReportBuilder.Varimax(2, 5, turned)
-        Dim criterion As Func(Of Double(,), Double, Double) =
-            Function(a, angle)
-                Dim fourth As Double = 0, first As Double = 0, second As Double = 0
-                For r As Integer = 1 To 5
-                    Dim length As Double = Math.Sqrt(a(r, 1) ^ 2 + a(r, 2) ^ 2)
-                    Dim p As Double = (a(r, 1) * Math.Cos(angle) + a(r, 2) * Math.Sin(angle)) / length
-                    Dim q As Double = (a(r, 2) * Math.Cos(angle) - a(r, 1) * Math.Sin(angle)) / length
-                    fourth += p ^ 4 + q ^ 4 : first += p ^ 2 : second += q ^ 2
+        ' The criterion of rows 1..n at unit length once axes p and q turn by the angle.
+        Dim criterion As Func(Of Double(,), Integer, Integer, Double, Double) =
+            Function(a, p, q, angle)
+                Dim n As Integer = a.GetLength(0) - 1, axes As Integer = a.GetLength(1) - 1, total As Double = 0
+                For axis As Integer = 1 To axes
+                    Dim fourth As Double = 0, second As Double = 0
+                    For r As Integer = 1 To n
+                        Dim row As Integer = r
+                        Dim value As Double = a(r, axis)
+                        If axis = p Then value = a(r, p) * Math.Cos(angle) + a(r, q) * Math.Sin(angle)
+                        If axis = q Then value = a(r, q) * Math.Cos(angle) - a(r, p) * Math.Sin(angle)
+                        value /= Math.Sqrt(Enumerable.Range(1, axes).Sum(Function(x) a(row, x) ^ 2))
+                        fourth += value ^ 4 : second += value ^ 2
+                    Next
+                    total += n * fourth - second ^ 2
                 Next
-                Return 5 * fourth - first ^ 2 - second ^ 2
+                Return total
             End Function
-        Dim best As Double = Enumerable.Range(0, 15708).Max(Function(t) criterion(uneven, t / 10000.0))
-        Assert.True(criterion(turned, 0) >= best - 0.000000001, $"{criterion(turned, 0)} < {best}")
+        Dim best As Double = Enumerable.Range(0, 15708).Max(Function(t) criterion(uneven, 1, 2, t / 10000.0))
+        Assert.True(criterion(turned, 1, 2, 0) >= best - 0.000000001, $"{criterion(turned, 1, 2, 0)} < {best}")
+        ' Three axes take several sweeps over the pairs: the loop runs until a sweep gains next to
+        ' nothing, and then no turn of any pair raises the criterion.
+        Dim three(,) As Double = {{0, 0, 0, 0}, {0, 1, 0.9, 0.3}, {0, 0, -0.3, -0.8}, {0, -0.5, 0.6, 0.7}, {0, -0.3, 0.6, 0.5}, {0, 0.4, 0.3, 0.5}}
+        ReportBuilder.Varimax(3, 5, three)
+        For Each pair As Integer() In {New Integer() {1, 2}, New Integer() {1, 3}, New Integer() {2, 3}}
+            Dim pairBest As Double = Enumerable.Range(0, 15708).Max(Function(t) criterion(three, pair(0), pair(1), t / 10000.0))
+            Assert.True(criterion(three, 1, 2, 0) >= pairBest - 0.00001, $"{criterion(three, 1, 2, 0)} < {pairBest}")
+        Next
     End Sub
 
     <Fact>
@@ -457,6 +491,8 @@ Public Class ModulesTests
         Dim r As Double
         ReportBuilder.PearsonCorrelation(New Double() {1, 2, 3}, New Double() {2, 4, 6}, r)
         Assert.Equal(1.0, r, 10)
+        ReportBuilder.PearsonCorrelation(New Double() {1, 2, 3}, New Double() {1, 3, 2}, r)
+        Assert.Equal(0.5, r, 10)
         ReportBuilder.PearsonCorrelation(New Double() {1, 2, 3}, New Double() {5, 5, 5}, r)
         Assert.Equal(0.0, r)
     End Sub
