@@ -295,8 +295,8 @@ Namespace GalleFen.Tests
                     ' The first-load window shows the corpus size in KB that MainForm8.10 measured
                     ' (Counters(1), its elr(1)): 400 lines of 20 characters and 399 line ends, 8 whole KB.
                     Assert.Equal(" 8" & StringTable2.GetString(858769070), shown)
-                    ' The corpus folder is left where the import reads it.
-                    Assert.StartsWith(folder, AppState.elw)
+                    ' The corpus folder, not the file, is left where the import reads it.
+                    Assert.StartsWith(folder, AppState.elw) : Assert.DoesNotContain("corpus.txt", AppState.elw)
                     Assert.Equal("CORPUS.TXT", AppState.Tokens(3))
                     ' Closing the first-load window ends the import before its first step.
                     Assert.Null(form.ThumbnailPictureBox.Image)
