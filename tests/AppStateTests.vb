@@ -76,15 +76,17 @@ Public Class AppStateTests
         Dim path As String = IO.Path.GetTempFileName()
         Try
             Using stream As New IO.FileStream(path, IO.FileMode.Open) : stream.SetLength(93500000L) : End Using
-            CloseNextMessage()
-            Assert.True(AppState.CheckFileSize(path))
+            ' No message is due, so the closer goes with the call rather than waiting for a later test's.
+            Using closer As Windows.Forms.Timer = CloseNextMessage()
+                Assert.True(AppState.CheckFileSize(path))
+            End Using
         Finally
             IO.File.Delete(path)
         End Try
     End Sub
 
     ''' <summary>Closes the message box the next call shows, once it is open.</summary>
-    Private Shared Sub CloseNextMessage()
+    Private Shared Function CloseNextMessage() As Windows.Forms.Timer
         Dim timer As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -93,7 +95,8 @@ Public Class AppStateTests
                                    If Application.OpenForms.Count = 0 Then timer.Stop()
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     ' --- language and data layer ---
 
