@@ -169,7 +169,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The facet chart and the word map accept positions from 1 up to the factor count their boxes are filled to
-        ''' (GalleryForm.5) and goes on to its statements, as ChartForm.18's twin checks the same boxes.</summary>
+        ''' (GalleryForm.5) and goes on to its statements, as ChartForm.18's twin checks the same boxes; one beyond it is refused.</summary>
         <Fact>
         Public Sub FacetChartAcceptsPositionsUpToTheFactorCount()
             AppState.FactorCount = 3
@@ -183,6 +183,11 @@ Namespace GalleFen.Tests
                     form.LegendComboBox.Text = "3" : form.MarkerComboBox.Text = "1"
                     Assert.Contains("ExecuteSql", FailureWithoutServer(Sub() Run(form, GetType(GalleryForm), "BuildGraph")).StackTrace)
                     Assert.Contains("TableExists", FailureWithoutServer(Sub() form.PlotResults()).StackTrace)
+                    AppState.Messages(835) = "legend" : AppState.Messages(919) = "marker"
+                    form.LegendComboBox.Text = "4"
+                    Assert.Equal({"legend"}, ShownBy(Sub() Run(form, GetType(GalleryForm), "BuildGraph")))
+                    form.LegendComboBox.Text = "1" : form.MarkerComboBox.Text = "4"
+                    Assert.Equal({"marker"}, ShownBy(Sub() Run(form, GetType(GalleryForm), "BuildGraph")))
                 End Using
             Finally
                 AppState.FactorCount = 0 : AppState.CustomModeEnabled = False
