@@ -479,9 +479,10 @@ Public Class ModulesTests
         ' nothing, and then no turn of any pair raises the criterion.
         Dim three(,) As Double = {{0, 0, 0, 0}, {0, 1, 0.9, 0.3}, {0, 0, -0.3, -0.8}, {0, -0.5, 0.6, 0.7}, {0, -0.3, 0.6, 0.5}, {0, 0.4, 0.3, 0.5}}
         ReportBuilder.Varimax(3, 5, three)
+        Dim found As Double = criterion(three, 1, 2, 0)
         For Each pair As Integer() In {New Integer() {1, 2}, New Integer() {1, 3}, New Integer() {2, 3}}
             Dim pairBest As Double = Enumerable.Range(0, 15708).Max(Function(t) criterion(three, pair(0), pair(1), t / 10000.0))
-            Assert.True(criterion(three, 1, 2, 0) >= pairBest - 0.00001, $"{criterion(three, 1, 2, 0)} < {pairBest}")
+            Assert.True(found >= pairBest - 0.00001, $"{found} < {pairBest}")
         Next
     End Sub
 
