@@ -171,10 +171,19 @@ Namespace GalleFen.Tests
                 Assert.Equal(String.Empty, AppState.ekz(2))
                 ' With the target and the source chosen too it goes on to its query (no server here); the first scope
                 ' refuses it while the target list is off, and its whole matrix while the word list alone is on.
-                For Each list As ComboBox In {form.TargetCombo, form.SourceCombo}
-                    list.Items.Add("word") : list.SelectedIndex = 0
-                Next
+                ' The target alone, or the target and the source without the word, are refused as well.
+                form.TargetCombo.Items.Add("word") : form.TargetCombo.SelectedIndex = 0
+                Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
+                form.SourceCombo.Items.Add("word") : form.SourceCombo.SelectedIndex = 0
+                word.SelectedIndex = -1
+                Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
+                Assert.Null(failure)
+                word.SelectedIndex = 0
                 Assert.Contains("LoadTable", FailureWithoutServer(Sub() ClickOn(run)).StackTrace)
+                ' The second format needs the word alone.
+                form.FormatRadioTwo.Checked = True
+                Assert.Contains("LoadTable", FailureWithoutServer(Sub() ClickOn(run)).StackTrace)
+                form.FormatRadioOne.Checked = True
                 form.ScopeRadioOne.Checked = True : form.TargetCombo.Enabled = False
                 Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
                 Assert.Null(failure)
@@ -240,6 +249,9 @@ Namespace GalleFen.Tests
                 Assert.Empty(saved(form.CellMenu, form.CellMenu.Items(0)))
                 Assert.Equal(StringTable2.GetString(858327331), form.ResultsGrid.Columns(1).DefaultCellStyle.Format)
                 Assert.Equal(DataGridViewContentAlignment.MiddleRight, form.ResultsGrid.Columns(1).DefaultCellStyle.Alignment)
+                ' The word column keeps its text form.
+                Assert.Equal(String.Empty, form.ResultsGrid.Columns(0).DefaultCellStyle.Format)
+                Assert.Equal(DataGridViewContentAlignment.NotSet, form.ResultsGrid.Columns(0).DefaultCellStyle.Alignment)
                 For Each menu As ToolStrip In {form.CellMenu, form.RowMenu}
                     Dim first As Integer = If(menu Is form.CellMenu, 2, 0)
                     Assert.Equal({StringTable2.GetString(858322164)}, saved(menu, menu.Items(first)))
@@ -472,9 +484,13 @@ Namespace GalleFen.Tests
                 Dim tool As ToolStripButton = CType(GetType(MainForm6).GetProperty("ExecuteToolButton", flags).GetValue(form), ToolStripButton)
                 form.FormatRadioOne.Checked = True
                 run.Enabled = False : tool.Enabled = False
-                For Each list As ComboBox In {word, form.TargetCombo, form.SourceCombo}
+                For Each list As ComboBox In {form.TargetCombo, form.SourceCombo}
                     list.Items.Add("word") : list.SelectedIndex = 0
                 Next
+                ' Without the word the buttons stay off.
+                GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.SourceCombo, {EventArgs.Empty})
+                Assert.False(run.Enabled Or tool.Enabled)
+                word.Items.Add("word") : word.SelectedIndex = 0
                 GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.SourceCombo, {EventArgs.Empty})
                 Assert.True(run.Enabled)
                 Assert.True(tool.Enabled)

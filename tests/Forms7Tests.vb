@@ -545,6 +545,10 @@ Namespace GalleFen.Tests
                                     Assert.IsType(Of ArgumentException)(failure)
                                     Assert.Contains("set_Filter", failure.StackTrace)
                                     Assert.False(form.IsDisposed)
+                                    ' A hidden list, like an empty one, is not saved.
+                                    form.ItemsList.Visible = False
+                                    GetType(Control).GetMethod("OnClick", Flags).Invoke(form.CloseButton, {EventArgs.Empty})
+                                    form.ItemsList.Visible = True
                                     form.ItemsList.Items.Clear()
                                     GetType(Control).GetMethod("OnClick", Flags).Invoke(form.CloseButton, {EventArgs.Empty})
                                     Assert.False(form.IsDisposed)
@@ -1411,6 +1415,12 @@ Namespace GalleFen.Tests
                 WithEventsOn(Sub() Assert.Contains("ValidateAndShowBubbleChart", FailureWithoutServer(Sub() form.ScaleComboBox.SelectedIndex = 1).StackTrace))
                 ' Outside modes 3 and 10 the check leaves the bubble chart unmarked.
                 Assert.False(AppState.BubbleActive)
+                ' A case below 1 or above the bound is refused, each box with its own message.
+                AppState.Messages(835) = "x out of range" : AppState.Messages(919) = "y out of range"
+                form.LayoutComboBox.Items.Add(" 0") : form.LayoutComboBox.SelectedIndex = 2
+                Assert.Equal({"x out of range"}, ShownBy(AddressOf form.ValidateAndShowBubbleChart))
+                form.ModeComboBox.Items.Add(" 11") : form.ModeComboBox.SelectedIndex = 2 : form.LayoutComboBox.SelectedIndex = 0
+                Assert.Equal({"y out of range"}, ShownBy(AddressOf form.ValidateAndShowBubbleChart))
                 ' With one chart on show (the window shown without its load, which reads the database), a new case in either
                 ' case box (RefreshStatus, RefreshMessages) first clears the chart's stored setting, which needs the server here.
                 RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "InitializeForm"), EventHandler)
@@ -1436,6 +1446,23 @@ Namespace GalleFen.Tests
                 WithEventsOn(Sub() Assert.Equal({"out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
                 form.SecondaryComboBox.SelectedIndex = 1
                 WithEventsOn(Sub() Assert.Equal({"out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
+                ' Under a bound of 5 (ChangeRadius, the cluster word limit) each map refuses a position that is not a number
+                ' in either box, and a second position above the bound, with that box's message: the word map any text that
+                ' is not a number (IsNumeric), the second map text that does not start with one (Val).
+                AppState.Messages(919) = "second out of range"
+                AppState.ChangeRadius = 5 : AppState.Limit_of_number_of_words_in_cluster_analysis = 5
+                Try
+                    For Each map As Integer In {0, 1}
+                        form.SecondaryComboBox.SelectedIndex = map
+                        Dim text As String = If(map = 0, "1x", "x")
+                        For Each positions In {Tuple.Create(text, "2", "out of range"), Tuple.Create("1", "6", "second out of range"), Tuple.Create("1", text, "second out of range")}
+                            form.LayoutComboBox.Text = positions.Item1 : form.ModeComboBox.Text = positions.Item2
+                            WithEventsOn(Sub() Assert.Equal({positions.Item3}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
+                        Next
+                    Next
+                Finally
+                    AppState.ChangeRadius = 0 : AppState.Limit_of_number_of_words_in_cluster_analysis = 0
+                End Try
             End Using
         End Sub
 

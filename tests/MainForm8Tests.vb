@@ -181,8 +181,8 @@ Namespace GalleFen.Tests
                 Dim saved As Boolean = AppState.HasError
                 AppState.HasError = False : AppState.PendingCheck = False : AppState.IsVerified = False
                 Try
-                    Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.KeyButton.PerformClick()).ToArray())
-                    Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.GetMenuItem48.PerformClick()).ToArray())
+                    Assert.Equal({StringTable2.GetText(858366619)}, ShownBy(Sub() form.KeyButton.PerformClick()))
+                    Assert.Equal({StringTable2.GetText(858366619)}, ShownBy(Sub() form.GetMenuItem48.PerformClick()))
                 Finally
                     AppState.HasError = saved
                 End Try
