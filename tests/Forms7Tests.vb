@@ -893,6 +893,8 @@ Namespace GalleFen.Tests
             Dim builder As New FormBuilder()
             builder.Show()
             Run(builder, "LoadFile", path)
+            ' The exclusion checkbox is offered for CSV and spreadsheet files only, not for a TXT file.
+            Assert.False(builder.CheckBoxSlot36.Visible)
             ' Screening of an earlier table's corpus (as an export leaves it) is taken back when a table is loaded, as
             ' when a file is opened: both let go of the earlier table first (RemoveExcelData).
             builder.BtnSixth.Enabled = True
@@ -1034,6 +1036,8 @@ Namespace GalleFen.Tests
             SetRoles(builder, OtherRole)
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             AppState.MaxModalities = 50
+            ' Only the text column is coloured light green; the column of the other role is light yellow.
+            Assert.Equal(Color.LightYellow, builder.gvExcel.Columns(1).DefaultCellStyle.BackColor)
             Dim texts As String() = File.ReadAllText(builder.OpenDialogTemplate.FileName & "858279705").Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries)
             Assert.Equal(7, texts.Length)
             Assert.All(texts.Take(3), Sub(t) Assert.Contains("858279870", t))
@@ -1310,6 +1314,10 @@ Namespace GalleFen.Tests
             builder.gvSelCols.Rows(0).Cells(2).Value = VariableRole
             Assert.Equal({"858278054"}, ShownBy(Sub() builder.btnExportExcel.PerformClick()))
             Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            ' So does the last column, here the text column taken back to no role.
+            builder.gvSelCols.Rows(0).Cells(1).Value = OtherRole
+            builder.gvSelCols.Rows(0).Cells(3).Value = Marker
+            Assert.Equal({"858278054"}, ShownBy(Sub() builder.btnExportExcel.PerformClick()))
             builder.Close()
         End Sub
 
@@ -1345,6 +1353,9 @@ Namespace GalleFen.Tests
             AppState._setupCompleted = True : AppState.HasError = True
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Assert.True(File.Exists(AppState.FilePaths(19)))
+            ' A grid of fewer than 20 rows gets no CSV beside the corpus.
+            Dim name As String = builder.OpenDialogTemplate.FileName
+            Assert.False(File.Exists(Strings.Left(name, Len(name) - 4) & "858279912"))
             Dim failure As Exception = Record.Exception(Sub() builder.TastoCorpusDis.PerformClick())
             Assert.IsType(Of ComponentModel.Win32Exception)(failure)
             Assert.Contains("TastoCorpusDis_Click", failure.StackTrace)

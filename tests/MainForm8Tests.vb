@@ -172,6 +172,13 @@ Namespace GalleFen.Tests
                     Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.HoverLabel)))
                     Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.LegendLabel)))
                 Next
+                ' A licence configuration once loaded whose file is gone (none here) blocks the option before anything else.
+                AppState._configLoaded = True
+                Try
+                    Assert.Equal({StringTable2.GetString(858361256)}, ShownBy(Sub() ClickOn(form.HoverLabel)))
+                Finally
+                    AppState._configLoaded = False
+                End Try
             End Using
         End Sub
 

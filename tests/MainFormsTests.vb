@@ -169,6 +169,10 @@ Namespace GalleFen.Tests
                 Assert.True(form.ExtraCaptionLabel.Visible)
                 Assert.True(form.NinthOptionRadio.Checked)
                 Assert.False(form.NinthOptionRadio.Enabled)
+                ' Unit 1 has no time values: both time labels are hidden.
+                Assert.False(form.TimeLabel.Visible Or form.DetailsCaptionLabel.Visible)
+                ' Categories already edited under selection type 1 leave the show-more panel closed.
+                Assert.False(form.GetShowMoreButton.Visible)
                 form.Close()
             End Using
         End Sub
@@ -347,6 +351,11 @@ Namespace GalleFen.Tests
                 Dim click As New DataGridViewCellEventArgs(2, 0)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
+                ' A record without its author adds nothing.
+                records.Rows.Add("Dubliners", String.Empty, "1914")
+                form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(1).Cells(2)
+                Invoke(form.SecondDataGrid, "OnCellClick", New DataGridViewCellEventArgs(2, 1))
+                form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(2) : records.Rows.RemoveAt(1)
                 Assert.Equal(1, form.ChangeList.Items.Count)
                 Assert.Equal("Ulysses858559468Joyce ", form.ChangeList.Items(0))
                 Assert.Equal("Joyce ", form.FilterBox.Text)
@@ -399,6 +408,13 @@ Namespace GalleFen.Tests
                     Assert.NotNull(Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0))
                     Assert.Equal(expected, AppState.ProbePath)
                 Next
+                ' A click on the fifth column's header keeps the query picked last (the fourth column's, the first).
+                form.SecondDataGrid.DataSource = records
+                form.SecondDataGrid.Sort(form.SecondDataGrid.Columns(1), System.ComponentModel.ListSortDirection.Descending)
+                Invoke(form, "SortByColumn", form.SecondDataGrid, New DataGridViewCellMouseEventArgs(4, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
+                form.MainTabControl.SelectedIndex = 2
+                Assert.NotNull(Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0))
+                Assert.Equal(StringTable2.GetString(queries(0)), AppState.ProbePath)
                 Dim failure As Exception = FailureWithoutServer(Sub() form.MainTabControl.SelectedIndex = 1)
                 Assert.Equal(AppState.Messages(1746), form.FirstLabel.Text)
                 Assert.Contains("DropTable", failure.StackTrace)
@@ -991,13 +1007,19 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AssociationsFifthModeLayoutHidesTheSecondOptionsAddButton()
             Dim form As MainForm10 = ShownAssociations()
+            Dim main As MainForm8 = FormHost.Forms.Form1
             Try
+                main.WindowState = FormWindowState.Normal
                 AppState.FormReady = True : AppState.emn = 3
                 Invoke(form, "HandleFormResize", form, EventArgs.Empty)
                 Assert.True(form.AddButton.Visible)
                 AppState.emn = 5
                 Invoke(form, "HandleFormResize", form, EventArgs.Empty)
                 Assert.False(form.AddButton.Visible)
+                ' The fifth mode shows its panel (ContentPanel) in place of the header panel.
+                Assert.True(form.ContentPanel.Visible) : Assert.False(form.HeaderPanel.Visible)
+                ' The third and fifth modes leave the main window as it is; only the other modes minimise it.
+                Assert.Equal(FormWindowState.Normal, main.WindowState)
             Finally
                 AppState.FormReady = False : AppState.emn = 0
                 form.Dispose()
@@ -1060,11 +1082,19 @@ Namespace GalleFen.Tests
                                       End Sub)
                     Assert.Equal(2, points)
                     Assert.Equal(2.5, first, 3)
+                    ' Once its chart window is closed, the list lets go of the row it handed on (names and values).
+                    Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
                     form.FilterComboBox.Items.Add(AppState.Messages(5)) : form.FilterComboBox.SelectedIndex = 1
-                    first = -1
+                    first = -1 : points = -1
                     ReadChartOpenedBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 0)),
-                                      Sub(chart) first = chart.GetPegoControl().PeData.Y(0, 0))
+                                      Sub(chart)
+                                          points = chart.GetPegoControl().PeData.Points
+                                          first = chart.GetPegoControl().PeData.Y(0, 0)
+                                      End Sub)
+                    ' The word column (0) names the row, it is not one of its values.
+                    Assert.Equal(2, points)
                     Assert.Equal(2.5, first, 3)
+                    Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
                     form.FilterComboBox.Items.Add(StringTable2.GetString(858426093)) : form.FilterComboBox.SelectedIndex = 2
                     Dim failure As Exception = WindowFailureWithoutServer(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0)))
                     Assert.Contains("RenderDataChart", failure.ToString())

@@ -58,6 +58,8 @@ Namespace GalleFen.Tests
                 ' The series markers of the chart defaults (ChartConfigurator.ApplyChartDefaults).
                 Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.UpTriangleSolid, chart.LineGraphOptions.PointType(1))
                 Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.Square, chart.LineGraphOptions.PointType(6))
+                ' The aggregate button is offered only in analysis mode 4 at step 0.
+                Assert.False(form.GetAggregaButton().Enabled)
             End Using
         End Sub
 
