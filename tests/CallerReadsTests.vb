@@ -14,6 +14,7 @@ Namespace GalleFen.Tests
             Try
                 AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
                 AppState.UnitIndex = 1 : AppState.ResultText = String.Empty : AppState._configLoaded = False
+                AppState.PendingCheck = False : AppState.IsVerified = False
                 Using form As New MainForm8()
                     AppState.FormNumber = 1
                     AppState.FilePath = String.Empty
@@ -40,6 +41,8 @@ Namespace GalleFen.Tests
                     Assert.Equal(1, CInt(AppState.LanguageChoice))
                     Assert.Equal(personal & StringTable2.GetString(858362104) & StringTable2.GetString(858362062) & "corpus.txt", AppState.FilePath)
                     Assert.Equal(String.Empty, AppState.ekz(20))
+                    ' With no check pending, nothing verified and no configuration, mode one marks the copy unregistered.
+                    Assert.True(AppState.HasError)
                 End Using
             Finally
                 If made Then IO.Directory.Delete(workFolder)

@@ -350,7 +350,10 @@ Namespace GalleFen.Tests
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(2)
                 Dim click As New DataGridViewCellEventArgs(2, 0)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
+                ' The search button waits for a search text, which the click leaves (the author) for the next one.
+                Assert.False(form.NinthActionButton.Enabled)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
+                Assert.True(form.NinthActionButton.Enabled)
                 ' A record without its author adds nothing.
                 records.Rows.Add("Dubliners", String.Empty, "1914")
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(1).Cells(2)
