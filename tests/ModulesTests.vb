@@ -16,6 +16,7 @@ Public Class ModulesTests
         Assert.Equal(0.0, euclidean(1, 2), 5)
         Assert.True(cosine(1, 3) < 0.5)
         Assert.Equal(cosine(1, 3), cosine(3, 1), 10)
+        Assert.Equal(euclidean(1, 3), euclidean(3, 1), 10)
         ' The diagonal is left at 0: a column is not paired with itself.
         Assert.Equal(0.0, cosine(2, 2))
         Assert.Equal(Math.Sqrt(2 - 2 * cosine(1, 3)), euclidean(1, 3), 5)
@@ -410,12 +411,28 @@ Public Class ModulesTests
     Public Sub StringTable_ResolveLongName_TriesMainEndingsAffixesThenTheGradeTables()
         ' DataBootstrap.5: when ResolveName leaves the word whole, ResolveLongName with its length.
         Dim st As StringTable = Stemmer(New Dictionary(Of String, String()) From {
-            {"s_Main", {"es"}}, {"s_Affixes", {"#a", "#b", "#c", "#d", "#e", "#f", "#g", "#h", "#i", "#j", "ita"}},
-            {"s_Separators", {"-"}}, {"s_Grade8", {"pq"}}, {"s_Grade7", {"rs"}}, {"s_Grade6", {"tu"}}, {"s_Grade5", {"vw"}},
+            {"s_Main", {"es", "#1", "os"}}, {"s_Opposite", {"ona", "#1", "ina"}},
+            {"s_Affixes", {"ero", "#b", "#c", "#d", "#e", "#f", "#g", "#h", "#i", "#j", "ita", "illo", "#m", "#n", "#o", "ote", "#q", "#r", "#s", "uco", "#u", "azo"}},
+            {"s_Prefixes", {"ble", "#1", "#2", "#3", "#4", "#5", "#6", "#7", "#8", "ura"}},
+            {"s_Separators", {"-", "+"}}, {"s_Grade8", {"pq"}}, {"s_Grade7", {"rs"}}, {"s_Grade6", {"tu"}}, {"s_Grade5", {"vw"}},
             {"s_Grade4", {"yz"}}, {"s_Grade3", {"xy"}}, {"s_Grade2", {"kl"}}})
         Dim stem As String = Nothing
         st.ResolveLongName("cases", 5, stem) : Assert.Equal("cas", stem)
+        ' Each table is read from its first entry to its last: the opposite endings after the main ones, the prefix table
+        ' after the affixes.
+        st.ResolveLongName("casos", 5, stem) : Assert.Equal("cas", stem)
+        st.ResolveLongName("camiona", 7, stem) : Assert.Equal("cami", stem)
+        st.ResolveLongName("camina", 6, stem) : Assert.Equal("cam", stem)
+        st.ResolveLongName("amable", 6, stem) : Assert.Equal("ama", stem)
+        st.ResolveLongName("natura", 6, stem) : Assert.Equal("nat", stem)
+        ' The affixes at positions 10 and 11 leave the first separator in their place, those at 15, 19 and 21 the second,
+        ' the others none.
+        st.ResolveLongName("panero", 6, stem) : Assert.Equal("pan", stem)
         st.ResolveLongName("bonita", 6, stem) : Assert.Equal("bon-", stem)
+        st.ResolveLongName("patillo", 7, stem) : Assert.Equal("pat-", stem)
+        st.ResolveLongName("camote", 6, stem) : Assert.Equal("cam+", stem)
+        st.ResolveLongName("casuco", 6, stem) : Assert.Equal("cas+", stem)
+        st.ResolveLongName("perazo", 6, stem) : Assert.Equal("per+", stem)
         st.ResolveLongName("abcxy", 3, stem) : Assert.Equal("abc", stem)
         ' Grade 8 tries every table from the eighth down to the second.
         For Each ending As String In {"pq", "rs", "tu", "vw", "yz", "xy", "kl"}
