@@ -417,22 +417,13 @@ Public Class ModulesTests
             {"s_Separators", {"-", "+"}}, {"s_Grade8", {"pq"}}, {"s_Grade7", {"rs"}}, {"s_Grade6", {"tu"}}, {"s_Grade5", {"vw"}},
             {"s_Grade4", {"yz"}}, {"s_Grade3", {"xy"}}, {"s_Grade2", {"kl"}}})
         Dim stem As String = Nothing
-        st.ResolveLongName("cases", 5, stem) : Assert.Equal("cas", stem)
-        ' Each table is read from its first entry to its last: the opposite endings after the main ones, the prefix table
-        ' after the affixes.
-        st.ResolveLongName("casos", 5, stem) : Assert.Equal("cas", stem)
-        st.ResolveLongName("camiona", 7, stem) : Assert.Equal("cami", stem)
-        st.ResolveLongName("camina", 6, stem) : Assert.Equal("cam", stem)
-        st.ResolveLongName("amable", 6, stem) : Assert.Equal("ama", stem)
-        st.ResolveLongName("natura", 6, stem) : Assert.Equal("nat", stem)
-        ' The affixes at positions 10 and 11 leave the first separator in their place, those at 15, 19 and 21 the second,
-        ' the others none.
-        st.ResolveLongName("panero", 6, stem) : Assert.Equal("pan", stem)
-        st.ResolveLongName("bonita", 6, stem) : Assert.Equal("bon-", stem)
-        st.ResolveLongName("patillo", 7, stem) : Assert.Equal("pat-", stem)
-        st.ResolveLongName("camote", 6, stem) : Assert.Equal("cam+", stem)
-        st.ResolveLongName("casuco", 6, stem) : Assert.Equal("cas+", stem)
-        st.ResolveLongName("perazo", 6, stem) : Assert.Equal("per+", stem)
+        ' Each table is read from its first entry to its last: the main and opposite endings, then the affixes, then the
+        ' prefix table. The affixes at positions 10 and 11 leave the first separator in their place, those at 15, 19 and 21
+        ' the second, the others none.
+        For Each word In {"cases cas", "casos cas", "camiona cami", "camina cam", "panero pan", "bonita bon-", "patillo pat-",
+                          "camote cam+", "casuco cas+", "perazo per+", "amable ama", "natura nat"}.Select(Function(pair) pair.Split(" "c))
+            st.ResolveLongName(word(0), word(0).Length, stem) : Assert.Equal(word(1), stem)
+        Next
         st.ResolveLongName("abcxy", 3, stem) : Assert.Equal("abc", stem)
         ' Grade 8 tries every table from the eighth down to the second.
         For Each ending As String In {"pq", "rs", "tu", "vw", "yz", "xy", "kl"}
