@@ -54,10 +54,13 @@ Public Class AppStateTests
                 Assert.Equal(Color.White, caption.ForeColor)
                 Assert.Equal(Color.White, box.BackColor) : Assert.Equal(Color.Black, box.ForeColor)
                 ' The alternate colours: under theme 2 the window keeps its text colour, plain children turn white.
+                Dim field As New TextBox : window.Controls.Add(field)
                 AppState.ApplyAlternateColors(window, Color.Navy, Color.Yellow)
                 Assert.Equal(Color.Yellow, window.ForeColor)
                 Assert.Equal(Color.White, caption.ForeColor) : Assert.Equal(Color.Navy, caption.BackColor)
                 Assert.Equal(Color.Black, box.ForeColor)
+                ' A text box directly on the window gets white ground and black text.
+                Assert.Equal(Color.White, field.BackColor) : Assert.Equal(Color.Black, field.ForeColor)
             Finally
                 AppState.DarkModeEnabled = savedDark : AppState.ThemeIndex = savedTheme
             End Try
