@@ -439,9 +439,9 @@ Namespace GalleFen.Tests
                                      Tuple.Create(8, "ExportButtonClick"), Tuple.Create(10, "GenerateReport"), Tuple.Create(12, "RunWorkflow")}
                         Assert.Contains(job.Item2, FailureWithoutServer(Sub() click(job.Item1)).StackTrace)
                     Next
-                    Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(6)).StackTrace)
+                    Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(6), False).StackTrace)
                     Assert.Equal("IMPORT", form.FontCombo.Text)
-                    Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(13)).StackTrace)
+                    Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(13), False).StackTrace)
                     Assert.Equal("dictionary", form.FontCombo.Text)
                     Assert.Equal({StringTable2.GetString(858296046)}, ShownBy(Sub() click(7)))
                     AppState.elr(13) = 3
@@ -524,7 +524,7 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>A click on a row's first cell opens the chart window with that row: one point
+        ''' <summary>A click on a row's first cell opens the chart window with that row, titled with its name: one point
         ''' per value column, at the row's values also where the culture writes decimals with a comma.</summary>
         <Fact>
         Public Sub RowClickChartsTheRowInTheChartWindow()
@@ -537,14 +537,16 @@ Namespace GalleFen.Tests
                     table.Rows.Add("alpha", 2.5, -3)
                     form.GridView.DataSource = table
                     AppState.PointCount = 0   ' as a word window's row chart may leave it
-                    Dim points As Integer = -1, first As Double, label As String = Nothing
+                    Dim points As Integer = -1, first As Double, label As String = Nothing, title As String = Nothing
                     ReadChartOpenedBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart)
                                           points = chart.GetPegoControl().PeData.Points
                                           first = chart.GetPegoControl().PeData.Y(0, 0)
                                           label = chart.GetPegoControl().PeString.PointLabels(0)
+                                          title = chart.GetPegoControl().PeString.MainTitle
                                       End Sub)
                     Assert.Equal(2, points)
+                    Assert.Equal("ALPHA", title)
                     Assert.Equal(2.5, first, 3)
                     Assert.Equal("a", label)
                 End Using

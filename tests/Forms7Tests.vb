@@ -1289,7 +1289,7 @@ Namespace GalleFen.Tests
         Public Sub TheSeparatorPickedInTheListReadsTheCsvIntoItsColumns()
             Dim builder As FormBuilder = BuilderOf("Sex;Text", "M;t1", "F;t2")
             Assert.Equal({"Sex;Text"}, builder.m_ExcelTable.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
-            builder.ComboBoxSlot42.SelectedIndex = 1
+            builder.ComboBoxSlot42.SelectedItem = "Semicolon (;)"
             builder.BtnSixth.PerformClick()
             Assert.Equal({"Sex", "Text"}, builder.m_ExcelTable.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
             Assert.Equal("t2", builder.m_ExcelTable.Rows(1)("Text"))

@@ -413,7 +413,7 @@ Namespace GalleFen.Tests
                                      Tuple.Create(Of Control, String)(form.thirdPictureBox2, "RunSecondaryAnalysis"), Tuple.Create(Of Control, String)(form.fourthPictureBox2, "OpenDendrogramTab"),
                                      Tuple.Create(Of Control, String)(form.fifthPictureBox2, "RunQuickAnalysis"), Tuple.Create(Of Control, String)(form.sixthPictureBox, "OpenDendrogramWithFlag"),
                                      Tuple.Create(Of Control, String)(form.seventhPictureBox, "ShowReportTable"), Tuple.Create(Of Control, String)(form.eighthPictureBox, "ShowReportTableWaiting")}
-                    Assert.Contains(job.Item2, FailureWithoutServer(Sub() Run(job.Item1, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+                    Assert.Contains(job.Item2, FailureWithoutServer(Sub() Run(job.Item1, GetType(Control), "OnClick", EventArgs.Empty), job.Item2 <> "OnExportClick").StackTrace)
                 Next
             End Using
         End Sub

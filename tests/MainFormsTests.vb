@@ -261,7 +261,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The dialog's one-text tool rewrites the corpus file as one line, each line
-        ''' followed by the separator; a line over 1995 characters before the last one stops it, one of 1995 does not.</summary>
+        ''' followed by the separator, and says it is done; a line over 1995 characters before the last one stops it, one of 1995 does not.</summary>
         <Fact>
         Public Sub OneTextToolJoinsTheCorpusLinesUnlessAnInnerLineIsTooLong()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -274,7 +274,7 @@ Namespace GalleFen.Tests
             End Using
             IO.File.WriteAllLines(corpus, {ChrW(224) & "b", New String("y"c, 1995), "cd"})
             Using form As New MainForm3()
-                ShownBy(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty))
+                Assert.Equal({AppState.Messages(1709)}, ShownBy(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty)))
                 Dim sep As String = StringTable2.GetString(858474918)
                 ' Read as the import reads it: Windows-1252 unless the file has a byte-order mark.
                 Assert.Equal(ChrW(224) & "b" & sep & New String("y"c, 1995) & sep & "cd" & sep, IO.File.ReadAllText(corpus, Text.Encoding.GetEncoding(1252)))

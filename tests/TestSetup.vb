@@ -26,8 +26,8 @@ Namespace GalleFen.Tests
 
         ''' <summary>Runs a step of the program (by reflection or directly) with a connection that has
         ''' no server, closing any message it shows; gives the failure its first statement meets, whose
-        ''' stack names the reader the step used.</summary>
-        Friend Function FailureWithoutServer(action As Action) As Exception
+        ''' stack names the reader the step used and, unless the step fails before the data, the data library.</summary>
+        Friend Function FailureWithoutServer(action As Action, Optional atServer As Boolean = True) As Exception
             Dim saved = AppState.Connection
             Using closer As New Timer With {.Interval = 150}
                 AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
@@ -36,7 +36,9 @@ Namespace GalleFen.Tests
                     AppState.Connection = New System.Data.SqlClient.SqlConnection()
                     Dim failure As Exception = Record.Exception(action)
                     Assert.NotNull(failure)
-                    Return If(TypeOf failure Is Reflection.TargetInvocationException, failure.InnerException, failure)
+                    failure = If(TypeOf failure Is Reflection.TargetInvocationException, failure.InnerException, failure)
+                    If atServer Then Assert.Contains("System.Data.", failure.StackTrace)
+                    Return failure
                 Finally
                     AppState.Connection = saved
                 End Try
