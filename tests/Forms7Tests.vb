@@ -153,11 +153,11 @@ Namespace GalleFen.Tests
 
         ''' <summary>The CSV written beside the corpus quotes a variable's name or value holding its separator, as it
         ''' quotes such a text, so every row keeps as many fields as the header; with text numbering off the header
-        ''' names each variable once. A text of 30000 characters, the longest the CSV takes, keeps it.</summary>
+        ''' names each variable once, and a tab in a text becomes a space. A text of 30000 characters, the longest the CSV takes, keeps it.</summary>
         <Fact>
         Public Sub TheCsvQuotesANameOrValueHoldingItsSeparator()
             AppState.MaxModalities = 50
-            Dim builder As FormBuilder = BuilderOf({"Ci858451712ty,Text"}.Concat(Enumerable.Range(1, 20).Select(Function(i) If(i Mod 2 = 0, "ROMA", "NORD858451712EST") & "," & If(i < 20, "text number " & i, New String("t"c, 30000)))).ToArray())
+            Dim builder As FormBuilder = BuilderOf({"Ci858451712ty,Text"}.Concat(Enumerable.Range(1, 20).Select(Function(i) If(i Mod 2 = 0, "ROMA", "NORD858451712EST") & "," & If(i < 20, "text" & vbTab & "number " & i, New String("t"c, 30000)))).ToArray())
             SetRoles(builder, VariableRole)
             builder.CheckBoxSlot35.Checked = False
             AppState._setupCompleted = False : AppState.KeepRowIds = False : AppState.HasError = False
@@ -805,8 +805,11 @@ Namespace GalleFen.Tests
                 form.ExtraComboBox.Text = "words"
                 AppState.AvailableCrossings = 7 : AppState.CrossingTotal = 0
                 AppState.OpenModeActive = 1   ' as MainForm8.9:65
-                AppState.EventsEnabled = True
                 Try
+                    ' While events are off (as during a window's load), the combo's change runs nothing.
+                    Assert.Null(Record.Exception(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty)))
+                    Assert.Equal(0, CInt(AppState.CrossingTotal))
+                    AppState.EventsEnabled = True
                     ' The analysis that follows reads the database, which fails here.
                     Assert.Contains("RunAnalysis", FailureWithoutServer(Sub() Run(form, "ShowSetupDialog", form.ExtraComboBox, EventArgs.Empty)).StackTrace)
                     Assert.Equal(7, CInt(AppState.CrossingTotal))

@@ -154,10 +154,13 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ModesTwoToFourWithoutACorpusWarnAndDisableEveryOption()
             Using form As MainForm8 = NewMainForm(1)
+                Dim number As Integer = 2
                 For Each mode As Control In {form.GetLabMenu2Button, form.GetLabMenu3Button(), form.GetLabMenu4Button}
                     ClickOn(form.GetLabMenu1Button)
                     Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() ClickOn(mode)).ToArray())
                     Assert.False(form.LegendLabel.Enabled Or form.ResetLabel.Enabled Or form.ToggleLabel.Enabled Or form.SelectLabel.Enabled Or form.HoverLabel.Enabled)
+                    ' The mode is taken all the same: the options read it.
+                    Assert.Equal(number, CInt(AppState.FormNumber)) : number += 1
                 Next
                 ' A fourth option left on by a corpus that a refused document pick then cleared only warns, as the other options do.
                 For Each mode As Short In {2S, 3S}

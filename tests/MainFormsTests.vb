@@ -590,7 +590,7 @@ Namespace GalleFen.Tests
         ''' <summary>MainForm10's third-mode label clicks follow the window mode (emn), as the map's caller does: a click on a
         ''' label of the map (category Messages(1309), whose labels LoadChart makes clickable) is left alone, and a double
         ''' click on a label of the contexts chart (UCase(Messages(796))) redraws it (RenderChart); in the window's first mode
-        ''' (emn 0) the double click edits the title (OnTitleEdit).</summary>
+        ''' (emn 0) the double click edits the title (OnTitleEdit), which under another category loads the label's data.</summary>
         <Fact>
         Public Sub AssociationsThirdModeLabelClicksFollowTheWindowMode()
             InThirdMode(Sub(form)
@@ -606,6 +606,9 @@ Namespace GalleFen.Tests
                             Assert.Contains("RenderChart", stack) : Assert.DoesNotContain("OnTitleEdit", stack)
                             AppState.emn = 0
                             Assert.Contains("OnTitleEdit", FailureWithoutServer(raise).StackTrace)
+                            ' Under another category the edit loads the clicked label's data.
+                            form.CategoryCombo.Items.Add("other") : form.CategoryCombo.Text = "other"
+                            Assert.Contains("LoadData", FailureWithoutServer(raise).StackTrace)
                         End Sub)
         End Sub
 
@@ -809,6 +812,8 @@ Namespace GalleFen.Tests
                                  Tuple.Create(Of Control, String)(form.Esci, "Esci_Click")}
                     Assert.Contains(job.Item2, FailureWithoutServer(Sub() Invoke(job.Item1, "OnClick", EventArgs.Empty)).StackTrace)
                 Next
+                ' The clear button empties the work table before it reloads the grid.
+                Assert.Contains("AppState.erv (", FailureWithoutServer(Sub() Invoke(form.ClearButton, "OnClick", EventArgs.Empty)).StackTrace)
             End Using
         End Sub
 
@@ -1143,6 +1148,8 @@ Namespace GalleFen.Tests
                 End Using
                 Assert.Equal(2, asked)
                 Assert.True(AppState.CanRun)
+                ' The fifth option's flags for the 3-D run are put back for the next click.
+                Assert.False(AppState.erh) : Assert.True(AppState.erj)
             Finally
                 AppState.ShowForm = False : AppState.CanRun = False : AppState.ReadMode = 0
                 AppState.erh = savedErh : AppState.erj = savedErj
