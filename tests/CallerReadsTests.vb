@@ -170,7 +170,7 @@ Namespace GalleFen.Tests
             AppState.ReadMode = 0
         End Sub
 
-        ''' <summary>MainForm8.6's profile dialog shows the profile name; OK takes the name typed, back answers ExitCode 4,
+        ''' <summary>MainForm8.6's profile dialog shows the profile name; OK takes the name typed and closes it, back answers ExitCode 4,
         ''' on which the caller stops.</summary>
         <Fact>
         Public Sub ProfileDialogOkTakesTheNameAndBackStopsTheCaller()
@@ -182,6 +182,7 @@ Namespace GalleFen.Tests
                 Assert.Equal("first", dialog.ProfileBox.Text)
                 dialog.ProfileBox.Text = " second "
                 dialog.OkButton.PerformClick()
+                Assert.False(dialog.Visible)
                 Assert.Equal("second", AppState.ProfileName) : Assert.Equal(0, AppState.ExitCode)
                 Answer(Of ProfileDialog)(Function(d) d.BackButton)
                 Assert.Equal(4, AppState.ExitCode)
@@ -214,6 +215,7 @@ Namespace GalleFen.Tests
             Dim dialog As New T
             dialog.Show()
             button(dialog).PerformClick()
+            Assert.False(dialog.Visible)
         End Sub
 
     End Class

@@ -970,12 +970,16 @@ Namespace GalleFen.Tests
         Public Sub ACsvTheTableButtonCannotReadIsRefusedWithoutAThrow()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
-            File.WriteAllLines(path, {"id,Text", "1,The cat sat", "2,The dog, the log"})
+            File.WriteAllLines(path, {"id,Text", "1,The cat sat", "2,The dog"})
             Dim builder As New FormBuilder()
             builder.Show()
             builder.OpenDialogTemplate.FileName = path
             Run(builder, "LoadFile", path)
             builder.BtnSixth.Enabled = True
+            ' The table read before is cleared too.
+            builder.BtnSixth.PerformClick()
+            Assert.NotEqual(0, builder.gvExcel.ColumnCount)
+            File.WriteAllLines(path, {"id,Text", "1,The cat sat", "2,The dog, the log"})
             Dim shown = ShownBy(Sub() builder.BtnSixth.PerformClick())
             Assert.Single(shown)
             Assert.StartsWith("858278081", shown(0))
@@ -1426,7 +1430,8 @@ Namespace GalleFen.Tests
                 form.ModeComboBox.Items.AddRange({" 1", " 2"}) : form.ModeComboBox.SelectedIndex = 1
                 form.ScaleComboBox.Items.AddRange({"first", "second"})
                 AppState.emu = 0 : AppState.BubbleActive = False
-                WithEventsOn(Sub() Assert.Contains("ValidateAndShowBubbleChart", FailureWithoutServer(Sub() form.ScaleComboBox.SelectedIndex = 1).StackTrace))
+                ' Its first read looks for the categories' sums row.
+                WithEventsOn(Sub() Assert.Matches("HasSumsRow[\s\S]*ValidateAndShowBubbleChart", FailureWithoutServer(Sub() form.ScaleComboBox.SelectedIndex = 1).StackTrace))
                 ' Outside modes 3 and 10 the check leaves the bubble chart unmarked.
                 Assert.False(AppState.BubbleActive)
                 ' A case below 1 or above the bound is refused, each box with its own message.
@@ -1473,6 +1478,13 @@ Namespace GalleFen.Tests
                             form.LayoutComboBox.Text = positions.Item1 : form.ModeComboBox.Text = positions.Item2
                             WithEventsOn(Sub() Assert.Equal({positions.Item3}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
                         Next
+                    Next
+                    ' A bound above 50 is taken as 50 by either map.
+                    AppState.ChangeRadius = 60 : AppState.Limit_of_number_of_words_in_cluster_analysis = 60
+                    form.LayoutComboBox.Text = "1" : form.ModeComboBox.Text = "51"
+                    For Each map As Integer In {0, 1}
+                        form.SecondaryComboBox.SelectedIndex = map
+                        WithEventsOn(Sub() Assert.Equal({"second out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
                     Next
                 Finally
                     AppState.ChangeRadius = 0 : AppState.Limit_of_number_of_words_in_cluster_analysis = 0

@@ -146,8 +146,10 @@ Namespace GalleFen.Tests
                 Assert.Equal(6, CInt(AppState.FormNumber))
                 Assert.True(form.SelectLabel.Enabled)
                 Assert.False(form.LegendLabel.Enabled Or form.ResetLabel.Enabled Or form.ToggleLabel.Enabled Or form.HoverLabel.Enabled)
-                ' The fourth option opens the configuration window.
+                ' The fourth option opens the configuration window, without the text an earlier window left for it.
+                AppState.CsvBuffer = "earlier text"
                 Assert.Contains("ConfigForm", OpenedBy(Sub() ClickOn(form.SelectLabel)))
+                Assert.Equal(String.Empty, AppState.CsvBuffer)
             End Using
         End Sub
 
@@ -634,7 +636,10 @@ Namespace GalleFen.Tests
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.GetMenuItem03.PerformClick()))
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.TopMenu2Item3.PerformClick()))
                 Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.SetMenuItem04.PerformClick()).ToArray())
+                Dim mode As Integer = AppState.FormNumber
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.GetMenuItem46.PerformClick()))
+                ' The command item runs in mode six and puts the window's mode back.
+                Assert.Equal(mode, CInt(AppState.FormNumber))
             End Using
         End Sub
 
@@ -682,7 +687,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(1, CInt(AppState.FormNumber))
                 AppState.ReadMode = 0
                 Try
-                    OpenedBy(Sub() form.TopMenu2Item5.PerformClick(), Sub(f) DirectCast(f, AddEntryDialog).BackButton.PerformClick())
+                    ClosedThrough(Sub() form.TopMenu2Item5.PerformClick(), Function(f) DirectCast(f, AddEntryDialog).BackButton)
                     Assert.Equal(564, CInt(AppState.ReadMode))
                 Finally
                     AppState.ReadMode = 0
@@ -728,6 +733,9 @@ Namespace GalleFen.Tests
                     Assert.Equal(String.Empty, AppState.ekz(1))
                     AppState.ekz(1) = "session"
                     Assert.Contains("ResetSession", FailureWithoutServer(Sub() ClickOn(form.SelectLabel)).StackTrace)
+                    Assert.Equal(String.Empty, AppState.ekz(1))
+                    AppState.ekz(1) = "session"
+                    Assert.Contains("ResetSession", FailureWithoutServer(Sub() ClickOn(form.ToggleLabel)).StackTrace)
                     Assert.Equal(String.Empty, AppState.ekz(1))
                 Finally
                     AppState.ResultText = String.Empty : AppState.ekz(1) = String.Empty : AppState.FormNumber = 1

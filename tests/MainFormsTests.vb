@@ -283,7 +283,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The dialog's trailing-blank tool (GetHyperlinkButton) rewrites the corpus file with each line's trailing
-        ''' blanks taken off, over the files an earlier run left, then turns itself off.</summary>
+        ''' blanks taken off, over the files an earlier run left, says it is done and turns itself off.</summary>
         <Fact>
         Public Sub TrailingBlankToolTrimsTheCorpusLines()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -292,7 +292,7 @@ Namespace GalleFen.Tests
             IO.File.WriteAllLines(AppState.FilePath, {"ab  ", "c d "})
             For Each id As Integer In {858774894, 858469974} : IO.File.WriteAllText(IO.Path.Combine(folder, "corpus" & StringTable2.GetString(id)), "old") : Next
             Using form As New MainForm3()
-                ShownBy(Sub() Invoke(form.GetHyperlinkButton, "OnClick", EventArgs.Empty))
+                Assert.Equal({AppState.Messages(1709)}, ShownBy(Sub() Invoke(form.GetHyperlinkButton, "OnClick", EventArgs.Empty)))
                 Assert.Equal({"ab", "c d"}, IO.File.ReadAllLines(IO.Path.Combine(folder, "corpus" & StringTable2.GetString(858469974))))
                 Assert.False(form.GetHyperlinkButton.Enabled)
             End Using
@@ -613,7 +613,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>MainForm10's word grid, which the third mode's sort entry _labels(4) fills (RefreshGridAndSelect, run
-        ''' under ViewMode 3), draws the bars of its ratio column in that mode of the window (emn 3).</summary>
+        ''' under ViewMode 3), draws the bars of its ratio column in that mode of the window (emn 3) only.</summary>
         <Fact>
         Public Sub AssociationsThirdModeWordGridDrawsItsRatioBars()
             InThirdMode(Sub(form)
@@ -625,10 +625,16 @@ Namespace GalleFen.Tests
                             form.RecordsGrid.DataSource = table
                             Using bitmap As New Drawing.Bitmap(120, 20), graphics As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
                                 Dim bounds As New Drawing.Rectangle(0, 0, 120, 20)
-                                Dim painting As New DataGridViewCellPaintingEventArgs(form.RecordsGrid, graphics, bounds, bounds, 0, 1, DataGridViewElementStates.None,
-                                    Nothing, Nothing, String.Empty, form.RecordsGrid.DefaultCellStyle, New DataGridViewAdvancedBorderStyle(), DataGridViewPaintParts.All)
-                                Invoke(form, "OnCellPainting", form.RecordsGrid, painting)
-                                Assert.True(painting.Handled)
+                                Dim painted = Function()
+                                                  Dim painting As New DataGridViewCellPaintingEventArgs(form.RecordsGrid, graphics, bounds, bounds, 0, 1, DataGridViewElementStates.None,
+                                                      Nothing, Nothing, String.Empty, form.RecordsGrid.DefaultCellStyle, New DataGridViewAdvancedBorderStyle(), DataGridViewPaintParts.All)
+                                                  Invoke(form, "OnCellPainting", form.RecordsGrid, painting)
+                                                  Return painting.Handled
+                                              End Function
+                                Assert.True(painted())
+                                ' In another mode of the window the column is painted as usual.
+                                AppState.emn = 2
+                                Assert.False(painted())
                             End Using
                         End Sub)
         End Sub
