@@ -169,6 +169,19 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>More than 50 variable columns are reported with their count, and no corpus is written.</summary>
+        <Fact>
+        Public Sub MoreThanFiftyVariablesAreReported()
+            Dim names As String() = Enumerable.Range(1, 51).Select(Function(i) "V" & i).ToArray()
+            Dim builder As FormBuilder = BuilderOf(String.Join(",", names) & ",Text", String.Join(",", names.Select(Function(n) "a")) & ",t1", String.Join(",", names.Select(Function(n) "b")) & ",t2")
+            For column As Integer = 1 To 51 : builder.gvSelCols.Rows(0).Cells(column).Value = VariableRole : Next
+            builder.gvSelCols.Rows(0).Cells(52).Value = TextRole
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.Contains("858279189858397869" & "51" & "858279385", builder.txtOutput.Text)
+            Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            builder.Close()
+        End Sub
+
         <Fact>
         Public Sub AVariableNamedOutsideAsciiIsReportedAndNoCorpusIsWritten()
             Dim builder As FormBuilder = BuilderWith("Città,Text", 6)
@@ -883,6 +896,8 @@ Namespace GalleFen.Tests
                 Assert.Equal({1.0, 2.0}, points.Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r("X"))))
                 Dim series As Object = Member(form, "_bubbleSeries")
                 Assert.Equal({4.0, 9.0}, {CDbl(series.Sizes(0)), CDbl(series.Sizes(1))})
+                Assert.Equal({1.0, 2.0, 3.0, 4.0}, {CDbl(series.XValues(0)), CDbl(series.XValues(1)), CDbl(series.Values(0)), CDbl(series.Values(1))})
+                Assert.Equal({"a", "b"}, {CStr(series.Labels(0)), CStr(series.Labels(1))})
                 form.ClusteredRadio.Checked = True
                 CType(Member(form, "ExportButton"), Button).PerformClick()
                 Assert.Equal({2.0, 3.0}, {CDbl(series.Sizes(0)), CDbl(series.Sizes(1))})

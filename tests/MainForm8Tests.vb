@@ -440,6 +440,8 @@ Namespace GalleFen.Tests
                                                                              End Sub).ToArray())
                     IO.File.Delete(dataset)
                     Assert.Equal({"FormTabDemo"}, OpenedBy(Sub() ClickOn(form.ResetLabel)).ToArray())
+                    ' The refused file is not kept to be opened later.
+                    Assert.Equal(String.Empty, AppState.FilePath)
                     Assert.Equal({"FormTabDemo"}, ClosedThrough(Sub() ClickOn(form.ResetLabel), Function(f) DirectCast(f, FormTabDemo).BackButton).ToArray())
                 End Using
             Finally
@@ -632,13 +634,13 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ConcordanceItemsWithoutACorpusOnlyWarn()
             Using form As MainForm8 = NewMainForm(1)
+                Dim mode As Integer = AppState.FormNumber
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.SetMenuItem02.PerformClick()))
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.GetMenuItem03.PerformClick()))
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.TopMenu2Item3.PerformClick()))
                 Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() form.SetMenuItem04.PerformClick()).ToArray())
-                Dim mode As Integer = AppState.FormNumber
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.GetMenuItem46.PerformClick()))
-                ' The command item runs in mode six and puts the window's mode back.
+                ' Each runs in its own mode (five or six) and puts the window's mode back.
                 Assert.Equal(mode, CInt(AppState.FormNumber))
             End Using
         End Sub

@@ -613,7 +613,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>MainForm10's word grid, which the third mode's sort entry _labels(4) fills (RefreshGridAndSelect, run
-        ''' under ViewMode 3), draws the bars of its ratio column in that mode of the window (emn 3) only.</summary>
+        ''' under ViewMode 3), draws the bars of its ratio column in that mode of the window (emn 3) under that entry only.</summary>
         <Fact>
         Public Sub AssociationsThirdModeWordGridDrawsItsRatioBars()
             InThirdMode(Sub(form)
@@ -632,8 +632,10 @@ Namespace GalleFen.Tests
                                                   Return painting.Handled
                                               End Function
                                 Assert.True(painted())
-                                ' In another mode of the window the column is painted as usual.
+                                ' In another mode of the window, or under another sort entry, the column is painted as usual.
                                 AppState.emn = 2
+                                Assert.False(painted())
+                                AppState.emn = 3 : form.SortCombo.Items.Add("OTHER") : form.SortCombo.Text = "OTHER"
                                 Assert.False(painted())
                             End Using
                         End Sub)
@@ -1071,7 +1073,7 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>In the fifth mode's per-record list a click on a record opens the chart window with its row, each value
+        ''' <summary>In the fifth mode's per-record list a click on a record opens the chart window with its row, titled with its name, each value
         ''' where it stands, on an Italian system too (the grid holds the numbers its table read); under the list's fourth
         ''' entry the window is asked for its other chart kind.</summary>
         <Fact>
@@ -1088,14 +1090,16 @@ Namespace GalleFen.Tests
                     form.RecordsGrid.DataSource = table
                     form.FilterComboBox.Items.Add(AppState.Messages(672) & StringTable2.awk(858426048) & AppState.Messages(1427))
                     form.FilterComboBox.SelectedIndex = 0
-                    Dim points As Integer = -1, first As Double
+                    Dim points As Integer = -1, first As Double, title As String = Nothing
                     ReadChartOpenedBy(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart)
                                           points = chart.GetPegoControl().PeData.Points
                                           first = chart.GetPegoControl().PeData.Y(0, 0)
+                                          title = chart.GetPegoControl().PeString.MainTitle
                                       End Sub)
                     Assert.Equal(2, points)
                     Assert.Equal(2.5, first, 3)
+                    Assert.Equal("ALPHA", title)
                     ' Once its chart window is closed, the list lets go of the row it handed on (names and values).
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
                     form.FilterComboBox.Items.Add(AppState.Messages(5)) : form.FilterComboBox.SelectedIndex = 1
