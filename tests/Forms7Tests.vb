@@ -116,7 +116,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(corpus, AppState.FilePaths(19))
                 Dim written As String = File.ReadAllText(corpus)
                 Assert.Equal(3001, written.Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries).Length)
-                Assert.Contains("text number 6", written)
+                Assert.Contains("858391109text number 6858391109858391109", written)
                 Assert.Contains("CITY858392686MI", written)
                 ' The import reads a corpus without a byte-order mark as Windows-1252 (DataBootstrap).
                 Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, File.ReadAllBytes(corpus).Take(3))
@@ -753,7 +753,10 @@ Namespace GalleFen.Tests
                 Assert.Contains("LoadGrid", FailureWithoutServer(Sub() Run(form.GridButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("LoadGrid", FailureWithoutServer(Sub() form.ComputeDataMenuItem.PerformClick()).StackTrace)
                 Assert.Contains("FillListView", FailureWithoutServer(Sub() Run(form.RefreshButton, "OnClick", EventArgs.Empty)).StackTrace)
+                ' The profile's name is taken with its blanks run together and trimmed.
+                form.ProfileTextBox.Text = "  my   profile "
                 Assert.Contains("HandleAddClick", FailureWithoutServer(Sub() Run(form.ConfirmButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Equal("my profile", form.ProfileTextBox.Text)
                 Assert.Contains("BuildGridView", FailureWithoutServer(Sub() Run(form.UndoButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("ExportDataTable", FailureWithoutServer(Sub() Run(form.ExportButton, "OnClick", EventArgs.Empty)).StackTrace)
                 form.ComboBox4.Items.Add("cluster") : form.ComboBox4.Enabled = False

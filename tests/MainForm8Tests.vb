@@ -59,6 +59,9 @@ Namespace GalleFen.Tests
                     AppState.FormNumber = 4 : AppState.AnalysisType = 4 : AppState.AnalysisReady = True
                     Dim handler As MethodInfo = GetType(MainForm8).GetMethod("HandleMainMenuClick", BindingFlags.NonPublic Or BindingFlags.Instance)
                     Assert.Contains("CountRows", FailureWithoutServer(Sub() handler.Invoke(form, New Object() {form, EventArgs.Empty})).StackTrace)
+                    ' With no type chosen it only tells how to choose one.
+                    AppState.AnalysisType = 0
+                    Assert.Single(ShownBy(Sub() handler.Invoke(form, New Object() {form, EventArgs.Empty})))
                 End Using
             Finally
                 AppState.FormNumber = 0 : AppState.AnalysisType = 0 : AppState.AnalysisReady = False

@@ -155,8 +155,10 @@ Namespace GalleFen.Tests
             Using dialog As New TopicSettingsDialog
                 dialog.Show()
                 dialog.IterationsBox.Value = dialog.IterationsBox.Maximum
+                dialog.BetaBox.Value = 0.5D : dialog.AlphaBox.Value = 0.25D : dialog.TopicsBox.Value = 7
                 dialog.OkButton.PerformClick()
                 Assert.Equal(CInt(dialog.IterationsBox.Maximum), AppState.eqg)
+                Assert.Equal({0.5, 0.25, 7.0}, {CDbl(AppState.eqe), CDbl(AppState.eqf), CDbl(AppState.eqh)})
             End Using
         End Sub
 
