@@ -675,8 +675,9 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Runs the action, answering the InputForm it opens (after before has acted on it) through the button
-        ''' given; a window that button leaves open is closed.</summary>
+        ''' given, which closes it.</summary>
         Private Shared Sub Answering(button As Func(Of InputForm, Button), before As Action(Of InputForm), action As Action)
+            Dim leftOpen As Boolean = False
             Using answer As New Timer With {.Interval = 50}
                 AddHandler answer.Tick, Sub()
                                             Dim input = Application.OpenForms.OfType(Of InputForm)().FirstOrDefault()
@@ -684,11 +685,13 @@ Namespace GalleFen.Tests
                                             answer.Stop()
                                             before(input)
                                             button(input).PerformClick()
-                                            If Not input.IsDisposed AndAlso input.Visible Then input.Close()
+                                            leftOpen = Not input.IsDisposed AndAlso input.Visible
+                                            If leftOpen Then input.Close()
                                         End Sub
                 answer.Start()
                 action()
             End Using
+            Assert.False(leftOpen)
         End Sub
 
         ''' <summary>With the result grid shown, the save button and the button with the export tooltip and

@@ -149,11 +149,13 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The topic settings show the current values; OK takes every value edited, up to the largest sweep count offered.</summary>
         <Fact>
         Public Sub TopicSettingsOkTakesTheLargestSweepCountOffered()
             AppState.eqe = 0.1 : AppState.eqf = 0.1 : AppState.eqg = 100 : AppState.eqh = 10
             Using dialog As New TopicSettingsDialog
                 dialog.Show()
+                Assert.Equal({0.1D, 0.1D, 100D, 10D}, {dialog.BetaBox.Value, dialog.AlphaBox.Value, dialog.IterationsBox.Value, dialog.TopicsBox.Value})
                 dialog.IterationsBox.Value = dialog.IterationsBox.Maximum
                 dialog.BetaBox.Value = 0.5D : dialog.AlphaBox.Value = 0.25D : dialog.TopicsBox.Value = 7
                 dialog.OkButton.PerformClick()
