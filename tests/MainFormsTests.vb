@@ -808,7 +808,8 @@ Namespace GalleFen.Tests
 
         ''' <summary>The table window MainForm4 (GalleryForm's options, MainForm's information box): its load captions the
         ''' window before it reads the tables; its analysis, coordinates, clear and restore buttons and its exit (which runs
-        ''' the restore) each start from the work tables, so with no server here each failure names its routine.</summary>
+        ''' the restore) each start from the work tables, so with no server here each failure names its routine (the clear
+        ''' button's, the work table it empties first).</summary>
         <Fact>
         Public Sub TableWindowLoadAndButtonsRunTheirJobs()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -816,12 +817,10 @@ Namespace GalleFen.Tests
                 FailureWithoutServer(Sub() Invoke(form, "OnLoad", EventArgs.Empty))
                 Assert.Equal(AppState.Messages(1101), form.Text)
                 For Each job In {Tuple.Create(Of Control, String)(form.AnalysisButton, "AnalysisButton_Click"), Tuple.Create(Of Control, String)(form.CoordinateButton, "CoordinateButton_Click"),
-                                 Tuple.Create(Of Control, String)(form.ClearButton, "ClearButton_Click"), Tuple.Create(Of Control, String)(form.RestoreButton, "RestoreButton_Click"),
+                                 Tuple.Create(Of Control, String)(form.ClearButton, "AppState\.erv [\s\S]*ClearButton_Click"), Tuple.Create(Of Control, String)(form.RestoreButton, "RestoreButton_Click"),
                                  Tuple.Create(Of Control, String)(form.Esci, "Esci_Click")}
-                    Assert.Contains(job.Item2, FailureWithoutServer(Sub() Invoke(job.Item1, "OnClick", EventArgs.Empty)).StackTrace)
+                    Assert.Matches(job.Item2, FailureWithoutServer(Sub() Invoke(job.Item1, "OnClick", EventArgs.Empty)).StackTrace)
                 Next
-                ' The clear button empties the work table before it reloads the grid.
-                Assert.Contains("AppState.erv (", FailureWithoutServer(Sub() Invoke(form.ClearButton, "OnClick", EventArgs.Empty)).StackTrace)
             End Using
         End Sub
 
