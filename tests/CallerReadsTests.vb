@@ -14,7 +14,7 @@ Namespace GalleFen.Tests
             Try
                 AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
                 AppState.UnitIndex = 1 : AppState.ResultText = String.Empty : AppState._configLoaded = False
-                AppState.PendingCheck = False : AppState.IsVerified = False
+                AppState.PendingCheck = False : AppState.IsVerified = False : AppState.HasError = False
                 Using form As New MainForm8()
                     AppState.FormNumber = 1
                     AppState.FilePath = String.Empty
@@ -104,8 +104,10 @@ Namespace GalleFen.Tests
             Dim options As New OptionsDialog3
             options.Show()
             options.HighThresholdCheckBox.Checked = True
+            options.ThresholdBox.Value = 60
             options.OkButton.PerformClick()
             Assert.Equal(1, AppState.OpenConfirmed)
+            Assert.Equal(60, AppState.elr(1))
             Assert.True(FormHost.MainForm.OptionsForm.HighThresholdCheckBox.Checked)
         End Sub
 

@@ -116,7 +116,11 @@ Namespace GalleFen.Tests
                 Assert.Equal(0, DirectCast(Field(form, "Counts"), Integer())(1))
                 Assert.True(form.RefreshTimer.Enabled)
 
-                Dim shown = ShownBy(Sub() Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty))
+                ' The ended series stays ended: a later tick shows nothing more.
+                Dim shown = ShownBy(Sub()
+                                        Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+                                        Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+                                    End Sub)
 
                 form.RefreshTimer.Enabled = False
                 Assert.Equal(200, form.RefreshTimer.Interval)
@@ -349,11 +353,13 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>With the linear view chosen, each slideshow step shows each category's share of the
-        ''' documents counted so far on the 2-D chart, in place of the 3-D bars, and underlines the category the step counted.</summary>
+        ''' documents counted so far on the 2-D chart, in place of the 3-D bars, and underlines the category the step counted;
+        ''' a step that counts the category highlighted before draws a single red marker on it.</summary>
         <Fact>
         Public Sub SlideshowTickInTheLinearViewShowsEachCategorysShareOnThe2DChart()
             Using form As ChartForm = ShownWithoutLoad()
                 SlideshowStep(form, form.LinearRadio)
+                Assert.Equal(1.0, CDbl(form.GraphControl.PeData.Z(0, 0)))   ' A, the only document counted so far
                 Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
 
                 Assert.True(form.GraphControl.Visible)
@@ -363,6 +369,11 @@ Namespace GalleFen.Tests
                 Assert.Equal("A: " & Format(50, "0.00") & "%", form.GraphControl.PeAnnotation.Graph.Text(0))
                 Assert.False(form.GraphControl.PeAnnotation.Graph.Underline(0))
                 Assert.True(form.GraphControl.PeAnnotation.Graph.Underline(1))   ' B, counted in this step
+                DirectCast(Field(form, "Codes"), String())(3) = "B"
+                SetField(form, "Limit", 3)
+                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+                Assert.Equal(8, form.GraphControl.PeAnnotation.Graph.Type(AppState.eli + 2))
+                Assert.Equal({1S, 1S}, DirectCast(Field(form, "Markers"), Short()).Skip(1))   ' on B, the second category
             End Using
         End Sub
 

@@ -102,7 +102,7 @@ Namespace GalleFen.Tests
             Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("tr-TR")
             Try
                 AppState.MaxModalities = 50
-                Dim builder As FormBuilder = BuilderOf({"City,Text"}.Concat(Enumerable.Range(1, 3001).Select(Function(i) If(i Mod 2 = 0, "Mi", "Fi") & ",text number " & i)).ToArray())
+                Dim builder As FormBuilder = BuilderOf({"Ci858397869ty,Text"}.Concat(Enumerable.Range(1, 3001).Select(Function(i) If(i Mod 2 = 0, "M858392686858397869i", "Fi") & ",text number " & i)).ToArray())
                 SetRoles(builder, VariableRole)
                 AppState._setupCompleted = True : AppState.HasError = True
                 builder.BeginInvoke(New MethodInvoker(Sub() builder.BtnSixth.PerformClick()))
@@ -117,7 +117,8 @@ Namespace GalleFen.Tests
                 Dim written As String = File.ReadAllText(corpus)
                 Assert.Equal(3001, written.Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries).Length)
                 Assert.Contains("858391109text number 6858391109858391109", written)
-                Assert.Contains("CITY858392686MI", written)
+                Assert.Contains("858279931858479238" & 6.ToString("858279894"), written)   ' each text numbered
+                Assert.Contains("CITY858392686MI", written)   ' name and value drop the corpus's separator marks
                 ' The import reads a corpus without a byte-order mark as Windows-1252 (DataBootstrap).
                 Assert.Equal(New Byte() {&HEF, &HBB, &HBF}, File.ReadAllBytes(corpus).Take(3))
                 Assert.True(builder.btnScreening.Enabled)
@@ -153,17 +154,19 @@ Namespace GalleFen.Tests
 
         ''' <summary>The CSV written beside the corpus quotes a variable's name or value holding its separator, as it
         ''' quotes such a text, so every row keeps as many fields as the header; with text numbering off the header
-        ''' names each variable once, and a tab in a text becomes a space. A text of 30000 characters, the longest the CSV takes, keeps it.</summary>
+        ''' names each variable once, and a tab in a text becomes a space. A text of 30000 characters, the longest the CSV takes, keeps it.
+        ''' The name loses the marks the corpus puts between a name and its value; each row ends with its own end mark.</summary>
         <Fact>
         Public Sub TheCsvQuotesANameOrValueHoldingItsSeparator()
             AppState.MaxModalities = 50
-            Dim builder As FormBuilder = BuilderOf({"Ci858451712ty,Text"}.Concat(Enumerable.Range(1, 20).Select(Function(i) If(i Mod 2 = 0, "ROMA", "NORD858451712EST") & "," & If(i < 20, "text" & vbTab & "number " & i, New String("t"c, 30000)))).ToArray())
+            Dim builder As FormBuilder = BuilderOf({"Ci858451712t858392686y,Text"}.Concat(Enumerable.Range(1, 20).Select(Function(i) If(i Mod 2 = 0, "ROMA", "NORD858451712EST") & "," & If(i < 20, "text" & vbTab & "number " & i, New String("t"c, 30000)))).ToArray())
             SetRoles(builder, VariableRole)
             builder.CheckBoxSlot35.Checked = False
             AppState._setupCompleted = False : AppState.KeepRowIds = False : AppState.HasError = False
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Dim name As String = builder.OpenDialogTemplate.FileName
             Dim lines() As String = File.ReadAllText(Strings.Left(name, Len(name) - 4) & "858279912").Split({"858487285", vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal(21, lines.Length)
             Assert.Equal("858437401CI858451712TY858437401858451712858276177", lines(0))
             Assert.StartsWith("858437401NORD858451712EST858437401858451712text number 1", lines(1))
             builder.Close()
@@ -632,7 +635,8 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>In single-select mode a click on a result row opens the chart window with that row: one point per value column.</summary>
+        ''' <summary>In single-select mode a click on a result row opens the chart window with that row: one point per value column,
+        ''' titled with the row's word.</summary>
         <Fact>
         Public Sub WordWindowRowClickChartsTheRowInTheChartWindow()
             Using form As New MainForm7()
@@ -640,9 +644,10 @@ Namespace GalleFen.Tests
                 form.ResultsGrid.Rows.Add("alpha", "2.5", "-3")
                 form.NextButton.Enabled = False
                 AppState.ReadMode = 0 : AppState.PointCount = 0
-                Dim points As Integer = -1, label As String = Nothing, first As Double
+                Dim points As Integer = -1, label As String = Nothing, first As Double, title As String = Nothing
                 ReadChartOpenedBy(Sub() Run(form, "OnGridCellClick", form.ResultsGrid, New DataGridViewCellEventArgs(0, 0)),
                                   Sub(chart)
+                                      title = chart.GetPegoControl().PeString.MainTitle
                                       points = chart.GetPegoControl().PeData.Points
                                       label = chart.GetPegoControl().PeString.PointLabels(1)
                                       first = chart.GetPegoControl().PeData.Y(0, 0)
@@ -650,6 +655,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(2, points)
                 Assert.Equal("b", label)
                 Assert.Equal(2.5, first, 3)
+                Assert.Equal("ALPHA", title)   ' the row's word
             End Using
         End Sub
 
@@ -1458,6 +1464,9 @@ Namespace GalleFen.Tests
                 Assert.Equal({"x out of range"}, ShownBy(AddressOf form.ValidateAndShowBubbleChart))
                 form.ModeComboBox.Items.Add(" 11") : form.ModeComboBox.SelectedIndex = 2 : form.LayoutComboBox.SelectedIndex = 0
                 Assert.Equal({"y out of range"}, ShownBy(AddressOf form.ValidateAndShowBubbleChart))
+                ' In modes 3 and 10 the check marks the bubble chart before it looks at the cases.
+                AppState.emu = 3 : ShownBy(AddressOf form.ValidateAndShowBubbleChart) : AppState.emu = 0
+                Assert.True(AppState.BubbleActive) : AppState.BubbleActive = False
                 ' With one chart on show (the window shown without its load, which reads the database), a new case in either
                 ' case box (RefreshStatus, RefreshMessages) first clears the chart's stored setting, which needs the server here.
                 RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "InitializeForm"), EventHandler)
@@ -1466,6 +1475,8 @@ Namespace GalleFen.Tests
                                  Assert.Contains("RefreshStatus", FailureWithoutServer(Sub() form.LayoutComboBox.SelectedIndex = 1).StackTrace)
                                  Assert.Contains("RefreshMessages", FailureWithoutServer(Sub() form.ModeComboBox.SelectedIndex = 0).StackTrace)
                              End Sub)
+                ' While events are off (as during the load) neither case box runs anything.
+                Assert.Null(Record.Exception(Sub() form.ModeComboBox.SelectedIndex = 1))
             End Using
         End Sub
 

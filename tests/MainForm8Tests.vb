@@ -336,13 +336,16 @@ Namespace GalleFen.Tests
                     Assert.Equal({"FormTabDemo", "MainForm3"}, opened.ToArray())
                     Assert.Equal(3, CInt(AppState.elt))
                     ' The build option opens the corpus builder, whose corpus goes on to the first-load window; its
-                    ' cancel leaves no stop code behind for the next step, as on the two routes above.
+                    ' cancel leaves no stop code behind for the next step, as on the two routes above. The corpus's folder
+                    ' becomes the current one, as its size is measured.
+                    AppState.CurrentFolder = String.Empty
                     opened = OpenedBy(Sub() ClickOn(form.ToggleLabel),
                                       Sub(f)
                                           If TypeOf f Is FormBuilder Then AppState.FilePaths(19) = corpus : GetType(FormBuilder).GetMethod("ProcessFollowUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
                                           If TypeOf f Is MainForm3 Then ClickOn(DirectCast(f, MainForm3).ResetButton)
                                       End Sub)
                     Assert.Equal({"FormBuilder", "MainForm3"}, opened.ToArray())
+                    Assert.StartsWith(AppState.ekz(20) & "858364798" & IO.Path.GetFileNameWithoutExtension(corpus), AppState.CurrentFolder)
                     Assert.Equal(0, CInt(AppState.ReadMode))
                 End Using
             Finally
@@ -554,7 +557,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ' The third item of the document menu carries the caption MainForm8.2 puts on it
-        ' (TextFileCaption); choosing it asks where to copy the document's corpus.
+        ' (TextFileCaption); choosing it asks where to copy the document's corpus, but refuses the working document.
         <Fact>
         Public Sub CopyItemOfTheDocumentMenuAsksForTheDestinationFolder()
             Using form As MainForm8 = NewMainForm(1)
@@ -565,6 +568,9 @@ Namespace GalleFen.Tests
                 form.ResultsGrid.CurrentCell = form.ResultsGrid.Rows(0).Cells(0)
                 Dim chosen As New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(2))
                 Dim onItemClicked As MethodInfo = GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
+                AppState.ResultText = IO.Path.Combine(IO.Path.GetTempPath(), "doc.txt")
+                Assert.Equal({StringTable2.awk(858369635) & AppState.ResultText}, ShownBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})))
+                AppState.ResultText = String.Empty
                 Assert.Equal({"DialogForm", "MessageBoxForm"}, OpenedBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})).ToArray())
             End Using
         End Sub

@@ -590,7 +590,8 @@ Namespace GalleFen.Tests
         ''' <summary>MainForm10's third-mode label clicks follow the window mode (emn), as the map's caller does: a click on a
         ''' label of the map (category Messages(1309), whose labels LoadChart makes clickable) is left alone, and a double
         ''' click on a label of the contexts chart (UCase(Messages(796))) redraws it (RenderChart); in the window's first mode
-        ''' (emn 0) the double click edits the title (OnTitleEdit), which under another category loads the label's data.</summary>
+        ''' (emn 0) the double click edits the title (OnTitleEdit), which under another category loads the label's data
+        ''' (not in view mode 3, nor any click in analysis modes 2 and 5).</summary>
         <Fact>
         Public Sub AssociationsThirdModeLabelClicksFollowTheWindowMode()
             InThirdMode(Sub(form)
@@ -609,6 +610,12 @@ Namespace GalleFen.Tests
                             ' Under another category the edit loads the clicked label's data.
                             form.CategoryCombo.Items.Add("other") : form.CategoryCombo.Text = "other"
                             Assert.Contains("LoadData", FailureWithoutServer(raise).StackTrace)
+                            ' The title edit is left alone in view mode 3, and every label click in analysis modes 2 and 5.
+                            Dim viewMode As Integer = AppState.ViewMode, analysisMode As Integer = AppState.AnalysisMode
+                            AppState.ViewMode = 3 : Assert.Null(Record.Exception(raise)) : AppState.ViewMode = viewMode
+                            For Each mode As Integer In {2, 5}
+                                AppState.AnalysisMode = mode : Assert.Null(Record.Exception(raise)) : AppState.AnalysisMode = analysisMode
+                            Next
                         End Sub)
         End Sub
 
@@ -1064,7 +1071,7 @@ Namespace GalleFen.Tests
                     grid.BeginEdit(True)
                     grid.EditingControl.Text = "Emma"
                     shown = ShownBy(Sub() Record.Exception(Sub() grid.EndEdit()))
-                    Assert.Equal({StringTable2.GetString(858559249) & "Dubliners" & StringTable2.GetString(858559459) & "Emma"}, shown)
+                    Assert.Equal({StringTable2.GetString(858559249) & "Dubliners" & StringTable2.GetString(858559459) & "Emma"}, shown)   ' the verified records reload, from the server
                 Finally
                     AppState.TrackCellEdits = False : AppState.ViewMode = 0
                 End Try

@@ -225,7 +225,7 @@ Namespace GalleFen.Tests
 
         ''' <summary>With two tokens on the second page (elr(15) 1), the save button writes the
         ''' first token's table (grid 4) and then the second token's table (grid 5), each to the
-        ''' file named after its token.</summary>
+        ''' file named after its token; with ekz(49) at alfa(485) only the first table is offered, named after ekz(3).</summary>
         <Fact>
         Public Sub SaveButtonWritesEachTokensTableToItsOwnFile()
             Dim folder As String = Path.Combine(Path.GetTempPath(), "tabs-" & Guid.NewGuid().ToString("N"))
@@ -241,19 +241,25 @@ Namespace GalleFen.Tests
             Dim first As New DataTable(), second As New DataTable()
             first.Columns.Add("form") : first.Rows.Add("casa")
             second.Columns.Add("form") : second.Rows.Add("mare")
+            Dim save As Action = Sub()
+                                     Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                                         form.GetDataGridView4().DataSource = first
+                                         form.GetDataGridView5().DataSource = second
+
+                                         form.TastoSalva.PerformClick()
+                                     End Using
+                                 End Sub
             Try
-                Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
-                    form.GetDataGridView4().DataSource = first
-                    form.GetDataGridView5().DataSource = second
-
-                    form.TastoSalva.PerformClick()
-                End Using
+                save()
+                Assert.Contains("casa", File.ReadAllText(Path.Combine(folder, "corpusalpha")))
+                Assert.Contains("mare", File.ReadAllText(Path.Combine(folder, "corpusbeta")))
+                Directory.Delete(folder, True) : Directory.CreateDirectory(folder)
+                AppState.alfa(485) = "one token" : AppState.ekz(49) = AppState.alfa(485) : AppState.ekz(3) = "gamma"
+                save()
+                Assert.Equal({Path.Combine(folder, "corpusgamma")}, Directory.GetFiles(folder))
             Finally
-                AppState.alfa(493) = Nothing : AppState.elr(15) = savedOption
+                AppState.alfa(493) = Nothing : AppState.alfa(485) = Nothing : AppState.elr(15) = savedOption
             End Try
-
-            Assert.Contains("casa", File.ReadAllText(Path.Combine(folder, "corpusalpha")))
-            Assert.Contains("mare", File.ReadAllText(Path.Combine(folder, "corpusbeta")))
             Directory.Delete(folder, True)
         End Sub
 
@@ -278,6 +284,7 @@ Namespace GalleFen.Tests
                     Dim failure As Exception = FailureWithoutServer(Sub() form.Combo1.SelectedIndex = 4)
                     Assert.Equal(5, AppState.elr(16))
                     Assert.Contains("LoadGridTables", failure.StackTrace)
+                    Assert.Equal(2, form.GetTabControl1().TabPages.Count)   ' the reload's two pages
                 End Using
             Finally
                 AppState.AnalysisMode = mode
