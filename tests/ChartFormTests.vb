@@ -354,7 +354,7 @@ Namespace GalleFen.Tests
 
         ''' <summary>With the linear view chosen, each slideshow step shows each category's share of the
         ''' documents counted so far on the 2-D chart, in place of the 3-D bars, and underlines the category the step counted;
-        ''' a step that counts the category highlighted before draws a single red marker on it.</summary>
+        ''' a step that moves the highlight marks both categories, and one that counts the category highlighted before draws a single red marker on it.</summary>
         <Fact>
         Public Sub SlideshowTickInTheLinearViewShowsEachCategorysShareOnThe2DChart()
             Using form As ChartForm = ShownWithoutLoad()
@@ -369,6 +369,8 @@ Namespace GalleFen.Tests
                 Assert.Equal("A: " & Format(50, "0.00") & "%", form.GraphControl.PeAnnotation.Graph.Text(0))
                 Assert.False(form.GraphControl.PeAnnotation.Graph.Underline(0))
                 Assert.True(form.GraphControl.PeAnnotation.Graph.Underline(1))   ' B, counted in this step
+                ' The highlight moved from A to B: a marker on each, one after the other.
+                Assert.Equal({41, 185}, {form.GraphControl.PeAnnotation.Graph.Type(AppState.eli + 2), form.GraphControl.PeAnnotation.Graph.Type(AppState.eli + 3)})
                 DirectCast(Field(form, "Codes"), String())(3) = "B"
                 SetField(form, "Limit", 3)
                 Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
@@ -798,6 +800,8 @@ Namespace GalleFen.Tests
                 table.Rows.Add("alpha", "1", "3")
                 form.GridView.DataSource = table
                 AppState.epm = False : AppState._isLocked = False
+                ' A click on a column header shows nothing.
+                Raise(form, "ShowCellTooltip", form.GridView, New DataGridViewCellMouseEventArgs(2, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
                 GetType(DataGridView).GetMethod("OnCellMouseClick", Flags).Invoke(form.GridView, {New DataGridViewCellMouseEventArgs(2, 0, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))})
                 Dim tip = DirectCast(GetType(ToolTip).GetField("tooltip_window", Flags).GetValue(form.HelpToolTip), Control)
                 Assert.Equal("ALPHA" & StringTable2.awk(858392945) & "GENRE" & StringTable2.awk(858322501), tip.Text)

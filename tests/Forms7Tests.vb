@@ -656,6 +656,7 @@ Namespace GalleFen.Tests
                 Assert.Equal("b", label)
                 Assert.Equal(2.5, first, 3)
                 Assert.Equal("ALPHA", title)   ' the row's word
+                Assert.Equal(String.Empty, AppState.RowValues(1))   ' the row's values are cleared once the chart window closes
             End Using
         End Sub
 

@@ -241,8 +241,10 @@ Namespace GalleFen.Tests
                     Dim failure = Assert.Throws(Of TargetInvocationException)(Sub() ClickOn(form.GetRadioButton33))
                     Assert.Contains("SetValue", failure.InnerException.StackTrace)
                     Assert.Equal(1S, AppState.ThemeIndex)
+                    AppState.DarkModeEnabled = False
                     Assert.Contains("SetValue", Assert.Throws(Of TargetInvocationException)(Sub() ClickOn(form.GetRadioButton34)).InnerException.StackTrace)
                     Assert.Equal(0S, AppState.ThemeIndex)
+                    Assert.True(AppState.DarkModeEnabled)
                     Dim designed As Color = form.HoverLabel.ForeColor
                     AppState.ThemeIndex = 2 : form.Width += 40
                     Assert.Equal(designed, form.HoverLabel.ForeColor)

@@ -590,7 +590,7 @@ Namespace GalleFen.Tests
         ''' <summary>MainForm10's third-mode label clicks follow the window mode (emn), as the map's caller does: a click on a
         ''' label of the map (category Messages(1309), whose labels LoadChart makes clickable) is left alone, and a double
         ''' click on a label of the contexts chart (UCase(Messages(796))) redraws it (RenderChart); in the window's first mode
-        ''' (emn 0) the double click edits the title (OnTitleEdit), which under another category loads the label's data
+        ''' (emn 0) the double click edits the title (OnTitleEdit), which redraws the contexts chart and under another category loads the label's data
         ''' (not in view mode 3, nor any click in analysis modes 2 and 5).</summary>
         <Fact>
         Public Sub AssociationsThirdModeLabelClicksFollowTheWindowMode()
@@ -606,7 +606,8 @@ Namespace GalleFen.Tests
                             Dim stack As String = FailureWithoutServer(raise).StackTrace
                             Assert.Contains("RenderChart", stack) : Assert.DoesNotContain("OnTitleEdit", stack)
                             AppState.emn = 0
-                            Assert.Contains("OnTitleEdit", FailureWithoutServer(raise).StackTrace)
+                            Assert.Matches("RenderChart[\s\S]*OnTitleEdit", FailureWithoutServer(raise).StackTrace)
+                            Assert.Equal(1, CInt(GetType(MainForm10).GetField("_loadStage", Flags).GetValue(form)))
                             ' Under another category the edit loads the clicked label's data.
                             form.CategoryCombo.Items.Add("other") : form.CategoryCombo.Text = "other"
                             Assert.Contains("LoadData", FailureWithoutServer(raise).StackTrace)
