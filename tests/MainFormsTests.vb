@@ -1072,7 +1072,7 @@ Namespace GalleFen.Tests
                     grid.BeginEdit(True)
                     grid.EditingControl.Text = "Emma"
                     shown = ShownBy(Sub() Record.Exception(Sub() grid.EndEdit()))
-                    Assert.Equal({StringTable2.GetString(858559249) & "Dubliners" & StringTable2.GetString(858559459) & "Emma"}, shown)   ' the verified records reload, from the server
+                    Assert.Equal({StringTable2.GetString(858559249) & "Dubliners" & StringTable2.GetString(858559459) & "Emma"}, shown)
                 Finally
                     AppState.TrackCellEdits = False : AppState.ViewMode = 0
                 End Try
