@@ -1476,7 +1476,7 @@ Namespace GalleFen.Tests
                                  Assert.Contains("RefreshStatus", FailureWithoutServer(Sub() form.LayoutComboBox.SelectedIndex = 1).StackTrace)
                                  Assert.Contains("RefreshMessages", FailureWithoutServer(Sub() form.ModeComboBox.SelectedIndex = 0).StackTrace)
                              End Sub)
-                ' While events are off (as during the load) neither case box runs anything.
+                ' While events are off (as during the load) a new case runs nothing.
                 Assert.Null(Record.Exception(Sub() form.ModeComboBox.SelectedIndex = 1))
             End Using
         End Sub

@@ -570,7 +570,7 @@ Namespace GalleFen.Tests
                 form.ResultsGrid.CurrentCell = form.ResultsGrid.Rows(0).Cells(0)
                 Dim chosen As New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(2))
                 Dim onItemClicked As MethodInfo = GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
-                AppState.ResultText = IO.Path.Combine(IO.Path.GetTempPath(), "doc.txt")
+                AppState.ResultText = CStr(form.ResultsGrid.Rows(0).Cells(1).Value)
                 Assert.Equal({StringTable2.awk(858369635) & AppState.ResultText}, ShownBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})))
                 AppState.ResultText = String.Empty
                 Assert.Equal({"DialogForm", "MessageBoxForm"}, OpenedBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})).ToArray())
