@@ -403,7 +403,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Over the tables ChartForm.22 builds (first header 858417779) the first item of the result grid's menu
-        ''' turns its caption for the way back and reloads the grid (LoadGrid), from the work tables.</summary>
+        ''' turns its caption for the way back and reloads the grid (LoadGrid), from the frequency report it first rebuilds (ExportReport2).</summary>
         <Fact>
         Public Sub GridMenuFirstItemReloadsTheGridOverTheBuiltTables()
             Using form As New ChartForm()
@@ -413,7 +413,7 @@ Namespace GalleFen.Tests
                 form.GridView.DataSource = table
                 form.SecondContextMenu.Items(0).Text = "back"
                 Dim failure As Exception = FailureWithoutServer(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(form.SecondContextMenu, {New ToolStripItemClickedEventArgs(form.SecondContextMenu.Items(0))}))
-                Assert.Contains("LoadGrid", failure.StackTrace)
+                Assert.Matches("ExportReport2[\s\S]*LoadGrid", failure.StackTrace)
                 Assert.Equal(StringTable2.GetString(858715289), form.SecondContextMenu.Items(0).Text)
             End Using
         End Sub
@@ -538,7 +538,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>A click on a row's first cell opens the chart window with that row, titled with its name: one point
-        ''' per value column, at the row's values also where the culture writes decimals with a comma.</summary>
+        ''' per value column, at the row's values also where the culture writes decimals with a comma; a header click opens none.</summary>
         <Fact>
         Public Sub RowClickChartsTheRowInTheChartWindow()
             Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
@@ -550,6 +550,7 @@ Namespace GalleFen.Tests
                     table.Rows.Add("alpha", 2.5, -3)
                     form.GridView.DataSource = table
                     AppState.PointCount = 0   ' as a word window's row chart may leave it
+                    AppState.elp = 3   ' as the document filter (DB_Document_Filter_Form) leaves it
                     Dim points As Integer = -1, first As Double, label As String = Nothing, title As String = Nothing
                     ReadChartOpenedBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart)
@@ -562,6 +563,8 @@ Namespace GalleFen.Tests
                     Assert.Equal("ALPHA", title)
                     Assert.Equal(2.5, first, 3)
                     Assert.Equal("a", label)
+                    ' A click on the column header (row -1) opens nothing.
+                    Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, -1))
                 End Using
             Finally
                 Threading.Thread.CurrentThread.CurrentCulture = culture

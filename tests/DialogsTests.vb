@@ -64,11 +64,13 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The toolbar's toggle folds the logo away and back, and stays on the toolbar to
-        ''' be clicked again.</summary>
+        ''' be clicked again; folding clears the text view.</summary>
         <Fact>
         Public Sub ToolbarToggleFoldsTheLogoAndStaysToUnfoldIt()
             Using form As ConfigForm = NewConfigForm("a b")
+                form.RichTextBox2.Text = "shown text"
                 ClickOn(form.ToolStripButton2)
+                Assert.Equal(String.Empty, form.RichTextBox2.Text)
                 Assert.True(form.ToolStripButton2.Visible)
                 Assert.False(form.ToolStripButton1.Visible)
                 ClickOn(form.ToolStripButton2)

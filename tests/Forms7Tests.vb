@@ -710,7 +710,7 @@ Namespace GalleFen.Tests
                     For Each job In {Tuple.Create(3, 0, "ShowSetupDialog"), Tuple.Create(3, 1, "HandlePreviewClick"), Tuple.Create(3, 2, "HandleActionClick"),
                                      Tuple.Create(3, 3, "HandleSubmitClick"), Tuple.Create(3, 5, "858422560"), Tuple.Create(3, 6, "HandlePrintClick"),
                                      Tuple.Create(3, 7, "BuildChart2"), Tuple.Create(3, 8, "858422560"),
-                                     Tuple.Create(10, 0, "ShowSetupDialog"), Tuple.Create(10, 2, "HandleActionClick"), Tuple.Create(10, 3, "HandlePreviewClick"),
+                                     Tuple.Create(10, 0, "ShowSetupDialog"), Tuple.Create(10, 1, "BuildChart"), Tuple.Create(10, 2, "HandleActionClick"), Tuple.Create(10, 3, "HandlePreviewClick"),
                                      Tuple.Create(10, 4, "HandleSubmitClick"), Tuple.Create(10, 5, "ApplySelection"), Tuple.Create(10, 6, "858422560"),
                                      Tuple.Create(10, 7, "HandlePrintClick")}
                         AppState.emu = job.Item1
@@ -764,6 +764,7 @@ Namespace GalleFen.Tests
                 form.ProfileTextBox.Text = "  my   profile "
                 Assert.Contains("HandleAddClick", FailureWithoutServer(Sub() Run(form.ConfirmButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Equal("my profile", form.ProfileTextBox.Text)
+                Assert.Equal(0, CInt(AppState.ReadMode))   ' no answer code is left behind
                 Assert.Contains("BuildGridView", FailureWithoutServer(Sub() Run(form.UndoButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("ExportDataTable", FailureWithoutServer(Sub() Run(form.ExportButton, "OnClick", EventArgs.Empty)).StackTrace)
                 form.ComboBox4.Items.Add("cluster") : form.ComboBox4.Enabled = False
@@ -796,6 +797,8 @@ Namespace GalleFen.Tests
                                                   ' The open mode's title and its second list.
                                                   Assert.Equal("text1027", form.Text)
                                                   Assert.Equal("text1247", form.SecondaryComboBox.Items(1))
+                                                  ' Its gallery holds the mode's own items (MainForm9.12), not the designer's whole set.
+                                                  Assert.DoesNotContain(form.GalleryItem01, form.GalleryPanel.Items)
                                                   AppState.FormOpen = True : AppState.ModuleNumber = 1
                                                   Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                                                   Assert.False(AppState.FormOpen)
@@ -989,6 +992,17 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>Closing the builder while its export runs (its working window open) asks the export to stop at its next row.</summary>
+        <Fact>
+        Public Sub ClosingTheBuilderDuringAnExportStopsIt()
+            Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
+            Using working As New frmWorking(builder)
+                GetType(FormBuilder).GetField("_workingForm", Flags).SetValue(builder, working)
+                builder.Close()
+                Assert.True(builder.b_CancelWork)
+            End Using
+        End Sub
+
         ''' <summary>A CSV row with more fields than the header (an unquoted comma in a text) is refused by the table
         ''' button as the open button refuses a file it cannot read: grids cleared, message.</summary>
         <Fact>
@@ -1009,6 +1023,7 @@ Namespace GalleFen.Tests
             Assert.Single(shown)
             Assert.StartsWith("858278081", shown(0))
             Assert.Equal(0, builder.gvExcel.ColumnCount)
+            Assert.Equal(0, builder.gvSelCols.ColumnCount)
             Assert.False(builder.btnExportExcel.Enabled)
             builder.Close()
             File.Delete(path)

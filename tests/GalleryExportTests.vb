@@ -234,7 +234,7 @@ Namespace GalleFen.Tests
             Using form As New GalleryForm()
                 AppState.Messages(744) = "normal"
                 AppState.Messages(953) = "expanded"
-                AppState.ExpandedView = True
+                AppState.ExpandedView = True : form.DataGrid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
                 form.ItemContextMenu.Items(0).Text = UCase(form.GetRadioSlot01.Text & form.GetRadioSlot02.Text)
                 form.ItemContextMenu.Items(1).Text = "[ normal ]"
                 Run(form.ItemContextMenu, GetType(ToolStrip), "OnItemClicked", New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(1)))
@@ -286,7 +286,7 @@ Namespace GalleFen.Tests
         ''' takes the word back: the token and the tick are cleared and the list waits for its OK.</summary>
         <Fact>
         Public Sub OneCheckedWordWaitsForTheSecondAndCancelTakesItBack()
-            Using form As GalleryForm = WithWords("alpha", "beta")
+            Using form As GalleryForm = WithWords("alpha", "beta", "gamma")
                 form.ItemsView.Items(1).Checked = True
                 Assert.Equal("beta", AppState.Tokens(1))
                 Assert.Null(AppState.Tokens(2))
@@ -296,6 +296,18 @@ Namespace GalleFen.Tests
                 Assert.False(form.ItemsView.Items(1).Checked)
                 Assert.False(form.ItemsView.Enabled)
                 Assert.True(AppState.ItemCheckEnabled)
+            End Using
+        End Sub
+
+        ''' <summary>Unticking the only checked word leaves none checked: the handler stops there, and the
+        ''' first token and the chosen word (ekz(10)) stay as the tick left them.</summary>
+        <Fact>
+        Public Sub UntickingTheOnlyCheckedWordRunsNothing()
+            Using form As GalleryForm = WithWords("alpha", "beta")
+                form.ItemsView.Items(1).Checked = True
+                form.ItemsView.Items(1).Checked = False
+                Assert.Equal("beta", AppState.Tokens(1))
+                Assert.Equal("beta", AppState.ekz(10))
             End Using
         End Sub
 
@@ -504,9 +516,13 @@ Namespace GalleFen.Tests
                 form.DataGrid.Rows.Add(1, 2) : form.DataGrid.Rows.Add(3, 4)
                 Run(form.DataGrid, GetType(DataGridView), "OnCellClick", New DataGridViewCellEventArgs(1, 0))
                 Assert.Same(form.DataGrid.Rows(0).Cells(1), form.DataGrid.CurrentCell)
+                form.PaletteComboBox.Items.AddRange({"novels", "poems"})
+                AppState.EventsEnabled = False
+                form.PaletteComboBox.SelectedIndex = 1   ' with events off (as while the lists are filled) the pick loads nothing
                 AppState.EventsEnabled = True
-                form.PaletteComboBox.Items.Add("novels")
+                form.SeriesListView.Items.Add("earlier word")
                 Assert.Contains("OnPaletteSelected", FailureWithoutServer(Sub() form.PaletteComboBox.SelectedIndex = 0).StackTrace)
+                Assert.Equal(0, form.SeriesListView.Items.Count)   ' the earlier table's words go first
                 Assert.Contains("ExportClick", FailureWithoutServer(Sub() Run(form.CancelButton, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
             End Using
         End Sub
@@ -517,7 +533,9 @@ Namespace GalleFen.Tests
         Public Sub GalleryLoadAndCloseReadTheWorkTables()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             Using form As New GalleryForm()
+                AppState.Tokens(1) = "alpha"   ' as an earlier pair leaves it; the load clears it also without the database
                 Assert.Contains("OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                Assert.Equal(String.Empty, AppState.Tokens(1))
                 Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
             End Using
         End Sub

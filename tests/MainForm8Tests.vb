@@ -238,9 +238,15 @@ Namespace GalleFen.Tests
                 AppState.EventsEnabled = True : AppState.ThemeIndex = 0
                 form.Label3.Text = UCase(StringTable2.GetString(858352249))
                 Try
+                    AppState.EventsEnabled = False
+                    ClickOn(form.GetRadioButton33)   ' with events off (as while the load sets the buttons) nothing is applied or saved
+                    Assert.Equal(0S, AppState.ThemeIndex)
+                    AppState.EventsEnabled = True
+                    AppState.DarkModeEnabled = False
                     Dim failure = Assert.Throws(Of TargetInvocationException)(Sub() ClickOn(form.GetRadioButton33))
                     Assert.Contains("SetValue", failure.InnerException.StackTrace)
                     Assert.Equal(1S, AppState.ThemeIndex)
+                    Assert.True(AppState.DarkModeEnabled)
                     AppState.DarkModeEnabled = False
                     Assert.Contains("SetValue", Assert.Throws(Of TargetInvocationException)(Sub() ClickOn(form.GetRadioButton34)).InnerException.StackTrace)
                     Assert.Equal(0S, AppState.ThemeIndex)
@@ -273,11 +279,14 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The projects item opens the project grid, whose OK closes it.</summary>
+        ''' <summary>The projects item opens the project grid, whose OK closes it; its back answer
+        ''' (ReadMode 7115) is taken back once the grid closes.</summary>
         <Fact>
         Public Sub ProjectsItemOpensTheProjectGrid()
             Using form As MainForm8 = NewMainForm(1)
                 Assert.Contains("FormSelGrid", ClosedThrough(Sub() form.TopMenu1Item2.PerformClick(), Function(f) DirectCast(f, FormSelGrid).OkButton))
+                Assert.Contains("FormSelGrid", ClosedThrough(Sub() form.TopMenu1Item2.PerformClick(), Function(f) DirectCast(f, FormSelGrid).BackButton))
+                Assert.Equal(0, CInt(AppState.ReadMode))
             End Using
         End Sub
 
@@ -330,6 +339,7 @@ Namespace GalleFen.Tests
                     ' Mode one's own-corpus option asks for the file and its language in FormTabDemo and goes on the
                     ' same way; this later open in the session settles the language again from the new choice.
                     ClickOn(form.GetLabMenu1Button)
+                    AppState.FilePath = String.Empty   ' the file is the one the dialog names, not one an earlier route left
                     opened = OpenedBy(Sub() ClickOn(form.ResetLabel),
                                       Sub(f)
                                           Dim demo As FormTabDemo = TryCast(f, FormTabDemo)

@@ -408,7 +408,7 @@ Namespace GalleFen.Tests
                     Invoke(form.SecondDataGrid, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(column, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
                     Dim expected As String = StringTable2.GetString(If(column = 3, queries(0), queries(2 * column + If(form.SecondDataGrid.SortOrder = SortOrder.Ascending, 0, 1))))
                     form.MainTabControl.SelectedIndex = 2
-                    Assert.NotNull(Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0))
+                    Assert.Contains("ReloadGrid", FailureWithoutServer(Sub() form.MainTabControl.SelectedIndex = 0).StackTrace)
                     Assert.Equal(expected, AppState.ProbePath)
                 Next
                 ' A click on the fifth column's header keeps the query picked last (the fourth column's, the first).
@@ -581,7 +581,9 @@ Namespace GalleFen.Tests
         Public Sub AssociationsThirdModeGalleryItemSixOpensTheChartOptions()
             Dim form As MainForm10 = ShownAssociations()
             Try
+                AppState.ekz(20) = "earlier item"
                 Assert.Contains("TableExists", ThirdModeItemFailure(form, 6).StackTrace)
+                Assert.Equal(String.Empty, AppState.ekz(20))   ' the options do not show an item an earlier step left
             Finally
                 form.Dispose()
             End Try
@@ -747,8 +749,9 @@ Namespace GalleFen.Tests
                     Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1)))
                 End Using
                 Assert.Equal("second", shown)
-                ' Outside mode four the entry is only shown: mode four's edit would move it into ekz(6).
+                ' Outside mode four the entry is only shown: mode four's edit would move it into ekz(6). Nor is it left for the next dialog.
                 Assert.Equal(String.Empty, AppState.ekz(6))
+                Assert.Equal(String.Empty, AppState.ekz(12))
             Finally
                 form.Dispose()
                 AppState.AnalysisMode = 0 : AppState.ekz(2) = String.Empty : AppState.ekz(10) = String.Empty
@@ -932,7 +935,7 @@ Namespace GalleFen.Tests
             Try
                 AppState.ComboReady = True
                 Dim failure = PickFailure(form.SortCombo, UCase(AppState.Messages(364)))
-                Assert.Contains(UCase(AppState.Messages(364)), form.CategoryCombo.Items.Cast(Of String)())
+                Assert.Equal({AppState.Messages(363), UCase(AppState.Messages(364)), UCase(AppState.Messages(322)), AppState.Messages(1309)}, form.CategoryCombo.Items.Cast(Of String)())
                 Assert.Contains("LoadData", failure.StackTrace)
             Finally
                 AppState.ComboReady = ready
@@ -1120,6 +1123,9 @@ Namespace GalleFen.Tests
                     Assert.Equal(2, points)
                     Assert.Equal(2.5, first, 3)
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
+                    ' A record with no name opens no chart.
+                    table.Rows.Add(" ", 1, 1)
+                    Assert.Empty(ShownBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 1))))
                     form.FilterComboBox.Items.Add(StringTable2.GetString(858426093)) : form.FilterComboBox.SelectedIndex = 2
                     Dim failure As Exception = WindowFailureWithoutServer(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0)))
                     Assert.Contains("RenderDataChart", failure.ToString())

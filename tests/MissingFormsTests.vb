@@ -49,6 +49,7 @@ Namespace GalleFen.Tests
             dialog.OkButton.PerformClick()
             Assert.Equal(622S, AppState.ReadMode)
             Assert.Equal("words", AppState.ekz(10))
+            Assert.True(dialog.IsDisposed)
         End Sub
 
         ' The point table MainForm10.3 and BuildGraph2 write: kind, point label, x, y.
@@ -161,6 +162,7 @@ Namespace GalleFen.Tests
                 dialog.OkButton.PerformClick()
                 Assert.Equal(CInt(dialog.IterationsBox.Maximum), AppState.eqg)
                 Assert.Equal({0.5, 0.25, 7.0}, {CDbl(AppState.eqe), CDbl(AppState.eqf), CDbl(AppState.eqh)})
+                Assert.True(dialog.IsDisposed)
             End Using
         End Sub
 
