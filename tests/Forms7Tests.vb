@@ -163,8 +163,9 @@ Namespace GalleFen.Tests
             SetRoles(builder, VariableRole)
             builder.CheckBoxSlot35.Checked = False
             AppState._setupCompleted = False : AppState.KeepRowIds = False : AppState.HasError = False
-            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Dim shown As String() = ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Dim name As String = builder.OpenDialogTemplate.FileName
+            Assert.Contains(shown, Function(text) text.Contains(Strings.Left(name, Len(name) - 4) & "858279912"))   ' the export names the CSV it wrote
             Dim lines() As String = File.ReadAllText(Strings.Left(name, Len(name) - 4) & "858279912").Split({"858487285", vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
             Assert.Equal(21, lines.Length)
             Assert.Equal("858437401CI858451712TY858437401858451712858276177", lines(0))

@@ -75,18 +75,20 @@ Namespace GalleFen.Tests
             AppState.LanguageChanged = False
             Dim lockField As FieldInfo = GetType(MainForm8).GetField("_singleInstanceMutex", BindingFlags.NonPublic Or BindingFlags.Static)
             ' The load cannot run to its end here: the hidden registry root and culture names are
-            ' ids in this repository. The rules before them have run by then.
-            Dim showStopped = Sub(shown As MainForm8)
-                                  Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e)
-                                                                                         End Sub
+            ' ids in this repository. The rules before them have run by then; the failure's stack says where it stopped.
+            Dim showStopped = Function(shown As MainForm8) As String
+                                  Dim where As String = Nothing
+                                  Dim stopped As Threading.ThreadExceptionEventHandler = Sub(s, e) where = If(where, e.Exception.StackTrace)
                                   AddHandler Application.ThreadException, stopped
                                   Try
                                       shown.Show()
                                   Catch ex As Exception
+                                      where = If(where, ex.ToString())
                                   Finally
                                       RemoveHandler Application.ThreadException, stopped
                                   End Try
-                              End Sub
+                                  Return where
+                              End Function
             Using form As MainForm8 = NewMainForm(1)
                 showStopped(form)
                 Dim held As Threading.Mutex = CType(lockField.GetValue(Nothing), Threading.Mutex)
@@ -105,7 +107,8 @@ Namespace GalleFen.Tests
             AppState.LanguageChanged = True
             Try
                 Using form As MainForm8 = NewMainForm(1)
-                    showStopped(form)
+                    ' With the software key there now, the start goes through the trial check.
+                    Assert.Contains("CheckTrialRegistry", showStopped(form))
                     Assert.Null(lockField.GetValue(Nothing))
                 End Using
             Finally
@@ -420,6 +423,7 @@ Namespace GalleFen.Tests
                                      shown = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
                                  End Sub)
                         Assert.Equal(StringTable2.GetString(858362734) & personal & StringTable2.GetString(858362104) & StringTable2.GetString(folders(pick)) & "missing.txt", shown)
+                        Assert.Equal(0, CInt(AppState.ReadMode))   ' the dialog's answer (55) is not left behind
                     Next
                 End Using
             Finally

@@ -36,10 +36,9 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ClusterChartsButtonOpensTheChartWindow()
             Using form As New MainForm()
-                Dim kind As String = Nothing
+                Dim kind As String = Nothing, failure As Exception = Nothing
                 ' The chart window's load reads the work tables, which fails here; its failure is taken here.
-                Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a)
-                                                                         End Sub
+                Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failure = If(failure, a.Exception)
                 AddHandler Application.ThreadException, onFailure
                 Try
                     ReadChartOpenedBy(Sub() Invoke(form.SecondaryButton, "OnClick", EventArgs.Empty), Sub(chart) kind = AppState.ekz(12))
@@ -48,6 +47,7 @@ Namespace GalleFen.Tests
                     AppState.ekz(12) = String.Empty
                 End Try
                 Assert.Equal("858280660", kind)
+                Assert.Contains("BuildLinkTables", failure.StackTrace)   ' the clusters' chart starts from their link tables
             End Using
         End Sub
 
@@ -77,6 +77,7 @@ Namespace GalleFen.Tests
                                           Using form As New MainForm()
                                               Assert.Contains("HandleFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
                                               Assert.False(form.TertiaryButton.Enabled)
+                                              Assert.Equal({AppState.Messages(266), AppState.Messages(1223)}, form.SeriesComboBox.Items.Cast(Of String)())   ' items, then indicators (ModeListBox)
                                               Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                                               Invoke(form, "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
                                               Assert.True(main.Visible)
@@ -885,8 +886,15 @@ Namespace GalleFen.Tests
         Public Sub AssociationsOptionsListPickRunsTheChosenView()
             Dim form As MainForm10 = ShownAssociations()
             Try
-                Dim failure = PickFailure(form.FilterComboBox, AppState.Messages(1009) & StringTable2.GetString(858426080))
-                Assert.Contains("ShowTabTables", failure.StackTrace)
+                ' The window is seen while it is open (the failure's own timer closes it), before the step reads its tables.
+                Dim opened As New List(Of String)
+                Using watch As New Timer With {.Interval = 10}
+                    AddHandler watch.Tick, Sub() opened.AddRange(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).Select(Function(f) f.GetType().Name))
+                    watch.Start()
+                    Dim failure = PickFailure(form.FilterComboBox, AppState.Messages(1009) & StringTable2.GetString(858426080))
+                    Assert.Contains("ShowTabTables", failure.StackTrace)
+                End Using
+                Assert.Contains("FormTabTables", opened)
             Finally
                 form.Dispose()
             End Try
