@@ -105,9 +105,11 @@ Namespace GalleFen.Tests
             options.Show()
             options.HighThresholdCheckBox.Checked = True
             options.ThresholdBox.Value = 60
+            AppState.elr(16) = 2   ' as the analysis window leaves it
             options.OkButton.PerformClick()
             Assert.Equal(1, AppState.OpenConfirmed)
             Assert.Equal(60, AppState.elr(1))
+            Assert.Equal(1, AppState.elr(16))
             Assert.True(FormHost.MainForm.OptionsForm.HighThresholdCheckBox.Checked)
         End Sub
 

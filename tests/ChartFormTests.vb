@@ -412,8 +412,11 @@ Namespace GalleFen.Tests
                 form.GridView.BindingContext = New BindingContext()
                 form.GridView.DataSource = table
                 form.SecondContextMenu.Items(0).Text = "back"
+                AppState.TableLoaded = False
                 Dim failure As Exception = FailureWithoutServer(Sub() GetType(ToolStrip).GetMethod("OnItemClicked", Flags).Invoke(form.SecondContextMenu, {New ToolStripItemClickedEventArgs(form.SecondContextMenu.Items(0))}))
                 Assert.Matches("ExportReport2[\s\S]*LoadGrid", failure.StackTrace)
+                Assert.True(AppState.TableLoaded)   ' so later applies reload the grid (ChartForm.28)
+                AppState.TableLoaded = False
                 Assert.Equal(StringTable2.GetString(858715289), form.SecondContextMenu.Items(0).Text)
             End Using
         End Sub

@@ -64,7 +64,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The toolbar's toggle folds the logo away and back, and stays on the toolbar to
-        ''' be clicked again; folding clears the text view.</summary>
+        ''' be clicked again; folding and unfolding clear the text view.</summary>
         <Fact>
         Public Sub ToolbarToggleFoldsTheLogoAndStaysToUnfoldIt()
             Using form As ConfigForm = NewConfigForm("a b")
@@ -73,8 +73,10 @@ Namespace GalleFen.Tests
                 Assert.Equal(String.Empty, form.RichTextBox2.Text)
                 Assert.True(form.ToolStripButton2.Visible)
                 Assert.False(form.ToolStripButton1.Visible)
+                form.RichTextBox2.Text = "shown text"
                 ClickOn(form.ToolStripButton2)
                 Assert.True(form.ToolStripButton1.Visible)
+                Assert.Equal(String.Empty, form.RichTextBox2.Text)
             End Using
         End Sub
 

@@ -309,9 +309,10 @@ Namespace GalleFen.Tests
             Try
                 Using form As New MainForm7()
                     ' ResetCode 41, as a refused question or the context set-up's ReloadSelection leaves it, keeps each first ReloadSelection off the missing database.
-                    AppState.UiReady = True : AppState.ResetCode = 41 : AppState.ReadMode = 0 : AppState.LastKey = 0
+                    AppState.UiReady = True : AppState.ResetCode = 41 : AppState.ReadMode = 7115 : AppState.LastKey = 0
                     ShownBy(Sub() form.ContextWordsMenuItem.PerformClick())
                     Assert.Equal(UCase(AppState.Messages(1518)), form.PreviewButton.Text)
+                    Assert.Equal(0, CInt(AppState.ReadMode))   ' an answer an earlier dialog left (here the project grid's back) is cleared
                     AppState.ResetCode = 41
                     Try
                         ShownBy(Sub() form.SingleWordsMenuItem.PerformClick())
@@ -658,6 +659,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(2.5, first, 3)
                 Assert.Equal("ALPHA", title)   ' the row's word
                 Assert.Equal(String.Empty, AppState.RowValues(1))   ' the row's values are cleared once the chart window closes
+                Assert.Equal(String.Empty, AppState.ColumnNames(1))   ' and its column names
             End Using
         End Sub
 
@@ -890,8 +892,11 @@ Namespace GalleFen.Tests
                 form.SecondToolbarButton.PerformClick()
                 Assert.Equal(20, form.ToolbarButton.Height)
                 Assert.Equal(String.Empty, form.SearchBox.TextBox.Text)
+                File.WriteAllText("858405625", "chart hint")   ' the hint file (a hidden path, its id here) the shown box reads
                 form.SecondToolbarButton.PerformClick()
+                File.Delete("858405625")
                 Assert.Equal(60, form.ToolbarButton.Height)
+                Assert.Equal("CHART HINT", form.SearchBox.TextBox.Text)
             End Using
         End Sub
 

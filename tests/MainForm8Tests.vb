@@ -711,6 +711,7 @@ Namespace GalleFen.Tests
                                                                End Function).ToArray())
                 Assert.Equal(3, mode)
                 Assert.Equal(0, CInt(AppState.EditMode))
+                Assert.Equal(String.Empty, AppState.ekz(20))   ' the entry's title holds only while the dialog is open
                 Assert.Equal(1, CInt(AppState.FormNumber))
                 AppState.ReadMode = 0
                 Try

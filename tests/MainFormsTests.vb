@@ -368,8 +368,10 @@ Namespace GalleFen.Tests
                 Invoke(form.ListContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RemoveMenuItem))
                 Assert.Equal(0, form.ChangeList.Items.Count)
                 Assert.Equal(String.Empty, form.FilterBox.Text)
-                ' The criteria tab hides the panel of the other tabs and loads the list for itself.
+                ' The criteria tab hides the panel of the other tabs and loads the list for itself; it starts with no search text.
+                form.FilterBox.Text = "Joyce"
                 form.MainTabControl.SelectedIndex = 2
+                Assert.Equal(String.Empty, form.FilterBox.Text)
                 Assert.Equal({"Ulysses858559468Joyce "}, form.ChangeList.Items.Cast(Of String)())
                 Assert.True(form.ChangeList.Visible)
                 Assert.Equal(form.ThirdPanel.Location, form.ChangeList.Location)   ' in the place of the panel it hides
@@ -942,6 +944,7 @@ Namespace GalleFen.Tests
             Dim ready As Boolean = AppState.ComboReady
             Try
                 AppState.ComboReady = True
+                form.CategoryCombo.Items.Add("earlier")   ' as an earlier fill leaves it
                 Dim failure = PickFailure(form.SortCombo, UCase(AppState.Messages(364)))
                 Assert.Equal({AppState.Messages(363), UCase(AppState.Messages(364)), UCase(AppState.Messages(322)), AppState.Messages(1309)}, form.CategoryCombo.Items.Cast(Of String)())
                 Assert.Contains("LoadData", failure.StackTrace)

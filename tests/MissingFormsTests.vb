@@ -46,7 +46,9 @@ Namespace GalleFen.Tests
             Dim okCentre As New Drawing.Point(dialog.OkButton.Left + 5, dialog.OkButton.Top + 5)
             Assert.Same(dialog.OkButton, dialog.GetChildAtPoint(okCentre))
             dialog.ValueBox.Text = " words "
+            AppState.StateValues(8) = String.Empty
             dialog.OkButton.PerformClick()
+            Assert.Equal("UPDATE", AppState.StateValues(8))   ' the caller is asked to refresh
             Assert.Equal(622S, AppState.ReadMode)
             Assert.Equal("words", AppState.ekz(10))
             Assert.True(dialog.IsDisposed)

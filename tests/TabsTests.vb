@@ -301,7 +301,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Opening the tables window on the Cramer tab (Limits(9) 2) while elr(13) is 3:
-        ''' the window warns and hides both grids of that tab instead of loading its table.</summary>
+        ''' the window warns and hides both grids of that tab instead of loading its table. Its text box shows the hint file's text in capitals.</summary>
         <Fact>
         Public Sub CramerTabIsRefusedWhenItsTableIsNotAvailable()
             AppState.ekz(12) = StringTable2.GetString(858380341)
@@ -309,9 +309,11 @@ Namespace GalleFen.Tests
             AppState.Limits(17) = 0
             AppState.elr(13) = 3
             AppState._isLocked = False
+            File.WriteAllText("858418190", "tables hint")   ' the hint file (a hidden path, its id here) the load shows in its text box
             Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
                 form.Show()
-
+                File.Delete("858418190")
+                Assert.Equal("TABLES HINT", CType(GetType(FormTabTables).GetProperty("ToolStripTextBox1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ToolStripTextBox).Text)
                 Assert.Same(form.GetTabPage2(), form.GetTabControl1().SelectedTab)
                 Assert.Equal(2, form.GetTabControl1().TabPages.Count)   ' the third tab is for the locked analysis only
                 Assert.False(form.GetDataGridView2().Visible)
