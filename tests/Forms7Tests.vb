@@ -796,7 +796,9 @@ Namespace GalleFen.Tests
             Try
                 WithMainWindowWithoutLoad(Sub(main)
                                               Using form As New MainForm9()
+                                                  main.Show()   ' as MainForm8.6 opens it
                                                   Assert.Contains("InitializeForm", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                                                  Assert.False(main.Visible)   ' the main window hides while the chart window is open
                                                   ' The open mode's title and its second list.
                                                   Assert.Equal("text1027", form.Text)
                                                   Assert.Equal("text1247", form.SecondaryComboBox.Items(1))

@@ -612,6 +612,7 @@ Namespace GalleFen.Tests
                 ' The word's question is the only message: the offer to go on (ProcessFollowUp) waits for the word too.
                 Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() builder.btnExportExcel.PerformClick()).ToArray())
                 Assert.StartsWith("858276012text " & token, builder.txtOutput.Text)
+                Assert.False(builder.SplitContainerSlot6.Panel2Collapsed)   ' in the output panel, opened for it
                 Assert.False(builder.BtnEleventh.Enabled)   ' screening waits until the word is accepted
                 builder.Close()
             End Using

@@ -1123,6 +1123,7 @@ Namespace GalleFen.Tests
                     Assert.Equal("ALPHA", title)
                     ' Once its chart window is closed, the list lets go of the row it handed on (names and values).
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
+                    Assert.Equal(0, AppState.ChartVarCount)   ' and of their count
                     form.FilterComboBox.Items.Add(AppState.Messages(5)) : form.FilterComboBox.SelectedIndex = 1
                     first = -1 : points = -1
                     ReadChartOpenedBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 0)),
