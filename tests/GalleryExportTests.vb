@@ -286,6 +286,7 @@ Namespace GalleFen.Tests
         ''' takes the word back: the token and the tick are cleared and the list waits for its OK.</summary>
         <Fact>
         Public Sub OneCheckedWordWaitsForTheSecondAndCancelTakesItBack()
+            ' The last word stays unticked, so the cancel's untick of it raises no event to re-arm the guard itself.
             Using form As GalleryForm = WithWords("alpha", "beta", "gamma")
                 form.ItemsView.Items(1).Checked = True
                 Assert.Equal("beta", AppState.Tokens(1))

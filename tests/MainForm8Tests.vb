@@ -585,8 +585,11 @@ Namespace GalleFen.Tests
                 Dim chosen As New ToolStripItemClickedEventArgs(form.ItemContextMenu.Items(2))
                 Dim onItemClicked As MethodInfo = GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
                 AppState.ResultText = CStr(form.ResultsGrid.Rows(0).Cells(1).Value)
-                Assert.Equal({StringTable2.awk(858369635) & AppState.ResultText}, ShownBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})))
-                AppState.ResultText = String.Empty
+                Try
+                    Assert.Equal({StringTable2.awk(858369635) & AppState.ResultText}, ShownBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})))
+                Finally
+                    AppState.ResultText = String.Empty
+                End Try
                 Assert.Equal({"DialogForm", "MessageBoxForm"}, OpenedBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})).ToArray())
             End Using
         End Sub

@@ -618,10 +618,14 @@ Namespace GalleFen.Tests
                             Assert.Contains("LoadData", FailureWithoutServer(raise).StackTrace)
                             ' The title edit is left alone in view mode 3, and every label click in analysis modes 2 and 5.
                             Dim viewMode As Integer = AppState.ViewMode, analysisMode As Integer = AppState.AnalysisMode
-                            AppState.ViewMode = 3 : Assert.Null(Record.Exception(raise)) : AppState.ViewMode = viewMode
-                            For Each mode As Integer In {2, 5}
-                                AppState.AnalysisMode = mode : Assert.Null(Record.Exception(raise)) : AppState.AnalysisMode = analysisMode
-                            Next
+                            Try
+                                AppState.ViewMode = 3 : Assert.Null(Record.Exception(raise)) : AppState.ViewMode = viewMode
+                                For Each mode As Integer In {2, 5}
+                                    AppState.AnalysisMode = mode : Assert.Null(Record.Exception(raise))
+                                Next
+                            Finally
+                                AppState.ViewMode = viewMode : AppState.AnalysisMode = analysisMode
+                            End Try
                         End Sub)
         End Sub
 

@@ -258,7 +258,7 @@ Namespace GalleFen.Tests
                 save()
                 Assert.Equal({Path.Combine(folder, "corpusgamma")}, Directory.GetFiles(folder))
             Finally
-                AppState.alfa(493) = Nothing : AppState.alfa(485) = Nothing : AppState.elr(15) = savedOption
+                AppState.alfa(493) = Nothing : AppState.alfa(485) = Nothing : AppState.ekz(49) = Nothing : AppState.ekz(3) = Nothing : AppState.elr(15) = savedOption
             End Try
             Directory.Delete(folder, True)
         End Sub
