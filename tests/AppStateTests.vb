@@ -20,6 +20,10 @@ Public Class AppStateTests
         Assert.True(AppState.ConvertFileToUtf8(path))
         Assert.True(AppState.HasUnicodeBom(path))
         Assert.Equal("citt" & ChrW(224) & vbCrLf & "Forl" & ChrW(236), File.ReadAllText(path))
+        ' UTF-16 in either byte order and UTF-32 big-endian files carry their own marks and count as Unicode too.
+        For Each marked In {Text.Encoding.Unicode, Text.Encoding.BigEndianUnicode, New Text.UTF32Encoding(True, True)}
+            Assert.True(AppState.HasUnicodeBom(TempFile(marked.GetPreamble().Concat(marked.GetBytes("sole")).ToArray())))
+        Next
     End Sub
 
     ' --- tables from and to files ---

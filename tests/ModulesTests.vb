@@ -263,11 +263,11 @@ Public Class ModulesTests
     <Fact>
     Public Sub StandardizeAndClassify_SpreadsTheSevenBandsOverTheWholeRange()
         ' ChartForm.28 / ChartConfigurator.6: an ItemCount x ItemCount matrix, seven bands.
-        ' Values 0 to 6 fall one in each band, top band coded 1.
+        ' Values 0 to 6, divided by n = 10, fall one in each band, top band coded 1.
         AppState.ItemCount = 3
         Dim x(3, 3) As Double, y(3, 3) As Double, z(3, 3) As Short, upper(7) As Double, lower(7) As Double
         x(1, 1) = 0 : x(1, 2) = 1 : x(1, 3) = 2 : x(2, 1) = 3 : x(2, 2) = 4 : x(2, 3) = 5 : x(3, 1) = 6 : x(3, 2) = 3 : x(3, 3) = 3
-        ReportBuilder.StandardizeAndClassify(x, 1.0, y, 7S, upper, lower, z, 0.0)
+        ReportBuilder.StandardizeAndClassify(x, 10.0, y, 7S, upper, lower, z, 0.0)
         Assert.Equal(y(3, 1), upper(7), 10)
         Assert.Equal(3 / Math.Sqrt(28 / 9), upper(7), 10)
         Assert.Equal(New Short() {7, 6, 5, 4, 3, 2, 1, 4, 4}, New Short() {z(1, 1), z(1, 2), z(1, 3), z(2, 1), z(2, 2), z(2, 3), z(3, 1), z(3, 2), z(3, 3)})
@@ -325,25 +325,27 @@ Public Class ModulesTests
         Dim values() As Double = {3, 1, 2, 8}
         Assert.Equal(2.5, ReportBuilder.Median(values))
         Assert.Equal(3.0, values(0))
-        Assert.Equal(2.0, ReportBuilder.Median(New Double() {9, 1, 2}))
+        Assert.Equal(5.0, ReportBuilder.Median(New Double() {9, 1, 2, 7, 5}))
         Assert.Throws(Of IndexOutOfRangeException)(Function() ReportBuilder.Median(New Double() {}))
     End Sub
 
     <Fact>
     Public Sub GetTierScore_GivesTheBandOfTheCount_AndZeroOutsideThem()
         ' MainForm10.26 / MainForm8.9.
-        Assert.Equal(50, ReportBuilder.GetTierScore(100))
-        Assert.Equal(75, ReportBuilder.GetTierScore(750))
-        Assert.Equal(0, ReportBuilder.GetTierScore(99))
+        Dim lowest() As Integer = {100, 151, 201, 251, 301, 501, 751}
+        For band As Integer = 0 To 6
+            Assert.Equal(50 + 5 * band, ReportBuilder.GetTierScore(lowest(band)))
+            Assert.Equal(If(band = 0, 0, 45 + 5 * band), ReportBuilder.GetTierScore(lowest(band) - 1))
+        Next
         Assert.Equal(0, ReportBuilder.GetTierScore(5001))
     End Sub
 
     <Fact>
     Public Sub CosineSimilarity_UsesTheSharedElements_AndPercentileRankCountsTiesHalf()
         ' AnalysisForm / MainForm10.36.
-        Assert.Equal(2 / Math.Sqrt(5), ReportBuilder.CosineSimilarity(New List(Of Double) From {1, 0, 5}, New List(Of Double) From {2, 1}), 10)
+        Assert.Equal(2 / Math.Sqrt(5), ReportBuilder.CosineSimilarity(New List(Of Double) From {2, 0, 5}, New List(Of Double) From {2, 1}), 10)
         Assert.True(Double.IsNaN(ReportBuilder.CosineSimilarity(New List(Of Double) From {0, 0}, New List(Of Double) From {1, 1})))
-        Assert.Equal(40D, ReportBuilder.PercentileRank(New Integer() {1, 2, 2, 3, 4}, 2))
+        Assert.Equal(50D, ReportBuilder.PercentileRank(New Integer() {1, 2, 2, 3}, 2))
     End Sub
 
     <Fact>
@@ -538,7 +540,7 @@ Public Class ModulesTests
     Public Sub NormalizePercentage_Under1911_StandardizesEachLine_AndZeroesAConstantOne()
         ' ChartForm.30: TEMPO_tt(column, row), ReadMode 1911, flag off.
         Dim m(2, 3) As Single
-        m(1, 1) = 2 : m(1, 2) = 4 : m(1, 3) = 6
+        m(1, 1) = 1 : m(1, 2) = 1.5F : m(1, 3) = 2
         m(2, 1) = 5 : m(2, 2) = 5 : m(2, 3) = 5
         AppState.ReadMode = 1911
         ReportBuilder.NormalizePercentage_MEANS_FREQ_ITEMS_STDEV(New Integer(2) {}, m, 3, 2, False)
@@ -557,15 +559,15 @@ Public Class ModulesTests
         Dim root As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "r2split" & Guid.NewGuid().ToString("N"))
         System.IO.Directory.CreateDirectory(root)
         Try
-            Dim bytes(2499) As Byte
-            For i As Integer = 0 To 2499 : bytes(i) = CByte(i Mod 251) : Next
+            Dim bytes(2000) As Byte
+            For i As Integer = 0 To 2000 : bytes(i) = CByte(i Mod 251) : Next
             Dim input As String = System.IO.Path.Combine(root, "corpus.txt")
             System.IO.File.WriteAllBytes(input, bytes)
             Dim outDir As String = System.IO.Path.Combine(root, "out"), chunkSize As Integer = 1000, chunks As Short = 0
             DataBootstrap.SplitFile(input, outDir, chunkSize, chunks)
             Assert.Equal(3S, chunks)
             Dim parts() As String = System.IO.Directory.GetFiles(root).Where(Function(f) f <> input).OrderBy(Function(f) f).ToArray()
-            Assert.Equal(New Long() {1000, 1000, 500}, parts.Select(Function(f) New System.IO.FileInfo(f).Length).ToArray())
+            Assert.Equal(New Long() {1000, 1000, 1}, parts.Select(Function(f) New System.IO.FileInfo(f).Length).ToArray())
             Assert.Equal(bytes, parts.SelectMany(Function(f) System.IO.File.ReadAllBytes(f)).ToArray())
             ' A file of exactly one chunk, which the corpus import sends to the split, gives one chunk
             ' and no remainder file.
