@@ -626,12 +626,14 @@ Namespace GalleFen.Tests
                                  AppState.ColorizeZScoreCells(form.WordsGrid)
                                  Return form.WordsGrid
                              End Function
-                Dim grid As DataGridView = colour({New Object() {"x", 10, 11}, New Object() {"y", 12, 13}, New Object() {"z", 14, 15}})
-                ' Seven equal bands over the scores' range: 10 to 15 fall in bands 1, 2, 3, 5, 6 and 7, and band 1 stays unpainted.
-                Assert.Equal(New Color() {Color.Empty, Color.FromArgb(217, 247, 247), Color.PaleTurquoise, Color.DeepSkyBlue, Color.DodgerBlue, Color.RoyalBlue},
+                Dim grid As DataGridView = colour({New Object() {"x", 10, 11}, New Object() {"y", 12, 13}, New Object() {"z", 14, 15}, New Object() {"w", 12.5, 10}})
+                ' Seven equal bands over the scores' range: 10 to 15 fall in bands 1, 2, 3, 5, 6 and 7, 12.5 in band 4, and band 1 stays unpainted.
+                Assert.Equal(New Color() {Color.Empty, Color.FromArgb(217, 247, 247), Color.PaleTurquoise, Color.DeepSkyBlue, Color.DodgerBlue, Color.RoyalBlue, Color.LightSkyBlue, Color.Empty},
                              grid.Rows.Cast(Of DataGridViewRow)().SelectMany(Function(row) {row.Cells(1).Style.BackColor, row.Cells(2).Style.BackColor}).ToArray())
-                grid = colour({New Object() {"x", 1, 2}, New Object() {"y", DBNull.Value, 2}, New Object() {"z", 1, 20}})
+                grid = colour({New Object() {"x", 1, 2}, New Object() {"y", DBNull.Value, 3}, New Object() {"z", 1, 20}})
                 Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(2).Style.BackColor)
+                ' The null cell's 0 is the low end of the range: bands are 20/7 wide, so 3 lies in band 2.
+                Assert.Equal(Color.FromArgb(217, 247, 247), grid.Rows(1).Cells(2).Style.BackColor)
                 Assert.True(grid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
                 Assert.True(grid.Rows(1).Cells(1).Style.BackColor.IsEmpty)
             End Using
