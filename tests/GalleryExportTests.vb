@@ -46,7 +46,8 @@ Namespace GalleFen.Tests
 
         ''' <summary>Without a database the load shows the analysis's words with the table list, the list
         ''' and the confirm button off (GalleryForm.3:148-151, 209-247); the fourth item keeps those words
-        ''' and leaves the analysis items free.</summary>
+        ''' and leaves the analysis items free; with the table list on, it loads the chosen table's words (OnPaletteSelected,
+        ''' which with no server here fails at its reader).</summary>
         <Fact>
         Public Sub SeeDictionaryKeepsTheWordsWithoutATableList()
             Using form As New GalleryForm()
@@ -64,6 +65,8 @@ Namespace GalleFen.Tests
                 ClickItem(form, 3)
                 Assert.Equal(3, form.SeriesListView.Items.Count)
                 Assert.False(confirm.Enabled)
+                form.PaletteComboBox.Enabled = True
+                Assert.Contains("OnPaletteSelected", FailureWithoutServer(Sub() ClickItem(form, 3)).StackTrace)
             End Using
         End Sub
 
@@ -87,8 +90,10 @@ Namespace GalleFen.Tests
         ''' <summary>Outside mode 2 the other gallery items run their jobs (GalleryForm.11): while the confirm button waits
         ''' each answers with its message; then the first item runs the first view (which reads the work tables), the
         ''' sixth the trend view (the analysis list's caption set first), the third the bubble chart (which refuses fewer
-        ''' than three periods), and the save and text-export items start from the work tables; with the selection option
-        ''' (RadioSlot05) on, the text export saves the grid through the save dialog instead.</summary>
+        ''' than three periods), and the save and text-export items start from the work tables, the save titled with the
+        ''' theme's part (ekz(3)) when a theme is set (ekz(1)); with the selection option (RadioSlot05) on, the text export
+        ''' saves the grid through the save dialog instead. From edition level 4 the export and text-export items refuse
+        ''' with their message.</summary>
         <Fact>
         Public Sub GalleryItemsRunTheirJobs()
             AppState.Messages(1149) = "first view" : AppState.Messages(1247) = "second view" : AppState.Messages(672) = "words" : AppState.Messages(667) = "other"
@@ -106,17 +111,32 @@ Namespace GalleFen.Tests
                 ClickItem(form, 5)
                 Assert.False(AppState.SelectionActive)
                 Assert.Equal("words", form.FormatComboBox.Text)
-                Assert.Contains("DataImportModule.ExportReport ", FailureWithoutServer(Sub() ClickItem(form, 6)).StackTrace)
+                Dim slots() As String = AppState.ekz.Take(4).ToArray()
+                AppState.ekz(0) = String.Empty : AppState.ekz(1) = "theme" : AppState.ekz(2) = String.Empty : AppState.ekz(3) = "third part"
+                Try
+                    Assert.Contains("DataImportModule.ExportReport ", FailureWithoutServer(Sub() ClickItem(form, 6)).StackTrace)
+                    Assert.Contains("third part", AppState.ReportTitle)
+                Finally
+                    Array.Copy(slots, AppState.ekz, 4)
+                End Try
                 Assert.Contains("ExportToTextFile", FailureWithoutServer(Sub() ClickItem(form, 9)).StackTrace)
                 form.GetRadioSlot05.Checked = True
                 Assert.Equal({"DialogForm"}, ShownBy(Sub() ClickItem(form, 9)))   ' Mono's save dialog (CommonDialog.DialogForm)
+                AppState.EditionLevel = 4
+                Try
+                    Assert.Equal({StringTable2.GetString(858329338)}, ShownBy(Sub() ClickItem(form, 8)))
+                    Assert.Equal({StringTable2.GetString(858329338)}, ShownBy(Sub() ClickItem(form, 9)))
+                Finally
+                    AppState.EditionLevel = 0
+                End Try
             End Using
         End Sub
 
         ''' <summary>After a subset has taken the unchecked words' columns out of the grid's table, and the rows left with
         ''' no word, but not one that keeps a single occurrence (FilterColumns, before its
         ''' first statement), the back button leaves the list with the table's words, so a next subset gets as far as the
-        ''' first did (with no server here, its first statement) instead of failing on a column already taken out.</summary>
+        ''' first did (with no server here, its first statement) instead of failing on a column already taken out. The
+        ''' first and last words' columns go as any other; the subset stage is 3 once the subset's options are answered.</summary>
         <Fact>
         Public Sub BackAfterASubsetLetsTheNextSubsetRun()
             AppState.Messages(980) = "words: "
@@ -126,7 +146,7 @@ Namespace GalleFen.Tests
                                             Dim options = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault()
                                             If options IsNot Nothing AndAlso options.Modal Then options.SecondOption.Checked = True : options.OkButton.PerformClick()
                                         End Sub
-                Dim words() As String = {"alpha", "beta", "gamma", "delta", "epsilon"}
+                Dim words() As String = {"alpha", "beta", "gamma", "delta", "epsilon", "zeta"}
                 Dim table As New DataTable
                 table.Columns.Add("word")
                 For Each word In words
@@ -134,24 +154,26 @@ Namespace GalleFen.Tests
                     form.SeriesListView.Items.Add(word).Checked = True
                 Next
                 For Each word In words
-                    table.Rows.Add(word, 1, 2, 3, 4, 5)
+                    table.Rows.Add(word, 1, 2, 3, 4, 5, 6)
                 Next
-                table.Rows.Add("only epsilon", 0, 0, 0, 0, 7) : table.Rows.Add("one alpha", 1, 0, 0, 0, 0)
+                table.Rows.Add("only zeta", 0, 0, 0, 0, 0, 7) : table.Rows.Add("one alpha", 1, 0, 0, 0, 0, 0) : table.Rows.Add("one beta", 0, 1, 0, 0, 0, 0)
                 form.DataGrid.DataSource = table
                 Dim confirm As Control = ConfirmButton(form)
                 closer.Start()
                 AppState.Connection = New System.Data.SqlClient.SqlConnection()
+                AppState.SubsetStage = 0
                 Try
-                    form.SeriesListView.Items(4).Checked = False
+                    form.SeriesListView.Items(0).Checked = False : form.SeriesListView.Items(5).Checked = False
                     Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
-                    Assert.Equal(words.Concat({"one alpha"}), table.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row(0))))
+                    Assert.Equal(words.Concat({"one beta"}), table.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row(0))))
+                    Assert.Equal(3, AppState.SubsetStage)
                     form.PreviousButton.Enabled = True   ' as the subset's end turns it on (GalleryForm.5), past the server here
                     Run(form.PreviousButton, GetType(Control), "OnClick", EventArgs.Empty)
                     form.SeriesListView.Items(3).Checked = False
                     Dim failure As Exception = Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
                     Assert.Contains("DropTable", failure.InnerException.StackTrace)
                 Finally
-                    AppState.Connection = saved
+                    AppState.Connection = saved : AppState.SubsetStage = 0
                 End Try
             End Using
         End Sub
@@ -165,6 +187,39 @@ Namespace GalleFen.Tests
                 AppState.AnalysisMode = 0
                 Assert.Equal(9, form.GetGalleryPanel.Items.Count)
                 Assert.Same(form.GalleryItemTen, form.GetGalleryPanel.Items(0))
+            End Using
+        End Sub
+
+        ''' <summary>In mode 2 the corpus gallery's export item (the seventh) answers with its message while the export
+        ''' button (CancelButton) is off, instead of exporting.</summary>
+        <Fact>
+        Public Sub CorpusGalleryExportItemWaitsForTheExportButton()
+            Using form As New GalleryForm()
+                AppState.CorpusMode = 2
+                Try
+                    Run(form, GetType(GalleryForm), "RebuildGalleryItems")
+                    form.CancelButton.Enabled = False
+                    Assert.Equal({StringTable2.GetString(858329143)}, ShownBy(Sub() ClickItem(form, 6)))
+                Finally
+                    AppState.CorpusMode = 0
+                End Try
+            End Using
+        End Sub
+
+        ''' <summary>With every word of the list checked, the last one included, the confirm button recomputes the whole
+        ''' grid (RefreshGrid, which with no server here fails at its first reader) without asking for a subset.</summary>
+        <Fact>
+        Public Sub ConfirmWithEveryWordCheckedRecomputesTheWholeGrid()
+            Using form As New GalleryForm()
+                Dim table As New DataTable
+                table.Columns.Add("word")
+                For Each word In {"alpha", "beta", "gamma"}
+                    table.Columns.Add(word, GetType(Integer))
+                    form.SeriesListView.Items.Add(word).Checked = True
+                Next
+                table.Rows.Add("alpha", 1, 2, 3)
+                form.DataGrid.DataSource = table
+                Assert.Contains("RefreshGrid", FailureWithoutServer(Sub() Run(ConfirmButton(form), GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
             End Using
         End Sub
 
@@ -370,7 +425,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Closing the gallery (FormClosed) clears the analysis state it shared: the
-        ''' outputs, the read mode, both tokens and the two-word flags; the window is disposed.</summary>
+        ''' outputs, the read mode, the second supplementary count, the map's association type
+        ''' (0 while the map is not standardized), both tokens and the two-word flags; the window is disposed.</summary>
         <Fact>
         Public Sub ClosingTheGalleryClearsItsSharedState()
             Dim startMode As Integer = AppState.StartMode
@@ -380,7 +436,15 @@ Namespace GalleFen.Tests
                 AppState.Tokens(1) = "alpha"
                 AppState.SelectionLevel = 3 : AppState.SelectionFlags(1) = 2
                 AppState.QuaMapLoaded = True
+                AppState.QuaOutput(1) = "first"
+                AppState.QuaNumVarSupp(1) = 3
+                AppState.QuaMapStand = False : AppState.QuaTyMapAssoc = 1
+                AppState.Tokens(2) = "beta"
                 Run(form, GetType(Form), "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
+                Assert.Equal(String.Empty, AppState.QuaOutput(1))
+                Assert.Equal(0, AppState.QuaNumVarSupp(1))
+                Assert.Equal(0, AppState.QuaTyMapAssoc)
+                Assert.Equal(String.Empty, AppState.Tokens(2))
                 Assert.Equal(0, CInt(AppState.ReadMode))
                 Assert.Equal(String.Empty, AppState.Tokens(1))
                 Assert.Equal(0, AppState.SelectionLevel)
@@ -429,6 +493,86 @@ Namespace GalleFen.Tests
                     Assert.Contains(job.Item2, FailureWithoutServer(Sub() Run(job.Item1, GetType(Control), "OnClick", EventArgs.Empty), job.Item2 <> "OnExportClick").StackTrace)
                 Next
             End Using
+        End Sub
+
+        ''' <summary>With emn 5 the network export starts from level 0 (elj), set before it reads the work tables.</summary>
+        <Fact>
+        Public Sub NetworkExportWithEmnFiveStartsFromLevelZero()
+            AppState.emn = 5 : AppState.elj = 4
+            Try
+                Using form As New ExportForm()
+                    Assert.Contains("ExportData", FailureWithoutServer(Sub() Run(form.primaryButton, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+                    Assert.Equal(0, AppState.elj)
+                End Using
+            Finally
+                AppState.emn = 0 : AppState.elj = 0
+            End Try
+        End Sub
+
+        ''' <summary>The export button refuses tasks 1 and 4 with its message before it prepares its save dialog.</summary>
+        <Fact>
+        Public Sub ExportButtonRefusesTasksOneAndFour()
+            Try
+                Using form As New ExportForm()
+                    For Each task In {1, 4}
+                        AppState.taskTM = task
+                        Assert.Equal({StringTable2.GetString(858762073)}, ShownBy(Sub() Run(form.secondaryButton, GetType(Control), "OnClick", EventArgs.Empty)))
+                    Next
+                End Using
+            Finally
+                AppState.taskTM = 0
+            End Try
+        End Sub
+
+        ''' <summary>Language 3 with a VGD source is refused with its message by the primary, dataset and secondary
+        ''' analyses, before any of them reads the item table.</summary>
+        <Fact>
+        Public Sub AnalysesRefuseLanguageThreeWithAVgdSource()
+            AppState.LangUsed = 3 : AppState.VGDSource = 1
+            Try
+                Using form As New ExportForm()
+                    For Each box In {form.firstPictureBox2, form.secondPictureBox2, form.thirdPictureBox2}
+                        Assert.Equal({StringTable2.GetString(858759737)}, ShownBy(Sub() Run(box, GetType(Control), "OnClick", EventArgs.Empty)))
+                    Next
+                End Using
+            Finally
+                AppState.LangUsed = 0 : AppState.VGDSource = 0
+            End Try
+        End Sub
+
+        ''' <summary>In module 6 with language 3 the dataset analysis asks whether to go on and, unless answered No, counts
+        ''' the dialogues (LibAssegnaDimensioni, with no server here its reader fails) instead of checking the item table.</summary>
+        <Fact>
+        Public Sub DatasetAnalysisInModuleSixCountsTheDialogues()
+            Dim savedModule As Integer = AppState.ActiveModule
+            AppState.ActiveModule = 6 : AppState.LangUsed = 3
+            Try
+                Using form As New ExportForm()
+                    Assert.Contains("LibAssegnaDimensioni", FailureWithoutServer(Sub() Run(form.secondPictureBox2, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+                End Using
+            Finally
+                AppState.ActiveModule = savedModule : AppState.LangUsed = 0
+            End Try
+        End Sub
+
+        ''' <summary>The dataset and quick analyses refuse a positive profile mode other than 4 (the dataset one also lets
+        ''' 8 through) with their message; the quick analysis skips that check for language 5. A mode let through goes on to
+        ''' the item table (with no server here, its reader fails).</summary>
+        <Fact>
+        Public Sub DatasetAndQuickAnalysesRefuseOtherProfileModes()
+            Try
+                Using form As New ExportForm()
+                    AppState.ProfileMode = 1
+                    Assert.Equal({StringTable2.GetString(858764311)}, ShownBy(Sub() Run(form.secondPictureBox2, GetType(Control), "OnClick", EventArgs.Empty)))
+                    Assert.Equal({StringTable2.GetString(858764311)}, ShownBy(Sub() Run(form.fifthPictureBox2, GetType(Control), "OnClick", EventArgs.Empty)))
+                    AppState.LangUsed = 5
+                    Assert.Contains("RunQuickAnalysis", FailureWithoutServer(Sub() Run(form.fifthPictureBox2, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+                    AppState.LangUsed = 0 : AppState.ProfileMode = 8
+                    Assert.Contains("RunDatasetAnalysis", FailureWithoutServer(Sub() Run(form.secondPictureBox2, GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+                End Using
+            Finally
+                AppState.ProfileMode = 0 : AppState.LangUsed = 0
+            End Try
         End Sub
 
         ''' <summary>Shown, the export window clears the read mode its caller left; its close button closes it.</summary>
@@ -529,14 +673,17 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The gallery's load (OnFormLoad, as its openers show it) and its close (HandleFormClosing, which first
-        ''' asks for the import table) read the work tables: with no server here each failure names its routine.</summary>
+        ''' asks for the import table) read the work tables: with no server here each failure names its routine. The load
+        ''' first sets the read mode back to 0.</summary>
         <Fact>
         Public Sub GalleryLoadAndCloseReadTheWorkTables()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             Using form As New GalleryForm()
                 AppState.Tokens(1) = "alpha"   ' as an earlier pair leaves it; the load clears it also without the database
+                AppState.ReadMode = 3
                 Assert.Contains("OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
                 Assert.Equal(String.Empty, AppState.Tokens(1))
+                Assert.Equal(0S, AppState.ReadMode)
                 Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
             End Using
         End Sub

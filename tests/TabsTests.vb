@@ -265,29 +265,47 @@ Namespace GalleFen.Tests
 
         ''' <summary>Opened as MainForm9.2 opens it for pairing, the window offers the numbers 1 to
         ''' the list top MainForm9 leaves in elr(17) and shows the chosen one from elr(16); a number the
-        ''' user picks is handed back in elr(16) and the window reloads its tables for it (from the
-        ''' database, which is not here). After a corpus import, which leaves AnalysisMode 1, the load
+        ''' user picks is handed back in elr(16), the list top staying as it was, and the window reloads its
+        ''' tables for it (from the database, which is not here) on its last two pages: with two tokens
+        ''' (elr(15) 1) the second page's tables of that document. After a corpus import, which leaves AnalysisMode 1, the load
         ''' still reads the tables of the picked number (PRIMAPARTE of document elr(16)), as it does before
-        ''' any import: its other branch is MainForm10's first mode (emn 1, as ExportTables tests it).</summary>
+        ''' any import, in any window mode of MainForm10 but its first (emn 1, as ExportTables tests it).</summary>
         <Fact>
         Public Sub PairingWindowOffersTheNumberListOfTheMainWindowAndHandsThePickBack()
             AppState.ekz(12) = StringTable2.GetString(858405404)
             AppState.ReadMode = 0 : AppState.elr(15) = 1 : AppState.elr(16) = 3 : AppState.elr(17) = 5
-            Dim mode As Integer = AppState.AnalysisMode
+            Dim mode As Integer = AppState.AnalysisMode, windowMode As Integer = AppState.emn
             Try
-                AppState.AnalysisMode = 1
+                AppState.AnalysisMode = 1 : AppState.emn = 2
                 Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
                     Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
                     Assert.Contains("PRIMAPARTE", AppState.ProbePath)
                     Assert.Equal(5, form.Combo1.Items.Count)
                     Assert.Equal(" 3", form.Combo1.Text)
-                    Dim failure As Exception = FailureWithoutServer(Sub() form.Combo1.SelectedIndex = 4)
-                    Assert.Equal(5, AppState.elr(16))
+                    Dim failure As Exception = FailureWithoutServer(Sub() form.Combo1.SelectedIndex = 1)
+                    Assert.Equal(2, AppState.elr(16))
+                    Assert.Equal(5, AppState.elr(17))
                     Assert.Contains("LoadGridTables", failure.StackTrace)
-                    Assert.Equal(2, form.GetTabControl1().TabPages.Count)   ' the reload's two pages
+                    Assert.Contains("PRIMAPARTE"" and Documento =2 and InizioFine", AppState.ProbePath)
+                    Assert.Equal({form.GetTabPage2(), form.GetTabPage3()}, form.GetTabControl1().TabPages.Cast(Of TabPage)())   ' the reload's two pages
                 End Using
             Finally
-                AppState.AnalysisMode = mode
+                AppState.AnalysisMode = mode : AppState.emn = windowMode
+            End Try
+        End Sub
+
+        ''' <summary>Under ReadMode 1 the pairing window offers only the numbers 1 and 2, whatever list top elr(17) holds.</summary>
+        <Fact>
+        Public Sub PairingWindowOffersOnlyTwoNumbersUnderReadMode1()
+            AppState.ekz(12) = StringTable2.GetString(858405404)
+            AppState.ReadMode = 1 : AppState.elr(16) = 1 : AppState.elr(17) = 5
+            Try
+                Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                    Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
+                    Assert.Equal({" 1", " 2"}, form.Combo1.Items.Cast(Of String)())
+                End Using
+            Finally
+                AppState.ReadMode = 0
             End Try
         End Sub
 
@@ -301,12 +319,13 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Opening the tables window on the Cramer tab (Limits(9) 2) while elr(13) is 3:
-        ''' the window warns and hides both grids of that tab instead of loading its table. Its text box shows the hint file's text in capitals.</summary>
+        ''' the window warns and hides both grids of that tab instead of loading its table. Its text box shows the hint file's text in capitals,
+        ''' its list the numbers 1 to Limits(17).</summary>
         <Fact>
         Public Sub CramerTabIsRefusedWhenItsTableIsNotAvailable()
             AppState.ekz(12) = StringTable2.GetString(858380341)
             AppState.Limits(9) = 2
-            AppState.Limits(17) = 0
+            AppState.Limits(16) = 0 : AppState.Limits(17) = 4
             AppState.elr(13) = 3
             AppState._isLocked = False
             File.WriteAllText("858418190", "tables hint")   ' the hint file (a hidden path, its id here) the load shows in its text box
@@ -318,7 +337,29 @@ Namespace GalleFen.Tests
                 Assert.Equal(2, form.GetTabControl1().TabPages.Count)   ' the third tab is for the locked analysis only
                 Assert.False(form.GetDataGridView2().Visible)
                 Assert.False(form.GetDataGridView3().Visible)
+                Assert.Equal({" 1", " 2", " 3", " 4"}, form.Combo1.Items.Cast(Of String)())
             End Using
+        End Sub
+
+        ''' <summary>With Limits(9) other than 2 the Cramer window loads its results table (from the database, which is not
+        ''' here) on the tab Limits(9) names: 3 the third, kept for the locked analysis, any other value the first.</summary>
+        <Fact>
+        Public Sub CramerWindowLoadsItsResultsOnTheTabLimits9Names()
+            AppState.ekz(12) = StringTable2.GetString(858380341)
+            AppState.Limits(17) = 0
+            Dim locked As Boolean = AppState._isLocked, tabKey As Integer = AppState.Limits(9)
+            Try
+                AppState._isLocked = True
+                For Each tab As Integer In {0, 2}
+                    AppState.Limits(9) = If(tab = 2, 3, 1)
+                    Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                        Assert.Contains("LoadResultsTable", FailureWithoutServer(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty)).StackTrace)
+                        Assert.Equal(tab, form.GetTabControl1().SelectedIndex)
+                    End Using
+                Next
+            Finally
+                AppState._isLocked = locked : AppState.Limits(9) = tabKey
+            End Try
         End Sub
 
     End Class
