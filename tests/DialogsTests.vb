@@ -29,15 +29,19 @@ Namespace GalleFen.Tests
             Return form
         End Function
 
-        ''' <summary>Pairs are counted ignoring case, as the word list counts words, under the spelling seen first.</summary>
+        ''' <summary>Pairs are counted ignoring case, as the word list counts words, under the spelling seen first; pairs
+        ''' that differ only in their first or only in their last word are counted apart (fhlf and jpwu have the same
+        ''' case-blind hash under Mono, so only the word-by-word comparison tells them apart). The counts cannot be edited.</summary>
         <Fact>
         Public Sub NGramListShowsThePairsSeenThreeTimes()
-            Using form As ConfigForm = NewConfigForm("The red car and the red car, or the red car? A blue car.")
+            Using form As ConfigForm = NewConfigForm("The red car and the red car, or the red car? A blue car. Red fhlf red jpwu red fhlf red.")
                 form.RadioButton5.Checked = True
                 form.NumericUpDown3.Value = form.NumericUpDown3.Minimum
                 ClickOn(form.Button16)
                 Dim rows = form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray()
                 Assert.Equal(New String() {"The red=3", "red car=3"}, rows)
+                Assert.True(form.DataGrid2.Columns(0).ReadOnly)
+                Assert.True(form.DataGrid2.Columns(1).ReadOnly)
             End Using
         End Sub
 
@@ -450,6 +454,24 @@ Namespace GalleFen.Tests
                 Assert.True(form.IsDisposed)
             Finally
                 AppState.emn = mode : AppState.LabelOutput = 0 : AppState.ReadMode = 0 : AppState.ekz(19) = String.Empty
+            End Try
+        End Sub
+
+        ''' <summary>In MainForm10's third mode (emn 3) the dialog's list offers the distinct values of the map's field,
+        ''' read from the server on load (no server here: the failure names GetDistinctValues), not row numbers.</summary>
+        <Fact>
+        Public Sub OutputChoiceInTheThirdModeListsTheFieldValuesFromTheServer()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            AppState.UnitIndex = 1 : AppState.AnalysisMode = 0 : AppState.LabelOutput = 0 : AppState.ReadMode = 0
+            AppState.TextRowCount = 5
+            Dim mode As Integer = AppState.emn, probe As String = AppState.ProbePath
+            Try
+                AppState.emn = 3
+                Using form As New OptionsDialog2()
+                    Assert.Contains("GetDistinctValues", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                End Using
+            Finally
+                AppState.emn = mode : AppState.ProbePath = probe
             End Try
         End Sub
 

@@ -121,11 +121,13 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ModeOneSetsItsCaptionsByUnitIndexAndMarksItsButton()
             Using form As MainForm8 = NewMainForm(2)
+                ClickOn(form.GetButton15)   ' mode five marks its own button first; mode one puts it back
                 ClickOn(form.GetLabMenu1Button)
                 Assert.Equal(1, CInt(AppState.FormNumber))
                 Assert.Equal(StringTable2.GetString(858354873), form.LegendLabel.Text)
                 Assert.Equal(ContentAlignment.MiddleRight, form.GetLabMenu1Button.TextAlign)
                 Assert.Equal(ContentAlignment.MiddleLeft, form.GetButton15.TextAlign)
+                Assert.Equal(ContentAlignment.MiddleLeft, form.GetButton15.ImageAlign)   ' its image goes back too
                 ' The help menu's first item starts at mode one too.
                 ClickOn(form.GetButton14)
                 form.TopMenu1Item1.PerformClick()
@@ -150,6 +152,7 @@ Namespace GalleFen.Tests
             Using form As MainForm8 = NewMainForm(1)
                 ClickOn(form.GetButton14)
                 Assert.Equal(6, CInt(AppState.FormNumber))
+                Assert.Equal(ContentAlignment.MiddleRight, form.GetButton14.TextAlign)
                 Assert.True(form.SelectLabel.Enabled)
                 Assert.False(form.LegendLabel.Enabled Or form.ResetLabel.Enabled Or form.ToggleLabel.Enabled Or form.HoverLabel.Enabled)
                 ' The fourth option opens the configuration window, without the text an earlier window left for it.
@@ -299,14 +302,14 @@ Namespace GalleFen.Tests
             IO.Directory.CreateDirectory(folder)
             Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
             IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text", 400)))
-            AppState.elr(1) = 40000 : AppState.elw = Nothing : AppState.LanguageId = 0 : AppState.AnalysisMode = 0
+            AppState.elr(1) = 40000 : AppState.elr(4) = 7 : AppState.elw = Nothing : AppState.LanguageId = 0 : AppState.AnalysisMode = 0
             Try
                 Using form As MainForm8 = NewMainForm(1)
                     ClickOn(form.GetButton15)
                     ' A demo pick refused after its language was read (MainForm8.6: the working document's dataset)
                     ' leaves that language's choice behind; the segmenter names its own.
                     AppState.LanguageChoice = 1
-                    Dim shown As String = Nothing, afterMissing As String = Nothing
+                    Dim shown As String = Nothing, afterMissing As String = Nothing, count As String = Nothing
                     Dim opened As List(Of String) = OpenedBy(Sub() ClickOn(form.HoverLabel),
                                                              Sub(f)
                                                                  Dim segmenter As FormSegmenter = TryCast(f, FormSegmenter)
@@ -317,13 +320,15 @@ Namespace GalleFen.Tests
                                                                      afterMissing = AppState.FilePath
                                                                      segmenter.FileBox.Text = corpus : segmenter.OkButton.PerformClick()
                                                                  End If
-                                                                 If TypeOf f Is MainForm3 Then shown = DirectCast(f, MainForm3).NoteLabel.Text
+                                                                 If TypeOf f Is MainForm3 Then shown = DirectCast(f, MainForm3).NoteLabel.Text : count = DirectCast(f, MainForm3).StatusLabel.Text
                                                              End Sub)
                     Assert.Equal({"FormSegmenter", "MainForm3"}, opened.ToArray())
                     Assert.Equal(String.Empty, afterMissing)
                     ' The first-load window shows the corpus size in KB that MainForm8.10 measured
                     ' (Counters(1), its elr(1)): 400 lines of 20 characters and 399 line ends, 8 whole KB.
                     Assert.Equal(" 8" & StringTable2.GetString(858769070), shown)
+                    ' The other counts an earlier corpus left (elr(2) to elr(10)) are cleared by that measure: it shows none.
+                    Assert.Equal(" 0", count)
                     ' The corpus folder, not the file, is left where the import reads it.
                     Assert.StartsWith(folder, AppState.elw) : Assert.DoesNotContain("corpus.txt", AppState.elw)
                     Assert.Equal("CORPUS.TXT", AppState.Tokens(3))
@@ -424,12 +429,31 @@ Namespace GalleFen.Tests
                                  End Sub)
                         Assert.Equal(StringTable2.GetString(858362734) & personal & StringTable2.GetString(858362104) & StringTable2.GetString(folders(pick)) & "missing.txt", shown)
                         Assert.Equal(0, CInt(AppState.ReadMode))   ' the dialog's answer (55) is not left behind
+                        Assert.Equal(String.Empty, AppState.ekz(19))   ' nor its language, which ExportForm and the map title read from ekz(19)
                     Next
                 End Using
             Finally
                 AppState.FormNumber = 0 : AppState.LanguageChoice = 0 : AppState.FilePath = String.Empty
                 If made Then IO.Directory.Delete(workFolder)
             End Try
+        End Sub
+
+        ''' <summary>Mode one's demo option needs the work folder under the user's Personal folder: without it, it
+        ''' names that Personal folder and stops before the demo dialog, leaving no earlier answer code behind.</summary>
+        <Fact>
+        Public Sub DemoOptionWithoutTheWorkFolderNamesThePersonalFolderAndStops()
+            Dim personal As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+            Assert.False(IO.Directory.Exists(personal & StringTable2.GetString(858362245)))
+            Using form As MainForm8 = NewMainForm(1)
+                ClickOn(form.GetLabMenu1Button)
+                AppState.ReadMode = 55   ' an earlier demo dialog's answer
+                Try
+                    Assert.Equal({StringTable2.GetString(858361955) & personal & StringTable2.GetString(858361896)}, ShownBy(Sub() ClickOn(form.LegendLabel)))
+                    Assert.Equal(0, CInt(AppState.ReadMode))
+                Finally
+                    AppState.ReadMode = 0 : AppState.FormNumber = 0
+                End Try
+            End Using
         End Sub
 
         ''' <summary>Mode one's data option asks for the dataset to open (its file filter is a hidden string Mono
@@ -483,6 +507,10 @@ Namespace GalleFen.Tests
                     AppState.FilePath = corpus : AppState.ReadMode = 0
                     Dim check As MethodInfo = GetType(MainForm8).GetMethod("ValidateFileSize", BindingFlags.NonPublic Or BindingFlags.Instance)
                     Assert.Single(ShownBy(Sub() check.Invoke(form, New Object() {IO.Path.GetFileName(corpus), IO.Path.GetTempPath()})))
+                    Assert.Equal(999, CInt(AppState.ReadMode))
+                    Using file As New IO.FileStream(corpus, IO.FileMode.Create) : file.SetLength(0L) : End Using
+                    AppState.ReadMode = 0
+                    Assert.Equal({StringTable2.GetString(858367033) & IO.Path.GetFileName(corpus) & StringTable2.GetString(858367002)}, ShownBy(Sub() check.Invoke(form, New Object() {IO.Path.GetFileName(corpus), IO.Path.GetTempPath()})))
                     Assert.Equal(999, CInt(AppState.ReadMode))
                     Using file As New IO.FileStream(corpus, IO.FileMode.Create) : file.SetLength(5000L) : End Using
                     AppState.ReadMode = 0

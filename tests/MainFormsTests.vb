@@ -32,22 +32,27 @@ Namespace GalleFen.Tests
 
         ''' <summary>The cluster window's charts button (SecondaryButton, HandleActionClick) opens the chart window for the
         ''' clusters (ShowChartsForm, ekz(12) 858280660): p_Flag_T_Format_START, which would ask OptionsDialog2 first, is
-        ''' set only to 0.</summary>
+        ''' set only to 0. With a keyword file (kwfile 1) the link tables fix the cluster count at 20; without one it is kept.</summary>
         <Fact>
         Public Sub ClusterChartsButtonOpensTheChartWindow()
+            Dim clusnum As Integer = AppState.clusnum
             Using form As New MainForm()
-                Dim kind As String = Nothing, failure As Exception = Nothing
-                ' The chart window's load reads the work tables, which fails here; its failure is taken here.
-                Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failure = If(failure, a.Exception)
-                AddHandler Application.ThreadException, onFailure
-                Try
-                    ReadChartOpenedBy(Sub() Invoke(form.SecondaryButton, "OnClick", EventArgs.Empty), Sub(chart) kind = AppState.ekz(12))
-                Finally
-                    RemoveHandler Application.ThreadException, onFailure
-                    AppState.ekz(12) = String.Empty
-                End Try
-                Assert.Equal("858280660", kind)
-                Assert.Contains("BuildLinkTables", failure.StackTrace)   ' the clusters' chart starts from their link tables
+                For Each kwfile In {0, 1}
+                    Dim kind As String = Nothing, failure As Exception = Nothing
+                    ' The chart window's load reads the work tables, which fails here; its failure is taken here.
+                    Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) failure = If(failure, a.Exception)
+                    AddHandler Application.ThreadException, onFailure
+                    Try
+                        AppState.kwfile = kwfile : AppState.clusnum = 7
+                        ReadChartOpenedBy(Sub() Invoke(form.SecondaryButton, "OnClick", EventArgs.Empty), Sub(chart) kind = AppState.ekz(12))
+                        Assert.Equal(If(kwfile = 1, 20, 7), AppState.clusnum)
+                    Finally
+                        RemoveHandler Application.ThreadException, onFailure
+                        AppState.ekz(12) = String.Empty : AppState.kwfile = 0 : AppState.clusnum = clusnum
+                    End Try
+                    Assert.Equal("858280660", kind)
+                    Assert.Contains("BuildLinkTables", failure.StackTrace)   ' the clusters' chart starts from their link tables
+                Next
             End Using
         End Sub
 
@@ -69,7 +74,8 @@ Namespace GalleFen.Tests
         ''' <summary>The cluster window's load (HandleFormLoad, as MainForm9 opens it) and its close (HandleFormClosing, which
         ''' first drops the temporary worksheet tables) read the work tables: with no server here each failure names its routine;
         ''' once closed (HandleFormClosed) it shows the hidden main window again. Outside the documents mode (ekz(11)) the load
-        ''' turns the tertiary button off first.</summary>
+        ''' turns the tertiary button off first. Loaded in the alternative mode (p_Flag_Mode_ALT 1) its list offers items only,
+        ''' and under the T-format flag 10 (p_Flag_T_Format_ON) its close button is off.</summary>
         <Fact>
         Public Sub ClusterWindowLoadAndCloseReadTheWorkTablesAndTheClosedWindowShowsTheMainWindow()
             AppState.UnitIndex = 1 : AppState.LoadMessages() : AppState.ekz(11) = String.Empty
@@ -78,6 +84,14 @@ Namespace GalleFen.Tests
                                               Assert.Contains("HandleFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
                                               Assert.False(form.TertiaryButton.Enabled)
                                               Assert.Equal({AppState.Messages(266), AppState.Messages(1223)}, form.SeriesComboBox.Items.Cast(Of String)())   ' items, then indicators (ModeListBox)
+                                              AppState.p_Flag_Mode_ALT = 1 : AppState.p_Flag_T_Format_ON = 10
+                                              Try
+                                                  Assert.Contains("HandleFormLoad", FailureWithoutServer(Sub() Invoke(form, "OnLoad", EventArgs.Empty)).StackTrace)
+                                              Finally
+                                                  AppState.p_Flag_Mode_ALT = 0 : AppState.p_Flag_T_Format_ON = 0
+                                              End Try
+                                              Assert.Equal({AppState.Messages(266)}, form.SeriesComboBox.Items.Cast(Of String)())
+                                              Assert.False(form.CloseButton.Enabled)
                                               Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                                               Invoke(form, "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
                                               Assert.True(main.Visible)
@@ -133,7 +147,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>After a decomposition that keeps its count as eoy (ExportPcaTables, twin of RunAnalysis), the
-        ''' factor graph takes axes 1 and 2 and goes on to read its tables.</summary>
+        ''' factor graph takes axes 1 and 2 and goes on to read its tables; its top values (LoadTopValues), whose read
+        ''' finds no row here, are their 20 slots at 0.</summary>
         <Fact>
         Public Sub FactorGraphTakesTheAxesOfTheLastDecomposition()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -144,7 +159,9 @@ Namespace GalleFen.Tests
             FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 3, True))
             Using form As New MainForm()
                 form.AxisComboBox.Text = " 1" : form.LegendComboBox.Text = " 2"
+                AppState.[end] = Nothing
                 Assert.Contains("RefreshGraph", FailureWithoutServer(Sub() form.RefreshGraph()).StackTrace)
+                Assert.Equal(Enumerable.Repeat("0", 20), AppState.[end].Skip(1))
             End Using
             AppState.ComponentCount = 0
         End Sub
@@ -1100,7 +1117,7 @@ Namespace GalleFen.Tests
 
         ''' <summary>In the fifth mode's per-record list a click on a record opens the chart window with its row, titled with its name, each value
         ''' where it stands, on an Italian system too (the grid holds the numbers its table read); under the list's fourth
-        ''' entry the window is asked for its other chart kind.</summary>
+        ''' entry the window is asked for its other chart kind, which reads the clicked row's table (RenderDataChart).</summary>
         <Fact>
         Public Sub AssociationsRecordClickChartsTheRowInTheChartWindow()
             Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
@@ -1145,6 +1162,7 @@ Namespace GalleFen.Tests
                     form.FilterComboBox.Items.Add(StringTable2.GetString(858426093)) : form.FilterComboBox.SelectedIndex = 2
                     Dim failure As Exception = WindowFailureWithoutServer(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0)))
                     Assert.Contains("RenderDataChart", failure.ToString())
+                    Assert.Equal(StringTable2.GetString(858595159) & "alpha" & StringTable2.GetString(858595245), AppState.ProbePath)   ' the clicked row's query
                 End Using
             Finally
                 AppState.CurrentMode = 0
