@@ -324,7 +324,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>A loaded result table is laid out: the label column takes 30 % of the grid, the
-        ''' figures are right-aligned and the labels upper-cased.</summary>
+        ''' figures are right-aligned (the labels keep their own alignment) and the labels of every row upper-cased.</summary>
         <Fact>
         Public Sub GridLayoutWidensTheLabelColumnAndAlignsTheFigures()
             Using form As New ChartForm()
@@ -334,7 +334,9 @@ Namespace GalleFen.Tests
 
                 Assert.Equal(CInt(form.GridView.Width * 30 / 100), form.GridView.Columns(0).Width)
                 Assert.Equal(DataGridViewContentAlignment.MiddleRight, form.GridView.Columns(1).DefaultCellStyle.Alignment)
+                Assert.NotEqual(DataGridViewContentAlignment.MiddleRight, form.GridView.Columns(0).DefaultCellStyle.Alignment)
                 Assert.Equal("ALPHA", form.GridView.Rows(0).Cells(0).Value)
+                Assert.Equal("BETA", form.GridView.Rows(1).Cells(0).Value)   ' the last row too
             End Using
         End Sub
 
@@ -493,8 +495,9 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The tables tool's other views, picked in the mode list: the shares view (Messages(1223)) clears the old
-        ''' co-word flag before it asks for its table, the period view (Messages(1248)) leaves the tables and draws the chart
-        ''' (which refuses an empty "from" dimension), and the tables view (Messages(308), unlocked) counts its lines first.</summary>
+        ''' co-word flag before it asks for its table, the period view (Messages(1248)) leaves the tables and draws the chart,
+        ''' also after a word chart left its term (ekz(7)) and a map window its label (ekz(8)): the chart refuses an empty "from"
+        ''' dimension and takes the first one, going on to the work tables; the tables view (Messages(308), unlocked) counts its lines first.</summary>
         <Fact>
         Public Sub TablesToolPicksRunTheirViews()
             AppState.Messages(266) = "counts" : AppState.Messages(1223) = "shares" : AppState.Messages(672) = "words"
@@ -506,14 +509,19 @@ Namespace GalleFen.Tests
                                GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.CB_UPDATER_Situation, {EventArgs.Empty})
                            End Sub
                 AppState.WindowReady = True : AppState._isLocked = False : AppState.UseOldCoWord = True : AppState.TablesActive = True
+                Dim words As Integer = AppState.MaxSessionWords
                 Try
                     Assert.Contains("TablesToolClick", FailureWithoutServer(Sub() pick("shares")).StackTrace)
                     Assert.False(AppState.UseOldCoWord)
+                    AppState.ekz(7) = "term" : AppState.ekz(8) = "label"
                     Assert.Equal({"from"}, ShownBy(Sub() pick("periods")))
                     Assert.False(AppState.TablesActive)
+                    AppState.MaxSessionWords = 1 : form.TertiaryComboBox.Text = "1" : form.QuaternaryComboBox.Text = "1"
+                    Assert.Contains("BuildChart", FailureWithoutServer(Sub() pick("periods")).StackTrace)
                     Assert.Contains("CountLines", FailureWithoutServer(Sub() pick("tables")).StackTrace)
                 Finally
                     AppState.WindowReady = False : AppState.UseOldCoWord = False : AppState.TablesActive = False
+                    AppState.ekz(7) = String.Empty : AppState.ekz(8) = String.Empty : AppState.MaxSessionWords = words
                 End Try
             End Using
         End Sub
@@ -606,11 +614,15 @@ Namespace GalleFen.Tests
 
         ''' <summary>The bubble chart of two dimensions reads the typed "to" dimension as its range checks do: a number
         ''' run into another is refused by the range, and the last dimension typed with a comma is refused as the last; the
-        ''' counts view's bubble chart (RunBubbleAnalysis) refuses the last too, and a "to" equal to the "from".</summary>
+        ''' counts view's bubble chart (RunBubbleAnalysis) refuses the last too, and a "to" equal to the "from". The "from"
+        ''' runs from the first dimension and the "to" from above it (1.5 is taken), with three dimensions or more: the chart
+        ''' reads the "from", "to" and next (value) dimensions of its table.</summary>
         <Fact>
         Public Sub BubbleChartReadsTheTypedToDimensionAsItsRangeChecksDo()
             AppState.DimensionCount = 5
             AppState.Messages = Enumerable.Range(0, 2000).Select(Function(i) "m" & i).ToArray()
+            Dim letters As Boolean = AppState.ele
+            AppState.ele = False
             Try
                 Using form As New ChartForm()
                     form.CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
@@ -622,8 +634,17 @@ Namespace GalleFen.Tests
                     ' "From" must be below "to"; from the first dimension it goes on to read its table.
                     form.TertiaryComboBox.Text = "2" : form.QuaternaryComboBox.Text = "2"
                     Assert.Equal({StringTable2.awk(858416618)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    form.TertiaryComboBox.Text = "0"
+                    Assert.Equal({AppState.Messages(835)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     form.TertiaryComboBox.Text = "1"
                     Assert.Contains("StartBubbleSort", FailureWithoutServer(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)).StackTrace)
+                    Dim by = StringTable2.awk(858404593)
+                    Assert.Equal(StringTable2.awk(858695006) & "1" & by & "2" & by & "3" & StringTable2.awk(858695150) & "1" & by & "2" & by & "3" & StringTable2.awk(858695038), AppState.ProbePath)
+                    form.QuaternaryComboBox.Text = "1.5"
+                    Assert.Contains("StartBubbleSort", FailureWithoutServer(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)).StackTrace)
+                    AppState.DimensionCount = 3 : form.QuaternaryComboBox.Text = "2"
+                    Assert.Contains("StartBubbleSort", FailureWithoutServer(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)).StackTrace)
+                    AppState.DimensionCount = 5
                     form.QuaternaryComboBox.Text = "5,0"
                     form.CB_UPDATER_Situation.Items.Add(AppState.Messages(266)) : form.CB_UPDATER_Situation.SelectedIndex = 1
                     Assert.Equal({StringTable2.GetText(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
@@ -634,31 +655,43 @@ Namespace GalleFen.Tests
                     Assert.Empty(ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                 End Using
             Finally
-                AppState.DimensionCount = 0
+                AppState.DimensionCount = 0 : AppState.ele = letters
             End Try
         End Sub
 
         ''' <summary>With ALL DATA chosen, the refresh draws one subset and one point per cluster, as
-        ''' BuildPlot2 does, and the slideshow's end (Limit) is the number of rows of the cluster
+        ''' BuildPlot2 does, each cell from the first cluster's on, and the 3-D axis height (MaxValue) is the largest of
+        ''' those cells only; a series not yet started (SelectionState 0) takes ALL DATA as its keyword (ekz(5)) and starts
+        ''' from its first document, and the slideshow's end (Limit), cleared first, is the number of rows of the cluster
         ''' count's document list, which ExportMatrixReport reads row by row (ChartConfigurator.6); with
         ''' no server here the reader used is seen in the failure.</summary>
         <Fact>
         Public Sub AllDataRefreshDrawsTheClustersAndCountsTheRowsOfTheDocumentList()
             AppState.eky = False : AppState.ClusterCount = 2
+            Dim keyword As String = AppState.ekz(5)
+            AppState.ekz(5) = "earlier"
             Try
                 Using form As New ChartForm()
                     form.LogRadio.Checked = True
                     form.LegendCombo.Items.Add(StringTable2.GetString(858402430))
                     form.LegendCombo.Text = StringTable2.GetString(858402430)
-                    CType(GetType(ChartForm).GetField("IndexGrid", Flags).GetValue(form), Integer(,))(2, 2) = 5
+                    SetField(form, "Limit", 3)
+                    Dim grid = CType(GetType(ChartForm).GetField("IndexGrid", Flags).GetValue(form), Integer(,))
+                    grid(1, 1) = 1 : grid(2, 2) = 5
+                    grid(3, 1) = 9 : grid(1, 3) = 9   ' past the two clusters
                     Assert.Contains("CountRows", FailureWithoutServer(Sub() Raise(form, "RefreshChart")).StackTrace)
                     Assert.Equal(2, form.GraphMenu.PeData.Subsets)
                     Assert.Equal(2, form.GraphMenu.PeData.Points)
+                    Assert.Equal(1.0, CDbl(form.GraphMenu.PeData.Y(0, 0)))   ' the first cluster's cell is drawn
                     Assert.Equal(5.0, CDbl(form.GraphMenu.PeData.Y(1, 1)))   ' the last cluster's cell is drawn
+                    Assert.Equal(5, CInt(Field(form, "MaxValue")))
+                    Assert.Equal(StringTable2.GetString(858402430), AppState.ekz(5))
+                    Assert.Equal(0, CInt(Field(form, "SelectionState")))
+                    Assert.Equal(0, CInt(Field(form, "Limit")))
                     Assert.Equal(StringTable2.GetString(858689585) & "2" & StringTable2.GetString(858689772), AppState.ProbePath)
                 End Using
             Finally
-                AppState.ClusterCount = 0
+                AppState.ClusterCount = 0 : AppState.ekz(5) = keyword
             End Try
         End Sub
 

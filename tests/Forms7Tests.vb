@@ -739,13 +739,22 @@ Namespace GalleFen.Tests
         ''' <summary>MainForm7's run button, its toolbar export button, its chart, table and variables buttons, its work
         ''' (a typed query), grid, list refresh, profile confirm, word table and export buttons and its data item reach their
         ''' routines, which read the database first (MainForm7.11, .5, .7, .10, .4, .6), so with no server here each click
-        ''' fails inside its routine; the chart button, whose list step fails inside its Try, still turns multiple selection off and opens
+        ''' fails inside its routine; the toolbar export reads the query of the interface mode (1 or other), and the work
+        ''' button has put the modes it sets for cleaning the query back to 0; the chart button, whose list step fails inside its Try, still turns multiple selection off and opens
         ''' the chart window before its cleanup fails. A new choice in ComboBox5 lets ComboBox4 be used when it holds items.</summary>
         <Fact>
         Public Sub WordWindowButtonsReachTheirRoutines()
             Using form As New MainForm7()
                 Assert.Contains("OnRunReportClick", FailureWithoutServer(Sub() Run(form.btRun, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("OnExportClick2", FailureWithoutServer(Sub() Run(form.ToolStripButton1, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Equal(StringTable2.GetString(857877874), AppState.ProbePath)   ' the query of interface mode 0
+                AppState.InterfaceMode = 1
+                Try
+                    FailureWithoutServer(Sub() Run(form.ToolStripButton1, "OnClick", EventArgs.Empty))
+                    Assert.Equal(StringTable2.GetString(857877034), AppState.ProbePath)   ' interface mode 1 reads its own
+                Finally
+                    AppState.InterfaceMode = 0
+                End Try
                 ' The chart window (FormTabCharts) the chart button opens stops in its load; its failure is taken here.
                 Dim chartLoad As New List(Of Exception)
                 Dim onFailure As Threading.ThreadExceptionEventHandler = Sub(o, a) chartLoad.Add(a.Exception)
@@ -762,6 +771,7 @@ Namespace GalleFen.Tests
                 Assert.Contains("OnLoadItemsClick", FailureWithoutServer(Sub() Run(form.VariablesButton, "OnClick", EventArgs.Empty)).StackTrace)
                 form.QueryTextBox.Text = "word"
                 Assert.Contains("GenerateReport", FailureWithoutServer(Sub() Run(form.WorkButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Equal(0, AppState.SearchMode) : Assert.Equal(0, CInt(AppState.ReadMode))   ' the cleaning modes are reset first
                 Assert.Contains("LoadGrid", FailureWithoutServer(Sub() Run(form.GridButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("LoadGrid", FailureWithoutServer(Sub() form.ComputeDataMenuItem.PerformClick()).StackTrace)
                 Assert.Contains("FillListView", FailureWithoutServer(Sub() Run(form.RefreshButton, "OnClick", EventArgs.Empty)).StackTrace)
@@ -1072,7 +1082,7 @@ Namespace GalleFen.Tests
         ''' <summary>A value left empty or longer than 25 characters is reported with its row number; one of 25 is not.</summary>
         <Fact>
         Public Sub AnEmptyOrOverlongValueIsReportedWithItsRow()
-            Dim builder As FormBuilder = BuilderOf("Sex,Text", "M,t1", "F,t2", ",t3", "ABCDEFGHIJKLMNOPQRSTUVWXYZ1,t4", "ABCDEFGHIJKLMNOPQRSTUVWXY,t5")
+            Dim builder As FormBuilder = BuilderOf("Sex,Text", "M,t1", "F,t2", ",t3", "ABCDEFGHIJKLMNOPQRSTUVWXYZ,t4", "ABCDEFGHIJKLMNOPQRSTUVWXY,t5")
             AppState.MaxModalities = 50
             AppState._setupCompleted = True : AppState.HasError = True
             SetRoles(builder, VariableRole)

@@ -133,18 +133,21 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>After a subset has taken the unchecked words' columns out of the grid's table, and the rows left with
-        ''' no word, but not one that keeps a single occurrence (FilterColumns, before its
+        ''' no word, but not one that keeps a single occurrence, in the last column left too (FilterColumns, before its
         ''' first statement), the back button leaves the list with the table's words, so a next subset gets as far as the
-        ''' first did (with no server here, its first statement) instead of failing on a column already taken out. The
-        ''' first and last words' columns go as any other; the subset stage is 3 once the subset's options are answered.</summary>
+        ''' first did (with no server here, its first statement) instead of failing on a column already taken out; its
+        ''' options window closed unanswered takes the columns out as the second option does. The first and last words'
+        ''' columns go as any other; the subset stage is 3 once the subset's options are answered.</summary>
         <Fact>
         Public Sub BackAfterASubsetLetsTheNextSubsetRun()
             AppState.Messages(980) = "words: "
             Dim saved = AppState.Connection
+            Dim answer As Boolean = True
             Using closer As New Timer With {.Interval = 150}, form As New GalleryForm()
                 AddHandler closer.Tick, Sub()
                                             Dim options = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault()
-                                            If options IsNot Nothing AndAlso options.Modal Then options.SecondOption.Checked = True : options.OkButton.PerformClick()
+                                            If options Is Nothing OrElse Not options.Modal Then Return
+                                            If answer Then options.SecondOption.Checked = True : options.OkButton.PerformClick() Else options.Close()
                                         End Sub
                 Dim words() As String = {"alpha", "beta", "gamma", "delta", "epsilon", "zeta"}
                 Dim table As New DataTable
@@ -157,6 +160,7 @@ Namespace GalleFen.Tests
                     table.Rows.Add(word, 1, 2, 3, 4, 5, 6)
                 Next
                 table.Rows.Add("only zeta", 0, 0, 0, 0, 0, 7) : table.Rows.Add("one alpha", 1, 0, 0, 0, 0, 0) : table.Rows.Add("one beta", 0, 1, 0, 0, 0, 0)
+                table.Rows.Add("one epsilon", 0, 0, 0, 0, 1, 0)
                 form.DataGrid.DataSource = table
                 Dim confirm As Control = ConfirmButton(form)
                 closer.Start()
@@ -165,15 +169,55 @@ Namespace GalleFen.Tests
                 Try
                     form.SeriesListView.Items(0).Checked = False : form.SeriesListView.Items(5).Checked = False
                     Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
-                    Assert.Equal(words.Concat({"one beta"}), table.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row(0))))
+                    Assert.Equal(words.Concat({"one beta", "one epsilon"}), table.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row(0))))
                     Assert.Equal(3, AppState.SubsetStage)
                     form.PreviousButton.Enabled = True   ' as the subset's end turns it on (GalleryForm.5), past the server here
                     Run(form.PreviousButton, GetType(Control), "OnClick", EventArgs.Empty)
                     form.SeriesListView.Items(3).Checked = False
+                    answer = False
                     Dim failure As Exception = Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
                     Assert.Contains("DropTable", failure.InnerException.StackTrace)
                 Finally
                     AppState.Connection = saved : AppState.SubsetStage = 0
+                End Try
+            End Using
+        End Sub
+
+        ''' <summary>With some words unchecked, the subset's first option recomputes the grid from the checked words
+        ''' (RefreshGrid, which with no server here fails at its first reader) instead of taking columns out; its third
+        ''' (back) leaves the grid's table as it was and the back button off.</summary>
+        <Fact>
+        Public Sub SubsetFirstOptionRecomputesTheGridAndTheThirdGoesBack()
+            AppState.Messages(980) = "words: "
+            Dim saved = AppState.Connection
+            Dim pick As Func(Of MainForm2, RadioButton) = Nothing
+            Using closer As New Timer With {.Interval = 150}, form As New GalleryForm()
+                AddHandler closer.Tick, Sub()
+                                            Dim options = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault()
+                                            If options IsNot Nothing AndAlso options.Modal Then pick(options).Checked = True : options.OkButton.PerformClick()
+                                        End Sub
+                Dim table As New DataTable
+                table.Columns.Add("word")
+                For Each word In {"alpha", "beta", "gamma", "delta"}
+                    table.Columns.Add(word, GetType(Integer))
+                    form.SeriesListView.Items.Add(word).Checked = word <> "delta"
+                Next
+                table.Rows.Add("alpha", 1, 2, 3, 4)
+                form.DataGrid.DataSource = table
+                Dim confirm As Control = ConfirmButton(form)
+                closer.Start()
+                AppState.Connection = New System.Data.SqlClient.SqlConnection()
+                Try
+                    pick = Function(options) options.ThirdOption
+                    Assert.Null(Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty)))
+                    Assert.Equal(5, table.Columns.Count)
+                    Assert.False(form.PreviousButton.Enabled)
+                    pick = Function(options) options.FirstOption
+                    Dim failure As Exception = Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
+                    Assert.Contains("RefreshGrid", failure.InnerException.StackTrace)
+                    Assert.Equal(5, table.Columns.Count)
+                Finally
+                    AppState.Connection = saved : AppState.SubsetStage = 0 : AppState.ReadMode = 0
                 End Try
             End Using
         End Sub
