@@ -18,6 +18,27 @@ Namespace GalleFen.Tests
             Return DirectCast(GetType(GalleryForm).GetProperty("GalleryButton", Flags).GetValue(form), Control)
         End Function
 
+        ''' <summary>A timer that gives the subset's options window (MainForm2), once shown modally, to the answer.</summary>
+        Private Shared Function OptionsAnswerer(ByVal answer As Func(Of Action(Of MainForm2))) As Timer
+            Dim closer As New Timer With {.Interval = 150}
+            AddHandler closer.Tick, Sub()
+                                        Dim options = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault()
+                                        If options IsNot Nothing AndAlso options.Modal Then answer()(options)
+                                    End Sub
+            Return closer
+        End Function
+
+        ''' <summary>The grid's table of the given words, each a column after the word column and a checked item of the list.</summary>
+        Private Shared Function WordTable(ByVal form As GalleryForm, ByVal words As IEnumerable(Of String)) As DataTable
+            Dim table As New DataTable
+            table.Columns.Add("word")
+            For Each word In words
+                table.Columns.Add(word, GetType(Integer))
+                form.SeriesListView.Items.Add(word).Checked = True
+            Next
+            Return table
+        End Function
+
         ''' <summary>A user's click on the gallery item at the given position.</summary>
         Private Shared Sub ClickItem(ByVal form As GalleryForm, ByVal index As Integer)
             Dim panel As Nevron.UI.WinForm.Controls.NGalleryPanel = form.GetGalleryPanel
@@ -142,20 +163,13 @@ Namespace GalleFen.Tests
         Public Sub BackAfterASubsetLetsTheNextSubsetRun()
             AppState.Messages(980) = "words: "
             Dim saved = AppState.Connection
-            Dim answer As Boolean = True
-            Using closer As New Timer With {.Interval = 150}, form As New GalleryForm()
-                AddHandler closer.Tick, Sub()
-                                            Dim options = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault()
-                                            If options Is Nothing OrElse Not options.Modal Then Return
-                                            If answer Then options.SecondOption.Checked = True : options.OkButton.PerformClick() Else options.Close()
-                                        End Sub
+            Dim answer As Action(Of MainForm2) = Sub(options)
+                                                     options.SecondOption.Checked = True
+                                                     options.OkButton.PerformClick()
+                                                 End Sub
+            Using closer As Timer = OptionsAnswerer(Function() answer), form As New GalleryForm()
                 Dim words() As String = {"alpha", "beta", "gamma", "delta", "epsilon", "zeta"}
-                Dim table As New DataTable
-                table.Columns.Add("word")
-                For Each word In words
-                    table.Columns.Add(word, GetType(Integer))
-                    form.SeriesListView.Items.Add(word).Checked = True
-                Next
+                Dim table As DataTable = WordTable(form, words)
                 For Each word In words
                     table.Rows.Add(word, 1, 2, 3, 4, 5, 6)
                 Next
@@ -174,7 +188,7 @@ Namespace GalleFen.Tests
                     form.PreviousButton.Enabled = True   ' as the subset's end turns it on (GalleryForm.5), past the server here
                     Run(form.PreviousButton, GetType(Control), "OnClick", EventArgs.Empty)
                     form.SeriesListView.Items(3).Checked = False
-                    answer = False
+                    answer = Sub(options) options.Close()
                     Dim failure As Exception = Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
                     Assert.Contains("DropTable", failure.InnerException.StackTrace)
                 Finally
@@ -191,17 +205,12 @@ Namespace GalleFen.Tests
             AppState.Messages(980) = "words: "
             Dim saved = AppState.Connection
             Dim pick As Func(Of MainForm2, RadioButton) = Nothing
-            Using closer As New Timer With {.Interval = 150}, form As New GalleryForm()
-                AddHandler closer.Tick, Sub()
-                                            Dim options = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault()
-                                            If options IsNot Nothing AndAlso options.Modal Then pick(options).Checked = True : options.OkButton.PerformClick()
-                                        End Sub
-                Dim table As New DataTable
-                table.Columns.Add("word")
-                For Each word In {"alpha", "beta", "gamma", "delta"}
-                    table.Columns.Add(word, GetType(Integer))
-                    form.SeriesListView.Items.Add(word).Checked = word <> "delta"
-                Next
+            Using closer As Timer = OptionsAnswerer(Function() Sub(options)
+                                                                   pick(options).Checked = True
+                                                                   options.OkButton.PerformClick()
+                                                               End Sub), form As New GalleryForm()
+                Dim table As DataTable = WordTable(form, {"alpha", "beta", "gamma", "delta"})
+                form.SeriesListView.Items(3).Checked = False
                 table.Rows.Add("alpha", 1, 2, 3, 4)
                 form.DataGrid.DataSource = table
                 Dim confirm As Control = ConfirmButton(form)
@@ -255,12 +264,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub ConfirmWithEveryWordCheckedRecomputesTheWholeGrid()
             Using form As New GalleryForm()
-                Dim table As New DataTable
-                table.Columns.Add("word")
-                For Each word In {"alpha", "beta", "gamma"}
-                    table.Columns.Add(word, GetType(Integer))
-                    form.SeriesListView.Items.Add(word).Checked = True
-                Next
+                Dim table As DataTable = WordTable(form, {"alpha", "beta", "gamma"})
                 table.Rows.Add("alpha", 1, 2, 3)
                 form.DataGrid.DataSource = table
                 Assert.Contains("RefreshGrid", FailureWithoutServer(Sub() Run(ConfirmButton(form), GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
