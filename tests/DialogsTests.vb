@@ -58,12 +58,15 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>The word list counts every word once, ignoring case; neither its words nor its counts can be edited.</summary>
         <Fact>
         Public Sub WordListCountsEveryWordOnceIgnoringCase()
             Using form As ConfigForm = NewConfigForm("Kwic kwic KWIC, other.")
                 ClickOn(form.Button16)
                 Dim rows = form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray()
                 Assert.Equal(New String() {"Kwic=3", "other=1"}, rows)
+                Assert.True(form.DataGrid2.Columns(0).ReadOnly)
+                Assert.True(form.DataGrid2.Columns(1).ReadOnly)
             End Using
         End Sub
 

@@ -158,7 +158,7 @@ Namespace GalleFen.Tests
         ''' first statement), the back button leaves the list with the table's words, so a next subset gets as far as the
         ''' first did (with no server here, its first statement) instead of failing on a column already taken out; its
         ''' options window closed unanswered takes the columns out as the second option does. The first and last words'
-        ''' columns go as any other; the subset stage is 3 once the subset's options are answered.</summary>
+        ''' columns go as any other, and so do the first and last rows; the subset stage is 3 once the subset's options are answered.</summary>
         <Fact>
         Public Sub BackAfterASubsetLetsTheNextSubsetRun()
             AppState.Messages(980) = "words: "
@@ -170,11 +170,11 @@ Namespace GalleFen.Tests
             Using closer As Timer = OptionsAnswerer(Function() answer), form As New GalleryForm()
                 Dim words() As String = {"alpha", "beta", "gamma", "delta", "epsilon", "zeta"}
                 Dim table As DataTable = WordTable(form, words)
+                table.Rows.Add("one alpha", 1, 0, 0, 0, 0, 0)
                 For Each word In words
                     table.Rows.Add(word, 1, 2, 3, 4, 5, 6)
                 Next
-                table.Rows.Add("only zeta", 0, 0, 0, 0, 0, 7) : table.Rows.Add("one alpha", 1, 0, 0, 0, 0, 0) : table.Rows.Add("one beta", 0, 1, 0, 0, 0, 0)
-                table.Rows.Add("one epsilon", 0, 0, 0, 0, 1, 0)
+                table.Rows.Add("one beta", 0, 1, 0, 0, 0, 0) : table.Rows.Add("one epsilon", 0, 0, 0, 0, 1, 0) : table.Rows.Add("only zeta", 0, 0, 0, 0, 0, 7)
                 form.DataGrid.DataSource = table
                 Dim confirm As Control = ConfirmButton(form)
                 closer.Start()

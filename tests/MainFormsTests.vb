@@ -75,7 +75,8 @@ Namespace GalleFen.Tests
         ''' first drops the temporary worksheet tables) read the work tables: with no server here each failure names its routine;
         ''' once closed (HandleFormClosed) it shows the hidden main window again. Outside the documents mode (ekz(11)) the load
         ''' turns the tertiary button off first. Loaded in the alternative mode (p_Flag_Mode_ALT 1) its list offers items only,
-        ''' and under the T-format flag 10 (p_Flag_T_Format_ON) its close button is off.</summary>
+        ''' and under the T-format flag 10 (p_Flag_T_Format_ON) its close button is off; its level list runs from 1 to the
+        ''' focal length of the polarity (F_Polarity 1: the positive one).</summary>
         <Fact>
         Public Sub ClusterWindowLoadAndCloseReadTheWorkTablesAndTheClosedWindowShowsTheMainWindow()
             AppState.UnitIndex = 1 : AppState.LoadMessages() : AppState.ekz(11) = String.Empty
@@ -85,11 +86,14 @@ Namespace GalleFen.Tests
                                               Assert.False(form.TertiaryButton.Enabled)
                                               Assert.Equal({AppState.Messages(266), AppState.Messages(1223)}, form.SeriesComboBox.Items.Cast(Of String)())   ' items, then indicators (ModeListBox)
                                               AppState.p_Flag_Mode_ALT = 1 : AppState.p_Flag_T_Format_ON = 10
+                                              AppState.F_Polarity = 1 : AppState.F_Focal_Length_POS = 3 : AppState.F_Focal_Length_NEG = 2
                                               Try
                                                   Assert.Contains("HandleFormLoad", FailureWithoutServer(Sub() Invoke(form, "OnLoad", EventArgs.Empty)).StackTrace)
                                               Finally
                                                   AppState.p_Flag_Mode_ALT = 0 : AppState.p_Flag_T_Format_ON = 0
+                                                  AppState.F_Polarity = 0 : AppState.F_Focal_Length_POS = 0 : AppState.F_Focal_Length_NEG = 0
                                               End Try
+                                              Assert.Equal({"1", "2", "3"}, form.SelectionComboBox.Items.Cast(Of String)())   ' the levels of the positive polarity's focal length
                                               Assert.Equal({AppState.Messages(266)}, form.SeriesComboBox.Items.Cast(Of String)())
                                               Assert.False(form.CloseButton.Enabled)
                                               Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
