@@ -614,9 +614,9 @@ Namespace GalleFen.Tests
 
         ''' <summary>The bubble chart of two dimensions reads the typed "to" dimension as its range checks do: a number
         ''' run into another is refused by the range, and the last dimension typed with a comma is refused as the last; the
-        ''' counts view's bubble chart (RunBubbleAnalysis) refuses the last too, and a "to" equal to the "from". The "from"
-        ''' runs from the first dimension and the "to" from above it (1.5 is taken), with three dimensions or more: the chart
-        ''' reads the "from", "to" and next (value) dimensions of its table.</summary>
+        ''' counts view's bubble chart (RunBubbleAnalysis) refuses the last too and a "to" equal to the "from", and goes on to
+        ''' its table with three dimensions. The "from" runs from the first dimension and the "to" from above it (1.5 is taken),
+        ''' with three dimensions or more: the chart reads the "from", "to" and next (value) dimensions of its table.</summary>
         <Fact>
         Public Sub BubbleChartReadsTheTypedToDimensionAsItsRangeChecksDo()
             AppState.DimensionCount = 5
@@ -650,6 +650,8 @@ Namespace GalleFen.Tests
                     Assert.Equal({StringTable2.GetText(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     form.QuaternaryComboBox.Text = "1"
                     Assert.Equal({StringTable2.GetText(858416618)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    AppState.DimensionCount = 3 : form.QuaternaryComboBox.Text = "2"
+                    Assert.Contains("RunBubbleAnalysis", FailureWithoutServer(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)).StackTrace)
                     ' Another view runs neither bubble chart.
                     form.CB_UPDATER_Situation.Items.Add("other") : form.CB_UPDATER_Situation.SelectedIndex = 2
                     Assert.Empty(ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
