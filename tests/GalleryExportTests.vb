@@ -19,11 +19,11 @@ Namespace GalleFen.Tests
         End Function
 
         ''' <summary>A timer that gives the subset's options window (MainForm2), once shown modally, to the answer.</summary>
-        Private Shared Function OptionsAnswerer(ByVal answer As Func(Of Action(Of MainForm2))) As Timer
+        Private Shared Function OptionsAnswerer(ByVal answer As Action(Of MainForm2)) As Timer
             Dim closer As New Timer With {.Interval = 150}
             AddHandler closer.Tick, Sub()
                                         Dim options = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault()
-                                        If options IsNot Nothing AndAlso options.Modal Then answer()(options)
+                                        If options IsNot Nothing AndAlso options.Modal Then answer(options)
                                     End Sub
             Return closer
         End Function
@@ -167,7 +167,7 @@ Namespace GalleFen.Tests
                                                      options.SecondOption.Checked = True
                                                      options.OkButton.PerformClick()
                                                  End Sub
-            Using closer As Timer = OptionsAnswerer(Function() answer), form As New GalleryForm()
+            Using closer As Timer = OptionsAnswerer(Sub(options) answer(options)), form As New GalleryForm()
                 Dim words() As String = {"alpha", "beta", "gamma", "delta", "epsilon", "zeta"}
                 Dim table As DataTable = WordTable(form, words)
                 table.Rows.Add("one alpha", 1, 0, 0, 0, 0, 0)
@@ -205,10 +205,10 @@ Namespace GalleFen.Tests
             AppState.Messages(980) = "words: "
             Dim saved = AppState.Connection
             Dim pick As Func(Of MainForm2, RadioButton) = Nothing
-            Using closer As Timer = OptionsAnswerer(Function() Sub(options)
-                                                                   pick(options).Checked = True
-                                                                   options.OkButton.PerformClick()
-                                                               End Sub), form As New GalleryForm()
+            Using closer As Timer = OptionsAnswerer(Sub(options)
+                                                        pick(options).Checked = True
+                                                        options.OkButton.PerformClick()
+                                                    End Sub), form As New GalleryForm()
                 Dim table As DataTable = WordTable(form, {"alpha", "beta", "gamma", "delta"})
                 form.SeriesListView.Items(3).Checked = False
                 table.Rows.Add("alpha", 1, 2, 3, 4)
