@@ -346,11 +346,13 @@ Namespace GalleFen.Tests
             Using form As New ChartForm()
                 ShowTwoTerms(form)
                 form.GridView.Rows(0).Cells(1).Style.BackColor = Color.Red
+                form.GridView.Rows(form.GridView.RowCount - 1).Cells(1).Style.BackColor = Color.Red
                 AppState.ZScoreMode = False
 
                 Raise(form, "HighlightAlternateRows", form.GridView, EventArgs.Empty)
 
                 Assert.Equal(Color.White, form.GridView.Rows(0).Cells(1).Style.BackColor)
+                Assert.Equal(Color.White, form.GridView.Rows(form.GridView.RowCount - 1).Cells(1).Style.BackColor)   ' the last row too
             End Using
         End Sub
 
@@ -541,6 +543,12 @@ Namespace GalleFen.Tests
                 form.ChartTypeCombo.Items.Add("table") : form.ChartTypeCombo.SelectedIndex = 0
                 Try
                     Assert.Contains("OnExportClick", FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.ChartTypeCombo, {EventArgs.Empty})).StackTrace)
+                    ' The table's query names it by its prefixed name without the first character.
+                    Assert.Equal(StringTable2.GetString(858284942) & Mid(StringTable2.GetString(858392686) & "table", 2) & StringTable2.GetString(858284647), AppState.ProbePath)
+                    ' The list's bars item (Messages(720) without its first three characters) draws the plot instead.
+                    AppState.Messages(720) = "1. bars"
+                    form.ChartTypeCombo.Items.Add("bars") : form.ChartTypeCombo.SelectedIndex = 1
+                    Assert.Contains("BuildPlot", FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Flags).Invoke(form.ChartTypeCombo, {EventArgs.Empty})).StackTrace)
                 Finally
                     AppState.IsReady = False
                 End Try

@@ -1226,6 +1226,19 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>A file's only variable with a name outside ASCII is refused when picked in the manager, which closes.</summary>
+        <Fact>
+        Public Sub VariableManagerRefusesTheOnlyVariableWithANameOutsideAscii()
+            Dim builder As FormBuilder = BuilderOf("S" & ChrW(233) & "x,Text", "M,t1", "F,t2")
+            SetRoles(builder, VariableRole)
+            Dim manager As New VariableManagerForm(builder)
+            manager.Show() : Application.DoEvents()
+            Dim names As ListBox = CType(Member(manager, "lbVarsManager"), ListBox)
+            Assert.Equal({"857894349S" & ChrW(233) & "x858447982"}, ShownBy(Sub() names.SelectedIndex = 0))
+            Assert.True(manager.IsDisposed)
+            builder.Close()
+        End Sub
+
         ''' <summary>A file the manager cannot read as a scheme, XML or text (a tag line shorter than the cut), is refused with
         ''' the XML loader's message, leaves the variables as they were and is left closed, so a scheme can be saved over it.</summary>
         <Fact>

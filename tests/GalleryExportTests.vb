@@ -244,7 +244,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>In mode 2 the corpus gallery's export item (the seventh) answers with its message while the export
-        ''' button (CancelButton) is off, instead of exporting.</summary>
+        ''' button (CancelButton) is off, instead of exporting; its first item ticks the word list's first entry.</summary>
         <Fact>
         Public Sub CorpusGalleryExportItemWaitsForTheExportButton()
             Using form As New GalleryForm()
@@ -253,6 +253,11 @@ Namespace GalleFen.Tests
                     Run(form, GetType(GalleryForm), "RebuildGalleryItems")
                     form.CancelButton.Enabled = False
                     Assert.Equal({StringTable2.GetString(858329143)}, ShownBy(Sub() ClickItem(form, 6)))
+                    ' Its first item ticks the word list's first entry.
+                    AppState.ItemCheckEnabled = False
+                    form.ItemsView.Items.Add("alpha")
+                    ClickItem(form, 0)
+                    Assert.True(form.ItemsView.Items(0).Checked)
                 Finally
                     AppState.CorpusMode = 0
                 End Try
@@ -298,7 +303,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The gallery's bubble chart reads its typed "to" box with Val as the results window's does: "5,0" is
-        ''' the fifth dimension, refused as the last one; a "to" equal to the "from" is refused too.</summary>
+        ''' the fifth dimension, refused as the last one; a "to" equal to the "from" is refused too. Three dimensions, the
+        ''' fewest it takes, get as far as that last-dimension check.</summary>
         <Fact>
         Public Sub GalleryBubbleChartReadsTheTypedToDimensionAsItsRangeChecksDo()
             AppState.DimensionCount = 5
@@ -308,6 +314,9 @@ Namespace GalleFen.Tests
                     Assert.Equal({StringTable2.awk(858416595) & Str(5)}, ShownBy(Sub() form.ShowBubbleChart()))
                     form.MarkerComboBox.Text = "2"   ' "from" must be below "to"
                     Assert.Equal({" !"}, ShownBy(Sub() form.ShowBubbleChart()))
+                    AppState.DimensionCount = 3   ' the fewest dimensions it takes: the "to" box reaches the last-dimension check
+                    form.MarkerComboBox.Text = "3"
+                    Assert.Equal({StringTable2.awk(858416595) & Str(3)}, ShownBy(Sub() form.ShowBubbleChart()))
                 End Using
             Finally
                 AppState.DimensionCount = 0
@@ -637,7 +646,8 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The word list's OK opens the list again with no word ticked.</summary>
+        ''' <summary>The word list's OK opens the list again with no word ticked; outside the filter mode, with the
+        ''' export button (CancelButton) on, it keeps the selection level the export reads.</summary>
         <Fact>
         Public Sub WordListOkOpensTheListAgainWithNoTicks()
             Using form As New GalleryForm()
@@ -645,10 +655,18 @@ Namespace GalleFen.Tests
                 AppState.ItemCheckEnabled = False
                 form.ItemsView.Items.Add("alpha").Checked = True
                 form.ItemsView.Enabled = False
-                Run(form.OkButton, GetType(Control), "OnClick", EventArgs.Empty)
-                Assert.True(form.ItemsView.Enabled)
-                Assert.False(form.ItemsView.Items(0).Checked)
-                Assert.True(AppState.ItemCheckEnabled)
+                form.GetRadioSlot04.Checked = False : form.GetRadioSlot03.Checked = True
+                form.CancelButton.Enabled = True   ' as a word picked turns it on (GalleryForm.9)
+                AppState.SelectionLevel = 3
+                Try
+                    Run(form.OkButton, GetType(Control), "OnClick", EventArgs.Empty)
+                    Assert.True(form.ItemsView.Enabled)
+                    Assert.False(form.ItemsView.Items(0).Checked)
+                    Assert.True(AppState.ItemCheckEnabled)
+                    Assert.Equal(3, AppState.SelectionLevel)
+                Finally
+                    AppState.SelectionLevel = 0
+                End Try
             End Using
         End Sub
 

@@ -797,6 +797,9 @@ Namespace GalleFen.Tests
                     AppState.ekz(1) = "session"
                     Assert.Contains("ResetSession", FailureWithoutServer(Sub() ClickOn(form.ToggleLabel)).StackTrace)
                     Assert.Equal(String.Empty, AppState.ekz(1))
+                    AppState.ekz(1) = "session"
+                    Assert.Contains("ResetSession", FailureWithoutServer(Sub() ClickOn(form.ResetLabel)).StackTrace)
+                    Assert.Equal(String.Empty, AppState.ekz(1))
                 Finally
                     AppState.ResultText = String.Empty : AppState.ekz(1) = String.Empty : AppState.FormNumber = 1
                 End Try

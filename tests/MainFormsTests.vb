@@ -261,6 +261,12 @@ Namespace GalleFen.Tests
             Assert.Equal(0, AppState.Counters(10))
             Assert.Equal({2, 2, 1, 3}, {AppState.Counters(6), AppState.Counters(5), AppState.Counters(11), AppState.Counters(7)})
             Assert.Equal(0, AppState.ReadMode)
+            ' Another keyword criterion (here key 1) is handed on as 2.
+            form = New MainForm3()
+            form.Show()
+            form.GetOptionKey1.Checked = True : AppState.Counters(11) = 0
+            form.CancelButton.PerformClick()
+            Assert.Equal(2, AppState.Counters(11))
             form = New MainForm3()
             form.Show()
             form.Close()
@@ -908,11 +914,14 @@ Namespace GalleFen.Tests
 
         ''' <summary>MainForm10's options list in the mode-5 panel (FilterComboBox) answers a pick as the gallery's items 0, 2
         ''' and 6 do after setting it (the first commit's HandleFilterApply(FilterComboBox), the build's RefreshDisplay): its
-        ''' first entry opens the tables window.</summary>
+        ''' first entry opens the tables window, handing it the window's chosen entry (_selectedName) as ekz(5). After a
+        ''' confirmed entry edit (EditSelectedEntry leaves StatusCode 98; its drop reads the server first) the same pick
+        ''' rebuilds the chart instead, and clears the 98.</summary>
         <Fact>
         Public Sub AssociationsOptionsListPickRunsTheChosenView()
             Dim form As MainForm10 = ShownAssociations()
             Try
+                GetType(MainForm10).GetField("_selectedName", Flags).SetValue(form, "doc1") : AppState.ekz(5) = String.Empty
                 ' The window is seen while it is open (the failure's own timer closes it), before the step reads its tables.
                 Dim opened As New List(Of String)
                 Using watch As New Timer With {.Interval = 10}
@@ -922,7 +931,13 @@ Namespace GalleFen.Tests
                     Assert.Contains("ShowTabTables", failure.StackTrace)
                 End Using
                 Assert.Contains("FormTabTables", opened)
+                Assert.Equal("doc1", AppState.ekz(5))
+                AppState.StatusCode = 98
+                Dim rebuild As String = PickFailure(form.FilterComboBox, AppState.Messages(1009) & StringTable2.GetString(858426080)).StackTrace
+                Assert.Contains("BuildChart", rebuild) : Assert.DoesNotContain("ShowTabTables", rebuild)
+                Assert.Equal(0, AppState.StatusCode)
             Finally
+                AppState.ekz(5) = String.Empty : AppState.StatusCode = 0
                 form.Dispose()
             End Try
         End Sub
