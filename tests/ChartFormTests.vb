@@ -593,7 +593,7 @@ Namespace GalleFen.Tests
         ''' <summary>The cluster charts take the cluster count their lists are filled to (ChartForm.6):
         ''' the bars (ChartForm.9's BuildPlot, whose refresh clears the same cells as ChartForm.16's)
         ''' draw one point per cluster before they read the labels, and the plot (BuildPlot2) accepts
-        ''' positions up to that count and goes on to read its data.</summary>
+        ''' positions up to that count and, with the slideshow's step cleared for its default, goes on to read its data.</summary>
         <Fact>
         Public Sub ClusterChartsTakeTheClusterCount()
             AppState.ClusterCount = 3
@@ -603,7 +603,9 @@ Namespace GalleFen.Tests
                     FailureWithoutServer(Sub() Raise(form, "BuildPlot"))
                     Assert.Equal(3, form.MainGraph.PeData.Points)
                     form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 1"
+                    SetField(form, "BaseValue", 300.0F)   ' a slowed slideshow
                     Assert.Contains("FileOpenByLng", FailureWithoutServer(Sub() Raise(form, "BuildPlot2")).StackTrace)
+                    Assert.Equal(0.0F, CSng(Field(form, "BaseValue")))
                     ' Over 30 clusters the bars warn with the count before they are drawn.
                     AppState.ClusterCount = 31
                     Dim saved = AppState.Connection

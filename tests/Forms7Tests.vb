@@ -1557,8 +1557,8 @@ Namespace GalleFen.Tests
                             WithEventsOn(Sub() Assert.Equal({positions.Item3}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
                         Next
                     Next
-                    ' A bound above 50 is taken as 50 by either map.
-                    AppState.ChangeRadius = 60 : AppState.Limit_of_number_of_words_in_cluster_analysis = 60
+                    ' A bound above 50, even 51, is taken as 50 by either map.
+                    AppState.ChangeRadius = 51 : AppState.Limit_of_number_of_words_in_cluster_analysis = 51
                     form.LayoutComboBox.Text = "1" : form.ModeComboBox.Text = "51"
                     For Each map As Integer In {0, 1}
                         form.SecondaryComboBox.SelectedIndex = map

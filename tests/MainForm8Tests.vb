@@ -367,6 +367,16 @@ Namespace GalleFen.Tests
                     Assert.Equal({"FormBuilder", "MainForm3"}, opened.ToArray())
                     Assert.StartsWith(AppState.ekz(20) & "858364798" & IO.Path.GetFileNameWithoutExtension(corpus), AppState.CurrentFolder)
                     Assert.Equal(0, CInt(AppState.ReadMode))
+                    ' An empty corpus from the builder is refused by its size check: the import stops there, with no stop code left.
+                    Dim empty As String = IO.Path.Combine(folder, "empty.txt")
+                    IO.File.WriteAllText(empty, String.Empty)
+                    opened = OpenedBy(Sub() ClickOn(form.ToggleLabel),
+                                      Sub(f)
+                                          If TypeOf f Is FormBuilder Then AppState.FilePaths(19) = empty : GetType(FormBuilder).GetMethod("ProcessFollowUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                                      End Sub)
+                    Assert.Equal({"FormBuilder", "MessageBoxForm"}, opened.ToArray())
+                    Assert.Equal("CORPUS.TXT", AppState.Tokens(3))
+                    Assert.Equal(0, CInt(AppState.ReadMode))
                 End Using
             Finally
                 AppState.LanguageId = 0 : AppState.ReadMode = 0

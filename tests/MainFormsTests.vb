@@ -1303,14 +1303,20 @@ Namespace GalleFen.Tests
 
         ''' <summary>MainForm10's second option (report type 3) refreshes its view with RefreshView, which captions the group it
         ''' stacks above the browse button with the caption the load gives the twin panel's first group (ToolbarGroup): the
-        ''' left column's first group (SortGroup, whose combo that view fills) takes it, not its designer text.</summary>
+        ''' left column's first group (SortGroup, whose combo that view fills) takes it, not its designer text. The
+        ''' entry UCase(Messages(1524)) it names (listed once the server confirms its table) exports the list as text
+        ''' in view mode 3 (ExportToTextFile, which counts the records on the server first).</summary>
         <Fact>
         Public Sub AssociationsSecondOptionViewCaptionsTheSortGroup()
             Dim form As MainForm10 = ShownAssociations()
+            Dim viewMode As Integer = AppState.ViewMode, ready As Boolean = AppState.ComboReady
             Try
                 Assert.Contains("RefreshView", FailureWithoutServer(Sub() Invoke(form, "RefreshView")).StackTrace)
                 Assert.Equal(AppState.Messages(1016), form.SortGroup.Text)
+                AppState.ViewMode = 3 : AppState.ComboReady = True
+                Assert.Contains("ExportToTextFile", PickFailure(form.SortCombo, UCase(AppState.Messages(1524))).StackTrace)
             Finally
+                AppState.ViewMode = viewMode : AppState.ComboReady = ready
                 form.Dispose()
             End Try
         End Sub

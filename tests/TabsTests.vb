@@ -153,7 +153,7 @@ Namespace GalleFen.Tests
 
         ''' <summary>The save button opens the popup menu of the chart on show; the scatter chart's menu 0 (Pesgo1's custom
         ''' menu) turns the map flag elz on with its submenu 1 and off with any other, then redraws the correspondence map
-        ''' (BuildChart2), which reads the database.</summary>
+        ''' (BuildChart2), which clears the read mode and reads the database.</summary>
         <Fact>
         Public Sub SaveButtonOpensTheChartMenuAndTheScatterMenuRedrawsTheMap()
             Using form As New FormTabCharts()
@@ -168,8 +168,10 @@ Namespace GalleFen.Tests
                 shown.ForEach(Sub(s) s.Close())
                 Dim menu = DirectCast(GetType(PeChart).GetField("PeCustomMenuEvent", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form.Pesgo1), [Delegate])
                 For Each submenu As Integer In {1, 2}
+                    AppState.ReadMode = 3   ' a stop code an earlier step left
                     Assert.Contains("BuildChart2", FailureWithoutServer(Sub() menu.DynamicInvoke(form.Pesgo1, New CustomMenuEventArgs(0, submenu))).StackTrace)
                     Assert.Equal(submenu = 1, AppState.elz)
+                    Assert.Equal(0, CInt(AppState.ReadMode))   ' the redraw clears it before its first read
                 Next
             End Using
         End Sub
@@ -269,16 +271,21 @@ Namespace GalleFen.Tests
         ''' tables for it (from the database, which is not here) on its last two pages: with two tokens
         ''' (elr(15) 1) the second page's tables of that document. After a corpus import, which leaves AnalysisMode 1, the load
         ''' still reads the tables of the picked number (PRIMAPARTE of document elr(16)), as it does before
-        ''' any import, in any window mode of MainForm10 but its first (emn 1, as ExportTables tests it).</summary>
+        ''' any import, in any window mode of MainForm10 but its first (emn 1, as ExportTables tests it). With a corpus
+        ''' setting in ekz(20) the window keeps its pairing title rather than the tables' fallback one.</summary>
         <Fact>
         Public Sub PairingWindowOffersTheNumberListOfTheMainWindowAndHandsThePickBack()
             AppState.ekz(12) = StringTable2.GetString(858405404)
             AppState.ReadMode = 0 : AppState.elr(15) = 1 : AppState.elr(16) = 3 : AppState.elr(17) = 5
             Dim mode As Integer = AppState.AnalysisMode, windowMode As Integer = AppState.emn
+            Dim savedSetting As String = AppState.ekz(20)
             Try
                 AppState.AnalysisMode = 1 : AppState.emn = 2
+                AppState.ekz(20) = "corpus" : AppState.ekz(21) = String.Empty
+                AppState.ExtendedMode = False : AppState.Messages(1028) = "pairing" : AppState.Messages(1065) = "tables"
                 Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
                     Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
+                    Assert.Equal("pairing", form.Text)
                     Assert.Contains("PRIMAPARTE", AppState.ProbePath)
                     Assert.Equal(5, form.Combo1.Items.Count)
                     Assert.Equal(" 3", form.Combo1.Text)
@@ -290,7 +297,7 @@ Namespace GalleFen.Tests
                     Assert.Equal({form.GetTabPage2(), form.GetTabPage3()}, form.GetTabControl1().TabPages.Cast(Of TabPage)())   ' the reload's two pages
                 End Using
             Finally
-                AppState.AnalysisMode = mode : AppState.emn = windowMode
+                AppState.AnalysisMode = mode : AppState.emn = windowMode : AppState.ekz(20) = savedSetting
             End Try
         End Sub
 
