@@ -90,10 +90,13 @@ Namespace GalleFen.Tests
                 Assert.Equal(6.0, form.GraphMenu.PeGrid.Configure.ManualMaxY)   ' the axis keeps twice that height
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.ForeColor)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 1))
-                ' Over 20 categories only the document table is written: its first cell is black too.
+                ' Over 20 categories only the document table is written: its first cell is black too. The second
+                ' document's move back to A goes in the chart's first column.
+                DirectCast(Field(form, "Codes"), String())(3) = "A"
                 AppState.ClusterCount = 21
                 Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 0))
+                Assert.Equal(1.0, CDbl(form.GraphMenu.PeData.Y(1, 0)))
                 AppState.ClusterCount = 2
             End Using
         End Sub
@@ -167,6 +170,7 @@ Namespace GalleFen.Tests
                 SetField(form, "SelectionState", 1)
                 ' The steps show the log view, so the 2-D chart (whose caption reset reads the database) is hidden.
                 form.GraphControl.Visible = False
+                DirectCast(Field(form, "Codes"), String())(3) = "A"   ' the second document moves back to A
                 For run = 1 To 2
                     Raise(form, "HandleReset", form.ExportPdfButton, EventArgs.Empty)
                     ShownBy(Sub()
@@ -182,6 +186,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(1, counts(1))
                 Assert.Equal(1, counts(2))
                 Assert.Equal(1.0, transitions(1, 2))
+                Assert.Equal(1.0, transitions(2, 1))   ' the last category's row is cleared too
             End Using
         End Sub
 
@@ -499,7 +504,8 @@ Namespace GalleFen.Tests
         ''' <summary>The tables tool's other views, picked in the mode list: the shares view (Messages(1223)) clears the old
         ''' co-word flag before it asks for its table, the period view (Messages(1248)) leaves the tables and draws the chart,
         ''' also after a word chart left its term (ekz(7)) and a map window its label (ekz(8)): the chart refuses an empty "from"
-        ''' dimension and takes the first one, going on to the work tables; the tables view (Messages(308), unlocked) counts its lines first.</summary>
+        ''' dimension and takes the first one, going on to the work tables; the tables view (Messages(308), unlocked) counts its lines first.
+        ''' Under elr(13) 3 a pick first closes the tables window.</summary>
         <Fact>
         Public Sub TablesToolPicksRunTheirViews()
             AppState.Messages(266) = "counts" : AppState.Messages(1223) = "shares" : AppState.Messages(672) = "words"
@@ -521,8 +527,13 @@ Namespace GalleFen.Tests
                     AppState.MaxSessionWords = 1 : form.TertiaryComboBox.Text = "1" : form.QuaternaryComboBox.Text = "1"
                     Assert.Contains("BuildChart", FailureWithoutServer(Sub() pick("periods")).StackTrace)
                     Assert.Contains("CountLines", FailureWithoutServer(Sub() pick("tables")).StackTrace)
+                    ' Under elr(13) 3 a pick first closes the tables window (FormHost's).
+                    Dim tables As FormTabTables = FormHost.Forms().TablesForm
+                    AppState.elr(13) = 3
+                    FailureWithoutServer(Sub() pick("shares"))
+                    Assert.True(tables.IsDisposed)
                 Finally
-                    AppState.WindowReady = False : AppState.UseOldCoWord = False : AppState.TablesActive = False
+                    AppState.WindowReady = False : AppState.UseOldCoWord = False : AppState.TablesActive = False : AppState.elr(13) = 0
                     AppState.ekz(7) = String.Empty : AppState.ekz(8) = String.Empty : AppState.MaxSessionWords = words
                 End Try
             End Using

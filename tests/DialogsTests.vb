@@ -502,7 +502,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>In the word-pair format, picking the source (a mouse pick) once the word and the
-        ''' target are given enables both run buttons.</summary>
+        ''' target are given enables both run buttons, and clears the read mode.</summary>
         <Fact>
         Public Sub CoOccurrenceSourcePickEnablesTheRunButtons()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -520,9 +520,15 @@ Namespace GalleFen.Tests
                 GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.SourceCombo, {EventArgs.Empty})
                 Assert.False(run.Enabled Or tool.Enabled)
                 word.Items.Add("word") : word.SelectedIndex = 0
-                GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.SourceCombo, {EventArgs.Empty})
-                Assert.True(run.Enabled)
-                Assert.True(tool.Enabled)
+                AppState.ReadMode = 3   ' a stop code an earlier step left
+                Try
+                    GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.SourceCombo, {EventArgs.Empty})
+                    Assert.True(run.Enabled)
+                    Assert.True(tool.Enabled)
+                    Assert.Equal(0, CInt(AppState.ReadMode))   ' the pick clears it
+                Finally
+                    AppState.ReadMode = 0
+                End Try
             End Using
         End Sub
 

@@ -1556,6 +1556,9 @@ Namespace GalleFen.Tests
                             form.LayoutComboBox.Text = positions.Item1 : form.ModeComboBox.Text = positions.Item2
                             WithEventsOn(Sub() Assert.Equal({positions.Item3}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
                         Next
+                        ' Position 1 in both boxes passes both checks: the map goes on to its first read, which needs the server here.
+                        form.LayoutComboBox.Text = "1" : form.ModeComboBox.Text = "1"
+                        WithEventsOn(Sub() FailureWithoutServer(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty)))
                     Next
                     ' A bound above 50, even 51, is taken as 50 by either map.
                     AppState.ChangeRadius = 51 : AppState.Limit_of_number_of_words_in_cluster_analysis = 51

@@ -178,6 +178,9 @@ Namespace GalleFen.Tests
                     AppState.FormNumber = mode : AppState.ResultText = String.Empty
                     form.SelectLabel.Enabled = True
                     Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.SelectLabel)))
+                    ' So does the option that runs the mode's step (ResetLabel), before it resets the session.
+                    form.ResetLabel.Enabled = True
+                    Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.ResetLabel)))
                 Next
                 ' So do the first and fifth options of modes two to four.
                 For Each mode As Short In {2S, 3S, 4S}
@@ -496,8 +499,9 @@ Namespace GalleFen.Tests
                                                                              End Sub).ToArray())
                     IO.File.Delete(dataset)
                     Assert.Equal({"FormTabDemo"}, OpenedBy(Sub() ClickOn(form.ResetLabel)).ToArray())
-                    ' The refused file is not kept to be opened later.
+                    ' The refused file is not kept to be opened later, nor the dialog's answer code.
                     Assert.Equal(String.Empty, AppState.FilePath)
+                    Assert.Equal(0, CInt(AppState.ReadMode))
                     Assert.Equal({"FormTabDemo"}, ClosedThrough(Sub() ClickOn(form.ResetLabel), Function(f) DirectCast(f, FormTabDemo).BackButton).ToArray())
                 End Using
             Finally

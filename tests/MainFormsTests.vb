@@ -128,6 +128,8 @@ Namespace GalleFen.Tests
                     Assert.Contains("ChartTypeComboBox_SelectedIndexChanged", FailureWithoutServer(Sub() ChooseMenu(form.ChartControl, 0, 2)).StackTrace)
                     form.ExportFormatComboBox.Items.Add("novels") : form.ExportFormatComboBox.SelectedIndex = 0
                     Assert.Contains("ChartTypeComboBox_SelectedIndexChanged", FailureWithoutServer(Sub() Invoke(form.ExportFormatComboBox, "OnSelectionChangeCommitted", EventArgs.Empty)).StackTrace)
+                    ' It reads the table named by the prefixed database name without its first character.
+                    Assert.Equal(StringTable2.GetString(858284942) & (StringTable2.GetString(858392686) & "novels").Substring(1) & StringTable2.GetString(858284647), AppState.ProbePath)
                 Finally
                     AppState.Flag_Excel = False
                 End Try
@@ -441,6 +443,7 @@ Namespace GalleFen.Tests
                     Assert.Contains("ReloadGrid", FailureWithoutServer(Sub() form.MainTabControl.SelectedIndex = 0).StackTrace)
                     Assert.Equal(expected, AppState.ProbePath)
                 Next
+                Assert.False(form.FourthContextMenu.Items(2).Enabled)   ' the second tab turned the grid menu's third item off
                 ' A click on the fifth column's header keeps the query picked last (the fourth column's, the first).
                 form.SecondDataGrid.DataSource = records
                 form.SecondDataGrid.Sort(form.SecondDataGrid.Columns(1), System.ComponentModel.ListSortDirection.Descending)
@@ -866,6 +869,15 @@ Namespace GalleFen.Tests
                                  Tuple.Create(Of Control, String)(form.Esci, "Esci_Click")}
                     Assert.Matches(job.Item2, FailureWithoutServer(Sub() Invoke(job.Item1, "OnClick", EventArgs.Empty)).StackTrace)
                 Next
+                ' Opened for the scoring (DialogMode 77, MainForm10.38), the coordinates button reads its own table.
+                Dim mode As Integer = AppState.emu
+                Try
+                    AppState.emu = 77
+                    Assert.Contains("CoordinateButton_Click", FailureWithoutServer(Sub() Invoke(form.CoordinateButton, "OnClick", EventArgs.Empty)).StackTrace)
+                    Assert.Equal(StringTable2.awk(858529228), AppState.ProbePath)
+                Finally
+                    AppState.emu = mode
+                End Try
             End Using
         End Sub
 
@@ -962,15 +974,17 @@ Namespace GalleFen.Tests
                                   Tuple.Create(UCase(AppState.Messages(322)), "_chartType", 3, "ReloadChart"), Tuple.Create(UCase(AppState.Messages(796)), "_loadStage", 1, "RenderChart"),
                                   Tuple.Create(UCase(AppState.Messages(890)), "_loadStage", 2, "RenderChart")}
                     Dim state = GetType(MainForm10).GetField(pick.Item2, Flags)
-                    state.SetValue(form, 0S)
+                    state.SetValue(form, 0S) : AppState.ekz(5) = String.Empty
                     Assert.Contains(pick.Item4, PickFailure(form.CategoryCombo, pick.Item1).StackTrace)
                     Assert.Equal(pick.Item3, CInt(state.GetValue(form)))
+                    ' The chart loads keep the sort pick they draw in ekz(5), which the sort list's next pick is compared with.
+                    Assert.Equal(If(pick.Item2 = "_chartType", "SORTED", String.Empty), AppState.ekz(5))
                 Next
                 For Each entry As String In {StringTable2.GetString(858425909), StringTable2.GetString(858425867)}
                     Assert.Contains("DropTable", PickFailure(form.CategoryCombo, entry).StackTrace)
                 Next
             Finally
-                AppState.emn = mode : AppState.eky = eky
+                AppState.emn = mode : AppState.eky = eky : AppState.ekz(5) = String.Empty
                 form.Dispose()
             End Try
         End Sub
@@ -988,8 +1002,12 @@ Namespace GalleFen.Tests
                 Dim failure = PickFailure(form.SortCombo, UCase(AppState.Messages(364)))
                 Assert.Equal({AppState.Messages(363), UCase(AppState.Messages(364)), UCase(AppState.Messages(322)), AppState.Messages(1309)}, form.CategoryCombo.Items.Cast(Of String)())
                 Assert.Contains("LoadData", failure.StackTrace)
+                ' A pick of the sort the chart already shows (ekz(5), as the chart loads leave it) is ignored.
+                AppState.ekz(5) = UCase(AppState.Messages(364)) : form.CategoryCombo.Items.Add("later")
+                Assert.Null(Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty)))
+                Assert.Contains("later", form.CategoryCombo.Items.Cast(Of String)())
             Finally
-                AppState.ComboReady = ready
+                AppState.ComboReady = ready : AppState.ekz(5) = String.Empty
                 form.Dispose()
             End Try
         End Sub
@@ -1384,6 +1402,12 @@ Namespace GalleFen.Tests
                 Assert.Contains("HandleGridCellClick", FailureWithoutServer(Sub() Invoke(form.EntryGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))).StackTrace)
                 Assert.Equal("row", AppState.ekz(4))
                 Assert.EndsWith("ROW", form.ToolsContextMenu.Items(0).Text)
+                ' In view mode 2 a point click is ignored, and a row click hides the work panel before its load.
+                AppState.ViewMode = 2
+                Assert.Null(Record.Exception(raise(form.PrimaryChart, "PeDataHotSpot", New DataHotSpotEventArgs())))
+                Assert.Equal("row", AppState.ekz(4))
+                Assert.Contains("HandleGridCellClick", FailureWithoutServer(Sub() Invoke(form.EntryGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))).StackTrace)
+                Assert.False(form.SpacerPanel.Visible)
             Finally
                 AppState.ViewMode = viewMode : AppState.ActionCode = 0 : AppState.ekz(4) = String.Empty
                 form.Dispose()

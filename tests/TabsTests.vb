@@ -269,7 +269,7 @@ Namespace GalleFen.Tests
         ''' the list top MainForm9 leaves in elr(17) and shows the chosen one from elr(16); a number the
         ''' user picks is handed back in elr(16), the list top staying as it was, and the window reloads its
         ''' tables for it (from the database, which is not here) on its last two pages: with two tokens
-        ''' (elr(15) 1) the second page's tables of that document. After a corpus import, which leaves AnalysisMode 1, the load
+        ''' (elr(15) 1) the second page's tables of that document, with one the first page's. After a corpus import, which leaves AnalysisMode 1, the load
         ''' still reads the tables of the picked number (PRIMAPARTE of document elr(16)), as it does before
         ''' any import, in any window mode of MainForm10 but its first (emn 1, as ExportTables tests it). With a corpus
         ''' setting in ekz(20) the window keeps its pairing title rather than the tables' fallback one.</summary>
@@ -295,6 +295,10 @@ Namespace GalleFen.Tests
                     Assert.Contains("LoadGridTables", failure.StackTrace)
                     Assert.Contains("PRIMAPARTE"" and Documento =2 and InizioFine", AppState.ProbePath)
                     Assert.Equal({form.GetTabPage2(), form.GetTabPage3()}, form.GetTabControl1().TabPages.Cast(Of TabPage)())   ' the reload's two pages
+                    ' With one token the first page's tables of the picked document.
+                    AppState.elr(15) = 0
+                    FailureWithoutServer(Sub() form.Combo1.SelectedIndex = 2)
+                    Assert.EndsWith("PRIMAPARTE"" and Documento =3", AppState.ProbePath)
                 End Using
             Finally
                 AppState.AnalysisMode = mode : AppState.emn = windowMode : AppState.ekz(20) = savedSetting
@@ -349,12 +353,13 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>With Limits(9) other than 2 the Cramer window loads its results table (from the database, which is not
-        ''' here) on the tab Limits(9) names: 3 the third, kept for the locked analysis, any other value the first.</summary>
+        ''' here) on the tab Limits(9) names: 3 the third, kept for the locked analysis, any other value the first. In MainForm10's
+        ''' third mode (emn 3) it loads none.</summary>
         <Fact>
         Public Sub CramerWindowLoadsItsResultsOnTheTabLimits9Names()
             AppState.ekz(12) = StringTable2.GetString(858380341)
             AppState.Limits(17) = 0
-            Dim locked As Boolean = AppState._isLocked, tabKey As Integer = AppState.Limits(9)
+            Dim locked As Boolean = AppState._isLocked, tabKey As Integer = AppState.Limits(9), windowMode As Integer = AppState.emn
             Try
                 AppState._isLocked = True
                 For Each tab As Integer In {0, 2}
@@ -364,8 +369,14 @@ Namespace GalleFen.Tests
                         Assert.Equal(tab, form.GetTabControl1().SelectedIndex)
                     End Using
                 Next
+                ' In MainForm10's third mode (emn 3) it loads no results table, and so opens without the database.
+                AppState.emn = 3
+                Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                    Raise(form, "OnFormLoad", form, EventArgs.Empty)
+                    Assert.True(form.Visible)
+                End Using
             Finally
-                AppState._isLocked = locked : AppState.Limits(9) = tabKey
+                AppState._isLocked = locked : AppState.Limits(9) = tabKey : AppState.emn = windowMode
             End Try
         End Sub
 
