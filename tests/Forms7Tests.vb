@@ -816,6 +816,9 @@ Namespace GalleFen.Tests
                                                   Assert.Equal("text1247", form.SecondaryComboBox.Items(1))
                                                   ' Its gallery holds the mode's own items (MainForm9.12), not the designer's whole set.
                                                   Assert.DoesNotContain(form.GalleryItem01, form.GalleryPanel.Items)
+                                                  ' The open mode's case bound, 10: the bubble chart's case check refuses an x case of 11.
+                                                  form.LayoutComboBox.Text = " 11" : form.ModeComboBox.Text = " 12"
+                                                  Assert.Equal({"text835"}, ShownBy(AddressOf form.ValidateAndShowBubbleChart))
                                                   AppState.FormOpen = True : AppState.ModuleNumber = 1
                                                   Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                                                   Assert.False(AppState.FormOpen)
@@ -1611,6 +1614,13 @@ Namespace GalleFen.Tests
                 form.ItemsList.Items(4).Checked = True
                 Dim asked As String() = ShownBy(Sub() Run(form.SaveButton, "OnClick", EventArgs.Empty))
                 Assert.StartsWith("Do you want to show or omit", asked.Single())
+                Assert.Equal(0, CInt(AppState.ReadMode))
+                ' So does No.
+                Using answer As New Timer With {.Interval = 200}
+                    AddHandler answer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.DialogResult = DialogResult.No)
+                    answer.Start()
+                    Run(form.SaveButton, "OnClick", EventArgs.Empty)
+                End Using
                 Assert.Equal(0, CInt(AppState.ReadMode))
             End Using
         End Sub

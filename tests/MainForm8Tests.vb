@@ -182,12 +182,13 @@ Namespace GalleFen.Tests
                     form.ResetLabel.Enabled = True
                     Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.ResetLabel)))
                 Next
-                ' So do the first and fifth options of modes two to four.
+                ' So do the first and fifth options of modes two to four, and their step option (ToggleLabel).
                 For Each mode As Short In {2S, 3S, 4S}
                     AppState.FormNumber = mode : AppState.ResultText = String.Empty
                     form.HoverLabel.Enabled = True
                     Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.HoverLabel)))
                     Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.LegendLabel)))
+                    Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() ClickOn(form.ToggleLabel)))
                 Next
                 ' A licence configuration once loaded whose file is gone (none here) blocks the option before anything else.
                 AppState._configLoaded = True
