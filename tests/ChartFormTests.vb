@@ -385,6 +385,17 @@ Namespace GalleFen.Tests
                 Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
                 Assert.Equal(8, form.GraphControl.PeAnnotation.Graph.Type(AppState.eli + 2))
                 Assert.Equal({1S, 1S}, DirectCast(Field(form, "Markers"), Short()).Skip(1))   ' on B, the second category
+                Assert.Equal(3, form.GraphControl.PeAnnotation.Table.Columns)   ' the count table: a caption column and one per category
+                ' Over 20 categories only the one-column document table is written.
+                DirectCast(Field(form, "Codes"), String())(4) = "A"
+                SetField(form, "Limit", 4)
+                AppState.ClusterCount = 21
+                Try
+                    Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+                    Assert.Equal(1, form.GraphControl.PeAnnotation.Table.Columns)
+                Finally
+                    AppState.ClusterCount = 2
+                End Try
             End Using
         End Sub
 
@@ -530,8 +541,10 @@ Namespace GalleFen.Tests
                     ' Under elr(13) 3 a pick first closes the tables window (FormHost's).
                     Dim tables As FormTabTables = FormHost.Forms().TablesForm
                     AppState.elr(13) = 3
+                    form.SaveButton.Enabled = True : form.Btn_Files_Select.Enabled = True
                     FailureWithoutServer(Sub() pick("shares"))
                     Assert.True(tables.IsDisposed)
+                    Assert.False(form.SaveButton.Enabled Or form.Btn_Files_Select.Enabled)   ' and turns off the save and files buttons
                 Finally
                     AppState.WindowReady = False : AppState.UseOldCoWord = False : AppState.TablesActive = False : AppState.elr(13) = 0
                     AppState.ekz(7) = String.Empty : AppState.ekz(8) = String.Empty : AppState.MaxSessionWords = words
@@ -581,17 +594,19 @@ Namespace GalleFen.Tests
                     form.GridView.DataSource = table
                     AppState.PointCount = 0   ' as a word window's row chart may leave it
                     AppState.elp = 3   ' as the document filter (DB_Document_Filter_Form) leaves it
-                    Dim points As Integer = -1, first As Double, label As String = Nothing, title As String = Nothing
+                    Dim points As Integer = -1, first As Double, last As Double, label As String = Nothing, title As String = Nothing
                     ReadChartOpenedBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart)
                                           points = chart.GetPegoControl().PeData.Points
                                           first = chart.GetPegoControl().PeData.Y(0, 0)
+                                          last = chart.GetPegoControl().PeData.Y(0, 1)
                                           label = chart.GetPegoControl().PeString.PointLabels(0)
                                           title = chart.GetPegoControl().PeString.MainTitle
                                       End Sub)
                     Assert.Equal(2, points)
                     Assert.Equal("ALPHA", title)
                     Assert.Equal(2.5, first, 3)
+                    Assert.Equal(-3.0, last, 3)   ' the row's last column too
                     Assert.Equal("a", label)
                     ' A click on the column header (row -1) opens nothing.
                     Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, -1))
@@ -743,6 +758,8 @@ Namespace GalleFen.Tests
                           Sub() failure = FailureWithoutServer(Sub() form.SecondRadioButton.Checked = True))
                 Assert.Equal("age", AppState.ekz(2))
                 Assert.Contains("LoadData", failure.StackTrace)
+                ' The view's query names the variable's table by its prefixed name without the first character.
+                Assert.Equal(StringTable2.GetString(858284942) & Mid(StringTable2.GetString(858392686) & "age", 2) & StringTable2.GetString(858284647), AppState.ProbePath)
                 AppState.ComboReady = True : AppState.SuppressToggle = False
                 Assert.Contains("LoadReportTable", FailureWithoutServer(Sub() form.FirstRadioButton.Checked = True).StackTrace)
             End Using

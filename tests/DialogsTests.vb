@@ -65,6 +65,7 @@ Namespace GalleFen.Tests
                 ClickOn(form.Button16)
                 Dim rows = form.DataGrid2.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToArray()
                 Assert.Equal(New String() {"Kwic=3", "other=1"}, rows)
+                Assert.Equal(UCase(form.RadioButton6.Text), form.DataGrid2.Columns(0).HeaderText)   ' the words column is headed by the word option's caption
                 Assert.True(form.DataGrid2.Columns(0).ReadOnly)
                 Assert.True(form.DataGrid2.Columns(1).ReadOnly)
             End Using

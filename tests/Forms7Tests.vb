@@ -378,7 +378,7 @@ Namespace GalleFen.Tests
                 form.ProfileTextBox.Text = "name"
                 form.RemoveLastCheck.Checked = True
                 AnsweringDialogs(Sub() Run(form, "HandleRemoveClick", form.RemoveButton, EventArgs.Empty))
-                Assert.Equal(1, form.ProfileComboBox.Items.Count)
+                Assert.Equal({"P01"}, form.ProfileComboBox.Items.Cast(Of String)())
                 Assert.Equal(String.Empty, form.ProfileTextBox.Text)
                 Assert.False(form.ConfirmButton.Enabled)
             End Using
@@ -498,12 +498,15 @@ Namespace GalleFen.Tests
                 form.ItemsList.Items.Add(New ListViewItem({"rare", "1"}))
                 form.ItemsList.Items.Add(New ListViewItem({"scarce", "1"}))
                 form.ItemsList.Items.Add(New ListViewItem({"common", "5"}))
+                form.ItemsList.Items.Add(New ListViewItem({"seldom", "1"}))
                 form.RadioButton1.Checked = True
                 AppState.ItemCheckEnabled = True
                 Try
                     Assert.Contains("HandleItemCheck", FailureWithoutServer(Sub() form.ItemsList.Items(2).Checked = True).StackTrace)
                     Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(0).Checked = True))
                     Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(1).Checked = True))
+                    ' Its count (1) and the two words checked so far make 3, still under five: refused too.
+                    Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(3).Checked = True))
                 Finally
                     AppState.ItemCheckEnabled = False
                 End Try
@@ -1296,6 +1299,10 @@ Namespace GalleFen.Tests
             values.SelectedIndex = values.FindStringExact("South")
             AnsweringDialogs(Sub() CType(Member(manager, "btnDelMode"), Button).PerformClick())
             Assert.Equal({"East", "North"}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
+            ' The value added last (the table's last row) goes as well.
+            values.SelectedIndex = values.FindStringExact("East")
+            AnsweringDialogs(Sub() CType(Member(manager, "btnDelMode"), Button).PerformClick())
+            Assert.Equal({"North"}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
             CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Sex"
             values.SelectedIndex = values.FindStringExact("F")
             AnsweringDialogs(Sub() CType(Member(manager, "btnDelMode"), Button).PerformClick())

@@ -404,7 +404,13 @@ Namespace GalleFen.Tests
                 Assert.Equal("beta", AppState.Tokens(1))
                 Assert.Null(AppState.Tokens(2))
                 Assert.True(form.ItemsView.Enabled)
-                Run(form.CancelButton2, GetType(Control), "OnClick", EventArgs.Empty)
+                AppState.SelectionLevel = 3   ' as an earlier two-word report leaves it
+                Try
+                    Run(form.CancelButton2, GetType(Control), "OnClick", EventArgs.Empty)
+                    Assert.Equal(0, AppState.SelectionLevel)
+                Finally
+                    AppState.SelectionLevel = 0
+                End Try
                 Assert.Equal(String.Empty, AppState.Tokens(1))
                 Assert.False(form.ItemsView.Items(1).Checked)
                 Assert.False(form.ItemsView.Enabled)

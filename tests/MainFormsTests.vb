@@ -112,6 +112,10 @@ Namespace GalleFen.Tests
                 Assert.Equal(2, AppState.ReadMode)
                 ChooseMenu(form.GraphControl, 2, 1)
                 Assert.Equal(0, AppState.ReadMode)
+                ' The second entry of its second menu puts the bubbles back too.
+                AppState.ReadMode = 2
+                ChooseMenu(form.GraphControl, 1, 2)
+                Assert.Equal(0, AppState.ReadMode)
             End Using
         End Sub
 
@@ -266,9 +270,10 @@ Namespace GalleFen.Tests
             ' Another keyword criterion (here key 1) is handed on as 2.
             form = New MainForm3()
             form.Show()
-            form.GetOptionKey1.Checked = True : AppState.Counters(11) = 0
+            form.GetOptionKey1.Checked = True : form.FourthOptionRadio.Checked = True : AppState.Counters(11) = 0
             form.CancelButton.PerformClick()
             Assert.Equal(2, AppState.Counters(11))
+            Assert.Equal(1, AppState.Counters(6))   ' the chunk segments
             form = New MainForm3()
             form.Show()
             form.Close()
@@ -351,7 +356,7 @@ Namespace GalleFen.Tests
         End Function
 
         ''' <summary>The records window opens on its first tab as a switch back to it leaves it: its
-        ''' status caption is set and its load reads the records (no server here: the read fails).</summary>
+        ''' status caption is set, the grid menu's xlsx save is offered, and its load reads the records (no server here: the read fails).</summary>
         <Fact>
         Public Sub RecordsWindowOpensOnItsFirstTabSetUp()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -359,6 +364,8 @@ Namespace GalleFen.Tests
                 Dim failures As List(Of Exception) = ShowWithoutServer(form)
                 Assert.Equal(StringTable2.GetString(858412948), form.FirstLabel.Text)
                 Assert.False(form.FirstActionButton.Enabled)
+                Assert.Equal({True, False, False}, form.ListContextMenu.Items.Cast(Of ToolStripItem)().Select(Function(item) item.Enabled))   ' the list menu offers only its concordance
+                Assert.True(form.SaveTableAsXlsxMenuItem.Enabled)
                 Assert.Contains("LoadRecordsGrid", Assert.Single(failures).StackTrace)
                 form.Close()
             End Using
@@ -702,7 +709,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>MainForm10's secondary chart lists its bars' labels in its menu 0: picking one asks to confirm it (in the
-        ''' window's view 0 under the category Messages(1309) too), and a No answer leaves the chart shown
+        ''' window's views 0 and 5 under the category Messages(1309) too), and a No answer leaves the chart shown
         ''' (ConfirmCurrentAction reads the chart as shown to redraw it on Yes).</summary>
         <Fact>
         Public Sub AssociationsSecondaryChartMenuAnsweredNoKeepsTheChart()
@@ -713,20 +720,24 @@ Namespace GalleFen.Tests
                 DirectCast(GetType(MainForm10).GetField("_itemLabels", Flags).GetValue(form), String())(1) = "ALPHA"
                 form.CategoryCombo.Items.Add(AppState.Messages(1309)) : form.CategoryCombo.Text = AppState.Messages(1309)
                 form.SpacerPanel.Visible = True : form.PrimaryChart.Visible = False : form.GetSecondaryChart.Visible = True
-                Using answer As New Timer With {.Interval = 150}
-                    AddHandler answer.Tick, Sub()
-                                                Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
-                                                If box Is Nothing Then Return
-                                                answer.Stop()
-                                                Dim no = box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "No")
-                                                asked = no IsNot Nothing
-                                                If asked Then no.PerformClick() Else box.Close()
-                                            End Sub
-                    answer.Start()
-                    ChooseMenu(form.GetSecondaryChart, 0, 1)
-                End Using
-                Assert.True(asked)
-                Assert.True(form.GetSecondaryChart.Visible)
+                ' View 5, which the window's fourth option sets (MainForm10.41), asks as view 0 does.
+                For Each view As Integer In {0, 5}
+                    AppState.ViewMode = view : asked = False
+                    Using answer As New Timer With {.Interval = 150}
+                        AddHandler answer.Tick, Sub()
+                                                    Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                                    If box Is Nothing Then Return
+                                                    answer.Stop()
+                                                    Dim no = box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "No")
+                                                    asked = no IsNot Nothing
+                                                    If asked Then no.PerformClick() Else box.Close()
+                                                End Sub
+                        answer.Start()
+                        ChooseMenu(form.GetSecondaryChart, 0, 1)
+                    End Using
+                    Assert.True(asked)
+                    Assert.True(form.GetSecondaryChart.Visible)
+                Next
             Finally
                 AppState.ViewMode = viewMode : AppState.AnalysisType = analysisType
                 form.Dispose()
@@ -808,8 +819,12 @@ Namespace GalleFen.Tests
                 Dim failure = FailureWithoutServer(Sub() Invoke(form.RemoveButton, "OnClick", EventArgs.Empty))
                 Assert.Equal(form.RemoveButton.Text, form.TypeComboBox.Text)
                 Assert.Contains("HandleMenuClick", failure.StackTrace)
+                ' In view mode 3 (the second option's view) the command fills the window with the records grid instead.
+                AppState.ViewMode = 3
+                Assert.Null(Record.Exception(Sub() Invoke(form.RemoveButton, "OnClick", EventArgs.Empty)))
+                Assert.Equal(DockStyle.Fill, form.RecordsGrid.Dock)
             Finally
-                AppState.ShowForm = False
+                AppState.ShowForm = False : AppState.ViewMode = 0
                 form.Dispose()
             End Try
         End Sub
@@ -893,6 +908,7 @@ Namespace GalleFen.Tests
                 form.DataGrid.Columns.Add(New DataGridViewCheckBoxColumn()) : form.DataGrid.Columns.Add("name", "name")
                 form.DataGrid.Rows.Add(True, "age")
                 Assert.Contains("DataGrid_CellClick", FailureWithoutServer(Sub() Invoke(form.DataGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))).StackTrace)
+                Assert.Equal(StringTable2.awk(858527549) & "age" & StringTable2.awk(858460403), AppState.ProbePath)   ' the checked variable's addition
                 Assert.Contains("DataGrid_Sorted", FailureWithoutServer(Sub() Invoke(form.DataGrid, "OnSorted", EventArgs.Empty)).StackTrace)
                 Assert.NotEqual(eng, AppState.eng)
                 AppState.eng = eng
@@ -968,6 +984,10 @@ Namespace GalleFen.Tests
             Try
                 AppState.emn = 3 : AppState.eky = True
                 Assert.Contains("HandleActionClick", PickFailure(form.CategoryCombo, AppState.Messages(1309)).StackTrace)
+                ' Its occurrence-charts entry _labels(11) first asks for its table (gle), not for the first mode's chart.
+                DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(11) = "OCCURRENCES"
+                Dim occurrences As String = PickFailure(form.CategoryCombo, "OCCURRENCES").StackTrace
+                Assert.Contains("AppState.gle", occurrences) : Assert.DoesNotContain("LoadChartData", occurrences)
                 AppState.emn = 0
                 form.SortCombo.Items.Add("SORTED") : form.SortCombo.SelectedIndex = form.SortCombo.Items.Count - 1
                 For Each pick In {Tuple.Create(AppState.Messages(363), "_chartType", 1, "LoadChartData"), Tuple.Create("SORTED", "_chartType", 2, "ReloadChart"),
@@ -1193,6 +1213,7 @@ Namespace GalleFen.Tests
                     Assert.Equal(2, points)
                     Assert.Equal(2.5, first, 3)
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
+                    Assert.Equal(0, AppState.ChartVarCount)
                     ' A record with no name opens no chart.
                     table.Rows.Add(" ", 1, 1)
                     Assert.Empty(ShownBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 1))))
@@ -1331,6 +1352,9 @@ Namespace GalleFen.Tests
             Try
                 Assert.Contains("RefreshView", FailureWithoutServer(Sub() Invoke(form, "RefreshView")).StackTrace)
                 Assert.Equal(AppState.Messages(1016), form.SortGroup.Text)
+                ' The sort list's first entries are the _labels(1) and _labels(13) ones its picks and its painter compare with.
+                Dim labels = DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())
+                Assert.Equal({labels(1), labels(13)}, form.SortCombo.Items.Cast(Of String)().Take(2))
                 AppState.ViewMode = 3 : AppState.ComboReady = True
                 Assert.Contains("ExportToTextFile", PickFailure(form.SortCombo, UCase(AppState.Messages(1524))).StackTrace)
             Finally
@@ -1399,6 +1423,9 @@ Namespace GalleFen.Tests
                 table.Columns.Add("entry") : table.Columns.Add("n") : table.Rows.Add("row", "1")
                 form.EntryGrid.DataSource = table
                 form.EntryGrid.CurrentCell = form.EntryGrid.Rows(0).Cells(0)
+                ' A click on the header row takes no entry.
+                Assert.Null(Record.Exception(Sub() Invoke(form, "HandleGridCellClick", form.EntryGrid, New DataGridViewCellEventArgs(0, -1))))
+                Assert.Equal("BAR", AppState.ekz(4))
                 Assert.Contains("HandleGridCellClick", FailureWithoutServer(Sub() Invoke(form.EntryGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))).StackTrace)
                 Assert.Equal("row", AppState.ekz(4))
                 Assert.EndsWith("ROW", form.ToolsContextMenu.Items(0).Text)

@@ -314,6 +314,7 @@ Namespace GalleFen.Tests
                 Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
                     Assert.ThrowsAny(Of Exception)(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
                     Assert.Equal({" 1", " 2"}, form.Combo1.Items.Cast(Of String)())
+                    Assert.Equal(" 1", form.Combo1.Text)   ' the number elr(16) holds, not the list top
                 End Using
             Finally
                 AppState.ReadMode = 0
