@@ -559,8 +559,9 @@ Namespace GalleFen.Tests
         Public Sub RunThemesAndChartTypeStartFromTheWorkTables()
             Using form As New ChartForm()
                 GetType(ChartForm).GetField("_filePaths", Flags).SetValue(form, New String() {"", "labels"})
-                AppState._isLocked = False
+                AppState._isLocked = False : AppState.StepIndex = 3   ' as MainForm8.10 leaves it
                 Assert.Contains("RunWorkflow", FailureWithoutServer(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.RunButton, {EventArgs.Empty})).StackTrace)
+                Assert.Equal(0, AppState.StepIndex)   ' each run starts from step 0
                 Assert.Contains("ExportThemesClick", FailureWithoutServer(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.ColorButton, {EventArgs.Empty})).StackTrace)
                 Assert.Contains("ChartForm.RunAnalysis ", FailureWithoutServer(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.Btn_Files_Select, {EventArgs.Empty})).StackTrace)
                 AppState.IsReady = True : form.RefreshTimer.Enabled = True
@@ -610,6 +611,9 @@ Namespace GalleFen.Tests
                     Assert.Equal("a", label)
                     ' A click on the column header (row -1) opens nothing.
                     Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, -1))
+                    ' Nor does a row click over the tables ChartForm.22 builds (first header 858417779).
+                    form.GridView.Columns(0).HeaderCell.Value = StringTable2.GetString(858417779)
+                    Assert.Empty(ShownBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0))))
                 End Using
             Finally
                 Threading.Thread.CurrentThread.CurrentCulture = culture
@@ -631,6 +635,7 @@ Namespace GalleFen.Tests
                     form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 1"
                     SetField(form, "BaseValue", 300.0F)   ' a slowed slideshow
                     Assert.Contains("FileOpenByLng", FailureWithoutServer(Sub() Raise(form, "BuildPlot2")).StackTrace)
+                    Assert.Equal("temp.dat", AppState.ProbePath)   ' the length it reads is the positions file's
                     Assert.Equal(0.0F, CSng(Field(form, "BaseValue")))
                     ' Over 30 clusters the bars warn with the count before they are drawn.
                     AppState.ClusterCount = 31
@@ -672,8 +677,9 @@ Namespace GalleFen.Tests
                     Assert.Equal({StringTable2.awk(858416618)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     form.TertiaryComboBox.Text = "0"
                     Assert.Equal({AppState.Messages(835)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
-                    form.TertiaryComboBox.Text = "1"
+                    form.TertiaryComboBox.Text = "1" : AppState._isLocked = False : AppState.ekz(13) = "earlier"
                     Assert.Contains("StartBubbleSort", FailureWithoutServer(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)).StackTrace)
+                    Assert.Equal(StringTable2.awk(858380293), AppState.ekz(13))   ' unlocked, the chart names its table kind in ekz(13)
                     Dim by = StringTable2.awk(858404593)
                     Assert.Equal(StringTable2.awk(858695006) & "1" & by & "2" & by & "3" & StringTable2.awk(858695150) & "1" & by & "2" & by & "3" & StringTable2.awk(858695038), AppState.ProbePath)
                     form.QuaternaryComboBox.Text = "1.5"

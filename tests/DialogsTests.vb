@@ -156,7 +156,7 @@ Namespace GalleFen.Tests
                 form.ScopeRadioOne.Checked = True : form.FormatRadioOne.Checked = True
                 Dim word As ComboBox = CType(GetType(MainForm6).GetProperty("term1_GW", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ComboBox)
                 word.Items.Add("alpha") : word.SelectedIndex = 0
-                AppState.ekz(2) = String.Empty
+                AppState.ekz(1) = String.Empty : AppState.ekz(2) = String.Empty
                 Dim failure As Exception = Nothing
                 shown = ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run)))
                 Assert.Null(failure)
@@ -192,6 +192,9 @@ Namespace GalleFen.Tests
                 Assert.Null(failure)
                 word.SelectedIndex = 0
                 Assert.Contains("LoadTable", FailureWithoutServer(Sub() ClickOn(run)).StackTrace)
+                ' The word it goes on with is kept for the later steps, and the word-pair search is marked in ekz(1).
+                Assert.Equal("alpha", AppState.ekz(2))
+                Assert.Equal(StringTable2.GetString(858601475), AppState.ekz(1))
                 ' The second format needs the word alone.
                 form.FormatRadioTwo.Checked = True
                 Assert.Contains("LoadTable", FailureWithoutServer(Sub() ClickOn(run)).StackTrace)
@@ -305,8 +308,17 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub CoOccurrenceWindowLoadAndCloseReadTheWorkTables()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            ' An unregistered copy whose corpus is named like a known kind (the first one here).
+            Dim path As String = AppState.FilePath, unregistered As Boolean = AppState.HasError
+            AppState.HasError = True : AppState.FilePath = "corpus" & StringTable2.GetString(858746264)
             Using form As New MainForm6()
-                Assert.Contains("MainForm6.OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                Try
+                    Assert.Contains("MainForm6.OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                Finally
+                    AppState.FilePath = path : AppState.HasError = unregistered
+                End Try
+                ' The load's check (VerifyInstallation) takes the file as that kind.
+                Assert.Equal(UCase(StringTable2.GetString(858746264)), AppState.Tokens(3))
                 AppState.ModuleActive = True : AppState.ReadMode = 42 : AppState.StopListChanged = True
                 Assert.Contains("MainForm6.OnFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                 Assert.False(AppState.ModuleActive)
@@ -545,8 +557,11 @@ Namespace GalleFen.Tests
                 For Each list As ComboBox In {word, form.TargetCombo}
                     list.Items.Add("word") : list.SelectedIndex = 0
                 Next
+                AppState.ekz(3) = String.Empty
                 Dim failure As Exception = FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty}))
                 Assert.Contains("RunSearch", failure.StackTrace)
+                ' The picked target is kept for the count's query.
+                Assert.Equal("word", AppState.ekz(3))
             End Using
         End Sub
 
@@ -574,7 +589,9 @@ Namespace GalleFen.Tests
                 Dim run As Control = CType(GetType(MainForm6).GetProperty("ExecuteButton", flags).GetValue(form), Control)
                 form.SourceCombo.Items.Add("source") : form.SourceCombo.Enabled = True : run.Enabled = False
                 form.LimitCombo.Items.Add("alpha") : form.LimitCombo.SelectedIndex = 0
+                AppState.ReadMode = 5   ' as an earlier step leaves it
                 GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.LimitCombo, {EventArgs.Empty})
+                Assert.Equal(0, AppState.ReadMode)   ' the pick clears the read mode
                 Assert.Empty(form.SourceCombo.Items)
                 Assert.False(form.SourceCombo.Enabled)
                 Assert.True(run.Enabled)

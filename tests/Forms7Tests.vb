@@ -764,11 +764,13 @@ Namespace GalleFen.Tests
                 AddHandler Application.ThreadException, onFailure
                 Try
                     form.DisabledRadio.Checked = False
+                    AppState.elp = 3   ' as an earlier dialog's back answer leaves it
                     Assert.Contains("BuildSummaryTable", FailureWithoutServer(Sub() Run(form.ChartButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Finally
                     RemoveHandler Application.ThreadException, onFailure
                 End Try
                 Assert.True(form.DisabledRadio.Checked)
+                Assert.Equal(0, AppState.elp)   ' cleared once the chart window has closed
                 Assert.Contains("FormTabCharts.ApplyTabSelection", chartLoad.Single().StackTrace)
                 Assert.Contains("RunCalculation_Click", FailureWithoutServer(Sub() Run(form.TableButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("OnLoadItemsClick", FailureWithoutServer(Sub() Run(form.VariablesButton, "OnClick", EventArgs.Empty)).StackTrace)
@@ -778,6 +780,10 @@ Namespace GalleFen.Tests
                 Assert.Contains("LoadGrid", FailureWithoutServer(Sub() Run(form.GridButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("LoadGrid", FailureWithoutServer(Sub() form.ComputeDataMenuItem.PerformClick()).StackTrace)
                 Assert.Contains("FillListView", FailureWithoutServer(Sub() Run(form.RefreshButton, "OnClick", EventArgs.Empty)).StackTrace)
+                ' Under the read mode the variables' load leaves (1578) the button only clears that mode.
+                AppState.ReadMode = 1578
+                Assert.Null(Record.Exception(Sub() Run(form.RefreshButton, "OnClick", EventArgs.Empty)))
+                Assert.Equal(0, CInt(AppState.ReadMode))
                 ' The profile's name is taken with its blanks run together and trimmed.
                 form.ProfileTextBox.Text = "  my   profile "
                 Assert.Contains("HandleAddClick", FailureWithoutServer(Sub() Run(form.ConfirmButton, "OnClick", EventArgs.Empty)).StackTrace)
@@ -785,6 +791,13 @@ Namespace GalleFen.Tests
                 Assert.Equal(0, CInt(AppState.ReadMode))   ' no answer code is left behind
                 Assert.Contains("BuildGridView", FailureWithoutServer(Sub() Run(form.UndoButton, "OnClick", EventArgs.Empty)).StackTrace)
                 Assert.Contains("ExportDataTable", FailureWithoutServer(Sub() Run(form.ExportButton, "OnClick", EventArgs.Empty)).StackTrace)
+                ' Export mode 1 makes the export button write the per-level report instead.
+                AppState.ExportMode = 1
+                Try
+                    Assert.Contains("ExportFilteredData", FailureWithoutServer(Sub() Run(form.ExportButton, "OnClick", EventArgs.Empty)).StackTrace)
+                Finally
+                    AppState.ExportMode = 0 : FormHost.Current.ProgressWindow.Close()
+                End Try
                 form.ComboBox4.Items.Add("cluster") : form.ComboBox4.Enabled = False
                 form.ComboBox5.Items.Add("words") : form.ComboBox5.SelectedIndex = 0
                 Assert.True(form.ComboBox4.Enabled)
@@ -831,9 +844,16 @@ Namespace GalleFen.Tests
                                                   Assert.True(AppState.EventsEnabled)
                                                   Assert.True(main.Visible)
                                               End Using
+                                              ' Guided mode takes a case bound of 20 over the open mode's: the case check refuses an x case of 21.
+                                              AppState.GuidedMode = True
+                                              Using guided As New MainForm9()
+                                                  WindowFailureWithoutServer(Sub() guided.Show())
+                                                  guided.LayoutComboBox.Text = " 21" : guided.ModeComboBox.Text = " 22"
+                                                  Assert.Equal({"text835"}, ShownBy(AddressOf guided.ValidateAndShowBubbleChart))
+                                              End Using
                                           End Sub)
             Finally
-                AppState.EventsEnabled = False : AppState.OpenModeActive = "0"
+                AppState.EventsEnabled = False : AppState.OpenModeActive = "0" : AppState.GuidedMode = False
             End Try
         End Sub
 
@@ -892,16 +912,17 @@ Namespace GalleFen.Tests
         ''' window, whose next step needs the server here, and the test closes that window.</summary>
         <Fact>
         Public Sub ChartWindowOkInModeTenGoesOnWithoutACountUnderMethodOne()
-            AppState.emu = 10 : AppState.AnalysisMode = 1 : AppState.ClusterMethod = 0
+            AppState.emu = 10 : AppState.AnalysisMode = 1 : AppState.ClusterMethod = 0 : AppState.SelectedOption = 0
             Try
                 Using form As New MainForm9()
                     Dim failure As Exception = FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty))
                     Assert.DoesNotContain("CountRows", failure.StackTrace)
                     Assert.True(FormHost.Current.ProgressWindow.Visible)
                     Assert.Equal(1, AppState.ClusterMethod)
+                    Assert.Equal(1, AppState.SelectedOption)   ' the option the options dialog would give
                 End Using
             Finally
-                AppState.emu = 0 : AppState.AnalysisMode = 0 : AppState.ClusterMethod = 0
+                AppState.emu = 0 : AppState.AnalysisMode = 0 : AppState.ClusterMethod = 0 : AppState.SelectedOption = 0
                 FormHost.Current.ProgressWindow.Close()
             End Try
         End Sub
@@ -1584,7 +1605,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The chart window's simulation button (PrimaryButton, also the gallery's simulation item) refuses the
-        ''' first map kind with its message.</summary>
+        ''' first map kind with its message; the word map starts the simulation.</summary>
         <Fact>
         Public Sub ChartWindowSimulationButtonRefusesTheFirstMapKind()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -1593,6 +1614,15 @@ Namespace GalleFen.Tests
                 form.SecondaryComboBox.Items.Add("first map")
                 form.SecondaryComboBox.Text = "first map"
                 Assert.Equal({StringTable2.awk(858416494)}, ShownBy(Sub() Run(form.PrimaryButton, "OnClick", EventArgs.Empty)))
+                ' The word map starts the simulation, which marks ekz(60) while it runs: stopped at its field count (no server
+                ' here), it leaves the mark.
+                AppState.Messages(672) = "words" : form.SecondaryComboBox.Items.Add("words") : form.SecondaryComboBox.Text = "words"
+                Try
+                    Assert.Contains("StartSimulation", FailureWithoutServer(Sub() Run(form.PrimaryButton, "OnClick", EventArgs.Empty)).StackTrace)
+                    Assert.Equal(StringTable2.awk(858391784), AppState.ekz(60))
+                Finally
+                    AppState.ekz(60) = String.Empty
+                End Try
             End Using
         End Sub
 

@@ -638,15 +638,18 @@ Namespace GalleFen.Tests
         End Sub
 
         ' The corpus builder names the over-long word its scan found (DataBootstrap.FindOversizedToken):
-        ' a word over 50 characters, not one of 50. (The separators are a hidden id here, so the
-        ' space stays inside the word.)
+        ' a word over 50 characters, not one of 50, cut to its first 150 characters. (The separators
+        ' are a hidden id here, so the space stays inside the word.)
         <Fact>
         Public Sub CorpusBuilderNamesTheOverLongWordItFound()
-            Dim token As String = New String("w"c, 60)
+            Dim token As String = New String("w"c, 150)
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             AppState.MaxModalities = 50 : AppState._setupCompleted = False
             Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
-            IO.File.WriteAllLines(path, {"Sex,Text"}.Concat(Enumerable.Range(1, 6).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text " & If(i = 3, token, New String("v"c, 45)))))
+            ' The first text's word of 51 letters starts at its 951st character: the scan reads the first 1000 only, where it has 50.
+            Dim separators As String = StringTable2.awk(857882667)
+            Dim cut As String = Strings.Left(String.Concat(Enumerable.Repeat(New String("v"c, 40) & separators, 25)), 945 - separators.Length) & separators & New String("w"c, 51)
+            IO.File.WriteAllLines(path, {"Sex,Text"}.Concat(Enumerable.Range(1, 6).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text " & If(i = 3, token, If(i = 1, cut, New String("v"c, 45))))))
             Using builder As New FormBuilder()
                 builder.Show()
                 builder.OpenDialogTemplate.FileName = path
@@ -657,7 +660,7 @@ Namespace GalleFen.Tests
                 builder.gvSelCols.Rows(0).Cells(1).Value = "858274867"
                 ' The word's question is the only message: the offer to go on (ProcessFollowUp) waits for the word too.
                 Assert.Equal({"MessageBoxForm"}, OpenedBy(Sub() builder.btnExportExcel.PerformClick()).ToArray())
-                Assert.StartsWith("858276012text " & token, builder.txtOutput.Text)
+                Assert.StartsWith("858276012text " & New String("w"c, 145) & StringTable2.GetString(858276681), builder.txtOutput.Text)
                 Assert.False(builder.SplitContainerSlot6.Panel2Collapsed)   ' in the output panel, opened for it
                 Assert.False(builder.BtnEleventh.Enabled)   ' screening waits until the word is accepted
                 builder.Close()
@@ -869,6 +872,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub WorkingDocumentItemOfTheDocumentMenuRefusesADocumentWhoseFileIsGone()
             Dim gone As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName()) & StringTable2.GetString(858363910)
+            Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
             Using form As MainForm8 = NewMainForm(1)
                 Dim saved As String = AppState.Messages(1721)
                 AppState.Messages(1721) = "working"
@@ -884,9 +888,18 @@ Namespace GalleFen.Tests
                     Assert.Same(connection, AppState.Connection)
                     ' The refused document is not left as the working one: mode two still finds no corpus.
                     Assert.Equal({StringTable2.GetString(858360849)}, ShownBy(Sub() ClickOn(form.GetLabMenu2Button)))
+                    ' A row whose path is a folder names the document by the row's name (the first column): that
+                    ' file is there, so it is not refused and its path is kept as the working document's.
+                    Dim document As String = IO.Path.Combine(folder, "doc" & StringTable2.GetString(858363910))
+                    IO.File.WriteAllText(document, "data")
+                    form.ResultsGrid.Rows.Add("doc", folder & IO.Path.DirectorySeparatorChar)
+                    form.ResultsGrid.CurrentCell = form.ResultsGrid.Rows(1).Cells(0)
+                    Assert.Empty(ShownBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})))
+                    Assert.Equal(document, AppState.ResultText)
                 Finally
                     AppState.Messages(1721) = saved
                     AppState.ResultText = String.Empty
+                    IO.Directory.Delete(folder, True)
                 End Try
             End Using
         End Sub

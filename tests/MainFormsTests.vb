@@ -166,7 +166,7 @@ Namespace GalleFen.Tests
             Dim pairs As New DataTable
             pairs.Columns.Add("group", GetType(Integer)) : pairs.Columns.Add("column", GetType(Integer)) : pairs.Columns.Add("value", GetType(Double))
             For i = 0 To 5 : pairs.Rows.Add(i Mod 3 + 1, i Mod 2 + 1, 1.0 + i) : Next
-            FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 3, True))
+            Assert.Empty(ShownBy(Sub() FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 3, True))))   ' each group is scaled, with no error message
             Using form As New MainForm()
                 form.AxisComboBox.Text = " 1" : form.LegendComboBox.Text = " 2"
                 AppState.[end] = Nothing
@@ -378,12 +378,16 @@ Namespace GalleFen.Tests
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             Using form As New MainForm5()
                 Dim records As New DataTable()
-                records.Columns.Add("Title") : records.Columns.Add("Author") : records.Columns.Add("Year")
-                records.Rows.Add("Ulysses", "Joyce ", "1922")
+                records.Columns.Add("Title") : records.Columns.Add("Author") : records.Columns.Add("Year") : records.Columns.Add("Pages")
+                records.Rows.Add("Ulysses", "Joyce ", "1922", "730")
                 ShowWithoutServer(form)
                 form.SecondDataGrid.DataSource = records
                 ' The grid's last row is the record: a blank row's nulls threw on the move back (RememberCellValue).
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(form.SecondDataGrid.Rows.Count - 1).Cells(1)
+                ' A click in the fourth column adds nothing.
+                form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(3)
+                Invoke(form.SecondDataGrid, "OnCellClick", New DataGridViewCellEventArgs(3, 0))
+                Assert.Equal(0, form.ChangeList.Items.Count)
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(2)
                 Dim click As New DataGridViewCellEventArgs(2, 0)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
@@ -535,9 +539,13 @@ Namespace GalleFen.Tests
                     ' The load has run: it lists its unit caption, and outside the five modes (ReportType 0) its gallery is empty.
                     Assert.Contains(UCase(StringTable2.GetString(858423922)), form.LanguageComboBox.Items.Cast(Of Object)().Select(Function(item) CStr(item)))
                     Assert.Equal(0, form.GalleryPanel.Items.Count)
+                    ' In the first mode (ReportType 1) it offers that mode's ten items, item six first.
+                    AppState.ReportType = 1 : Invoke(form, "ModificaGallery")
+                    Assert.Equal(10, form.GalleryPanel.Items.Count) : Assert.Same(form.GetGalleryItemSix, form.GalleryPanel.Items(0))
                 End Using
             Finally
                 RemoveHandler Application.ThreadException, record
+                AppState.ReportType = 0 : AppState.emn = 0
             End Try
             Assert.All(failures, Sub(failure) Assert.Contains("HandleFormClosing", failure.StackTrace))
             Assert.NotEmpty(failures)
@@ -738,6 +746,8 @@ Namespace GalleFen.Tests
                     Assert.True(asked)
                     Assert.True(form.GetSecondaryChart.Visible)
                 Next
+                ' Its menu 2 clears the stored results before the redraw (ClearFile, which meets the server here).
+                Assert.Contains("ClearFile", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 2, 1)).StackTrace)
             Finally
                 AppState.ViewMode = viewMode : AppState.AnalysisType = analysisType
                 form.Dispose()
@@ -800,9 +810,13 @@ Namespace GalleFen.Tests
                 ' Outside mode four the entry is only shown: mode four's edit would move it into ekz(6). Nor is it left for the next dialog.
                 Assert.Equal(String.Empty, AppState.ekz(6))
                 Assert.Equal(String.Empty, AppState.ekz(12))
+                ' In mode four the edit dialog, closed unanswered, moves the entry into ekz(6).
+                AppState.AnalysisMode = 4
+                Assert.Equal({"InputDialog"}, ShownBy(Sub() Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1)))))
+                Assert.Equal("second", AppState.ekz(6))
             Finally
                 form.Dispose()
-                AppState.AnalysisMode = 0 : AppState.ekz(2) = String.Empty : AppState.ekz(10) = String.Empty
+                AppState.AnalysisMode = 0 : AppState.ekz(2) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(6) = String.Empty
             End Try
         End Sub
 
@@ -820,11 +834,12 @@ Namespace GalleFen.Tests
                 Assert.Equal(form.RemoveButton.Text, form.TypeComboBox.Text)
                 Assert.Contains("HandleMenuClick", failure.StackTrace)
                 ' In view mode 3 (the second option's view) the command fills the window with the records grid instead.
-                AppState.ViewMode = 3
+                AppState.ViewMode = 3 : AppState.ReadMode = 1111
                 Assert.Null(Record.Exception(Sub() Invoke(form.RemoveButton, "OnClick", EventArgs.Empty)))
                 Assert.Equal(DockStyle.Fill, form.RecordsGrid.Dock)
+                Assert.Equal(0, AppState.ReadMode)   ' the ReadMode 1111 a tables window leaves is used up
             Finally
-                AppState.ShowForm = False : AppState.ViewMode = 0
+                AppState.ShowForm = False : AppState.ViewMode = 0 : AppState.ReadMode = 0
                 form.Dispose()
             End Try
         End Sub
@@ -851,6 +866,7 @@ Namespace GalleFen.Tests
             Using form As New MainForm10()
                 FailureWithoutServer(Sub() form.GetSecondRadio.Checked = True)
                 Dim title As String = Nothing, closedByOk As Boolean = False
+                AppState.ekz(1) = String.Empty : AppState.ekz(2) = "variable" : AppState.ekz(4) = "WORD"   ' no first choice: the title names the word
                 Using answer As New Timer With {.Interval = 150}
                     AddHandler answer.Tick, Sub()
                                                 Dim printWindow = Application.OpenForms.OfType(Of PrintForm)().FirstOrDefault(Function(f) f.Modal)
@@ -864,7 +880,9 @@ Namespace GalleFen.Tests
                     answer.Start()
                     Invoke(form.PrintButton, "OnClick", EventArgs.Empty)
                 End Using
+                AppState.ekz(2) = String.Empty : AppState.ekz(4) = String.Empty
                 Assert.Equal(AppState.PrintTitle, title)
+                Assert.EndsWith("WORD", title)
                 Assert.True(closedByOk)
             End Using
         End Sub
@@ -959,6 +977,7 @@ Namespace GalleFen.Tests
                     Assert.Contains("ShowTabTables", failure.StackTrace)
                 End Using
                 Assert.Contains("FormTabTables", opened)
+                Assert.Equal(String.Empty, AppState.ekz(12))   ' the tables window's key is cleared once it closes
                 Assert.Equal("doc1", AppState.ekz(5))
                 AppState.StatusCode = 98
                 Dim rebuild As String = PickFailure(form.FilterComboBox, AppState.Messages(1009) & StringTable2.GetString(858426080)).StackTrace
@@ -1357,8 +1376,12 @@ Namespace GalleFen.Tests
                 Assert.Equal({labels(1), labels(13)}, form.SortCombo.Items.Cast(Of String)().Take(2))
                 AppState.ViewMode = 3 : AppState.ComboReady = True
                 Assert.Contains("ExportToTextFile", PickFailure(form.SortCombo, UCase(AppState.Messages(1524))).StackTrace)
+                ' Its _labels(3) entry runs the analysis (LoadAnalysis); its first entry, _labels(1), opens the tables window (HandleProceed).
+                Assert.Contains("LoadAnalysis", PickFailure(form.SortCombo, labels(3)).StackTrace)
+                form.SortCombo.SelectedIndex = 0
+                Assert.Contains("FormTabTables", ShownBy(Sub() Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty))))
             Finally
-                AppState.ViewMode = viewMode : AppState.ComboReady = ready
+                AppState.ViewMode = viewMode : AppState.ComboReady = ready : FormHost.Current.ProgressWindow.Close()
                 form.Dispose()
             End Try
         End Sub
@@ -1414,8 +1437,10 @@ Namespace GalleFen.Tests
                 AppState.ViewMode = 1
                 Dim raise = Function(chart As PeChart, name As String, args As EventArgs) New Action(Sub() DirectCast(GetType(PeChart).GetField(name & "Event", Flags).GetValue(chart), [Delegate]).DynamicInvoke(chart, args))
                 DirectCast(GetType(MainForm10).GetField("_pointLabels", Flags).GetValue(form), String())(1) = "POINT"
+                AppState.ekz(5) = "SORTED"   ' the sort pick, as the chart loads leave it
                 Assert.Contains("OnHotSpotClick", FailureWithoutServer(raise(form.PrimaryChart, "PeDataHotSpot", New DataHotSpotEventArgs())).StackTrace)
                 Assert.Equal("POINT", AppState.ekz(4))
+                Assert.Equal("SORTED", AppState.ekz(5))   ' the load keeps the sort pick
                 DirectCast(GetType(MainForm10).GetField("_itemLabels", Flags).GetValue(form), String())(1) = "BAR"
                 Assert.Contains("HandlePointHotSpot", FailureWithoutServer(raise(form.GetSecondaryChart, "PePointHotSpot", New PointHotSpotEventArgs())).StackTrace)
                 Assert.Equal("BAR", AppState.ekz(4))
@@ -1436,7 +1461,7 @@ Namespace GalleFen.Tests
                 Assert.Contains("HandleGridCellClick", FailureWithoutServer(Sub() Invoke(form.EntryGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))).StackTrace)
                 Assert.False(form.SpacerPanel.Visible)
             Finally
-                AppState.ViewMode = viewMode : AppState.ActionCode = 0 : AppState.ekz(4) = String.Empty
+                AppState.ViewMode = viewMode : AppState.ActionCode = 0 : AppState.ekz(4) = String.Empty : AppState.ekz(5) = String.Empty
                 form.Dispose()
             End Try
         End Sub

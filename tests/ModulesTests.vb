@@ -534,6 +534,11 @@ Public Class ModulesTests
         Assert.InRange(d(1, 2), 2.7, 3.3)
         Assert.InRange(d(1, 3), 3.7, 4.3)
         Assert.InRange(d(2, 3), 4.7, 5.3)
+        ' Every point starts from its fixed place, not from what the array held: run again on the
+        ' array it has just filled, the layout is the same.
+        Dim first = CType(coords.Clone(), Single(,))
+        MatrixAnalysis.OptimizeLayout(3, 2, b, coords, "viewclu")
+        Assert.Equal(first.Cast(Of Single)(), coords.Cast(Of Single)())
     End Sub
 
     <Fact>

@@ -61,6 +61,15 @@ Namespace GalleFen.Tests
                 ' The aggregate button is offered only in analysis mode 4 at step 0.
                 Assert.False(form.GetAggregaButton().Enabled)
             End Using
+            ' Under read mode 8979 the load draws the comparison of two variables instead, from the work tables.
+            AppState.ReadMode = 8979
+            Try
+                Using form As New FormTabCharts()
+                    Assert.Contains("BuildComparisonChart", FailureWithoutServer(Sub() Raise(form, "ApplyTabSelection", form, EventArgs.Empty)).StackTrace)
+                End Using
+            Finally
+                AppState.ReadMode = 0
+            End Try
         End Sub
 
         ''' <summary>The word chart's title follows the map flag BuildChart3 builds by: the unit's name off the map, the map's title on it.</summary>
@@ -78,6 +87,22 @@ Namespace GalleFen.Tests
                 Next
             Finally
                 AppState.ele = False : AppState.MenuLocked = False
+            End Try
+        End Sub
+
+        ''' <summary>The chart of a text MainForm10's records grid opens (858474778 in ekz(12)) hides the
+        ''' histogram and pie buttons before BuildChart reads the database, which fails here.</summary>
+        <Fact>
+        Public Sub TextChartHidesTheHistogramAndPieButtons()
+            AppState.ekz(12) = StringTable2.GetString(858474778)
+            Try
+                Using form As New FormTabCharts()
+                    Assert.Contains("BuildChart", FailureWithoutServer(Sub() Raise(form, "ApplyTabSelection", form, EventArgs.Empty)).StackTrace)
+                    Assert.False(form.cmdHisto.Available)
+                    Assert.False(form.CmdPie.Available)
+                End Using
+            Finally
+                AppState.ekz(12) = String.Empty : AppState.MenuLocked = False
             End Try
         End Sub
 
@@ -99,6 +124,9 @@ Namespace GalleFen.Tests
                 Assert.Equal(0.8, pie.PeData.X(0, 2), 6)
                 Assert.Equal("c", pie.PeString.PointLabels(2))
                 Assert.Equal("GENRES", pie.PeString.MainTitle)
+                ' Under the summary key the button draws the summary chart, from the work tables.
+                AppState.ekz(12) = StringTable2.GetString(858445591)
+                Assert.Contains("LoadSummaryChart", FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
             End Using
         End Sub
 
