@@ -305,6 +305,15 @@ Namespace GalleFen.Tests
 
                 Assert.False(progress.Visible)
                 Assert.Equal(0, AppState.elm)
+                ' A step that left 228 is skipped the same way.
+                AppState._isLocked = True : AppState.elm = 228
+                FormHost.Current.ProgressWindow.Show()
+                Try
+                    Raise(form, "LoadAndReport")
+                Finally
+                    AppState._isLocked = False : FormHost.Current.ProgressWindow.Close()
+                End Try
+                Assert.Equal(0, AppState.elm)
             End Using
         End Sub
 
@@ -358,6 +367,16 @@ Namespace GalleFen.Tests
 
                 Assert.Equal(Color.White, form.GridView.Rows(0).Cells(1).Style.BackColor)
                 Assert.Equal(Color.White, form.GridView.Rows(form.GridView.RowCount - 1).Cells(1).Style.BackColor)   ' the last row too
+                ' In z-score mode a grid whose first header is that of the built tables (858417779) stays white too.
+                form.GridView.Rows(0).Cells(1).Style.BackColor = Color.Red
+                form.GridView.Columns(0).HeaderCell.Value = StringTable2.GetString(858417779)
+                AppState.ZScoreMode = True
+                Try
+                    Raise(form, "HighlightAlternateRows", form.GridView, EventArgs.Empty)
+                    Assert.Equal(Color.White, form.GridView.Rows(0).Cells(1).Style.BackColor)
+                Finally
+                    AppState.ZScoreMode = False
+                End Try
             End Using
         End Sub
 
@@ -688,8 +707,9 @@ Namespace GalleFen.Tests
                     Assert.Contains("StartBubbleSort", FailureWithoutServer(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)).StackTrace)
                     AppState.DimensionCount = 5
                     form.QuaternaryComboBox.Text = "5,0"
-                    form.CB_UPDATER_Situation.Items.Add(AppState.Messages(266)) : form.CB_UPDATER_Situation.SelectedIndex = 1
+                    form.CB_UPDATER_Situation.Items.Add(AppState.Messages(266)) : form.CB_UPDATER_Situation.SelectedIndex = 1 : AppState.ekz(7) = ""
                     Assert.Equal({StringTable2.GetText(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    Assert.Equal(StringTable2.GetString(858389468), AppState.ekz(7))   ' the counts view's bubble chart names its chart in ekz(7) too
                     form.QuaternaryComboBox.Text = "1"
                     Assert.Equal({StringTable2.GetText(858416618)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     AppState.DimensionCount = 3 : form.QuaternaryComboBox.Text = "2"

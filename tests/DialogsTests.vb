@@ -195,9 +195,10 @@ Namespace GalleFen.Tests
                 ' The word it goes on with is kept for the later steps, and the word-pair search is marked in ekz(1).
                 Assert.Equal("alpha", AppState.ekz(2))
                 Assert.Equal(StringTable2.GetString(858601475), AppState.ekz(1))
-                ' The second format needs the word alone.
+                ' The second format needs the word alone, and clears the word-pair mark.
                 form.FormatRadioTwo.Checked = True
                 Assert.Contains("LoadTable", FailureWithoutServer(Sub() ClickOn(run)).StackTrace)
+                Assert.Equal(String.Empty, AppState.ekz(1))
                 form.FormatRadioOne.Checked = True
                 form.ScopeRadioOne.Checked = True : form.TargetCombo.Enabled = False
                 Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
@@ -558,10 +559,12 @@ Namespace GalleFen.Tests
                     list.Items.Add("word") : list.SelectedIndex = 0
                 Next
                 AppState.ekz(3) = String.Empty
+                AppState.ReadMode = 3   ' a stop code an earlier step left
                 Dim failure As Exception = FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty}))
                 Assert.Contains("RunSearch", failure.StackTrace)
-                ' The picked target is kept for the count's query.
+                ' The picked target is kept for the count's query, and the search clears the read mode.
                 Assert.Equal("word", AppState.ekz(3))
+                Assert.Equal(0, CInt(AppState.ReadMode))
             End Using
         End Sub
 

@@ -154,7 +154,7 @@ Namespace GalleFen.Tests
 
         ''' <summary>The CSV written beside the corpus quotes a variable's name or value holding its separator, as it
         ''' quotes such a text, so every row keeps as many fields as the header; with text numbering off the header
-        ''' names each variable once, and a tab in a text becomes a space. A text of 30000 characters, the longest the CSV takes, keeps it.
+        ''' names each variable once, and a tab in a text becomes a space. A text of 30000 characters, the longest the CSV takes, keeps it; one of 30001 turns it off.
         ''' The name loses the marks the corpus puts between a name and its value; each row ends with its own end mark.</summary>
         <Fact>
         Public Sub TheCsvQuotesANameOrValueHoldingItsSeparator()
@@ -170,6 +170,13 @@ Namespace GalleFen.Tests
             Assert.Equal(21, lines.Length)
             Assert.Equal("858437401CI858451712TY858437401858451712858276177", lines(0))
             Assert.StartsWith("858437401NORD858451712EST858437401858451712text number 1", lines(1))
+            builder.Close()
+            ' One character more and no CSV is written.
+            builder = BuilderOf({"City,Text"}.Concat(Enumerable.Range(1, 20).Select(Function(i) If(i Mod 2 = 0, "ROMA", "NORD") & "," & If(i < 20, "text " & i, New String("t"c, 30001)))).ToArray())
+            SetRoles(builder, VariableRole)
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            name = builder.OpenDialogTemplate.FileName
+            Assert.False(File.Exists(Strings.Left(name, Len(name) - 4) & "858279912"))
             builder.Close()
         End Sub
 
@@ -313,13 +320,18 @@ Namespace GalleFen.Tests
                     ShownBy(Sub() form.ContextWordsMenuItem.PerformClick())
                     Assert.Equal(UCase(AppState.Messages(1518)), form.PreviewButton.Text)
                     Assert.Equal(0, CInt(AppState.ReadMode))   ' an answer an earlier dialog left (here the project grid's back) is cleared
-                    AppState.ResetCode = 41
+                    AppState.ResetCode = 41 : AppState.ReadMode = 7115
                     Try
                         ShownBy(Sub() form.SingleWordsMenuItem.PerformClick())
                     Catch ex As Exception
                         ' Its second ReloadSelection goes on to the missing database.
                     End Try
                     Assert.Equal(UCase(AppState.Messages(1516)), form.PreviewButton.Text)
+                    Assert.Equal(0, CInt(AppState.ReadMode))   ' the single-word mode clears it too
+                    ' The code a refused reset leaves (745) makes the next co-occurrence click only clear it.
+                    AppState.UiReady = True : AppState.ResetCode = 41 : AppState.ReadMode = 745
+                    Assert.Empty(ShownBy(Sub() form.CoOccurrenceMenuItem.PerformClick()))
+                    Assert.Equal(UCase(AppState.Messages(1516)), form.PreviewButton.Text) : Assert.Equal(0, CInt(AppState.ReadMode))
                     AppState.UiReady = True : AppState.ResetCode = 41
                     Try
                         ShownBy(Sub() form.CoOccurrenceMenuItem.PerformClick())
@@ -1335,6 +1347,10 @@ Namespace GalleFen.Tests
             names.SelectedItem = "Region"
             AnsweringDialogs(Sub() delete.PerformClick())
             Assert.Equal({"Sex"}, names.Items.Cast(Of String)())
+            ' Taking the pick away hides the delete button again, with no message.
+            names.SelectedItem = "Sex"
+            Assert.Empty(ShownBy(Sub() names.SelectedIndex = -1))
+            Assert.False(delete.Visible)
             manager.Close()
             builder.Close()
         End Sub

@@ -748,8 +748,11 @@ Namespace GalleFen.Tests
                 Next
                 ' Its menu 2 clears the stored results before the redraw (ClearFile, which meets the server here).
                 Assert.Contains("ClearFile", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 2, 1)).StackTrace)
+                ' In view 3 under the map entry 858425909 the same menu 2 draws the chosen entry's graph (BuildGraph) instead.
+                AppState.ViewMode = 3 : AppState.ekz(4) = "doc1" : form.CategoryCombo.Items.Add(StringTable2.GetString(858425909)) : form.CategoryCombo.Text = StringTable2.GetString(858425909)
+                Assert.Contains("BuildGraph", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 2, 1)).StackTrace)
             Finally
-                AppState.ViewMode = viewMode : AppState.AnalysisType = analysisType
+                AppState.ViewMode = viewMode : AppState.AnalysisType = analysisType : AppState.ekz(4) = String.Empty : AppState.ekz(7) = String.Empty
                 form.Dispose()
             End Try
         End Sub
@@ -969,14 +972,16 @@ Namespace GalleFen.Tests
             Try
                 GetType(MainForm10).GetField("_selectedName", Flags).SetValue(form, "doc1") : AppState.ekz(5) = String.Empty
                 ' The window is seen while it is open (the failure's own timer closes it), before the step reads its tables.
-                Dim opened As New List(Of String)
+                Dim opened As New List(Of String), key As String = Nothing
                 Using watch As New Timer With {.Interval = 10}
                     AddHandler watch.Tick, Sub() opened.AddRange(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).Select(Function(f) f.GetType().Name))
+                    AddHandler watch.Tick, Sub() If opened.Count > 0 AndAlso key Is Nothing Then key = AppState.ekz(12)
                     watch.Start()
                     Dim failure = PickFailure(form.FilterComboBox, AppState.Messages(1009) & StringTable2.GetString(858426080))
                     Assert.Contains("ShowTabTables", failure.StackTrace)
                 End Using
                 Assert.Contains("FormTabTables", opened)
+                Assert.Equal(StringTable2.GetString(858424489), key)   ' the key the tables window is opened with
                 Assert.Equal(String.Empty, AppState.ekz(12))   ' the tables window's key is cleared once it closes
                 Assert.Equal("doc1", AppState.ekz(5))
                 AppState.StatusCode = 98
@@ -1269,6 +1274,7 @@ Namespace GalleFen.Tests
             Dim asked As Integer = 0, savedErh As Boolean = AppState.erh, savedErj As Boolean = AppState.erj
             Try
                 AppState.ShowForm = True : AppState.CanRun = True
+                form.UnitComboBox.Items.Add("words") : form.UnitComboBox.SelectedIndex = 0 : AppState.ekz(39) = String.Empty
                 Using back As New Timer With {.Interval = 200}
                     AddHandler back.Tick, Sub()
                                               Dim selection = Application.OpenForms.OfType(Of SelectionDialog)().FirstOrDefault()
@@ -1284,8 +1290,9 @@ Namespace GalleFen.Tests
                 Assert.True(AppState.CanRun)
                 ' The fifth option's flags for the 3-D run are put back for the next click.
                 Assert.False(AppState.erh) : Assert.True(AppState.erj)
+                Assert.Equal("words", AppState.ekz(39))   ' the first option keeps the unit its RQA chart is titled with
             Finally
-                AppState.ShowForm = False : AppState.CanRun = False : AppState.ReadMode = 0
+                AppState.ShowForm = False : AppState.CanRun = False : AppState.ReadMode = 0 : AppState.ekz(39) = String.Empty
                 AppState.erh = savedErh : AppState.erj = savedErj
                 form.Dispose()
             End Try
@@ -1367,7 +1374,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AssociationsSecondOptionViewCaptionsTheSortGroup()
             Dim form As MainForm10 = ShownAssociations()
-            Dim viewMode As Integer = AppState.ViewMode, ready As Boolean = AppState.ComboReady
+            Dim viewMode As Integer = AppState.ViewMode, ready As Boolean = AppState.ComboReady, mode As Integer = AppState.emn, eky As Boolean = AppState.eky
             Try
                 Assert.Contains("RefreshView", FailureWithoutServer(Sub() Invoke(form, "RefreshView")).StackTrace)
                 Assert.Equal(AppState.Messages(1016), form.SortGroup.Text)
@@ -1380,8 +1387,11 @@ Namespace GalleFen.Tests
                 Assert.Contains("LoadAnalysis", PickFailure(form.SortCombo, labels(3)).StackTrace)
                 form.SortCombo.SelectedIndex = 0
                 Assert.Contains("FormTabTables", ShownBy(Sub() Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty))))
+                ' Its bibliography entry _labels(10), picked in the third mode's category list, first asks for the active bibliography (erq).
+                AppState.emn = 3 : AppState.eky = True
+                Assert.Contains("AppState.erq", PickFailure(form.CategoryCombo, labels(10)).StackTrace)
             Finally
-                AppState.ViewMode = viewMode : AppState.ComboReady = ready : FormHost.Current.ProgressWindow.Close()
+                AppState.ViewMode = viewMode : AppState.ComboReady = ready : AppState.emn = mode : AppState.eky = eky : FormHost.Current.ProgressWindow.Close()
                 form.Dispose()
             End Try
         End Sub
@@ -1494,8 +1504,13 @@ Namespace GalleFen.Tests
                     For i As Integer = 2 To 10 : table.Rows.Add("row", CStr(i)) : Next
                     Invoke(form.RowContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(0)))
                     Assert.Equal(11, File.ReadAllLines(IO.Path.Combine(folder, "858451948")).Length)
+                    ' In the third analysis mode with the records grid on show, the menu's item 858451223 saves the records grid.
+                    AppState.AnalysisMode = 3 : form.SpacerPanel.Visible = True : form.RecordsGrid.Visible = True : form.RowContextMenu.Items(0).Text = StringTable2.GetString(858451223)
+                    Invoke(form.RowContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(0)))
+                    Assert.Equal(11, File.ReadAllLines(IO.Path.Combine(folder, "858412929")).Length)
                 End Using
             Finally
+                AppState.AnalysisMode = 0
                 form.Dispose()
             End Try
         End Sub
@@ -1511,7 +1526,9 @@ Namespace GalleFen.Tests
             Dim record As Threading.ThreadExceptionEventHandler = Sub(o, a) failures.Add(a.Exception)
             AddHandler Application.ThreadException, record
             Try
-                Invoke(form.CloseButton, "OnClick", EventArgs.Empty)
+                ' In analysis mode 4 the close asks nothing about saving the edits, whose count it clears first.
+                AppState.AnalysisMode = 4
+                Assert.Empty(ShownBy(Sub() Invoke(form.CloseButton, "OnClick", EventArgs.Empty)))
                 Assert.Contains("HandleFormClosing", Assert.Single(failures).StackTrace)
                 ' The main window's load (the hidden registry root stops it here) is left out.
                 RemoveHandler main.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), main, "OnFormLoad"), EventHandler)
@@ -1524,7 +1541,7 @@ Namespace GalleFen.Tests
             Finally
                 RemoveHandler Application.ThreadException, record
                 main.Dispose()   ' the program's default instance, made anew when next asked for
-                AppState.emn = 0 : AppState.IsRunning = False
+                AppState.emn = 0 : AppState.IsRunning = False : AppState.AnalysisMode = 0
                 form.Dispose()
             End Try
         End Sub

@@ -465,6 +465,8 @@ Public Class ModulesTests
         Dim turned(5, 2) As Double
         Array.Copy(uneven, turned, uneven.Length)
         ReportBuilder.Varimax(2, 5, turned)
+        ' The first row, too, gets its length back after the turn (1 + 0.2 squared).
+        Assert.Equal(1.04, turned(1, 1) ^ 2 + turned(1, 2) ^ 2, 6)
         ' The criterion of rows 1..n at unit length once axes p and q turn by the angle.
         Dim criterion As Func(Of Double(,), Integer, Integer, Double, Double) =
             Function(a, p, q, angle)
@@ -627,6 +629,11 @@ Public Class ModulesTests
             AppState.ekz(20) = "r2-no-language"
             stemWords.Invoke(Nothing, New Object() {2L, words, untouched})
             Assert.Equal(New String() {"x", "y", "z"}, untouched)
+            ' Arabic is picked by ekz(20) too: a word of three letters is copied unchanged.
+            Dim arabic() As String = {"x"}
+            AppState.ekz(20) = StringTable2.GetString(858774430)
+            stemWords.Invoke(Nothing, New Object() {0L, New String() {"ads"}, arabic})
+            Assert.Equal("ads", arabic(0))
         Finally
             AppState.ekz(20) = savedLanguage
         End Try

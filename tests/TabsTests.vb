@@ -62,13 +62,16 @@ Namespace GalleFen.Tests
                 Assert.False(form.GetAggregaButton().Enabled)
             End Using
             ' Under read mode 8979 the load draws the comparison of two variables instead, from the work tables.
-            AppState.ReadMode = 8979
+            ' There analysis mode 4 at step 0 offers the aggregate button.
+            Dim mode As Integer = AppState.AnalysisMode
+            AppState.ReadMode = 8979 : AppState.AnalysisMode = 4 : AppState.AnalysisStep = 0
             Try
                 Using form As New FormTabCharts()
                     Assert.Contains("BuildComparisonChart", FailureWithoutServer(Sub() Raise(form, "ApplyTabSelection", form, EventArgs.Empty)).StackTrace)
+                    Assert.True(form.GetAggregaButton().Enabled)
                 End Using
             Finally
-                AppState.ReadMode = 0
+                AppState.ReadMode = 0 : AppState.AnalysisMode = mode
             End Try
         End Sub
 
@@ -127,6 +130,18 @@ Namespace GalleFen.Tests
                 ' Under the summary key the button draws the summary chart, from the work tables.
                 AppState.ekz(12) = StringTable2.GetString(858445591)
                 Assert.Contains("LoadSummaryChart", FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
+                ' Under the percentage key it draws the co-occurrence shares, from the work tables.
+                AppState.ekz(12) = StringTable2.GetString(858302063)
+                Assert.Contains("LoadPercentageChart", FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
+                ' Under input kind 2 with the t-score option (Messages 1298) in ekz(2), the pie warns and draws the target chart.
+                Dim tScore As String = AppState.Messages(1298)
+                AppState.ekz(12) = StringTable2.GetString(858400443) : AppState.InputKind = 2 : AppState.Messages(1298) = "Z"
+                Try
+                    form.CmdPie.PerformClick()
+                Finally
+                    AppState.InputKind = 0 : AppState.Messages(1298) = tScore
+                End Try
+                Assert.Equal(3, form.GetPegoControl().PeData.Points)
             End Using
         End Sub
 
