@@ -156,7 +156,7 @@ Namespace GalleFen.Tests
                 form.ScopeRadioOne.Checked = True : form.FormatRadioOne.Checked = True
                 Dim word As ComboBox = CType(GetType(MainForm6).GetProperty("term1_GW", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ComboBox)
                 word.Items.Add("alpha") : word.SelectedIndex = 0
-                AppState.ekz(1) = String.Empty : AppState.ekz(2) = String.Empty
+                AppState.ekz(1) = String.Empty : AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty
                 Dim failure As Exception = Nothing
                 shown = ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run)))
                 Assert.Null(failure)
@@ -194,6 +194,7 @@ Namespace GalleFen.Tests
                 Assert.Contains("LoadTable", FailureWithoutServer(Sub() ClickOn(run)).StackTrace)
                 ' The word it goes on with is kept for the later steps, and the word-pair search is marked in ekz(1).
                 Assert.Equal("alpha", AppState.ekz(2))
+                Assert.Equal("word", AppState.ekz(3))
                 Assert.Equal(StringTable2.GetString(858601475), AppState.ekz(1))
                 ' The second format needs the word alone, and clears the word-pair mark.
                 form.FormatRadioTwo.Checked = True
@@ -309,17 +310,19 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub CoOccurrenceWindowLoadAndCloseReadTheWorkTables()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
-            ' An unregistered copy whose corpus is named like a known kind (the first one here).
+            ' An unregistered copy whose corpus is named like a known kind (the third one here).
             Dim path As String = AppState.FilePath, unregistered As Boolean = AppState.HasError
-            AppState.HasError = True : AppState.FilePath = "corpus" & StringTable2.GetString(858746264)
+            AppState.HasError = True : AppState.FilePath = "corpus" & StringTable2.GetString(858745922)
             Using form As New MainForm6()
                 Try
                     Assert.Contains("MainForm6.OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
                 Finally
                     AppState.FilePath = path : AppState.HasError = unregistered
                 End Try
+                ' The load clears the lemma count before it reads the tables.
+                Assert.Equal("0", CType(GetType(MainForm6).GetMethod("GetLemmaCountBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), TextBox).Text)
                 ' The load's check (VerifyInstallation) takes the file as that kind.
-                Assert.Equal(UCase(StringTable2.GetString(858746264)), AppState.Tokens(3))
+                Assert.Equal(UCase(StringTable2.GetString(858745922)), AppState.Tokens(3))
                 AppState.ModuleActive = True : AppState.ReadMode = 42 : AppState.StopListChanged = True
                 Assert.Contains("MainForm6.OnFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                 Assert.False(AppState.ModuleActive)
@@ -558,13 +561,17 @@ Namespace GalleFen.Tests
                 For Each list As ComboBox In {word, form.TargetCombo}
                     list.Items.Add("word") : list.SelectedIndex = 0
                 Next
-                AppState.ekz(3) = String.Empty
+                AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty
                 AppState.ReadMode = 3   ' a stop code an earlier step left
                 Dim failure As Exception = FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty}))
                 Assert.Contains("RunSearch", failure.StackTrace)
                 ' The picked target is kept for the count's query, and the search clears the read mode.
+                Assert.Equal("word", AppState.ekz(2))
                 Assert.Equal("word", AppState.ekz(3))
                 Assert.Equal(0, CInt(AppState.ReadMode))
+                ' With no word the pick asks for one (one message) and counts nothing.
+                word.SelectedIndex = -1
+                Assert.Single(ShownBy(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty})))
             End Using
         End Sub
 

@@ -744,9 +744,13 @@ Namespace GalleFen.Tests
                                          End If
                                      End Sub)
                     Next
+                    ' With option 11 set to its string, position 8 of mode 3 runs its selection instead of the message.
+                    AppState.emu = 3 : AppState.ekz(11) = StringTable2.GetString(858391274)
+                    Run(form, "RebuildGalleryItems")
+                    WithEventsOn(Sub() Assert.Contains("ApplySelection", FailureWithoutServer(Sub() ClickGalleryItem(form, 8)).StackTrace))
                 End Using
             Finally
-                AppState.emu = 0 : AppState.ChangeRadius = 0 : AppState.Limit_of_number_of_words_in_cluster_analysis = 0
+                AppState.emu = 0 : AppState.ChangeRadius = 0 : AppState.Limit_of_number_of_words_in_cluster_analysis = 0 : AppState.ekz(11) = String.Empty
                 FormHost.Current.ProgressWindow.Close()
             End Try
         End Sub
@@ -1444,6 +1448,11 @@ Namespace GalleFen.Tests
             ' So does the last column, here the text column taken back to no role.
             builder.gvSelCols.Rows(0).Cells(1).Value = OtherRole
             builder.gvSelCols.Rows(0).Cells(3).Value = Marker
+            Assert.Equal({"858278054"}, ShownBy(Sub() builder.btnExportExcel.PerformClick()))
+            builder.Close()
+            ' A one-column file with its column left without a role stops at the same message (the pick check reads that column's cell).
+            AppState.MaxModalities = 50
+            builder = BuilderOf("Text", "t1", "t2")
             Assert.Equal({"858278054"}, ShownBy(Sub() builder.btnExportExcel.PerformClick()))
             builder.Close()
         End Sub

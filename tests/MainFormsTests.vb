@@ -813,13 +813,18 @@ Namespace GalleFen.Tests
                 ' Outside mode four the entry is only shown: mode four's edit would move it into ekz(6). Nor is it left for the next dialog.
                 Assert.Equal(String.Empty, AppState.ekz(6))
                 Assert.Equal(String.Empty, AppState.ekz(12))
+                ' In mode four but in the word-document view (ViewMode 1) the entry is only shown too, not moved into ekz(6).
+                AppState.AnalysisMode = 4 : AppState.ViewMode = 1
+                ShownBy(Sub() Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1))))
+                Assert.Equal(String.Empty, AppState.ekz(6))
+                AppState.ViewMode = 0
                 ' In mode four the edit dialog, closed unanswered, moves the entry into ekz(6).
                 AppState.AnalysisMode = 4
                 Assert.Equal({"InputDialog"}, ShownBy(Sub() Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1)))))
                 Assert.Equal("second", AppState.ekz(6))
             Finally
                 form.Dispose()
-                AppState.AnalysisMode = 0 : AppState.ekz(2) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(6) = String.Empty
+                AppState.AnalysisMode = 0 : AppState.ViewMode = 0 : AppState.ekz(2) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(6) = String.Empty
             End Try
         End Sub
 

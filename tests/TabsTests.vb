@@ -127,6 +127,9 @@ Namespace GalleFen.Tests
                 Assert.Equal(0.8, pie.PeData.X(0, 2), 6)
                 Assert.Equal("c", pie.PeString.PointLabels(2))
                 Assert.Equal("GENRES", pie.PeString.MainTitle)
+                ' Under the text-chart key the button draws the text chart, from the work tables.
+                AppState.ekz(12) = StringTable2.GetString(858474778)
+                Assert.Contains("BuildChart", FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
                 ' Under the summary key the button draws the summary chart, from the work tables.
                 AppState.ekz(12) = StringTable2.GetString(858445591)
                 Assert.Contains("LoadSummaryChart", FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
