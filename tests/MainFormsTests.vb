@@ -819,7 +819,6 @@ Namespace GalleFen.Tests
                 Assert.Equal(String.Empty, AppState.ekz(6))
                 AppState.ViewMode = 0
                 ' In mode four the edit dialog, closed unanswered, moves the entry into ekz(6).
-                AppState.AnalysisMode = 4
                 Assert.Equal({"InputDialog"}, ShownBy(Sub() Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1)))))
                 Assert.Equal("second", AppState.ekz(6))
             Finally

@@ -127,15 +127,11 @@ Namespace GalleFen.Tests
                 Assert.Equal(0.8, pie.PeData.X(0, 2), 6)
                 Assert.Equal("c", pie.PeString.PointLabels(2))
                 Assert.Equal("GENRES", pie.PeString.MainTitle)
-                ' Under the text-chart key the button draws the text chart, from the work tables.
-                AppState.ekz(12) = StringTable2.GetString(858474778)
-                Assert.Contains("BuildChart", FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
-                ' Under the summary key the button draws the summary chart, from the work tables.
-                AppState.ekz(12) = StringTable2.GetString(858445591)
-                Assert.Contains("LoadSummaryChart", FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
-                ' Under the percentage key it draws the co-occurrence shares, from the work tables.
-                AppState.ekz(12) = StringTable2.GetString(858302063)
-                Assert.Contains("LoadPercentageChart", FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
+                ' Under the text-chart, summary and percentage keys the button draws that chart instead, from the work tables.
+                For Each chart In {Tuple.Create(858474778, "BuildChart"), Tuple.Create(858445591, "LoadSummaryChart"), Tuple.Create(858302063, "LoadPercentageChart")}
+                    AppState.ekz(12) = StringTable2.GetString(chart.Item1)
+                    Assert.Contains(chart.Item2, FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
+                Next
                 ' Under input kind 2 with the t-score option (Messages 1298) in ekz(2), the pie warns and draws the target chart.
                 Dim tScore As String = AppState.Messages(1298)
                 AppState.ekz(12) = StringTable2.GetString(858400443) : AppState.InputKind = 2 : AppState.Messages(1298) = "Z"
