@@ -90,11 +90,16 @@ Namespace GalleFen.Tests
                 Dim refresh As MethodInfo = GetType(MainForm10).GetMethod("ConfirmAndRefresh", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Assert.Contains("ValidateAndLoadData", FailureWithoutServer(Sub() refresh.Invoke(form, New Object() {form.RefreshButton, EventArgs.Empty})).StackTrace)
                 Assert.Equal({"sex", "M"}, {AppState.ekz(2), AppState.ekz(3)})
+                Assert.Equal({"sex", "F"}, {AppState.ekz(9), AppState.ekz(10)})   ' the pick before the filter was kept
                 AppState.ekz(9) = "sex" : AppState.ekz(10) = "M"
                 Assert.Empty(ShownBy(Sub() refresh.Invoke(form, New Object() {form.RefreshButton, EventArgs.Empty})))
                 Assert.False(AppState.ele)
+                ' Under the marker in ekz(19) a new pick loads nothing either.
+                AppState.ekz(19) = StringTable2.GetString(858395886) : AppState.ekz(3) = "F"
+                Assert.Empty(ShownBy(Sub() refresh.Invoke(form, New Object() {form.RefreshButton, EventArgs.Empty})))
+                Assert.False(AppState.ele)
             End Using
-            AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty : AppState.ekz(9) = String.Empty : AppState.ekz(10) = String.Empty
+            AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty : AppState.ekz(9) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(19) = String.Empty
         End Sub
 
         <Fact>

@@ -78,6 +78,7 @@ Namespace GalleFen.Tests
         Public Sub SlideshowTickCountsTheDocumentAndItsTransitionOnThe3DBarChart()
             Using form As New ChartForm()
                 SetField(form, "MaxValue", 3)   ' the largest transition count, as the slideshow's start finds it
+                DirectCast(Field(form, "Heights"), Single())(1) = 1 : DirectCast(Field(form, "Offsets"), Single())(1) = 1
                 SlideshowStep(form, form.LogRadio)
 
                 Dim counts = DirectCast(Field(form, "Counts"), Integer())
@@ -90,6 +91,8 @@ Namespace GalleFen.Tests
                 Assert.Equal(6.0, form.GraphMenu.PeGrid.Configure.ManualMaxY)   ' the axis keeps twice that height
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.ForeColor)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 1))
+                Assert.Equal(Str(1), form.GraphMenu.PeAnnotation.Table.Text(2, 1))   ' the first category's count is written in its table
+                Assert.Equal(2, CInt(Field(form, "MatchCount")))   ' a document with a height and an offset is counted as a match, once for each of its two passes
                 ' Over 20 categories only the document table is written: its first cell is black too. The second
                 ' document's move back to A goes in the chart's first column.
                 DirectCast(Field(form, "Codes"), String())(3) = "A"
@@ -405,6 +408,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(8, form.GraphControl.PeAnnotation.Graph.Type(AppState.eli + 2))
                 Assert.Equal({1S, 1S}, DirectCast(Field(form, "Markers"), Short()).Skip(1))   ' on B, the second category
                 Assert.Equal(3, form.GraphControl.PeAnnotation.Table.Columns)   ' the count table: a caption column and one per category
+                Assert.Equal(Str(1), form.GraphControl.PeAnnotation.Table.Text(2, 1))   ' the first category's count is written in it
                 ' Over 20 categories only the one-column document table is written.
                 DirectCast(Field(form, "Codes"), String())(4) = "A"
                 SetField(form, "Limit", 4)
@@ -490,10 +494,12 @@ Namespace GalleFen.Tests
                     Assert.False(form.RefreshTimer.Enabled)
                     Assert.Equal("words", form.CB_UPDATER_Situation.Text)
                     Assert.Equal({StringTable2.GetString(858289580)}, ShownBy(Sub() click(2)))
+                    AppState.ekz(2) = "age"   ' a variable chosen: the grid's reload still reads the whole profile while ekz(1) is empty
                     For Each job In {Tuple.Create(1, "LoadGrid"), Tuple.Create(3, "BuildReport"), Tuple.Create(4, "DrawMatrix"), Tuple.Create(5, "OnExportClick"),
                                      Tuple.Create(8, "ExportButtonClick"), Tuple.Create(10, "GenerateReport"), Tuple.Create(12, "RunWorkflow")}
                         Assert.Contains(job.Item2, FailureWithoutServer(Sub() click(job.Item1)).StackTrace)
                     Next
+                    Assert.Equal(StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858715266), AppState.SelectionFilter)
                     Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(6), False).StackTrace)
                     Assert.Equal("IMPORT", form.FontCombo.Text)
                     Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(13), False).StackTrace)
@@ -505,6 +511,7 @@ Namespace GalleFen.Tests
                     Assert.Equal({StringTable2.GetString(858720878)}, ShownBy(Sub() click(12)))
                 Finally
                     AppState.WindowReady = False : AppState.eky = False : AppState.IsReady = False : AppState._isLocked = False : AppState.elr(13) = 0
+                    AppState.ekz(2) = String.Empty
                 End Try
             End Using
         End Sub
@@ -687,8 +694,9 @@ Namespace GalleFen.Tests
                 Using form As New ChartForm()
                     form.CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
                     form.CB_UPDATER_Situation.SelectedIndex = 0
-                    form.TertiaryComboBox.Text = " 2" : form.QuaternaryComboBox.Text = "3 4"
+                    form.TertiaryComboBox.Text = " 2" : form.QuaternaryComboBox.Text = "3 4" : AppState.ekz(7) = ""
                     Assert.Equal({AppState.Messages(919)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
+                    Assert.Equal(StringTable2.GetString(858389468), AppState.ekz(7))   ' the trend view's bubble chart names its chart in ekz(7)
                     form.QuaternaryComboBox.Text = "5,0"
                     Assert.Equal({StringTable2.awk(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     ' "From" must be below "to"; from the first dimension it goes on to read its table.
@@ -772,12 +780,13 @@ Namespace GalleFen.Tests
             Dim built As ChartForm = Nothing
             Assert.Empty(ShownBy(Sub() built = New ChartForm()))
             Using form As ChartForm = built
-                AppState.ComboReady = True : AppState.SuppressToggle = False : AppState.ekz(2) = "earlier"
+                AppState.ComboReady = True : AppState.SuppressToggle = False : AppState.ekz(2) = "earlier" : AppState.ReadMode = 2
                 Dim shown As String = Nothing
                 Answering(Function(input) input.BackButton, Sub(input) shown = input.ValueBox.Text, Sub() form.SecondRadioButton.Checked = True)
                 Assert.Equal("earlier", shown)
                 Assert.Equal(String.Empty, AppState.ekz(2))
                 Assert.True(form.FirstRadioButton.Checked)
+                Assert.Equal(0S, AppState.ReadMode)   ' the back clears the read mode too
                 AppState.ComboReady = True : AppState.SuppressToggle = False
                 Dim failure As Exception = Nothing
                 Answering(Function(input) input.OkButton, Sub(input) input.ValueBox.Text = " age ",

@@ -310,9 +310,9 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub CoOccurrenceWindowLoadAndCloseReadTheWorkTables()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
-            ' An unregistered copy whose corpus is named like a known kind (the third one here).
+            ' An unregistered copy whose corpus is named like a known kind (the last one here, after every other kind is tried).
             Dim path As String = AppState.FilePath, unregistered As Boolean = AppState.HasError
-            AppState.HasError = True : AppState.FilePath = "corpus" & StringTable2.GetString(858745922)
+            AppState.HasError = True : AppState.FilePath = "corpus" & StringTable2.GetString(857909721)
             Using form As New MainForm6()
                 Try
                     Assert.Contains("MainForm6.OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
@@ -322,7 +322,10 @@ Namespace GalleFen.Tests
                 ' The load clears the lemma count before it reads the tables.
                 Assert.Equal("0", CType(GetType(MainForm6).GetMethod("GetLemmaCountBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), TextBox).Text)
                 ' The load's check (VerifyInstallation) takes the file as that kind.
-                Assert.Equal(UCase(StringTable2.GetString(858745922)), AppState.Tokens(3))
+                Assert.Equal(UCase(StringTable2.GetString(857909721)), AppState.Tokens(3))
+                ' The stopped load leaves the window invisible and the topic count at its lowest value.
+                Assert.Equal(0.0, form.Opacity)
+                Assert.Equal(1D, form.TopicNumeric.Value)
                 AppState.ModuleActive = True : AppState.ReadMode = 42 : AppState.StopListChanged = True
                 Assert.Contains("MainForm6.OnFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                 Assert.False(AppState.ModuleActive)
@@ -558,16 +561,17 @@ Namespace GalleFen.Tests
                 Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
                 Dim word As ComboBox = CType(GetType(MainForm6).GetProperty("term1_GW", flags).GetValue(form), ComboBox)
                 form.FormatRadioOne.Checked = True
-                For Each list As ComboBox In {word, form.TargetCombo}
-                    list.Items.Add("word") : list.SelectedIndex = 0
-                Next
+                word.Items.Add("alpha") : word.SelectedIndex = 0
+                form.TargetCombo.Items.Add("word") : form.TargetCombo.SelectedIndex = 0
                 AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty
                 AppState.ReadMode = 3   ' a stop code an earlier step left
                 Dim failure As Exception = FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty}))
                 Assert.Contains("RunSearch", failure.StackTrace)
-                ' The picked target is kept for the count's query, and the search clears the read mode.
-                Assert.Equal("word", AppState.ekz(2))
+                ' The word and the picked target are kept for the count's query, which names the word, then the target;
+                ' the search clears the read mode.
+                Assert.Equal("alpha", AppState.ekz(2))
                 Assert.Equal("word", AppState.ekz(3))
+                Assert.Equal(StringTable2.GetString(858596726) & "alpha" & StringTable2.GetString(858315267) & "word" & StringTable2.GetString(858596448), AppState.ProbePath)
                 Assert.Equal(0, CInt(AppState.ReadMode))
                 ' With no word the pick asks for one (one message) and counts nothing.
                 word.SelectedIndex = -1

@@ -271,6 +271,7 @@ Namespace GalleFen.Tests
                 form.DisabledRadio.Checked = True
                 form.EnabledRadio.Checked = True
                 Assert.True(form.ResultsGrid.MultiSelect)
+                Assert.Equal(0, AppState.ColumnCounter)   ' the one-shot mark (21) the turn-on leaves is cleared by the other radio's change
                 Assert.True(form.NextButton.Enabled)
                 Assert.True(AppState.IsMultiSelect)
                 ' The list option (MainForm7.4 reads it) is a choice of its own.
@@ -320,6 +321,7 @@ Namespace GalleFen.Tests
                     ShownBy(Sub() form.ContextWordsMenuItem.PerformClick())
                     Assert.Equal(UCase(AppState.Messages(1518)), form.PreviewButton.Text)
                     Assert.Equal(0, CInt(AppState.ReadMode))   ' an answer an earlier dialog left (here the project grid's back) is cleared
+                    Assert.Equal(0, AppState.ResetCode)   ' the code that kept ReloadSelection off the database is used up
                     AppState.ResetCode = 41 : AppState.ReadMode = 7115
                     Try
                         ShownBy(Sub() form.SingleWordsMenuItem.PerformClick())
@@ -332,13 +334,18 @@ Namespace GalleFen.Tests
                     AppState.UiReady = True : AppState.ResetCode = 41 : AppState.ReadMode = 745
                     Assert.Empty(ShownBy(Sub() form.CoOccurrenceMenuItem.PerformClick()))
                     Assert.Equal(UCase(AppState.Messages(1516)), form.PreviewButton.Text) : Assert.Equal(0, CInt(AppState.ReadMode))
-                    AppState.UiReady = True : AppState.ResetCode = 41
+                    ' The key code 112 makes the next mode click only clear it.
+                    AppState.UiReady = True : AppState.LastKey = 112
+                    form.CoOccurrenceMenuItem.PerformClick()
+                    Assert.Equal(0, AppState.LastKey)
+                    AppState.UiReady = True : AppState.ResetCode = 41 : AppState.ReadMode = 7115
                     Try
                         ShownBy(Sub() form.CoOccurrenceMenuItem.PerformClick())
                     Catch ex As Exception
                         ' Its second ReloadSelection goes on to the missing database.
                     End Try
                     Assert.Equal(UCase(AppState.Messages(1412)) & StringTable2.GetText(858397869) & UCase(AppState.Messages(1134)), form.PreviewButton.Text)
+                    Assert.Equal(0, CInt(AppState.ReadMode))   ' the co-occurrence mode clears the earlier answer before its reload stops
                 End Using
             Finally
                 AppState.UiReady = False : AppState.ResetCode = 0 : AppState.ReadMode = 0 : AppState.LastKey = 0
@@ -393,6 +400,10 @@ Namespace GalleFen.Tests
                 Assert.Equal({"P01"}, form.ProfileComboBox.Items.Cast(Of String)())
                 Assert.Equal(String.Empty, form.ProfileTextBox.Text)
                 Assert.False(form.ConfirmButton.Enabled)
+                ' The one profile left goes the same way.
+                form.ProfileTextBox.Text = "name"
+                AnsweringDialogs(Sub() Run(form, "HandleRemoveClick", form.RemoveButton, EventArgs.Empty))
+                Assert.Empty(form.ProfileComboBox.Items)
             End Using
         End Sub
 
@@ -917,9 +928,13 @@ Namespace GalleFen.Tests
                 Using form As New MainForm9()
                     Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty)).StackTrace)
                     Assert.Equal(StringTable2.GetString(858411850), AppState.ProbePath)   ' mode 1's query is the one counted
+                    ' Mode 3 under option 11's string counts the rows of its own table.
+                    AppState.emu = 3 : AppState.ekz(11) = StringTable2.GetString(858391274)
+                    Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty)).StackTrace)
+                    Assert.Equal(StringTable2.GetString(858406822), AppState.ProbePath)
                 End Using
             Finally
-                AppState.emu = 0 : AppState.AnalysisMode = 0
+                AppState.emu = 0 : AppState.AnalysisMode = 0 : AppState.ekz(11) = String.Empty
             End Try
         End Sub
 
@@ -928,7 +943,7 @@ Namespace GalleFen.Tests
         ''' window, whose next step needs the server here, and the test closes that window.</summary>
         <Fact>
         Public Sub ChartWindowOkInModeTenGoesOnWithoutACountUnderMethodOne()
-            AppState.emu = 10 : AppState.AnalysisMode = 1 : AppState.ClusterMethod = 0 : AppState.SelectedOption = 0
+            AppState.emu = 10 : AppState.AnalysisMode = 1 : AppState.ClusterMethod = 0 : AppState.SelectedOption = 0 : AppState.ClusterLevels = 0
             Try
                 Using form As New MainForm9()
                     Dim failure As Exception = FailureWithoutServer(Sub() Run(form, "HandleSubmitClick", form, EventArgs.Empty))
@@ -936,9 +951,10 @@ Namespace GalleFen.Tests
                     Assert.True(FormHost.Current.ProgressWindow.Visible)
                     Assert.Equal(1, AppState.ClusterMethod)
                     Assert.Equal(1, AppState.SelectedOption)   ' the option the options dialog would give
+                    Assert.Equal(3, AppState.ClusterLevels)
                 End Using
             Finally
-                AppState.emu = 0 : AppState.AnalysisMode = 0 : AppState.ClusterMethod = 0 : AppState.SelectedOption = 0
+                AppState.emu = 0 : AppState.AnalysisMode = 0 : AppState.ClusterMethod = 0 : AppState.SelectedOption = 0 : AppState.ClusterLevels = 0
                 FormHost.Current.ProgressWindow.Close()
             End Try
         End Sub
@@ -1267,6 +1283,11 @@ Namespace GalleFen.Tests
             Assert.Equal({"858277000F" & ChrW(233) & "858447982"}, ShownBy(Sub() names.SelectedItem = "Sex"))
             Assert.True(manager.IsDisposed)
             builder.Close()
+            ' A variable's only value outside ASCII is refused too.
+            builder = BuilderOf("Sex,Text", "M" & ChrW(233) & ",t1")
+            manager = ManagerOn(builder) : names = CType(Member(manager, "lbVarsManager"), ListBox)
+            Assert.Equal({"858277000M" & ChrW(233) & "858447982"}, ShownBy(Sub() names.SelectedItem = "Sex"))
+            builder.Close()
         End Sub
 
         ''' <summary>A file's only variable with a name outside ASCII is refused when picked in the manager, which closes.</summary>
@@ -1570,8 +1591,10 @@ Namespace GalleFen.Tests
                 form.ModeComboBox.Items.Add(" 11") : form.ModeComboBox.SelectedIndex = 2 : form.LayoutComboBox.SelectedIndex = 0
                 Assert.Equal({"y out of range"}, ShownBy(AddressOf form.ValidateAndShowBubbleChart))
                 ' In modes 3 and 10 the check marks the bubble chart before it looks at the cases.
-                AppState.emu = 3 : ShownBy(AddressOf form.ValidateAndShowBubbleChart) : AppState.emu = 0
-                Assert.True(AppState.BubbleActive) : AppState.BubbleActive = False
+                For Each mode As Integer In {3, 10}
+                    AppState.emu = mode : ShownBy(AddressOf form.ValidateAndShowBubbleChart) : AppState.emu = 0
+                    Assert.True(AppState.BubbleActive) : AppState.BubbleActive = False
+                Next
                 ' With one chart on show (the window shown without its load, which reads the database), a new case in either
                 ' case box (RefreshStatus, RefreshMessages) first clears the chart's stored setting, which needs the server here.
                 RemoveHandler form.Load, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), form, "InitializeForm"), EventHandler)

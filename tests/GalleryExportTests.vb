@@ -191,6 +191,7 @@ Namespace GalleFen.Tests
                     answer = Sub(options) options.Close()
                     Dim failure As Exception = Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
                     Assert.Contains("DropTable", failure.InnerException.StackTrace)
+                    Assert.Equal(words.Concat({"one beta"}), table.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row(0))))   ' the first row, which keeps a word, stays
                 Finally
                     AppState.Connection = saved : AppState.SubsetStage = 0
                 End Try
@@ -439,6 +440,7 @@ Namespace GalleFen.Tests
                 Try
                     Assert.Contains("RunReport", FailureWithoutServer(Sub() form.ItemsView.Items(0).Checked = True).StackTrace)
                     Assert.Equal({"alpha", "beta"}, {AppState.Tokens(1), AppState.Tokens(2)})
+                    Assert.Null(AppState.Tokens(3))   ' the pair takes the first two tokens only
                     Assert.False(form.ItemsView.Enabled)
                 Finally
                     AppState.ViewMode = 0   ' put back, as the program does before MainForm10 takes input again

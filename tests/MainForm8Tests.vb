@@ -59,12 +59,15 @@ Namespace GalleFen.Tests
                     AppState.FormNumber = 4 : AppState.AnalysisType = 4 : AppState.AnalysisReady = True
                     Dim handler As MethodInfo = GetType(MainForm8).GetMethod("HandleMainMenuClick", BindingFlags.NonPublic Or BindingFlags.Instance)
                     Assert.Contains("CountRows", FailureWithoutServer(Sub() handler.Invoke(form, New Object() {form, EventArgs.Empty})).StackTrace)
+                    ' Type 5 skips that count and goes on to the clustering settings, whose line count is seen in the failure.
+                    AppState.AnalysisType = 5
+                    Assert.Contains("MeasureLines", FailureWithoutServer(Sub() handler.Invoke(form, New Object() {form, EventArgs.Empty})).StackTrace)
                     ' With no type chosen it only tells how to choose one.
                     AppState.AnalysisType = 0
                     Assert.Single(ShownBy(Sub() handler.Invoke(form, New Object() {form, EventArgs.Empty})))
                 End Using
             Finally
-                AppState.FormNumber = 0 : AppState.AnalysisType = 0 : AppState.AnalysisReady = False
+                AppState.FormNumber = 0 : AppState.AnalysisType = 0 : AppState.AnalysisReady = False : AppState.ClusteringChoice = 0 : AppState.ClusterMethod = 0
             End Try
         End Sub
 
@@ -339,6 +342,7 @@ Namespace GalleFen.Tests
                     ' Closing the first-load window ends the import before its first step.
                     Assert.Null(form.ThumbnailPictureBox.Image)
                     Assert.Equal(0, CInt(AppState.ReadMode))
+                    Assert.Equal(0, AppState.Counters(10))   ' the window's stop mark is taken back, so a later import does not stop on it
                     ' The segmenter's choice 7 settles the corpus language the import reads (elt), as the
                     ' demo corpus option does (MainForm8.6), and leaves the analysis mode step 2 reads.
                     Assert.Equal(7, CInt(AppState.elt))
@@ -380,6 +384,13 @@ Namespace GalleFen.Tests
                                       End Sub)
                     Assert.Equal({"FormBuilder", "MessageBoxForm"}, opened.ToArray())
                     Assert.Equal("CORPUS.TXT", AppState.Tokens(3))
+                    Assert.Equal(0, CInt(AppState.ReadMode))
+                    ' Mode one's own-corpus option refuses it at the same size check (MainForm8.7), with no stop code left either.
+                    opened = OpenedBy(Sub() ClickOn(form.ResetLabel),
+                                      Sub(f)
+                                          If TypeOf f Is FormTabDemo Then DirectCast(f, FormTabDemo).FileBox.Text = empty : DirectCast(f, FormTabDemo).OkButton.PerformClick()
+                                      End Sub)
+                    Assert.Equal({"FormTabDemo", "MessageBoxForm"}, opened.ToArray())
                     Assert.Equal(0, CInt(AppState.ReadMode))
                 End Using
             Finally
@@ -663,6 +674,10 @@ Namespace GalleFen.Tests
                 Assert.StartsWith("858276012text " & New String("w"c, 145) & StringTable2.GetString(858276681), builder.txtOutput.Text)
                 Assert.False(builder.SplitContainerSlot6.Panel2Collapsed)   ' in the output panel, opened for it
                 Assert.False(builder.BtnEleventh.Enabled)   ' screening waits until the word is accepted
+                ' A word of 51 letters is over the limit too.
+                Dim found As Boolean = False
+                DataBootstrap.FindOversizedToken(New String("u"c, 51), token, found)
+                Assert.True(found)
                 builder.Close()
             End Using
         End Sub

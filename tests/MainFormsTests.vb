@@ -85,14 +85,15 @@ Namespace GalleFen.Tests
                                               Assert.Contains("HandleFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
                                               Assert.False(form.TertiaryButton.Enabled)
                                               Assert.Equal({AppState.Messages(266), AppState.Messages(1223)}, form.SeriesComboBox.Items.Cast(Of String)())   ' items, then indicators (ModeListBox)
-                                              AppState.p_Flag_Mode_ALT = 1 : AppState.p_Flag_T_Format_ON = 10
+                                              AppState.p_Flag_Mode_ALT = 1 : AppState.p_Flag_T_Format_ON = 10 : AppState.ekz(11) = StringTable2.GetString(858391274)
                                               AppState.F_Polarity = 1 : AppState.F_Focal_Length_POS = 3 : AppState.F_Focal_Length_NEG = 2
                                               Try
                                                   Assert.Contains("HandleFormLoad", FailureWithoutServer(Sub() Invoke(form, "OnLoad", EventArgs.Empty)).StackTrace)
                                               Finally
-                                                  AppState.p_Flag_Mode_ALT = 0 : AppState.p_Flag_T_Format_ON = 0
+                                                  AppState.p_Flag_Mode_ALT = 0 : AppState.p_Flag_T_Format_ON = 0 : AppState.ekz(11) = String.Empty
                                                   AppState.F_Polarity = 0 : AppState.F_Focal_Length_POS = 0 : AppState.F_Focal_Length_NEG = 0
                                               End Try
+                                              Assert.True(form.TertiaryButton.Enabled)   ' in the documents mode (ekz(11)) the tertiary button is on
                                               Assert.Equal({"1", "2", "3"}, form.SelectionComboBox.Items.Cast(Of String)())   ' the levels of the positive polarity's focal length
                                               Assert.Equal({AppState.Messages(266)}, form.SeriesComboBox.Items.Cast(Of String)())
                                               Assert.False(form.CloseButton.Enabled)
@@ -167,6 +168,13 @@ Namespace GalleFen.Tests
             pairs.Columns.Add("group", GetType(Integer)) : pairs.Columns.Add("column", GetType(Integer)) : pairs.Columns.Add("value", GetType(Double))
             For i = 0 To 5 : pairs.Rows.Add(i Mod 3 + 1, i Mod 2 + 1, 1.0 + i) : Next
             Assert.Empty(ShownBy(Sub() FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 3, True))))   ' each group is scaled, with no error message
+            ' Scaled to unit length, two groups on one row (3 and 5) weigh alike in the column coordinates the decomposition
+            ' leaves in epu while elp is 222.
+            pairs.Rows.Clear() : pairs.Rows.Add(1, 1, 3.0) : pairs.Rows.Add(2, 1, 5.0)
+            AppState.elp = 222 : AppState.epu = New Double(10, 1) {}
+            FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 2, True))
+            AppState.elp = 0
+            Assert.Equal(AppState.epu(0, 0), AppState.epu(0, 1), 6)
             Using form As New MainForm()
                 form.AxisComboBox.Text = " 1" : form.LegendComboBox.Text = " 2"
                 AppState.[end] = Nothing
@@ -274,6 +282,11 @@ Namespace GalleFen.Tests
             form.CancelButton.PerformClick()
             Assert.Equal(2, AppState.Counters(11))
             Assert.Equal(1, AppState.Counters(6))   ' the chunk segments
+            form = New MainForm3()
+            form.Show()
+            form.FifthOptionRadio.Checked = True
+            form.CancelButton.PerformClick()
+            Assert.Equal(3, AppState.Counters(6))   ' the paragraph segments
             form = New MainForm3()
             form.Show()
             form.Close()
@@ -597,6 +610,10 @@ Namespace GalleFen.Tests
                                                                           End Sub)
                 Assert.Contains("HandleActionClick", failure.StackTrace)
                 Assert.Equal(UCase(xTrad(1079)), form.CategoryCombo.Text)
+                ' Item 0 does the same with the contexts entry UCase(Messages(796)), which draws the contexts chart.
+                form.CategoryCombo.Items.Add(UCase(AppState.Messages(796)))
+                Assert.Contains("RenderChart", ThirdModeItemFailure(form, 0).StackTrace)
+                Assert.Equal(UCase(AppState.Messages(796)), form.CategoryCombo.Text)
             Finally
                 AppState.eky = eky
                 form.Dispose()
@@ -655,6 +672,11 @@ Namespace GalleFen.Tests
                             GetType(GraphAnnotHotSpotEventArgs).GetField("_DoubleClick", Flags).SetValue(click, True)
                             Dim stack As String = FailureWithoutServer(raise).StackTrace
                             Assert.Contains("RenderChart", stack) : Assert.DoesNotContain("OnTitleEdit", stack)
+                            ' A click on a label of the map's second entry (_labels(15)) is left alone too, as on the map.
+                            DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(15) = "MAP"
+                            form.CategoryCombo.Items.Add("MAP") : form.CategoryCombo.Text = "MAP"
+                            Assert.Null(Record.Exception(raise))
+                            form.CategoryCombo.Text = UCase(AppState.Messages(796))
                             AppState.emn = 0
                             Assert.Matches("RenderChart[\s\S]*OnTitleEdit", FailureWithoutServer(raise).StackTrace)
                             Assert.Equal(1, CInt(GetType(MainForm10).GetField("_loadStage", Flags).GetValue(form)))
@@ -748,11 +770,17 @@ Namespace GalleFen.Tests
                 Next
                 ' Its menu 2 clears the stored results before the redraw (ClearFile, which meets the server here).
                 Assert.Contains("ClearFile", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 2, 1)).StackTrace)
+                ' In view 2 its menu 0 relabels the clusters instead of asking: the second entry first drops the labels (ClearData).
+                AppState.ViewMode = 2
+                Assert.Contains("ClearData", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 0, 2)).StackTrace)
                 ' In view 3 under the map entry 858425909 the same menu 2 draws the chosen entry's graph (BuildGraph) instead.
                 AppState.ViewMode = 3 : AppState.ekz(4) = "doc1" : form.CategoryCombo.Items.Add(StringTable2.GetString(858425909)) : form.CategoryCombo.Text = StringTable2.GetString(858425909)
                 Assert.Contains("BuildGraph", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 2, 1)).StackTrace)
+                ' Its menu 0 there draws the graph too, with the original identifiers (ekz(11) 858391784), instead of asking.
+                Assert.Contains("BuildGraph", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 0, 1)).StackTrace)
+                Assert.Equal(StringTable2.GetString(858391784), AppState.ekz(11))
             Finally
-                AppState.ViewMode = viewMode : AppState.AnalysisType = analysisType : AppState.ekz(4) = String.Empty : AppState.ekz(7) = String.Empty
+                AppState.ViewMode = viewMode : AppState.AnalysisType = analysisType : AppState.ekz(4) = String.Empty : AppState.ekz(7) = String.Empty : AppState.ekz(11) = String.Empty
                 form.Dispose()
             End Try
         End Sub
@@ -813,6 +841,7 @@ Namespace GalleFen.Tests
                 ' Outside mode four the entry is only shown: mode four's edit would move it into ekz(6). Nor is it left for the next dialog.
                 Assert.Equal(String.Empty, AppState.ekz(6))
                 Assert.Equal(String.Empty, AppState.ekz(12))
+                Assert.Equal(String.Empty, AppState.ekz(11))   ' nor is the mode the dialog was given
                 ' In mode four but in the word-document view (ViewMode 1) the entry is only shown too, not moved into ekz(6).
                 AppState.AnalysisMode = 4 : AppState.ViewMode = 1
                 ShownBy(Sub() Invoke(form.ToolsContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.ToolsContextMenu.Items(1))))
@@ -823,7 +852,7 @@ Namespace GalleFen.Tests
                 Assert.Equal("second", AppState.ekz(6))
             Finally
                 form.Dispose()
-                AppState.AnalysisMode = 0 : AppState.ViewMode = 0 : AppState.ekz(2) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(6) = String.Empty
+                AppState.AnalysisMode = 0 : AppState.ViewMode = 0 : AppState.ekz(2) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(6) = String.Empty : AppState.ekz(11) = String.Empty
             End Try
         End Sub
 
@@ -845,6 +874,11 @@ Namespace GalleFen.Tests
                 Assert.Null(Record.Exception(Sub() Invoke(form.RemoveButton, "OnClick", EventArgs.Empty)))
                 Assert.Equal(DockStyle.Fill, form.RecordsGrid.Dock)
                 Assert.Equal(0, AppState.ReadMode)   ' the ReadMode 1111 a tables window leaves is used up
+                ' Its highlight entry (_labels(2)) fills it with the grid too, before it looks for its table (LoadAndHighlightRows).
+                DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(2) = "HIGHLIGHT"
+                form.TypeComboBox.Items.Add("HIGHLIGHT") : form.TypeComboBox.Text = "HIGHLIGHT" : form.RecordsGrid.Dock = DockStyle.None
+                Assert.Contains("LoadAndHighlightRows", FailureWithoutServer(Sub() Invoke(form, "HandleMenuClick", form.TypeComboBox, EventArgs.Empty)).StackTrace)
+                Assert.Equal(DockStyle.Fill, form.RecordsGrid.Dock)
             Finally
                 AppState.ShowForm = False : AppState.ViewMode = 0 : AppState.ReadMode = 0
                 form.Dispose()
@@ -872,14 +906,15 @@ Namespace GalleFen.Tests
         Public Sub AssociationsPrintButtonWithTheSecondOptionOpensThePrintWindow()
             Using form As New MainForm10()
                 FailureWithoutServer(Sub() form.GetSecondRadio.Checked = True)
-                Dim title As String = Nothing, closedByOk As Boolean = False
+                Dim title As String = Nothing, closedByOk As Boolean = False, item As String = Nothing
                 AppState.ekz(1) = String.Empty : AppState.ekz(2) = "variable" : AppState.ekz(4) = "WORD"   ' no first choice: the title names the word
+                AppState.ekz(20) = "earlier item"
                 Using answer As New Timer With {.Interval = 150}
                     AddHandler answer.Tick, Sub()
                                                 Dim printWindow = Application.OpenForms.OfType(Of PrintForm)().FirstOrDefault(Function(f) f.Modal)
                                                 If printWindow Is Nothing Then Return
                                                 answer.Stop()
-                                                title = printWindow.TitleLabel.Text
+                                                title = printWindow.TitleLabel.Text : item = AppState.ekz(20)
                                                 printWindow.OkButton.PerformClick()
                                                 closedByOk = Not printWindow.Visible
                                                 If printWindow.Visible Then printWindow.Close()
@@ -890,6 +925,7 @@ Namespace GalleFen.Tests
                 AppState.ekz(2) = String.Empty : AppState.ekz(4) = String.Empty
                 Assert.Equal(AppState.PrintTitle, title)
                 Assert.EndsWith("WORD", title)
+                Assert.Equal(String.Empty, item)   ' the print window opens without the item an earlier step left
                 Assert.True(closedByOk)
             End Using
         End Sub
@@ -1010,8 +1046,9 @@ Namespace GalleFen.Tests
             Dim form As MainForm10 = ShownAssociations()
             Dim mode As Integer = AppState.emn, eky As Boolean = AppState.eky
             Try
-                AppState.emn = 3 : AppState.eky = True
+                AppState.emn = 3 : AppState.eky = True : AppState.ekz(20) = "earlier item"
                 Assert.Contains("HandleActionClick", PickFailure(form.CategoryCombo, AppState.Messages(1309)).StackTrace)
+                Assert.Equal(String.Empty, AppState.ekz(20))   ' the map's options do not show an item an earlier step left
                 ' Its occurrence-charts entry _labels(11) first asks for its table (gle), not for the first mode's chart.
                 DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(11) = "OCCURRENCES"
                 Dim occurrences As String = PickFailure(form.CategoryCombo, "OCCURRENCES").StackTrace
@@ -1020,19 +1057,21 @@ Namespace GalleFen.Tests
                 form.SortCombo.Items.Add("SORTED") : form.SortCombo.SelectedIndex = form.SortCombo.Items.Count - 1
                 For Each pick In {Tuple.Create(AppState.Messages(363), "_chartType", 1, "LoadChartData"), Tuple.Create("SORTED", "_chartType", 2, "ReloadChart"),
                                   Tuple.Create(UCase(AppState.Messages(322)), "_chartType", 3, "ReloadChart"), Tuple.Create(UCase(AppState.Messages(796)), "_loadStage", 1, "RenderChart"),
-                                  Tuple.Create(UCase(AppState.Messages(890)), "_loadStage", 2, "RenderChart")}
+                                  Tuple.Create(UCase(AppState.Messages(890)), "_loadStage", 2, "RenderChart"), Tuple.Create("OTHER", "_chartType", 1, "LoadChartData")}
                     Dim state = GetType(MainForm10).GetField(pick.Item2, Flags)
                     state.SetValue(form, 0S) : AppState.ekz(5) = String.Empty
                     Assert.Contains(pick.Item4, PickFailure(form.CategoryCombo, pick.Item1).StackTrace)
                     Assert.Equal(pick.Item3, CInt(state.GetValue(form)))
                     ' The chart loads keep the sort pick they draw in ekz(5), which the sort list's next pick is compared with.
                     Assert.Equal(If(pick.Item2 = "_chartType", "SORTED", String.Empty), AppState.ekz(5))
+                    ' The reloads keep the category they draw in ekz(7) and their frequency key 858401974 in ekz(6).
+                    If pick.Item4 = "ReloadChart" Then Assert.Equal({pick.Item1, StringTable2.GetString(858401974)}, {AppState.ekz(7), AppState.ekz(6)})
                 Next
                 For Each entry As String In {StringTable2.GetString(858425909), StringTable2.GetString(858425867)}
                     Assert.Contains("DropTable", PickFailure(form.CategoryCombo, entry).StackTrace)
                 Next
             Finally
-                AppState.emn = mode : AppState.eky = eky : AppState.ekz(5) = String.Empty
+                AppState.emn = mode : AppState.eky = eky : AppState.ekz(5) = String.Empty : AppState.ekz(20) = String.Empty : AppState.ekz(6) = String.Empty : AppState.ekz(7) = String.Empty
                 form.Dispose()
             End Try
         End Sub
@@ -1045,17 +1084,22 @@ Namespace GalleFen.Tests
             Dim form As MainForm10 = ShownAssociations()
             Dim ready As Boolean = AppState.ComboReady
             Try
-                AppState.ComboReady = True
+                AppState.ComboReady = True : AppState.ekz(4) = "word"
                 form.CategoryCombo.Items.Add("earlier")   ' as an earlier fill leaves it
                 Dim failure = PickFailure(form.SortCombo, UCase(AppState.Messages(364)))
                 Assert.Equal({AppState.Messages(363), UCase(AppState.Messages(364)), UCase(AppState.Messages(322)), AppState.Messages(1309)}, form.CategoryCombo.Items.Cast(Of String)())
                 Assert.Contains("LoadData", failure.StackTrace)
+                Assert.Equal(1, AppState.AnalysisStage) : Assert.Equal("word", AppState.ekz(4))   ' the first stage, reloading the item ekz(4) names
                 ' A pick of the sort the chart already shows (ekz(5), as the chart loads leave it) is ignored.
                 AppState.ekz(5) = UCase(AppState.Messages(364)) : form.CategoryCombo.Items.Add("later")
                 Assert.Null(Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty)))
                 Assert.Contains("later", form.CategoryCombo.Items.Cast(Of String)())
+                ' A pick while a tables window's ReadMode 1111 is left is ignored, and uses the 1111 up.
+                AppState.ReadMode = 1111
+                Assert.Null(Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty)))
+                Assert.Equal(0, AppState.ReadMode)
             Finally
-                AppState.ComboReady = ready : AppState.ekz(5) = String.Empty
+                AppState.ComboReady = ready : AppState.ekz(5) = String.Empty : AppState.ekz(4) = String.Empty : AppState.ReadMode = 0
                 form.Dispose()
             End Try
         End Sub
@@ -1217,15 +1261,16 @@ Namespace GalleFen.Tests
                     form.RecordsGrid.DataSource = table
                     form.FilterComboBox.Items.Add(AppState.Messages(672) & StringTable2.awk(858426048) & AppState.Messages(1427))
                     form.FilterComboBox.SelectedIndex = 0
-                    Dim points As Integer = -1, first As Double, title As String = Nothing
+                    Dim points As Integer = -1, first As Double, last As Double, title As String = Nothing
                     ReadChartOpenedBy(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart)
                                           points = chart.GetPegoControl().PeData.Points
                                           first = chart.GetPegoControl().PeData.Y(0, 0)
+                                          last = chart.GetPegoControl().PeData.Y(0, 1)
                                           title = chart.GetPegoControl().PeString.MainTitle
                                       End Sub)
                     Assert.Equal(2, points)
-                    Assert.Equal(2.5, first, 3)
+                    Assert.Equal(2.5, first, 3) : Assert.Equal(-3, last, 3)   ' the last column's value too
                     Assert.Equal("ALPHA", title)
                     ' Once its chart window is closed, the list lets go of the row it handed on (names and values).
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
@@ -1278,7 +1323,7 @@ Namespace GalleFen.Tests
             Dim asked As Integer = 0, savedErh As Boolean = AppState.erh, savedErj As Boolean = AppState.erj
             Try
                 AppState.ShowForm = True : AppState.CanRun = True
-                form.UnitComboBox.Items.Add("words") : form.UnitComboBox.SelectedIndex = 0 : AppState.ekz(39) = String.Empty
+                form.UnitComboBox.Items.Add("words") : form.UnitComboBox.SelectedIndex = 0 : AppState.ekz(39) = String.Empty : AppState.ekz(1) = "first choice"
                 Using back As New Timer With {.Interval = 200}
                     AddHandler back.Tick, Sub()
                                               Dim selection = Application.OpenForms.OfType(Of SelectionDialog)().FirstOrDefault()
@@ -1295,8 +1340,9 @@ Namespace GalleFen.Tests
                 ' The fifth option's flags for the 3-D run are put back for the next click.
                 Assert.False(AppState.erh) : Assert.True(AppState.erj)
                 Assert.Equal("words", AppState.ekz(39))   ' the first option keeps the unit its RQA chart is titled with
+                Assert.Equal("first choice", AppState.ekz(1))   ' and the window's first choice
             Finally
-                AppState.ShowForm = False : AppState.CanRun = False : AppState.ReadMode = 0 : AppState.ekz(39) = String.Empty
+                AppState.ShowForm = False : AppState.CanRun = False : AppState.ReadMode = 0 : AppState.ekz(39) = String.Empty : AppState.ekz(1) = String.Empty
                 AppState.erh = savedErh : AppState.erj = savedErj
                 form.Dispose()
             End Try
@@ -1348,6 +1394,13 @@ Namespace GalleFen.Tests
                 Dim shown As String() = Nothing
                 Assert.Null(Record.Exception(Sub() shown = ShownBy(Sub() ChooseMenu(form.PrimaryChart, 1, 1))))
                 Assert.Equal({"InputDialog"}, shown)
+                ' Confirmed (OK), its 622 is used up and the file's contexts are plotted (BuildPlot, which reads the server).
+                Using ok As New Timer With {.Interval = 100}
+                    AddHandler ok.Tick, Sub() Application.OpenForms.OfType(Of InputDialog)().Where(Function(d) d.Modal).ToList().ForEach(Sub(d) d.OkButton.PerformClick())
+                    ok.Start()
+                    Assert.Contains("BuildPlot", FailureWithoutServer(Sub() ChooseMenu(form.PrimaryChart, 1, 1)).StackTrace)
+                End Using
+                Assert.Equal(0, AppState.ReadMode)
             Finally
                 AppState.ViewMode = viewMode : AppState.ReadMode = 0 : AppState.ActionCode = 0
                 AppState.ekz(4) = String.Empty : AppState.ekz(8) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(11) = String.Empty
@@ -1385,15 +1438,20 @@ Namespace GalleFen.Tests
                 ' The sort list's first entries are the _labels(1) and _labels(13) ones its picks and its painter compare with.
                 Dim labels = DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())
                 Assert.Equal({labels(1), labels(13)}, form.SortCombo.Items.Cast(Of String)().Take(2))
+                Assert.Equal(UCase(StringTable2.GetString(858427862)), form.SortCombo.Items(0))   ' the first language's entry
                 AppState.ViewMode = 3 : AppState.ComboReady = True
                 Assert.Contains("ExportToTextFile", PickFailure(form.SortCombo, UCase(AppState.Messages(1524))).StackTrace)
                 ' Its _labels(3) entry runs the analysis (LoadAnalysis); its first entry, _labels(1), opens the tables window (HandleProceed).
                 Assert.Contains("LoadAnalysis", PickFailure(form.SortCombo, labels(3)).StackTrace)
+                ' Its word-grid entry _labels(4) (858427400 in the first language) fills the word grid (RefreshGridAndSelect).
+                Assert.Contains("RefreshGridAndSelect", PickFailure(form.SortCombo, UCase(StringTable2.GetString(858427400))).StackTrace)
                 form.SortCombo.SelectedIndex = 0
                 Assert.Contains("FormTabTables", ShownBy(Sub() Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty))))
-                ' Its bibliography entry _labels(10), picked in the third mode's category list, first asks for the active bibliography (erq).
+                ' Its bibliography entries _labels(10) and _labels(7) (858427792 in the first language), picked in the third mode's
+                ' category list, first ask for the active bibliography (erq).
                 AppState.emn = 3 : AppState.eky = True
                 Assert.Contains("AppState.erq", PickFailure(form.CategoryCombo, labels(10)).StackTrace)
+                Assert.Contains("AppState.erq", PickFailure(form.CategoryCombo, UCase(StringTable2.GetString(858427792))).StackTrace)
             Finally
                 AppState.ViewMode = viewMode : AppState.ComboReady = ready : AppState.emn = mode : AppState.eky = eky : FormHost.Current.ProgressWindow.Close()
                 form.Dispose()

@@ -487,9 +487,9 @@ Public Class ModulesTests
             End Function
         Dim best As Double = Enumerable.Range(0, 15708).Max(Function(t) criterion(uneven, 1, 2, t / 10000.0))
         Assert.True(criterion(turned, 1, 2, 0) >= best - 0.000000001, $"{criterion(turned, 1, 2, 0)} < {best}")
-        ' Three axes take several sweeps over the pairs: the loop runs until a sweep gains next to
-        ' nothing, and then no turn of any pair raises the criterion.
-        Dim three(,) As Double = {{0, 0, 0, 0}, {0, 1, 0.9, 0.3}, {0, 0, -0.3, -0.8}, {0, -0.5, 0.6, 0.7}, {0, -0.3, 0.6, 0.5}, {0, 0.4, 0.3, 0.5}}
+        ' Three axes take several sweeps over the pairs (for these rows one sweep is not enough): the
+        ' loop runs until a sweep gains next to nothing, and then no turn of any pair raises the criterion.
+        Dim three(,) As Double = {{0, 0, 0, 0}, {0, 0.3, -0.8, 0.1}, {0, 0.6, -0.2, 0.1}, {0, 0.9, -0.8, 0.3}, {0, -0.2, 0.2, 0.2}, {0, 0.3, -0.2, 0}}
         ReportBuilder.Varimax(3, 5, three)
         Dim found As Double = criterion(three, 1, 2, 0)
         For Each pair As Integer() In {New Integer() {1, 2}, New Integer() {1, 3}, New Integer() {2, 3}}

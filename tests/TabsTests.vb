@@ -282,6 +282,7 @@ Namespace GalleFen.Tests
             AppState.elr(15) = 1
             AppState.ProfileName = "corpus"
             AppState.Tokens(1) = "alpha" : AppState.Tokens(2) = "beta"
+            AppState.alfa(487) = "_second_"   ' the second table's part of its file name, which the first table's name does not take
             Dim first As New DataTable(), second As New DataTable()
             first.Columns.Add("form") : first.Rows.Add("casa")
             second.Columns.Add("form") : second.Rows.Add("mare")
@@ -296,13 +297,13 @@ Namespace GalleFen.Tests
             Try
                 save()
                 Assert.Contains("casa", File.ReadAllText(Path.Combine(folder, "corpusalpha")))
-                Assert.Contains("mare", File.ReadAllText(Path.Combine(folder, "corpusbeta")))
+                Assert.Contains("mare", File.ReadAllText(Path.Combine(folder, "corpus_second_beta")))
                 Directory.Delete(folder, True) : Directory.CreateDirectory(folder)
                 AppState.alfa(485) = "one token" : AppState.ekz(49) = AppState.alfa(485) : AppState.ekz(3) = "gamma"
                 save()
                 Assert.Equal({Path.Combine(folder, "corpusgamma")}, Directory.GetFiles(folder))
             Finally
-                AppState.alfa(493) = Nothing : AppState.alfa(485) = Nothing : AppState.ekz(49) = Nothing : AppState.ekz(3) = Nothing : AppState.elr(15) = savedOption
+                AppState.alfa(493) = Nothing : AppState.alfa(485) = Nothing : AppState.alfa(487) = Nothing : AppState.ekz(49) = Nothing : AppState.ekz(3) = Nothing : AppState.elr(15) = savedOption
             End Try
             Directory.Delete(folder, True)
         End Sub
@@ -382,6 +383,7 @@ Namespace GalleFen.Tests
             AppState.Limits(16) = 0 : AppState.Limits(17) = 4
             AppState.elr(13) = 3
             AppState._isLocked = False
+            AppState.ekz(5) = StringTable2.GetString(858380334) : AppState.Messages(1080) = "cramer" : AppState.Messages(1081) = "cramer of the keyword"
             File.WriteAllText("858418190", "tables hint")   ' the hint file (a hidden path, its id here) the load shows in its text box
             Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
                 form.Show()
@@ -392,7 +394,9 @@ Namespace GalleFen.Tests
                 Assert.False(form.GetDataGridView2().Visible)
                 Assert.False(form.GetDataGridView3().Visible)
                 Assert.Equal({" 1", " 2", " 3", " 4"}, form.Combo1.Items.Cast(Of String)())
+                Assert.Equal("cramer of the keyword", form.Text)   ' the title for the keyword ekz(5) names
             End Using
+            AppState.ekz(5) = String.Empty
         End Sub
 
         ''' <summary>With Limits(9) other than 2 the Cramer window loads its results table (from the database, which is not
