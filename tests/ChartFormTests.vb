@@ -131,6 +131,7 @@ Namespace GalleFen.Tests
                 form.RefreshTimer.Enabled = False
                 Assert.Equal(200, form.RefreshTimer.Interval)
                 Assert.Single(shown)
+
             End Using
         End Sub
 
@@ -635,6 +636,9 @@ Namespace GalleFen.Tests
                     Assert.Equal(2.5, first, 3)
                     Assert.Equal(-3.0, last, 3)   ' the row's last column too
                     Assert.Equal("a", label)
+                    Assert.Equal(0, AppState.elp)   ' the row's column count is cleared once the chart window closes
+                    ' A click on a value cell (column 1) does not chart the row: it asks whether to export the row's documents for that cell.
+                    Assert.Contains("ALPHA", Assert.Single(ShownBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(1, 0)))))
                     ' A click on the column header (row -1) opens nothing.
                     Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, -1))
                     ' Nor does a row click over the tables ChartForm.22 builds (first header 858417779).
@@ -643,6 +647,7 @@ Namespace GalleFen.Tests
                 End Using
             Finally
                 Threading.Thread.CurrentThread.CurrentCulture = culture
+                AppState.ekz(4) = String.Empty
             End Try
         End Sub
 
@@ -660,9 +665,11 @@ Namespace GalleFen.Tests
                     Assert.Equal(3, form.MainGraph.PeData.Points)
                     form.TertiaryComboBox.Text = " 1" : form.QuaternaryComboBox.Text = " 1"
                     SetField(form, "BaseValue", 300.0F)   ' a slowed slideshow
+                    SetField(form, "MatchCount", 40)   ' an earlier slideshow's matches
                     Assert.Contains("FileOpenByLng", FailureWithoutServer(Sub() Raise(form, "BuildPlot2")).StackTrace)
                     Assert.Equal("temp.dat", AppState.ProbePath)   ' the length it reads is the positions file's
                     Assert.Equal(0.0F, CSng(Field(form, "BaseValue")))
+                    Assert.Equal(0, CInt(Field(form, "MatchCount")))   ' the matches are counted afresh
                     ' Over 30 clusters the bars warn with the count before they are drawn.
                     AppState.ClusterCount = 31
                     Dim saved = AppState.Connection
@@ -797,6 +804,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(StringTable2.GetString(858284942) & Mid(StringTable2.GetString(858392686) & "age", 2) & StringTable2.GetString(858284647), AppState.ProbePath)
                 AppState.ComboReady = True : AppState.SuppressToggle = False
                 Assert.Contains("LoadReportTable", FailureWithoutServer(Sub() form.FirstRadioButton.Checked = True).StackTrace)
+                Assert.Equal(0, AppState.ProbeSize)   ' the count of the report's tables is cleared before it is read
             End Using
             AppState.ComboReady = False : AppState.SuppressToggle = False : AppState.ekz(2) = String.Empty
         End Sub

@@ -325,7 +325,13 @@ Namespace GalleFen.Tests
                 Assert.Equal(UCase(StringTable2.GetString(857909721)), AppState.Tokens(3))
                 ' The stopped load leaves the window invisible and the topic count at its lowest value.
                 Assert.Equal(0.0, form.Opacity)
+                ' A resize before the load has finished (FormReady still off) keeps it invisible.
+                form.Width += 20
+                Assert.Equal(0.0, form.Opacity)
                 Assert.Equal(1D, form.TopicNumeric.Value)
+                ' The topic count goes up one at a time.
+                form.TopicNumeric.UpButton()
+                Assert.Equal(2D, form.TopicNumeric.Value)
                 AppState.ModuleActive = True : AppState.ReadMode = 42 : AppState.StopListChanged = True
                 Assert.Contains("MainForm6.OnFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
                 Assert.False(AppState.ModuleActive)

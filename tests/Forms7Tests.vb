@@ -254,6 +254,8 @@ Namespace GalleFen.Tests
                 CType(Member(manager, "btnAddMode"), Button).PerformClick()
             Next
             ShownBy(Sub() CType(Member(manager, "btnApplyChanges"), Button).PerformClick())
+            ' Every row keeps a tick through the apply, the last one too (the export leaves out a row whose tick is empty).
+            Assert.All(builder.gvExcel.Rows.Cast(Of DataGridViewRow)(), Sub(row) Assert.NotNull(row.Cells(0).Value))
             Assert.Contains("Region", builder.lbVars.Items.Cast(Of String)())
             Assert.Equal(4, builder.gvSelCols.ColumnCount)
             Assert.Equal(VariableRole, builder.gvSelCols.Rows(0).Cells(3).Value)
@@ -334,6 +336,10 @@ Namespace GalleFen.Tests
                     AppState.UiReady = True : AppState.ResetCode = 41 : AppState.ReadMode = 745
                     Assert.Empty(ShownBy(Sub() form.CoOccurrenceMenuItem.PerformClick()))
                     Assert.Equal(UCase(AppState.Messages(1516)), form.PreviewButton.Text) : Assert.Equal(0, CInt(AppState.ReadMode))
+                    ' The code the context set-up leaves while it checks a mode (1144) makes a mode click do nothing: the code stays.
+                    AppState.UiReady = True : AppState.ReadMode = 1144
+                    Assert.Empty(ShownBy(Sub() form.CoOccurrenceMenuItem.PerformClick()))
+                    Assert.Equal(1144, CInt(AppState.ReadMode))
                     ' The key code 112 makes the next mode click only clear it.
                     AppState.UiReady = True : AppState.LastKey = 112
                     form.CoOccurrenceMenuItem.PerformClick()
@@ -368,6 +374,7 @@ Namespace GalleFen.Tests
                     ' The import goes on to the missing database.
                 End Try
                 Assert.Equal(0, form.ProfileComboBox.Items.Count)
+                Assert.Equal(1, CInt(AppState.ValidationCode))   ' the import is the word window's (code 1), as the code left for its readers says
             End Using
         End Sub
 
@@ -688,6 +695,7 @@ Namespace GalleFen.Tests
                 Assert.Equal("ALPHA", title)   ' the row's word
                 Assert.Equal(String.Empty, AppState.RowValues(1))   ' the row's values are cleared once the chart window closes
                 Assert.Equal(String.Empty, AppState.ColumnNames(1))   ' and its column names
+                Assert.Equal(0, AppState.ColumnCounter)   ' and their count
             End Using
         End Sub
 
@@ -1244,6 +1252,9 @@ Namespace GalleFen.Tests
                 CType(Member(manager, "lbVarsManager"), ListBox).SelectedItem = "Sex"
                 CType(Member(manager, "txtAddMode"), TextBox).Text = "LIMA"
                 Assert.Single(ShownBy(Sub() CType(Member(manager, "btnAddMode"), Button).PerformClick()))
+                ' A value over 25 characters is refused too.
+                CType(Member(manager, "txtAddMode"), TextBox).Text = New String("a"c, 26)
+                Assert.Single(ShownBy(Sub() CType(Member(manager, "btnAddMode"), Button).PerformClick()))
                 Assert.Equal({"Lima ", "Roma"}, values.Items.Cast(Of Object)().Select(Function(v) values.GetItemText(v)))
                 manager.Close()
                 builder.Close()
@@ -1406,9 +1417,12 @@ Namespace GalleFen.Tests
         Public Sub VariableManagerSavesItsSchemeUnderTheConfirmedName()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             Dim manager As VariableManagerForm = ManagerOn(builder)
-            AddVariable(manager, "Region", "North", "South")
             Dim path As String = IO.Path.Combine(ExportFolder(), "scheme.lbl")
             CType(Member(manager, "saveFileDialog1"), SaveFileDialog).FileName = path
+            ' A scheme of the file's one variable is saved too.
+            AnsweringDialogs(Sub() CType(Member(manager, "btnSaveScheme"), Button).PerformClick())
+            Assert.True(File.Exists(path)) : File.Delete(path)
+            AddVariable(manager, "Region", "North", "South")
             AnsweringDialogs(Sub() CType(Member(manager, "btnSaveScheme"), Button).PerformClick())
             Assert.True(File.Exists(path))
             manager.Close()
@@ -1474,6 +1488,17 @@ Namespace GalleFen.Tests
             ' A one-column file with its column left without a role stops at the same message (the pick check reads that column's cell).
             AppState.MaxModalities = 50
             builder = BuilderOf("Text", "t1", "t2")
+            Assert.Equal({"858278054"}, ShownBy(Sub() builder.btnExportExcel.PerformClick()))
+            builder.Close()
+            ' A column after the fifth left without a role is not checked: the export goes on and writes the corpus.
+            AppState.MaxModalities = 50
+            builder = BuilderOf("A,B,C,D,E,Note,Text", "a,b,c,d,e,n,t1", "a,b,c,d,e,n,t2")
+            For column As Integer = 1 To 5 : builder.gvSelCols.Rows(0).Cells(column).Value = OtherRole : Next
+            builder.gvSelCols.Rows(0).Cells(7).Value = TextRole
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.True(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            ' The role cell over the tick column left at the marker stops it, as the others do.
+            builder.gvSelCols.Rows(0).Cells(0).Value = Marker
             Assert.Equal({"858278054"}, ShownBy(Sub() builder.btnExportExcel.PerformClick()))
             builder.Close()
         End Sub

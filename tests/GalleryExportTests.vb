@@ -442,6 +442,7 @@ Namespace GalleFen.Tests
                     Assert.Equal({"alpha", "beta"}, {AppState.Tokens(1), AppState.Tokens(2)})
                     Assert.Null(AppState.Tokens(3))   ' the pair takes the first two tokens only
                     Assert.False(form.ItemsView.Enabled)
+                    Assert.Equal(2, AppState.ViewMode)   ' the pair's view, set before the report runs
                 Finally
                     AppState.ViewMode = 0   ' put back, as the program does before MainForm10 takes input again
                 End Try
@@ -757,6 +758,8 @@ Namespace GalleFen.Tests
                 AppState.ReadMode = 3
                 Assert.Contains("OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
                 Assert.Equal(String.Empty, AppState.Tokens(1))
+                ' The grid menu's second item gets the caption its click matches to switch to the normal display.
+                Assert.Equal(StringTable2.GetString(858307564) & AppState.Messages(744) & StringTable2.GetString(858397353), form.ItemContextMenu.Items(1).Text)
                 Assert.Equal(0S, AppState.ReadMode)
                 Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
             End Using

@@ -732,6 +732,11 @@ Namespace GalleFen.Tests
                 Assert.Equal({StringTable2.GetString(858362213)}, ShownBy(Sub() form.GetMenuItem46.PerformClick()))
                 ' Each runs in its own mode (five or six) and puts the window's mode back.
                 Assert.Equal(mode, CInt(AppState.FormNumber))
+                ' With a corpus the histogram item's step fails at its session reset (no server here) while still in mode five.
+                AppState.ResultText = "corpus"
+                Assert.Contains("ResetSession", FailureWithoutServer(Sub() form.TopMenu2Item3.PerformClick()).StackTrace)
+                Assert.Equal(5, CInt(AppState.FormNumber))
+                AppState.ResultText = String.Empty : AppState.FormNumber = mode
             End Using
         End Sub
 

@@ -95,6 +95,7 @@ Namespace GalleFen.Tests
                                               End Try
                                               Assert.True(form.TertiaryButton.Enabled)   ' in the documents mode (ekz(11)) the tertiary button is on
                                               Assert.Equal({"1", "2", "3"}, form.SelectionComboBox.Items.Cast(Of String)())   ' the levels of the positive polarity's focal length
+                                              Assert.Equal(" 1", form.SelectionComboBox.Text)   ' the first level is picked, as Str writes it (leading space)
                                               Assert.Equal({AppState.Messages(266)}, form.SeriesComboBox.Items.Cast(Of String)())
                                               Assert.False(form.CloseButton.Enabled)
                                               Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
@@ -168,13 +169,13 @@ Namespace GalleFen.Tests
             pairs.Columns.Add("group", GetType(Integer)) : pairs.Columns.Add("column", GetType(Integer)) : pairs.Columns.Add("value", GetType(Double))
             For i = 0 To 5 : pairs.Rows.Add(i Mod 3 + 1, i Mod 2 + 1, 1.0 + i) : Next
             Assert.Empty(ShownBy(Sub() FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 3, True))))   ' each group is scaled, with no error message
-            ' Scaled to unit length, two groups on one row (3 and 5) weigh alike in the column coordinates the decomposition
+            ' Scaled to unit length, three groups on one row (3, 5 and 4) weigh alike in the column coordinates the decomposition
             ' leaves in epu while elp is 222.
-            pairs.Rows.Clear() : pairs.Rows.Add(1, 1, 3.0) : pairs.Rows.Add(2, 1, 5.0)
-            AppState.elp = 222 : AppState.epu = New Double(10, 1) {}
-            FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 2, True))
+            pairs.Rows.Clear() : pairs.Rows.Add(1, 1, 3.0) : pairs.Rows.Add(2, 1, 5.0) : pairs.Rows.Add(3, 1, 4.0)
+            AppState.elp = 222 : AppState.epu = New Double(10, 2) {}
+            FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 3, True))
             AppState.elp = 0
-            Assert.Equal(AppState.epu(0, 0), AppState.epu(0, 1), 6)
+            Assert.Equal(AppState.epu(0, 0), AppState.epu(0, 1), 6) : Assert.Equal(AppState.epu(0, 0), AppState.epu(0, 2), 6)
             Using form As New MainForm()
                 form.AxisComboBox.Text = " 1" : form.LegendComboBox.Text = " 2"
                 AppState.[end] = Nothing
@@ -188,7 +189,8 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub CorpusDialogShowsTheCorpusSummary()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
-            AppState.ReadMode = 0 : AppState.LanguageId = 1 : AppState.SelectionType = 1
+            ' Language 7 under the first language's stored name is taken as language 1.
+            AppState.ReadMode = 0 : AppState.LanguageId = 7 : AppState.CategoryName = StringTable2.GetString(858396567) : AppState.SelectionType = 1
             AppState.CategoriesEdited = True
             AppState.elr(1) = 40000 : AppState.elr(2) = 1 : AppState.elr(3) = 5 : AppState.elr(4) = 3 : AppState.elr(9) = 2
             AppState.DictionaryName = "novels"
@@ -202,6 +204,7 @@ Namespace GalleFen.Tests
                 Assert.Equal("novels", form.SourceValueLabel.Text)
                 Assert.Equal("C:\corpus\novels.txt", form.PathTextBox.Text)
                 Assert.Contains(StringTable2.GetString(858351330), form.GetLanguage1ValueLabel.Text)
+                Assert.Equal(1, AppState.LanguageId)
                 Assert.True(form.ExtraCaptionLabel.Visible)
                 Assert.True(form.NinthOptionRadio.Checked)
                 Assert.False(form.NinthOptionRadio.Enabled)
@@ -215,10 +218,10 @@ Namespace GalleFen.Tests
 
         ''' <summary>The corpus dialog's limits hold at their bounds: keyword criterion 0 from 50 texts and 1 up to 500, the
         ''' fifth option forced above 5,000 KB, the third off above 15,000 KB and the ninth fixed above 30,000 KB; with elr(2)
-        ''' at 2 the caption stays.</summary>
+        ''' at 2 the caption stays and the text count takes its own message. Unit 3, like unit 1, hides the time labels.</summary>
         <Fact>
         Public Sub CorpusDialogLimitsHoldAtTheirBounds()
-            AppState.UnitIndex = 1 : AppState.LoadMessages()
+            AppState.UnitIndex = 3 : AppState.LoadMessages()
             AppState.ReadMode = 0 : AppState.SelectionType = 1 : AppState.CategoriesEdited = True
             Dim saved() As Integer = {AppState.elr(1), AppState.elr(2), AppState.elr(3)}
             Try
@@ -234,11 +237,14 @@ Namespace GalleFen.Tests
                         Assert.Equal(bound.Item2 > 30000, form.NoticeLabel.Text.EndsWith(StringTable2.GetString(858495649)))
                         Assert.Equal(bound.Item2 <= 30000, form.NinthOptionRadio.Enabled)
                         Assert.NotEqual(AppState.Messages(1292), form.InfoLabel.Text)
+                        Assert.Equal(Str(bound.Item1) & AppState.Messages(68), form.DetailLabel.Text)   ' elr(2) at 2: message 68, not 55
+                        Assert.False(form.TimeLabel.Visible Or form.DetailsCaptionLabel.Visible)   ' unit 3 has no time values
                         form.Close()
                     End Using
                 Next
             Finally
                 AppState.elr(1) = saved(0) : AppState.elr(2) = saved(1) : AppState.elr(3) = saved(2)
+                AppState.UnitIndex = 1 : AppState.LoadMessages()
             End Try
         End Sub
 
@@ -408,6 +414,7 @@ Namespace GalleFen.Tests
                 Assert.False(form.NinthActionButton.Enabled)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
                 Assert.True(form.NinthActionButton.Enabled)
+                Assert.EndsWith("ULYSSES", form.FourthContextMenu.Items(0).Text)   ' the grid menu names the clicked record's title
                 ' A record without its author adds nothing.
                 records.Rows.Add("Dubliners", String.Empty, "1914")
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(1).Cells(2)
@@ -468,13 +475,16 @@ Namespace GalleFen.Tests
                     Assert.Equal(expected, AppState.ProbePath)
                 Next
                 Assert.False(form.FourthContextMenu.Items(2).Enabled)   ' the second tab turned the grid menu's third item off
-                ' A click on the fifth column's header keeps the query picked last (the fourth column's, the first).
-                form.SecondDataGrid.DataSource = records
-                form.SecondDataGrid.Sort(form.SecondDataGrid.Columns(1), System.ComponentModel.ListSortDirection.Descending)
-                Invoke(form, "SortByColumn", form.SecondDataGrid, New DataGridViewCellMouseEventArgs(4, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
-                form.MainTabControl.SelectedIndex = 2
-                Assert.NotNull(Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0))
-                Assert.Equal(StringTable2.GetString(queries(0)), AppState.ProbePath)
+                ' A click on the fifth column's header keeps the query picked last (the fourth column's, the first), and the
+                ' first column sorted descending picks its second query.
+                For Each sortCase In {Tuple.Create(1, 4, queries(0)), Tuple.Create(0, 0, queries(1))}
+                    form.SecondDataGrid.DataSource = records
+                    form.SecondDataGrid.Sort(form.SecondDataGrid.Columns(sortCase.Item1), System.ComponentModel.ListSortDirection.Descending)
+                    Invoke(form, "SortByColumn", form.SecondDataGrid, New DataGridViewCellMouseEventArgs(sortCase.Item2, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
+                    form.MainTabControl.SelectedIndex = 2
+                    Assert.NotNull(Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0))
+                    Assert.Equal(StringTable2.GetString(sortCase.Item3), AppState.ProbePath)
+                Next
                 Dim failure As Exception = FailureWithoutServer(Sub() form.MainTabControl.SelectedIndex = 1)
                 Assert.Equal(AppState.Messages(1746), form.FirstLabel.Text)
                 Assert.Contains("DropTable", failure.StackTrace)
@@ -552,6 +562,7 @@ Namespace GalleFen.Tests
                     ' The load has run: it lists its unit caption, and outside the five modes (ReportType 0) its gallery is empty.
                     Assert.Contains(UCase(StringTable2.GetString(858423922)), form.LanguageComboBox.Items.Cast(Of Object)().Select(Function(item) CStr(item)))
                     Assert.Equal(0, form.GalleryPanel.Items.Count)
+                    Assert.Equal(3, AppState.AnalysisLevel)   ' the load works at analysis level 3
                     ' In the first mode (ReportType 1) it offers that mode's ten items, item six first.
                     AppState.ReportType = 1 : Invoke(form, "ModificaGallery")
                     Assert.Equal(10, form.GalleryPanel.Items.Count) : Assert.Same(form.GetGalleryItemSix, form.GalleryPanel.Items(0))
@@ -646,10 +657,12 @@ Namespace GalleFen.Tests
         Public Sub AssociationsThirdModeGalleryItemSixOpensTheChartOptions()
             Dim form As MainForm10 = ShownAssociations()
             Try
-                AppState.ekz(20) = "earlier item"
+                AppState.ekz(20) = "earlier item" : AppState.ekz(4) = "word"
                 Assert.Contains("TableExists", ThirdModeItemFailure(form, 6).StackTrace)
                 Assert.Equal(String.Empty, AppState.ekz(20))   ' the options do not show an item an earlier step left
+                Assert.EndsWith(StringTable2.GetString(858458087) & "word", AppState.ReportTitle)   ' their title names the chosen item ekz(4)
             Finally
+                AppState.ekz(4) = String.Empty
                 form.Dispose()
             End Try
         End Sub
@@ -687,9 +700,12 @@ Namespace GalleFen.Tests
                             Dim viewMode As Integer = AppState.ViewMode, analysisMode As Integer = AppState.AnalysisMode
                             Try
                                 AppState.ViewMode = 3 : Assert.Null(Record.Exception(raise)) : AppState.ViewMode = viewMode
+                                Assert.Equal(0, AppState.ActionCode)   ' the 88 set for the title edit is cleared once the edit returns
                                 For Each mode As Integer In {2, 5}
                                     AppState.AnalysisMode = mode : Assert.Null(Record.Exception(raise))
                                 Next
+                                ' In analysis mode 4 under view mode 1 the click runs no title edit either.
+                                AppState.AnalysisMode = 4 : AppState.ViewMode = 1 : Assert.Null(Record.Exception(raise))
                             Finally
                                 AppState.ViewMode = viewMode : AppState.AnalysisMode = analysisMode
                             End Try
@@ -776,11 +792,17 @@ Namespace GalleFen.Tests
                 ' In view 3 under the map entry 858425909 the same menu 2 draws the chosen entry's graph (BuildGraph) instead.
                 AppState.ViewMode = 3 : AppState.ekz(4) = "doc1" : form.CategoryCombo.Items.Add(StringTable2.GetString(858425909)) : form.CategoryCombo.Text = StringTable2.GetString(858425909)
                 Assert.Contains("BuildGraph", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 2, 1)).StackTrace)
+                ' Its menu 1 there renumbers (second entry): the labels are dropped first (ClearData), not read as active variables.
+                Assert.Contains("ClearData", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 1, 2)).StackTrace)
                 ' Its menu 0 there draws the graph too, with the original identifiers (ekz(11) 858391784), instead of asking.
                 Assert.Contains("BuildGraph", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 0, 1)).StackTrace)
                 Assert.Equal(StringTable2.GetString(858391784), AppState.ekz(11))
+                ' In view 4 its menu 3, offered under analysis type 1, redraws the unzipped detail (LoadGraph).
+                AppState.ViewMode = 4
+                Assert.Contains("LoadGraph", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 3, 1)).StackTrace)
             Finally
                 AppState.ViewMode = viewMode : AppState.AnalysisType = analysisType : AppState.ekz(4) = String.Empty : AppState.ekz(7) = String.Empty : AppState.ekz(11) = String.Empty
+                AppState.ShowUnzipped = False
                 form.Dispose()
             End Try
         End Sub
@@ -865,9 +887,10 @@ Namespace GalleFen.Tests
             Try
                 ' The type list the load fills in this mode begins with the button's caption (MainForm10.4:349).
                 form.TypeComboBox.Items.Add(form.RemoveButton.Text)
-                AppState.ShowForm = True : AppState.ViewMode = 0
+                AppState.ShowForm = True : AppState.ViewMode = 0 : AppState.Tokens(1) = String.Empty
                 Dim failure = FailureWithoutServer(Sub() Invoke(form.RemoveButton, "OnClick", EventArgs.Empty))
                 Assert.Equal(form.RemoveButton.Text, form.TypeComboBox.Text)
+                Assert.Equal(StringTable2.GetText(858401974), AppState.Tokens(1))   ' the command names its first token
                 Assert.Contains("HandleMenuClick", failure.StackTrace)
                 ' In view mode 3 (the second option's view) the command fills the window with the records grid instead.
                 AppState.ViewMode = 3 : AppState.ReadMode = 1111
@@ -897,6 +920,10 @@ Namespace GalleFen.Tests
                 Assert.Contains("RunReportQuery", results) : Assert.Contains("TableExists", results)
                 Assert.False(form.GetSecondRadio.Checked)
                 Assert.Equal("OptionsDialog2", ShownBy(Sub() Record.Exception(Sub() Invoke(form.PrintButton, "OnClick", EventArgs.Empty))).First())
+                ' With the options confirmed (ReadMode 2) the report goes on to export its table, dropping the earlier one first.
+                Dim readMode As Integer = AppState.ReadMode : AppState.ReadMode = 2
+                Assert.Contains("ShowTableReport", FailureWithoutServer(Sub() Invoke(form.PrintButton, "OnClick", EventArgs.Empty)).StackTrace)
+                AppState.ReadMode = readMode
             End Using
         End Sub
 
@@ -1198,8 +1225,11 @@ Namespace GalleFen.Tests
             Try
                 main.WindowState = FormWindowState.Normal
                 AppState.FormReady = True : AppState.emn = 3
+                form.BrowseButton.Visible = False : form.DragHandleButton.Enabled = False
                 Invoke(form, "HandleFormResize", form, EventArgs.Empty)
                 Assert.True(form.AddButton.Visible)
+                ' The third mode shows the browse button and, with the records grid shown, enables the export button.
+                Assert.True(form.BrowseButton.Visible) : Assert.True(form.DragHandleButton.Enabled)
                 AppState.emn = 5
                 Invoke(form, "HandleFormResize", form, EventArgs.Empty)
                 Assert.False(form.AddButton.Visible)
@@ -1439,6 +1469,7 @@ Namespace GalleFen.Tests
                 Dim labels = DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())
                 Assert.Equal({labels(1), labels(13)}, form.SortCombo.Items.Cast(Of String)().Take(2))
                 Assert.Equal(UCase(StringTable2.GetString(858427862)), form.SortCombo.Items(0))   ' the first language's entry
+                Assert.Equal(UCase(StringTable2.GetString(858427473)), form.SortCombo.Items(3))   ' its fourth entry is _labels(9)
                 AppState.ViewMode = 3 : AppState.ComboReady = True
                 Assert.Contains("ExportToTextFile", PickFailure(form.SortCombo, UCase(AppState.Messages(1524))).StackTrace)
                 ' Its _labels(3) entry runs the analysis (LoadAnalysis); its first entry, _labels(1), opens the tables window (HandleProceed).
@@ -1452,6 +1483,8 @@ Namespace GalleFen.Tests
                 AppState.emn = 3 : AppState.eky = True
                 Assert.Contains("AppState.erq", PickFailure(form.CategoryCombo, labels(10)).StackTrace)
                 Assert.Contains("AppState.erq", PickFailure(form.CategoryCombo, UCase(StringTable2.GetString(858427792))).StackTrace)
+                ' Its occurrence-charts entry _labels(11) (858427507 in the first language) first asks for its table (gle).
+                Assert.Contains("AppState.gle", PickFailure(form.CategoryCombo, UCase(StringTable2.GetString(858427507))).StackTrace)
             Finally
                 AppState.ViewMode = viewMode : AppState.ComboReady = ready : AppState.emn = mode : AppState.eky = eky : FormHost.Current.ProgressWindow.Close()
                 form.Dispose()

@@ -15,6 +15,8 @@ Public Class ModulesTests
         Assert.Equal(1.0, cosine(1, 2), 5)
         Assert.Equal(0.0, euclidean(1, 2), 5)
         Assert.True(cosine(1, 3) < 0.5)
+        ' Every row counts, the last one too: a . c = 1*5 + 3*0 + 2*1 = 7, over |a| = √14 and |c| = √26.
+        Assert.Equal(7 / Math.Sqrt(14 * 26), cosine(1, 3), 5)
         Assert.Equal(cosine(1, 3), cosine(3, 1), 10)
         Assert.Equal(euclidean(1, 3), euclidean(3, 1), 10)
         ' The diagonal is left at 0: a column is not paired with itself.
@@ -270,6 +272,8 @@ Public Class ModulesTests
         ReportBuilder.StandardizeAndClassify(x, 10.0, y, 7S, upper, lower, z, 0.0)
         Assert.Equal(y(3, 1), upper(7), 10)
         Assert.Equal(3 / Math.Sqrt(28 / 9), upper(7), 10)
+        ' Each band starts where the one below it ends.
+        For band As Integer = 1 To 6 : Assert.Equal(upper(band), lower(band + 1), 10) : Next
         Assert.Equal(New Short() {7, 6, 5, 4, 3, 2, 1, 4, 4}, New Short() {z(1, 1), z(1, 2), z(1, 3), z(2, 1), z(2, 2), z(2, 3), z(3, 1), z(3, 2), z(3, 3)})
         ' Equal values with no total (n = 0): nothing is divided, every score stays 0 and every cell codes 7.
         Dim equal(3, 3) As Double, codes(3, 3) As Short
@@ -541,6 +545,13 @@ Public Class ModulesTests
         Dim first = CType(coords.Clone(), Single(,))
         MatrixAnalysis.OptimizeLayout(3, 2, b, coords, "viewclu")
         Assert.Equal(first.Cast(Of Single)(), coords.Cast(Of Single)())
+        ' Points already at their distances are not moved: on one axis two points start at 1.5 and
+        ' 2.5, and rows (0, 0) and (1, 0) are 1 apart, so they stay there, with no stress.
+        Dim pair(2, 2) As Single, onAxis(2, 1) As Single
+        pair(2, 1) = 1
+        MatrixAnalysis.OptimizeLayout(2, 1, pair, onAxis, "viewclu")
+        Assert.Equal(New Single() {1.5F, 2.5F}, New Single() {onAxis(1, 1), onAxis(2, 1)})
+        Assert.Equal(0.0, AppState.LayoutStress)
     End Sub
 
     <Fact>

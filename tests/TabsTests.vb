@@ -253,6 +253,7 @@ Namespace GalleFen.Tests
             AppState.DefaultExportFolder = folder
             AppState.ekz(12) = AppState.alfa(449)
             AppState.ProfileName = "corpus"
+            AppState.alfa(97) = "text|*.txt" : AppState.alfa(98) = "Save the table"   ' the dialog's file type and title
             Dim table As New DataTable()
             table.Columns.Add("form") : table.Columns.Add("n", GetType(Integer))
             table.Rows.Add("casa", 12) : table.Rows.Add("mare", 7)
@@ -262,8 +263,10 @@ Namespace GalleFen.Tests
 
                 form.GetPulsanteMenu01().PerformClick()
             End Using
+            AppState.alfa(97) = Nothing : AppState.alfa(98) = Nothing
 
-            Assert.Equal({"form" & vbTab & "n", "casa" & vbTab & "12", "mare" & vbTab & "7"}, File.ReadAllLines(Directory.GetFiles(folder).Single()))
+            ' The file takes the dialog's file type.
+            Assert.Equal({"form" & vbTab & "n", "casa" & vbTab & "12", "mare" & vbTab & "7"}, File.ReadAllLines(Path.Combine(folder, "corpus.txt")))
             Directory.Delete(folder, True)
         End Sub
 
