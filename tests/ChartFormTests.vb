@@ -131,7 +131,6 @@ Namespace GalleFen.Tests
                 form.RefreshTimer.Enabled = False
                 Assert.Equal(200, form.RefreshTimer.Interval)
                 Assert.Single(shown)
-
             End Using
         End Sub
 

@@ -214,6 +214,7 @@ Namespace GalleFen.Tests
                 Assert.False(form.GetShowMoreButton.Visible)
                 form.Close()
             End Using
+            AppState.CategoryName = Nothing
         End Sub
 
         ''' <summary>The corpus dialog's limits hold at their bounds: keyword criterion 0 from 50 texts and 1 up to 500, the
