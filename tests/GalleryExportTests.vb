@@ -334,7 +334,11 @@ Namespace GalleFen.Tests
                 form.ItemsView.Items.Add("x = 1").Checked = True
                 AppState.ItemCheckEnabled = True
                 form.GetRadioSlot04.Checked = True
+                form.ThemeComboBox.Items.Add("theme") : form.ThemeComboBox.SelectedIndex = 0 : AppState.ekz(2) = "earlier"
                 Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, GetType(GalleryForm), "OnListItemChecked", form.ItemsView, Nothing)).StackTrace)
+                ' The count reads the theme's table (ekz(2)) under the checked filter (ekz(3)).
+                Assert.Equal("SELECT *" & vbCr & " FROM theme" & vbCr & " WHERE x = 1", AppState.ProbePath)
+                AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty : AppState.ekz(10) = String.Empty
             End Using
         End Sub
 
