@@ -643,6 +643,9 @@ Namespace GalleFen.Tests
                     ' Nor does a row click over the tables ChartForm.22 builds (first header 858417779).
                     form.GridView.Columns(0).HeaderCell.Value = StringTable2.GetString(858417779)
                     Assert.Empty(ShownBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0))))
+                    ' Over the comparison tables (first header 858716596) a row click writes the row's comparison report, which reads its items' table from the server.
+                    form.GridView.Columns(0).HeaderCell.Value = StringTable2.GetString(858716596)
+                    Assert.Contains("ExportReport", FailureWithoutServer(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(0, 0))).StackTrace)
                 End Using
             Finally
                 Threading.Thread.CurrentThread.CurrentCulture = culture

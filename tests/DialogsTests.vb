@@ -476,13 +476,24 @@ Namespace GalleFen.Tests
                 AppState.emn = 3
                 Dim form As New OptionsDialog2()
                 form.ComboInput.Items.Add("AGE") : form.ComboInput.SelectedIndex = 0
+                ' In this mode picking the whole set gives no warning, even with option 13 at 3.
+                AppState.NumericOptions(13) = 3
+                Assert.Empty(ShownBy(Sub() form._Option1_0.Checked = True))
                 form._Option1_1.Checked = True
                 ClickOn(form.TastoAbilita)
                 Assert.Equal("AGE", AppState.ekz(19))
                 Assert.Equal(2, CInt(AppState.ReadMode))
                 Assert.True(form.IsDisposed)
+                ' The fifth mode (emn 5, ReadMode not 544) hands the entry on the same way.
+                AppState.emn = 5 : AppState.ReadMode = 0 : AppState.ekz(19) = String.Empty
+                form = New OptionsDialog2()
+                form.ComboInput.Items.Add("AGE") : form.ComboInput.SelectedIndex = 0
+                ClickOn(form.TastoAbilita)
+                Assert.Equal("AGE", AppState.ekz(19))
+                Assert.Equal(2, CInt(AppState.ReadMode))
             Finally
                 AppState.emn = mode : AppState.LabelOutput = 0 : AppState.ReadMode = 0 : AppState.ekz(19) = String.Empty
+                AppState.NumericOptions(13) = 0
             End Try
         End Sub
 

@@ -681,17 +681,19 @@ Namespace GalleFen.Tests
                 form.ResultsGrid.Rows.Add("alpha", "2.5", "-3")
                 form.NextButton.Enabled = False
                 AppState.ReadMode = 0 : AppState.PointCount = 0
-                Dim points As Integer = -1, label As String = Nothing, first As Double, title As String = Nothing
+                Dim points As Integer = -1, label As String = Nothing, first As Double, last As Double, title As String = Nothing
                 ReadChartOpenedBy(Sub() Run(form, "OnGridCellClick", form.ResultsGrid, New DataGridViewCellEventArgs(0, 0)),
                                   Sub(chart)
                                       title = chart.GetPegoControl().PeString.MainTitle
                                       points = chart.GetPegoControl().PeData.Points
                                       label = chart.GetPegoControl().PeString.PointLabels(1)
                                       first = chart.GetPegoControl().PeData.Y(0, 0)
+                                      last = chart.GetPegoControl().PeData.Y(0, 1)
                                   End Sub)
                 Assert.Equal(2, points)
                 Assert.Equal("b", label)
                 Assert.Equal(2.5, first, 3)
+                Assert.Equal(-3, last, 3)   ' the last value column's cell is charted too
                 Assert.Equal("ALPHA", title)   ' the row's word
                 Assert.Equal(String.Empty, AppState.RowValues(1))   ' the row's values are cleared once the chart window closes
                 Assert.Equal(String.Empty, AppState.ColumnNames(1))   ' and its column names

@@ -155,6 +155,9 @@ Namespace GalleFen.Tests
                 form.AxisComboBox.Text = "0" : form.LegendComboBox.Text = "2"
                 shown = ShownBy(Sub() form.RefreshGraph())
                 Assert.Single(shown)
+                ' A second axis of 1 is taken: the graph goes on to read its tables.
+                form.AxisComboBox.Text = "2" : form.LegendComboBox.Text = "1"
+                Assert.Contains("RefreshGraph", FailureWithoutServer(Sub() form.RefreshGraph()).StackTrace)
             End Using
         End Sub
 
@@ -212,6 +215,8 @@ Namespace GalleFen.Tests
                 Assert.False(form.TimeLabel.Visible Or form.DetailsCaptionLabel.Visible)
                 ' Categories already edited under selection type 1 leave the show-more panel closed.
                 Assert.False(form.GetShowMoreButton.Visible)
+                ' A second load, under the language 1 now stored, keeps it.
+                Invoke(form, "OnLoad", EventArgs.Empty) : Assert.Equal(1, AppState.LanguageId)
                 form.Close()
             End Using
             AppState.CategoryName = Nothing
@@ -1307,15 +1312,16 @@ Namespace GalleFen.Tests
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
                     Assert.Equal(0, AppState.ChartVarCount)   ' and of their count
                     form.FilterComboBox.Items.Add(AppState.Messages(5)) : form.FilterComboBox.SelectedIndex = 1
-                    first = -1 : points = -1
+                    first = -1 : points = -1 : last = -1
                     ReadChartOpenedBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart)
                                           points = chart.GetPegoControl().PeData.Points
                                           first = chart.GetPegoControl().PeData.Y(0, 0)
+                                          last = chart.GetPegoControl().PeData.Y(0, 1)
                                       End Sub)
                     ' The word column (0) names the row, it is not one of its values.
                     Assert.Equal(2, points)
-                    Assert.Equal(2.5, first, 3)
+                    Assert.Equal(2.5, first, 3) : Assert.Equal(-3, last, 3)   ' the last column's value too
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
                     Assert.Equal(0, AppState.ChartVarCount)
                     ' A record with no name opens no chart.
@@ -1464,7 +1470,10 @@ Namespace GalleFen.Tests
             Dim form As MainForm10 = ShownAssociations()
             Dim viewMode As Integer = AppState.ViewMode, ready As Boolean = AppState.ComboReady, mode As Integer = AppState.emn, eky As Boolean = AppState.eky
             Try
-                Assert.Contains("RefreshView", FailureWithoutServer(Sub() Invoke(form, "RefreshView")).StackTrace)
+                ' Its load, for the second option (ReportType 3), refreshes the view (RefreshView), which meets the missing server.
+                AppState.ReportType = 3
+                Assert.Contains("RefreshView", FailureWithoutServer(Sub() Invoke(form, "HandleFormLoad", form, EventArgs.Empty)).StackTrace)
+                AppState.ReportType = 0 : AppState.emn = mode
                 Assert.Equal(AppState.Messages(1016), form.SortGroup.Text)
                 ' The sort list's first entries are the _labels(1) and _labels(13) ones its picks and its painter compare with.
                 Dim labels = DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())
@@ -1477,8 +1486,9 @@ Namespace GalleFen.Tests
                 Assert.Contains("LoadAnalysis", PickFailure(form.SortCombo, labels(3)).StackTrace)
                 ' Its word-grid entry _labels(4) (858427400 in the first language) fills the word grid (RefreshGridAndSelect).
                 Assert.Contains("RefreshGridAndSelect", PickFailure(form.SortCombo, UCase(StringTable2.GetString(858427400))).StackTrace)
-                form.SortCombo.SelectedIndex = 0
+                form.SortCombo.SelectedIndex = 0 : form.RecordsGrid.Dock = DockStyle.None
                 Assert.Contains("FormTabTables", ShownBy(Sub() Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty))))
+                Assert.Equal(DockStyle.None, form.RecordsGrid.Dock)   ' unlike the other entries, it leaves the grid's docking as it was
                 ' Its bibliography entries _labels(10) and _labels(7) (858427792 in the first language), picked in the third mode's
                 ' category list, first ask for the active bibliography (erq).
                 AppState.emn = 3 : AppState.eky = True
@@ -1487,7 +1497,7 @@ Namespace GalleFen.Tests
                 ' Its occurrence-charts entry _labels(11) (858427507 in the first language) first asks for its table (gle).
                 Assert.Contains("AppState.gle", PickFailure(form.CategoryCombo, UCase(StringTable2.GetString(858427507))).StackTrace)
             Finally
-                AppState.ViewMode = viewMode : AppState.ComboReady = ready : AppState.emn = mode : AppState.eky = eky : FormHost.Current.ProgressWindow.Close()
+                AppState.ViewMode = viewMode : AppState.ComboReady = ready : AppState.emn = mode : AppState.eky = eky : AppState.ReportType = 0 : FormHost.Current.ProgressWindow.Close()
                 form.Dispose()
             End Try
         End Sub
