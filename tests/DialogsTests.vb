@@ -312,17 +312,23 @@ Namespace GalleFen.Tests
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
             ' An unregistered copy whose corpus is named like a known kind (the last one here, after every other kind is tried).
             Dim path As String = AppState.FilePath, unregistered As Boolean = AppState.HasError
+            Dim validation As Short = AppState.ValidationCode, profile As String = AppState.ProfileName
             AppState.HasError = True : AppState.FilePath = "corpus" & StringTable2.GetString(857909721)
             Using form As New MainForm6()
                 Try
                     Assert.Contains("MainForm6.OnFormLoad", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
+                    ' The load's check (VerifyInstallation) takes the file as that kind.
+                    Assert.Equal(UCase(StringTable2.GetString(857909721)), AppState.Tokens(3))
+                    ' The check tries the first kind too: a corpus named like it passes as that kind.
+                    AppState.ProfileName = String.Empty
+                    Assert.True(AppState.MatchFileKind("corpus" & StringTable2.GetString(858746264)))
+                    Assert.Equal(UCase(StringTable2.GetString(858746264)), AppState.Tokens(3))
                 Finally
-                    AppState.FilePath = path : AppState.HasError = unregistered
+                    AppState.FilePath = path : AppState.HasError = unregistered : AppState.ValidationCode = validation : AppState.ProfileName = profile
                 End Try
-                ' The load clears the lemma count before it reads the tables.
+                ' The load clears the form and lemma counts before it reads the tables.
+                Assert.Equal("0", CType(GetType(MainForm6).GetMethod("GetFormCountBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), TextBox).Text)
                 Assert.Equal("0", CType(GetType(MainForm6).GetMethod("GetLemmaCountBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), TextBox).Text)
-                ' The load's check (VerifyInstallation) takes the file as that kind.
-                Assert.Equal(UCase(StringTable2.GetString(857909721)), AppState.Tokens(3))
                 ' The stopped load leaves the window invisible and the topic count at its lowest value.
                 Assert.Equal(0.0, form.Opacity)
                 ' A resize before the load has finished (FormReady still off) keeps it invisible.
@@ -491,6 +497,12 @@ Namespace GalleFen.Tests
                 ClickOn(form.TastoAbilita)
                 Assert.Equal("AGE", AppState.ekz(19))
                 Assert.Equal(2, CInt(AppState.ReadMode))
+                ' With ReadMode 544 the fifth mode answers 1 for the chosen entry instead.
+                AppState.ReadMode = 544
+                form = New OptionsDialog2()
+                form.ComboInput.Items.Add("AGE") : form.ComboInput.SelectedIndex = 0
+                ClickOn(form.TastoAbilita)
+                Assert.Equal(1, CInt(AppState.ReadMode))
             Finally
                 AppState.emn = mode : AppState.LabelOutput = 0 : AppState.ReadMode = 0 : AppState.ekz(19) = String.Empty
                 AppState.NumericOptions(13) = 0

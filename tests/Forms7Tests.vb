@@ -152,6 +152,24 @@ Namespace GalleFen.Tests
             builder.Close()
         End Sub
 
+        ''' <summary>Texts unticked while the export waits at its loop's DoEvents (the 3001st row) are not written, and an
+        ''' export that so writes no text at all is reported as failed in the output box.</summary>
+        <Fact>
+        Public Sub AnExportThatWritesNoTextIsReported()
+            AppState.MaxModalities = 50
+            Dim builder As FormBuilder = BuilderOf({"City,Text"}.Concat(Enumerable.Range(1, 3002).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text number " & i)).ToArray())
+            SetRoles(builder, VariableRole)
+            AppState._setupCompleted = True : AppState.HasError = True
+            For i As Integer = 0 To 2999 : builder.gvExcel.Rows(i).Cells(0).Value = Nothing : Next
+            builder.BeginInvoke(New MethodInvoker(Sub()
+                                                      builder.gvExcel.Rows(3000).Cells(0).Value = Nothing
+                                                      builder.gvExcel.Rows(3001).Cells(0).Value = Nothing
+                                                  End Sub))
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.Contains("858276339", builder.txtOutput.Text)
+            builder.Close()
+        End Sub
+
         ''' <summary>The CSV written beside the corpus quotes a variable's name or value holding its separator, as it
         ''' quotes such a text, so every row keeps as many fields as the header; with text numbering off the header
         ''' names each variable once, and a tab in a text becomes a space. A text of 30000 characters, the longest the CSV takes, keeps it; one of 30001 turns it off.
@@ -256,6 +274,8 @@ Namespace GalleFen.Tests
             ShownBy(Sub() CType(Member(manager, "btnApplyChanges"), Button).PerformClick())
             ' Every row keeps a tick through the apply, the last one too (the export leaves out a row whose tick is empty).
             Assert.All(builder.gvExcel.Rows.Cast(Of DataGridViewRow)(), Sub(row) Assert.NotNull(row.Cells(0).Value))
+            ' The tick column comes back first.
+            Assert.IsType(Of DataGridViewCheckBoxColumn)(builder.gvExcel.Columns(0))
             Assert.Contains("Region", builder.lbVars.Items.Cast(Of String)())
             Assert.Equal(4, builder.gvSelCols.ColumnCount)
             Assert.Equal(VariableRole, builder.gvSelCols.Rows(0).Cells(3).Value)
@@ -669,6 +689,9 @@ Namespace GalleFen.Tests
                 Assert.Equal(Color.FromArgb(217, 247, 247), grid.Rows(1).Cells(2).Style.BackColor)
                 Assert.True(grid.Rows(0).Cells(1).Style.BackColor.IsEmpty)
                 Assert.True(grid.Rows(1).Cells(1).Style.BackColor.IsEmpty)
+                ' Scores bunched at the top (0, 10, 10, 6): the bands still start from the lowest score, so 6, at 6/10 of the range, lies in band 5.
+                grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 6}})
+                Assert.Equal(Color.DeepSkyBlue, grid.Rows(1).Cells(2).Style.BackColor)
             End Using
         End Sub
 
@@ -1328,6 +1351,9 @@ Namespace GalleFen.Tests
             File.WriteAllText(path, "#" & vbLf & "#### *Region_North" & vbLf)
             Assert.Equal({"857890921"}, ShownBy(Sub() Run(manager, "LoadSchemeFromText", path)))
             Assert.Equal({"Sex"}, CType(Member(manager, "lbVarsManager"), ListBox).Items.Cast(Of String)())
+            ' A tag line as long as the cut is read (it names no variable) with no message.
+            File.WriteAllText(path, "#####" & vbLf)
+            Assert.Empty(ShownBy(Sub() Run(manager, "LoadSchemeFromText", path)))
             manager.Close()
             builder.Close()
         End Sub

@@ -677,8 +677,12 @@ Namespace GalleFen.Tests
                     Assert.False(form.ItemsView.Items(0).Checked)
                     Assert.True(AppState.ItemCheckEnabled)
                     Assert.Equal(3, AppState.SelectionLevel)
+                    ' With the export button off it keeps the level too while a first word is still picked.
+                    form.CancelButton.Enabled = False : AppState.Tokens(1) = "alpha"
+                    Run(form.OkButton, GetType(Control), "OnClick", EventArgs.Empty)
+                    Assert.Equal(3, AppState.SelectionLevel)
                 Finally
-                    AppState.SelectionLevel = 0
+                    AppState.SelectionLevel = 0 : AppState.Tokens(1) = String.Empty
                 End Try
             End Using
         End Sub

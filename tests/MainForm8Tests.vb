@@ -580,10 +580,13 @@ Namespace GalleFen.Tests
         Public Sub GraphAndConcordanceItemsOpenTheirWindowsAndPutTheModeBack()
             Using form As MainForm8 = NewMainForm(1)
                 ClickOn(form.GetLabMenu1Button)
+                Dim titles As New List(Of String)
                 For Each pair In {Tuple.Create(form.TopMenu2Item4, "AddEntryDialog"), Tuple.Create(form.TopMenu2Item6, "FormSegmenter"), Tuple.Create(form.GetMenuItem05, "ConfigForm")}
-                    Assert.Contains(pair.Item2, OpenedBy(Sub() pair.Item1.PerformClick()))
+                    Assert.Contains(pair.Item2, OpenedBy(Sub() pair.Item1.PerformClick(), Sub(f) If TypeOf f Is AddEntryDialog Then titles.Add(AppState.ekz(20))))
                     Assert.Equal(1, CInt(AppState.FormNumber))
                 Next
+                ' The entry dialog is asked with its mode in ekz(20) while it is open.
+                Assert.Equal({StringTable2.GetString(858362280)}, titles)
             End Using
         End Sub
 

@@ -87,6 +87,7 @@ Namespace GalleFen.Tests
                                               Assert.Equal({AppState.Messages(266), AppState.Messages(1223)}, form.SeriesComboBox.Items.Cast(Of String)())   ' items, then indicators (ModeListBox)
                                               AppState.p_Flag_Mode_ALT = 1 : AppState.p_Flag_T_Format_ON = 10 : AppState.ekz(11) = StringTable2.GetString(858391274)
                                               AppState.F_Polarity = 1 : AppState.F_Focal_Length_POS = 3 : AppState.F_Focal_Length_NEG = 2
+                                              form.ExportFormatComboBox.Items.Add("old")   ' emptied by the load before it reads the tables
                                               Try
                                                   Assert.Contains("HandleFormLoad", FailureWithoutServer(Sub() Invoke(form, "OnLoad", EventArgs.Empty)).StackTrace)
                                               Finally
@@ -94,6 +95,7 @@ Namespace GalleFen.Tests
                                                   AppState.F_Polarity = 0 : AppState.F_Focal_Length_POS = 0 : AppState.F_Focal_Length_NEG = 0
                                               End Try
                                               Assert.True(form.TertiaryButton.Enabled)   ' in the documents mode (ekz(11)) the tertiary button is on
+                                              Assert.Empty(form.ExportFormatComboBox.Items)
                                               Assert.Equal({"1", "2", "3"}, form.SelectionComboBox.Items.Cast(Of String)())   ' the levels of the positive polarity's focal length
                                               Assert.Equal(" 1", form.SelectionComboBox.Text)   ' the first level is picked, as Str writes it (leading space)
                                               Assert.Equal({AppState.Messages(266)}, form.SeriesComboBox.Items.Cast(Of String)())
@@ -179,6 +181,7 @@ Namespace GalleFen.Tests
             FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 3, True))
             AppState.elp = 0
             Assert.Equal(AppState.epu(0, 0), AppState.epu(0, 1), 6) : Assert.Equal(AppState.epu(0, 0), AppState.epu(0, 2), 6)
+            Assert.NotEqual(0.0, AppState.epu(0, 0))   ' and are not 0: a group's only value counts in its own length, so it is scaled to 1, not divided by 0
             Using form As New MainForm()
                 form.AxisComboBox.Text = " 1" : form.LegendComboBox.Text = " 2"
                 AppState.[end] = Nothing
@@ -664,11 +667,12 @@ Namespace GalleFen.Tests
             Dim form As MainForm10 = ShownAssociations()
             Try
                 AppState.ekz(20) = "earlier item" : AppState.ekz(4) = "word"
+                AppState.ekz(2) = "doc2"   ' a second file name alone (ekz(1) empty) leaves the title on the chosen item
                 Assert.Contains("TableExists", ThirdModeItemFailure(form, 6).StackTrace)
                 Assert.Equal(String.Empty, AppState.ekz(20))   ' the options do not show an item an earlier step left
                 Assert.EndsWith(StringTable2.GetString(858458087) & "word", AppState.ReportTitle)   ' their title names the chosen item ekz(4)
             Finally
-                AppState.ekz(4) = String.Empty
+                AppState.ekz(4) = String.Empty : AppState.ekz(2) = String.Empty
                 form.Dispose()
             End Try
         End Sub
@@ -695,6 +699,7 @@ Namespace GalleFen.Tests
                             DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(15) = "MAP"
                             form.CategoryCombo.Items.Add("MAP") : form.CategoryCombo.Text = "MAP"
                             Assert.Null(Record.Exception(raise))
+                            form.CategoryCombo.SelectedIndex = -1 : Assert.Null(Record.Exception(raise))   ' with no category picked a double click draws nothing
                             form.CategoryCombo.Text = UCase(AppState.Messages(796))
                             AppState.emn = 0
                             Assert.Matches("RenderChart[\s\S]*OnTitleEdit", FailureWithoutServer(raise).StackTrace)
@@ -1432,6 +1437,8 @@ Namespace GalleFen.Tests
                 Assert.Null(Record.Exception(Sub() shown = ShownBy(Sub() ChooseMenu(form.PrimaryChart, 1, 1))))
                 Assert.Equal({"InputDialog"}, shown)
                 ' Confirmed (OK), its 622 is used up and the file's contexts are plotted (BuildPlot, which reads the server).
+                ' It is so even when an earlier edit in MainForm10.30's mode left that mode in ekz(8) (where OK answers 623): the menu puts its own.
+                AppState.ekz(8) = StringTable2.GetString(858485440)
                 Using ok As New Timer With {.Interval = 100}
                     AddHandler ok.Tick, Sub() Application.OpenForms.OfType(Of InputDialog)().Where(Function(d) d.Modal).ToList().ForEach(Sub(d) d.OkButton.PerformClick())
                     ok.Start()
@@ -1486,6 +1493,8 @@ Namespace GalleFen.Tests
                 Assert.Contains("LoadAnalysis", PickFailure(form.SortCombo, labels(3)).StackTrace)
                 ' Its word-grid entry _labels(4) (858427400 in the first language) fills the word grid (RefreshGridAndSelect).
                 Assert.Contains("RefreshGridAndSelect", PickFailure(form.SortCombo, UCase(StringTable2.GetString(858427400))).StackTrace)
+                ' Its report entry _labels(12) (858427438 in the first language) builds the per-document table (RunReportQuery).
+                Assert.Contains("RunReportQuery", PickFailure(form.SortCombo, UCase(StringTable2.GetString(858427438))).StackTrace)
                 form.SortCombo.SelectedIndex = 0 : form.RecordsGrid.Dock = DockStyle.None
                 Assert.Contains("FormTabTables", ShownBy(Sub() Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty))))
                 Assert.Equal(DockStyle.None, form.RecordsGrid.Dock)   ' unlike the other entries, it leaves the grid's docking as it was
@@ -1496,6 +1505,10 @@ Namespace GalleFen.Tests
                 Assert.Contains("AppState.erq", PickFailure(form.CategoryCombo, UCase(StringTable2.GetString(858427792))).StackTrace)
                 ' Its occurrence-charts entry _labels(11) (858427507 in the first language) first asks for its table (gle).
                 Assert.Contains("AppState.gle", PickFailure(form.CategoryCombo, UCase(StringTable2.GetString(858427507))).StackTrace)
+                ' Its map entry _labels(15) (858428682, the first four letters of Messages(796), 858428696, those of (890), 858397353)
+                ' drops the map's table first, as the map entry 858425909 does.
+                Assert.Contains("DropTable", PickFailure(form.CategoryCombo, StringTable2.GetString(858428682) & Strings.Left(AppState.Messages(796), 4) & StringTable2.GetString(858428696) &
+                                                                             Strings.Left(AppState.Messages(890), 4) & StringTable2.GetString(858397353)).StackTrace)
             Finally
                 AppState.ViewMode = viewMode : AppState.ComboReady = ready : AppState.emn = mode : AppState.eky = eky : AppState.ReportType = 0 : FormHost.Current.ProgressWindow.Close()
                 form.Dispose()

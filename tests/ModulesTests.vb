@@ -35,6 +35,7 @@ Public Class ModulesTests
         ' 20/31 (11/24)^3 (9/24)^2 (2/24) against 11/31 (1/15)^3 (2/15)^2 (2/15), rescaled to sum 1.
         Assert.Equal(0.99966, weights(1), 4)
         Assert.Equal(0.00034, weights(2), 4)
+        Assert.Equal(0, CInt(AppState.ReadMode))   ' the mode set for the count transform is put back to 0
         ' A long text (1,200 tokens), whose plain product would underflow to 0 for both classes.
         For Each row As DataRow In table.Rows
             row("text") = CInt(row("text")) * 200
@@ -552,6 +553,11 @@ Public Class ModulesTests
         MatrixAnalysis.OptimizeLayout(2, 1, pair, onAxis, "viewclu")
         Assert.Equal(New Single() {1.5F, 2.5F}, New Single() {onAxis(1, 1), onAxis(2, 1)})
         Assert.Equal(0.0, AppState.LayoutStress)
+        ' The report starts with the first sweep's stress: rows 0.1 apart, brought from 1 to about 0.284 apart, give
+        ' (0.284 - 0.1)² / 0.1 over the total 0.1, about 3.38.
+        pair(2, 1) = 0.1F
+        MatrixAnalysis.OptimizeLayout(2, 1, pair, onAxis, "viewclu")
+        Assert.StartsWith(StringTable2.getLabel(858391109) & StringTable2.getLabel(857961784) & Format(3.3835, StringTable2.getLabel(858393088)) & StringTable2.getLabel(858391109), AppState.CsvBuffer)
     End Sub
 
     <Fact>

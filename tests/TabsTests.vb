@@ -251,6 +251,7 @@ Namespace GalleFen.Tests
             Dim folder As String = Path.Combine(Path.GetTempPath(), "tabs-" & Guid.NewGuid().ToString("N"))
             Directory.CreateDirectory(folder)
             AppState.DefaultExportFolder = folder
+            AppState.alfa(449) = "sentences"   ' the export mode, told apart from the other slots' values
             AppState.ekz(12) = AppState.alfa(449)
             AppState.ProfileName = "corpus"
             AppState.alfa(97) = "text|*.txt" : AppState.alfa(98) = "Save the table"   ' the dialog's file type and title
@@ -263,7 +264,7 @@ Namespace GalleFen.Tests
 
                 form.GetPulsanteMenu01().PerformClick()
             End Using
-            AppState.alfa(97) = Nothing : AppState.alfa(98) = Nothing
+            AppState.alfa(97) = Nothing : AppState.alfa(98) = Nothing : AppState.alfa(449) = Nothing
 
             ' The file takes the dialog's file type.
             Assert.Equal({"form" & vbTab & "n", "casa" & vbTab & "12", "mare" & vbTab & "7"}, File.ReadAllLines(Path.Combine(folder, "corpus.txt")))
@@ -410,6 +411,7 @@ Namespace GalleFen.Tests
             AppState.ekz(12) = StringTable2.GetString(858380341)
             AppState.Limits(17) = 0
             Dim locked As Boolean = AppState._isLocked, tabKey As Integer = AppState.Limits(9), windowMode As Integer = AppState.emn
+            Dim savedKind As String = AppState.ekz(6)
             Try
                 AppState._isLocked = True
                 For Each tab As Integer In {0, 2}
@@ -419,6 +421,13 @@ Namespace GalleFen.Tests
                         Assert.Equal(tab, form.GetTabControl1().SelectedIndex)
                     End Using
                 Next
+                ' With ekz(6) at 858380334 and Limits(9) 1 it loads them on the third tab.
+                AppState.Limits(9) = 1 : AppState.ekz(6) = StringTable2.GetString(858380334)
+                Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                    FailureWithoutServer(Sub() Raise(form, "OnFormLoad", form, EventArgs.Empty))
+                    Assert.Equal(2, form.GetTabControl1().SelectedIndex)
+                End Using
+                AppState.ekz(6) = savedKind
                 ' In MainForm10's third mode (emn 3) it loads no results table, and so opens without the database.
                 AppState.emn = 3
                 Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
@@ -426,7 +435,7 @@ Namespace GalleFen.Tests
                     Assert.True(form.Visible)
                 End Using
             Finally
-                AppState._isLocked = locked : AppState.Limits(9) = tabKey : AppState.emn = windowMode
+                AppState._isLocked = locked : AppState.Limits(9) = tabKey : AppState.emn = windowMode : AppState.ekz(6) = savedKind
             End Try
         End Sub
 
