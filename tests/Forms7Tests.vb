@@ -136,11 +136,13 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The working notice's stop button (frmWorking) stops the export at its next row: the 3001st row reaches the
-        ''' loop's DoEvents, where the click waits, so the corpus keeps the 3000 texts written before it and the notice closes.</summary>
+        ''' loop's DoEvents, where the click waits, so the corpus keeps the 3000 texts written before it and the notice closes.
+        ''' Texts unticked while the export waits there are not written, and an export that so writes no text at all is
+        ''' reported as failed in the output box.</summary>
         <Fact>
         Public Sub WorkingNoticeStopButtonStopsTheExport()
             AppState.MaxModalities = 50
-            Dim builder As FormBuilder = BuilderOf({"City,Text"}.Concat(Enumerable.Range(1, 3001).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text number " & i)).ToArray())
+            Dim builder As FormBuilder = BuilderOf({"City,Text"}.Concat(Enumerable.Range(1, 3002).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text number " & i)).ToArray())
             SetRoles(builder, VariableRole)
             AppState._setupCompleted = True : AppState.HasError = True
             builder.BeginInvoke(New MethodInvoker(Sub() Application.OpenForms.OfType(Of frmWorking)().Single().StopButton.PerformClick()))
@@ -149,17 +151,6 @@ Namespace GalleFen.Tests
             Assert.Equal(3000, written.Split({"858279931"}, StringSplitOptions.RemoveEmptyEntries).Length)
             Assert.Empty(Application.OpenForms.OfType(Of frmWorking)())
             Assert.True(builder.btnExportExcel.Enabled)
-            builder.Close()
-        End Sub
-
-        ''' <summary>Texts unticked while the export waits at its loop's DoEvents (the 3001st row) are not written, and an
-        ''' export that so writes no text at all is reported as failed in the output box.</summary>
-        <Fact>
-        Public Sub AnExportThatWritesNoTextIsReported()
-            AppState.MaxModalities = 50
-            Dim builder As FormBuilder = BuilderOf({"City,Text"}.Concat(Enumerable.Range(1, 3002).Select(Function(i) If(i Mod 2 = 0, "M", "F") & ",text number " & i)).ToArray())
-            SetRoles(builder, VariableRole)
-            AppState._setupCompleted = True : AppState.HasError = True
             For i As Integer = 0 To 2999 : builder.gvExcel.Rows(i).Cells(0).Value = Nothing : Next
             builder.BeginInvoke(New MethodInvoker(Sub()
                                                       builder.gvExcel.Rows(3000).Cells(0).Value = Nothing
