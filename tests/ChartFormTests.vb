@@ -92,6 +92,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.ForeColor)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 1))
                 Assert.Equal(Str(1), form.GraphMenu.PeAnnotation.Table.Text(2, 1))   ' the first category's count is written in its table
+                Assert.Equal("Change To A:", form.GraphMenu.PeAnnotation.Table.Text(1, 1))   ' only the first category's caption begins the row's text
                 Assert.Equal(2, CInt(Field(form, "MatchCount")))   ' a document with a height and an offset is counted as a match, once for each of its two passes
                 ' Over 20 categories only the document table is written: its first cell is black too. The second
                 ' document's move back to A goes in the chart's first column.
@@ -100,6 +101,7 @@ Namespace GalleFen.Tests
                 Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 0))
                 Assert.Equal(1.0, CDbl(form.GraphMenu.PeData.Y(1, 0)))
+                Assert.Equal(1, form.GraphMenu.PeAnnotation.Table.Columns)   ' no table of categories is built
                 AppState.ClusterCount = 2
             End Using
         End Sub
@@ -409,6 +411,7 @@ Namespace GalleFen.Tests
                 Assert.Equal({1S, 1S}, DirectCast(Field(form, "Markers"), Short()).Skip(1))   ' on B, the second category
                 Assert.Equal(3, form.GraphControl.PeAnnotation.Table.Columns)   ' the count table: a caption column and one per category
                 Assert.Equal(Str(1), form.GraphControl.PeAnnotation.Table.Text(2, 1))   ' the first category's count is written in it
+                Assert.Equal("Change To A:", form.GraphControl.PeAnnotation.Table.Text(1, 1))   ' only the first category's caption begins the row's text
                 ' Over 20 categories only the one-column document table is written.
                 DirectCast(Field(form, "Codes"), String())(4) = "A"
                 SetField(form, "Limit", 4)
@@ -636,6 +639,7 @@ Namespace GalleFen.Tests
                     Assert.Equal(-3.0, last, 3)   ' the row's last column too
                     Assert.Equal("a", label)
                     Assert.Equal(0, AppState.elp)   ' the row's column count is cleared once the chart window closes
+                    Assert.Equal(String.Empty, AppState.emw(1))   ' and so is the first column's name
                     ' A click on a value cell (column 1) does not chart the row: it asks whether to export the row's documents for that cell.
                     Assert.Contains("ALPHA", Assert.Single(ShownBy(Sub() Raise(form, "GridCellClick", form.GridView, New DataGridViewCellEventArgs(1, 0)))))
                     ' A click on the column header (row -1) opens nothing.

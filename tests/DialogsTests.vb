@@ -510,7 +510,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>In MainForm10's third mode (emn 3) the dialog's list offers the distinct values of the map's field,
-        ''' read from the server on load (no server here: the failure names GetDistinctValues), not row numbers.</summary>
+        ''' read from the server on load (no server here: the failure names GetDistinctValues), not row numbers; in another
+        ''' mode the map's action code (elp 332) left behind neither reads the server nor changes the dialog.</summary>
         <Fact>
         Public Sub OutputChoiceInTheThirdModeListsTheFieldValuesFromTheServer()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -522,8 +523,15 @@ Namespace GalleFen.Tests
                 Using form As New OptionsDialog2()
                     Assert.Contains("GetDistinctValues", WindowFailureWithoutServer(Sub() form.Show()).StackTrace)
                 End Using
+                ' In another mode (emn 4) the third mode's action code 332 left behind reads nothing: row numbers are listed.
+                AppState.emn = 4 : AppState.LabelOutput = 332
+                Using form As New OptionsDialog2()
+                    Assert.Empty(ShownBy(Sub() form.Show()))
+                    Assert.Equal(5, form.ComboInput.Items.Count)
+                    Assert.Equal(StringTable2.GetString(858419389), form.Text)
+                End Using
             Finally
-                AppState.emn = mode : AppState.ProbePath = probe
+                AppState.emn = mode : AppState.ProbePath = probe : AppState.LabelOutput = 0
             End Try
         End Sub
 

@@ -1449,7 +1449,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The manager draws its variables in its legend's colours: a variable of the builder's file white, a
-        ''' variable added in the manager yellow.</summary>
+        ''' variable added in the manager yellow, and so the only (blank) entry of the new variable's value list.</summary>
         <Fact>
         Public Sub VariableManagerDrawsFileAndNewVariablesInTheLegendColours()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
@@ -1464,6 +1464,11 @@ Namespace GalleFen.Tests
                 End Using
             Next
             Assert.Equal({Color.White.ToArgb(), Color.Yellow.ToArgb()}, colours.ToArray())
+            Dim values As ListBox = CType(Member(manager, "lbModesManager"), ListBox)
+            Using picture As New Bitmap(200, 20), drawing As Graphics = Graphics.FromImage(picture)
+                Run(values, "OnDrawItem", New DrawItemEventArgs(drawing, values.Font, New Rectangle(0, 0, 200, 20), 0, DrawItemState.None))
+                Assert.Equal(Color.Yellow.ToArgb(), picture.GetPixel(199, 19).ToArgb())
+            End Using
             manager.Close()
             builder.Close()
         End Sub

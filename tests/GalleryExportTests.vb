@@ -266,14 +266,17 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>With every word of the list checked, the last one included, the confirm button recomputes the whole
-        ''' grid (RefreshGrid, which with no server here fails at its first reader) without asking for a subset.</summary>
+        ''' grid (RefreshGrid, which with no server here fails at its first reader) without asking for a subset, the read mode
+        ''' an earlier subset's answer left set back to 0 first.</summary>
         <Fact>
         Public Sub ConfirmWithEveryWordCheckedRecomputesTheWholeGrid()
             Using form As New GalleryForm()
                 Dim table As DataTable = WordTable(form, {"alpha", "beta", "gamma"})
                 table.Rows.Add("alpha", 1, 2, 3)
                 form.DataGrid.DataSource = table
+                AppState.ReadMode = 2   ' as an earlier subset's answer leaves it
                 Assert.Contains("RefreshGrid", FailureWithoutServer(Sub() Run(ConfirmButton(form), GetType(Control), "OnClick", EventArgs.Empty)).StackTrace)
+                Assert.Equal(0S, AppState.ReadMode)   ' the whole grid clears the subset's answer first
             End Using
         End Sub
 

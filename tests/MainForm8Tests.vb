@@ -587,6 +587,7 @@ Namespace GalleFen.Tests
                 Next
                 ' The entry dialog is asked with its mode in ekz(20) while it is open.
                 Assert.Equal({StringTable2.GetString(858362280)}, titles)
+                Assert.Equal(String.Empty, AppState.ekz(20))   ' and cleared once it is closed
             End Using
         End Sub
 

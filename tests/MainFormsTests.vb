@@ -485,8 +485,8 @@ Namespace GalleFen.Tests
                 Next
                 Assert.False(form.FourthContextMenu.Items(2).Enabled)   ' the second tab turned the grid menu's third item off
                 ' A click on the fifth column's header keeps the query picked last (the fourth column's, the first), and the
-                ' first column sorted descending picks its second query.
-                For Each sortCase In {Tuple.Create(1, 4, queries(0)), Tuple.Create(0, 0, queries(1))}
+                ' first and second columns sorted descending pick their second queries.
+                For Each sortCase In {Tuple.Create(1, 4, queries(0)), Tuple.Create(0, 0, queries(1)), Tuple.Create(1, 1, queries(3))}
                     form.SecondDataGrid.DataSource = records
                     form.SecondDataGrid.Sort(form.SecondDataGrid.Columns(sortCase.Item1), System.ComponentModel.ListSortDirection.Descending)
                     Invoke(form, "SortByColumn", form.SecondDataGrid, New DataGridViewCellMouseEventArgs(sortCase.Item2, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
@@ -681,7 +681,7 @@ Namespace GalleFen.Tests
         ''' label of the map (category Messages(1309), whose labels LoadChart makes clickable) is left alone, and a double
         ''' click on a label of the contexts chart (UCase(Messages(796))) redraws it (RenderChart); in the window's first mode
         ''' (emn 0) the double click edits the title (OnTitleEdit), which redraws the contexts chart and under another category loads the label's data
-        ''' (not in view mode 3, nor any click in analysis modes 2 and 5).</summary>
+        ''' (not in view modes 2 and 3, nor any click in analysis modes 2 and 5).</summary>
         <Fact>
         Public Sub AssociationsThirdModeLabelClicksFollowTheWindowMode()
             InThirdMode(Sub(form)
@@ -707,10 +707,11 @@ Namespace GalleFen.Tests
                             ' Under another category the edit loads the clicked label's data.
                             form.CategoryCombo.Items.Add("other") : form.CategoryCombo.Text = "other"
                             Assert.Contains("LoadData", FailureWithoutServer(raise).StackTrace)
-                            ' The title edit is left alone in view mode 3, and every label click in analysis modes 2 and 5.
+                            ' The title edit is left alone in view modes 3 and 2, and every label click in analysis modes 2 and 5.
                             Dim viewMode As Integer = AppState.ViewMode, analysisMode As Integer = AppState.AnalysisMode
                             Try
                                 AppState.ViewMode = 3 : Assert.Null(Record.Exception(raise)) : AppState.ViewMode = viewMode
+                                AppState.ViewMode = 2 : Assert.Null(Record.Exception(raise)) : AppState.ViewMode = viewMode   ' and in view mode 2
                                 Assert.Equal(0, AppState.ActionCode)   ' the 88 set for the title edit is cleared once the edit returns
                                 For Each mode As Integer In {2, 5}
                                     AppState.AnalysisMode = mode : Assert.Null(Record.Exception(raise))
@@ -1430,12 +1431,13 @@ Namespace GalleFen.Tests
             Dim form As MainForm10 = ShownAssociations()
             Dim viewMode As Integer = AppState.ViewMode
             Try
-                AppState.ViewMode = 3 : AppState.ReadMode = 622
+                AppState.ViewMode = 3 : AppState.ReadMode = 622 : AppState.ekz(11) = String.Empty
                 form.CategoryCombo.Items.Add(AppState.Messages(1309)) : form.CategoryCombo.Text = AppState.Messages(1309)
                 GetType(MainForm10).GetField("_fileNames", Flags).SetValue(form, New String() {String.Empty, "doc1"})
                 Dim shown As String() = Nothing
                 Assert.Null(Record.Exception(Sub() shown = ShownBy(Sub() ChooseMenu(form.PrimaryChart, 1, 1))))
                 Assert.Equal({"InputDialog"}, shown)
+                Assert.Equal(StringTable2.GetString(858444732), AppState.ekz(11))   ' the menu names the file's details in ekz(11) for the dialog
                 ' Confirmed (OK), its 622 is used up and the file's contexts are plotted (BuildPlot, which reads the server).
                 ' It is so even when an earlier edit in MainForm10.30's mode left that mode in ekz(8) (where OK answers 623): the menu puts its own.
                 AppState.ekz(8) = StringTable2.GetString(858485440)
@@ -1445,9 +1447,12 @@ Namespace GalleFen.Tests
                     Assert.Contains("BuildPlot", FailureWithoutServer(Sub() ChooseMenu(form.PrimaryChart, 1, 1)).StackTrace)
                 End Using
                 Assert.Equal(0, AppState.ReadMode)
+                ' Its menu 2 there plots the equivalence classes (ekz(7) 858391784) with no dialog (BuildPlot, which reads the server).
+                Assert.Contains("BuildPlot", FailureWithoutServer(Sub() ChooseMenu(form.PrimaryChart, 2, 1)).StackTrace)
+                Assert.Equal(StringTable2.GetString(858391784), AppState.ekz(7))
             Finally
                 AppState.ViewMode = viewMode : AppState.ReadMode = 0 : AppState.ActionCode = 0
-                AppState.ekz(4) = String.Empty : AppState.ekz(8) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(11) = String.Empty
+                AppState.ekz(4) = String.Empty : AppState.ekz(7) = String.Empty : AppState.ekz(8) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(11) = String.Empty
                 form.Dispose()
             End Try
         End Sub

@@ -42,6 +42,10 @@ Public Class ModulesTests
         Next
         ReportBuilder.ComputeKernelWeights(table, weights, True)
         Assert.Equal(1.0, weights(1), 6)
+        ' A table with a single class gives it all the weight (its share of the counts is 1).
+        table.Columns.Remove("b")
+        ReportBuilder.ComputeKernelWeights(table, weights, True)
+        Assert.Equal(1.0, weights(1), 6)
     End Sub
 
     <Fact>
@@ -663,8 +667,13 @@ Public Class ModulesTests
         coords(1, 1) = 1 : coords(2, 1) = 2 : coords(3, 1) = 9
         coords(1, 2) = 4 : coords(2, 2) = 6 : coords(3, 2) = 8
         Dim names() As String = {"", "a", "b", "c"}
+        AppState.CsvBuffer = Nothing
         ' The centred table then goes to the database, which is not here.
         Assert.ThrowsAny(Of Exception)(Sub() MatrixAnalysis.WriteMatrixTable(3, 2, coords, names))
+        ' By then the listing's header has named axes 1 and 2 and put one column mark under each.
+        Dim label As Func(Of Integer, String) = AddressOf StringTable2.getLabel
+        Assert.EndsWith(label(858393217) & "1" & label(858393229) & label(858393217) & "2" & label(858393229) & label(858391109) &
+                        label(858393243) & label(858393968) & label(858393968) & label(858391109), AppState.CsvBuffer)
         Assert.Equal(New Single() {-1, 0, 7}, New Single() {coords(1, 1), coords(2, 1), coords(3, 1)})
         Assert.Equal(New Single() {-2, 0, 2}, New Single() {coords(1, 2), coords(2, 2), coords(3, 2)})
     End Sub
