@@ -109,6 +109,9 @@ Namespace GalleFen.Tests
                 Dim failure As Exception = Record.Exception(Sub() ShownBy(Sub() ClickOn(form.Button19)))?.InnerException
                 Assert.IsType(Of ArgumentException)(failure)
                 Assert.Contains("set_Filter", failure.StackTrace)
+                ' The file name offered is the current row's word, not its count.
+                Assert.Equal(CStr(form.DataGrid2.Rows(1).Cells(0).Value) & StringTable2.GetString(858303115),
+                             CStr(GetType(ConfigForm).GetField("_saveName", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)))
             End Using
         End Sub
 

@@ -210,6 +210,13 @@ Namespace GalleFen.Tests
             Assert.Contains("Città", builder.txtOutput.Text)
             Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
             builder.Close()
+            ' A name of 26 characters, one over the limit, is reported too, and so is a file of a single text.
+            builder = BuilderWith(New String("a"c, 26) & ",Text", 1)
+            SetRoles(builder, VariableRole)
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.Contains(New String("a"c, 26) & "858397344", builder.txtOutput.Text)
+            Assert.Contains("858279086858397869" & "1" & "858279385", builder.txtOutput.Text)
+            builder.Close()
         End Sub
 
         <Fact>
@@ -664,7 +671,8 @@ Namespace GalleFen.Tests
             Using form As New MainForm7()
                 Dim colour = Function(rows As Object()()) As DataGridView
                                  Dim words As New DataTable()
-                                 words.Columns.Add("word") : words.Columns.Add("a", GetType(Double)) : words.Columns.Add("b", GetType(Double))
+                                 words.Columns.Add("word")
+                                 For c As Integer = 1 To rows(0).Length - 1 : words.Columns.Add(ChrW(96 + c), GetType(Double)) : Next
                                  For Each row As Object() In rows : words.Rows.Add(row) : Next
                                  form.WordsGrid.DataSource = words   ' as BuildGridView binds it before colouring
                                  AppState.ColorizeZScoreCells(form.WordsGrid)
@@ -683,6 +691,9 @@ Namespace GalleFen.Tests
                 ' Scores bunched at the top (0, 10, 10, 6): the bands still start from the lowest score, so 6, at 6/10 of the range, lies in band 5.
                 grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 6}})
                 Assert.Equal(Color.DeepSkyBlue, grid.Rows(1).Cells(2).Style.BackColor)
+                ' A table with a single value column is coloured too: 9, the highest of 1, 2 and 9, is darkest.
+                grid = colour({New Object() {"x", 1}, New Object() {"y", 2}, New Object() {"z", 9}})
+                Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(1).Style.BackColor)
             End Using
         End Sub
 

@@ -1316,6 +1316,7 @@ Namespace GalleFen.Tests
                     Assert.Equal("ALPHA", title)
                     ' Once its chart window is closed, the list lets go of the row it handed on (names and values).
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
+                    Assert.Equal(String.Empty, AppState.ChartVarNames(1))   ' the first name as well as the last
                     Assert.Equal(0, AppState.ChartVarCount)   ' and of their count
                     form.FilterComboBox.Items.Add(AppState.Messages(5)) : form.FilterComboBox.SelectedIndex = 1
                     first = -1 : points = -1 : last = -1
@@ -1334,9 +1335,11 @@ Namespace GalleFen.Tests
                     table.Rows.Add(" ", 1, 1)
                     Assert.Empty(ShownBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 1))))
                     form.FilterComboBox.Items.Add(StringTable2.GetString(858426093)) : form.FilterComboBox.SelectedIndex = 2
+                    table.Rows(0)(0) = "alpha "   ' a name with a trailing blank
                     Dim failure As Exception = WindowFailureWithoutServer(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0)))
                     Assert.Contains("RenderDataChart", failure.ToString())
-                    Assert.Equal(StringTable2.GetString(858595159) & "alpha" & StringTable2.GetString(858595245), AppState.ProbePath)   ' the clicked row's query
+                    ' The clicked row's query takes the name as the grid holds it, its blank kept (only the empty-name check trims it).
+                    Assert.Equal(StringTable2.GetString(858595159) & "alpha " & StringTable2.GetString(858595245), AppState.ProbePath)
                 End Using
             Finally
                 AppState.CurrentMode = 0

@@ -562,6 +562,8 @@ Public Class ModulesTests
         pair(2, 1) = 0.1F
         MatrixAnalysis.OptimizeLayout(2, 1, pair, onAxis, "viewclu")
         Assert.StartsWith(StringTable2.getLabel(858391109) & StringTable2.getLabel(857961784) & Format(3.3835, StringTable2.getLabel(858393088)) & StringTable2.getLabel(858391109), AppState.CsvBuffer)
+        ' It goes on with the stress every ten sweeps, one line each: the twentieth follows the tenth.
+        Assert.Contains(StringTable2.getLabel(858391109) & StringTable2.getLabel(857961744) & Str(20) & StringTable2.getLabel(857961956), AppState.CsvBuffer)
     End Sub
 
     <Fact>
