@@ -691,6 +691,9 @@ Namespace GalleFen.Tests
                 ' Scores bunched at the top (0, 10, 10, 6): the bands still start from the lowest score, so 6, at 6/10 of the range, lies in band 5.
                 grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 6}})
                 Assert.Equal(Color.DeepSkyBlue, grid.Rows(1).Cells(2).Style.BackColor)
+                ' With 0, 10, 10 and 7.5, the 7.5, between 5/7 and 6/7 of the range, lies in band 6.
+                grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 7.5}})
+                Assert.Equal(Color.DodgerBlue, grid.Rows(1).Cells(2).Style.BackColor)
                 ' A table with a single value column is coloured too: 9, the highest of 1, 2 and 9, is darkest.
                 grid = colour({New Object() {"x", 1}, New Object() {"y", 2}, New Object() {"z", 9}})
                 Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(1).Style.BackColor)

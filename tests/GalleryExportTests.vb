@@ -474,6 +474,8 @@ Namespace GalleFen.Tests
                 AppState.ItemCheckEnabled = True
                 form.ItemsView.Items(2).Checked = True
                 Assert.False(form.CancelButton.Enabled)
+                ' The second token is cleared with the first.
+                Assert.Equal(String.Empty, AppState.Tokens(2))
             End Using
         End Sub
 

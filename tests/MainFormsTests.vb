@@ -220,6 +220,9 @@ Namespace GalleFen.Tests
                 Assert.False(form.GetShowMoreButton.Visible)
                 ' A second load, under the language 1 now stored, keeps it.
                 Invoke(form, "OnLoad", EventArgs.Empty) : Assert.Equal(1, AppState.LanguageId)
+                ' A path of 46 characters, just over 45, is shortened to its first 3 and its last 21 characters.
+                AppState.ReferencePath = "C:\" & New String("a"c, 43) : Invoke(form, "OnLoad", EventArgs.Empty)
+                Assert.Equal("C:\" & StringTable2.GetString(858275692) & New String("a"c, 21), form.PathTextBox.Text)
                 form.Close()
             End Using
             AppState.CategoryName = Nothing
@@ -455,6 +458,7 @@ Namespace GalleFen.Tests
                 form.MainTabControl.SelectedIndex = 2
                 Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0)
                 Assert.True(form.ThirdGroupBox.Enabled)
+                Assert.True(form.SaveTableAsXlsxMenuItem.Enabled)   ' the first tab offers the grid menu's xlsx save again, the criteria tab turned it off
                 form.Close()
             End Using
         End Sub
@@ -1330,6 +1334,7 @@ Namespace GalleFen.Tests
                     Assert.Equal(2, points)
                     Assert.Equal(2.5, first, 3) : Assert.Equal(-3, last, 3)   ' the last column's value too
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
+                    Assert.Equal(String.Empty, AppState.ChartVarNames(1))   ' here too the first name is let go
                     Assert.Equal(0, AppState.ChartVarCount)
                     ' A record with no name opens no chart.
                     table.Rows.Add(" ", 1, 1)
@@ -1441,6 +1446,10 @@ Namespace GalleFen.Tests
                 Assert.Null(Record.Exception(Sub() shown = ShownBy(Sub() ChooseMenu(form.PrimaryChart, 1, 1))))
                 Assert.Equal({"InputDialog"}, shown)
                 Assert.Equal(StringTable2.GetString(858444732), AppState.ekz(11))   ' the menu names the file's details in ekz(11) for the dialog
+                ' A file with no name asks nothing.
+                GetType(MainForm10).GetField("_fileNames", Flags).SetValue(form, New String() {String.Empty, String.Empty})
+                Assert.Empty(ShownBy(Sub() ChooseMenu(form.PrimaryChart, 1, 1)))
+                GetType(MainForm10).GetField("_fileNames", Flags).SetValue(form, New String() {String.Empty, "doc1"})
                 ' Confirmed (OK), its 622 is used up and the file's contexts are plotted (BuildPlot, which reads the server).
                 ' It is so even when an earlier edit in MainForm10.30's mode left that mode in ekz(8) (where OK answers 623): the menu puts its own.
                 AppState.ekz(8) = StringTable2.GetString(858485440)
@@ -1453,6 +1462,8 @@ Namespace GalleFen.Tests
                 ' Its menu 2 there plots the equivalence classes (ekz(7) 858391784) with no dialog (BuildPlot, which reads the server).
                 Assert.Contains("BuildPlot", FailureWithoutServer(Sub() ChooseMenu(form.PrimaryChart, 2, 1)).StackTrace)
                 Assert.Equal(StringTable2.GetString(858391784), AppState.ekz(7))
+                ' Its menu 0 item 1 plots the details of the contents with no dialog (BuildPlot, which reads the server).
+                Assert.Contains("BuildPlot", FailureWithoutServer(Sub() ChooseMenu(form.PrimaryChart, 0, 1)).StackTrace)
             Finally
                 AppState.ViewMode = viewMode : AppState.ReadMode = 0 : AppState.ActionCode = 0
                 AppState.ekz(4) = String.Empty : AppState.ekz(7) = String.Empty : AppState.ekz(8) = String.Empty : AppState.ekz(10) = String.Empty : AppState.ekz(11) = String.Empty

@@ -305,6 +305,11 @@ Public Class ModulesTests
         ' The sweep stops once the stress is under its tolerance, so the distances are near, not exact.
         Assert.InRange(diagonal, 1.3, 1.55)
         Assert.InRange(Math.Sqrt((coords(1, 1) - coords(2, 1)) ^ 2 + (coords(1, 2) - coords(2, 2)) ^ 2), 0.9, 1.1)
+        ' Targets that no layout can meet (1, 1 and 3) are shared out: every point moves, so rows 2 and 3 end nearer than 3.
+        Dim tri(3, 3) As Single, spread(3, 2) As Single
+        tri(1, 2) = 1 : tri(2, 1) = 1 : tri(1, 3) = 1 : tri(3, 1) = 1 : tri(2, 3) = 3 : tri(3, 2) = 3
+        MatrixAnalysis.OptimizeLayout(3, 2, tri, spread, StringTable2.getLabel(858424489))
+        Assert.InRange(Math.Sqrt((spread(2, 1) - spread(3, 1)) ^ 2 + (spread(2, 2) - spread(3, 2)) ^ 2), 0.5, 2.8)
         ' Any other type (ReportBuilder.10 passes "viewclu") places the rows at the distances between
         ' them: points at 0, 1 and 3 on a line give rows √3, √12 and √19 apart.
         Dim line(3, 3) As Single, placed(3, 2) As Single, at() As Double = {0, 0, 1, 3}
