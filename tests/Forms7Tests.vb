@@ -187,6 +187,14 @@ Namespace GalleFen.Tests
             name = builder.OpenDialogTemplate.FileName
             Assert.False(File.Exists(Strings.Left(name, Len(name) - 4) & "858279912"))
             builder.Close()
+            ' With AppState.HasError set, the CSV is kept only for grids under 21 rows: 21 short texts write none.
+            builder = BuilderOf({"City,Text"}.Concat(Enumerable.Range(1, 21).Select(Function(i) If(i Mod 2 = 0, "ROMA", "NORD") & ",text " & i)).ToArray())
+            SetRoles(builder, VariableRole)
+            AppState.HasError = True
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            name = builder.OpenDialogTemplate.FileName
+            Assert.False(File.Exists(Strings.Left(name, Len(name) - 4) & "858279912"))
+            builder.Close() : AppState.HasError = False
         End Sub
 
         ''' <summary>More than 50 variable columns are reported with their count, and no corpus is written.</summary>
@@ -694,9 +702,15 @@ Namespace GalleFen.Tests
                 ' With 0, 10, 10 and 7.5, the 7.5, between 5/7 and 6/7 of the range, lies in band 6.
                 grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 7.5}})
                 Assert.Equal(Color.DodgerBlue, grid.Rows(1).Cells(2).Style.BackColor)
+                ' With two more 10s the mean (7.92) rises above 7.5, whose score turns negative: it still lies in band 6.
+                grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 10}, New Object() {"z", 10, 7.5}})
+                Assert.Equal(Color.DodgerBlue, grid.Rows(2).Cells(2).Style.BackColor)
                 ' A table with a single value column is coloured too: 9, the highest of 1, 2 and 9, is darkest.
                 grid = colour({New Object() {"x", 1}, New Object() {"y", 2}, New Object() {"z", 9}})
                 Assert.Equal(Color.RoyalBlue, grid.Rows(2).Cells(1).Style.BackColor)
+                ' Eight 10s over a single 0: the darkest band still reaches the highest scores, the first cell among them.
+                grid = colour({New Object() {"x", 10, 10, 10}, New Object() {"y", 10, 0, 10}, New Object() {"z", 10, 10, 10}})
+                Assert.Equal(Color.RoyalBlue, grid.Rows(0).Cells(1).Style.BackColor)
             End Using
         End Sub
 

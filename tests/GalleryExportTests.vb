@@ -450,8 +450,11 @@ Namespace GalleFen.Tests
                     Assert.Null(AppState.Tokens(3))   ' the pair takes the first two tokens only
                     Assert.False(form.ItemsView.Enabled)
                     Assert.Equal(2, AppState.ViewMode)   ' the pair's view, set before the report runs
+                    ' The two-word level and flag the pair's report and export read, also set before it runs.
+                    Assert.Equal({3, 2}, {AppState.SelectionLevel, AppState.SelectionFlags(1)})
                 Finally
                     AppState.ViewMode = 0   ' put back, as the program does before MainForm10 takes input again
+                    AppState.SelectionLevel = 0 : AppState.SelectionFlags(1) = 0
                 End Try
             End Using
         End Sub
@@ -686,8 +689,13 @@ Namespace GalleFen.Tests
                     form.CancelButton.Enabled = False : AppState.Tokens(1) = "alpha"
                     Run(form.OkButton, GetType(Control), "OnClick", EventArgs.Empty)
                     Assert.Equal(3, AppState.SelectionLevel)
+                    ' With no word picked it clears the level; only the first two tokens count, not
+                    ' the import's file name in Tokens(3).
+                    AppState.Tokens(1) = String.Empty : AppState.Tokens(3) = "WORDS.TXT"
+                    Run(form.OkButton, GetType(Control), "OnClick", EventArgs.Empty)
+                    Assert.Equal(0, AppState.SelectionLevel)
                 Finally
-                    AppState.SelectionLevel = 0 : AppState.Tokens(1) = String.Empty
+                    AppState.SelectionLevel = 0 : AppState.Tokens(1) = String.Empty : AppState.Tokens(3) = Nothing
                 End Try
             End Using
         End Sub

@@ -678,6 +678,7 @@ Namespace GalleFen.Tests
                 Assert.StartsWith("858276012text " & New String("w"c, 145) & StringTable2.GetString(858276681), builder.txtOutput.Text)
                 Assert.False(builder.SplitContainerSlot6.Panel2Collapsed)   ' in the output panel, opened for it
                 Assert.False(builder.BtnEleventh.Enabled)   ' screening waits until the word is accepted
+                Assert.Equal(path & StringTable2.GetString(858279705), AppState.FilePaths(19))   ' the corpus screening will read is named after the table
                 ' A word of 51 letters is over the limit too.
                 Dim found As Boolean = False
                 DataBootstrap.FindOversizedToken(New String("u"c, 51), token, found)

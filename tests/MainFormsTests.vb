@@ -208,6 +208,8 @@ Namespace GalleFen.Tests
                 Assert.Equal(" 3", form.StatusLabel.Text)
                 Assert.Equal("eng1284", form.CountLabel.Text)
                 Assert.Equal("novels", form.SourceValueLabel.Text)
+                ' The most-items box's up arrow goes from 3,000 by a step of 500.
+                form.GetMaxItemsUpDown.UpButton() : Assert.Equal(3500D, form.GetMaxItemsUpDown.Value)
                 Assert.Equal("C:\corpus\novels.txt", form.PathTextBox.Text)
                 Assert.Contains(StringTable2.GetString(858351330), form.GetLanguage1ValueLabel.Text)
                 Assert.Equal(1, AppState.LanguageId)
@@ -310,9 +312,10 @@ Namespace GalleFen.Tests
             form.Close()
             Assert.Equal(2, AppState.Counters(10))
             ' Reset ends the import and closes even in ReadMode 999, where a plain close goes on.
-            AppState.Counters(10) = 0 : AppState.ReadMode = 999
+            AppState.Counters(10) = 0 : AppState.ReadMode = 999 : AppState.ReferencePath = Nothing
             form = New MainForm3()
             form.Show()
+            Assert.Equal(AppState.StartupValues(20) & StringTable2.GetString(858364798), AppState.ReferencePath)   ' ReadMode 999 takes the path from the corpus folder
             form.ResetButton.PerformClick()
             Assert.Equal(2, AppState.Counters(10))
             Assert.Equal(0, AppState.ReadMode)
@@ -449,6 +452,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(form.ThirdPanel.Location, form.ChangeList.Location)   ' in the place of the panel it hides
                 ' It disables the group the lock keeps; the lock stays within reach, to be lifted there.
                 Assert.False(form.ThirdGroupBox.Enabled)
+                Assert.False(form.SaveTableAsXlsxMenuItem.Enabled)   ' and turns the grid menu's xlsx save off
                 Assert.True(form.LockCheckBox.Enabled)
                 ' Another tab enables it again only with the lock lifted (the first tab's own steps then read the tables).
                 form.LockCheckBox.Checked = True
@@ -489,8 +493,8 @@ Namespace GalleFen.Tests
                 Next
                 Assert.False(form.FourthContextMenu.Items(2).Enabled)   ' the second tab turned the grid menu's third item off
                 ' A click on the fifth column's header keeps the query picked last (the fourth column's, the first), and the
-                ' first and second columns sorted descending pick their second queries.
-                For Each sortCase In {Tuple.Create(1, 4, queries(0)), Tuple.Create(0, 0, queries(1)), Tuple.Create(1, 1, queries(3))}
+                ' first, second and third columns sorted descending pick their second queries.
+                For Each sortCase In {Tuple.Create(1, 4, queries(0)), Tuple.Create(0, 0, queries(1)), Tuple.Create(1, 1, queries(3)), Tuple.Create(2, 2, queries(5))}
                     form.SecondDataGrid.DataSource = records
                     form.SecondDataGrid.Sort(form.SecondDataGrid.Columns(sortCase.Item1), System.ComponentModel.ListSortDirection.Descending)
                     Invoke(form, "SortByColumn", form.SecondDataGrid, New DataGridViewCellMouseEventArgs(sortCase.Item2, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
@@ -514,7 +518,7 @@ Namespace GalleFen.Tests
                 ShowWithoutServer(form)
                 form.ChangeList.Items.Add("Ulysses858559468Joyce")
                 form.ChangeList.SelectedIndex = 0
-                form.CorpusRadio.Checked = True : form.SubsetsRadio.Checked = False
+                form.CorpusRadio.Checked = True : form.SubsetsRadio.Checked = False : AppState.ekz(12) = String.Empty
                 Dim mode As Integer = -1
                 Dim opened As New List(Of String)
                 Using closer As New Timer With {.Interval = 150}
@@ -531,6 +535,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(1, mode)
                 Assert.Equal(0, CInt(AppState.ReadMode))
                 Assert.Equal("Ulysses858559468Joyce", AppState.ekz(10))
+                Assert.Equal(StringTable2.GetString(858299859), AppState.ekz(12))   ' and the concordance's key in ekz(12)
                 Invoke(form.ListContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.FirstMenuItem))
                 Assert.Equal(0, form.ChangeList.Items.Count)
                 Assert.Equal(String.Empty, form.FilterBox.Text)
@@ -813,6 +818,10 @@ Namespace GalleFen.Tests
                 ' Its menu 0 there draws the graph too, with the original identifiers (ekz(11) 858391784), instead of asking.
                 Assert.Contains("BuildGraph", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 0, 1)).StackTrace)
                 Assert.Equal(StringTable2.GetString(858391784), AppState.ekz(11))
+                ' Under the map entry _labels(15) its menu 0 item 2 draws the graph too, with new numbers (ekz(11) 858395886).
+                DirectCast(GetType(MainForm10).GetField("_labels", Flags).GetValue(form), String())(15) = "MAP" : form.CategoryCombo.Items.Add("MAP") : form.CategoryCombo.Text = "MAP"
+                Assert.Contains("BuildGraph", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 0, 2)).StackTrace)
+                Assert.Equal(StringTable2.GetString(858395886), AppState.ekz(11))
                 ' In view 4 its menu 3, offered under analysis type 1, redraws the unzipped detail (LoadGraph).
                 AppState.ViewMode = 4
                 Assert.Contains("LoadGraph", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 3, 1)).StackTrace)
@@ -1322,8 +1331,10 @@ Namespace GalleFen.Tests
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
                     Assert.Equal(String.Empty, AppState.ChartVarNames(1))   ' the first name as well as the last
                     Assert.Equal(0, AppState.ChartVarCount)   ' and of their count
+                    ' A click on one of the row's values (column 1), not on its name, opens no chart.
+                    Assert.Empty(ShownBy(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(1, 0))))
                     form.FilterComboBox.Items.Add(AppState.Messages(5)) : form.FilterComboBox.SelectedIndex = 1
-                    first = -1 : points = -1 : last = -1
+                    first = -1 : points = -1 : last = -1 : AppState.ekz(12) = String.Empty
                     ReadChartOpenedBy(Sub() Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(0, 0)),
                                       Sub(chart)
                                           points = chart.GetPegoControl().PeData.Points
@@ -1332,6 +1343,7 @@ Namespace GalleFen.Tests
                                       End Sub)
                     ' The word column (0) names the row, it is not one of its values.
                     Assert.Equal(2, points)
+                    Assert.Equal(StringTable2.awk(858400443), AppState.ekz(12))   ' the chart window is asked for its plain chart kind
                     Assert.Equal(2.5, first, 3) : Assert.Equal(-3, last, 3)   ' the last column's value too
                     Assert.Equal(String.Empty, AppState.ChartVarNames(2)) : Assert.Equal(String.Empty, AppState.ChartValues(2))
                     Assert.Equal(String.Empty, AppState.ChartVarNames(1))   ' here too the first name is let go
@@ -1345,6 +1357,10 @@ Namespace GalleFen.Tests
                     Assert.Contains("RenderDataChart", failure.ToString())
                     ' The clicked row's query takes the name as the grid holds it, its blank kept (only the empty-name check trims it).
                     Assert.Equal(StringTable2.GetString(858595159) & "alpha " & StringTable2.GetString(858595245), AppState.ProbePath)
+                    ' In the template mode (3) a click on a row's header selects that row and goes no further.
+                    AppState.CurrentMode = 3
+                    Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(-1, 0))
+                    Assert.True(form.RecordsGrid.Rows(0).Selected)
                 End Using
             Finally
                 AppState.CurrentMode = 0
@@ -1499,6 +1515,7 @@ Namespace GalleFen.Tests
                 ' Its load, for the second option (ReportType 3), refreshes the view (RefreshView), which meets the missing server.
                 AppState.ReportType = 3
                 Assert.Contains("RefreshView", FailureWithoutServer(Sub() Invoke(form, "HandleFormLoad", form, EventArgs.Empty)).StackTrace)
+                Assert.True(form.Visible)   ' only report type 2 hides the window while it is set up
                 AppState.ReportType = 0 : AppState.emn = mode
                 Assert.Equal(AppState.Messages(1016), form.SortGroup.Text)
                 ' The sort list's first entries are the _labels(1) and _labels(13) ones its picks and its painter compare with.

@@ -22,6 +22,9 @@ Public Class ModulesTests
         ' The diagonal is left at 0: a column is not paired with itself.
         Assert.Equal(0.0, cosine(2, 2))
         Assert.Equal(Math.Sqrt(2 - 2 * cosine(1, 3)), euclidean(1, 3), 5)
+        ' Neighbouring columns are measured too: b, the same direction as a, is as far from c as a is.
+        Assert.Equal(euclidean(1, 3), euclidean(2, 3), 5)
+        Assert.Equal(0, CInt(AppState.ReadMode))   ' the mode set for the count transform is put back to 0
     End Sub
 
     <Fact>
@@ -321,6 +324,8 @@ Public Class ModulesTests
         MatrixAnalysis.OptimizeLayout(3, 2, line, placed, "viewclu")
         Dim apart = Function(a As Integer, b As Integer) Math.Sqrt((placed(a, 1) - placed(b, 1)) ^ 2 + (placed(a, 2) - placed(b, 2)) ^ 2)
         Assert.InRange(apart(1, 2), 1.45, 2.0) : Assert.InRange(apart(2, 3), 2.95, 4.0) : Assert.InRange(apart(1, 3), 3.7, 5.0)
+        ' These rows never get under the tolerance (0.002): the sweeps stop at the hundredth, whose stress is the one left.
+        Assert.Equal(0.006835, AppState.LayoutStress, 6)
     End Sub
 
     <Fact>
@@ -510,6 +515,22 @@ Public Class ModulesTests
             Dim pairBest As Double = Enumerable.Range(0, 15708).Max(Function(t) criterion(three, pair(0), pair(1), t / 10000.0))
             Assert.True(found >= pairBest - 0.00001, $"{found} < {pairBest}")
         Next
+        ' Two words over three axes take more than one sweep: the sweeps go on until both words lie in the
+        ' plane of two axes and the third is left empty.
+        Dim flat(,) As Double = {{0, 0, 0, 0}, {0, 0.3, -0.1, 0.2}, {0, 0.8, -1.0, 0.4}}
+        ReportBuilder.Varimax(3, 2, flat)
+        Assert.Equal(0.0, flat(2, 3), 6)
+        ' A word with no loadings stays at 0 and does not stop the turn: no message is shown.
+        Dim withEmpty(,) As Double = {{0, 0, 0}, {0, 0, 0}, {0, 0.6, 0.8}}
+        Assert.Empty(GalleFen.Tests.ShownBy(Sub() ReportBuilder.Varimax(2, 2, withEmpty)))
+        Assert.Equal(New Double() {0, 0}, New Double() {withEmpty(1, 1), withEmpty(1, 2)})
+        ' Rows just off such a turn: their first sweep gains less than 1/10000 of the criterion, so the
+        ' loop stops after that one sweep, and a second call still turns them (by 0.001 on row 1, axis 3).
+        Dim near(,) As Double = {{0, 0, 0, 0}, {0, 0.291, -0.756, -0.288}, {0, 0.59, -0.164, -0.188}, {0, 0.923, -0.765, -0.32}, {0, -0.109, 0.104, 0.312}, {0, 0.274, -0.16, -0.172}}
+        ReportBuilder.Varimax(3, 5, near)
+        Dim again(,) As Double = CType(near.Clone(), Double(,))
+        ReportBuilder.Varimax(3, 5, again)
+        Assert.True(Math.Abs(again(1, 3) - near(1, 3)) > 0.0005, $"{again(1, 3)} against {near(1, 3)}")
     End Sub
 
     <Fact>
@@ -669,10 +690,10 @@ Public Class ModulesTests
 
     <Fact>
     Public Sub WriteMatrixTable_CentresEachAxisOnItsMedian()
-        ' Rows 1 to 3: axis 1 holds 1, 2, 9 (median 2), axis 2 holds 4, 6, 8 (median 6).
+        ' Rows 1 to 3: axis 1 holds 1, 2, 9 (median 2), axis 2 holds 10, 6, 8 (median 8, row 1's value counts too).
         Dim coords(3, 2) As Single
         coords(1, 1) = 1 : coords(2, 1) = 2 : coords(3, 1) = 9
-        coords(1, 2) = 4 : coords(2, 2) = 6 : coords(3, 2) = 8
+        coords(1, 2) = 10 : coords(2, 2) = 6 : coords(3, 2) = 8
         Dim names() As String = {"", "a", "b", "c"}
         AppState.CsvBuffer = Nothing
         ' The centred table then goes to the database, which is not here.
@@ -682,7 +703,7 @@ Public Class ModulesTests
         Assert.EndsWith(label(858393217) & "1" & label(858393229) & label(858393217) & "2" & label(858393229) & label(858391109) &
                         label(858393243) & label(858393968) & label(858393968) & label(858391109), AppState.CsvBuffer)
         Assert.Equal(New Single() {-1, 0, 7}, New Single() {coords(1, 1), coords(2, 1), coords(3, 1)})
-        Assert.Equal(New Single() {-2, 0, 2}, New Single() {coords(1, 2), coords(2, 2), coords(3, 2)})
+        Assert.Equal(New Single() {2, -2, 0}, New Single() {coords(1, 2), coords(2, 2), coords(3, 2)})
     End Sub
 
 End Class
