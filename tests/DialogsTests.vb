@@ -326,6 +326,8 @@ Namespace GalleFen.Tests
                     AppState.ProfileName = String.Empty
                     Assert.True(AppState.MatchFileKind("corpus" & StringTable2.GetString(858746264)))
                     Assert.Equal(UCase(StringTable2.GetString(858746264)), AppState.Tokens(3))
+                    ' A pass leaves code 58, which spares the file the size limit.
+                    Assert.Equal(58, CInt(AppState.ValidationCode))
                 Finally
                     AppState.FilePath = path : AppState.HasError = unregistered : AppState.ValidationCode = validation : AppState.ProfileName = profile
                 End Try

@@ -711,6 +711,9 @@ Namespace GalleFen.Tests
                 ' Eight 10s over a single 0: the darkest band still reaches the highest scores, the first cell among them.
                 grid = colour({New Object() {"x", 10, 10, 10}, New Object() {"y", 10, 0, 10}, New Object() {"z", 10, 10, 10}})
                 Assert.Equal(Color.RoyalBlue, grid.Rows(0).Cells(1).Style.BackColor)
+                ' A value between 0 and 1 keeps its size: 0.5 over three zeros is the highest score and darkest.
+                grid = colour({New Object() {"x", 0, 0.5}, New Object() {"y", 0, 0}})
+                Assert.Equal(Color.RoyalBlue, grid.Rows(0).Cells(2).Style.BackColor)
             End Using
         End Sub
 

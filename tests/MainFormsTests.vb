@@ -182,6 +182,13 @@ Namespace GalleFen.Tests
             AppState.elp = 0
             Assert.Equal(AppState.epu(0, 0), AppState.epu(0, 1), 6) : Assert.Equal(AppState.epu(0, 0), AppState.epu(0, 2), 6)
             Assert.NotEqual(0.0, AppState.epu(0, 0))   ' and are not 0: a group's only value counts in its own length, so it is scaled to 1, not divided by 0
+            ' Eleven groups, each with one value on its own column, give all eleven axes: the last, axis 10, has its column
+            ' coordinates too, a unit vector.
+            pairs.Rows.Clear() : For g = 1 To 11 : pairs.Rows.Add(g, g, 1.0) : Next
+            AppState.elp = 222 : AppState.epu = New Double(10, 10) {}
+            FailureWithoutServer(Sub() ReportBuilder.ExportPcaTables(pairs, 11, True))
+            AppState.elp = 0
+            Assert.Equal(1.0, Enumerable.Range(0, 11).Sum(Function(c) AppState.epu(10, c) ^ 2), 6)
             Using form As New MainForm()
                 form.AxisComboBox.Text = " 1" : form.LegendComboBox.Text = " 2"
                 AppState.[end] = Nothing

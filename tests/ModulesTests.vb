@@ -450,6 +450,8 @@ Public Class ModulesTests
         For Each ending As String In {"pq", "rs", "tu", "vw", "yz", "xy", "kl"}
             st.ResolveLongName("abcdef" & ending, 8, stem) : Assert.Equal("abcdef", stem)
         Next
+        ' A word with none of the endings goes through every entry of the second grade table and comes back whole.
+        st.ResolveLongName("abcd", 4, stem) : Assert.Equal("abcd", stem)
         ' A grade below 1 skips the grade tables.
         st.ResolveLongName("abcxy", 0, stem) : Assert.Equal("abcxy", stem)
     End Sub
@@ -531,6 +533,10 @@ Public Class ModulesTests
         Dim again(,) As Double = CType(near.Clone(), Double(,))
         ReportBuilder.Varimax(3, 5, again)
         Assert.True(Math.Abs(again(1, 3) - near(1, 3)) > 0.0005, $"{again(1, 3)} against {near(1, 3)}")
+        ' Rows whose sweeps keep gaining more than 1/10000 until the 41st: the loop gives up after
+        ' the 40th sweep and shows its message.
+        Dim slow(,) As Double = {{0, 0, 0, 0, 0, 0}, {0, 0.4, -0.5, 0.3, -0.5, 0.8}, {0, -0.5, -0.5, -0.8, 0.7, 0.4}, {0, -0.4, 0.5, 1, -0.2, -0.5}, {0, -0.4, -0.3, 0.3, 0.2, -0.7}, {0, 1, 0.9, 0.4, 0.8, -0.7}, {0, 0.6, -0.8, 0.2, 1, -0.1}, {0, 0.4, -0.2, -0.4, -0.7, -0.6}}
+        Assert.Equal({StringTable2.awk(857737928)}, GalleFen.Tests.ShownBy(Sub() ReportBuilder.Varimax(5, 7, slow)))
     End Sub
 
     <Fact>
