@@ -714,6 +714,14 @@ Namespace GalleFen.Tests
                 ' A value between 0 and 1 keeps its size: 0.5 over three zeros is the highest score and darkest.
                 grid = colour({New Object() {"x", 0, 0.5}, New Object() {"y", 0, 0}})
                 Assert.Equal(Color.RoyalBlue, grid.Rows(0).Cells(2).Style.BackColor)
+                ' A comparison table (first header 858716596) is left uncoloured.
+                Dim comparison As New DataTable()
+                comparison.Columns.Add("word") : comparison.Columns.Add("a", GetType(Double))
+                comparison.Rows.Add("x", 1) : comparison.Rows.Add("y", 9)
+                form.WordsGrid.DataSource = comparison
+                form.WordsGrid.Columns(0).HeaderCell.Value = StringTable2.GetString(858716596)
+                AppState.ColorizeZScoreCells(form.WordsGrid)
+                Assert.True(form.WordsGrid.Rows(1).Cells(1).Style.BackColor.IsEmpty)
             End Using
         End Sub
 

@@ -426,6 +426,8 @@ Public Class ModulesTests
         st.ResolveName("abcments", 8, stem) : Assert.Equal("abcX", stem)
         st.ResolveName("abcmentment", 11, stem) : Assert.Equal("abcY", stem)
         st.ResolveName("abcd", 4, stem) : Assert.Equal("abcd", stem)
+        ' A word made only of copies of an ending loses every copy, down to the last at its start: only the replacement is left.
+        st.ResolveName("mentment", 8, stem) : Assert.Equal("Y", stem)
     End Sub
 
     <Fact>
