@@ -102,6 +102,10 @@ Namespace GalleFen.Tests
                 Assert.Equal(Color.FromArgb(255, 0, 0, 0), form.GraphMenu.PeAnnotation.Table.Color(0, 0))
                 Assert.Equal(1.0, CDbl(form.GraphMenu.PeData.Y(1, 0)))
                 Assert.Equal(1, form.GraphMenu.PeAnnotation.Table.Columns)   ' no table of categories is built
+                ' Exactly 20 categories (the same document again) still get their table of categories.
+                AppState.ClusterCount = 20 : SetField(form, "SelectionState", 2)
+                Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+                Assert.Equal(21, form.GraphMenu.PeAnnotation.Table.Columns)
                 AppState.ClusterCount = 2
             End Using
         End Sub
@@ -412,11 +416,15 @@ Namespace GalleFen.Tests
                 Assert.Equal(3, form.GraphControl.PeAnnotation.Table.Columns)   ' the count table: a caption column and one per category
                 Assert.Equal(Str(1), form.GraphControl.PeAnnotation.Table.Text(2, 1))   ' the first category's count is written in it
                 Assert.Equal("Change To A:", form.GraphControl.PeAnnotation.Table.Text(1, 1))   ' only the first category's caption begins the row's text
-                ' Over 20 categories only the one-column document table is written.
-                DirectCast(Field(form, "Codes"), String())(4) = "A"
-                SetField(form, "Limit", 4)
-                AppState.ClusterCount = 21
+                ' With exactly 20 categories the count table is still built, with a column for each;
+                ' over 20 only the one-column document table is written.
+                DirectCast(Field(form, "Codes"), String())(4) = "A" : DirectCast(Field(form, "Codes"), String())(5) = "A"
+                SetField(form, "Limit", 5)
+                AppState.ClusterCount = 20
                 Try
+                    Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
+                    Assert.Equal(21, form.GraphControl.PeAnnotation.Table.Columns)
+                    AppState.ClusterCount = 21
                     Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
                     Assert.Equal(1, form.GraphControl.PeAnnotation.Table.Columns)
                 Finally
@@ -683,6 +691,10 @@ Namespace GalleFen.Tests
                     Try
                         Dim shown As String() = ShownBy(Sub() Record.Exception(Sub() Raise(form, "BuildPlot")))
                         Assert.Contains(shown, Function(text) text.EndsWith(Str(31) & StringTable2.GetString(858672608) & AppState.Messages(527)))
+                        ' Exactly 30 clusters are drawn without the warning.
+                        AppState.ClusterCount = 30
+                        shown = ShownBy(Sub() Record.Exception(Sub() Raise(form, "BuildPlot")))
+                        Assert.DoesNotContain(shown, Function(text) text.EndsWith(Str(30) & StringTable2.GetString(858672608) & AppState.Messages(527)))
                     Finally
                         AppState.Connection = saved
                     End Try
@@ -707,10 +719,11 @@ Namespace GalleFen.Tests
                 Using form As New ChartForm()
                     form.CB_UPDATER_Situation.Items.Add(AppState.Messages(672))
                     form.CB_UPDATER_Situation.SelectedIndex = 0
-                    form.TertiaryComboBox.Text = " 2" : form.QuaternaryComboBox.Text = "3 4" : AppState.ekz(7) = ""
+                    ' A "from" equal to the last dimension (5) passes its own range check; the "to" (34) is the one refused.
+                    form.TertiaryComboBox.Text = " 5" : form.QuaternaryComboBox.Text = "3 4" : AppState.ekz(7) = ""
                     Assert.Equal({AppState.Messages(919)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     Assert.Equal(StringTable2.GetString(858389468), AppState.ekz(7))   ' the trend view's bubble chart names its chart in ekz(7)
-                    form.QuaternaryComboBox.Text = "5,0"
+                    form.TertiaryComboBox.Text = " 2" : form.QuaternaryComboBox.Text = "5,0"
                     Assert.Equal({StringTable2.awk(858416595) & Str(5)}, ShownBy(Sub() Raise(form, "OnModeSelected", form.NButton, EventArgs.Empty)))
                     ' "From" must be below "to"; from the first dimension it goes on to read its table.
                     form.TertiaryComboBox.Text = "2" : form.QuaternaryComboBox.Text = "2"

@@ -702,6 +702,10 @@ Namespace GalleFen.Tests
                 ' With 0, 10, 10 and 7.5, the 7.5, between 5/7 and 6/7 of the range, lies in band 6.
                 grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 7.5}})
                 Assert.Equal(Color.DodgerBlue, grid.Rows(1).Cells(2).Style.BackColor)
+                ' A score on a band's top edge ends in the lower band: of 0, 3, 6 and 7, the 3 (at 3/7 of the range) lies in band 3 and the 6 (at 6/7) in band 6.
+                grid = colour({New Object() {"x", 0, 3}, New Object() {"y", 6, 7}})
+                Assert.Equal(Color.PaleTurquoise, grid.Rows(0).Cells(2).Style.BackColor)
+                Assert.Equal(Color.DodgerBlue, grid.Rows(1).Cells(1).Style.BackColor)
                 ' With two more 10s the mean (7.92) rises above 7.5, whose score turns negative: it still lies in band 6.
                 grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 10}, New Object() {"z", 10, 7.5}})
                 Assert.Equal(Color.DodgerBlue, grid.Rows(2).Cells(2).Style.BackColor)
@@ -1677,6 +1681,9 @@ Namespace GalleFen.Tests
                 form.LayoutComboBox.Items.Add(" 0") : form.LayoutComboBox.SelectedIndex = 2
                 Assert.Equal({"x out of range"}, ShownBy(AddressOf form.ValidateAndShowBubbleChart))
                 form.ModeComboBox.Items.Add(" 11") : form.ModeComboBox.SelectedIndex = 2 : form.LayoutComboBox.SelectedIndex = 0
+                Assert.Equal({"y out of range"}, ShownBy(AddressOf form.ValidateAndShowBubbleChart))
+                ' An x case equal to the bound passes its check: with y above the bound only y is refused.
+                form.LayoutComboBox.Items.Add(" 10") : form.LayoutComboBox.SelectedIndex = 3
                 Assert.Equal({"y out of range"}, ShownBy(AddressOf form.ValidateAndShowBubbleChart))
                 ' In modes 3 and 10 the check marks the bubble chart before it looks at the cases.
                 For Each mode As Integer In {3, 10}

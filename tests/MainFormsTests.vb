@@ -157,8 +157,11 @@ Namespace GalleFen.Tests
                 form.AxisComboBox.Text = "0" : form.LegendComboBox.Text = "2"
                 shown = ShownBy(Sub() form.RefreshGraph())
                 Assert.Single(shown)
-                ' A second axis of 1 is taken: the graph goes on to read its tables.
-                form.AxisComboBox.Text = "2" : form.LegendComboBox.Text = "1"
+                ' A first axis equal to the number of components and a second axis of 1 are taken: the graph goes on to read its tables.
+                form.AxisComboBox.Text = "3" : form.LegendComboBox.Text = "1"
+                Assert.Contains("RefreshGraph", FailureWithoutServer(Sub() form.RefreshGraph()).StackTrace)
+                ' So is a second axis equal to the number of components.
+                form.LegendComboBox.Text = "3"
                 Assert.Contains("RefreshGraph", FailureWithoutServer(Sub() form.RefreshGraph()).StackTrace)
             End Using
         End Sub
@@ -337,7 +340,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The dialog's one-text tool rewrites the corpus file as one line, each line
-        ''' followed by the separator, and says it is done; a line over 1995 characters before the last one stops it, one of 1995 does not.</summary>
+        ''' followed by the separator, and says it is done; a line over 1995 characters before the last one stops it, one of 1995 or a long last line does not.</summary>
         <Fact>
         Public Sub OneTextToolJoinsTheCorpusLinesUnlessAnInnerLineIsTooLong()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -348,12 +351,12 @@ Namespace GalleFen.Tests
                 Assert.Single(ShownBy(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty)))
                 Assert.Equal(3, IO.File.ReadAllLines(corpus).Length)
             End Using
-            IO.File.WriteAllLines(corpus, {ChrW(224) & "b", New String("y"c, 1995), "cd"})
+            IO.File.WriteAllLines(corpus, {ChrW(224) & "b", New String("y"c, 1995), New String("z"c, 1996)})
             Using form As New MainForm3()
                 Assert.Equal({AppState.Messages(1709)}, ShownBy(Sub() Invoke(form.GetOneTextButton, "OnClick", EventArgs.Empty)))
                 Dim sep As String = StringTable2.GetString(858474918)
                 ' Read as the import reads it: Windows-1252 unless the file has a byte-order mark.
-                Assert.Equal(ChrW(224) & "b" & sep & New String("y"c, 1995) & sep & "cd" & sep, IO.File.ReadAllText(corpus, Text.Encoding.GetEncoding(1252)))
+                Assert.Equal(ChrW(224) & "b" & sep & New String("y"c, 1995) & sep & New String("z"c, 1996) & sep, IO.File.ReadAllText(corpus, Text.Encoding.GetEncoding(1252)))
                 Assert.True(form.FifthOptionRadio.Checked)
             End Using
         End Sub
@@ -814,6 +817,10 @@ Namespace GalleFen.Tests
                 Next
                 ' Its menu 2 clears the stored results before the redraw (ClearFile, which meets the server here).
                 Assert.Contains("ClearFile", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 2, 1)).StackTrace)
+                ' Under another analysis type (0, as ChartForm.20 leaves it) menu 2 is still taken: only menus above 2 are ignored.
+                AppState.AnalysisType = 0
+                Assert.Contains("ClearFile", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 2, 1)).StackTrace)
+                AppState.AnalysisType = 1
                 ' In view 2 its menu 0 relabels the clusters instead of asking: the second entry first drops the labels (ClearData).
                 AppState.ViewMode = 2
                 Assert.Contains("ClearData", FailureWithoutServer(Sub() ChooseMenu(form.GetSecondaryChart, 0, 2)).StackTrace)

@@ -290,6 +290,10 @@ Public Class ModulesTests
         Next
         ReportBuilder.StandardizeAndClassify(equal, 0.0, y, 7S, upper, lower, codes, 0.0)
         Assert.True(Enumerable.Range(1, 3).All(Function(i) Enumerable.Range(1, 3).All(Function(j) codes(i, j) = 7)))
+        ' Scores -1.5 to 2 give bands of 0.5; the raw 4 scores exactly 1, the top of band 5, and codes 3, not 2.
+        Dim onBound(,) As Double = {{0, 0, 0, 0}, {0, -6, -5, -1}, {0, -1, 0, 0}, {0, 1, 4, 8}}
+        ReportBuilder.StandardizeAndClassify(onBound, 0.0, y, 7S, upper, lower, codes, 0.0)
+        Assert.Equal(1.0, upper(5)) : Assert.Equal(3S, codes(3, 2))
     End Sub
 
     <Fact>
