@@ -706,6 +706,11 @@ Namespace GalleFen.Tests
                 grid = colour({New Object() {"x", 0, 3}, New Object() {"y", 6, 7}})
                 Assert.Equal(Color.PaleTurquoise, grid.Rows(0).Cells(2).Style.BackColor)
                 Assert.Equal(Color.DodgerBlue, grid.Rows(1).Cells(1).Style.BackColor)
+                ' Likewise of 0, 1, 2 and 7 the 1 (at 1/7) stays in the unpainted band 1, and of 0, 2, 4 and 7 the 2 (at 2/7) lies in band 2.
+                grid = colour({New Object() {"x", 0, 1}, New Object() {"y", 2, 7}})
+                Assert.True(grid.Rows(0).Cells(2).Style.BackColor.IsEmpty)
+                grid = colour({New Object() {"x", 0, 2}, New Object() {"y", 4, 7}})
+                Assert.Equal(Color.FromArgb(217, 247, 247), grid.Rows(0).Cells(2).Style.BackColor)
                 ' With two more 10s the mean (7.92) rises above 7.5, whose score turns negative: it still lies in band 6.
                 grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 10}, New Object() {"z", 10, 7.5}})
                 Assert.Equal(Color.DodgerBlue, grid.Rows(2).Cells(2).Style.BackColor)
@@ -821,6 +826,14 @@ Namespace GalleFen.Tests
                                              Assert.Contains(job.Item3, FailureWithoutServer(Sub() ClickGalleryItem(form, job.Item2)).StackTrace)
                                          End If
                                      End Sub)
+                    Next
+                    ' A second group number equal to the bound (10) is accepted: both maps go on to the database.
+                    form.ModeComboBox.Text = " 10"
+                    For Each job In {Tuple.Create(3, 7, "BuildChart2"), Tuple.Create(10, 1, "BuildChart")}
+                        AppState.emu = job.Item1
+                        Run(form, "RebuildGalleryItems")
+                        form.SecondaryComboBox.SelectedIndex = 0
+                        WithEventsOn(Sub() Assert.Contains(job.Item3, FailureWithoutServer(Sub() ClickGalleryItem(form, job.Item2)).StackTrace))
                     Next
                     ' With option 11 set to its string, position 8 of mode 3 runs its selection instead of the message.
                     AppState.emu = 3 : AppState.ekz(11) = StringTable2.GetString(858391274)

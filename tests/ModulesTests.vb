@@ -294,6 +294,12 @@ Public Class ModulesTests
         Dim onBound(,) As Double = {{0, 0, 0, 0}, {0, -6, -5, -1}, {0, -1, 0, 0}, {0, 1, 4, 8}}
         ReportBuilder.StandardizeAndClassify(onBound, 0.0, y, 7S, upper, lower, codes, 0.0)
         Assert.Equal(1.0, upper(5)) : Assert.Equal(3S, codes(3, 2))
+        ' The score 0 is the top of band 3 and codes 5, not 4.
+        Assert.Equal(0.0, upper(3)) : Assert.Equal(5S, codes(2, 2))
+        ' Counts 0 to 14: the raw 12 scores exactly the top of band 6 and codes 2, not 1.
+        Dim onTop(,) As Double = {{0, 0, 0, 0}, {0, 14, 13, 8}, {0, 14, 14, 0}, {0, 12, 10, 5}}
+        ReportBuilder.StandardizeAndClassify(onTop, 0.0, y, 7S, upper, lower, codes, 0.0)
+        Assert.Equal(upper(6), y(3, 1)) : Assert.Equal(2S, codes(3, 1))
     End Sub
 
     <Fact>
