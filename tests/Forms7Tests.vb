@@ -197,7 +197,7 @@ Namespace GalleFen.Tests
             builder.Close() : AppState.HasError = False
         End Sub
 
-        ''' <summary>More than 50 variable columns are reported with their count, and no corpus is written.</summary>
+        ''' <summary>More than 50 variable columns are reported with their count, and no corpus is written; 50 are taken.</summary>
         <Fact>
         Public Sub MoreThanFiftyVariablesAreReported()
             Dim names As String() = Enumerable.Range(1, 51).Select(Function(i) "V" & i).ToArray()
@@ -207,6 +207,11 @@ Namespace GalleFen.Tests
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Assert.Contains("858279189858397869" & "51" & "858279385", builder.txtOutput.Text)
             Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            ' Fifty, the limit, are taken: the corpus is written.
+            builder.gvSelCols.Rows(0).Cells(51).Value = OtherRole
+            AppState.MaxModalities = 50 : AppState._setupCompleted = False
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.True(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
             builder.Close()
         End Sub
 
@@ -711,6 +716,11 @@ Namespace GalleFen.Tests
                 Assert.True(grid.Rows(0).Cells(2).Style.BackColor.IsEmpty)
                 grid = colour({New Object() {"x", 0, 2}, New Object() {"y", 4, 7}})
                 Assert.Equal(Color.FromArgb(217, 247, 247), grid.Rows(0).Cells(2).Style.BackColor)
+                ' And of 0, 1, 4 and 7 the 4 (at 4/7) lies in band 4, and of 0, 2, 5 and 7 the 5 (at 5/7) in band 5.
+                grid = colour({New Object() {"x", 0, 1}, New Object() {"y", 4, 7}})
+                Assert.Equal(Color.LightSkyBlue, grid.Rows(1).Cells(1).Style.BackColor)
+                grid = colour({New Object() {"x", 0, 2}, New Object() {"y", 5, 7}})
+                Assert.Equal(Color.DeepSkyBlue, grid.Rows(1).Cells(1).Style.BackColor)
                 ' With two more 10s the mean (7.92) rises above 7.5, whose score turns negative: it still lies in band 6.
                 grid = colour({New Object() {"x", 0, 10}, New Object() {"y", 10, 10}, New Object() {"z", 10, 7.5}})
                 Assert.Equal(Color.DodgerBlue, grid.Rows(2).Cells(2).Style.BackColor)
@@ -827,8 +837,8 @@ Namespace GalleFen.Tests
                                          End If
                                      End Sub)
                     Next
-                    ' A second group number equal to the bound (10) is accepted: both maps go on to the database.
-                    form.ModeComboBox.Text = " 10"
+                    ' Group numbers equal to the bound (10) in both boxes are accepted: both maps go on to the database.
+                    form.LayoutComboBox.Text = " 10" : form.ModeComboBox.Text = " 10"
                     For Each job In {Tuple.Create(3, 7, "BuildChart2"), Tuple.Create(10, 1, "BuildChart")}
                         AppState.emu = job.Item1
                         Run(form, "RebuildGalleryItems")

@@ -235,6 +235,9 @@ Namespace GalleFen.Tests
                 ' A path of 46 characters, just over 45, is shortened to its first 3 and its last 21 characters.
                 AppState.ReferencePath = "C:\" & New String("a"c, 43) : Invoke(form, "OnLoad", EventArgs.Empty)
                 Assert.Equal("C:\" & StringTable2.GetString(858275692) & New String("a"c, 21), form.PathTextBox.Text)
+                ' A path of exactly 45 characters is shown whole.
+                AppState.ReferencePath = "C:\" & New String("a"c, 42) : Invoke(form, "OnLoad", EventArgs.Empty)
+                Assert.Equal(AppState.ReferencePath, form.PathTextBox.Text)
                 form.Close()
             End Using
             AppState.CategoryName = Nothing

@@ -300,6 +300,12 @@ Public Class ModulesTests
         Dim onTop(,) As Double = {{0, 0, 0, 0}, {0, 14, 13, 8}, {0, 14, 14, 0}, {0, 12, 10, 5}}
         ReportBuilder.StandardizeAndClassify(onTop, 0.0, y, 7S, upper, lower, codes, 0.0)
         Assert.Equal(upper(6), y(3, 1)) : Assert.Equal(2S, codes(3, 1))
+        ' Scores -1.5 to 2 again: the raw 2 scores 0.5, the top of band 4, and codes 4, not 3;
+        ' the raw -2 scores -0.5, the top of band 2, and codes 6, not 7.
+        Dim onTops(,) As Double = {{0, 0, 0, 0}, {0, -6, 8, 2}, {0, -2, -4, -2}, {0, 0, 0, 4}}
+        ReportBuilder.StandardizeAndClassify(onTops, 0.0, y, 7S, upper, lower, codes, 0.0)
+        Assert.Equal(0.5, upper(4)) : Assert.Equal(4S, codes(1, 3))
+        Assert.Equal(-0.5, upper(2)) : Assert.Equal(6S, codes(2, 1))
     End Sub
 
     <Fact>
