@@ -1642,6 +1642,10 @@ Namespace GalleFen.Tests
                 Assert.Equal("row", AppState.ekz(4))
                 Assert.Contains("HandleGridCellClick", FailureWithoutServer(Sub() Invoke(form.EntryGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))).StackTrace)
                 Assert.False(form.SpacerPanel.Visible)
+                ' In view mode 3 (as MainForm10.41 leaves it) a point click under the map entry 858425909 is not a title edit:
+                ' it drops the stored selection (ClearData) to draw the entry's graph.
+                AppState.ViewMode = 3 : form.CategoryCombo.Items.Add(StringTable2.GetString(858425909)) : form.CategoryCombo.Text = StringTable2.GetString(858425909)
+                Assert.Contains("ClearData", FailureWithoutServer(raise(form.PrimaryChart, "PeDataHotSpot", New DataHotSpotEventArgs())).StackTrace)
             Finally
                 AppState.ViewMode = viewMode : AppState.ActionCode = 0 : AppState.ekz(4) = String.Empty : AppState.ekz(5) = String.Empty
                 form.Dispose()
