@@ -333,16 +333,22 @@ Namespace GalleFen.Tests
         Public Sub PrintButtonBackAnswerLeavesNoBackCode()
             Using form As New ChartForm(), answer As New Timer With {.Interval = 150}
                 SetField(form, "MatchCount", 40) : AppState.ReadMode = 2   ' as RunSetupFlow leaves it before the chart
+                ' The chart's load (BuildPlot2) leaves the three options of the shared window hidden.
+                Dim window As MainForm2 = FormHost.Current.ProgressWindow, optionsShown As Boolean() = Nothing
+                window.FirstOption.Visible = False : window.SecondOption.Visible = False : window.ThirdOption.Visible = False
                 AddHandler answer.Tick, Sub()
                                             Dim choice = Application.OpenForms.OfType(Of MainForm2)().FirstOrDefault(Function(f) f.Modal)
                                             If choice Is Nothing Then Return
                                             answer.Stop()
+                                            optionsShown = {choice.FirstOption.Visible, choice.SecondOption.Visible, choice.ThirdOption.Visible}
                                             choice.ThirdOption.PerformClick() : choice.OkButton.PerformClick()   ' OK is hidden after the slideshow's BuildPlot2
                                         End Sub
                 answer.Start()
                 GetType(Button).GetMethod("OnClick", Flags).Invoke(form.BrowseButton, {EventArgs.Empty})
 
                 Assert.Equal(0S, AppState.ReadMode)
+                ' The question shows all three options again for the user to pick from.
+                Assert.Equal({True, True, True}, optionsShown)
             End Using
         End Sub
 

@@ -334,8 +334,9 @@ Namespace GalleFen.Tests
                 ' The load clears the form and lemma counts before it reads the tables.
                 Assert.Equal("0", CType(GetType(MainForm6).GetMethod("GetFormCountBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), TextBox).Text)
                 Assert.Equal("0", CType(GetType(MainForm6).GetMethod("GetLemmaCountBox", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing), TextBox).Text)
-                ' The stopped load leaves the window invisible and the topic count at its lowest value.
+                ' The stopped load leaves the window invisible and the topic count at its lowest value, turned off.
                 Assert.Equal(0.0, form.Opacity)
+                Assert.False(form.TopicNumeric.Enabled)
                 ' A resize before the load has finished (FormReady still off) keeps it invisible.
                 form.Width += 20
                 Assert.Equal(0.0, form.Opacity)
@@ -646,7 +647,12 @@ Namespace GalleFen.Tests
                 form.SourceCombo.Items.Add("source") : form.SourceCombo.Enabled = True : run.Enabled = False
                 form.LimitCombo.Items.Add("alpha") : form.LimitCombo.SelectedIndex = 0
                 AppState.ReadMode = 5   ' as an earlier step leaves it
+                ' The pick shows the word list again where the load's restricted case hid it.
+                form.LimitCombo.Visible = False
+                Dim wordListShown As Boolean = False
+                AddHandler form.LimitCombo.VisibleChanged, Sub() wordListShown = True
                 GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.LimitCombo, {EventArgs.Empty})
+                Assert.True(wordListShown)
                 Assert.Equal(0, AppState.ReadMode)   ' the pick clears the read mode
                 Assert.Empty(form.SourceCombo.Items)
                 Assert.False(form.SourceCombo.Enabled)

@@ -221,6 +221,8 @@ Namespace GalleFen.Tests
             SetRoles(builder, VariableRole)
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Assert.Contains("Città", builder.txtOutput.Text)
+            ' The lower panel holding the output box opens to show the errors.
+            Assert.False(builder.SplitContainerSlot6.Panel2Collapsed)
             Assert.False(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
             builder.Close()
             ' A name of 26 characters, one over the limit, is reported too, and so is a file of a single text.
@@ -1093,8 +1095,10 @@ Namespace GalleFen.Tests
             Dim builder As New FormBuilder()
             builder.Show()
             Run(builder, "LoadFile", path)
-            ' The exclusion checkbox is offered for CSV and spreadsheet files only, not for a TXT file.
+            ' The exclusion checkbox is offered for CSV and spreadsheet files only, not for a TXT file, and so is the
+            ' separator or sheet list.
             Assert.False(builder.CheckBoxSlot36.Visible)
+            Assert.False(builder.ComboBoxSlot42.Visible)
             ' Screening of an earlier table's corpus (as an export leaves it) is taken back when a table is loaded, as
             ' when a file is opened: both let go of the earlier table first (RemoveExcelData).
             builder.BtnSixth.Enabled = True
@@ -1239,6 +1243,8 @@ Namespace GalleFen.Tests
             Assert.Contains("8582794708583978693858397344858278910Sex858397344858279445", builder.txtOutput.Text)
             Assert.Contains("8582794708583978694858397344858278910Sex858397344858279628", builder.txtOutput.Text)
             Assert.DoesNotContain("8582794708583978695", builder.txtOutput.Text)
+            ' The lower panel holding the output box opens to show the errors.
+            Assert.False(builder.SplitContainerSlot6.Panel2Collapsed)
             Assert.False(builder.btnScreening.Enabled)
             builder.Close()
         End Sub
@@ -1544,6 +1550,9 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub TheSeparatorPickedInTheListReadsTheCsvIntoItsColumns()
             Dim builder As FormBuilder = BuilderOf("Sex;Text", "M;t1", "F;t2")
+            ' A CSV file shows the separator list and the exclusion checkbox.
+            Assert.True(builder.ComboBoxSlot42.Visible)
+            Assert.True(builder.CheckBoxSlot36.Visible)
             Assert.Equal({"Sex;Text"}, builder.m_ExcelTable.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName))
             builder.ComboBoxSlot42.SelectedItem = "Semicolon (;)"
             builder.BtnSixth.PerformClick()
@@ -1623,6 +1632,11 @@ Namespace GalleFen.Tests
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
             SetRoles(builder, VariableRole)
             AppState._setupCompleted = True : AppState.HasError = True
+            ' A first export that fails (a folder holds the corpus's name) opens the lower panel to show its message.
+            Dim folder As String = Directory.CreateDirectory(builder.OpenDialogTemplate.FileName & "858279705").FullName
+            ShownBy(Sub() builder.btnExportExcel.PerformClick())
+            Assert.False(builder.SplitContainerSlot6.Panel2Collapsed)
+            Directory.Delete(folder)
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Assert.True(File.Exists(AppState.FilePaths(19)))
             ' A grid of fewer than 20 rows gets no CSV beside the corpus.

@@ -466,6 +466,8 @@ Namespace GalleFen.Tests
                 ' It disables the group the lock keeps; the lock stays within reach, to be lifted there.
                 Assert.False(form.ThirdGroupBox.Enabled)
                 Assert.False(form.SaveTableAsXlsxMenuItem.Enabled)   ' and turns the grid menu's xlsx save off
+                Assert.False(form.FifthMenuItem.Enabled)   ' and its second item, and offers its csv save
+                Assert.True(form.SaveTableAsCsvMenuItem.Enabled)
                 Assert.True(form.LockCheckBox.Enabled)
                 ' Another tab enables it again only with the lock lifted (the first tab's own steps then read the tables).
                 form.LockCheckBox.Checked = True
@@ -476,6 +478,8 @@ Namespace GalleFen.Tests
                 Record.Exception(Sub() form.MainTabControl.SelectedIndex = 0)
                 Assert.True(form.ThirdGroupBox.Enabled)
                 Assert.True(form.SaveTableAsXlsxMenuItem.Enabled)   ' the first tab offers the grid menu's xlsx save again, the criteria tab turned it off
+                Assert.True(form.FifthMenuItem.Enabled)   ' and its second item, and takes the csv save away
+                Assert.False(form.SaveTableAsCsvMenuItem.Enabled)
                 form.Close()
             End Using
         End Sub
@@ -1085,9 +1089,13 @@ Namespace GalleFen.Tests
                 Using watch As New Timer With {.Interval = 10}
                     AddHandler watch.Tick, Sub() opened.AddRange(Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).Select(Function(f) f.GetType().Name))
                     AddHandler watch.Tick, Sub() If opened.Count > 0 AndAlso key Is Nothing Then key = AppState.ekz(12)
+                    ' The shown window's save and close buttons and its number list (not used in this window).
+                    Dim offered As Boolean() = Nothing
+                    AddHandler watch.Tick, Sub() If offered Is Nothing Then offered = Application.OpenForms.OfType(Of FormTabTables)().Where(Function(f) f.Visible).Select(Function(f) {f.GetPulsanteMenu01().Visible, f.GetPulsanteMenu1().Visible, f.Combo1.Visible}).FirstOrDefault()
                     watch.Start()
                     Dim failure = PickFailure(form.FilterComboBox, AppState.Messages(1009) & StringTable2.GetString(858426080))
                     Assert.Contains("ShowTabTables", failure.StackTrace)
+                    Assert.Equal({True, True, False}, offered)
                 End Using
                 Assert.Contains("FormTabTables", opened)
                 Assert.Equal(StringTable2.GetString(858424489), key)   ' the key the tables window is opened with

@@ -163,6 +163,7 @@ Namespace GalleFen.Tests
                     form.Size = New Size(form.Width + 200, form.Height + 100)
                     Assert.Equal(Color.FromArgb(255, 255, 255, 255), form.GetPepcoControl().PeColor.Text)
                     Assert.Equal(Color.FromArgb(255, 102, 153, 255), form.GetPepcoControl().PeColor.Desk)
+                    Assert.False(form.GetPegoControl().Visible)   ' the pie replaces the bar chart the load drew
                 End Using
             Finally
                 AppState.DarkModeEnabled = False
@@ -340,6 +341,7 @@ Namespace GalleFen.Tests
                     Assert.Contains("PRIMAPARTE", AppState.ProbePath)
                     Assert.Equal(5, form.Combo1.Items.Count)
                     Assert.Equal(" 3", form.Combo1.Text)
+                    Assert.True(form.GetPulsanteMenu01().Available AndAlso form.GetPulsanteMenu1().Available)   ' the save and close buttons are offered
                     Dim failure As Exception = FailureWithoutServer(Sub() form.Combo1.SelectedIndex = 1)
                     Assert.Equal(2, AppState.elr(16))
                     Assert.Equal(5, AppState.elr(17))
@@ -402,6 +404,8 @@ Namespace GalleFen.Tests
                 Assert.False(form.GetDataGridView2().Visible)
                 Assert.False(form.GetDataGridView3().Visible)
                 Assert.Equal({" 1", " 2", " 3", " 4"}, form.Combo1.Items.Cast(Of String)())
+                Assert.True(form.Combo1.Visible)   ' the list stays offered
+                Assert.True(form.GetPulsanteMenu01().Visible AndAlso form.GetPulsanteMenu1().Visible)   ' so do the save and close buttons
                 Assert.Equal("cramer of the keyword", form.Text)   ' the title for the keyword ekz(5) names
             End Using
             AppState.ekz(5) = String.Empty
