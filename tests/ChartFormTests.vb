@@ -563,7 +563,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub TablesToolPicksRunTheirViews()
             AppState.Messages(266) = "counts" : AppState.Messages(1223) = "shares" : AppState.Messages(672) = "words"
-            AppState.Messages(1248) = "periods" : AppState.Messages(308) = "tables" : AppState.Messages(835) = "from"
+            AppState.Messages(1248) = "periods" : AppState.Messages(308) = "tables" : AppState.Messages(835) = "from" : AppState.Messages(919) = "to"
             Using form As New ChartForm()
                 Dim pick = Sub(item As String)
                                form.CB_UPDATER_Situation.Items.Add(item)
@@ -578,7 +578,9 @@ Namespace GalleFen.Tests
                     AppState.ekz(7) = "term" : AppState.ekz(8) = "label"
                     Assert.Equal({"from"}, ShownBy(Sub() pick("periods")))
                     Assert.False(AppState.TablesActive)
-                    AppState.MaxSessionWords = 1 : form.TertiaryComboBox.Text = "1" : form.QuaternaryComboBox.Text = "1"
+                    AppState.MaxSessionWords = 1 : form.TertiaryComboBox.Text = "1" : form.QuaternaryComboBox.Text = "2"
+                    Assert.Equal({AppState.Messages(919)}, ShownBy(Sub() pick("periods")))   ' a "to" dimension above the session's word count is refused
+                    form.QuaternaryComboBox.Text = "1"
                     Assert.Contains("BuildChart", FailureWithoutServer(Sub() pick("periods")).StackTrace)
                     Assert.Contains("CountLines", FailureWithoutServer(Sub() pick("tables")).StackTrace)
                     ' Under elr(13) 3 a pick first closes the tables window (FormHost's).

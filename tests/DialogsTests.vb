@@ -115,10 +115,13 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>The close button (Button2: the close slot's name and image of ChartForm's ResizeButton) closes the tool.</summary>
+        ''' <summary>The close button (Button2: the close slot's name and image of ChartForm's ResizeButton) closes the tool.
+        ''' With no text given, the concordance button does nothing.</summary>
         <Fact>
         Public Sub CloseButtonClosesTheConcordanceTool()
-            Dim form As ConfigForm = NewConfigForm("a b")
+            Dim form As ConfigForm = NewConfigForm(String.Empty)
+            ' No text: the concordance button neither reads the empty list nor shows anything.
+            Assert.Empty(ShownBy(Sub() ClickOn(form.Button19)))
             Assert.True(form.Button2.Visible)
             ClickOn(form.Button2)
             Assert.True(form.IsDisposed)

@@ -1596,6 +1596,8 @@ Namespace GalleFen.Tests
             builder.gvSelCols.Rows(0).Cells(7).Value = TextRole
             ShownBy(Sub() builder.btnExportExcel.PerformClick())
             Assert.True(File.Exists(builder.OpenDialogTemplate.FileName & "858279705"))
+            ' Only the columns of the other role are coloured light yellow: the column left without a role keeps no colour.
+            Assert.Equal(Color.Empty, builder.gvExcel.Columns(6).DefaultCellStyle.BackColor)
             ' The role cell over the tick column left at the marker stops it, as the others do.
             builder.gvSelCols.Rows(0).Cells(0).Value = Marker
             Assert.Equal({"858278054"}, ShownBy(Sub() builder.btnExportExcel.PerformClick()))

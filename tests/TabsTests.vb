@@ -118,6 +118,9 @@ Namespace GalleFen.Tests
             AppState.ChartValues = {"", "2", "0", "8"}
             AppState.ChartVarNames = {"", "a", "b", "c"}
             AppState.ekz(7) = "genres"
+            ' The t-score option (Messages 1298) in ekz(2) alone, without input kind 2, still gives the pie.
+            Dim tScore As String = AppState.Messages(1298)
+            AppState.Messages(1298) = "Z"
             Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
                 form.CmdPie.PerformClick()
 
@@ -133,8 +136,7 @@ Namespace GalleFen.Tests
                     Assert.Contains(chart.Item2, FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
                 Next
                 ' Under input kind 2 with the t-score option (Messages 1298) in ekz(2), the pie warns and draws the target chart.
-                Dim tScore As String = AppState.Messages(1298)
-                AppState.ekz(12) = StringTable2.GetString(858400443) : AppState.InputKind = 2 : AppState.Messages(1298) = "Z"
+                AppState.ekz(12) = StringTable2.GetString(858400443) : AppState.InputKind = 2
                 AppState.ChartValues = {"", "3.84", "-3.84", "1"}
                 Try
                     form.CmdPie.PerformClick()
@@ -307,6 +309,11 @@ Namespace GalleFen.Tests
                 save()
                 Assert.Contains("casa", File.ReadAllText(Path.Combine(folder, "corpusalpha")))
                 Assert.Contains("mare", File.ReadAllText(Path.Combine(folder, "corpus_second_beta")))
+                ' With both file dialogs cancelled nothing is exported, so no message follows the two dialogs.
+                Using form As New FormTabTables()
+                    form.GetDataGridView4().DataSource = first : form.GetDataGridView5().DataSource = second
+                    Assert.Equal(2, ShownBy(Sub() form.TastoSalva.PerformClick()).Length)
+                End Using
                 Directory.Delete(folder, True) : Directory.CreateDirectory(folder)
                 AppState.alfa(485) = "one token" : AppState.ekz(49) = AppState.alfa(485) : AppState.ekz(3) = "gamma"
                 save()
