@@ -1411,6 +1411,9 @@ Namespace GalleFen.Tests
             Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xml")
             File.WriteAllText(path, "<a><b>unclosed")
             Assert.Single(ShownBy(Sub() Run(manager, "LoadSchemeFromXml", path)))
+            ' A well-formed file with no variable or value element adds no row, so it is refused as empty, not as unreadable.
+            File.WriteAllText(path, "<a><b/></a>")
+            Assert.Equal({"857891238"}, ShownBy(Sub() Run(manager, "LoadSchemeFromXml", path)))
             File.WriteAllText(path, "#" & vbLf & "#### *Region_North" & vbLf)
             Assert.Equal({"857890921"}, ShownBy(Sub() Run(manager, "LoadSchemeFromText", path)))
             Assert.Equal({"Sex"}, CType(Member(manager, "lbVarsManager"), ListBox).Items.Cast(Of String)())

@@ -1287,6 +1287,10 @@ Namespace GalleFen.Tests
                 Assert.True(form.ContentPanel.Visible) : Assert.False(form.HeaderPanel.Visible)
                 ' The third and fifth modes leave the main window as it is; only the other modes minimise it.
                 Assert.Equal(FormWindowState.Normal, main.WindowState)
+                ' With the records grid shown, only the third mode enables the export button.
+                AppState.emn = 0 : form.DragHandleButton.Enabled = False
+                Invoke(form, "HandleFormResize", form, EventArgs.Empty)
+                Assert.False(form.DragHandleButton.Enabled)
             Finally
                 AppState.FormReady = False : AppState.emn = 0
                 form.Dispose()
@@ -1382,6 +1386,9 @@ Namespace GalleFen.Tests
                     Assert.Contains("RenderDataChart", failure.ToString())
                     ' The clicked row's query takes the name as the grid holds it, its blank kept (only the empty-name check trims it).
                     Assert.Equal(StringTable2.GetString(858595159) & "alpha " & StringTable2.GetString(858595245), AppState.ProbePath)
+                    ' Outside the fifth mode a click on a record's name opens no chart.
+                    AppState.CurrentMode = 0 : form.FilterComboBox.SelectedIndex = 1
+                    Assert.Empty(ShownBy(Sub() Invoke(form.RecordsGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))))
                     ' In the template mode (3) a click on a row's header selects that row and goes no further.
                     AppState.CurrentMode = 3
                     Invoke(form, "HandleCellClick", form.RecordsGrid, New DataGridViewCellEventArgs(-1, 0))
@@ -1693,6 +1700,10 @@ Namespace GalleFen.Tests
                     Invoke(form.RowContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(0)))
                     Assert.Equal(11, File.ReadAllLines(IO.Path.Combine(folder, "858412929")).Length)
                 End Using
+                ' Outside that mode the menu serves the entry grid even with the records grid on show: a short list is refused.
+                AppState.AnalysisMode = 0 : form.RowContextMenu.Items(0).Text = AppState.Messages(1733)
+                For i As Integer = 9 To 1 Step -1 : table.Rows.RemoveAt(i) : Next
+                Assert.Equal({StringTable2.GetString(858451410)}, ShownBy(Sub() Invoke(form.RowContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(0)))))
             Finally
                 AppState.AnalysisMode = 0
                 form.Dispose()
