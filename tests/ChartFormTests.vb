@@ -491,6 +491,7 @@ Namespace GalleFen.Tests
         Public Sub GalleryItemsRunTheirJobs()
             AppState.Messages(1477) = "import" : AppState.Messages(1013) = "dictionary" : AppState.Messages(672) = "words"
             AppState.Messages(266) = "counts" : AppState.Messages(1223) = "shares" : AppState.Messages(835) = "from"
+            Dim profile As String = AppState.ProfileName
             Using form As ChartForm = ShownWithoutLoad()
                 Dim click As Action(Of Integer) = Sub(index)
                                                       form.GalleryPanel1.Size = New Size(90, 90 * form.GalleryPanel1.Items.Count)
@@ -512,11 +513,13 @@ Namespace GalleFen.Tests
                     Assert.Equal("words", form.CB_UPDATER_Situation.Text)
                     Assert.Equal({StringTable2.GetString(858289580)}, ShownBy(Sub() click(2)))
                     AppState.ekz(2) = "age"   ' a variable chosen: the grid's reload still reads the whole profile while ekz(1) is empty
+                    AppState.ProfileName = "corpus"   ' as a picked file's name sets it (MainForm8.5)
                     For Each job In {Tuple.Create(1, "LoadGrid"), Tuple.Create(3, "BuildReport"), Tuple.Create(4, "DrawMatrix"), Tuple.Create(5, "OnExportClick"),
                                      Tuple.Create(8, "ExportButtonClick"), Tuple.Create(10, "GenerateReport"), Tuple.Create(12, "RunWorkflow")}
                         Assert.Contains(job.Item2, FailureWithoutServer(Sub() click(job.Item1)).StackTrace)
                     Next
-                    Assert.Equal(StringTable2.GetString(858457331) & UCase(AppState.ProfileName) & StringTable2.GetString(858715266), AppState.SelectionFilter)
+                    ' The grid's filter names the profile in upper case.
+                    Assert.Equal(StringTable2.GetString(858457331) & "CORPUS" & StringTable2.GetString(858715266), AppState.SelectionFilter)
                     Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(6), False).StackTrace)
                     Assert.Equal("IMPORT", form.FontCombo.Text)
                     Assert.Contains("LoadTabData", FailureWithoutServer(Sub() click(13), False).StackTrace)
@@ -528,7 +531,7 @@ Namespace GalleFen.Tests
                     Assert.Equal({StringTable2.GetString(858720878)}, ShownBy(Sub() click(12)))
                 Finally
                     AppState.WindowReady = False : AppState.eky = False : AppState.IsReady = False : AppState._isLocked = False : AppState.elr(13) = 0
-                    AppState.ekz(2) = String.Empty
+                    AppState.ekz(2) = String.Empty : AppState.ProfileName = profile
                 End Try
             End Using
         End Sub

@@ -490,7 +490,8 @@ Namespace GalleFen.Tests
             Try
                 AppState.emn = 3
                 Dim form As New OptionsDialog2()
-                form.ComboInput.Items.Add("AGE") : form.ComboInput.SelectedIndex = 0
+                ' A field value the server pads with blanks is handed on without them.
+                form.ComboInput.Items.Add(" AGE ") : form.ComboInput.SelectedIndex = 0
                 ' In this mode picking the whole set gives no warning, even with option 13 at 3.
                 AppState.NumericOptions(13) = 3
                 Assert.Empty(ShownBy(Sub() form._Option1_0.Checked = True))

@@ -563,9 +563,12 @@ Namespace GalleFen.Tests
                 form.ItemsList.Items.Add(New ListViewItem({"common", "5"}))
                 form.ItemsList.Items.Add(New ListViewItem({"seldom", "1"}))
                 form.RadioButton1.Checked = True
+                form.TextBox8.Text = "sector"
                 AppState.ItemCheckEnabled = True
                 Try
                     Assert.Contains("HandleItemCheck", FailureWithoutServer(Sub() form.ItemsList.Items(2).Checked = True).StackTrace)
+                    ' The query counting the word's pairs takes the typed name and the word in capitals.
+                    Assert.Equal(StringTable2.GetString(858647370) & "SECTOR" & StringTable2.GetString(858647502) & "COMMON" & StringTable2.GetString(858392976), AppState.ProbePath)
                     Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(0).Checked = True))
                     Assert.Equal({""}, ShownBy(Sub() form.ItemsList.Items(1).Checked = True))
                     ' Its count (1) and the two words checked so far make 3, still under five: refused too.

@@ -132,13 +132,15 @@ Namespace GalleFen.Tests
                 ClickItem(form, 5)
                 Assert.False(AppState.SelectionActive)
                 Assert.Equal("words", form.FormatComboBox.Text)
-                Dim slots() As String = AppState.ekz.Take(4).ToArray()
+                Dim slots() As String = AppState.ekz.Take(4).ToArray(), profile As String = AppState.ProfileName
                 AppState.ekz(0) = String.Empty : AppState.ekz(1) = "theme" : AppState.ekz(2) = String.Empty : AppState.ekz(3) = "third part"
+                AppState.ProfileName = "corpus"   ' as a picked file's name sets it (MainForm8.5)
                 Try
                     Assert.Contains("DataImportModule.ExportReport ", FailureWithoutServer(Sub() ClickItem(form, 6)).StackTrace)
                     Assert.Contains("third part", AppState.ReportTitle)
+                    Assert.Contains("CORPUS", AppState.ReportTitle)   ' the profile's name in upper case
                 Finally
-                    Array.Copy(slots, AppState.ekz, 4)
+                    Array.Copy(slots, AppState.ekz, 4) : AppState.ProfileName = profile
                 End Try
                 Assert.Contains("ExportToTextFile", FailureWithoutServer(Sub() ClickItem(form, 9)).StackTrace)
                 form.GetRadioSlot05.Checked = True
@@ -337,9 +339,10 @@ Namespace GalleFen.Tests
                 form.ItemsView.Items.Add("x = 1").Checked = True
                 AppState.ItemCheckEnabled = True
                 form.GetRadioSlot04.Checked = True
-                form.ThemeComboBox.Items.Add("theme") : form.ThemeComboBox.SelectedIndex = 0 : AppState.ekz(2) = "earlier"
+                ' A theme as the database's fixed-width column may give it, with trailing blanks.
+                form.ThemeComboBox.Items.Add("theme  ") : form.ThemeComboBox.SelectedIndex = 0 : AppState.ekz(2) = "earlier"
                 Assert.Contains("CountRows", FailureWithoutServer(Sub() Run(form, GetType(GalleryForm), "OnListItemChecked", form.ItemsView, Nothing)).StackTrace)
-                ' The count reads the theme's table (ekz(2)) under the checked filter (ekz(3)).
+                ' The count reads the theme's table (ekz(2), without its blanks) under the checked filter (ekz(3)).
                 Assert.Equal("SELECT *" & vbCr & " FROM theme" & vbCr & " WHERE x = 1", AppState.ProbePath)
                 AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty : AppState.ekz(10) = String.Empty
             End Using

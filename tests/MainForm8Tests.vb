@@ -308,7 +308,7 @@ Namespace GalleFen.Tests
             Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
             IO.Directory.CreateDirectory(folder)
             Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
-            IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text", 400)))
+            IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text.", 400)))
             AppState.elr(1) = 40000 : AppState.elr(4) = 7 : AppState.elw = Nothing : AppState.LanguageId = 0 : AppState.AnalysisMode = 0
             Try
                 Using form As MainForm8 = NewMainForm(1)
@@ -332,7 +332,7 @@ Namespace GalleFen.Tests
                     Assert.Equal({"FormSegmenter", "MainForm3"}, opened.ToArray())
                     Assert.Equal(String.Empty, afterMissing)
                     ' The first-load window shows the corpus size in KB that MainForm8.10 measured
-                    ' (Counters(1), its elr(1)): 400 lines of 20 characters and 399 line ends, 8 whole KB.
+                    ' (Counters(1), its elr(1)): 400 lines of 21 characters and 399 line ends, 8.8 KB taken down to 8 whole KB.
                     Assert.Equal(" 8" & StringTable2.GetString(858769070), shown)
                     ' The other counts an earlier corpus left (elr(2) to elr(10)) are cleared by that measure: it shows none.
                     Assert.Equal(" 0", count)

@@ -690,15 +690,17 @@ Namespace GalleFen.Tests
         ''' looks for their table, instead of counting the word-pair rows of the other modes' detail window.</summary>
         <Fact>
         Public Sub AssociationsThirdModeGalleryItemSixOpensTheChartOptions()
-            Dim form As MainForm10 = ShownAssociations()
+            Dim form As MainForm10 = ShownAssociations(), profile As String = AppState.ProfileName
             Try
                 AppState.ekz(20) = "earlier item" : AppState.ekz(4) = "word"
                 AppState.ekz(2) = "doc2"   ' a second file name alone (ekz(1) empty) leaves the title on the chosen item
+                AppState.ProfileName = "corpus"   ' a profile name as the user typed it
                 Assert.Contains("TableExists", ThirdModeItemFailure(form, 6).StackTrace)
+                Assert.StartsWith(StringTable2.GetString(858457331) & "CORPUS", AppState.ReportTitle)   ' the title shows the profile in capitals
                 Assert.Equal(String.Empty, AppState.ekz(20))   ' the options do not show an item an earlier step left
                 Assert.EndsWith(StringTable2.GetString(858458087) & "word", AppState.ReportTitle)   ' their title names the chosen item ekz(4)
             Finally
-                AppState.ekz(4) = String.Empty : AppState.ekz(2) = String.Empty
+                AppState.ekz(4) = String.Empty : AppState.ekz(2) = String.Empty : AppState.ProfileName = profile
                 form.Dispose()
             End Try
         End Sub
@@ -982,6 +984,7 @@ Namespace GalleFen.Tests
                 Dim title As String = Nothing, closedByOk As Boolean = False, item As String = Nothing
                 AppState.ekz(1) = String.Empty : AppState.ekz(2) = "variable" : AppState.ekz(4) = "WORD"   ' no first choice: the title names the word
                 AppState.ekz(20) = "earlier item"
+                Dim profile As String = AppState.ProfileName : AppState.ProfileName = "corpus"   ' a profile name as the user typed it
                 Using answer As New Timer With {.Interval = 150}
                     AddHandler answer.Tick, Sub()
                                                 Dim printWindow = Application.OpenForms.OfType(Of PrintForm)().FirstOrDefault(Function(f) f.Modal)
@@ -995,9 +998,10 @@ Namespace GalleFen.Tests
                     answer.Start()
                     Invoke(form.PrintButton, "OnClick", EventArgs.Empty)
                 End Using
-                AppState.ekz(2) = String.Empty : AppState.ekz(4) = String.Empty
+                AppState.ekz(2) = String.Empty : AppState.ekz(4) = String.Empty : AppState.ProfileName = profile
                 Assert.Equal(AppState.PrintTitle, title)
                 Assert.EndsWith("WORD", title)
+                Assert.StartsWith(StringTable2.GetText(858457331) & "CORPUS", title)   ' the title shows the profile in capitals
                 Assert.Equal(String.Empty, item)   ' the print window opens without the item an earlier step left
                 Assert.True(closedByOk)
             End Using
