@@ -349,6 +349,12 @@ Namespace GalleFen.Tests
                 Assert.Equal(0S, AppState.ReadMode)
                 ' The question shows all three options again for the user to pick from.
                 Assert.Equal({True, True, True}, optionsShown)
+                ' One match fewer (39) asks nothing: the print goes straight to opening the saved report.
+                SetField(form, "MatchCount", 39)
+                Dim shown = ShownBy(Sub() GetType(Button).GetMethod("OnClick", Flags).Invoke(form.BrowseButton, {EventArgs.Empty}))
+                Assert.DoesNotContain("MainForm2", shown)
+                Assert.Equal(1S, AppState.ReadMode)
+                AppState.ReadMode = 0
             End Using
         End Sub
 

@@ -352,6 +352,10 @@ Public Class ModulesTests
             ChartConfigurator.FillUniqueRandoms(3, r, g, b)
             Assert.InRange(r, 1S, 199S) : Assert.InRange(g, 1S, 199S) : Assert.InRange(b, 1S, 199S)
         Next
+        ' A chart of 499 rows passes 500 (ChartForm.17 adds 1): only slots 0 to 499 are compared, which the 501-slot lists hold.
+        Dim r5, g5, b5 As Short
+        ChartConfigurator.FillUniqueRandoms(500, r5, g5, b5)
+        Assert.InRange(r5, 1S, 199S) : Assert.InRange(g5, 1S, 199S) : Assert.InRange(b5, 1S, 199S)
     End Sub
 
     <Fact>
@@ -415,6 +419,8 @@ Public Class ModulesTests
         p(1, 1) = 1 : p(1, 2) = 2 : p(2, 1) = 4 : p(2, 2) = 6
         ReportBuilder.EuclideanDistanceMatrix(2, 2, p, dist)
         Assert.Equal(5.0, dist(1, 2))
+        ' Only the upper triangle is filled: ExportForm.4 links every pair above 0, so the lower one stays 0.
+        Assert.Equal(0.0, dist(2, 1))
     End Sub
 
     ' --- the project's own stemmer (StringTable) and the entity decoder ---
