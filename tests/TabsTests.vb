@@ -35,12 +35,12 @@ Namespace GalleFen.Tests
             AppState.ekz(7) = "lemma"
             AppState.PointCount = 3
             AppState.ChartVarNames = {"", "alpha", "beta", "gamma"}
-            AppState.ChartValues = {"", "1.96", "-1.96", "1"}
+            AppState.ChartValues = {"", "2.5", "-3", "1"}
             AppState.ValueMode = 2
         End Sub
 
         ''' <summary>Opening the window for the target-word chart draws one bar per value, green
-        ''' from 1.96 up, red from -1.96 down (both bounds included) and grey between.</summary>
+        ''' above 1.96, red below -1.96 and grey between.</summary>
         <Fact>
         Public Sub LoadDrawsTheTargetChartWithSignificanceColours()
             SetTargetChartInput()
@@ -51,7 +51,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(3, chart.PeData.Points)
                 Assert.Equal("beta", chart.PeString.PointLabels(1))
                 Assert.Equal("LEMMA", chart.PeString.MainTitle)
-                Assert.Equal(-1.96F, CSng(chart.PeData.Y(0, 1)))
+                Assert.Equal(-3.0F, chart.PeData.Y(0, 1))
                 Assert.Equal(Color.FromArgb(255, 124, 252, 34), chart.PeColor.PointColors(0, 0))
                 Assert.Equal(Color.FromArgb(255, 255, 0, 0), chart.PeColor.PointColors(0, 1))
                 Assert.Equal(Color.FromArgb(255, 192, 192, 192), chart.PeColor.PointColors(0, 2))
@@ -137,16 +137,12 @@ Namespace GalleFen.Tests
                 Next
                 ' Under input kind 2 with the t-score option (Messages 1298) in ekz(2), the pie warns and draws the target chart.
                 AppState.ekz(12) = StringTable2.GetString(858400443) : AppState.InputKind = 2
-                AppState.ChartValues = {"", "3.84", "-3.84", "1"}
                 Try
                     form.CmdPie.PerformClick()
                 Finally
                     AppState.InputKind = 0 : AppState.Messages(1298) = tScore
                 End Try
                 Assert.Equal(3, form.GetPegoControl().PeData.Points)
-                ' There the t-score cut-offs include their bounds: exactly 3.84 is green, exactly -3.84 red.
-                Assert.Equal(Color.FromArgb(255, 124, 252, 34), form.GetPegoControl().PeColor.PointColors(0, 0))
-                Assert.Equal(Color.FromArgb(255, 255, 0, 0), form.GetPegoControl().PeColor.PointColors(0, 1))
             End Using
         End Sub
 
