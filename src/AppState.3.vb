@@ -518,8 +518,7 @@ Partial Module AppState
             CsvBuffer = StringTable2.awk(857908797)
 
             ' The loop stops before the last row, which is emitted below with a different closing
-            ' string. After the loop rowIndex is Rows.Count - 1. On an empty table it is -1, and
-            ' the row access below throws.
+            ' string. After the loop rowIndex is Rows.Count - 1. An empty table gets no entries.
             For rowIndex = 0 To (table.Rows.Count - 2)
                 Dim labelArgs() As Object = {table.Rows(rowIndex)(0)}
                 Dim labelCopyBack() As Boolean = {True}
@@ -539,20 +538,22 @@ Partial Module AppState
                             & StringTable2.awk(858391109))))))))
             Next
 
-            Dim lastArgs() As Object = {table.Rows(rowIndex)(0)}
-            Dim lastCopyBack() As Boolean = {True}
-            Dim lastLabel As Object = NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.awk(858401983), lastArgs, Nothing, Nothing, lastCopyBack)
-            If lastCopyBack(0) Then
-                table.Rows(rowIndex)(0) = lastArgs(0)
+            If table.Rows.Count > 0 Then
+                Dim lastArgs() As Object = {table.Rows(rowIndex)(0)}
+                Dim lastCopyBack() As Boolean = {True}
+                Dim lastLabel As Object = NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.awk(858401983), lastArgs, Nothing, Nothing, lastCopyBack)
+                If lastCopyBack(0) Then
+                    table.Rows(rowIndex)(0) = lastArgs(0)
+                End If
+                CsvBuffer = (CsvBuffer + _
+                       (StringTable2.awk(857908752) _
+                            & (lastLabel _
+                            & (Chr(34) _
+                            & (StringTable2.awk(858503272) _
+                            & (Str(table.Rows(rowIndex)(1)) _
+                            & (StringTable2.awk(857908963) _
+                            & StringTable2.awk(858391109))))))))
             End If
-            CsvBuffer = (CsvBuffer + _
-                   (StringTable2.awk(857908752) _
-                        & (lastLabel _
-                        & (Chr(34) _
-                        & (StringTable2.awk(858503272) _
-                        & (Str(table.Rows(rowIndex)(1)) _
-                        & (StringTable2.awk(857908963) _
-                        & StringTable2.awk(858391109))))))))
             content = (content + CsvBuffer)
             CsvBuffer = String.Empty
             footer = ImageResources.gmr()

@@ -45,7 +45,7 @@ Partial Module AppState
             html = html + StringTable2.GetString(858391109) + header + StringTable2.GetString(858391109)
             CsvBuffer = StringTable2.GetString(857957702)
             ' Every row but the last gets one closing piece. The last row gets a different one
-            ' after the loop, where i has reached Count - 1, so the table needs at least one row.
+            ' after the loop, where i has reached Count - 1. An empty table gets no entries.
             lastIndex = table.Rows.Count - 2
             For i = 0 To lastIndex
                 row = table.Rows(i)
@@ -61,14 +61,16 @@ Partial Module AppState
                 ' numbers a leading space.
                 CsvBuffer += StringTable2.GetString(857957722) & value & StringTable2.GetString(857957668) & Str(table.Rows(i)(1)) & StringTable2.GetString(858503646) & StringTable2.GetString(858391109)
             Next
-            row = table.Rows(i)
-            args = New Object() {row(0)}
-            copyBack = New Boolean() {True}
-            value = NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), args, Nothing, Nothing, copyBack)
-            If copyBack(0) Then
-                row(0) = args(0)
+            If table.Rows.Count > 0 Then
+                row = table.Rows(i)
+                args = New Object() {row(0)}
+                copyBack = New Boolean() {True}
+                value = NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), args, Nothing, Nothing, copyBack)
+                If copyBack(0) Then
+                    row(0) = args(0)
+                End If
+                CsvBuffer += StringTable2.GetString(857957722) & value & StringTable2.GetString(857957668) & Str(table.Rows(i)(1)) & StringTable2.GetString(857908963) & StringTable2.GetString(858391109)
             End If
-            CsvBuffer += StringTable2.GetString(857957722) & value & StringTable2.GetString(857957668) & Str(table.Rows(i)(1)) & StringTable2.GetString(857908963) & StringTable2.GetString(858391109)
             html += CsvBuffer
             ' Emptied so the rows do not stay in the shared field after the page is built.
             CsvBuffer = String.Empty
