@@ -18,7 +18,7 @@ Partial Module ChartConfigurator
         e.Grid.Style = GridStyle.Dot
         e.LineGraphOptions.Options.ColorHolidays = True
         e.TableGraphOption.Options.Zooming = AllowZooming.HorzAndVert
-        e.TableGraphOption.Options.Zooming = ZoomStyle.FramedRect
+        e.TableGraphOption.Options.ZoomStyle = ZoomStyle.FramedRect
 
         ' Font.Color slots 0 to 3 are set here. Slot 1 has alpha 150, so that colour draws partly
         ' transparent.

@@ -475,6 +475,7 @@ Namespace Gigasoft.ProEssentials
         Public Property ShowToolBar As Object
         Public Property DisplayGraphColors As Object
         Public Property Zooming As Object
+        Public Property ZoomStyle As Object
     End Class
 
     Public Class PeLateMarker
