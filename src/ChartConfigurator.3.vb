@@ -4,11 +4,12 @@ Option Explicit On
 Partial Module ChartConfigurator
 
     Public Sub FillUniqueRandoms(ByRef count As Integer, ByRef first As Short, ByRef second As Short, ByRef third As Short)
-        Dim slot As Integer
+        Static slot As Integer
         Dim n As Integer
-        Dim usedFirst(500) As Short
-        Dim usedSecond(500) As Short
-        Dim usedThird(500) As Short
+        ' Entries hold the value plus one, so 0 marks an empty entry.
+        Static usedFirst(500) As Short
+        Static usedSecond(500) As Short
+        Static usedThird(500) As Short
         Dim k As Short
 
         n = 0
@@ -18,7 +19,7 @@ PickFirst:
         ' Only the first count entries are compared, so count must be at most 501, the array
         ' length.
         For k = 0 To CShort(count - 1)
-            If first = usedFirst(k) Then GoTo PickFirst
+            If first + 1 = usedFirst(k) Then GoTo PickFirst
         Next k
         n = n + 1
         ' n is 1 here, so the lists are cleared only when count is 1 or less.
@@ -28,13 +29,13 @@ PickFirst:
                 usedFirst(n) = 0
             Next n
         End If
-        usedFirst(slot) = first
+        usedFirst(slot) = first + 1
 
         n = 0
 PickSecond:
         second = CShort(Int(Rnd() * 200))
         For k = 0 To CShort(count - 1)
-            If second = usedSecond(k) Then GoTo PickSecond
+            If second + 1 = usedSecond(k) Then GoTo PickSecond
         Next k
         n = n + 1
         If n > count - 1 Then
@@ -43,13 +44,13 @@ PickSecond:
                 usedSecond(n) = 0
             Next n
         End If
-        usedSecond(slot) = second
+        usedSecond(slot) = second + 1
 
         n = 0
 PickThird:
         third = CShort(Int(Rnd() * 200))
         For k = 0 To CShort(count - 1)
-            If third = usedThird(k) Then GoTo PickThird
+            If third + 1 = usedThird(k) Then GoTo PickThird
         Next k
         n = n + 1
         If n > count - 1 Then
@@ -58,7 +59,9 @@ PickThird:
                 usedThird(n) = 0
             Next n
         End If
-        usedThird(slot) = third
+        usedThird(slot) = third + 1
+        ' At most 199 entries are kept, so one of the 200 values is always free and the picks end.
+        If slot >= count - 1 Or slot >= 198 Then slot = 0 Else slot = slot + 1
     End Sub
 
 End Module
