@@ -29,7 +29,7 @@ Partial Module ChartConfigurator
 
         ' These extremes feed the axis limits, the floor of the drop lines and the frame corners,
         ' which keeps all three aligned.
-        For pointIndex = 0 To pointCount
+        For pointIndex = 0 To pointCount - 1
             If xValues(pointIndex + 1) > xMax Then xMax = xValues(pointIndex + 1)
             If xValues(pointIndex + 1) < xMin Then xMin = xValues(pointIndex + 1)
 
@@ -144,6 +144,7 @@ Partial Module ChartConfigurator
         For subsetIndex = 0 To subsetCount - 1
             For pointIndex = 0 To pointCount - 1
                 CallByName(CallByName(chart, StringTable2.awk(858711490), CallType.Get), StringTable2.awk(857865777), CallType.Let, subsetIndex, pointIndex, PointType.DotSolid)
+                red = 0 : green = 0 : blue = 0
 
                 If xValues(pointIndex + 1) > 0 And zValues(pointIndex + 1) > 0 Then
                     red = 0 : green = 0 : blue = 200
