@@ -187,8 +187,8 @@ Partial Module ChartConfigurator
         word = wordsMinus1(1)
         isRemove = False
 
-        ' clustname is reused as a stack of two-character indexes: one is pushed for every row
-        ' whose first word matches, and they are popped from the right.
+        ' clustname is reused as a stack of two-character indexes: one is pushed for every unvisited
+        ' row whose first word matches, and they are popped from the right.
         clustname = ""
 
         Do
@@ -198,7 +198,7 @@ Partial Module ChartConfigurator
 
             For jj = 1 To maxLenWords
 
-                If wordsMinus1(jj) = word Then
+                If wordsMinus1(jj) = word And posMiniTab1(jj) = 0 Then
 
                     jMoreFrequent = 1
                     posMiniTab1(jj) = 1
@@ -271,7 +271,7 @@ Partial Module ChartConfigurator
 
 
         ' Each cluster number from 1 to clusnum that is missing from the chain is written into
-        ' that position; if several are missing, only the last one remains.
+        ' the last position still holding 0 at that moment.
         For iz = 1 To AppState.clusnum
 
 
@@ -287,6 +287,11 @@ Partial Module ChartConfigurator
 
             If isFound = 0 Then
                 clustnum = iz
+
+                wordRemove = 0
+                For ir = 1 To AppState.clusnum
+                    If AppState.tabRowCoocNew(ir) = 0 Then wordRemove = ir
+                Next
 
                 AppState.tabRowCoocNew(wordRemove) = clustnum
 
