@@ -108,7 +108,7 @@ Partial Module ChartConfigurator
 
         fx = rs3.Rows.Count
 
-        ' fg and fz need indices up to fx, and fz one more for the transition loop.
+        ' fg and fz need indices up to fx.
         For i = 1 To fx
             fg(i) = i
             ' Codes that are zero or negative are stored as 0. fg(i) records the 1-based position
@@ -138,16 +138,15 @@ Partial Module ChartConfigurator
             ' Without a grouping variable, only the whole-sequence table is built.
             If AppState.ekz(11) = String.Empty Then
 
-                For i = 1 To fx
+                For i = 1 To fx - 1
                     ' Transitions are counted as row = code at position i, column = code at i+1.
                     ' For the sequence 2,3,2 this adds one to ivett(2,3) and one to ivett(3,2).
-                    ' The loop reads fz(fx+1), so fz needs that index. A code of 0 lands in row or
-                    ' column 0, which the report loops never print. A code above npts is out of
-                    ' range.
+                    ' The last pass reads fz(fx). A code of 0 lands in row or column 0, which the
+                    ' report loops never print. A code above npts is out of range.
                     ivett(fz(i), fz(i + 1)) = ivett(fz(i), fz(i + 1)) + 1
                 Next i
             Else
-                For i = 1 To fx
+                For i = 1 To fx - 1
                     ivett(fz(i), fz(i + 1)) = ivett(fz(i), fz(i + 1)) + 1
                     For i1 = 1 To ierr
                         ' A transition is added to every subset whose range nLa(i1)..nLu(i1)

@@ -71,8 +71,8 @@ Partial Module ChartConfigurator
 
         Dim p1 As Integer
         ' Each code is paired with the next one, so the sequence 2, 3, 2 adds one to co(2,3) and
-        ' one to co(3,2). The last pass reads codes(textCount + 1).
-        For p1 = 1 To textCount
+        ' one to co(3,2). The last pass reads codes(textCount).
+        For p1 = 1 To textCount - 1
             co(CInt(codes(p1)), CInt(codes(p1 + 1))) = co(CInt(codes(p1)), CInt(codes(p1 + 1))) + 1
             ' The updated cell is copied to AppState.epu at the same indices, so that array must
             ' be at least as large as co.
