@@ -65,7 +65,7 @@ Partial Module ChartConfigurator
             CallByName(CallByName(chart, StringTable2.awk(858677949), CallType.Get), StringTable2.awk(858677900), CallType.Let, StringTable2.awk(858403361))
         Else
             CallByName(CallByName(chart, StringTable2.awk(858677949), CallType.Get), StringTable2.awk(858677917), CallType.Let, String.Empty)
-            CallByName(CallByName(chart, StringTable2.awk(858677949), CallType.Get), StringTable2.awk(858677917), CallType.Let, String.Empty)
+            CallByName(CallByName(chart, StringTable2.awk(858677949), CallType.Get), StringTable2.awk(858677900), CallType.Let, String.Empty)
             CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(857865170), CallType.Get), StringTable2.awk(857864787), CallType.Let, ShowAxis.Empty)
             CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(857865170), CallType.Get), StringTable2.awk(857864739), CallType.Let, ShowAxis.Empty)
         End If
@@ -151,13 +151,13 @@ Partial Module ChartConfigurator
             End If
 
             If mode = StringTable2.awk(858496995) Then
-                ' This is a proportional margin. The upper limit is yMax * 1.2, and the lower
-                ' limit works out to yMin + yMin * 0.2, which is yMin * 1.2. For yMax 10 and yMin
-                ' -5, the range becomes -6 to 12.
-                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(857865347), CallType.Let, yMax + yMax * 20 / 100)
-                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(857865360), CallType.Let, yMin - yMin * 20 / 100 * -1)
-                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(858710693), CallType.Let, xMax + xMax * 20 / 100)
-                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(858710740), CallType.Let, xMin - xMin * 20 / 100 * -1)
+                ' This is a proportional margin. The upper limit is yMax plus 20 percent of its
+                ' magnitude, and the lower limit is yMin minus 20 percent of its magnitude. For
+                ' yMax 10 and yMin -5, the range becomes -6 to 12.
+                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(857865347), CallType.Let, yMax + Math.Abs(yMax) * 20 / 100)
+                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(857865360), CallType.Let, yMin - Math.Abs(yMin) * 20 / 100)
+                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(858710693), CallType.Let, xMax + Math.Abs(xMax) * 20 / 100)
+                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(858710740), CallType.Let, xMin - Math.Abs(xMin) * 20 / 100)
             End If
 
             If mode = StringTable2.awk(858420961) Or mode = StringTable2.awk(858463632) Then
@@ -167,13 +167,13 @@ Partial Module ChartConfigurator
                 CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(858710740), CallType.Let, xMin - 0.25)
             End If
 
-            ' This mode gets the same 20 percent proportional margin as above, computed the same
-            ' way from the recorded bounds.
+            ' This mode gets a 20 percent proportional margin like the one above, computed from
+            ' the recorded bounds.
             If mode = StringTable2.awk(857866081) Then
-                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(857865347), CallType.Let, yMax + yMax * 20 / 100)
-                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(857865360), CallType.Let, yMin - yMin * 20 / 100 * -1)
-                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(858710693), CallType.Let, xMax + xMax * 20 / 100)
-                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(858710740), CallType.Let, xMin - xMin * 20 / 100 * -1)
+                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(857865347), CallType.Let, yMax + Math.Abs(yMax) * 20 / 100)
+                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(857865360), CallType.Let, yMin - Math.Abs(yMin) * 20 / 100)
+                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(858710693), CallType.Let, xMax + Math.Abs(xMax) * 20 / 100)
+                CallByName(CallByName(CallByName(chart, StringTable2.awk(858678595), CallType.Get), StringTable2.awk(858710766), CallType.Get), StringTable2.awk(858710740), CallType.Let, xMin - Math.Abs(xMin) * 20 / 100)
             End If
         End If
 
