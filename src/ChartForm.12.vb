@@ -63,6 +63,7 @@ Partial Friend NotInheritable Class ChartForm
         ' Runs modally; the lines below run only after the dialog closes, whichever way it was
         ' closed.
         optDlg.ShowDialog()
+        optDlg.Dispose()
         Dim idValue As String
         Dim code, index As Short
         Dim dtCodes As System.Data.DataTable
@@ -89,7 +90,7 @@ Partial Friend NotInheritable Class ChartForm
             ' Codes is 1-based while the rows are 0-based, so Codes(n) holds row n-1 and Codes
             ' must have at least Limit + 1 slots.
             For _rowIndex = 1 To Limit
-                If Not (Len(Str(dtCodes.Rows(_rowIndex - 1)(2))) = 0) Then
+                If Not (Len(Trim(Convert.ToString(dtCodes.Rows(_rowIndex - 1)(2)))) = 0) Then
                     ' Val reads only the leading digits ("12ab" gives 12, non-numeric text gives
                     ' 0). CShort throws an OverflowException above 32767.
                     code = CShort(Val(dtCodes.Rows(_rowIndex - 1)(2)))
@@ -102,7 +103,7 @@ Partial Friend NotInheritable Class ChartForm
                         idValue = CStr(AppState.ProbeLength)
                         Codes(_rowIndex) = idValue
                     Else
-                        Codes(_rowIndex) = "0" & Str(dtCodes.Rows(_rowIndex - 1)(2))
+                        Codes(_rowIndex) = "0" & Trim(Convert.ToString(dtCodes.Rows(_rowIndex - 1)(2)))
                     End If
                 Else
                     Codes(_rowIndex) = ""
