@@ -116,7 +116,7 @@ Partial Friend NotInheritable Class ChartForm
         Next _rowIndex
 
         ' The last group has no following change to close it, so it ends at the final row.
-        ColumnMap(errore) = c
+        ColumnMap(Min(vs, errore)) = c
     End Sub
 #End Region
 
