@@ -309,9 +309,9 @@ Partial Friend NotInheritable Class ChartForm
                     For _rowIndex = 1 To AppState.ClusterCount
                         clusterIndex = _rowIndex
                         AppState.ProbePath = StringTable2.GetString(858683049) & CStr(clusterIndex) & StringTable2.GetString(858440087)
-                        AppState.ProbeLength = 0
-                        AppState.GetLongScalar(AppState.ProbePath, AppState.ProbeLength)
-                        chiSquare = AppState.ProbeLength
+                        AppState.ProbeValue = 0
+                        AppState.GetSingleValue(AppState.ProbePath, AppState.ProbeValue)
+                        chiSquare = AppState.ProbeValue
                         tableFlag = 0
                         If AppState.TableExists(_filePaths(1)) Then
                             tableFlag = 1
@@ -550,6 +550,7 @@ Partial Friend NotInheritable Class ChartForm
                     writer.WriteLine(StringTable2.GetString(858479573))
                     writer.WriteLine(StringTable2.GetString(858479672))
                     FileClose(3)
+                    writer.Close()
                     FormHost.Forms.ProgressForm.Close()
                     Process.Start(reportDialog.FileName)
                 End Using
