@@ -418,8 +418,10 @@ Partial Friend Class ChartForm
                     ' ln((topicCount + 1) / docFreq). The +1 keeps the log positive even for a row
                     ' used by every topic. For example, with 4 topics and a row non-zero in 2, the
                     ' factor is ln(5/2), about 0.92.
-                    tfidf(_rowIndex, i + 1) = CDbl(tfidf(_rowIndex, i + 1) +
-                        docTable.Rows(i)(_rowIndex + 1) / totals(_rowIndex) * Math.Log((topicCount + 1) / docFreq(i + 1)))
+                    If docFreq(i + 1) > 0 Then
+                        tfidf(_rowIndex, i + 1) = CDbl(tfidf(_rowIndex, i + 1) +
+                            docTable.Rows(i)(_rowIndex + 1) / totals(_rowIndex) * Math.Log((topicCount + 1) / docFreq(i + 1)))
+                    End If
                 Next
             Next
 
@@ -549,8 +551,8 @@ Partial Friend Class ChartForm
             AppState.ProbePath = StringTable2.GetText(858693404)
             itemTable = AppState.LoadTable(AppState.ProbePath)
             ' From here itemCount is the row count of itemTable, not the maximum index read above.
-            ' The loops below use it as the bound for columns of normScores and colSums, which are
-            ' sized by groupCount.
+            ' The loops below over columns of normScores and colSums are bounded by groupCount,
+            ' which sizes them.
             itemCount = itemTable.Rows.Count
 
             Try
@@ -572,13 +574,12 @@ Partial Friend Class ChartForm
             normScores = New Double(topicCount, groupCount) {}
             For _rowIndex = 1 To topicCount
                 positiveCount = 0
-                For i = 1 To maxGroupId
-                    If docScores(_rowIndex, i) > 0 Then
+                For i = 1 To groupCount
+                    If docScores(_rowIndex, CInt(groupTable.Rows(i - 1)(0))) > 0 Then
                         positiveCount = positiveCount + 1
-                        ' Positive scores are packed into positions 1, 2, 3 and so on in id order,
-                        ' and zero or negative ones are dropped. A position therefore matches the
-                        ' group id only while no earlier id was skipped.
-                        normScores(_rowIndex, positiveCount) = docScores(_rowIndex, i)
+                        ' Each group keeps the position of its row in groupTable, in id order, and
+                        ' zero or negative scores stay 0.
+                        normScores(_rowIndex, i) = docScores(_rowIndex, CInt(groupTable.Rows(i - 1)(0)))
                     End If
                 Next
             Next
@@ -586,12 +587,12 @@ Partial Friend Class ChartForm
             colSums = New Double(groupCount) {}
             firstIndex = New Integer(groupCount) {}
             For _rowIndex = 1 To topicCount
-                For i = 1 To itemCount
+                For i = 1 To groupCount
                     colSums(i) = colSums(i) + normScores(_rowIndex, i)
                 Next
             Next
 
-            For _rowIndex = 1 To itemCount
+            For _rowIndex = 1 To groupCount
                 For i = 1 To topicCount
                     If normScores(i, _rowIndex) > 0 Then
                         ' Only positive entries are divided, so each position's positive shares
@@ -601,7 +602,7 @@ Partial Friend Class ChartForm
                 Next
             Next
 
-            For _rowIndex = 1 To itemCount
+            For _rowIndex = 1 To groupCount
                 maxValue = 0
                 For i = 1 To topicCount
                     ' Picks the topic with the largest share at each position. It stays 0 when no
