@@ -171,14 +171,14 @@ Partial Friend NotInheritable Class ChartForm
 
             CLASSIFsupp = AppState.ExecuteQuery(AppState.ProbePath)
 
-            ' The mark goes to position k + 1 of the query row whenever that row's label equals
-            ' any of the first GroupCount plotted labels. Each match adds to flagsupp, so
+            ' The mark goes to each of the first GroupCount plotted items whose label equals
+            ' a query row's label. Each match adds to flagsupp, so
             ' duplicates count more than once.
             For k = 0 To CLASSIFsupp.Rows.Count - 1
                 For _rowIndex = 1 To AppState.GroupCount
                     If Text(_rowIndex) = CLASSIFsupp.Rows(k)(1) Then
                         flagsupp = flagsupp + 1
-                        Z(k + 1) = 1
+                        Z(_rowIndex) = 1
                     End If
                 Next _rowIndex
             Next k
