@@ -122,8 +122,9 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl.Visible = True
         GraphControl.Refresh()
 
-        Dim Ut1 As New GalleFen.Form3Dbubble
-        Ut1.ShowDialog()
+        Using Ut1 As New GalleFen.Form3Dbubble
+            Ut1.ShowDialog()
+        End Using
 
         GraphControl.Visible = True : GraphControl.Refresh()
 

@@ -128,6 +128,7 @@ Partial Class MainForm10
 
             Dim f3Dbub As New GalleFen.Form3Dbubble
             f3Dbub.ShowDialog()
+            f3Dbub.Dispose()
 
             ' The shared bubble arrays and modes are reset after the dialog closes, so later
             ' charts do not pick up this data.

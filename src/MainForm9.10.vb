@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class MainForm9
 
         AnnotatedChart.Visible = True : AnnotatedChart.Refresh()
         ' ShowDialog blocks, so the cleanup below runs only after the chart closes.
-        jk = New Form3Dbubble : jk.ShowDialog()
+        jk = New Form3Dbubble : jk.ShowDialog() : jk.Dispose()
 
         AnnotatedChart.Visible = True : AnnotatedChart.Refresh()
 
