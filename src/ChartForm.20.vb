@@ -119,12 +119,13 @@ Partial Friend NotInheritable Class ChartForm
             Next _rowIndex
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
 
         Dim iquanti As Integer
 
         ' _rowIndex is a field, and a finished loop leaves it one past the last row, so this
-        ' equals the row count. After an exception it holds the row that failed.
+        ' equals the row count.
         iquanti = _rowIndex - 1
         'dati ok
         If _rowIndex > 100 Then
@@ -294,6 +295,7 @@ Partial Friend NotInheritable Class ChartForm
         ' The dialog is modal, so the series, sizes and titles set above stay in place until it
         ' closes.
         formDialog3Dbubble.ShowDialog()
+        formDialog3Dbubble.Dispose()
 
         GraphControl.Visible = True
         GraphControl.Refresh()  ' <---  OBBLIGATORIO!
@@ -383,6 +385,7 @@ Partial Friend NotInheritable Class ChartForm
             Dim addCASES As Short
             Dim formTitles As New OptionsDialog2
             formTitles.ShowDialog()
+            formTitles.Dispose()
 
 
             addCASES = 0
