@@ -292,6 +292,7 @@ Partial Friend NotInheritable Class ChartForm
             AppState.ExecuteSql(AppState.ProbePath)
             dialog = New OptionsDialog2()
             dialog.ShowDialog()
+            dialog.Dispose()
             dialogFlag = 0
             If AppState.TableExists(StringTable2.GetString(858380373)) Then
                 dialogFlag = 1
@@ -325,7 +326,8 @@ Partial Friend NotInheritable Class ChartForm
 
     Private Sub ResetSelection()
         ' FileCount takes the new value before the user is asked. If the user answers No,
-        ' FileCount keeps that value, NewFileCount is not cleared, and LoadAndReport does not run.
+        ' FileCount gets its earlier value back, NewFileCount is not cleared, and LoadAndReport does not run.
+        Dim previousCount As Short = CShort(AppState.FileCount)
         AppState.FileCount = CShort(AppState.NewFileCount)
         Dim answer As Short
         Dim exists As Short = 0
@@ -337,6 +339,7 @@ Partial Friend NotInheritable Class ChartForm
             ' The user confirms before an existing _filePaths(1) table is dropped.
             answer = CShort(MsgBox(AppState.Messages(823) & StringTable2.GetString(858402043) & AppState.Messages(1176) & StringTable2.GetString(858402043) & AppState.Messages(1190), MsgBoxStyle.YesNo Or MsgBoxStyle.Question))
             If answer = MsgBoxResult.No Then
+                AppState.FileCount = previousCount
                 Return
             End If
             AppState.DropTable(_filePaths(1))
