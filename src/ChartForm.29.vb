@@ -188,6 +188,7 @@ Partial Friend NotInheritable Class ChartForm
 
         Dim inputDialog As InputForm = New InputForm
         inputDialog.ShowDialog()
+        inputDialog.Dispose()
 
         Dim nameLength As Short
         Dim fullName, selectedName, prefix As String
