@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class ChartForm
         AppState.GetScalarValue(AppState.ProbePath, unclassifiedCount)
         correctCount = 0
         For _rowIndex = 0 To gridTable.Rows.Count - 1
-            For cellColumn = 1 To gridTable.Columns.Count
+            For cellColumn = 1 To gridTable.Columns.Count - 1
                 ' Column 0 holds the row labels, so the diagonal cell of row i sits in column i+1
                 ' (row 0 uses column 1, row 2 uses column 3).
                 If cellColumn = _rowIndex + 1 Then
