@@ -401,8 +401,8 @@ Partial Friend NotInheritable Class ChartForm
                     writer.WriteLine(StringTable2.GetString(858330994) & Str(100) & StringTable2.GetString(858672436))
                     writer.WriteLine(StringTable2.GetString(858472593))
                     writer.WriteLine(StringTable2.GetString(858472173))
-                    Process.Start(saveDialog.FileName)
                 End Using
+                Process.Start(saveDialog.FileName)
                 ' Set only after a completed export. Declining the prompt, cancelling the dialog
                 ' or taking the BuildPlot branch leaves it unchanged.
                 AppState.LastOperation = 3
