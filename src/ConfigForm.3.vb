@@ -204,6 +204,7 @@ Partial Friend NotInheritable Class ConfigForm
                 Dim NewContext As String = GetDataGridView1().CurrentRow.Cells(0).Value.ToString
                 If NewContext = String.Empty Then
                     MsgBox(StringTable2.GetString(858303148), MsgBoxStyle.OkOnly)
+                    Exit Sub
                 End If
 
                 Dim sourceText As String = GetRichTextBox1().Text
@@ -328,10 +329,9 @@ Partial Friend NotInheritable Class ConfigForm
                             If lx < 1 Then
                                 SW.WriteLine((StringTable2.GetString(858472173)))
                                 lx = InStr(1, UCase(SpacetoDash), UCase(NewContext))
-                                ' A match is written only when the word starts after its first
-                                ' character. A match that begins with the word is counted in
-                                ' _lastIndex but not written.
-                                If lx > 1 Then
+                                ' A match is written whenever the word occurs in it, including
+                                ' a match that begins with the word.
+                                If lx >= 1 Then
 
                                     ' Wraps the first occurrence of the word in the two marker
                                     ' strings and keeps its original casing. For example, with
@@ -351,11 +351,11 @@ Partial Friend NotInheritable Class ConfigForm
 
                     End Using
 
-                Catch ex As Exception
-                    MessageBox.Show(ex.Message)
-                Finally
                     MessageBox.Show(AppState.Messages(1709))
                     Process.Start(fi.FileName)
+
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message)
                 End Try
 
             Else
@@ -454,11 +454,11 @@ Partial Friend NotInheritable Class ConfigForm
 
                     End Using
 
-                Catch ex As Exception
-                    MessageBox.Show(ex.Message)
-                Finally
                     MessageBox.Show(AppState.Messages(1709))
                     Process.Start(dlg.FileName)
+
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message)
                 End Try
             End If
         End If
