@@ -259,9 +259,10 @@ Partial Module DataBootstrap
                 Loop
             End If
         Catch ex As Exception
-            ' Any exception is only shown. Export then goes ahead with whatever rows were
-            ' collected.
-            MsgBox(ex.ToString)
+            ' Any exception is shown and the import is aborted.
+            MsgBox(ex.ToString) : AppState.ReadMode = 991 : tabella_testi.Dispose() : AppState.ert(AppState.ProfileName) : Exit Sub
+        Finally
+            GiveCpu.Dispose()
         End Try
 
         ' The extra number is the IDDOC of the trailing buffer. It is taken even when the buffer
