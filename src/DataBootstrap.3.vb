@@ -66,9 +66,9 @@ Partial Module DataBootstrap
             connectionMiddle = StringTable2.awk(858363917) & dataPath & StringTable2.awk(858451712)
             connectionEnd = StringTable2.awk(857752902)
             connection = New System.Data.SqlClient.SqlConnection(connectionStart & connectionMiddle & connectionEnd)
-            ' Keeps trying until Open succeeds, closing the connection after each failure. There
-            ' is no attempt limit and no delay, so nothing after this point runs until the server
-            ' accepts the connection.
+            ' Keeps trying until Open succeeds, closing the connection after each failure. Each
+            ' failure shows its message and asks whether to try again. Cancel stops trying, and the
+            ' setup goes on with the connection closed.
             Do
                 Try
                     If connection.State <> ConnectionState.Open Then
@@ -76,6 +76,9 @@ Partial Module DataBootstrap
                     End If
                 Catch ex As Exception
                     connection.Close()
+                    If MsgBox(ex.Message, MsgBoxStyle.RetryCancel Or MsgBoxStyle.Critical) = MsgBoxResult.Cancel Then
+                        Exit Do
+                    End If
                 End Try
             Loop While connection.State <> ConnectionState.Open
 
