@@ -69,7 +69,7 @@ Partial Module DataBootstrap
                 ChunkCount = CShort(Int(InputFileSizeBytes / ChunkSize))
                 NumberOfChunks = ChunkCount
                 ProgressStep = 100.0 / ChunkCount
-                Dim FinalChunkLength As Int64 = InputFileSizeBytes - (ChunkCount * ChunkSize)
+                Dim FinalChunkLength As Int64 = InputFileSizeBytes - (CLng(ChunkCount) * ChunkSize)
                 ' outPutPath is ByRef, so a caller that passes an empty path gets back the input
                 ' file's parent folder.
                 If outPutPath = String.Empty Then outPutPath = IO.Directory.GetParent(p).ToString()
