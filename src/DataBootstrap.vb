@@ -155,7 +155,7 @@ Module DataBootstrap
         serverPart = StringTable2.awk(858351085) & AppState.DataSourcePath
         serverPart &= StringTable2.awk(857758408)
         connectionString = prefix & middle & serverPart
-        Dim connection As New SqlClient.SqlConnection(connectionString)
+        Using connection As New SqlClient.SqlConnection(connectionString)
         ' A newly constructed connection is closed, so this always opens it.
         If connection.State <> ConnectionState.Open Then connection.Open()
 
@@ -444,6 +444,7 @@ Module DataBootstrap
         Else
             MsgBox(StringTable2.awk(857756443))
         End If
+        End Using
 
     End Sub
 
