@@ -22,7 +22,7 @@ Partial Module DataImportModule
         Dim myFlag As Short = 0
         Dim mySearch As OpenFileDialog
         Dim myFileStreamReader As StreamReader
-        Dim objStreamReader As StreamReader
+        Dim objStreamReader As StreamReader = Nothing
         Dim dataArray As String()
         Dim DATA As DataTable
         Dim DATAcases As DataTable
@@ -320,7 +320,7 @@ Partial Module DataImportModule
                     rawDatabaseRow(StringTable2.GetString(858456159)) = 1
                 Else
                     'For empty values substitute 0.01
-                    If DATAcases.Rows(A)(2) = 0 Then
+                    If IsDBNull(DATAcases.Rows(A)(2)) OrElse Trim(CStr(DATAcases.Rows(A)(2))) = String.Empty OrElse DATAcases.Rows(A)(2) = 0 Then
                         DATAcases.Rows(A)(2) = 0.01
                     End If
                     rawDatabaseRow(StringTable2.GetString(858456159)) = DATAcases.Rows(A)(2)
@@ -334,7 +334,12 @@ Partial Module DataImportModule
         Catch objException As Exception
 
             MsgBox(objException.ToString())
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            AppState.ValidationCode = 99
+            Exit Sub
 
+        Finally
+            If objStreamReader IsNot Nothing Then objStreamReader.Close()
         End Try
 
         If AppState.SkipAnalysis Then Exit Sub
@@ -477,7 +482,7 @@ Partial Module DataImportModule
             AppState.DeleteWorkFile(myWorkFile)
             myWorkFile = StringTable2.GetString(858431865)
             AppState.DeleteWorkFile(myWorkFile)
-            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+            System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             AppState.ValidationCode = 99
             Exit Sub
         End If
@@ -506,7 +511,7 @@ Partial Module DataImportModule
                 AppState.DeleteWorkFile(myWorkFile)
                 myWorkFile = StringTable2.GetString(858431865)
                 AppState.DeleteWorkFile(myWorkFile)
-                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 AppState.ValidationCode = 99
                 Exit Sub
             End If
