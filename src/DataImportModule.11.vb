@@ -170,8 +170,8 @@ Partial Module DataImportModule
             Call TVPFileWriter("$Done")
             sW.WriteLine("End of report")
             Cursor.Current = Cursors.Default
-            Process.Start(saT.FileName)
         End Using
+        Process.Start(saT.FileName)
 
 
     End Sub
@@ -311,8 +311,8 @@ Partial Module DataImportModule
             Call TVPFileWriter("$Done")
             sW.WriteLine("End of report")
             Cursor.Current = Cursors.Default
-            Process.Start(saT.FileName)
         End Using
+        Process.Start(saT.FileName)
 
 
     End Sub
