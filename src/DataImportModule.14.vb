@@ -286,6 +286,7 @@ Partial Module DataImportModule
             AppState.ProbePath = StringTable2.awk(857849416)
             AppState.erv(AppState.ProbePath)
             AppState.ProbePath = StringTable2.awk(857849406)
+            AppState.erv(AppState.ProbePath)
             sql = StringTable2.awk(858406757)
             AppState.erw(sql)
             AppState.ProbePath = StringTable2.awk(857849580)
