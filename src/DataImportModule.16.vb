@@ -877,7 +877,7 @@ Partial Module DataImportModule
         gen = StringTable2.awk(857861828)
         AppState.erw(gen)
         FormHost.glu.gnt.Close()
-        Windows.Forms.Cursor.Current = Cursors.WaitCursor
+        Windows.Forms.Cursor.Current = Cursors.Default
 
     End Sub
 
