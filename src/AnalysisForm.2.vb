@@ -559,7 +559,7 @@ Partial Friend NotInheritable Class AnalysisForm
                                         ' result round half up. 4.5 rounds to 4, the difference is
                                         ' 0.5, and 5 is written. 5.5 rounds to 6, the difference
                                         ' is negative, and 6 stays.
-                                        If scoreTable.Rows(j)(i) - roundedValue >= 0.5 Then
+                                        If scoreTable.Rows(j)(i) - roundedValue >= 0.5 And roundedValue < 999 Then
                                             roundedValue = roundedValue + 1
                                         End If
                                         line &= Trim(Str(roundedValue))

@@ -84,7 +84,7 @@ Partial Module DataImportModule
                                 ' Math.Round rounds midpoints to even, so 2.5 first gives 2. This
                                 ' step lifts it to 3, so halves round up. 3.5 already gives 4 and
                                 ' is left alone.
-                                If dtsel.Rows(k).Item(j) - newFF >= 0.5 Then newFF += 1
+                                If dtsel.Rows(k).Item(j) - newFF >= 0.5 And newFF < 999 Then newFF += 1
                             Else
                                 newFF = dtsel.Rows(k).Item(j)
                             End If
@@ -298,7 +298,7 @@ Partial Module DataImportModule
                         Else
                             Ffp = Int(Math.Round(Val(ffp1)))
                         End If
-                        If Val(ffp1) - Ffp >= 0.5 Then Ffp += 1
+                        If Val(ffp1) - Ffp >= 0.5 And Ffp < 999 Then Ffp += 1
                     Else
                         Ffp = tb_Ffpr.Rows(i)(2)
                     End If
