@@ -224,11 +224,11 @@ Partial Module DataImportModule
 
         denominatore = 0
         ' Offsets (i+1) - 5 run from -4 to 5, so denominatore ends at 85. This is a least-squares
-        ' slope over entries 0 to 9 against densita_finale, scaled by 1000.
+        ' slope over the last ten entries against densita_finale, scaled by 1000.
         centro = ultime_diagonali / 2
         i = 0
         While i < ultime_diagonali
-            pendenza += ((i + 1) - centro) * (densita_diagonali(i) - densita_finale)
+            pendenza += ((i + 1) - centro) * (densita_diagonali(densita_diagonali.Length - ultime_diagonali + i) - densita_finale)
             denominatore += ((i + 1) - centro) * ((i + 1) - centro)
             Threading.Interlocked.Increment(i)
         End While
@@ -355,7 +355,7 @@ Partial Module DataImportModule
             For j = 1 To nRigaDoc
                 If csi(i, j) > 0 Then
                     actual += 1
-                    ' Row starts are only set for rows holding a positive cell.
+                    ' A row holding a positive cell starts at its first such cell.
                     If Nriga(i) = 0 Then
                         Nriga(i) = actual
                     End If
@@ -363,6 +363,9 @@ Partial Module DataImportModule
                     Valore(actual) = csi(i, j)
                 End If
             Next
+            If Nriga(i) = 0 Then
+                Nriga(i) = actual + 1
+            End If
         Next
 
         Nriga(nRigaDoc + 1) = actual + 1
@@ -449,6 +452,9 @@ Partial Module DataImportModule
                     Valore(ParoleDoc) = md(nr, nc)
                 End If
             Next
+            If Nriga(nr) = 0 Then
+                Nriga(nr) = ParoleDoc + 1
+            End If
         Next
 
         Nriga(nRigaDoc + 1) = ParoleDoc + 1
