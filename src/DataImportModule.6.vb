@@ -160,6 +160,12 @@ Partial Module DataImportModule
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
+                AppState.DropTable(StringTable2.GetString(858434763))
+                AppState.DropTable(StringTable2.GetString(858434705))
+                AppState.DropTable(StringTable2.GetString(858428997))
+                AppState.DropTable(StringTable2.GetString(857816468))
+                AppState.ReadMode = 999
+                Exit Sub
             End Try
 
             AppState.DropTable(StringTable2.GetString(858429133))
