@@ -320,6 +320,22 @@ Partial Module DataImportModule
                 tableName = StringTable2.GetText(858435355)
                 AppState.RefreshTable(tableName)
                 LoadRecords()
+                If AppState.ReadMode = 881 Then
+                    tableName = StringTable2.GetText(858429369)
+                    AppState.DropTable(tableName)
+                    tableName = StringTable2.GetText(858434276)
+                    AppState.DropTable(tableName)
+                    tableName = StringTable2.GetText(858429046)
+                    AppState.DropTable(tableName)
+                    tableName = StringTable2.GetText(858435355)
+                    AppState.DropTable(tableName)
+                    AppState.ProbePath = StringTable2.GetText(858450531)
+                    AppState.ExecuteSql(AppState.ProbePath)
+                    tableName = StringTable2.GetText(858434874)
+                    AppState.DropTable(tableName)
+                    progress.Dispose()
+                    Exit Sub
+                End If
             End If
 
             AppState.ProbePath = StringTable2.GetText(858313944)
