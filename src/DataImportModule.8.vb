@@ -314,6 +314,8 @@ Partial Module DataImportModule
                 AppState.SQL_TBL_DROP(SQL_Text_Command)
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
+                AppState.ele = False
+                Exit Sub
             End Try
         End If
 
