@@ -305,9 +305,11 @@ Partial Module DataImportModule
                 waitForm.ShowDialog()
                 If AppState.ReadMode = 3 Then
                     waitForm.Close()
+                    waitForm.Dispose()
                     Exit Sub
                 End If
                 waitForm.Close()
+                waitForm.Dispose()
                 ' ReadMode 2 needs a second Yes before the six erw calls run. Answering No sets
                 ' ReadMode 3 and returns before any of them.
                 If AppState.ReadMode = 2 Then
@@ -366,9 +368,11 @@ Partial Module DataImportModule
                     choiceForm.ShowDialog()
                     If AppState.ReadMode = 3 Then
                         choiceForm.Close()
+                        choiceForm.Dispose()
                         Exit Sub
                     End If
                     choiceForm.Close()
+                    choiceForm.Dispose()
                     If AppState.ReadMode = 2 Then
                         ' ekz(1) is preset before the dialog. If the dialog leaves it empty, or
                         ' leaves it unchanged with ekz(3) empty, the pass ends. These two returns
