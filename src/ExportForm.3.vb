@@ -41,9 +41,10 @@ Partial Friend NotInheritable Class ExportForm
             AppState.putSlash(nomefile)
             ' This writer overwrites the chosen file. The matrix writers below append, but only
             ' after putSlash has removed an existing file.
-            Dim outFile As New System.IO.StreamWriter(dialog.FileName)
-            outFile.Write(stringa)
-            outFile.Close()
+            Using outFile As New System.IO.StreamWriter(dialog.FileName)
+                outFile.Write(stringa)
+                outFile.Close()
+            End Using
         End If
 
         ' The word list above is always saved first. This branch then ends at its own Exit Sub, so
@@ -121,11 +122,9 @@ Partial Friend NotInheritable Class ExportForm
 
                     sw.Close()
                 End Using
+                MessageBox.Show(AppState.Messages(1709))
             Catch ex1 As Exception
                 MessageBox.Show(ex1.Message)
-            Finally
-                ' This runs after an error as well, so the closing message follows the error text.
-                MessageBox.Show(AppState.Messages(1709))
             End Try
             contenuto = StringTable2.GetString(858431883)
             AppState.putLine(contenuto) ' traccia la linea
@@ -269,10 +268,9 @@ Partial Friend NotInheritable Class ExportForm
 
                     sw.Close()
                 End Using
+                MessageBox.Show(AppState.Messages(1709))
             Catch ex1 As Exception
                 MessageBox.Show(ex1.Message)
-            Finally
-                MessageBox.Show(AppState.Messages(1709))
             End Try
             contenuto = StringTable2.GetString(858762433)
             AppState.putLine(contenuto) ' traccia la linea
