@@ -387,6 +387,8 @@ Partial Friend NotInheritable Class ExportForm
                             End If
                         Next targetIndex
                     Next
+                    values = weights
+                    edgeRows = CInt(linkIndex)
                 Else
                     sql = StringTable2.awk(858748650)
                     AppState.ExecuteSql(sql)
@@ -552,11 +554,11 @@ Partial Friend NotInheritable Class ExportForm
                     Else
                         sql = StringTable2.awk(858753870)
                         nodeTable = AppState.QueryTable(sql)
-                        ' itemTotal here is the last row index, not the row count, and the link
-                        ' loops below run from 1 to itemTotal against proximity.
-                        itemTotal = nodeTable.Rows.Count - 1
+                        ' itemTotal here is the row count of nodeTable, and the link loops below
+                        ' run from 1 to itemTotal against proximity.
+                        itemTotal = nodeTable.Rows.Count
                         ReDim nodeNames(CInt(itemTotal))
-                        For _currentIndex = 0 To CInt(itemTotal)
+                        For _currentIndex = 0 To CInt(itemTotal) - 1
                             nodeNames(_currentIndex) = CStr(nodeTable.Rows(_currentIndex)(0))
                         Next
                         tableName = StringTable2.awk(858434236)
@@ -615,6 +617,8 @@ Partial Friend NotInheritable Class ExportForm
                             values(_currentIndex) = CDbl(edgeTable.Rows(_currentIndex)(4))
                         Next
                         edgeRows = edgeTable.Rows.Count
+                        nodeCount = nodeTable.Rows.Count
+                        edgeCount = edgeRows
                     End If
                     ' For chart types above 2, the link arrays are rebuilt from proximity
                     ' directly, with raw values rounded to 4 places. They replace the arrays
@@ -673,7 +677,7 @@ Partial Friend NotInheritable Class ExportForm
                         For _currentIndex = 0 To nodeCount - 2
                             html = html & StringTable2.awk(858503666) & StringTable2.awk(858437401) & stringFunction(nodeTable.Rows(_currentIndex)(0)) & ControlChars.Quote & StringTable2.awk(858503617) & ControlChars.Quote & stringFunction(nodeTable.Rows(_currentIndex)(2)) & ControlChars.Quote & StringTable2.awk(858503646) & StringTable2.awk(858391109)
                         Next
-                        html = html & StringTable2.awk(858503666) & StringTable2.awk(858437401) & stringFunction(nodeTable.Rows(_currentIndex)(0)) & ControlChars.Quote & StringTable2.awk(858503617) & ControlChars.Quote & stringFunction(nodeTable.Rows(_currentIndex)(2)) & ControlChars.Quote & StringTable2.awk(858397945) & StringTable2.awk(858391109)
+                        If nodeCount > 0 Then html = html & StringTable2.awk(858503666) & StringTable2.awk(858437401) & stringFunction(nodeTable.Rows(_currentIndex)(0)) & ControlChars.Quote & StringTable2.awk(858503617) & ControlChars.Quote & stringFunction(nodeTable.Rows(_currentIndex)(2)) & ControlChars.Quote & StringTable2.awk(858397945) & StringTable2.awk(858391109)
                         html &= StringTable2.awk(858503591)
                         html &= StringTable2.awk(858503602)
                         ' Same last-entry split as the node list. Edge endpoints in the table are
@@ -681,7 +685,7 @@ Partial Friend NotInheritable Class ExportForm
                         For _currentIndex = 0 To edgeCount - 2
                             html = html & StringTable2.awk(858503558) & Str(stringFunction(edgeTable.Rows(_currentIndex)(1) - 1)) & StringTable2.awk(858503579) & Str(stringFunction(edgeTable.Rows(_currentIndex)(3) - 1)) & StringTable2.awk(858503272) & Str(stringFunction(edgeTable.Rows(_currentIndex)(4))) & StringTable2.awk(858503288)
                         Next
-                        html = html & StringTable2.awk(858503558) & Str(stringFunction(edgeTable.Rows(_currentIndex)(1) - 1)) & StringTable2.awk(858503579) & Str(stringFunction(edgeTable.Rows(_currentIndex)(3) - 1)) & StringTable2.awk(858503272) & Str(stringFunction(edgeTable.Rows(_currentIndex)(4))) & StringTable2.awk(858472033)
+                        If edgeCount > 0 Then html = html & StringTable2.awk(858503558) & Str(stringFunction(edgeTable.Rows(_currentIndex)(1) - 1)) & StringTable2.awk(858503579) & Str(stringFunction(edgeTable.Rows(_currentIndex)(3) - 1)) & StringTable2.awk(858503272) & Str(stringFunction(edgeTable.Rows(_currentIndex)(4))) & StringTable2.awk(858472033)
                         html &= StringTable2.awk(858503239)
                     Else
                         ' labels and frequencies are 1-based. After the loop _currentIndex equals
@@ -969,8 +973,8 @@ Partial Friend NotInheritable Class ExportForm
                     precision = 8
                     tolerance = 0
                     ' Only hierarchical_clustering_error is caught here; any other exception
-                    ' leaves this method. When the error is caught, CsvBuffer is not cleared in
-                    ' this block, and the page below is built from whatever it already holds.
+                    ' leaves this method. When the error is caught, CsvBuffer is cleared, the
+                    ' error is shown and the method ends without writing a file.
                     Try
                         treeNodes = multidendrograms_pkg.hierarchical_clustering(proximityRecords, proximityRecords.Length, maxIndex, distanceOption, linkageOption, precision, tolerance)
                         tree = New DendrogramTree(nodeTotal, nodeLabels, nodeSizes)
@@ -990,6 +994,10 @@ Partial Friend NotInheritable Class ExportForm
                     Catch ex As hierarchical_clustering_error
                         clusteringError = ex
                         Console.WriteLine(StringTable2.awk(858276314) & clusteringError.ToString())
+                        AppState.CsvBuffer = String.Empty
+                        Cursor.Current = Cursors.Default
+                        MsgBox(clusteringError.Message, MsgBoxStyle.Critical)
+                        Exit Sub
                     End Try
                     ' Calls adafinal and then adainit again, so the package stays initialised
                     ' after this method returns.
