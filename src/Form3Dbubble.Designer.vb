@@ -154,6 +154,7 @@ Partial Class Form3Dbubble
         Me.Panel1.Controls.Add(Me.SubtitleLabel)
         Me.Panel1.Controls.Add(Me.FooterLabel)
         Me.Panel1.Controls.Add(Me.NoteLabel)
+        Me.Panel1.AutoScroll = True
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Right
         Me.Panel1.Location = New System.Drawing.Point(982, 0)
         Me.Panel1.Name = "Panel1"
