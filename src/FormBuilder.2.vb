@@ -153,10 +153,14 @@ Partial Public Class FormBuilder
         Else
             connection = New OleDb.OleDbConnection("Provider=Microsoft.Ace.OLEDB.12.0;Data Source=" & fullPath & ";Extended Properties=dBase IV")
         End If
-        connection.Open()
-        ' The fourth restriction is TABLE_TYPE, so views and system tables are left out.
-        Dim schemaTable As DataTable = connection.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
-        connection.Close()
+        Dim schemaTable As DataTable = Nothing
+        Try
+            connection.Open()
+            ' The fourth restriction is TABLE_TYPE, so views and system tables are left out.
+            schemaTable = connection.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
+        Finally
+            connection.Close()
+        End Try
         ' With no rows the upper bound is -1, giving an empty array and skipping the loop.
         Dim sheetNames(schemaTable.Rows.Count - 1) As String
         For i As Int32 = 0 To schemaTable.Rows.Count - 1
