@@ -172,6 +172,11 @@ Partial Public Class FormTabCharts
                 Exit Sub
             End If
         Next
+        If Ind = 0 Then
+            MsgBox(StringLookup.GetText(858422560))
+            RenderTargetChart()
+            Exit Sub
+        End If
         ' The point count must be set before labels and values are written.
         GetPepcoControl().PeData.Points = N
         K = 0
