@@ -85,10 +85,9 @@ Partial Public Class FormTabCharts
             varROWS = AppState.ProbeLength
         End If
 
-        ' ProbePath holds whichever query ran last. In mode 333 this runs the second query
-        ' built above, not the one that filled dtCHI2. In other modes it repeats the dtTOT
-        ' query.
-        dt = AppState.GetTableFromSql(AppState.ProbePath)
+        ' ProbePath holds whichever query ran last. In mode 333 the per-word table already
+        ' filled into dtCHI2 is used. In other modes it repeats the dtTOT query.
+        If AppState.ReadMode = 333 Then dt = dtCHI2 Else dt = AppState.GetTableFromSql(AppState.ProbePath)
         contROW = 0
         countRows = 0
 
@@ -120,12 +119,12 @@ Partial Public Class FormTabCharts
             ' There is one bar per column from 1 to contCOL - 2, taken from the first row
             ' only, and column 0 is skipped. For example, a result of 6 columns gives contCOL
             ' 5 and 3 bars, from columns 1, 2 and 3.
-            GetPegoControl().PeData.Points = contCOL - 2
+            GetPegoControl().PeData.Points = Math.Max(contCOL - 2, 0)
             k = 0
             x = 0
-            ' The exit test follows the body, so column 1 is always read before the count is
-            ' checked.
-            Do
+            ' The count is checked before each pass, so no column is read when there are no
+            ' bars.
+            Do While k < contCOL - 2
                 k = k + 1
                 ' Str puts a leading space before a non-negative number, so the label is the
                 ' prefix, a space and k.
@@ -154,7 +153,7 @@ Partial Public Class FormTabCharts
                     GetPegoControl().PeColor.PointColors(0, x) = Color.FromArgb(255, 124, 252, 34)
                 End If
                 x = x + 1
-            Loop Until k = contCOL - 2
+            Loop
 
             GetPegoControl().Visible = True
             chartObject = GetPegoControl()
