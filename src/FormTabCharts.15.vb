@@ -301,16 +301,16 @@ Partial Public Class FormTabCharts
 
                 ' Except when CountMode is 10, ni_tot is a sum rather than a row count.
                 If AppState.CountMode <> 10 Then
-                    AppState.ProbePath = "select distinct [row label number], count ([" + AppState.FieldNames(2) + "]) as ni, sum ([" + AppState.FieldNames(3) + "]) as ni_tot group by [row label number] from [TB of REDUCED analysis]"
+                    AppState.ProbePath = "select distinct [row label number], count ([" + AppState.FieldNames(2) + "]) as ni, sum ([" + AppState.FieldNames(3) + "]) as ni_tot from [TB of REDUCED analysis] group by [row label number]"
                 Else
-                    AppState.ProbePath = "select distinct [row label number],[" + AppState.FieldNames(2) + "], count ([" + AppState.FieldNames(2) + "]) as ni, count ([" + AppState.FieldNames(2) + "]) as ni_tot group by [row label number],[" + AppState.FieldNames(3) + "] from [TB of REDUCED analysis]"
+                    AppState.ProbePath = "select distinct [row label number],[" + AppState.FieldNames(2) + "], count ([" + AppState.FieldNames(2) + "]) as ni, count ([" + AppState.FieldNames(2) + "]) as ni_tot from [TB of REDUCED analysis] group by [row label number],[" + AppState.FieldNames(2) + "]"
                 End If
 
             Else
                 If AppState.CountMode <> 10 Then
-                    AppState.ProbePath = "select distinct [row label number],[row label], count ([row label]) as ni, sum ([occurrences]) as ni_tot group by [row label number],[row label] from [TB of REDUCED analysis]"
+                    AppState.ProbePath = "select distinct [row label number],[row label], count ([row label]) as ni, sum ([occurrences]) as ni_tot from [TB of REDUCED analysis] group by [row label number],[row label]"
                 Else
-                    AppState.ProbePath = "select distinct [row label number],[row label], count ([row label]) as ni, count ([row label]) as ni_tot group by [row label number],[row label] from [TB of REDUCED analysis]"
+                    AppState.ProbePath = "select distinct [row label number],[row label], count ([row label]) as ni, count ([row label]) as ni_tot from [TB of REDUCED analysis] group by [row label number],[row label]"
                 End If
             End If
 
@@ -329,7 +329,9 @@ Partial Public Class FormTabCharts
             For i = 0 To dim0 - 1
 
                 sw.WriteLine("      " + Trim(Tab1.Rows(i).Item(0)) + "    " + _
-                                                Str(Val(Trim(Tab1.Rows(i).Item(1)))) + "      ")
+                                                If(Tab1.Columns.Count > 3, Trim(Tab1.Rows(i).Item(1)), "") + "    " + _
+                                                Trim(Tab1.Rows(i).Item("ni")) + "    " + _
+                                                Trim(Tab1.Rows(i).Item("ni_tot")) + "      ")
                 sw.WriteLine("        ")
 
             Next
