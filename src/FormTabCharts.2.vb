@@ -270,7 +270,7 @@ Partial Public Class FormTabCharts
 
             PegoControl.PeGrid.LineControl = GridLineControl.None
 
-            PesgoControl.PeUserInterface.Cursor.PromptTracking = False
+            PegoControl.PeUserInterface.Cursor.PromptTracking = False
             PegoControl.PeGrid.InFront = False
 
             ' Rebuilds the image so the graph rectangle is measured on the layout just configured.
