@@ -172,7 +172,8 @@ Partial Public Class FormTabCharts
         Dim mydata As DataTable = AppState.RunQuery(AppState.ProbePath)
         ' The scale top is the sum of the first two columns of the last row.
         Dim np = mydata.Rows.Count - 1
-        Dim maxy = mydata.Rows(np)(0) + mydata.Rows(np)(1)
+        Dim maxy As Object = Nothing
+        If np >= 0 Then maxy = mydata.Rows(np)(0) + mydata.Rows(np)(1)
         mydata.Dispose()
         AppState.ProbePath = StringLookup.GetText(858584128)
         AppState.ProbeLength = 0
@@ -212,7 +213,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeColor.QuickStyle = QuickStyle.MediumInset
         GetPegoControl().PeConfigure.BorderTypes = CType(4, TABorder)
         GetPegoControl().PeColor.SubsetColors(0) = Color.FromArgb(0, 0, 0, 0)
-        GetPegoControl().PeGrid.Configure.ManualMaxY = maxy
+        If maxy IsNot Nothing Then GetPegoControl().PeGrid.Configure.ManualMaxY = maxy
         Cursor.Current = Cursors.Default
         Dim esit(n, 2) As Integer
         AppState.ProbePath = StringLookup.GetText(858584072)
