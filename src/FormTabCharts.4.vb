@@ -44,8 +44,9 @@ Partial Public Class FormTabCharts
         AppState.ProbePath = StringLookup.GetString(858584486)
         Dim tb As DataTable = AppState.SQLreadDBL(AppState.ProbePath)
         ' wMax is the sum of the first row's two columns. It becomes every bar's height and
-        ' the Y-axis maximum. An empty result throws here.
-        Dim wMax As Object = tb.Rows(0)(0) + tb.Rows(0)(1)
+        ' the Y-axis maximum.
+        Dim wMax As Object = Nothing
+        If tb.Rows.Count > 0 Then wMax = tb.Rows(0)(0) + tb.Rows(0)(1)
         tb.Dispose()
 
         AppState.ProbePath = StringLookup.GetString(858584128)
@@ -84,7 +85,7 @@ Partial Public Class FormTabCharts
         GetPegoControl().PeColor.QuickStyle = CType(4, QuickStyle)
         GetPegoControl().PeConfigure.BorderTypes = CType(4, TABorder)
         GetPegoControl().PeColor.SubsetColors(0) = Color.FromArgb(0, 0, 0, 0)
-        GetPegoControl().PeGrid.Configure.ManualMaxY = CDbl(wMax)
+        If wMax IsNot Nothing Then GetPegoControl().PeGrid.Configure.ManualMaxY = CDbl(wMax)
 
         Cursor.Current = Cursors.Default
         ' Annotation
@@ -240,6 +241,7 @@ Partial Public Class FormTabCharts
             ' holds.
             MessageBox.Show(sys_err_local.ToString)
         End Try
+        w = w + 1
         GetPegoControl().PeAnnotation.Graph.X(w) = 0
         GetPegoControl().PeAnnotation.Graph.Y(w) = GetDoc
         GetPegoControl().PeAnnotation.Graph.Type(w) = 110
