@@ -15,8 +15,8 @@ Partial Public Class FormTabCharts
 
         Dim ctrl As Integer
         Dim i, nVal As Integer
-        ' Slots 1 to 50 hold the points and slot 0 is left unused, so the query must return no
-        ' more than 50 rows.
+        ' Slots 1 to 50 hold the points and slot 0 is left unused; the arrays grow to the row
+        ' count.
         Dim nres(50) As Double
         Dim etiq(50) As String
         Dim mdt As DataTable
@@ -45,6 +45,10 @@ Partial Public Class FormTabCharts
         ' as its point count on the stored-data path, and as the grid table target, so the order
         ' the two charts are built in matters.
         AppState.PointCount = mdt.Rows.Count
+        If AppState.PointCount > 50 Then
+            ReDim nres(AppState.PointCount)
+            ReDim etiq(AppState.PointCount)
+        End If
         For i = 1 To AppState.PointCount
             ' Data rows are 0-based and the arrays are 1-based, hence i - 1.
             val1 = val1 + Val(mdt.Rows(i - 1).Item(1))
@@ -63,7 +67,7 @@ Partial Public Class FormTabCharts
             nres(i) = CDbl(Format(nVal / val1 * 100, StringLookup.GetString(858393088)))
 
         Next i
-        ReDim nValF(50)
+        ReDim nValF(Math.Max(50, AppState.PointCount))
         For i = 1 To AppState.PointCount
 
             nValF(i) = nres(i)

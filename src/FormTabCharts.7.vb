@@ -12,7 +12,7 @@ Partial Class FormTabCharts
         Dim IndexChi2 As Integer
         Dim i As Integer
 
-        ' Slots are filled from index 1 and slot 0 stays unused, so at most 50 rows fit.
+        ' Slots are filled from index 1 and slot 0 stays unused; the arrays grow to the row count.
         Dim ChiSquare(50) As Double
         Dim LabelChi2(50) As String
 
@@ -40,6 +40,10 @@ Partial Class FormTabCharts
         tm = AppState.ODBCBuildDataSetT(AppState.ProbePath)
         Dim Freqtot As Integer = 0
         AppState.MaxTot = tm.Rows.Count
+        If AppState.MaxTot > 50 Then
+            ReDim ChiSquare(AppState.MaxTot)
+            ReDim LabelChi2(AppState.MaxTot)
+        End If
         For i = 1 To AppState.MaxTot
             ' Val gives 0 for non-numeric text, so such a row adds nothing to the total.
             Freqtot = Freqtot + Val(tm.Rows(i - 1).Item(1))
@@ -53,7 +57,7 @@ Partial Class FormTabCharts
             ChiSquare(i) = Format((ValueChi2 / Freqtot) * 100, StringLookup.GetString(858393088))
         Next
 
-        Dim Yi(50) As Single
+        Dim Yi(Math.Max(50, AppState.MaxTot)) As Single
         For i = 1 To AppState.MaxTot
             Yi(i) = ChiSquare(i)
         Next
