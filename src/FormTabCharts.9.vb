@@ -13,8 +13,8 @@ Partial Public Class FormTabCharts
         Dim red, green, blu, csvCases As Integer
 
         Const MAX_ITEMS As Integer = 300
-        ' These arrays hold indices 0 to 300 and are filled from index 1, so a table with more
-        ' than 300 rows throws IndexOutOfRangeException in the read loop.
+        ' These arrays hold indices 0 to 300 and are filled from index 1; they grow below when
+        ' the table has more than 300 rows.
         Dim items_coord(MAX_ITEMS) As Double
         Dim itemy_coord(MAX_ITEMS) As Double
         Dim totF(MAX_ITEMS) As Double
@@ -46,6 +46,12 @@ Partial Public Class FormTabCharts
         ' needed.
         If numRecCount > 50 Then
             ReDim tempString(numRecCount)
+        End If
+
+        If numRecCount > MAX_ITEMS Then
+            ReDim items_coord(numRecCount)
+            ReDim itemy_coord(numRecCount)
+            ReDim totF(numRecCount)
         End If
 
         '' etichette delle categorie
