@@ -207,7 +207,7 @@ Partial Public Class FormTabCharts
             Dim tb As DataTable = AppState.ExecSQL(AppState.ProbePath)
             Dim numExpert As Integer = tb.Rows.Count - 1
             objWriter.WriteLine("<main>")
-            objWriter.WriteLine("<" & UCase(tb.Rows(0)(0)) & ">")
+            If numExpert >= 0 Then objWriter.WriteLine("<" & UCase(tb.Rows(0)(0)) & ">")
             objWriter.WriteLine("<main>")
 
             objWriter.WriteLine("<item>")
