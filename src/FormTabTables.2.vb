@@ -266,9 +266,9 @@ Partial Public Class FormTabTables
                 GetPulsanteMenu1().Visible = True
                 GetCmdHtml().Visible = False
                 GetLabStrip().Visible = False
-                ' The page is removed first, so index 2 counts from the shortened list.
+                ' The page is removed first, so index 1 counts from the shortened list.
                 GetTabControl1().TabPages.Remove(GetTabControl1().TabPages(0))
-                GetTabControl1().SelectedIndex = 2
+                GetTabControl1().SelectedIndex = 1
 #If False Then ' not in the first commit: OptionsHerarchical
                 Call OptionsHerarchical()
 #End If
