@@ -463,13 +463,10 @@ Partial Friend NotInheritable Class ChartForm
                     Next
 
                 End Using
+                MessageBox.Show(AppState.Messages(1709))
 
             Catch writeError
                 MessageBox.Show(writeError.Message)
-            Finally
-                ' Finally also runs after the Catch, so a failed write shows the error and then
-                ' this message.
-                MessageBox.Show(AppState.Messages(1709))
             End Try
 
             exportPath = StringTable2.GetText(858712897)
@@ -551,11 +548,10 @@ Partial Friend NotInheritable Class ChartForm
                     Next
 
                 End Using
+                MessageBox.Show(AppState.Messages(1709))
 
             Catch pairsError
                 MessageBox.Show(pairsError.Message)
-            Finally
-                MessageBox.Show(AppState.Messages(1709))
             End Try
 
         End If
@@ -590,11 +586,10 @@ Partial Friend NotInheritable Class ChartForm
                 Next
 
             End Using
+            MessageBox.Show(AppState.Messages(1709))
 
         Catch dictionaryError
             MessageBox.Show(dictionaryError.Message)
-        Finally
-            MessageBox.Show(AppState.Messages(1709))
         End Try
 
     End Sub

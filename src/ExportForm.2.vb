@@ -533,12 +533,9 @@ Partial Friend NotInheritable Class ExportForm
                             Next
                             matrixWriter.Close()
                         End Using
+                        MessageBox.Show(AppState.Messages(1709))
                     Catch matrixError As Exception
                         MessageBox.Show(matrixError.Message)
-                    Finally
-                        ' The completion message is in Finally, so it follows an error message as
-                        ' well.
-                        MessageBox.Show(AppState.Messages(1709))
                     End Try
             End Select
 
@@ -552,10 +549,9 @@ Partial Friend NotInheritable Class ExportForm
                         writer.WriteLine(output)
                         writer.Close()
                     End Using
+                    MessageBox.Show(AppState.Messages(1709))
                 Catch writeError As Exception
                     MessageBox.Show(writeError.Message)
-                Finally
-                    MessageBox.Show(AppState.Messages(1709))
                 End Try
             End If
             ' The working tables are dropped after the write, whether it succeeded or not.

@@ -113,8 +113,8 @@ Partial Public Class FormTabTables
                     AppState.ProbeLength = 0
                     AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                     max = CInt(AppState.ProbeLength)
-                    ' This second count reuses ProbeLength without resetting it, while the first
-                    ' count, max, still bounds the rows read from tx.
+                    ' This second count reuses ProbeLength without resetting it; the rows read
+                    ' from tx are bounded by tx itself.
                     AppState.ProbePath = StringLookup.GetString(858610266)
                     AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
                     max_riga = CInt(AppState.ProbeLength)
@@ -125,7 +125,7 @@ Partial Public Class FormTabTables
                         If showId = 1 Then
                             sw.WriteLine(StringLookup.GetString(858468376) & Trim(ID) & StringLookup.GetString(858468556))
                         End If
-                        For ii = 0 To max - 1
+                        For ii = 0 To tx.Rows.Count - 1
                             sw.WriteLine(StringLookup.GetString(858468575) & Trim(CStr(tx.Rows(ii)(StringLookup.GetString(858444171)))) & StringLookup.GetString(858468556))
                         Next
                     End If
@@ -138,13 +138,12 @@ Partial Public Class FormTabTables
                 Next
                 sw.WriteLine(StringLookup.GetString(858472173))
             End Using
-        Catch e2 As Exception
-            MessageBox.Show(e2.Message)
-        Finally
-            ' This runs even after an error, so the message appears and the file opens whatever
-            ' was written.
+            ' This runs only when the file was written without an error, so the message appears
+            ' and the finished file opens.
             MessageBox.Show(AppState.Messages(1709))
             Process.Start(sf.FileName)
+        Catch e2 As Exception
+            MessageBox.Show(e2.Message)
         End Try
         Cursor.Current = Cursors.Default
     End Sub

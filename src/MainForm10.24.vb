@@ -372,11 +372,10 @@ Partial Friend NotInheritable Class MainForm10
 
                 Cursor.Current = Cursors.Default
             End Using
-        Catch ex As Exception
-            MessageBox.Show(ex.Message)
-        Finally
             MessageBox.Show(AppState.Messages(1709))
             Process.Start(dlgSave.FileName)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
         PreviewBrowser.Navigate(dlgSave.FileName)

@@ -377,13 +377,10 @@ Partial Class MainForm10
                 FileClose(1)
 
             End Using
+            MessageBox.Show(AppState.Messages(1709))
 
         Catch ex As System.Exception
             MessageBox.Show(ex.Message)
-        Finally
-            ' Finally runs after success and after failure alike, so on an error this message
-            ' follows the exception text.
-            MessageBox.Show(AppState.Messages(1709))
         End Try
 
     End Sub

@@ -42,10 +42,9 @@ Partial Friend NotInheritable Class MainForm3
                 swOutputFile.Close()
                 srInputFile.Close()
             End Using
+            MessageBox.Show(AppState.Messages(1709))
         Catch excp As Exception
             MessageBox.Show(excp.Message)
-        Finally
-            MessageBox.Show(AppState.Messages(1709))
         End Try
 
         strInputFileName &= StringTable2.GetString(858469974)
