@@ -68,10 +68,14 @@ Partial Public Class FormTabTables
                         Dim termCount As Integer = termTable.Rows.Count
                         Dim columnCount As Integer = columnTable.Rows.Count
 
-                        ' columnTable must hold at least one row, because Rows(0) and
-                        ' Rows(columnCount - 1) are read without a check and outside the Try.
+                        ' An empty columnTable stops here, because Rows(0) and
+                        ' Rows(columnCount - 1) are read outside the Try.
                         ' Both sides of each comparison are upper-cased, so the match ignores
                         ' case.
+                        If columnCount < 1 Then
+                            MsgBox(StringLookup.awk(858610314) + upperKey + StringLookup.awk(858611045))
+                            Exit Sub
+                        End If
                         If UCase(columnTable.Rows(0).Item(1)) = firstKey Then
                             sourceColumn = columnTable.Rows(0).Item(0)
                         Else
@@ -183,16 +187,13 @@ Partial Public Class FormTabTables
                                 FileClose(3)
 
                             End Using
-                        Catch ex As Exception
-                            ' Errors are only shown, not rethrown, so the Finally block below
-                            ' still runs.
-                            MessageBox.Show(ex.Message)
-                        Finally
-                            ' Finally runs after success and after an exception alike, so the
-                            ' completion message appears and the chosen file is opened with
-                            ' its associated program in both cases.
+                            ' The completion message appears and the chosen file is opened
+                            ' with its associated program only after writing succeeds.
                             MessageBox.Show(AppState.Messages(1709))
                             Process.Start(saveDialog.FileName)
+                        Catch ex As Exception
+                            ' Errors are only shown, not rethrown.
+                            MessageBox.Show(ex.Message)
                         End Try 'fine streamwriter
                         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     End If
@@ -411,11 +412,10 @@ Partial Public Class FormTabTables
                                 AppState.elm = 711
 
                             End Using
-                        Catch ex As Exception
-                            MessageBox.Show(ex.Message)
-                        Finally
                             MessageBox.Show(AppState.Messages(1709))
                             Process.Start(saveDialog.FileName)
+                        Catch ex As Exception
+                            MessageBox.Show(ex.Message)
                         End Try 'fine streamwriter
 
                     End If
@@ -712,9 +712,9 @@ Partial Public Class FormTabTables
                             AppState.ProbePath = StringLookup.awk(858468748) & groupValue & String.Empty
                             AppState.ProbeLength = 0
                             AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
-                            ' rowCount now holds the count of the first header query and
-                            ' bounds the header loop below. headerTable may come from the
-                            ' other query, so that table must hold at least rowCount rows.
+                            ' rowCount now holds the count of the first header query. The
+                            ' header loop below is bounded by headerCount, the count of the
+                            ' query headerTable comes from.
                             rowCount = AppState.ProbeLength
 
                             If AppState.ekz(1) <> StringLookup.awk(858424813) Then
@@ -742,7 +742,7 @@ Partial Public Class FormTabTables
                                     End If
                                 End If
 
-                                For index = 0 To rowCount - 1
+                                For index = 0 To headerCount - 1
                                     writer.WriteLine(StringLookup.awk(858468575) + Trim(headerTable.Rows(index).Item(StringLookup.awk(858444171))) + StringLookup.awk(858468556))
                                 Next
 
@@ -761,11 +761,10 @@ Partial Public Class FormTabTables
                         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
                     End Using
-                Catch ex As Exception
-                    MessageBox.Show(ex.Message)
-                Finally
                     MessageBox.Show(AppState.Messages(1709))
                     Process.Start(saveDialog.FileName)
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message)
                 End Try 'fine streamwriter
                 ' Reached after the Try whether or not writing failed; a cancelled save dialog
                 ' leaves before this line.
