@@ -158,7 +158,7 @@ Partial Public Class FormTabTables
                 Drw = {"SELECT TEXTS.Id AS Codice, TEXTS.Title AS Nome",
                        ", COUNT(*) AS Frequenze FROM TEXTS INNER JOIN L02_Words ON TEXTS.Id =",
                        "L02_Words.Id_Text GROUP BY  TEXTS.Id, TEXTS.Title HAVING (TEXTS.ID <=", totDocs, ")",
-                       " AND (TEXTS.Id>=", totDocs, ") AND (COUNT(*) >=", Trim(Str(rep)), ") UNION",
+                       " AND (COUNT(*) >=", Trim(Str(rep)), ") UNION",
                        " SELECT TEXTS.Id AS Codice, TEXTS.Title AS Nome, COUNT(*) AS Tokens",
                        " FROM TEXTS INNER JOIN L02_Words ON TEXTS.Id = L02_Words.Id_Text GROUP BY ",
                        " TEXTS.Id, TEXTS.Title HAVING (COUNT(*) >", Trim(Str(rep)), ") AND (TEXTS.ID <=", totDocs, ")",
@@ -177,7 +177,7 @@ Partial Public Class FormTabTables
                 Drw = {"SELECT TEXTS.Id AS Codice, TEXTS.Title AS Nome",
                        ", COUNT(*) AS Frequenze FROM TEXTS INNER JOIN L03_Lemmas ON TEXTS.Id =",
                        "L03_Lemmas.Id_Text GROUP BY  TEXTS.Id, TEXTS.Title HAVING (TEXTS.ID <=", totDocs, ")",
-                       " AND (TEXTS.Id>=", totDocs, ") AND (COUNT(*) >=", Trim(Str(rep)), ") UNION",
+                       " AND (COUNT(*) >=", Trim(Str(rep)), ") UNION",
                        " SELECT TEXTS.Id AS Codice, TEXTS.Title AS Nome, COUNT(*) AS Tokens",
                        " FROM TEXTS INNER JOIN L03_Lemmas ON TEXTS.Id = L03_Lemmas.Id_Text GROUP BY ",
                        " TEXTS.Id, TEXTS.Title HAVING (COUNT(*) >", Trim(Str(rep)), ") AND (TEXTS.ID <=", totDocs, ")",
@@ -221,23 +221,23 @@ Partial Public Class FormTabTables
             GetDataGridView4().DataSource = tuttiFiles
             GetDataGridView5().DataSource = parziale
 
-            GetDataGridView4().Columns(1).ValueType = Type.GetType("System.Double")
-            GetDataGridView5().Columns(1).ValueType = Type.GetType("System.Double")
+            GetDataGridView4().Columns(2).ValueType = Type.GetType("System.Double")
+            GetDataGridView5().Columns(2).ValueType = Type.GetType("System.Double")
 
-            GetDataGridView4().Columns(1).DefaultCellStyle.Format = ("###,###,###")
-            GetDataGridView5().Columns(1).DefaultCellStyle.Format = ("###,###,###")
-            GetDataGridView4().Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            GetDataGridView5().Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            GetDataGridView4().Columns(2).DefaultCellStyle.Format = ("###,###,###")
+            GetDataGridView5().Columns(2).DefaultCellStyle.Format = ("###,###,###")
+            GetDataGridView4().Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            GetDataGridView5().Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
             GetDataGridView4().Width = GridLayout(2)
             GetDataGridView5().Width = GridLayout(2)
             GetDataGridView5().Left = GridLayout(1)
 
-            GetDataGridView4().Columns(0).Width = GetDataGridView2().Width * 55 / 100
-            GetDataGridView4().Columns(1).Width = GetDataGridView2().Width * 35 / 100
+            GetDataGridView4().Columns(0).Width = GetDataGridView4().Width * 55 / 100
+            GetDataGridView4().Columns(1).Width = GetDataGridView4().Width * 35 / 100
 
-            GetDataGridView5().Columns(0).Width = GetDataGridView3().Width * 55 / 100
-            GetDataGridView5().Columns(1).Width = GetDataGridView3().Width * 35 / 100
+            GetDataGridView5().Columns(0).Width = GetDataGridView5().Width * 55 / 100
+            GetDataGridView5().Columns(1).Width = GetDataGridView5().Width * 35 / 100
 
             GetDataGridView4().Refresh()
             GetDataGridView5().Refresh()
