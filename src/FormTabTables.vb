@@ -23,6 +23,5 @@ Partial Class FormTabTables
         ' The entry is reset first, so other code sees it cleared before this form's resources are
         ' released.
         AppState.elk(50) = 0
-        Dispose()
     End Sub
 End Class
