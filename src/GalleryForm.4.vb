@@ -244,6 +244,12 @@ Partial Friend NotInheritable Class GalleryForm
                 If _showTrees Then
                     AppState.ReadMode = 589
                     Exit Sub
+                Else
+                    GalleryButton.Enabled = True
+                    GalleryButton.Border.BaseColor = Color.Green
+                    RefreshButton.Enabled = True
+                    Cursor.Current = Cursors.Default
+                    Exit Sub
                 End If
             End If
 
@@ -280,6 +286,9 @@ Partial Friend NotInheritable Class GalleryForm
                        MsgBoxStyle.Exclamation, StringTable2.awk(858396743))
                 Cursor.Current = Cursors.Default
                 AppState.ReadMode = 1999
+                GalleryButton.Enabled = True
+                GalleryButton.Border.BaseColor = Color.Green
+                RefreshButton.Enabled = True
                 Exit Sub
             End If
 
