@@ -421,7 +421,7 @@ Partial Friend NotInheritable Class GalleryForm
     Private Sub FilterColumns(ByRef table As DataTable)
         ' Create a doc-by-words table without the unchecked words
 
-        ReDim AppState.RemovedWords(250)
+        ReDim AppState.RemovedWords(Math.Max(250, SeriesListView.Items.Count))
 
         Dim removedCount As Integer = 0
         Dim index As Integer
