@@ -95,11 +95,12 @@ Partial Friend NotInheritable Class GalleryForm
         End If
 
         ' Slots 0..300 exist, but filling starts at 1, so slot 0 is never used. More than 300
-        ' coordinate rows would raise an index error in the loop below.
+        ' coordinate rows enlarge the arrays before the loop below.
         ReDim xs(300), ys(300), labels(300), sizes(300)
         AppState.ProbePath = StringTable2.GetString(858409975)
         coordTable = AppState.QueryTable(AppState.ProbePath)
         _totalLemmas = coordTable.Rows.Count
+        If _totalLemmas > 300 Then ReDim xs(_totalLemmas), ys(_totalLemmas), labels(_totalLemmas), sizes(_totalLemmas)
         _rowIndex = 0
         For CurrentIndex = 1 To _totalLemmas
             labels(CurrentIndex) = coordTable.Rows(CurrentIndex - 1)(1)
@@ -139,6 +140,7 @@ Partial Friend NotInheritable Class GalleryForm
                 ' Min and max start at ±99999, so any weight beyond that range would not be picked
                 ' up as the extreme.
                 AppState.ExecuteSql(AppState.ProbePath) : AppState.ProbePath = StringTable2.GetString(858324034) : Dim weightTable As DataTable = AppState.QueryTable(AppState.ProbePath) : Dim maxWeight As Double = -99999 : Dim minWeight As Double = 99999
+                If weightTable.Rows.Count > UBound(sizes) Then ReDim Preserve sizes(weightTable.Rows.Count)
                 For CurrentIndex = 0 To weightTable.Rows.Count - 1
                     ' Weights go into sizes from slot 1 in the order the query returns them. They
                     ' only line up with labels if that order matches the coordinate query.
