@@ -63,9 +63,9 @@ Partial Friend NotInheritable Class GalleryForm
         ReDim AppState.eqz(Num_of_Period - 1)
         '
         For CurrentIndex = 1 To periodTable.Rows.Count
-            AppState.eqw(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(1)
-            AppState.eqx(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(2)
-            AppState.eqy(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(3)
+            AppState.eqw(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(Trim(Str(fromPeriod)))
+            AppState.eqx(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(Trim(Str(toPeriod)))
+            AppState.eqy(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(Trim(Str(nextPeriod)))
             AppState.eqv(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(0)
 
             ' Zero frequencies become 0.001 so that no coordinate passed to the chart is exactly
@@ -124,6 +124,7 @@ Partial Friend NotInheritable Class GalleryForm
         SecondaryChart.Refresh()
         bubbleForm = New GalleFen.Form3Dbubble()
         bubbleForm.ShowDialog()
+        bubbleForm.Dispose()
         SecondaryChart.Visible = True
         SecondaryChart.Refresh()
 
@@ -282,6 +283,7 @@ Partial Friend NotInheritable Class GalleryForm
         AppState.ere = False
         bubbleForm = New GalleFen.Form3Dbubble()
         bubbleForm.ShowDialog()
+        bubbleForm.Dispose()
 
         ReDim AppState.eqv(0)
         ReDim AppState.eqw(0)
