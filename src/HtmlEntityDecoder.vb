@@ -331,9 +331,9 @@ Public NotInheritable Class HtmlEntityDecoder
             entity = matches(i).Value
             ' Drops two leading characters and one trailing character and parses the rest as
             ' decimal. For a 6-character match, Substring(2, 3) takes characters 2 to 4, and "233"
-            ' gives 233. A non-digit middle throws FormatException. A value above Int32 throws
-            ' OverflowException, and Convert.ToChar throws OverflowException outside 0 to 65535.
-            result = result.Substring(0, matches(i).Index) & Convert.ToChar(Integer.Parse(entity.Substring(2, entity.Length - 3))) & result.Substring(matches(i).Index + matches(i).Length)
+            ' gives 233. A non-digit middle throws FormatException. A value beyond the Unicode
+            ' range, or above Int32, leaves the reference in place.
+            result = result.Substring(0, matches(i).Index) & DecodeCodePoint(entity.Substring(2, entity.Length - 3), Globalization.NumberStyles.Integer, entity) & result.Substring(matches(i).Index + matches(i).Length)
         Next
         ' The hexadecimal pass works on text already holding the decoded decimal characters.
         matches = Regex.Matches(result, StringTable2.GetString(858134943), RegexOptions.IgnoreCase)
@@ -343,8 +343,8 @@ Public NotInheritable Class HtmlEntityDecoder
             ' Drops three leading characters and one trailing character and parses the rest as
             ' hexadecimal. For example, "E9" gives 233. AllowHexSpecifier takes no sign or prefix.
             ' Eight digits with the top bit set parse as negative, as "FFFFFFFF" gives -1, and
-            ' then Convert.ToChar throws.
-            result = result.Substring(0, matches(i).Index) & Convert.ToChar(Integer.Parse(entity.Substring(3, entity.Length - 4), Globalization.NumberStyles.AllowHexSpecifier)) & result.Substring(matches(i).Index + matches(i).Length)
+            ' then the reference is left in place.
+            result = result.Substring(0, matches(i).Index) & DecodeCodePoint(entity.Substring(3, entity.Length - 4), Globalization.NumberStyles.AllowHexSpecifier, entity) & result.Substring(matches(i).Index + matches(i).Length)
         Next
         ' The named pass runs last, on text that already holds the numeric results.
         matches = Regex.Matches(result, StringTable2.GetString(858134647), RegexOptions.IgnoreCase)
@@ -363,6 +363,22 @@ Public NotInheritable Class HtmlEntityDecoder
         result = Regex.Replace(result, StringTable2.GetString(858134595), String.Empty, RegexOptions.IgnoreCase)
 
         Return result
+    End Function
+
+    ''' <summary>
+    ''' Parses a numeric reference body. Values up to 65535 give one character, values up to
+    ''' 10FFFF hexadecimal give a surrogate pair, and any other value returns the original text.
+    ''' </summary>
+    Private Shared Function DecodeCodePoint(ByVal digits As String, ByVal style As Globalization.NumberStyles, ByVal original As String) As String
+        Dim value As Integer
+        Try
+            value = Integer.Parse(digits, style)
+        Catch ex As OverflowException
+            Return original
+        End Try
+        If value >= 0 AndAlso value <= &HFFFF Then Return Convert.ToChar(value).ToString()
+        If value > &HFFFF AndAlso value <= &H10FFFF Then Return Char.ConvertFromUtf32(value)
+        Return original
     End Function
 
 End Class
