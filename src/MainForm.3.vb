@@ -17,6 +17,7 @@ Partial Friend NotInheritable Class MainForm
 
             optionsForm = New OptionsDialog2()
             optionsForm.ShowDialog()
+            optionsForm.Dispose()
 
             ' HandleFormLoad leaves ReadMode at 3, so unless OptionsDialog2 sets it to 1 or 2,
             ' this click ends here without opening charts or exporting.
@@ -423,7 +424,7 @@ Partial Friend NotInheritable Class MainForm
 
         Next
 
-        LevelComboBox.Text = Str(1)
+        LevelComboBox.Text = Trim(Str(1))
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
