@@ -432,15 +432,17 @@ Partial Friend NotInheritable Class MainForm
                     If AppState.MatrixKind = 1 Then
                         If AppState.AnalysisKind = 1 Or AppState.AnalysisKind = 3 Then
                             AppState.ProbePath = StringTable2.GetString(858284401) & string_JpgLemmi & StringTable2.GetString(858284288)
+                            AppState.SavePath(AppState.ProbePath)
                         End If
                         If AppState.AnalysisKind = 2 Then
                             AppState.ProbePath = StringTable2.GetString(858284401) & string_JpgLemmi & StringTable2.GetString(858284288)
+                            AppState.SavePath(AppState.ProbePath)
                         End If
                         If AppState.AnalysisKind = 4 Then
                             AppState.ProbePath = StringTable2.GetString(858284401) & string_JpgLemmi & StringTable2.GetString(858284288)
+                            AppState.SavePath(AppState.ProbePath)
                         End If
                     End If
-                    AppState.SavePath(AppState.ProbePath)
                 End If
             Else
                 If AppState.topicmodeling_export = 1 Then
@@ -450,14 +452,16 @@ Partial Friend NotInheritable Class MainForm
                     If AppState.MatrixKind = 1 Then
                         If AppState.AnalysisKind = 1 Or AppState.AnalysisKind = 3 Then
                             AppState.ProbePath = StringTable2.GetString(858284401) & string_JpgLemmi & StringTable2.GetString(858284866)
+                            AppState.SavePath(AppState.ProbePath)
                         End If
                         If AppState.AnalysisKind = 2 Then
                             AppState.ProbePath = StringTable2.GetString(858284401) & string_JpgLemmi & StringTable2.GetString(858284866)
+                            AppState.SavePath(AppState.ProbePath)
                         End If
                         If AppState.AnalysisKind = 4 Then
                             AppState.ProbePath = StringTable2.GetString(858284401) & string_JpgLemmi & StringTable2.GetString(858284866)
+                            AppState.SavePath(AppState.ProbePath)
                         End If
-                        AppState.SavePath(AppState.ProbePath)
                     End If
                 End If
             End If
