@@ -198,6 +198,7 @@ Partial Friend NotInheritable Class MainForm
         ' sizeIndex advances only on rows whose label carries the prefix. As a Byte, it overflows
         ' past 255.
         Dim sizeIndex As Byte = 1
+        Dim sourceSizes As Double() = CType(sizes.Clone(), Double())
         Dim axisX, axisY As Short
         For _rowIndex = 0 To coordinateTable.Rows.Count - 1
             ' The axis number is shifted by one because column 0 holds the point label.
@@ -210,7 +211,7 @@ Partial Friend NotInheritable Class MainForm
                 ' Rows whose label lacks the six-character prefix get a bubble size of 0.
                 sizes(_rowIndex + 1) = 0
             Else
-                sizes(_rowIndex + 1) = sizes(sizeIndex)
+                sizes(_rowIndex + 1) = sourceSizes(sizeIndex)
                 sizeIndex = sizeIndex + 1
             End If
             ' An exact zero would match none of the strict quadrant tests below and would keep no
