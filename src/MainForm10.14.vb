@@ -30,7 +30,7 @@ Partial Friend NotInheritable Class MainForm10
             End Select
         Else
             X4 = EntryGrid
-            NR = X4.CurrentRow.Cells.Item(1).Value
+            If X4.CurrentRow IsNot Nothing Then NR = X4.CurrentRow.Cells.Item(1).Value
             If X4.RowCount < 10 Then
                 MsgBox(StringTable2.GetString(858451410))
                 Exit Sub
@@ -78,10 +78,9 @@ Partial Friend NotInheritable Class MainForm10
                             Next _rowIndex
                             FileWriter.Close()
                         End Using
+                        MessageBox.Show(AppState.Messages(1709))
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
-                    Finally
-                        MessageBox.Show(AppState.Messages(1709))
                     End Try
                     Cursor.Current = System.Windows.Forms.Cursors.Default
                 Case StringTable2.GetString(858451223)
@@ -134,10 +133,9 @@ Partial Friend NotInheritable Class MainForm10
                             Next _rowIndex
                             FileWriter.Close()
                         End Using
+                        MessageBox.Show(AppState.Messages(1709))
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
-                    Finally
-                        MessageBox.Show(AppState.Messages(1709))
                     End Try
                 Case AppState.Messages(1728)
                     Sd3.FileName = StringTable2.GetString(858451906)
@@ -171,10 +169,9 @@ Partial Friend NotInheritable Class MainForm10
                             Next _rowIndex
                             FileWriter.Close()
                         End Using
+                        MessageBox.Show(AppState.Messages(1709))
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
-                    Finally
-                        MessageBox.Show(AppState.Messages(1709))
                     End Try
                 Case AppState.Messages(1729)
                     If AppState.AnalysisMode <> 4 Then
@@ -249,10 +246,9 @@ Partial Friend NotInheritable Class MainForm10
                                     Next _rowIndex
                                 End If
                             End Using
+                            MessageBox.Show(AppState.Messages(1709))
                         Catch ex As Exception
                             MessageBox.Show(ex.Message)
-                        Finally
-                            MessageBox.Show(AppState.Messages(1709))
                         End Try
                     Else
                         Sd3.FileName = StringTable2.GetString(858448383)
@@ -286,10 +282,9 @@ Partial Friend NotInheritable Class MainForm10
                                 Next _rowIndex
                                 FileWriter.Close()
                             End Using
+                            MessageBox.Show(AppState.Messages(1709))
                         Catch ex As Exception
                             MessageBox.Show(ex.Message)
-                        Finally
-                            MessageBox.Show(AppState.Messages(1709))
                         End Try
                     End If
                     Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -307,7 +302,7 @@ Partial Friend NotInheritable Class MainForm10
                     StringTable2.GetString(858447982) + AppState.Messages(1357), MsgBoxStyle.YesNo, StringTable2.GetString(858396743))
         If GY = 7 Then Exit Sub '  Interrompi
         If AppState.AnalysisMode = 1 Then
-            AppState.ProbePath = StringTable2.GetString(858447988) + AppState.SelectionValues(8) + StringTable2.GetString(858426831)
+            AppState.ProbePath = StringTable2.GetString(858447988) + Replace(AppState.SelectionValues(8), "'", "''") + StringTable2.GetString(858426831)
             AppState.ExecuteSql(AppState.ProbePath)
             If CType(GetSecondaryChart, Control).Visible = True Then
                 RebuildChart()
@@ -315,7 +310,7 @@ Partial Friend NotInheritable Class MainForm10
                 LoadChartData()
             End If
         Else
-            AppState.ProbePath = StringTable2.GetString(858448103) + AppState.SelectionValues(8) + StringTable2.GetString(858392976)
+            AppState.ProbePath = StringTable2.GetString(858448103) + Replace(AppState.SelectionValues(8), "'", "''") + StringTable2.GetString(858392976)
             AppState.ExecuteSql(AppState.ProbePath)
             If CType(GetSecondaryChart, Control).Visible = True Then
                 AppState.SkipDialog = True
@@ -335,7 +330,7 @@ Partial Friend NotInheritable Class MainForm10
                     StringTable2.GetString(858447982), MsgBoxStyle.YesNo, StringTable2.GetString(858396743))
         If GY = 7 Then Exit Sub '  Interrompi
         If AppState.AnalysisMode = 1 Then
-            AppState.ProbePath = StringTable2.GetString(858448063) + AppState.SelectionValues(8) + StringTable2.GetString(858426831)
+            AppState.ProbePath = StringTable2.GetString(858448063) + Replace(AppState.SelectionValues(8), "'", "''") + StringTable2.GetString(858426831)
             AppState.ExecuteSql(AppState.ProbePath)
             If CType(GetSecondaryChart, Control).Visible = True Then
                 RebuildChart()
@@ -343,7 +338,7 @@ Partial Friend NotInheritable Class MainForm10
                 LoadChartData()
             End If
         Else
-            AppState.ProbePath = StringTable2.GetString(858448681) + AppState.SelectionValues(8) + StringTable2.GetString(858392976)
+            AppState.ProbePath = StringTable2.GetString(858448681) + Replace(AppState.SelectionValues(8), "'", "''") + StringTable2.GetString(858392976)
             AppState.ExecuteSql(AppState.ProbePath)
             If CType(GetSecondaryChart, Control).Visible = True Then
                 LoadGraphData()
