@@ -14,6 +14,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim maxVal, fontSz As Single
         Dim probeName As String
         Dim didi As Data.DataTable
+        Dim nRead As Integer = 0
 
         Dim rtf As Boolean = AppState.Dx("SELCT*")
         If rtf Then FF = 1
@@ -50,12 +51,14 @@ Partial Friend NotInheritable Class MainForm10
                 ' The weight column is scaled by 100 here, and the font sizes below are scaled
                 ' from these values.
                 sz(_rowIndex) = CDbl(didi.Rows(_rowIndex - 1)(4) * 100)
+                nRead = _rowIndex
             Next
 
         Catch ex As Exception
             ' On a load error only the message is shown. The chart is still built from whatever
             ' rows were read before the error.
             MessageBox.Show(ex.Message)
+            nRows = nRead
         End Try
 
         modo = 1
@@ -94,7 +97,7 @@ Partial Friend NotInheritable Class MainForm10
             SetPrimaryChart.PeAnnotation.Graph.Y(_rowIndex - 1) = y(_rowIndex)
             ' Maps each weight linearly onto a font size from 1.2 to 5.0. With weights from 10 to
             ' 50, a weight of 30 gives (20 / 40) * 3.8 + 1.2 = 3.1.
-            fontSz = CSng((sz(_rowIndex) - minSz) / (maxSz - minSz) * 3.8 + 1.2)
+            fontSz = CSng(If(maxSz > minSz, (sz(_rowIndex) - minSz) / (maxSz - minSz), 0) * 3.8 + 1.2)
             SetPrimaryChart.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
             SetPrimaryChart.PeAnnotation.Graph.Text(_rowIndex - 1) = labels(_rowIndex).ToUpper()
             SetPrimaryChart.PeAnnotation.Graph.InFront(_rowIndex - 1) = CType(2, AnnotationInFront)
