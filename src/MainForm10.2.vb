@@ -52,9 +52,12 @@ Partial Friend NotInheritable Class MainForm10
             ' 4 less. For a 16-pixel item that gives a 16x12 box, and the text starts at Bounds.X
             ' + 21.
             Dim markerRect As New Rectangle(2, (e.Bounds.Top + 2), e.Bounds.Height, e.Bounds.Height - 4)
-            e.Graphics.FillRectangle(New SolidBrush(itemColor), markerRect)
-            Dim itemFont As New Font(family, fontSize, System.Drawing.FontStyle.Bold)
-            e.Graphics.DrawString(itemText, itemFont, Brushes.Black, New RectangleF((e.Bounds.X + markerRect.Width + 5), e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            Using markerBrush As New SolidBrush(itemColor)
+                e.Graphics.FillRectangle(markerBrush, markerRect)
+            End Using
+            Using itemFont As New Font(family, fontSize, System.Drawing.FontStyle.Bold)
+                e.Graphics.DrawString(itemText, itemFont, Brushes.Black, New RectangleF((e.Bounds.X + markerRect.Width + 5), e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            End Using
 
             e.DrawFocusRectangle()
 
@@ -110,9 +113,12 @@ Partial Friend NotInheritable Class MainForm10
             e.DrawBackground()
 
             Dim markerRect As New Rectangle(2, (e.Bounds.Top + 2), e.Bounds.Height, e.Bounds.Height - 4)
-            e.Graphics.FillRectangle(New SolidBrush(itemColor), markerRect)
-            Dim itemFont As New Font(family, fontSize, System.Drawing.FontStyle.Bold)
-            e.Graphics.DrawString(itemText, itemFont, Brushes.Black, New RectangleF((e.Bounds.X + markerRect.Width + 5), e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            Using markerBrush As New SolidBrush(itemColor)
+                e.Graphics.FillRectangle(markerBrush, markerRect)
+            End Using
+            Using itemFont As New Font(family, fontSize, System.Drawing.FontStyle.Bold)
+                e.Graphics.DrawString(itemText, itemFont, Brushes.Black, New RectangleF((e.Bounds.X + markerRect.Width + 5), e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            End Using
 
             e.DrawFocusRectangle()
 
