@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class MainForm10
         End If
 
         ' Slots 1 to rowCount hold table rows 0 to rowCount-1, and slot 0 stays empty. The index
-        ' bound of 500 means the query must return no more than 500 rows.
+        ' bound of 500 is raised to rowCount once the query returns more than 500 rows.
         Dim xValues(500) As Double
         Dim yValues(500) As Double
         Dim labels(500) As String
@@ -47,6 +47,15 @@ Partial Friend NotInheritable Class MainForm10
         Dim table As DataTable = AppState.GetTable(AppState.ProbePath)
         Dim rowCount As Integer = table.Rows.Count
         AppState.ItemCount = rowCount
+        If rowCount > 500 Then
+            ReDim xValues(rowCount)
+            ReDim yValues(rowCount)
+            ReDim labels(rowCount)
+            ReDim sizes(rowCount)
+            If _pointLabels.Length <= rowCount Then
+                ReDim Preserve _pointLabels(rowCount)
+            End If
+        End If
         Dim sumX As Single = 0
         Dim sumY As Single = 0
         Dim maxSize As Single = -999999
@@ -127,7 +136,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim minX As Single = 9999
         Dim maxY As Single = -9999
         Dim minY As Single = 9999
-        For i = 1 To rowCount
+        For i = 1 To _rowCount2
             If xValues(i) > maxX Then
                 maxX = xValues(i)
             End If
@@ -146,7 +155,7 @@ Partial Friend NotInheritable Class MainForm10
         PeFrm.PeGrid.Configure.ManualMaxX = maxX + 0.01 : PeFrm.PeGrid.Configure.ManualMinX = -0.001
         PeFrm.PeGrid.Configure.ManualMaxY = maxY + 0.05 : PeFrm.PeGrid.Configure.ManualMinY = minY - 0.05
 
-        For _rowIndex = 1 To rowCount
+        For _rowIndex = 1 To _rowCount2
             ' Chart annotation indexes start at 0, while the local arrays start at 1, hence the
             ' offset of -1.
             PeFrm.PeAnnotation.Graph.X(_rowIndex - 1) = xValues(_rowIndex) : PeFrm.PeAnnotation.Graph.Y(_rowIndex - 1) = yValues(_rowIndex) : PeFrm.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
