@@ -600,8 +600,9 @@ Partial Friend NotInheritable Class GalleryForm
 
                         writer.WriteLine(StringTable2.GetString(858479573))
                         writer.WriteLine(StringTable2.GetString(858479672))
-                        ' Opens the report with the program associated with its extension, while
-                        ' still inside the Using block.
+                        ' Opens the report with the program associated with its extension, once the
+                        ' writer is closed.
+                        writer.Close()
                         Process.Start(saveDialog.FileName)
                     End Using
                 End If

@@ -129,6 +129,7 @@ Partial Friend NotInheritable Class MainForm10
                         FileClose(3)
                         tableName = StringTable2.GetString(858474165)
                         AppState.DropTable(tableName)
+                        writer.Close()
                         Process.Start(saveDialog.FileName)
                         Cursor.Current = Cursors.Default
                     End Using

@@ -101,6 +101,7 @@ Partial Friend NotInheritable Class MainForm10
                     .WriteLine(StringTable2.GetString(858473312))
 
                 End With
+                objWriter.Close()
                 System.Diagnostics.Process.Start(dlgSave.FileName)
             End Using
         End If

@@ -87,6 +87,7 @@ Partial NotInheritable Class MainForm7
             writer.WriteLine(StringTable2.GetString(858479573))
             writer.WriteLine(StringTable2.GetString(858479573))
             writer.WriteLine(StringTable2.GetString(858479672))
+            writer.Close()
 
             System.Diagnostics.Process.Start(dialog.FileName)
 
@@ -316,6 +317,7 @@ Partial NotInheritable Class MainForm7
             writer.WriteLine(StringTable2.GetString(858479573))
             writer.WriteLine(StringTable2.GetString(858479672))
             Windows.Forms.Cursor.Current = Cursors.Default
+            writer.Close()
             System.Diagnostics.Process.Start(dialog.FileName)
         End Using
 
