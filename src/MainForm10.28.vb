@@ -331,9 +331,9 @@ Partial Friend NotInheritable Class MainForm10
                     AppState.ProbePath = StringTable2.awk(858484036)
                     csvTable1 = AppState.glf(AppState.ProbePath)
                     rowCount = csvTable1.Rows.Count
-                    ' A table with one row or none writes nothing to the file, not even the header
+                    ' A table with no rows writes nothing to the file, not even the header
                     ' line.
-                    If rowCount > 1 Then
+                    If rowCount > 0 Then
                         line1 = Nothing
                         ' Every header and data line ends with a separator after its last field.
                         ' Values are written without quoting or escaping.
@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class MainForm10
                                 ' Only column 2 goes through Format. Every other column is written
                                 ' as stored.
                                 If _columnIndex <> 2 Then
-                                    line1 = line1 + csvTable1.Rows(_rowIndex)(_columnIndex) & StringTable2.awk(858451712)
+                                    line1 = line1 & csvTable1.Rows(_rowIndex)(_columnIndex) & StringTable2.awk(858451712)
                                 Else
                                     line1 = line1 & Format(csvTable1.Rows(_rowIndex)(_columnIndex), StringTable2.awk(858393088)) & StringTable2.awk(858451712)
                                 End If
@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class MainForm10
                     rowCount = csvTable2.Rows.Count
                     ' The same rules apply here as for the first table, except that no column is
                     ' formatted.
-                    If rowCount > 1 Then
+                    If rowCount > 0 Then
                         line2 = Nothing
                         For _rowIndex = 0 To csvTable2.Columns.Count - 1
                             line2 = line2 & csvTable2.Columns(_rowIndex).ColumnName.ToString() & StringTable2.awk(858451712)
@@ -385,7 +385,7 @@ Partial Friend NotInheritable Class MainForm10
                         For _rowIndex = 0 To csvTable2.Rows.Count - 1
                             line2 = Nothing
                             For _columnIndex = 0 To csvTable2.Columns.Count - 1
-                                line2 = line2 + csvTable2.Rows(_rowIndex)(_columnIndex) & StringTable2.awk(858451712)
+                                line2 = line2 & csvTable2.Rows(_rowIndex)(_columnIndex) & StringTable2.awk(858451712)
                             Next
                             csvWriter2.WriteLine(line2)
                         Next

@@ -588,7 +588,7 @@ Partial Friend NotInheritable Class MainForm10
                                     Case 1
                                         line = line & Str(dtsimple.Rows(_rowIndex).Item(_columnIndex)) & StringTable2.awk(858451712)
                                     Case 2
-                                        line = line + dtsimple.Rows(_rowIndex).Item(_columnIndex) & StringTable2.awk(858451712)
+                                        line = line & dtsimple.Rows(_rowIndex).Item(_columnIndex) & StringTable2.awk(858451712)
                                     Case 3
                                         ' A null is stored back into dtsimple as 0 before
                                         ' formatting, so the file shows 0 rather than an empty
@@ -598,7 +598,7 @@ Partial Friend NotInheritable Class MainForm10
                                         End If
                                         line = line & Format(dtsimple.Rows(_rowIndex).Item(_columnIndex), StringTable2.awk(858392567)) & StringTable2.awk(858451712)
                                     Case 4
-                                        line = line + dtsimple.Rows(_rowIndex).Item(_columnIndex) & StringTable2.awk(858451712)
+                                        line = line & dtsimple.Rows(_rowIndex).Item(_columnIndex) & StringTable2.awk(858451712)
                                 End Select
                             Next
                             objWriter2.WriteLine(line)
