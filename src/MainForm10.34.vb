@@ -20,8 +20,8 @@ Partial Friend NotInheritable Class MainForm10
         'LIST all-words
         AppState.ProbePath = StringTable2.rs(858503417)
         Dim tblCntxtWrds As DataTable = AppState.QueryTable(AppState.ProbePath)
-        ' Last row index; the word loop below stops one row short of it.
-        Dim NMaxRowCntxtWrds As Integer = tblCntxtWrds.Rows.Count - 1
+        ' Word count: the words are nodes 0 to NMaxRowCntxtWrds - 1 and the file node follows them.
+        Dim NMaxRowCntxtWrds As Integer = tblCntxtWrds.Rows.Count
 
         'OUTPUT and CONTENTS
         Dim DirDefault As String = Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData)
@@ -54,7 +54,7 @@ Partial Friend NotInheritable Class MainForm10
         tlabctop += StringTable2.rs(858503602)
 
         ' After the loop exits, _rowIndex holds NMaxRowCntxtWrds - 1, and the closing entry reuses
-        ' it. With 5 rows, the loop covers rows 0 to 2 and the closing entry uses row 3. Str puts
+        ' it. With 5 rows, the loop covers rows 0 to 3 and the closing entry uses row 4. Str puts
         ' a leading space before non-negative numbers.
         For _rowIndex = 0 To NMaxRowCntxtWrds - 2
             tlabctop += StringTable2.rs(858503558) & Str(UCase(NMaxRowCntxtWrds)) & StringTable2.rs(858503579) & Str(_rowIndex) & StringTable2.rs(858503272) & Str(Format(tblCntxtWrds.Rows(_rowIndex).Item(4), StringTable2.rs(858393088))) & StringTable2.rs(858503288)
