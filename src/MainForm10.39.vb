@@ -198,10 +198,12 @@ Partial Friend NotInheritable Class MainForm10
         RecordsGrid().Columns(2).Width = 50
         RecordsGrid().Columns(3).Width = 1500
         RecordsGrid().Refresh()
-        ' Row 0 always starts a group. An empty result has no row 0 for this line to use.
-        RecordsGrid().Rows(0).Cells(0).Style.BackColor = Color.Yellow
-        RecordsGrid().Rows(0).Cells(3).Style.BackColor = Color.Yellow
-        RecordsGrid().Rows(0).Cells(3).Value = RecordsGrid().Rows(0).Cells(3).Value.ToString().ToUpper()
+        ' Row 0 always starts a group. An empty result has no row 0 and is left as it is.
+        If resultTable.Rows.Count > 0 Then
+            RecordsGrid().Rows(0).Cells(0).Style.BackColor = Color.Yellow
+            RecordsGrid().Rows(0).Cells(3).Style.BackColor = Color.Yellow
+            RecordsGrid().Rows(0).Cells(3).Value = RecordsGrid().Rows(0).Cells(3).Value.ToString().ToUpper()
+        End If
         '
         For _rowIndex = 1 To RecordsGrid().Rows.Count - 1
             ' Option Strict Off makes this a late-bound comparison of two Object values.
