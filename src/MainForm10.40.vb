@@ -149,8 +149,8 @@ Partial Friend NotInheritable Class MainForm10
 
         AppState.DisplayValue = AppState.DisplayValue
 
-        ' Points are stored from index 1, so x, y, se and absol hold at most 500 rows. asl is
-        ' resized below when there are more than 50.
+        ' Points are stored from index 1. x, y and absol are resized below when there are more
+        ' than 500 rows, and asl when there are more than 50.
         AppState.ReadMode = 0 : Dim x(0 To 500) As Double, y(0 To 500) As Double, se(0 To 500) As String, absol(0 To 500) As Double, asl(0 To 50) As String
         For _rowIndex = 1 To 50 : asl(_rowIndex) = String.Empty : Next
 
@@ -166,6 +166,7 @@ Partial Friend NotInheritable Class MainForm10
         ' ReDim without Preserve drops the blank strings, and every slot from 1 to n is filled
         ' next.
         If n > 50 Then ReDim asl(n)
+        If n > 500 Then ReDim Preserve x(n), y(n), absol(n)
 
         ReDim _annotationTexts(n)
         For _rowIndex = 1 To n
