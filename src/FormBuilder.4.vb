@@ -593,7 +593,7 @@ Partial Public Class FormBuilder
                         ' DefaultButton2 makes No the default. Answering Yes sets
                         ' AppState.IgnoreOversized and clears hasOversizedToken, which enables
                         ' BtnEleventh and lets the follow-up prompt below appear.
-                        answer = CShort(MsgBox(StringLookup.GetString(858276012) & AppState.LastOversizedToken & StringLookup.GetString(858468985) & UCase(StringLookup.GetString(858276852)) & StringLookup.GetString(858276794), MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2))
+                        answer = CShort(MsgBox(StringLookup.GetString(858276012) & AppState.LastOversizedToken & StringLookup.GetString(858468985) & UCase(StringLookup.GetString(858276852)) & StringLookup.GetString(858276794), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2))
                         AppState.LastOversizedToken = String.Empty
                         If answer = MsgBoxResult.Yes Then
                             Cursor.Current = Cursors.WaitCursor

@@ -196,7 +196,7 @@ Partial Friend NotInheritable Class MainForm10
                 Msg &= StringTable2.GetText(858521066)
                 Msg &= StringTable2.GetText(858521000)
                 ' DefaultButton2 makes No the default. No unchecks the radio and skips the run.
-                Answer = MsgBox(Msg, MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2)
+                Answer = MsgBox(Msg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2)
                 If Answer = MsgBoxResult.Yes Then
                     ProcessRequest()
                 Else
@@ -259,6 +259,7 @@ Partial Friend NotInheritable Class MainForm10
                 GetThirdRadio.Checked = True
                 RqaForm = New GalleFen.FormRQA()
                 RqaForm.ShowDialog()
+                RqaForm.Dispose()
                 GetThirdRadio.Checked = False
             End If
         ElseIf GetSecondRadio.Checked Then
@@ -290,6 +291,7 @@ Partial Friend NotInheritable Class MainForm10
             AppState.SelectionDone = False
             Dialog = New SelectionDialog()
             Dialog.ShowDialog(Me)
+            Dialog.Dispose()
             ' ReadMode 3 after the dialog means stop. The radio is unchecked and the cursor
             ' restored, and nothing is computed.
             If AppState.ReadMode = 3 Then
@@ -325,6 +327,7 @@ Partial Friend NotInheritable Class MainForm10
             End If
             RqaForm2 = New GalleFen.FormRQA()
             RqaForm2.ShowDialog()
+            RqaForm2.Dispose()
             AppState.CanRun = True
             AppState.UsePairMode = False
             GetFirstRadio.Checked = False
