@@ -61,7 +61,7 @@ Partial Friend NotInheritable Class MainForm10
                 BuildGraph()
 
             ElseIf selection = AppState.Messages(1309) Then
-                If AppState.ViewMode = 1 Then
+                If AppState.ViewMode = 3 Then
                     Dim tableName As String = StringTable2.GetText(858405609)
                     AppState.DropTable(tableName)
                     AppState.ProbePath = StringTable2.GetText(858426761)
