@@ -18,6 +18,7 @@ Partial Friend NotInheritable Class MainForm10
             ' ShowDialog(Me) blocks until the selection dialog closes, so ReadMode below is read
             ' only after the user has finished with it.
             pnf.ShowDialog(Me)
+            pnf.Dispose()
 
 
             ' ReadMode 3 opens no view. It restores erh to False and erj to True and unchecks the
@@ -47,6 +48,7 @@ Partial Friend NotInheritable Class MainForm10
                         ' ShowDialog is called without an owner here, unlike the selection dialog,
                         ' which is owned by this form.
                         pnf2.ShowDialog()
+                        pnf2.Dispose()
                         ' After the 3D view closes, the fourth radio is checked. The heat-map
                         ' branches instead uncheck the fifth radio directly.
                         GetFourthRadio.Checked = True
@@ -62,6 +64,7 @@ Partial Friend NotInheritable Class MainForm10
 
                         Dim pnf2 As New GalleFen.frmPego3d
                         pnf2.ShowDialog()
+                        pnf2.Dispose()
                         GetFourthRadio.Checked = True
                         AppState.erh = False
 
@@ -73,6 +76,7 @@ Partial Friend NotInheritable Class MainForm10
                         AppState.erh = False
                         Dim abc As New GalleFen.frmHeatMap
                         abc.ShowDialog()
+                        abc.Dispose()
                         GetFifthRadio.Checked = False
                         AppState.erh = False
                     Else
@@ -82,6 +86,7 @@ Partial Friend NotInheritable Class MainForm10
 
                         Dim abc As New GalleFen.frmHeatMap
                         abc.ShowDialog()
+                        abc.Dispose()
                         GetFifthRadio.Checked = False
                         AppState.erh = False
 
