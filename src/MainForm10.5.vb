@@ -209,9 +209,8 @@ Partial Friend NotInheritable Class MainForm10
         Next _rowIndex
         _rowIndex = 0
 
-        ' The loop tests after its body, so at least one row is read even when the table is empty;
-        ' the table must have at least one row.
-        Do
+        ' The loop tests before its body, so no row is read when the table is empty.
+        Do Until _rowIndex = bvp
 
             _rowIndex = _rowIndex + 1
 
@@ -232,7 +231,7 @@ Partial Friend NotInheritable Class MainForm10
 
             End If
 
-        Loop Until _rowIndex = bvp
+        Loop
 
         GetSecondaryChart.PeData.Subsets = 3
         GetSecondaryChart.PeData.Points = bvp
@@ -419,8 +418,13 @@ Partial Friend NotInheritable Class MainForm10
         End If
 
         EntryGrid.Cursor = System.Windows.Forms.Cursors.Hand
-        ' This needs a current row in the grid, which a grid with no rows does not have.
-        _selectedName = EntryGrid.CurrentRow.Cells.Item(0).Value.ToString
+        ' This needs a current row in the grid, which a grid with no rows does not have; without one,
+        ' no name is selected.
+        If EntryGrid.CurrentRow IsNot Nothing Then
+            _selectedName = EntryGrid.CurrentRow.Cells.Item(0).Value.ToString
+        Else
+            _selectedName = String.Empty
+        End If
 
     End Sub
 
