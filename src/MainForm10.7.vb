@@ -136,7 +136,6 @@ Partial Friend NotInheritable Class MainForm10
             cancelClose = False
             reason = CloseReason.None
 
-            AppState.TextModified = 0
             AppState.EditCount = 0
             If AppState.TextModified <> 0 Then
                 If AppState.AnalysisMode = 4 And Not AppState.FreeMode = 1 Then
@@ -164,6 +163,7 @@ Partial Friend NotInheritable Class MainForm10
                     End If
                 End If
             End If
+            AppState.TextModified = 0
 
             ' This shared list runs for every mode except 5, before the mode 4 and mode 3 lists.
             ' Some of its keys also appear in the mode-specific lists, so those tables are dropped
