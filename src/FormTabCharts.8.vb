@@ -107,8 +107,8 @@ Partial Public Class FormTabCharts
                 For passo = 1 To max_parole
                     ' The radius is kept because x_mm(i) is overwritten before y needs it.
                     Dim x_temp As Single = x_mm(i)
-                    x_mm(i) = x_mm(i) * Math.Cos(passo * 18)
-                    y_mm(i) = x_temp * Math.Sin(passo * 18)
+                    x_mm(i) = x_mm(i) * Math.Cos(passo * 18 * Math.PI / 180)
+                    y_mm(i) = x_temp * Math.Sin(passo * 18 * Math.PI / 180)
 
                     ' The maxima are taken before the 0.03 substitution and the aspect scaling.
                     ' Neither of those changes the divisor used below.

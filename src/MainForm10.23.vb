@@ -97,8 +97,8 @@ Partial Friend NotInheritable Class MainForm10
         pointIndex = 1
         For _columnIndex = 1 To pointCount
             xBefore = xValues(pointIndex)
-            xValues(pointIndex) = xValues(pointIndex) * Cos(_columnIndex * 18)
-            yValues(pointIndex) = xBefore * Sin(_columnIndex * 18)
+            xValues(pointIndex) = xValues(pointIndex) * Cos(_columnIndex * 18 * PI / 180)
+            yValues(pointIndex) = xBefore * Sin(_columnIndex * 18 * PI / 180)
             If xValues(pointIndex) <> 0 Then If Math.Abs(xValues(pointIndex)) > maxAbsX Then maxAbsX = Math.Abs(xValues(pointIndex))
             If Math.Abs(yValues(pointIndex)) <> 0 Then If Math.Abs(yValues(pointIndex)) > maxAbsY Then maxAbsY = Math.Abs(yValues(pointIndex))
             If xValues(pointIndex) = 0 Then xValues(pointIndex) = 0.03

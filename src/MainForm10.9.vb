@@ -108,7 +108,7 @@ Partial Friend NotInheritable Class MainForm10
         End If
         ' The same query fills itemsTable below. A count above zero means row 0 exists when the
         ' reference value is read from it.
-        _displayLimit = CInt(AppState.ProbeLength)
+        _displayLimit = Math.Min(CInt(AppState.ProbeLength), 50)
 
         If _displayLimit >= 10 _
         Then
@@ -148,10 +148,10 @@ Partial Friend NotInheritable Class MainForm10
             ' The unrotated radius is kept here because xValues is overwritten on the next line,
             ' before yValues needs it.
             _scaledValue = xValues(_plotIndex)
-            ' Math.Cos and Math.Sin take radians, so each item's angle is _columnIndex * 18
-            ' radians.
-            xValues(_plotIndex) = xValues(_plotIndex) * Math.Cos(_columnIndex * 18)
-            yValues(_plotIndex) = _scaledValue * Math.Sin(_columnIndex * 18)
+            ' Math.Cos and Math.Sin take radians, so each item's angle of _columnIndex * 18
+            ' degrees is converted to radians.
+            xValues(_plotIndex) = xValues(_plotIndex) * Math.Cos(_columnIndex * 18 * Math.PI / 180)
+            yValues(_plotIndex) = _scaledValue * Math.Sin(_columnIndex * 18 * Math.PI / 180)
 
             If xValues(_plotIndex) <> 0 Then
                 If Math.Abs(xValues(_plotIndex)) > _maxScaleX Then _maxScaleX = CSng((Math.Abs(xValues(_plotIndex))))
