@@ -332,6 +332,7 @@ Partial Friend NotInheritable Class GalleryForm
         Else
             e.Graphics.DrawString(e.Header.Text, BioLabelsFont, Brushes.Orange, e.Bounds, gdg)
         End If
+        BioLabelsFont.Dispose()
 
     End Sub
 

@@ -247,9 +247,12 @@ Partial Friend NotInheritable Class MainForm10
             ' The swatch is a square, inset by 2 pixels, at the left edge of the item. The text
             ' starts 5 pixels to the right of it.
             swatch = New Rectangle(2, e.Bounds.Top + 2, e.Bounds.Height, e.Bounds.Height - 4)
-            e.Graphics.FillRectangle(New SolidBrush(itemColor), swatch)
+            Using swatchBrush As New SolidBrush(itemColor)
+                e.Graphics.FillRectangle(swatchBrush, swatch)
+            End Using
             itemFont = New Font(family, fontSize, FontStyle.Bold)
             e.Graphics.DrawString(itemText, itemFont, Brushes.Black, New RectangleF(e.Bounds.X + swatch.Width + 5, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            itemFont.Dispose()
             e.DrawFocusRectangle()
         End If
     End Sub
@@ -286,9 +289,12 @@ Partial Friend NotInheritable Class MainForm10
             End If
             e.DrawBackground()
             swatch = New Rectangle(2, e.Bounds.Top + 2, e.Bounds.Height, e.Bounds.Height - 4)
-            e.Graphics.FillRectangle(New SolidBrush(itemColor), swatch)
+            Using swatchBrush As New SolidBrush(itemColor)
+                e.Graphics.FillRectangle(swatchBrush, swatch)
+            End Using
             itemFont = New Font(family, fontSize, FontStyle.Bold)
             e.Graphics.DrawString(itemText, itemFont, Brushes.Black, New RectangleF(e.Bounds.X + swatch.Width + 5, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            itemFont.Dispose()
             e.DrawFocusRectangle()
         End If
     End Sub

@@ -481,6 +481,7 @@ Public NotInheritable Class VariableManagerForm
             End If
             mySolidBrush = New SolidBrush(myColor)
             e.Graphics.FillRectangle(mySolidBrush, e.Bounds)
+            mySolidBrush.Dispose()
             e.Graphics.DrawString(str, e.Font, If(selected, Brushes.White, Brushes.Black), Me.lbVarsManager.GetItemRectangle(index).Location)
         End If
         e.DrawFocusRectangle()
@@ -538,6 +539,7 @@ Public NotInheritable Class VariableManagerForm
                 End If
                 mySolidBrush = New SolidBrush(myColor)
                 e.Graphics.FillRectangle(mySolidBrush, e.Bounds)
+                mySolidBrush.Dispose()
                 e.Graphics.DrawString(str, e.Font, If(selected, Brushes.White, Brushes.Black), Me.lbModesManager.GetItemRectangle(index).Location)
             End If
             e.DrawFocusRectangle()
