@@ -436,22 +436,22 @@ Partial Friend NotInheritable Class MainForm4
                 AppState.erv(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.awk(858523210) & VariabileChiave & StringTable2.awk(858527693) & itemText & StringTable2.awk(858426831)
                 AppState.erv(AppState.ProbePath)
+                DataGrid.Rows(e.RowIndex).Cells(3).Value = 1
             Else
                 AppState.ProbePath = StringTable2.awk(858527659) & itemText & StringTable2.awk(858460403)
                 AppState.erv(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.awk(858524438) & VariabileChiave & StringTable2.awk(858527355) & itemText & StringTable2.awk(858426831)
                 AppState.erv(AppState.ProbePath)
+                DataGrid.Rows(e.RowIndex).Cells(3).Value = 0
             End If
         End If
     End Sub
 
     Private Sub DataGrid_Sorted(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid.Sorted
-        If AppState.eng Then
-            AppState.eng = False
-        Else
-            AppState.eng = True
-        End If
-        Me.LoadGrid(0)
+        Dim rowIndex As Integer
+        For rowIndex = 0 To DataGrid.Rows.Count - 1
+            DataGrid.Rows(rowIndex).Cells(0).Value = (DataGrid.Rows(rowIndex).Cells(3).Value = 1)
+        Next
     End Sub
 
 End Class
