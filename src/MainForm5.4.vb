@@ -206,12 +206,12 @@ uscita:
         ' =========================================================================================================================
         ' Nome della colonna che riempie la listCriteria
         ' =========================================================================================================================
-        Dim Numero_Colonna_Q As String = GetSecondaryGrid().CurrentRow.Cells(0).Value
+        Dim Numero_Colonna_Q As String = Convert.ToString(GetSecondaryGrid().CurrentRow.Cells(0).Value)
         GetGridContextMenu().Items(0).Text = AppState.Messages(1718) & StringTable2.GetString(858424601) & UCase(Numero_Colonna_Q)
         '___________________________________________________________________________________________
         If GetSecondaryGrid().CurrentCell.ColumnIndex > 2 Then Exit Sub
-        Dim Titolo As String = GetSecondaryGrid().CurrentRow.Cells(0).Value
-        Dim Autore As String = GetSecondaryGrid().CurrentRow.Cells(1).Value
+        Dim Titolo As String = Convert.ToString(GetSecondaryGrid().CurrentRow.Cells(0).Value)
+        Dim Autore As String = Convert.ToString(GetSecondaryGrid().CurrentRow.Cells(1).Value)
         ' An empty cell compares equal to String.Empty in VB, so a row missing either title or
         ' author adds nothing.
         If Titolo = String.Empty Or Autore = String.Empty Then Exit Sub
@@ -228,12 +228,12 @@ uscita:
         Next _scanIndex '====================================================================================================
         If DdZg = 0 Then GetFileListBox().Items.Add(Titolo & StringTable2.GetString(858559468) & Autore)
         '=================================================================================================
+        GetSearchTextBox().Text = Autore
         If GetSearchTextBox().Text <> String.Empty And GetFileListBox().Items.Count > 0 Then
             GetSearchButton().Enabled = True
         Else
             GetSearchButton().Enabled = False
         End If
-        GetSearchTextBox().Text = Autore
         '=================================================================================================
     End Sub
     '========================================================================================
@@ -265,7 +265,7 @@ uscita:
                     ' This keeps the text before the separator and drops the character just before
                     ' it. For example, a separator found at position 10 leaves the first 8
                     ' characters. InStr returns 0 when the separator is absent.
-                    GetSearchTextBox().Text = Microsoft.VisualBasic.Left(GetSearchTextBox().Text, posizione - 2)
+                    If posizione > 1 Then GetSearchTextBox().Text = Microsoft.VisualBasic.Left(GetSearchTextBox().Text, posizione - 2)
                 End If
                 AppState.ekz(10) = GetSearchTextBox().Text ' affinch possa essere riconosciuto come Valore Sostituto
                 AppState.ekz(12) = StringTable2.GetString(858299859)
@@ -278,6 +278,7 @@ uscita:
                 AppState.ReadMode = 1
                 Eliminare.ShowDialog()
                 AppState.ReadMode = 0
+                Eliminare.Dispose()
             End If
         ElseIf selezione = AppState.Messages(1724) Then
             '==========================================================================================================
@@ -436,9 +437,8 @@ uscita:
             AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength)
             AppState.RecordCount = AppState.ProbeLength  ' conterr il N_ master dei Records
         End If
-        ' The count is stored in a Short, so a record count above 32767 raises an
-        ' OverflowException here.
-        Dim NMasterRecords As Short = AppState.RecordCount
+        ' The count is stored in a Long, so large record counts fit.
+        Dim NMasterRecords As Long = AppState.RecordCount
         '=========================================================================================
 
         AppState.ProbePath = StringTable2.GetString(858554044)
