@@ -46,10 +46,10 @@ Partial Friend NotInheritable Class MainForm6
             Me.SourceCombo.Enabled = False
             If Me.FormatRadioTwo.Checked And Me.ScopeRadioOne.Checked Then
                 Me.TbxWordSel.Text = String.Empty
-                ' CDbl throws InvalidCastException if FormCountBox holds non-numeric text, unlike
-                ' the Val checks in UpdateControlStates.
-                If Me.ModeRadioOne.Checked And CDbl(Me.FormCountBox.Text) > 5000 Then
-                    MsgBox("N.word filtering must be < or = than 5000 [here " + Str(CDbl(Me.FormCountBox.Text)) + " ]")
+                ' Val returns 0 if FormCountBox holds non-numeric text, like the Val checks in
+                ' UpdateControlStates.
+                If Me.ModeRadioOne.Checked And Val(Me.FormCountBox.Text) > 5000 Then
+                    MsgBox("N.word filtering must be < or = than 5000 [here " + Str(Val(Me.FormCountBox.Text)) + " ]")
                     Me.ModeRadioOne.Checked = False
                     Me.ModeRadioTwo.Checked = True
                     Exit Sub
@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class MainForm6
 
             ElseIf Me.FormatRadioOne.Checked And Me.ScopeRadioOne.Checked Then
                 Me.TbxWordSel.Text = String.Empty
-                If Me.ModeRadioOne.Checked And CDbl(Me.FormCountBox.Text) > 5000 Then
+                If Me.ModeRadioOne.Checked And Val(Me.FormCountBox.Text) > 5000 Then
                     Me.ModeRadioOne.Checked = False
                     Me.ModeRadioTwo.Checked = True
                 End If
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class MainForm6
             Else
                 If Not Me.TbxWordSel.Enabled Or Not Me.TargetCombo.Enabled Then
                     MsgBox(StringTable2.GetString(858601595))
-                    Me.StemPanel.Enabled = Not Me.StemmingCBtn.Enabled
+                    Me.StemPanel.Enabled = False
                     Exit Sub
                 End If
                 If Me.TbxWordSel.Text = String.Empty Or Me.TargetCombo.Text = String.Empty Then
@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class MainForm6
                 If Not answer = MsgBoxResult.Yes Then
                     Exit Sub
                 End If
-                Dim saveDialog As New SaveFileDialog
+                Using saveDialog As New SaveFileDialog
                 Dim defaultName As String = StringTable2.GetString(858412929)
                 saveDialog.FileName = defaultName
                 saveDialog.Filter = StringTable2.GetString(858602135)
@@ -418,6 +418,7 @@ Partial Friend NotInheritable Class MainForm6
                     FormHost.Forms.ProgressForm.Close()
                     MsgBox(AppState.Messages(1744) + StringTable2.GetString(858433548))
                 End If
+                End Using
             Else
                 Me.ResultsGrid.DataSource = Nothing
                 Me.ResultsGrid.Rows.Clear()
