@@ -68,8 +68,8 @@ ByVal e As System.EventArgs
             If AppState.ClusterDone = False Then
                 MsgBox(StringTable2.GetString(857877591))
                 Me.TabControl_Data.SelectedIndex = 0
-                Me.Data_PictureBox.ImageIndex = 0
-                Me.Cluster_PictureBox.ImageIndex = 1
+                Me.Data_PictureBox.ImageIndex = 1
+                Me.Cluster_PictureBox.ImageIndex = 0
             Else
                 Me.Data_PictureBox.ImageIndex = 0
                 Me.Cluster_PictureBox.ImageIndex = 1
@@ -438,7 +438,7 @@ ByVal e As System.EventArgs
         ' Sums the diagonal. Column 0 holds the row labels, so row i's diagonal cell is column i +
         ' 1. Example: rows [A,5,1] and [B,2,7] give nl = 12.
         For i As Integer = 0 To dm.Rows.Count - 1
-            For _columnIndex = 1 To dm.Columns.Count
+            For _columnIndex = 1 To dm.Columns.Count - 1
                 If _columnIndex = i + 1 Then
                     nl = nl + dm.Rows(i).Item(_columnIndex)
                 End If
