@@ -12,7 +12,7 @@ Partial Friend Class MainForm7
         If AppState.WordMode = True Then
             If SortComboBox.Text <> UCase(AppState.Messages(1380)) Then
                 MsgBox(UCase(AppState.Messages(1508)) & StringTable2.GetString(858431201) & UCase(AppState.Messages(1292)) & StringTable2.GetString(858402043) & AppState.Messages(788))
-                item.Checked = False
+                e.NewValue = CheckState.Unchecked
                 Exit Sub
             End If
             Cursor.Current = Cursors.WaitCursor
@@ -54,7 +54,7 @@ Partial Friend Class MainForm7
                 AppState.DropTable(sql)
 
                 If AppState.ekz(1) = StringTable2.GetString(858647247) Then
-                    AppState.ProbePath = StringTable2.GetString(858647263) & AppState.ekz(2) & StringTable2.GetString(858647923) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858647941) & AppState.ekz(2) & StringTable2.GetString(858647587) & selectedWord & StringTable2.GetString(858392976)
+                    AppState.ProbePath = StringTable2.GetString(858647263) & AppState.ekz(2) & StringTable2.GetString(858647923) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858647941) & AppState.ekz(2) & StringTable2.GetString(858647587) & Replace(selectedWord, "'", "''") & StringTable2.GetString(858392976)
                     AppState.ExecuteSql(AppState.ProbePath)
                     If AppState.DbMode = 1 Then
                         AppState.ProbePath = StringTable2.GetString(858647560) & AppState.ekz(2) & StringTable2.GetString(858305804) & AppState.ekz(3) & StringTable2.GetString(858648523)
@@ -63,7 +63,7 @@ Partial Friend Class MainForm7
                     End If
                     AppState.ExecuteSql(AppState.ProbePath)
                 Else
-                    AppState.ProbePath = StringTable2.GetString(858648271) & selectedWord & StringTable2.GetString(858392976)
+                    AppState.ProbePath = StringTable2.GetString(858648271) & Replace(selectedWord, "'", "''") & StringTable2.GetString(858392976)
                     AppState.ExecuteSql(AppState.ProbePath)
                     If AppState.DbMode = 1 Then
                         AppState.ProbePath = StringTable2.GetString(858644975)
@@ -75,12 +75,12 @@ Partial Friend Class MainForm7
                 AppState.ProbePath = StringTable2.GetString(858645488)
                 AppState.ExecuteSql(AppState.ProbePath)
                 Dim count As Integer = 0
-                AppState.ProbePath = StringTable2.GetString(858645058) & selectedWord & StringTable2.GetString(858392976)
+                AppState.ProbePath = StringTable2.GetString(858645058) & Replace(selectedWord, "'", "''") & StringTable2.GetString(858392976)
                 AppState.ProbeLength = 0
                 AppState.QueryCount(AppState.ProbePath, AppState.ProbeLength)
                 count = AppState.ProbeLength
                 If count = 0 Then
-                    AppState.ProbePath = StringTable2.GetString(858644994) & selectedWord & StringTable2.GetString(858392976)
+                    AppState.ProbePath = StringTable2.GetString(858644994) & Replace(selectedWord, "'", "''") & StringTable2.GetString(858392976)
                     AppState.ExecuteSql(AppState.ProbePath)
                 End If
                 AppState.ProbePath = StringTable2.GetString(858645127)
@@ -198,12 +198,12 @@ Partial Friend Class MainForm7
                 item.Checked = True
                 AppState.ItemCheckEnabled = True
             Else
-                AppState.ProbePath = StringTable2.GetString(858647370) & UCase(TextBox8.Text) & StringTable2.GetString(858647502) & UCase(item.Text) & StringTable2.GetString(858392976)
+                AppState.ProbePath = StringTable2.GetString(858647370) & UCase(Replace(TextBox8.Text, "'", "''")) & StringTable2.GetString(858647502) & UCase(Replace(item.Text, "'", "''")) & StringTable2.GetString(858392976)
                 AppState.ProbeLength = 0
                 AppState.QueryCount(AppState.ProbePath, AppState.ProbeLength)
                 If Not item.Checked And AppState.ProbeLength < 1 Then
                     Dim frequency As Integer = CInt(item.SubItems(1).Text)
-                    AppState.ProbePath = StringTable2.GetString(858647478) & TextBox8.Text & StringTable2.GetString(858634230) & item.Text & StringTable2.GetString(858334936) & frequency & StringTable2.GetString(858397353)
+                    AppState.ProbePath = StringTable2.GetString(858647478) & Replace(TextBox8.Text, "'", "''") & StringTable2.GetString(858634230) & Replace(item.Text, "'", "''") & StringTable2.GetString(858334936) & frequency & StringTable2.GetString(858397353)
                     AppState.ExecuteSql(AppState.ProbePath)
                 End If
                 If item.Checked And AppState.ProbeLength > 0 Then
@@ -220,7 +220,7 @@ Partial Friend Class MainForm7
                     If _dialogResult = MsgBoxResult.No Then
                         FillListView()
                     Else
-                        AppState.ProbePath = StringTable2.GetString(858647125) & UCase(TextBox8.Text) & StringTable2.GetString(858647502) & UCase(item.Text) & StringTable2.GetString(858392976)
+                        AppState.ProbePath = StringTable2.GetString(858647125) & UCase(Replace(TextBox8.Text, "'", "''")) & StringTable2.GetString(858647502) & UCase(Replace(item.Text, "'", "''")) & StringTable2.GetString(858392976)
                         AppState.ExecuteSql(AppState.ProbePath)
                         LoadGrid(CheckBox14, New System.EventArgs())
                     End If
