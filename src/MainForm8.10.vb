@@ -113,7 +113,7 @@ Partial Friend NotInheritable Class MainForm8
             Me.ResultsGrid.Columns(1).HeaderCell.Value = gCategorie
 
             ' ----- leggi il file
-            Dim sr As New System.IO.StreamReader(fullPath)
+            Using sr As New System.IO.StreamReader(fullPath)
             gRiga = 0
             While sr.Peek() <> -1
                 gLetto = sr.ReadLine()
@@ -183,6 +183,7 @@ Partial Friend NotInheritable Class MainForm8
                 sr.Close()
                 sr.Dispose()
             End If
+            End Using
         Else
             ' ReadMode 23 suppresses the message when the file is missing. Otherwise ReadMode is
             ' set to 7115 after the message.
@@ -249,7 +250,7 @@ Partial Friend NotInheritable Class MainForm8
             ' No sets ReadMode 999.
             If gTemp < 5 Then
 
-                gRisposta = MsgBox(AppState.Messages(515) & StringTable2.GetString(858396798) & AppState.Messages(711) & StringTable2.GetString(858396798) & AppState.Messages(1189), CType(MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, MsgBoxStyle), StringTable2.GetString(858396743))
+                gRisposta = MsgBox(AppState.Messages(515) & StringTable2.GetString(858396798) & AppState.Messages(711) & StringTable2.GetString(858396798) & AppState.Messages(1189), CType(MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question + MsgBoxStyle.YesNo, MsgBoxStyle), StringTable2.GetString(858396743))
 
                 If gRisposta = MsgBoxResult.No Then
                     AppState.ReadMode = 999
@@ -541,6 +542,7 @@ Partial Friend NotInheritable Class MainForm8
 
         Dim tsdictionary As New AboutForm
         tsdictionary.ShowDialog(Me)
+        tsdictionary.Dispose()
 
     End Sub
 
