@@ -344,10 +344,11 @@ Partial Friend NotInheritable Class MainForm8
     End Sub
 
     Private Sub btnFrmPltNotes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopMenu1Item2.Click
-        Dim frmSelGrid As New GalleFen.FormSelGrid()
-        ' ShowDialog blocks until FormSelGrid closes, so the next check sees the ReadMode the
-        ' dialog left behind.
-        frmSelGrid.ShowDialog(Me)
+        Using frmSelGrid As New GalleFen.FormSelGrid()
+            ' ShowDialog blocks until FormSelGrid closes, so the next check sees the ReadMode the
+            ' dialog left behind.
+            frmSelGrid.ShowDialog(Me)
+        End Using
         If AppState.ReadMode = 7115 Then AppState.ReadMode = 0
     End Sub
 
