@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class MainForm8
                 Dim indexFilePath As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & StringTable2.awk(858364742)  ' basefilePathnameDB
                 Dim line As String = String.Empty
                 Dim reader As New System.IO.StreamReader(indexFilePath)
-                Dim lineIndex As Integer = 0, foundIndex As Integer = 0
+                Dim lineIndex As Integer = 0, foundIndex As Integer = -1
                 Do While reader.Peek <> -1
                     line = reader.ReadLine
                     ' A line matches when it starts with the document name; only the first match
@@ -92,7 +92,7 @@ Partial Friend NotInheritable Class MainForm8
                 reader.Close()
                 reader.Dispose()
                 Dim lines As New List(Of String)(File.ReadAllLines(indexFilePath))
-                lines.RemoveAt(foundIndex)
+                If foundIndex >= 0 Then lines.RemoveAt(foundIndex)
                 File.WriteAllLines(indexFilePath, lines.ToArray)
                 '
                 ' DELETE RECORD from DataGridView
@@ -111,7 +111,7 @@ Partial Friend NotInheritable Class MainForm8
                     Exit Sub
                 End If
                 docPath = ResultsGrid.CurrentRow.Cells(1).Value
-                Dim answer As Integer = MsgBox(StringTable2.awk(858369233), MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, StringTable2.awk(858396743))
+                Dim answer As Integer = MsgBox(StringTable2.awk(858369233), MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, StringTable2.awk(858396743))
                 If answer = MsgBoxResult.No Then Exit Sub
                 AppState.ExecuteSqlStatement(docPath)
                 Exit Sub
@@ -240,7 +240,12 @@ Partial Friend NotInheritable Class MainForm8
                 '  copy base file
                 '
                 Dim sourceDir As String = System.IO.Path.GetDirectoryName(docPath)
-                copyAll(sourceDir, targetPath)
+                Try
+                    copyAll(sourceDir, targetPath)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                    Exit Sub
+                End Try
                 ' building new corpus
                 '
                 MsgBox(AppState.Messages(1709))
@@ -271,8 +276,7 @@ Partial Friend NotInheritable Class MainForm8
         '
         Dim targetFile As String
         ' File.Copy below is called without overwrite and throws if the target exists, so matching
-        ' destination files are removed first; any failure here is swallowed and copying still
-        ' goes ahead.
+        ' destination files are removed first; any failure here is passed on to the caller.
         Try
             For Each fileItem In files
                 targetFile = destPath & StringTable2.awk(858364798) & fileItem.Name
@@ -282,6 +286,7 @@ Partial Friend NotInheritable Class MainForm8
                 End If
             Next fileItem
         Catch ex As Exception
+            Throw
         End Try
         '
         ' copy original file
@@ -293,12 +298,13 @@ Partial Friend NotInheritable Class MainForm8
             File.Copy(fileItem.FullName, destPath & StringTable2.awk(858364798) & fileItem.FullName.Substring(sourcePath.Length))
         Next
         Try
-            ' Each subfolder is copied by recursion; an exception in any of them is swallowed and
-            ' stops the remaining subfolders.
+            ' Each subfolder is copied by recursion; an exception in any of them stops the
+            ' remaining subfolders and is passed on to the caller.
             For Each subDir As DirectoryInfo In sourceDir.GetDirectories()
                 copyAll(subDir.FullName, destPath & StringTable2.awk(858364798) & subDir.FullName.Substring(sourcePath.Length))
             Next
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 End Class
