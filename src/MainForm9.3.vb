@@ -50,9 +50,9 @@ Partial Friend NotInheritable Class MainForm9
         AnnotatedChart.PeFunction.ReinitializeResetImage()
         AnnotatedChart.PePlot.PointSize = 1 : AnnotatedChart.Visible = True
 
-        ' CDbl uses the current culture and raises an error on text that is not a number, unlike
-        ' the Val calls used for the query.
-        AnnotatedChart.PeString.SubTitle = "Min = " & Str(CDbl(LayoutComboBox.Text)) & "   Max = " & Str(CDbl(ModeComboBox.Text)) & ""
+        ' Val reads the boxes the same way as the query above, so the subtitle shows the queried
+        ' numbers.
+        AnnotatedChart.PeString.SubTitle = "Min = " & Str(Val(Trim(LayoutComboBox.Text))) & "   Max = " & Str(Val(Trim(ModeComboBox.Text))) & ""
         AnnotatedChart.PeFont.SubTitle.Font = ""
         AnnotatedChart.PeColor.Desk = Color.FromArgb(255, 255, 255, 204)
         AnnotatedChart.PeColor.GraphBackground = Color.FromArgb(255, 255, 255, 255)
@@ -66,8 +66,8 @@ Partial Friend NotInheritable Class MainForm9
         AnnotatedChart.PeData.Points = _rowIndex
 
         Dim XMaxZoom, YMaxZoom As Single, XMinZoom, YMinZoom As Single
-        ' With no rows the loop does not run, so the bounds keep these starting values and the
-        ' minimum ends up above the maximum.
+        ' With no rows the loop does not run, so the bounds are set to 0 after it to keep the
+        ' minimum from ending up above the maximum.
         XMaxZoom = -9999 : XMinZoom = 9999
         YMaxZoom = -9999 : YMinZoom = 9999
         For q = 0 To _rowIndex - 1
@@ -76,6 +76,7 @@ Partial Friend NotInheritable Class MainForm9
             If X(q + 1) < XMinZoom Then XMinZoom = X(q + 1)      ' X value in range
             If Y(q + 1) < YMinZoom Then YMinZoom = Y(q + 1)      ' Y value in range
         Next
+        If _rowIndex = 0 Then XMaxZoom = 0 : XMinZoom = 0 : YMaxZoom = 0 : YMinZoom = 0
 
         AnnotatedChart.PePlot.Option.AllowDataLabels = 2
         AnnotatedChart.PePlot.Option.GraphDataLabels = True
