@@ -252,8 +252,9 @@ Partial Friend NotInheritable Class MainForm9
                 AnnotatedChart.PeAnnotation.Graph.Type(atv) = 37
                 AnnotatedChart.PeAnnotation.Graph.Text(atv) = WA(_rowIndex).ToUpper
                 ' Maps the term's average year linearly onto a font size from 1.2 to 5.0. Example:
-                ' with years ranging from 2000 to 2010, a term at 2005 gets 0.5 * 3.8 + 1.2 = 3.1.
-                Dim COEFF As Double = ((WAO(_rowIndex) - MinDate) / (MaxDate - MinDate)) * 3.8 + 1.2
+                ' with years ranging from 2000 to 2010, a term at 2005 gets 0.5 * 3.8 + 1.2 = 3.1. If
+                ' every year is equal, every term gets the smallest size, 1.2.
+                Dim COEFF As Double = If(MaxDate <> MinDate, ((WAO(_rowIndex) - MinDate) / (MaxDate - MinDate)) * 3.8 + 1.2, 1.2)
                 AnnotatedChart.PeAnnotation.Graph.InFront(atv) = CType(2, AnnotationInFront)
                 AnnotatedChart.PeAnnotation.Graph.FontSize(atv) = CSng(COEFF)
                 AnnotatedChart.PeAnnotation.Graph.Bold(atv) = True

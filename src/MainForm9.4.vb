@@ -272,8 +272,12 @@ Partial Friend NotInheritable Class MainForm9
                     AnnotatedChart.PeAnnotation.Graph.Text.Item(N) = Words(_rowIndex).ToUpper
                     ' The label size is scaled linearly from 1.2 at the smallest value to 5.0 at
                     ' the largest. Example: min 2, max 10 and value 6 give 0.5 * 3.8 + 1.2 = 3.1.
-                    ' If every value is equal, the divisor is 0 and the result is NaN.
-                    FontScale = (Values(_rowIndex) - XminMinimum) / (XmaxMinimum - XminMinimum) * 3.8 + 1.2
+                    ' If every value is equal, every label gets the smallest size, 1.2.
+                    If XmaxMinimum <> XminMinimum Then
+                        FontScale = (Values(_rowIndex) - XminMinimum) / (XmaxMinimum - XminMinimum) * 3.8 + 1.2
+                    Else
+                        FontScale = 1.2
+                    End If
                     AnnotatedChart.PeAnnotation.Graph.InFront.Item(N) = CType(2, Gigasoft.ProEssentials.Enums.AnnotationInFront)
                     AnnotatedChart.PeAnnotation.Graph.FontSize.Item(N) = CSng(FontScale)
                     AnnotatedChart.PeAnnotation.Graph.Bold.Item(N) = True
