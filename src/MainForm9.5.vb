@@ -34,14 +34,14 @@ Partial Friend NotInheritable Class MainForm9
             If _counterA > 50 Then _counterA = 50
         End If
 
-        ' Val gives 0 for text that doesn't start with a number, so empty or non-numeric input
-        ' fails the lower bound. Both limits must lie between 1 and _counterA, and file number 2
-        ' is closed before leaving.
-        If Val(Trim(LayoutComboBox.Text)) < 1 Or Val(Trim(LayoutComboBox.Text)) > _counterA Then
+        ' Each limit is spliced into the statements below as typed, so it must be a plain number
+        ' (no other text after it) between 1 and _counterA. File number 2 is closed before
+        ' leaving.
+        If Not IsPlainNumber(Trim(LayoutComboBox.Text)) Or Val(Trim(LayoutComboBox.Text)) < 1 Or Val(Trim(LayoutComboBox.Text)) > _counterA Then
             MsgBox(AppState.Messages(835), MsgBoxStyle.OkOnly) : LayoutComboBox.Focus() : FileClose(2) : Exit Sub
         End If
 
-        If Val(Trim(ModeComboBox.Text)) < 1 Or Val(Trim(ModeComboBox.Text)) > _counterA Then
+        If Not IsPlainNumber(Trim(ModeComboBox.Text)) Or Val(Trim(ModeComboBox.Text)) < 1 Or Val(Trim(ModeComboBox.Text)) > _counterA Then
             MsgBox(AppState.Messages(919), MsgBoxStyle.OkOnly) : ModeComboBox.Focus() : FileClose(2) : Exit Sub
         End If
 
@@ -263,9 +263,10 @@ Partial Friend NotInheritable Class MainForm9
 
         coordTable = AppState.GetTable(AppState.ProbePath)
         RowCount = coordTable.Rows.Count
+        If RowCount > 300 Then ReDim xValues(RowCount), yValues(RowCount), pointLabels(RowCount), zValues(RowCount)
         ThresholdIndex = 0
         ' Rows go into slots 1 to RowCount of the 0..300 arrays, so slot 0 is never filled. A
-        ' result with more than 300 rows would run past the array bounds.
+        ' result with more than 300 rows enlarges the arrays first.
         For _rowIndex = 1 To RowCount
             ' Column 1 holds the label and columns 2 and 3 the coordinates; column 0 is only used
             ' to find the marker.
@@ -491,5 +492,10 @@ Partial Friend NotInheritable Class MainForm9
         GetPrimaryButton.Enabled = True
 
     End Sub
+
+    Private Shared Function IsPlainNumber(ByVal text As String) As Boolean
+        Dim parsed As Double
+        Return IsNumeric(text) AndAlso Double.TryParse(text, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, parsed)
+    End Function
 
 End Class
