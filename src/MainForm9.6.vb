@@ -134,12 +134,13 @@ Partial Friend NotInheritable Class MainForm9
             AppState.BubbleActive = True
             AppState.BubbleStep = 1
             AnnotatedChart.Visible = True : AnnotatedChart.Refresh()
-            Dim new4bubble As New GalleFen.Form3Dbubble
-            With new4bubble
-                ' ShowDialog blocks, so the 3D form reads the shared arrays before the reset below
-                ' runs.
-                .ShowDialog()
-            End With
+            Using new4bubble As New GalleFen.Form3Dbubble
+                With new4bubble
+                    ' ShowDialog blocks, so the 3D form reads the shared arrays before the reset
+                    ' below runs.
+                    .ShowDialog()
+                End With
+            End Using
             AnnotatedChart.Visible = True : AnnotatedChart.Refresh()
             ' Shrink the shared chart data so the next chart starts empty.
             ReDim AppState.BubbleCases(0)
