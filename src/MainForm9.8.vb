@@ -42,7 +42,7 @@ Partial Friend NotInheritable Class MainForm9
                     Next
                 Next
 
-                Dim lim = 19
+                Dim lim = Math.Min(19, aLen - 1)
                 Dim E(aLen, lim) As Integer
                 For _rowIndex = 1 To aLen
                     Dim D As New List(Of Double)
