@@ -123,7 +123,7 @@ Partial Module ReportBuilder
             Next
         Next
         ' Entries are stored 1-based in row order; rowStart(row) is the first position of that row
-        ' and stays 0 for a row with no entries.
+        ' and, for a row with no entries, equals the start of the next row.
         colOf = New Single(nonZero) {}
         values = New Single(nonZero) {}
         rowStart = New Single(n + 1) {}
@@ -145,6 +145,9 @@ Partial Module ReportBuilder
         Next
         ' The entry after the last row marks the end of the final row.
         rowStart(n + 1) = pos + 1
+        For row = n To 1 Step -1
+            If rowStart(row) = 0 Then rowStart(row) = rowStart(row + 1)
+        Next
         ratios = New Double(n, n) {}
         nLinks = 0
         For r = 1 To n - 1
@@ -152,7 +155,6 @@ Partial Module ReportBuilder
             ' adding the squared difference of their square roots.
             For a = rowStart(r) To rowStart(r + 1) - 1
                 For b = rowStart(r + 1) To nonZero
-                    If b = nonZero Then Exit For
                     If colOf(CInt(a)) = colOf(CInt(b)) Then
                         ratios(r, rowOf(CInt(b))) = ratios(r, rowOf(CInt(b))) + (Math.Sqrt(values(CInt(a))) - Math.Sqrt(values(CInt(b)))) ^ 2
                     End If
@@ -162,7 +164,7 @@ Partial Module ReportBuilder
         nLinks = 0
         For row = 1 To n
             For col = 1 To n
-                ratios(col, row) = 1 / Math.Sqrt(2) * ratios(col, row)
+                If row < col Then ratios(row, col) = 1 / Math.Sqrt(2) * ratios(row, col)
                 ratios(col, row) = ratios(row, col)
                 If ratios(row, col) > 0 Or CLng(ratios(col, row)) Then
                     nLinks = nLinks + 1
@@ -186,6 +188,9 @@ Partial Module ReportBuilder
             Next
         Next
         rowStart(n + 1) = pos + 1
+        For row = n To 1 Step -1
+            If rowStart(row) = 0 Then rowStart(row) = rowStart(row + 1)
+        Next
         ' EigenCount is set before the result arrays are sized from it.
         nEigen = 8
         AppState.EigenCount = nEigen
