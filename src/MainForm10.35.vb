@@ -149,8 +149,8 @@ Partial Friend NotInheritable Class MainForm10
         aSavingString += StringTable2.awk(858503454)
 
         ' Stops one row short so the last row can be written with a different closing string. With
-        ' 4 rows the loop covers 0 to 2 and leaves _rowIndex at 3. Dt10 needs at least one row, or
-        ' Rows(0) below throws.
+        ' 4 rows the loop covers 0 to 2 and leaves _rowIndex at 3. An empty Dt10 skips the last row
+        ' below.
         For _rowIndex = 0 To I12 - 2
             ' The row whose level matches the upper-cased chosen level gets its own marker. Every
             ' other row gets the alternative.
@@ -162,23 +162,23 @@ Partial Friend NotInheritable Class MainForm10
         Next
 
         ' This is the last row, so it ends with 858397945 instead of 858503646.
-        If ApplyStringFunction(Dt10.Rows(_rowIndex).Item(0)) = UCase(PLevel) Then
+        If I12 > 0 AndAlso ApplyStringFunction(Dt10.Rows(_rowIndex).Item(0)) = UCase(PLevel) Then
             aSavingString = aSavingString & StringTable2.awk(858503666) & StringTable2.awk(858437401) & ApplyStringFunction(Dt10.Rows(_rowIndex).Item(0)) & """" & StringTable2.awk(858504049) & """" & ApplyStringFunction(Dt10.Rows(_rowIndex).Item(2)) & """" & StringTable2.awk(858397945) & StringTable2.awk(858391109)
-        Else
+        ElseIf I12 > 0 Then
             aSavingString = aSavingString & StringTable2.awk(858503666) & StringTable2.awk(858437401) & ApplyStringFunction(Dt10.Rows(_rowIndex).Item(0)) & """" & StringTable2.awk(858503617) & """" & ApplyStringFunction(Dt10.Rows(_rowIndex).Item(2)) & """" & StringTable2.awk(858397945) & StringTable2.awk(858391109)
         End If
 
         aSavingString += StringTable2.awk(858503591)
         aSavingString += StringTable2.awk(858503602)
 
-        ' Follows the same pattern as the Dt10 loop. MWY2 needs at least one row, and its last row
-        ' gets its own ending. Str puts a leading space before non-negative numbers.
+        ' Follows the same pattern as the Dt10 loop: its last row gets its own ending, and an empty
+        ' MWY2 skips it. Str puts a leading space before non-negative numbers.
         For _rowIndex = 0 To I32 - 2
             aSavingString = aSavingString & StringTable2.awk(858503558) & Str(ApplyStringFunction(MWY2.Rows(_rowIndex).Item(1))) & StringTable2.awk(858503579) & Str(ApplyStringFunction(MWY2.Rows(_rowIndex).Item(3))) & StringTable2.awk(858503272) & Str(ApplyStringFunction(MWY2.Rows(_rowIndex).Item(4))) & StringTable2.awk(858503288)
         Next
 
         ' Last row of the code
-        aSavingString = aSavingString & StringTable2.awk(858503558) & Str(ApplyStringFunction(MWY2.Rows(_rowIndex).Item(1))) & StringTable2.awk(858503579) & Str(ApplyStringFunction(MWY2.Rows(_rowIndex).Item(3))) & StringTable2.awk(858503272) & Str(ApplyStringFunction(MWY2.Rows(_rowIndex).Item(4))) & StringTable2.awk(858472033)
+        If I32 > 0 Then aSavingString = aSavingString & StringTable2.awk(858503558) & Str(ApplyStringFunction(MWY2.Rows(_rowIndex).Item(1))) & StringTable2.awk(858503579) & Str(ApplyStringFunction(MWY2.Rows(_rowIndex).Item(3))) & StringTable2.awk(858503272) & Str(ApplyStringFunction(MWY2.Rows(_rowIndex).Item(4))) & StringTable2.awk(858472033)
 
         aSavingString += StringTable2.awk(858503239)
 

@@ -304,8 +304,7 @@ Partial Module ReportBuilder
         Dim intxt3 As String
 
         ' Stops at rsgq - 2 so the last row can take a different closing string. After the loop j
-        ' equals rsgq - 1. An empty result still leaves j at 0, so the row read below throws
-        ' outside the Try.
+        ' equals rsgq - 1. An empty result skips the final row below.
         For j = 0 To rsgq - 2
             ' The True path writes columns 0, 2 and 3; the False path writes columns 0 and 3 with
             ' a different separator.
@@ -329,7 +328,7 @@ Partial Module ReportBuilder
             End If
         Next
         ' Same entry as in the loop, but with the closing string for the final node.
-        If e = True Then
+        If rsgq > 0 And e = True Then
             nome = String.Concat(nome, StringTable2.GetString(858503666))
             nome = String.Concat(nome, StringTable2.GetString(858437401))
             intxt3 = ApplyStringFunction(nodesTable.Rows(j)(0))
@@ -338,7 +337,7 @@ Partial Module ReportBuilder
             nome = nome & intxt3 & Chr(34) & StringTable2.GetString(857739645) & Chr(34)
             intxt3 = ApplyStringFunction(nodesTable.Rows(j)(3))
             nome = nome & intxt3 & Chr(34) & StringTable2.GetString(858397945) & StringTable2.GetString(858391109)
-        Else
+        ElseIf rsgq > 0 Then
             nome = String.Concat(nome, StringTable2.GetString(858503666))
             nome = String.Concat(nome, StringTable2.GetString(858437401))
             intxt3 = ApplyStringFunction(nodesTable.Rows(j)(0))
@@ -352,8 +351,8 @@ Partial Module ReportBuilder
 
 
         nome = nome + StringTable2.GetString(858503602)
-        ' Same pattern as the nodes: the last link is written after the loop, so at least one link
-        ' row is required.
+        ' Same pattern as the nodes: the last link is written after the loop, and only when there
+        ' is at least one link row.
         For j = 0 To rsgm - 2
             ' Columns 1 and 3 are reduced by 1 before formatting, so a stored 1 becomes 0. Str is
             ' not trimmed here, so non-negative values carry a leading space.
@@ -363,9 +362,11 @@ Partial Module ReportBuilder
         Next
 
 
-        nome = String.Concat(nome, StringTable2.GetString(858503558), Str(ApplyStringFunction(linksTable.Rows(j)(1) - 1)) _
-                             , StringTable2.GetString(858503579), Str(ApplyStringFunction(linksTable.Rows(j)(3) - 1)) _
-                             , StringTable2.GetString(858503272), Str(ApplyStringFunction(linksTable.Rows(j)(4))), StringTable2.GetString(858472033))
+        If rsgm > 0 Then
+            nome = String.Concat(nome, StringTable2.GetString(858503558), Str(ApplyStringFunction(linksTable.Rows(j)(1) - 1)) _
+                                 , StringTable2.GetString(858503579), Str(ApplyStringFunction(linksTable.Rows(j)(3) - 1)) _
+                                 , StringTable2.GetString(858503272), Str(ApplyStringFunction(linksTable.Rows(j)(4))), StringTable2.GetString(858472033))
+        End If
 
         nome = nome + StringTable2.GetString(858503239)
 
