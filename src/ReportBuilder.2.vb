@@ -88,8 +88,8 @@ Partial Module ReportBuilder
         firstId = 0
         secondId = 0
 
-        ' An exception, such as an id above size, stops counting at that row. The counts gathered
-        ' so far are still symmetrised and saved.
+        ' An exception, such as an id above size, stops counting at that row; its message is shown
+        ' and nothing is saved.
         Try
             For i = 0 To rowCount - 1
                 firstId = CInt(ids(i))
@@ -112,6 +112,7 @@ Partial Module ReportBuilder
             Next
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
 
         ' rende la matrice simmetrica
@@ -194,12 +195,17 @@ Partial Module ReportBuilder
             adapter.Fill(freqTable)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
+        Finally
+            If cmd IsNot Nothing Then cmd.Dispose()
+            adapter.Dispose()
+            cnn.Dispose()
         End Try
 
         ' scrive le frequenze delle parole chiave
         For i = 1 To freqTable.Rows.Count
             ' Row r-1 gets counts(r), so the query must return one row per id in ascending order,
-            ' starting at 1. If the fill fails the table is empty and nothing is written.
+            ' starting at 1. If the fill fails the sub returns before this loop and nothing is saved.
             freqTable.Rows(CInt(i - 1))(1) = counts(CInt(i))
         Next
 
@@ -344,6 +350,7 @@ Partial Module ReportBuilder
             Next
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
 
         Tprogress = StringTable2.awk(858434123)
