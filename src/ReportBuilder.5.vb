@@ -235,8 +235,8 @@ Partial Module ReportBuilder
             Next
 
             ' Item codes index this matrix directly, so they must lie between 0 and n. A code
-            ' outside that range raises an exception that the handler below shows, and counting
-            ' for this word stops with what was counted so far. Code 0 is counted but never
+            ' outside that range raises an exception that the handler below shows, and the export
+            ' stops without saving any results. Code 0 is counted but never
             ' reaches the report, since the loops below start at 1.
             ReDim cooccurrence(n, n)
             ' This caps how many following rows are compared with each row.
@@ -317,6 +317,10 @@ Partial Module ReportBuilder
                 Next
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
+                AppState.DropTable(StringTable2.GetText(858429046))
+                AppState.DropTable(StringTable2.GetText(857974829))
+                FormHost.Forms().ProgressForm().Close()
+                Exit Sub
             End Try
 
             ' symmetric matrix
