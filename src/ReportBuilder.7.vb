@@ -104,6 +104,7 @@ Partial Module ReportBuilder
             Next
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
 
         ' This pass adds the transpose into each cell. Because it works in place, the lower
@@ -167,6 +168,9 @@ Partial Module ReportBuilder
             dt.Fill(tb2)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Exit Sub
+        Finally
+            conn.Close()
         End Try
 
         ' Row v1-1 of tb2 receives the frequency of word id v1. The query must return one row per
@@ -236,6 +240,8 @@ Partial Module ReportBuilder
             dt.Fill(tb2)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            conn.Close()
         End Try
 
         ReDim freq(nMax)
@@ -332,7 +338,7 @@ Partial Module ReportBuilder
         ' subtraction needs its own pass.
         For v1 = 0 To ex.Rows.Count - 1
             For v2 = 0 To ex.Rows.Count - 1
-                as_bon(v1, v2) = CSng(as_bon(v1, v2) - fm(v2))
+                as_bon(v1, v2) = CSng(as_bon(v1, v2) - fm(v2) / ex.Rows.Count)
             Next v2
         Next v1
 
