@@ -328,11 +328,11 @@ Partial Module ReportBuilder
             ' The loop stops when the relative gain falls below 0.0001. The difference is signed,
             ' so a drop in the criterion also ends the loop.
             If (nuovoNumero - aNumero) / nuovoNumero < 0.0001 Then Exit For
-            ' On this path the method returns right after the message, with the rows still divided
-            ' by al_Kappa. The rescaling at the end does not run.
+            ' On this path the loop ends right after the message, and the rescaling by al_Kappa at
+            ' the end still runs.
             If iterazione = maxIterazioni Then
                 MsgBox(StringTable2.awk(857737928))
-                Exit Sub
+                Exit For
             End If
             'new iteration
             aNumero = nuovoNumero
