@@ -237,7 +237,7 @@ Partial Friend Module ReportBuilder
                 windowCenter = trendWindow / 2.0F
 
                 For trendIndex = 0 To trendWindow - 1
-                    trend += ((trendIndex + 1) - windowCenter) * (diagonalDensity(trendIndex) - trendMean)
+                    trend += ((trendIndex + 1) - windowCenter) * (diagonalDensity(diagonalDensity.Length - trendWindow + trendIndex) - trendMean)
                     trendDenominator += (trendIndex + 1 - windowCenter) * (trendIndex + 1 - windowCenter)
                 Next
 
@@ -383,10 +383,14 @@ Partial Friend Module ReportBuilder
 
         ' maxLength is lowered only after each Select, so the first retry repeats the first
         ' filter.
-        While selected.Length = 0
+        While selected.Length = 0 AndAlso maxLength > 0
             selected = words.Select("" & minFrequency & "" & maxLength & "")
             maxLength = maxLength - 1
         End While
+
+        If selected.Length = 0 Then
+            Exit Sub
+        End If
 
         topWord = (selected(0)(0)).ToString()
         frequencyText = (selected(0)(1)).ToString()
