@@ -542,11 +542,10 @@ Public NotInheritable Class StringTable
                     s_word_norma = StripSuffix(s_word, temp(n))
             End Select
 
-            ' The separator is appended whether or not anything was stripped, and it counts in
-            ' this length test. The stage only ends when the removed text is longer than the
-            ' separator; otherwise the next entry overwrites s_word_norma and the separator is
-            ' lost.
-            If Len(s_word_norma) < Len(s_word) Then Exit Sub
+            ' The separator is appended whether or not anything was stripped, but it does not
+            ' count in this length test. The stage ends when the ending was removed; otherwise
+            ' the next entry overwrites s_word_norma and the separator is lost.
+            If Len(StripSuffix(s_word, temp(n))) < Len(s_word) Then Exit Sub
 
             n = n + 1
 
