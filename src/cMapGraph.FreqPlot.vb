@@ -56,6 +56,8 @@ Partial Friend NotInheritable Class MainForm10
             End If
         Catch e As Exception
             MessageBox.Show(e.Message)
+            Cursor.Current = Cursors.Default
+            Exit Sub
         End Try
 
         AppState.ProbeLength = 0
