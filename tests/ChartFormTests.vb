@@ -824,9 +824,12 @@ Namespace GalleFen.Tests
             Assert.Empty(ShownBy(Sub() built = New ChartForm()))
             Using form As ChartForm = built
                 AppState.ComboReady = True : AppState.SuppressToggle = False : AppState.ekz(2) = "earlier" : AppState.ReadMode = 2
-                Dim shown As String = Nothing
-                Answering(Function(input) input.BackButton, Sub(input) shown = input.ValueBox.Text, Sub() form.SecondRadioButton.Checked = True)
+                Dim shown As String = Nothing, choice As InputForm = Nothing
+                Answering(Function(input) input.BackButton, Sub(input)
+                                                                shown = input.ValueBox.Text : choice = input
+                                                            End Sub, Sub() form.SecondRadioButton.Checked = True)
                 Assert.Equal("earlier", shown)
+                Assert.True(choice.IsDisposed)   ' the choice window is released once answered
                 Assert.Equal(String.Empty, AppState.ekz(2))
                 Assert.True(form.FirstRadioButton.Checked)
                 Assert.Equal(0S, AppState.ReadMode)   ' the back clears the read mode too

@@ -177,8 +177,10 @@ Namespace GalleFen.Tests
                 ' The same refusals with the target list off, and in the first format of the second scope
                 ' (ValidationCode 3): the lists off, or on with nothing chosen.
                 form.TargetCombo.Enabled = False
+                form.StemPanel.Enabled = True : form.StemmingCBtn.Enabled = False
                 Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))
                 Assert.Null(failure)
+                Assert.False(form.StemPanel.Enabled)   ' the stemming panel is turned off, as at every refusal
                 form.ScopeRadioTwo.Checked = True
                 form.SourceCombo.Enabled = False
                 Assert.Single(ShownBy(Sub() failure = Record.Exception(Sub() ClickOn(run))))

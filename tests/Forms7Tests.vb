@@ -519,7 +519,8 @@ Namespace GalleFen.Tests
                 AppState.IsReady = True
                 ShownBy(Sub() form.NTabContr.SelectedIndex = 1)
                 Assert.Equal(0, form.NTabContr.SelectedIndex)
-                Assert.Equal(1, form.NTabPage2.ImageIndex)
+                ' The data tab, selected again, shows the selected picture (1), the cluster tab the other (0).
+                Assert.Equal({1, 0}, {form.NTabPage1.ImageIndex, form.NTabPage2.ImageIndex})
             End Using
         End Sub
 
@@ -1144,6 +1145,10 @@ Namespace GalleFen.Tests
             Using form As New Form3Dbubble()
                 form.Show()
                 Application.DoEvents()
+                ' The button lies below the side panel's designed height: the panel scrolls to it.
+                Dim panel As Panel = CType(Member(form, "Panel1"), Panel)
+                panel.ScrollControlIntoView(CType(Member(form, "ResetButton"), Button))
+                Assert.True(panel.ClientRectangle.Contains(CType(Member(form, "ResetButton"), Button).Bounds))
                 Clipboard.Clear()
                 CType(Member(form, "ResetButton"), Button).PerformClick()
                 Assert.True(Clipboard.ContainsImage())
@@ -1764,7 +1769,7 @@ Namespace GalleFen.Tests
                 WithEventsOn(Sub() Assert.Equal({"out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
                 ' Under a bound of 5 (ChangeRadius, the cluster word limit) each map refuses a position that is not a number
                 ' in either box, and a second position above the bound, with that box's message: the word map any text that
-                ' is not a number (IsNumeric), the second map text that does not start with one (Val).
+                ' is not a number (IsNumeric), the second map any text that is not a plain number.
                 AppState.Messages(919) = "second out of range"
                 AppState.ChangeRadius = 5 : AppState.Limit_of_number_of_words_in_cluster_analysis = 5
                 Try
@@ -1779,6 +1784,9 @@ Namespace GalleFen.Tests
                         form.LayoutComboBox.Text = "1" : form.ModeComboBox.Text = "1"
                         WithEventsOn(Sub() FailureWithoutServer(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty)))
                     Next
+                    ' The second map refuses, too, a position that only starts with a number.
+                    form.SecondaryComboBox.SelectedIndex = 1 : form.LayoutComboBox.Text = "1x" : form.ModeComboBox.Text = "2"
+                    WithEventsOn(Sub() Assert.Equal({"out of range"}, ShownBy(Sub() Run(form.SecondaryComboBox, "OnSelectionChangeCommitted", EventArgs.Empty))))
                     ' A bound above 50, even 51, is taken as 50 by either map.
                     AppState.ChangeRadius = 51 : AppState.Limit_of_number_of_words_in_cluster_analysis = 51
                     form.LayoutComboBox.Text = "1" : form.ModeComboBox.Text = "51"

@@ -194,6 +194,18 @@ Namespace GalleFen.Tests
                     Dim failure As Exception = Record.Exception(Sub() Run(confirm, GetType(Control), "OnClick", EventArgs.Empty))
                     Assert.Contains("DropTable", failure.InnerException.StackTrace)
                     Assert.Equal(words.Concat({"one beta"}), table.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row(0))))   ' the first row, which keeps a word, stays
+                    ' More than 250 unchecked words go as a few do.
+                    Using wide As New GalleryForm()
+                        Dim many() As String = Enumerable.Range(1, 254).Select(Function(n) "w" & n).ToArray()
+                        Dim manyTable As DataTable = WordTable(wide, many)
+                        Dim cells() As Object = Enumerable.Repeat(Of Object)(1, many.Length + 1).ToArray() : cells(0) = "w1"
+                        manyTable.Rows.Add(cells)
+                        For n As Integer = 3 To many.Length - 1 : wide.SeriesListView.Items(n).Checked = False : Next
+                        wide.DataGrid.DataSource = manyTable
+                        failure = Record.Exception(Sub() Run(ConfirmButton(wide), GetType(Control), "OnClick", EventArgs.Empty))
+                        Assert.Contains("DropTable", failure.InnerException.StackTrace)
+                        Assert.Equal(4, manyTable.Columns.Count)
+                    End Using
                 Finally
                     AppState.Connection = saved : AppState.SubsetStage = 0
                 End Try

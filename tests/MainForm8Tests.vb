@@ -649,6 +649,16 @@ Namespace GalleFen.Tests
                     AppState.ResultText = String.Empty
                 End Try
                 Assert.Equal({"DialogForm", "MessageBoxForm"}, OpenedBy(Sub() onItemClicked.Invoke(form.ItemContextMenu, New Object() {chosen})).ToArray())
+                ' A subfolder whose copy fails stops the copy with its error, so no success is reported after it.
+                Dim source As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+                IO.Directory.CreateDirectory(IO.Path.Combine(source, "sub"))
+                IO.File.WriteAllText(source & "-copy" & StringTable2.awk(858364798), "in the way")   ' where the subfolder's copy is made
+                Try
+                    Dim copyAll As MethodInfo = GetType(MainForm8).GetMethod("copyAll", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Assert.IsAssignableFrom(Of IO.IOException)(Assert.Throws(Of TargetInvocationException)(Sub() copyAll.Invoke(form, New Object() {source, source & "-copy"})).InnerException)
+                Finally
+                    IO.Directory.Delete(source, True) : IO.Directory.Delete(source & "-copy", True) : IO.File.Delete(source & "-copy" & StringTable2.awk(858364798))
+                End Try
             End Using
         End Sub
 

@@ -97,7 +97,7 @@ Namespace GalleFen.Tests
                                               Assert.True(form.TertiaryButton.Enabled)   ' in the documents mode (ekz(11)) the tertiary button is on
                                               Assert.Empty(form.ExportFormatComboBox.Items)
                                               Assert.Equal({"1", "2", "3"}, form.SelectionComboBox.Items.Cast(Of String)())   ' the levels of the positive polarity's focal length
-                                              Assert.Equal(" 1", form.SelectionComboBox.Text)   ' the first level is picked, as Str writes it (leading space)
+                                              Assert.Equal("1", form.SelectionComboBox.Text)   ' the first level is picked, as its item is written (no leading space)
                                               Assert.Equal({AppState.Messages(266)}, form.SeriesComboBox.Items.Cast(Of String)())
                                               Assert.False(form.CloseButton.Enabled)
                                               Assert.Contains("HandleFormClosing", WindowFailureWithoutServer(Sub() form.Close()).StackTrace)
@@ -438,14 +438,16 @@ Namespace GalleFen.Tests
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(2)
                 Dim click As New DataGridViewCellEventArgs(2, 0)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
-                ' The search button waits for a search text, which the click leaves (the author) for the next one.
-                Assert.False(form.NinthActionButton.Enabled)
+                ' The click leaves the author as the search text, so the search button is on at once.
+                Assert.True(form.NinthActionButton.Enabled)
                 Invoke(form.SecondDataGrid, "OnCellClick", click)
                 Assert.True(form.NinthActionButton.Enabled)
                 Assert.EndsWith("ULYSSES", form.FourthContextMenu.Items(0).Text)   ' the grid menu names the clicked record's title
                 ' A record without its author adds nothing.
                 records.Rows.Add("Dubliners", String.Empty, "1914")
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(1).Cells(2)
+                Invoke(form.SecondDataGrid, "OnCellClick", New DataGridViewCellEventArgs(2, 1))
+                records.Rows(1)("Author") = DBNull.Value   ' nor one whose author is null in its table
                 Invoke(form.SecondDataGrid, "OnCellClick", New DataGridViewCellEventArgs(2, 1))
                 form.SecondDataGrid.CurrentCell = form.SecondDataGrid.Rows(0).Cells(2) : records.Rows.RemoveAt(1)
                 Assert.Equal(1, form.ChangeList.Items.Count)
@@ -553,6 +555,10 @@ Namespace GalleFen.Tests
                 Assert.Equal(0, CInt(AppState.ReadMode))
                 Assert.Equal("Ulysses858559468Joyce", AppState.ekz(10))
                 Assert.Equal(StringTable2.GetString(858299859), AppState.ekz(12))   ' and the concordance's key in ekz(12)
+                ' Under the second option a criterion without the separator is taken whole.
+                form.ChangeList.Items.Add("Ulysses") : form.ChangeList.SelectedIndex = 1 : form.SubsetsRadio.Checked = True
+                Assert.Equal({"ConfigForm"}, ShownBy(Sub() Invoke(form.ListContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.KwicMenuItem))))
+                Assert.Equal("Ulysses", AppState.ekz(10))
                 Invoke(form.ListContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.FirstMenuItem))
                 Assert.Equal(0, form.ChangeList.Items.Count)
                 Assert.Equal(String.Empty, form.FilterBox.Text)
@@ -1035,9 +1041,9 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The table window's grid: a click on a row's check box adds its variable to the work tables
-        ''' (DataGrid_CellClick) and a sort switches the table read (eng) and reloads the grid (DataGrid_Sorted): with no
-        ''' server here each failure names its routine. Closed after ShowDialog, as its openers show it, the window is
-        ''' disposed (MainForm4_FormClosed), so the next opening makes a new one.</summary>
+        ''' (DataGrid_CellClick): with no server here its failure names its routine; a sort (DataGrid_Sorted) keeps the
+        ''' table read (eng), reloads nothing and puts back each row's check from its hidden mark. Closed after ShowDialog,
+        ''' as its openers show it, the window is disposed (MainForm4_FormClosed), so the next opening makes a new one.</summary>
         <Fact>
         Public Sub TableWindowGridAndCloseRunTheirJobs()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -1047,8 +1053,11 @@ Namespace GalleFen.Tests
                 form.DataGrid.Rows.Add(True, "age")
                 Assert.Contains("DataGrid_CellClick", FailureWithoutServer(Sub() Invoke(form.DataGrid, "OnCellClick", New DataGridViewCellEventArgs(0, 0))).StackTrace)
                 Assert.Equal(StringTable2.awk(858527549) & "age" & StringTable2.awk(858460403), AppState.ProbePath)   ' the checked variable's addition
-                Assert.Contains("DataGrid_Sorted", FailureWithoutServer(Sub() Invoke(form.DataGrid, "OnSorted", EventArgs.Empty)).StackTrace)
-                Assert.NotEqual(eng, AppState.eng)
+                form.DataGrid.Columns.Add("id", "id") : form.DataGrid.Columns.Add("mark", "mark")
+                form.DataGrid.Rows(0).Cells(0).Value = False : form.DataGrid.Rows(0).Cells(3).Value = 1
+                Invoke(form.DataGrid, "OnSorted", EventArgs.Empty)
+                Assert.Equal(eng, AppState.eng)
+                Assert.Equal(True, form.DataGrid.Rows(0).Cells(0).Value)
                 AppState.eng = eng
             End Using
             Dim dialog As New MainForm4()
@@ -1197,6 +1206,22 @@ Namespace GalleFen.Tests
                 Assert.Contains("BuildChart", failure.StackTrace)
             Finally
                 AppState.IsReady = ready
+                form.Dispose()
+            End Try
+        End Sub
+
+        ''' <summary>MainForm10's run button in its third view (ViewMode 3) on the theme Messages(1309) counts the rows
+        ''' for the analysis (read from the work tables).</summary>
+        <Fact>
+        Public Sub AssociationsThirdViewRunOnTheme1309CountsTheRows()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim ready As Boolean = AppState.IsReady, view As Integer = AppState.ViewMode
+            Try
+                AppState.IsReady = True : AppState.ViewMode = 3
+                form.ThemeComboBox.Items.Add(AppState.Messages(1309)) : form.ThemeComboBox.SelectedIndex = form.ThemeComboBox.Items.Count - 1
+                Assert.Contains("OnRunClick", FailureWithoutServer(Sub() Invoke(form.ApplyButton, "OnClick", EventArgs.Empty)).StackTrace)
+            Finally
+                AppState.IsReady = ready : AppState.ViewMode = view
                 form.Dispose()
             End Try
         End Sub
@@ -1423,14 +1448,14 @@ Namespace GalleFen.Tests
         Public Sub AssociationsFirstAndFifthOptionsAskForTheSelectionAndItsBackUnchecksThem()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
             Dim form As New MainForm10()
-            Dim asked As Integer = 0, savedErh As Boolean = AppState.erh, savedErj As Boolean = AppState.erj
+            Dim asked As Integer = 0, savedErh As Boolean = AppState.erh, savedErj As Boolean = AppState.erj, dialogs As New List(Of SelectionDialog)
             Try
                 AppState.ShowForm = True : AppState.CanRun = True
                 form.UnitComboBox.Items.Add("words") : form.UnitComboBox.SelectedIndex = 0 : AppState.ekz(39) = String.Empty : AppState.ekz(1) = "first choice"
                 Using back As New Timer With {.Interval = 200}
                     AddHandler back.Tick, Sub()
                                               Dim selection = Application.OpenForms.OfType(Of SelectionDialog)().FirstOrDefault()
-                                              If selection IsNot Nothing AndAlso selection.Modal Then asked += 1 : selection.BackButton.PerformClick()
+                                              If selection IsNot Nothing AndAlso selection.Modal Then asked += 1 : dialogs.Add(selection) : selection.BackButton.PerformClick()
                                           End Sub
                     back.Start()
                     For Each radio As RadioButton In {form.GetFirstRadio, form.GetFifthRadio}
@@ -1439,6 +1464,7 @@ Namespace GalleFen.Tests
                     Next
                 End Using
                 Assert.Equal(2, asked)
+                Assert.All(dialogs, Sub(d) Assert.True(d.IsDisposed))   ' each selection is released once answered
                 Assert.True(AppState.CanRun)
                 ' The fifth option's flags for the 3-D run are put back for the next click.
                 Assert.False(AppState.erh) : Assert.True(AppState.erj)
@@ -1680,6 +1706,8 @@ Namespace GalleFen.Tests
             Dim form As MainForm10 = ShownAssociations()
             Dim folder As String = Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
             Try
+                ' An entry grid with no rows, so no current row, is refused too.
+                Assert.Equal({StringTable2.GetString(858451410)}, ShownBy(Sub() Invoke(form.RowContextMenu, "OnItemClicked", New ToolStripItemClickedEventArgs(form.RowContextMenu.Items(0)))))
                 Dim table As New DataTable
                 table.Columns.Add("entry") : table.Columns.Add("n") : table.Rows.Add("row", "1")
                 form.EntryGrid.DataSource = table

@@ -345,17 +345,31 @@ Public Class ModulesTests
     End Sub
 
     <Fact>
-    Public Sub FillUniqueRandoms_GivesColourComponentsBelow200AndNeverTheEmptySlot()
-        ' ChartForm.17: one colour per row; the used lists start at 0, so 0 is never picked.
+    Public Sub FillUniqueRandoms_GivesColourComponentsBelow200ThatDoNotRepeat()
+        ' ChartForm.17: one colour per row, each component from 0 to 199.
+        Dim reds As New List(Of Short)
         For n As Integer = 1 To 2000
             Dim r, g, b As Short
             ChartConfigurator.FillUniqueRandoms(3, r, g, b)
-            Assert.InRange(r, 1S, 199S) : Assert.InRange(g, 1S, 199S) : Assert.InRange(b, 1S, 199S)
+            Assert.InRange(r, 0S, 199S) : Assert.InRange(g, 0S, 199S) : Assert.InRange(b, 0S, 199S)
+            reds.Add(r)
         Next
-        ' A chart of 499 rows passes 500 (ChartForm.17 adds 1): only slots 0 to 499 are compared, which the 501-slot lists hold.
-        Dim r5, g5, b5 As Short
-        ChartConfigurator.FillUniqueRandoms(500, r5, g5, b5)
-        Assert.InRange(r5, 1S, 199S) : Assert.InRange(g5, 1S, 199S) : Assert.InRange(b5, 1S, 199S)
+        Assert.Contains(0S, reds)
+        ' The calls remember their last count values: 199 rows of a 200-row chart get 199 different reds.
+        reds.Clear()
+        For n As Integer = 1 To 199
+            Dim r, g, b As Short
+            ChartConfigurator.FillUniqueRandoms(200, r, g, b)
+            reds.Add(r)
+        Next
+        Assert.Equal(199, reds.Distinct().Count())
+        ' A chart of 499 rows passes 500 (ChartForm.17 adds 1) for each of its rows: only slots 0 to 499 are compared,
+        ' which the 501-slot lists hold, and with more rows than the 200 values the picks still end.
+        For n As Integer = 1 To 499
+            Dim r5, g5, b5 As Short
+            ChartConfigurator.FillUniqueRandoms(500, r5, g5, b5)
+            Assert.InRange(r5, 0S, 199S) : Assert.InRange(g5, 0S, 199S) : Assert.InRange(b5, 0S, 199S)
+        Next
     End Sub
 
     <Fact>
@@ -560,7 +574,14 @@ Public Class ModulesTests
         ' Rows whose sweeps keep gaining more than 1/10000 until the 41st: the loop gives up after
         ' the 40th sweep and shows its message.
         Dim slow(,) As Double = {{0, 0, 0, 0, 0, 0}, {0, 0.4, -0.5, 0.3, -0.5, 0.8}, {0, -0.5, -0.5, -0.8, 0.7, 0.4}, {0, -0.4, 0.5, 1, -0.2, -0.5}, {0, -0.4, -0.3, 0.3, 0.2, -0.7}, {0, 1, 0.9, 0.4, 0.8, -0.7}, {0, 0.6, -0.8, 0.2, 1, -0.1}, {0, 0.4, -0.2, -0.4, -0.7, -0.6}}
+        Dim lengths As Func(Of Double()) = Function() Enumerable.Range(1, 7).Select(Function(r) Enumerable.Range(1, 5).Sum(Function(x) slow(r, x) ^ 2)).ToArray()
+        Dim slowLengths() As Double = lengths()
         Assert.Equal({StringTable2.awk(857737928)}, GalleFen.Tests.ShownBy(Sub() ReportBuilder.Varimax(5, 7, slow)))
+        ' Even then each row gets its length back.
+        Dim slowAfter() As Double = lengths()
+        For r As Integer = 0 To 6
+            Assert.Equal(slowLengths(r), slowAfter(r), 6)
+        Next
     End Sub
 
     <Fact>
@@ -716,6 +737,18 @@ Public Class ModulesTests
         Finally
             AppState.ekz(20) = savedLanguage
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub BuildSparseIndex_GivesARowWithNoPositiveCellAnEmptyRange()
+        ' csi rows 1 to 3 (1-based): row 2 holds no positive cell.
+        Dim csi(3, 3) As Long
+        csi(1, 2) = 3 : csi(1, 3) = 4 : csi(3, 1) = 5
+        Dim nDoc As Integer, nriga() As Integer = Nothing, causali() As Integer = Nothing, valore() As Double = Nothing
+        Assert.Empty(GalleFen.Tests.ShownBy(Sub() DataImportModule.BuildSparseIndex(3, nDoc, csi, nriga, causali, valore)))
+        Assert.Equal(New Integer() {0, 2, 2, 3}, nriga.Take(4).ToArray())
+        Assert.Equal(New Integer() {1, 2, 0}, causali.Take(3).ToArray())
+        Assert.Equal(New Double() {0.6, 0.8, 1}, valore.Take(3).ToArray())
     End Sub
 
     <Fact>

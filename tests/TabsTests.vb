@@ -58,6 +58,7 @@ Namespace GalleFen.Tests
                 ' The series markers of the chart defaults (ChartConfigurator.ApplyChartDefaults).
                 Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.UpTriangleSolid, chart.LineGraphOptions.PointType(1))
                 Assert.Equal(Gigasoft.ProEssentials.Enums.PointType.Square, chart.LineGraphOptions.PointType(6))
+                Assert.Equal(Of Object)(Gigasoft.ProEssentials.Enums.AllowZooming.HorzAndVert, chart.TableGraphOption.Options.Zooming)
                 ' The aggregate button is offered only in analysis mode 4 at step 0.
                 Assert.False(form.GetAggregaButton().Enabled)
             End Using
@@ -221,12 +222,19 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>A negative frequency stops the pie: the window warns and draws the target
-        ''' chart instead.</summary>
+        ''' <summary>A negative frequency stops the pie, and so do frequencies that are all zero: the
+        ''' window warns and draws the target chart instead.</summary>
         <Fact>
         Public Sub NegativeFrequencyFallsBackToTheTargetChart()
             SetTargetChartInput()
             AppState.InputKind = 0
+            Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
+                form.CmdPie.PerformClick()
+
+                Assert.Equal(0, form.GetPepcoControl().PeData.Points)
+                Assert.Equal(3, form.GetPegoControl().PeData.Points)
+            End Using
+            AppState.ChartValues = {"", "0", "0", "0"}
             Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
                 form.CmdPie.PerformClick()
 
@@ -412,6 +420,23 @@ Namespace GalleFen.Tests
                 Assert.Equal("cramer of the keyword", form.Text)   ' the title for the keyword ekz(5) names
             End Using
             AppState.ekz(5) = String.Empty
+        End Sub
+
+        ''' <summary>Opened for the hierarchical analysis, the window drops its first page and shows the last of the two left.</summary>
+        <Fact>
+        Public Sub HierarchicalWindowShowsTheLastOfItsTwoPages()
+            AppState.ekz(12) = StringTable2.GetString(858302063)
+            Dim table As New DataTable()
+            table.Columns.Add("form")
+            Using form As New FormTabTables(), answer As Timer = AnswerDialogs()
+                ' The tables the page headers are written on (their loader is not here).
+                For Each grid In {form.GetDataGridView2(), form.GetDataGridView3(), form.GetDataGridView4(), form.GetDataGridView5()}
+                    grid.DataSource = table
+                Next
+                form.Show()
+                Assert.Equal({form.GetTabPage2(), form.GetTabPage3()}, form.GetTabControl1().TabPages.Cast(Of TabPage)())
+                Assert.Same(form.GetTabPage3(), form.GetTabControl1().SelectedTab)
+            End Using
         End Sub
 
         ''' <summary>With Limits(9) other than 2 the Cramer window loads its results table (from the database, which is not
