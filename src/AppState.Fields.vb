@@ -227,7 +227,7 @@ Partial Module AppState
     Public ComboReady As Boolean
     Public CommandLock As Integer
     Public CompactLayout As Boolean
-    ' BuildGraph's flag, which its callers set just before it as SortAscending (MainForm10.42, .11) and ept (MainForm10.2).
+    ' BuildGraph's flag, which its callers set just before it as SortAscending (MainForm10.42, .11, .2).
     Public Property CompareFlag As Boolean
         Get
             Return SortAscending
@@ -317,15 +317,6 @@ Partial Module AppState
     Public CurrentAnalysis As String
     Public CurrentCommand As Integer
     Public CurrentFileName As String
-    ' MainForm8.10's name for elw, the analysis folder its twins MainForm8.5 and MainForm8.8 set the same way and DataBootstrap's import reads.
-    Public Property CurrentFolder As String
-        Get
-            Return elw
-        End Get
-        Set(value As String)
-            elw = value
-        End Set
-    End Property
     Public CurrentId As Integer
     Public CurrentIndex As Integer
     Public CurrentLevel As Integer
@@ -429,15 +420,6 @@ Partial Module AppState
     Public ekp As String
     Public eku As String
     Public ekw As Integer
-    ' The category list's and chart radios' name for DialogsEnabled: MainForm9's twin clustering routes clear and set it around the results window, one as eky (MainForm9.9), one as DialogsEnabled (MainForm9.7).
-    Public Property eky As Boolean
-        Get
-            Return DialogsEnabled
-        End Get
-        Set(value As Boolean)
-            DialogsEnabled = value
-        End Set
-    End Property
     Public ekz(62) As String
     Public ela As Integer
     Public ElabCharts As Boolean
@@ -448,15 +430,6 @@ Partial Module AppState
         Get
             Return elr
         End Get
-    End Property
-    ' LoadChartData's and RefreshGraph's name for ClusterCount: the slideshow BuildPlot2 labels and HandleReset clears for ClusterCount counts up to it.
-    Public Property eli As Integer
-        Get
-            Return ClusterCount
-        End Get
-        Set(value As Integer)
-            ClusterCount = value
-        End Set
     End Property
     Public elj As Integer
     ' The elr slots: FormTabTables' number box shows elr(16) and hands the choice back in slot 16.
@@ -469,33 +442,15 @@ Partial Module AppState
     Public elp As Integer
     ' Slots 1 to 50: MainForm10.7 clears Counters 1 to 50 when it closes, and FormTabTables clears elk(50).
     Public elr(50) As Integer
-    ' DataBootstrap's name for the corpus language (LanguageId).
-    Public Property elt As Integer
-        Get
-            Return LanguageId
-        End Get
-        Set(value As Integer)
-            LanguageId = value
-        End Set
-    End Property
     Public elv As Integer
-    Public elw As String
+    Public CurrentFolder As String
     Public elx As String
     Public ely As Integer
-    Public elz As Boolean
+    Public LemmiNormalized As Boolean
     Public emd As Boolean
     Public eme As Integer
     Public emf As Integer
     Public emn As Integer
-    ' StartBubbleSort's (ChartForm.19) and GalleryForm.8's name for DimensionCount, checked as RunBubbleAnalysis checks it.
-    Public Property emq As Integer
-        Get
-            Return DimensionCount
-        End Get
-        Set(value As Integer)
-            DimensionCount = value
-        End Set
-    End Property
     Public emr As Integer
     Public emu As Integer
     Public emw() As String
@@ -523,40 +478,15 @@ Partial Module AppState
     Public eoo As String
     Public eor As Integer
     Public eos As Boolean
-    ' ExportPcaTables' and BuildAnalysisReport's name for ComponentCount: ExportPcaTables sets it where its twin RunAnalysis sets ComponentCount, and MainForm.6 takes its axes up to it.
-    Public Property eoy As Integer
-        Get
-            Return ComponentCount
-        End Get
-        Set(value As Integer)
-            ComponentCount = value
-        End Set
-    End Property
     Public eoz As Boolean
     Public epb As Integer
     Public epc As Boolean
-    ' The modules' name for AdvancedMode: without it no options dialog is shown and defaults are used,
-    ' as MainForm8.9 does (DataImportModule.9, .16).
-    Public ReadOnly Property epd As Boolean
-        Get
-            Return AdvancedMode
-        End Get
-    End Property
     Public eph As Boolean
     Public epi As Boolean
-    Public epl As String
+    Public LastOversizedToken As String
     Public epm As Boolean
     Public epo As Boolean
     Public epq As Boolean
-    ' MainForm10.2's name for the flag MainForm10.42 sets as SortAscending before BuildGraph.
-    Public Property ept As Boolean
-        Get
-            Return SortAscending
-        End Get
-        Set(value As Boolean)
-            SortAscending = value
-        End Set
-    End Property
     Public epu(,) As Double
     Public epv As Boolean
     Public eqa As Integer
@@ -570,69 +500,12 @@ Partial Module AppState
     Public eqr As Boolean
     Public eqs As Boolean
     Public equ As Boolean
-    ' GalleryForm.8's and ChartForm.19's names for the bubble data Form3Dbubble reads.
-    Public Property eqv As String()
-        Get
-            Return BubbleLabels
-        End Get
-        Set(value As String())
-            BubbleLabels = value
-        End Set
-    End Property
-    Public Property eqw As Double()
-        Get
-            Return BubbleX
-        End Get
-        Set(value As Double())
-            BubbleX = value
-        End Set
-    End Property
-    Public Property eqx As Double()
-        Get
-            Return BubbleY
-        End Get
-        Set(value As Double())
-            BubbleY = value
-        End Set
-    End Property
-    Public Property eqy As Double()
-        Get
-            Return BubbleZ
-        End Get
-        Set(value As Double())
-            BubbleZ = value
-        End Set
-    End Property
-    Public Property eqz As Double()
-        Get
-            Return BubbleSizes
-        End Get
-        Set(value As Double())
-            BubbleSizes = value
-        End Set
-    End Property
     Public era As Integer
     Public erb() As String
-    Public Property erc As String
-        Get
-            Return ChartTitle
-        End Get
-        Set(value As String)
-            ChartTitle = value
-        End Set
-    End Property
-    Public Property erd As String
-        Get
-            Return ChartSubtitle
-        End Get
-        Set(value As String)
-            ChartSubtitle = value
-        End Set
-    End Property
     Public ere As Boolean
     Public erh As Boolean
     Public erj As Boolean
-    Public erk As Boolean
+    Public UseMap As Boolean
     Public EventsEnabled As Boolean
     Public ExecutingWebPage As Boolean
     Public ExitCode As Integer
@@ -885,15 +758,6 @@ Partial Module AppState
     Public LastMode As Integer
     Public LastOperation As Integer
     Public LastOutputFile As String
-    ' The long token FormBuilder shows: DataBootstrap.FindOversizedToken keeps it in epl.
-    Public Property LastOversizedToken As String
-        Get
-            Return epl
-        End Get
-        Set(value As String)
-            epl = value
-        End Set
-    End Property
     Public LayoutComputed As Integer
     Public LayoutExpField As Integer
     Public LayoutIterations As Integer
@@ -904,15 +768,6 @@ Partial Module AppState
     Public LegendLabels() As String
     Public LegendMode As Integer
     Public LemmaMode As Integer
-    ' MainForm.4's name for elz: both pick table 858405910 over 858406122, MainForm4's exit rebuilding 858405888 from the one picked.
-    Public Property LemmiNormalized As Boolean
-        Get
-            Return elz
-        End Get
-        Set(value As Boolean)
-            elz = value
-        End Set
-    End Property
     ' MainForm9.6's name for ele: its bubble chart picks the letter or number queries (same ids) as its twin GalleryForm.8 does on ele.
     Public ReadOnly Property LetterLabels As Boolean
         Get
@@ -1575,12 +1430,6 @@ Partial Module AppState
     Public UseCustomLabel As Boolean
     Public UseDotProduct As Boolean
     Public UseLemmas As Boolean
-    ' The map variant MainForm10.2 picks as erk before ReportBuilder.RunAnalysis (TrainAndExportMap sets erk).
-    Public ReadOnly Property UseMap As Boolean
-        Get
-            Return erk
-        End Get
-    End Property
     Public UseModalView As Boolean
     Public UseOldCoWord As Boolean
     Public UsePairMode As Boolean

@@ -485,7 +485,7 @@ Partial Module AppState
         ReadScalar(sql, result)
     End Sub
     ''' <summary>The category columns of the named table, its key column left out (as MainForm10.29
-    ''' counts eli): DataImportModule.13 and ChartForm.5 name the table they have just written.</summary>
+    ''' counts ClusterCount): DataImportModule.13 and ChartForm.5 name the table they have just written.</summary>
     Public Sub CountCategoryColumns(ByVal name As String, ByRef count As Object)
         count = QueryTable("SELECT TOP 0 * FROM [" & name.Replace("]", "]]") & "]").Columns.Count - 1
     End Sub

@@ -80,7 +80,7 @@ Partial Module ChartConfigurator
         Next
 
 
-        _textKeywords = AppState.elw + StringTable2.awk(858710314)
+        _textKeywords = AppState.CurrentFolder + StringTable2.awk(858710314)
 
         _reportFile = _textKeywords
         AppState.ers(_reportFile)

@@ -25,9 +25,9 @@ Partial Friend NotInheritable Class ChartForm
                 ' CDbl parses the combo text with the current culture and throws on non-numeric
                 ' text. Str always writes "." as the decimal separator and pads positive numbers
                 ' with a leading space, which Trim removes.
-                AppState.ProbePath = StringTable2.awk(858679808) + Trim(Str(CDbl(GetTertiaryComboBox().Text))) + StringTable2.awk(858680018) + Trim(Str(CDbl(GetQuaternaryComboBox().Text))) + StringTable2.awk(858679989) + Trim(Str(AppState.eli)) + StringTable2.awk(858679964) + Trim(Str(AppState.eli)) + StringTable2.awk(858680398)
+                AppState.ProbePath = StringTable2.awk(858679808) + Trim(Str(CDbl(GetTertiaryComboBox().Text))) + StringTable2.awk(858680018) + Trim(Str(CDbl(GetQuaternaryComboBox().Text))) + StringTable2.awk(858679989) + Trim(Str(AppState.ClusterCount)) + StringTable2.awk(858679964) + Trim(Str(AppState.ClusterCount)) + StringTable2.awk(858680398)
             Else
-                AppState.ProbePath = StringTable2.awk(858680330) + Trim(Str(CDbl(GetTertiaryComboBox().Text))) + StringTable2.awk(858680539) + Trim(Str(CDbl(GetQuaternaryComboBox().Text))) + StringTable2.awk(858679989) + Trim(Str(AppState.eli)) + StringTable2.awk(858680449) + Trim(Str(AppState.eli)) + StringTable2.awk(858680398)
+                AppState.ProbePath = StringTable2.awk(858680330) + Trim(Str(CDbl(GetTertiaryComboBox().Text))) + StringTable2.awk(858680539) + Trim(Str(CDbl(GetQuaternaryComboBox().Text))) + StringTable2.awk(858679989) + Trim(Str(AppState.ClusterCount)) + StringTable2.awk(858680449) + Trim(Str(AppState.ClusterCount)) + StringTable2.awk(858680398)
             End If
             ' The built path is handed to erv before ProbePath is overwritten with the query path
             ' below.
@@ -39,7 +39,7 @@ Partial Friend NotInheritable Class ChartForm
             ' Point labels are written only when this check passes. The multidimensional branch
             ' always writes them.
             If AppState.gle(s1) Then fSub = 1
-            AppState.ProbePath = StringTable2.awk(858680941) + Trim(Str(AppState.eli)) + StringTable2.awk(858680863)
+            AppState.ProbePath = StringTable2.awk(858680941) + Trim(Str(AppState.ClusterCount)) + StringTable2.awk(858680863)
             aTab = AppState.glf(AppState.ProbePath)
             Limit = aTab.Rows.Count
             GraphControl().PeFunction.Reset() : GraphControl().PeData.Points = Limit

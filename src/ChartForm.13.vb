@@ -104,11 +104,11 @@ Partial Friend NotInheritable Class ChartForm
                     End Select
 
                     LegendCombo.Items.Clear()
-                    AppState.eky = False
+                    AppState.DialogsEnabled = False
                     LegendCombo.Items.Add(StringTable2.awk(858402430))
                     LegendCombo.Text = StringTable2.awk(858402430)
                     AppState.ekz(11) = String.Empty
-                    AppState.eky = True
+                    AppState.DialogsEnabled = True
 
                     Exit Sub
                 End If

@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class ChartForm
         GetRichTextBox().Visible = False
 
         ' Three columns are the minimum these checks allow.
-        If AppState.emq < 3 Then
+        If AppState.DimensionCount < 3 Then
             MsgBox(StringTable2.awk(858289580), vbOKOnly)
             Exit Sub
         End If
@@ -16,13 +16,13 @@ Partial Friend NotInheritable Class ChartForm
             Exit Sub
         End If
 
-        ' This keeps k3 = k2 + 1 within the emq columns.
-        If Val(Trim(GetQuaternaryComboBox().Text)) = AppState.emq Then
-            MsgBox(StringTable2.awk(858416595) & Str(AppState.emq), vbOKOnly)
+        ' This keeps k3 = k2 + 1 within the DimensionCount columns.
+        If Val(Trim(GetQuaternaryComboBox().Text)) = AppState.DimensionCount Then
+            MsgBox(StringTable2.awk(858416595) & Str(AppState.DimensionCount), vbOKOnly)
             Exit Sub
         End If
 
-        Dim R1 As Integer = AppState.emq
+        Dim R1 As Integer = AppState.DimensionCount
 
         If Val(Trim(GetTertiaryComboBox().Text)) < 1 Or Val(Trim(GetTertiaryComboBox().Text)) > R1 Then
             MsgBox(AppState.Messages(835), vbOKOnly)
@@ -67,13 +67,13 @@ Partial Friend NotInheritable Class ChartForm
 
         Dim nx As Integer = Rs.Rows.Count
 
-        ' These arrays get nx + 1 slots for the 1-based fill, while eqz stays 0-based with nx
+        ' These arrays get nx + 1 slots for the 1-based fill, while BubbleSizes stays 0-based with nx
         ' slots.
-        ReDim AppState.eqw(nx)
-        ReDim AppState.eqx(nx)
-        ReDim AppState.eqv(nx)
-        ReDim AppState.eqy(nx)
-        ReDim AppState.eqz(nx - 1) ' raggio            
+        ReDim AppState.BubbleX(nx)
+        ReDim AppState.BubbleY(nx)
+        ReDim AppState.BubbleLabels(nx)
+        ReDim AppState.BubbleZ(nx)
+        ReDim AppState.BubbleSizes(nx - 1) ' raggio            
 
         Dim k11 As Short = 2  'coordinate del grafico bubble
         Dim k12 As Short = 3
@@ -82,14 +82,14 @@ Partial Friend NotInheritable Class ChartForm
         ' The value arrays are 1-based: row r of the table goes to index r + 1, and index 0 stays
         ' unused.
         For _rowIndex = 1 To Rs.Rows.Count
-            AppState.eqw(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(k11)
-            AppState.eqx(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(k12)
-            AppState.eqy(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(k13)
-            AppState.eqv(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(1)
+            AppState.BubbleX(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(k11)
+            AppState.BubbleY(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(k12)
+            AppState.BubbleZ(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(k13)
+            AppState.BubbleLabels(_rowIndex) = Rs.Rows(_rowIndex - 1).Item(1)
             ' A zero coordinate is stored as 0.001, so the chart arrays never hold an exact zero.
-            If AppState.eqw(_rowIndex) = 0 Then AppState.eqw(_rowIndex) = 0.001
-            If AppState.eqx(_rowIndex) = 0 Then AppState.eqx(_rowIndex) = 0.001
-            If AppState.eqy(_rowIndex) = 0 Then AppState.eqy(_rowIndex) = 0.001
+            If AppState.BubbleX(_rowIndex) = 0 Then AppState.BubbleX(_rowIndex) = 0.001
+            If AppState.BubbleY(_rowIndex) = 0 Then AppState.BubbleY(_rowIndex) = 0.001
+            If AppState.BubbleZ(_rowIndex) = 0 Then AppState.BubbleZ(_rowIndex) = 0.001
         Next _rowIndex
         Dim N1 As Integer
         If Not AppState.eny Then N1 = _rowIndex - 1
@@ -109,12 +109,12 @@ Partial Friend NotInheritable Class ChartForm
 
         ' Every bubble gets the same radius of 2, one per row.
         For _rowIndex = 0 To N1 - 1  'For bubble the raggio
-            AppState.eqz(_rowIndex) = 2
+            AppState.BubbleSizes(_rowIndex) = 2
         Next _rowIndex
 
-        AppState.erc = AppState.Messages(1151) & StringTable2.awk(858289631)
+        AppState.ChartTitle = AppState.Messages(1151) & StringTable2.awk(858289631)
 
-        AppState.erd = StringTable2.awk(858403443) & Str(k1) & StringTable2.awk(858403395) & Str(k2) &
+        AppState.ChartSubtitle = StringTable2.awk(858403443) & Str(k1) & StringTable2.awk(858403395) & Str(k2) &
                            StringTable2.awk(858414226) & Str(k3)
         AppState.era = 1
         AppState.ere = True  'Per fare comparire il titolo 
@@ -129,10 +129,10 @@ Partial Friend NotInheritable Class ChartForm
         GraphControl.Visible = True : GraphControl.Refresh()
 
         ' The dialog is modal, so the shared chart state is cleared only after it closes.
-        ReDim AppState.eqv(0) : ReDim AppState.eqw(0) : ReDim AppState.eqx(0)
-        ReDim AppState.eqy(0) : ReDim AppState.eqz(0)
+        ReDim AppState.BubbleLabels(0) : ReDim AppState.BubbleX(0) : ReDim AppState.BubbleY(0)
+        ReDim AppState.BubbleZ(0) : ReDim AppState.BubbleSizes(0)
 
-        ReDim AppState.erb(0) : AppState.era = 0 : AppState.erc = Nothing : AppState.erd = Nothing : AppState.ReadMode = 0
+        ReDim AppState.erb(0) : AppState.era = 0 : AppState.ChartTitle = Nothing : AppState.ChartSubtitle = Nothing : AppState.ReadMode = 0
 
 
     End Sub

@@ -51,7 +51,7 @@ Partial Friend NotInheritable Class ChartForm
             Next
 
             counter = 0
-            For i = 1 To AppState.eli
+            For i = 1 To AppState.ClusterCount
                 If Labels(i) = Codes(docIndex) Then
                     Counts(i) += 1
                     counter += Counts(i)
@@ -63,9 +63,9 @@ Partial Friend NotInheritable Class ChartForm
             ' Each cell DataGrid(i, j) counts how often category i is directly followed by
             ' category j. This reads Codes(docIndex + 1), so Codes needs an entry at index Limit +
             ' 1 when the last document is processed.
-            For i = 1 To AppState.eli
+            For i = 1 To AppState.ClusterCount
                 If Labels(i) = Codes(docIndex) Then
-                    For j = 1 To AppState.eli
+                    For j = 1 To AppState.ClusterCount
                         If Labels(j) = Codes(docIndex + 1) Then
                             DataGrid(i, j) = DataGrid(i, j) + 1
                         End If
@@ -78,15 +78,15 @@ Partial Friend NotInheritable Class ChartForm
         ' total is the sum of all category counts so far. Both branches use it for the "Sum
         ' Change" text, and the 2D branch also uses it as the divisor.
         Dim total As Integer = 0
-        For i = 1 To AppState.eli
+        For i = 1 To AppState.ClusterCount
             total = total + Counts(i)
         Next
 
         If GraphControl.Visible = False Then
 
             counter = 0
-            For i = 1 To AppState.eli
-                For j = 1 To AppState.eli
+            For i = 1 To AppState.ClusterCount
+                For j = 1 To AppState.ClusterCount
                     ' The chart's data is indexed from 0, while Labels, Counts and DataGrid are
                     ' indexed from 1, so every index is shifted down by one.
                     GraphMenu.PeData.Y(i - 1, j - 1) = DataGrid(i, j)
@@ -114,12 +114,12 @@ Partial Friend NotInheritable Class ChartForm
             GraphMenu.PeAnnotation.Table.Text(0, 0) = "Document: " & Str(docIndex) & " / " & Str(Limit) & " - " & Codes(docIndex)
             GraphMenu.PeAnnotation.Table.Text(1, 0) = Descriptions(docIndex)
             GraphMenu.PeAnnotation.Table.Text(1, 1) = ColumnTitles(docIndex)
-            ' The per-category table needs AppState.eli + 1 columns, with column 0 holding the row
+            ' The per-category table needs AppState.ClusterCount + 1 columns, with column 0 holding the row
             ' captions. It is only built when there are 20 categories or fewer.
-            If AppState.eli <= 20 Then
+            If AppState.ClusterCount <= 20 Then
                 GraphMenu.PeAnnotation.Table.Working = 1
                 GraphMenu.PeAnnotation.Table.Rows = 3
-                GraphMenu.PeAnnotation.Table.Columns = AppState.eli + 1
+                GraphMenu.PeAnnotation.Table.Columns = AppState.ClusterCount + 1
                 GraphMenu.PeAnnotation.Table.Show = True
                 GraphMenu.PeAnnotation.Table.BackColor = Color.FromArgb(255, 255, 255, 255)
                 GraphMenu.PeAnnotation.Table.ForeColor = Color.FromArgb(255, 0, 0, 0)
@@ -131,7 +131,7 @@ Partial Friend NotInheritable Class ChartForm
                 GraphMenu.PeAnnotation.Table.Location = CType(4, Gigasoft.ProEssentials.Enums.TALocation)
                 GraphMenu.PeAnnotation.Table.Text(0, 1) = "Sum Change to all other categories: " & Str(total)
                 GraphMenu.PeAnnotation.Table.Justification(0, 1) = CType(0, Gigasoft.ProEssentials.Enums.TAJustification)
-                For i = 1 To AppState.eli
+                For i = 1 To AppState.ClusterCount
                     If i = 1 Then
                         GraphMenu.PeAnnotation.Table.Text(1, i) = "Change To " & Labels(i) & ":"
                     Else
@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class ChartForm
                     GraphMenu.PeAnnotation.Table.Justification(1, i) = CType(1, Gigasoft.ProEssentials.Enums.TAJustification)
                     GraphMenu.PeAnnotation.Table.Text(1, 0) = String.Empty
                 Next
-                For i = 1 To AppState.eli
+                For i = 1 To AppState.ClusterCount
                     GraphMenu.PeAnnotation.Table.Justification(2, i) = CType(1, Gigasoft.ProEssentials.Enums.TAJustification)
                     GraphMenu.PeAnnotation.Table.Text(2, i) = Str(Counts(i))
                     GraphMenu.PeAnnotation.Table.Text(2, 0) = String.Empty
@@ -162,7 +162,7 @@ Partial Friend NotInheritable Class ChartForm
             ' This avoids dividing by zero before any code has been counted. With every count at 0
             ' the shares all come out as 0.
             If total = 0 Then total = Limit
-            For i = 0 To AppState.eli - 1
+            For i = 0 To AppState.ClusterCount - 1
                 ' Each Z value is a category's share of all counts. For counts 3 and 1, total is
                 ' 4, so the shares are 0.75 and 0.25, shown as "75.00%" and "25.00%".
                 GraphControl.PeData.Z(0, i) = Counts(i + 1) / total
@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class ChartForm
             ' Markers(1) keeps the category highlighted in the previous step. Markers(2) is then
             ' set to the last category whose count changed in this step.
             Markers(1) = Markers(2)
-            For i = 1 To AppState.eli
+            For i = 1 To AppState.ClusterCount
                 GraphControl.PeAnnotation.Graph.Type(i - 1) = 37
                 GraphControl.PeAnnotation.Graph.Text(i - 1) = Labels(i) & ": " & Format(GraphControl.PeData.Z(0, i - 1) * 100, "0.00") & "%"
                 GraphControl.PeAnnotation.Graph.InFront(i - 1) = CType(2, Gigasoft.ProEssentials.Enums.AnnotationInFront)
@@ -200,8 +200,8 @@ Partial Friend NotInheritable Class ChartForm
                 PreviousCounts(i) = Counts(i)
             Next
 
-            ' After the loop, i equals AppState.eli + 1, so the extra annotations go into slots
-            ' after the category labels. With eli = 5 they use slots 7 and 8. When the highlighted
+            ' After the loop, i equals AppState.ClusterCount + 1, so the extra annotations go into slots
+            ' after the category labels. With ClusterCount = 5 they use slots 7 and 8. When the highlighted
             ' category moved, two markers are drawn, one on the old point and one on the new;
             ' otherwise a single red marker is drawn.
             If Markers(1) <> Markers(2) Then
@@ -246,10 +246,10 @@ Partial Friend NotInheritable Class ChartForm
             GraphControl.PeAnnotation.Table.Text(0, 0) = "Document: " & Str(docIndex) & " / " & Str(Limit) & " - " & Codes(docIndex)
             GraphControl.PeAnnotation.Table.Text(1, 0) = Descriptions(docIndex)
             GraphControl.PeAnnotation.Table.Text(1, 1) = ColumnTitles(docIndex)
-            If AppState.eli <= 20 Then
+            If AppState.ClusterCount <= 20 Then
                 GraphControl.PeAnnotation.Table.Working = 1
                 GraphControl.PeAnnotation.Table.Rows = 3
-                GraphControl.PeAnnotation.Table.Columns = AppState.eli + 1
+                GraphControl.PeAnnotation.Table.Columns = AppState.ClusterCount + 1
                 GraphControl.PeAnnotation.Table.Show = True
                 GraphControl.PeAnnotation.Table.BackColor = Color.FromArgb(255, 255, 255, 255)
                 GraphControl.PeAnnotation.Table.ForeColor = Color.FromArgb(255, 0, 0, 0)
@@ -261,7 +261,7 @@ Partial Friend NotInheritable Class ChartForm
                 GraphControl.PeAnnotation.Table.Text(0, 1) = "Sum Change to all other categories: " & Str(total)
                 GraphControl.PeAnnotation.Table.Color(0, 1) = Color.FromArgb(255, 0, 0, 0)
                 GraphControl.PeAnnotation.Table.Justification(0, 1) = CType(0, Gigasoft.ProEssentials.Enums.TAJustification)
-                For i = 1 To AppState.eli
+                For i = 1 To AppState.ClusterCount
                     If i = 1 Then
                         GraphControl.PeAnnotation.Table.Text(1, i) = "Change To " & Labels(i) & ":"
                     Else
@@ -270,7 +270,7 @@ Partial Friend NotInheritable Class ChartForm
                     GraphControl.PeAnnotation.Table.Justification(1, i) = CType(1, Gigasoft.ProEssentials.Enums.TAJustification)
                     GraphControl.PeAnnotation.Table.Text(1, 0) = String.Empty
                 Next
-                For i = 1 To AppState.eli
+                For i = 1 To AppState.ClusterCount
                     GraphControl.PeAnnotation.Table.Justification(2, i) = CType(1, Gigasoft.ProEssentials.Enums.TAJustification)
                     GraphControl.PeAnnotation.Table.Text(2, i) = Str(Counts(i))
                     GraphControl.PeAnnotation.Table.Text(2, 0) = String.Empty

@@ -3,7 +3,7 @@ Partial Friend NotInheritable Class ChartForm
 
     Private Sub HandleRefreshRequest(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogRadio.CheckedChanged
 
-        If AppState.eky = False Then Exit Sub
+        If AppState.DialogsEnabled = False Then Exit Sub
 
         Call RefreshView()
 
@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class ChartForm
     End Sub
     Private Sub HandleReloadRequest(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinearRadio.CheckedChanged
 
-        If AppState.eky = False Then Exit Sub
+        If AppState.DialogsEnabled = False Then Exit Sub
 
         Call RefreshView()
 
@@ -23,11 +23,11 @@ Partial Friend NotInheritable Class ChartForm
     ''' </summary>
     Private Sub LoadTabData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FontCombo.SelectionChangeCommitted
 
-        ' The flag is cleared before the eky check, so it is reset even when the load exits early.
+        ' The flag is cleared before the DialogsEnabled check, so it is reset even when the load exits early.
         ' Cell clicks and tooltips are skipped while it is True.
         AppState.epm = False
 
-        If AppState.eky = False Then Exit Sub
+        If AppState.DialogsEnabled = False Then Exit Sub
 
         RefreshTimer.Enabled = False
         ResetColorButton.Enabled = False

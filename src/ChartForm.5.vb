@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' Builds the class-profile report. It runs the stored queries for four intermediate tables,
     ''' loads term weights and class scores, and fills the grid. Outside extended mode it also
     ''' records each class's highest chi-square value of at least 3.84. tableName is ByRef because
-    ''' the extended non-batch path replaces it with a name built from AppState.eli. maxClasses sets
+    ''' the extended non-batch path replaces it with a name built from AppState.ClusterCount. maxClasses sets
     ''' the upper bound of classSizes, so it must be at least the number of size columns the query
     ''' returns.
     ''' </summary>
@@ -65,10 +65,10 @@ Partial Friend NotInheritable Class ChartForm
             If isBatch Then
                 AppState.ProbePath = StringTable2.awk(858388065) & tableName & StringTable2.awk(858387970) & tableName & StringTable2.awk(858655062)
             Else
-                ' Str puts a leading space before a non-negative number, and Trim removes it: eli
+                ' Str puts a leading space before a non-negative number, and Trim removes it: ClusterCount
                 ' = 5 gives " 5", then "5". Because tableName is ByRef, the caller sees the new
                 ' name.
-                countText = Str(AppState.eli)
+                countText = Str(AppState.ClusterCount)
                 tableName = StringTable2.awk(858392175) & Trim(countText)
                 If AppState.elr(13) <> 3 Then
                     AppState.ProbePath = StringTable2.awk(858654976) & tableName & StringTable2.awk(858387970) & tableName & StringTable2.awk(858655062)
@@ -303,7 +303,7 @@ Partial Friend NotInheritable Class ChartForm
             Else
                 AppState.ekp = StringTable2.awk(858382096)
             End If
-            AppState.CountCategoryColumns(AppState.ekp, AppState.eli)
+            AppState.CountCategoryColumns(AppState.ekp, AppState.ClusterCount)
             AppState.ProbePath = StringTable2.awk(858660272)
             AppState.ProbeLength = 0
             AppState.erq(AppState.ProbePath, AppState.ProbeLength)
@@ -320,7 +320,7 @@ Partial Friend NotInheritable Class ChartForm
                 Close()
             Else
                 AppState.ekp = StringTable2.awk(858653642)
-                AppState.CountCategoryColumns(AppState.ekp, AppState.eli)
+                AppState.CountCategoryColumns(AppState.ekp, AppState.ClusterCount)
                 LineStyleCombo.Enabled = True
                 AppState.ProbePath = StringTable2.awk(858659946)
                 ' ekl carries every distinct count, so it is cleared before each one.
@@ -496,24 +496,24 @@ Partial Friend NotInheritable Class ChartForm
                 FormHost.glu().gnt().ProgressIndicator.Visible = True
                 FormHost.glu().gnt().Show()
                 FormHost.glu().gnt().Refresh()
-                classTotal = AppState.eli
+                classTotal = AppState.ClusterCount
 
                 '-----------------------
                 '   class sizes
                 '-----------------------
                 If Not isExtended Then
                     selectText = StringTable2.awk(858658358)
-                    For classIndex = 2 To AppState.eli - 1
+                    For classIndex = 2 To AppState.ClusterCount - 1
                         selectText = selectText & StringTable2.awk(858658544) & Trim(Str(classIndex)) & StringTable2.awk(858658522) & Trim(Str(classIndex)) & StringTable2.awk(858393101)
                     Next
-                    ' After the loop classIndex equals AppState.eli, so the last class gets the
-                    ' closing suffix. For example, with eli = 4 the loop adds classes 2 and 3 and
-                    ' this line adds 4. When eli is 2 or less the loop does not run and classIndex
+                    ' After the loop classIndex equals AppState.ClusterCount, so the last class gets the
+                    ' closing suffix. For example, with ClusterCount = 4 the loop adds classes 2 and 3 and
+                    ' this line adds 4. When ClusterCount is 2 or less the loop does not run and classIndex
                     ' is 2.
                     selectText = selectText & StringTable2.awk(858658544) & Trim(Str(classIndex)) & StringTable2.awk(858658522) & Trim(Str(classIndex)) & StringTable2.awk(858658478)
                 Else
                     selectText = StringTable2.awk(858658448)
-                    For classIndex = 2 To AppState.eli - 1
+                    For classIndex = 2 To AppState.ClusterCount - 1
                         selectText = selectText & StringTable2.awk(858663248) & Trim(Str(classIndex)) & StringTable2.awk(858658522) & Trim(Str(classIndex)) & StringTable2.awk(858393101)
                     Next
                     selectText = selectText & StringTable2.awk(858663248) & Trim(Str(classIndex)) & StringTable2.awk(858658522) & Trim(Str(classIndex)) & StringTable2.awk(858663224)
@@ -565,20 +565,20 @@ Partial Friend NotInheritable Class ChartForm
                 AppState.ProbeLength = 0
                 AppState.erq(AppState.ProbePath, AppState.ProbeLength)
                 termTotal = CInt(AppState.ProbeLength)
-                ' Indices run 1 to AppState.eli for classes and 1 to termTotal for terms.
+                ' Indices run 1 to AppState.ClusterCount for classes and 1 to termTotal for terms.
                 ' scoreRows must have termTotal rows, with column 0 holding the label and columns
-                ' 1 to eli holding the scores.
-                ReDim scores(AppState.eli, termTotal)
+                ' 1 to ClusterCount holding the scores.
+                ReDim scores(AppState.ClusterCount, termTotal)
                 writeOutput = True
                 AppState.ProbePath = StringTable2.awk(858664439)
                 scoreRows = AppState.glf(AppState.ProbePath)
                 For innerIndex = 1 To termTotal
-                    For _rowIndex = 1 To AppState.eli
+                    For _rowIndex = 1 To AppState.ClusterCount
                         scores(_rowIndex, innerIndex) = CSng(scoreRows.Rows(innerIndex - 1)(_rowIndex))
                     Next
                 Next
                 AppState.ReadMode = 1911
-                ReportBuilder.fdw(classSizes, scores, termTotal, AppState.eli, writeOutput)
+                ReportBuilder.fdw(classSizes, scores, termTotal, AppState.ClusterCount, writeOutput)
                 AppState.erw(StringTable2.awk(858664333))
                 clusterCount = AppState.emr
                 selectText = StringTable2.awk(858664035)
@@ -592,7 +592,7 @@ Partial Friend NotInheritable Class ChartForm
                 resultTable = New DataTable()
                 Try
                     resultTable.Columns.Add(StringTable2.awk(858444171))
-                    For columnIndex = 1 To AppState.eli
+                    For columnIndex = 1 To AppState.ClusterCount
                         newColumn = New DataColumn()
                         newColumn.ColumnName = StringTable2.awk(858663968) & Trim(Str(columnIndex))
                         resultTable.Columns.Add(newColumn)
@@ -602,7 +602,7 @@ Partial Friend NotInheritable Class ChartForm
                     For _rowIndex = 0 To scoreRows.Rows.Count - 1
                         newRow = resultTable.NewRow()
                         newRow(StringTable2.awk(858444171)) = scoreRows.Rows(_rowIndex)(StringTable2.awk(858444171))
-                        For innerIndex = 1 To AppState.eli
+                        For innerIndex = 1 To AppState.ClusterCount
                             ' Scores are stored from index 1 while DataTable rows start at 0,
                             ' hence the +1. The cells hold formatted text, and the values array
                             ' below is parsed back from that text with CDbl, so it keeps only the
@@ -616,11 +616,11 @@ Partial Friend NotInheritable Class ChartForm
                     MessageBox.Show(ex.Message)
                 End Try
                 ' The second bound is AppState.emr + 1, but the loop below indexes up to
-                ' AppState.eli, so eli must not exceed emr + 1. The first index starts at 0, so
+                ' AppState.ClusterCount, so ClusterCount must not exceed emr + 1. The first index starts at 0, so
                 ' resultTable may hold at most termTotal + 1 rows.
                 ReDim values(termTotal, AppState.emr + 1)
                 For _rowIndex = 0 To resultTable.Rows.Count - 1
-                    For innerIndex = 1 To AppState.eli
+                    For innerIndex = 1 To AppState.ClusterCount
                         values(_rowIndex, innerIndex) = CDbl(resultTable.Rows(_rowIndex)(innerIndex))
                     Next
                 Next
@@ -638,8 +638,8 @@ Partial Friend NotInheritable Class ChartForm
                     maxTable = New DataTable()
                     maxTable.Columns.Add(StringTable2.awk(858405189))
                     maxTable.Columns.Add(StringTable2.awk(858664103))
-                    ReDim maxValues(AppState.eli)
-                    For _rowIndex = 1 To AppState.eli
+                    ReDim maxValues(AppState.ClusterCount)
+                    For _rowIndex = 1 To AppState.ClusterCount
                         For innerIndex = 0 To rowCount - 1
                             ' 3.84 is the chi-square critical value for one degree of freedom at
                             ' the 5% level; smaller values are ignored. maxValues starts at zero,
@@ -650,7 +650,7 @@ Partial Friend NotInheritable Class ChartForm
                             End If
                         Next
                     Next
-                    For _rowIndex = 1 To AppState.eli
+                    For _rowIndex = 1 To AppState.ClusterCount
                         ' One row per class, numbered from 1, including classes recorded as 0.
                         maxRow = maxTable.NewRow()
                         maxRow(StringTable2.awk(858405189)) = _rowIndex

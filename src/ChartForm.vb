@@ -187,12 +187,12 @@ Partial Friend NotInheritable Class ChartForm
 
     ''' <summary>
     ''' InitializeComponent must run before any control field is used, since every WithEvents field
-    ''' below is Nothing until it does. eky and ComboReady are cleared first (RunSetupFlow clears eky on
+    ''' below is Nothing until it does. DialogsEnabled and ComboReady are cleared first (RunSetupFlow clears DialogsEnabled on
     ''' its other paths; an earlier chart window leaves ComboReady set): InitializeComponent checks LogRadio,
-    ''' whose handler refreshes the chart when eky is set, and FirstRadioButton, whose handler acts when ComboReady is.
+    ''' whose handler refreshes the chart when DialogsEnabled is set, and FirstRadioButton, whose handler acts when ComboReady is.
     ''' </summary>
     Public Sub New()
-        AppState.eky = False : AppState.ComboReady = False
+        AppState.DialogsEnabled = False : AppState.ComboReady = False
         InitializeComponent()
     End Sub
 

@@ -52,7 +52,7 @@ Partial Module DataBootstrap
             mm = 1 : start_INDEX = 2300 : end_INDEX = start_INDEX * 80 / 100
         End If
 
-        FileToReadS = AppState.elw & StringTable2.awk(858523328)
+        FileToReadS = AppState.CurrentFolder & StringTable2.awk(858523328)
         Dim GiveCpu As New StreamReader(FileToReadS, System.Text.Encoding.UTF8)
 
         tabella_testi = New DataTable("TESTI") : Testo_Elab = String.Empty
@@ -309,7 +309,7 @@ Partial Module DataBootstrap
 
             ' Rows are appended to the existing file with ';' after every column, so a unit cut at
             ' ';' ends up like "0;5;some text;;".
-            fff = AppState.elw & AppState.ProfileName & StringTable2.awk(857756381)
+            fff = AppState.CurrentFolder & AppState.ProfileName & StringTable2.awk(857756381)
             Using sw As New StreamWriter(fff, True)
 
                 Dim sb As New System.Text.StringBuilder
@@ -361,9 +361,9 @@ Partial Module DataBootstrap
                 ' The tab or space separator is used only by the second split path below.
                 If AppState.epq = False Then oh_reg1 = vbTab Else oh_reg1 = " "
 
-                Dim row_string As String = AppState.elw & StringTable2.awk(857757022)
+                Dim row_string As String = AppState.CurrentFolder & StringTable2.awk(857757022)
                 AppState.ers(row_string)
-                Using swz As StreamWriter = New StreamWriter(AppState.elw & StringTable2.awk(857757022), True, System.Text.Encoding.UTF8)
+                Using swz As StreamWriter = New StreamWriter(AppState.CurrentFolder & StringTable2.awk(857757022), True, System.Text.Encoding.UTF8)
 
                     Try
 
@@ -440,7 +440,7 @@ Partial Module DataBootstrap
 
                 End Using
 
-                Dim sr33 As New StreamReader(AppState.elw & StringTable2.awk(857757022))
+                Dim sr33 As New StreamReader(AppState.CurrentFolder & StringTable2.awk(857757022))
                 Try
 
                     Dim readLine As String = sr33.ReadLine()
@@ -488,7 +488,7 @@ Partial Module DataBootstrap
                 sr33.Dispose()
             Next
 
-            Dim fileAsc As String = AppState.elw & StringTable2.awk(857757022)
+            Dim fileAsc As String = AppState.CurrentFolder & StringTable2.awk(857757022)
             AppState.ers(fileAsc)
 
             ' Review is offered only when elr(1) <= 30000 and elr(7) = 1.
@@ -519,9 +519,9 @@ Partial Module DataBootstrap
             End If
 
             AppState.ReadMode = 0
-            Dim ln As String = AppState.elw & StringTable2.awk(858523328)
+            Dim ln As String = AppState.CurrentFolder & StringTable2.awk(858523328)
             AppState.ers(ln)
-            ln = AppState.elw & StringTable2.awk(857756747)
+            ln = AppState.CurrentFolder & StringTable2.awk(857756747)
             AppState.ers(ln)
             AppState.ConvertFileToUtf8(AppState.ProfileName)
         End If

@@ -87,9 +87,9 @@ Partial Module DataBootstrap
                 databaseFile = databaseFile.Replace(StringTable2.awk(858350940), StringTable2.awk(858350890))
             End If
 
-            ' For elt values outside 1..6, nothing is appended and no erv runs. The command below
+            ' For LanguageId values outside 1..6, nothing is appended and no erv runs. The command below
             ' still runs with the bare databaseFile path.
-            Select Case AppState.elt
+            Select Case AppState.LanguageId
                 Case 1
                     databaseFile &= StringTable2.awk(857756720)
                     sqlText = StringTable2.awk(857756678) & resultFile & StringTable2.awk(857756696) & databaseFile & StringTable2.awk(857756926)
@@ -152,7 +152,7 @@ Partial Module DataBootstrap
             End Try
 
             Try
-                Select Case AppState.elt
+                Select Case AppState.LanguageId
                     Case 1
                         sqlText = StringTable2.awk(857757185)
                         AppState.erv(sqlText)
@@ -184,7 +184,7 @@ Partial Module DataBootstrap
 
         Try
             If AppState.elr(5) = 1 Then
-                Select Case AppState.elt
+                Select Case AppState.LanguageId
                     Case 1
                         sqlText = StringTable2.awk(857756678) & resultFile & StringTable2.awk(857762679) & catalogName & StringTable2.awk(857762643)
                         AppState.erv(sqlText)
@@ -232,9 +232,9 @@ Partial Module DataBootstrap
                 End Select
             Else
                 ' Outside elr(5) = 1, a single statement runs, and only when gle returns False.
-                ' Unlike the branch above, Case Else here also covers elt values outside 1..6.
+                ' Unlike the branch above, Case Else here also covers LanguageId values outside 1..6.
                 If Not AppState.gle(StringTable2.awk(858522438)) Then
-                    Select Case AppState.elt
+                    Select Case AppState.LanguageId
                         Case 1
                             sqlText = StringTable2.awk(857756678) & resultFile & StringTable2.awk(857763630) & catalogName & StringTable2.awk(857762643)
                             AppState.erv(sqlText)
@@ -267,7 +267,7 @@ Partial Module DataBootstrap
             ' Together with the elr(1) > 30000 block below, exactly one of the two runs when
             ' elr(5) is 1. The boundary value 30000 belongs to this one.
             If AppState.elr(5) = 1 And AppState.elr(1) <= 30000 Then
-                Select Case AppState.elt
+                Select Case AppState.LanguageId
                     Case 1
                         sqlText = StringTable2.awk(857763609)
                         AppState.erv(sqlText)
@@ -341,10 +341,10 @@ Partial Module DataBootstrap
         End Try
 
         Try
-            ' elt 6 does not use the shared sequence at all and goes to WriteSummary instead, as
+            ' LanguageId 6 does not use the shared sequence at all and goes to WriteSummary instead, as
             ' it does in the branch above.
             If AppState.elr(5) = 1 And AppState.elr(1) > 30000 Then
-                If AppState.elt <> 6 Then
+                If AppState.LanguageId <> 6 Then
                     ' The same three erw calls run before and after the sequence, so it begins and
                     ' ends with those names handled the same way.
                     AppState.erw(StringTable2.awk(857764652))
@@ -373,7 +373,7 @@ Partial Module DataBootstrap
                     AppState.erv(sqlText)
                     sqlText = StringTable2.awk(857764909)
                     AppState.erv(sqlText)
-                    Select Case AppState.elt
+                    Select Case AppState.LanguageId
                         Case 1
                             sqlText = StringTable2.awk(857765030)
                             AppState.erv(sqlText)
@@ -459,7 +459,7 @@ Partial Module DataBootstrap
         AppState.erw(StringTable2.awk(857760962))
 
         Try
-            If AppState.elt <> 6 Then
+            If AppState.LanguageId <> 6 Then
                 If Not AppState.gle(StringTable2.awk(857772535)) Then
                     If Not AppState.epq Then
                         sqlText = StringTable2.awk(857772488)
@@ -485,8 +485,8 @@ Partial Module DataBootstrap
                 End If
                 sqlText = StringTable2.awk(857772588)
                 AppState.erv(sqlText)
-            ElseIf AppState.elt = 6 Then
-                ' For elt 6 in the elr(5) = 2 mode, this repeats the opening and closing of the
+            ElseIf AppState.LanguageId = 6 Then
+                ' For LanguageId 6 in the elr(5) = 2 mode, this repeats the opening and closing of the
                 ' elr(1) > 30000 sequence. Only the statements in the middle differ.
                 If AppState.elr(5) = 2 Then
                     AppState.erw(StringTable2.awk(857764652))
@@ -539,7 +539,7 @@ Partial Module DataBootstrap
 
         Try
             If AppState.elr(5) = 1 Then
-                Select Case AppState.elt
+                Select Case AppState.LanguageId
                     Case 1
                         sqlText = StringTable2.awk(857773216)
                         AppState.erv(sqlText)
@@ -599,7 +599,7 @@ Partial Module DataBootstrap
             ' Runs only when elr(8) is 3 and elr(5) is 1. The block further down runs for every
             ' elr(8) other than 3. With elr(8) = 3 and another elr(5), neither of them runs.
             If AppState.elr(8) = 3 And AppState.elr(5) = 1 Then
-                Select Case AppState.elt
+                Select Case AppState.LanguageId
                     Case 1
                         sqlText = StringTable2.awk(857779987)
                         AppState.erv(sqlText)
@@ -637,8 +637,8 @@ Partial Module DataBootstrap
         End Try
 
         Try
-            If AppState.elr(5) = 1 And AppState.elt <> 6 Then
-                Select Case AppState.elt
+            If AppState.elr(5) = 1 And AppState.LanguageId <> 6 Then
+                Select Case AppState.LanguageId
                     Case 1
                         sqlText = StringTable2.awk(857778143)
                         AppState.erv(sqlText)
@@ -714,7 +714,7 @@ Partial Module DataBootstrap
         Try
             If AppState.elr(8) <> 3 Then
                 If AppState.elr(5) = 1 Then
-                    Select Case AppState.elt
+                    Select Case AppState.LanguageId
                         Case 1
                             sqlText = StringTable2.awk(857781686)
                             AppState.erv(sqlText)
@@ -757,7 +757,7 @@ Partial Module DataBootstrap
             MsgBox(ex.ToString())
         End Try
 
-        If AppState.elt <> 6 Then
+        If AppState.LanguageId <> 6 Then
             sqlText = StringTable2.awk(857788328)
             AppState.erv(sqlText)
         End If
@@ -1116,7 +1116,7 @@ Partial Module DataBootstrap
             End Try
 
             AppState.erw(StringTable2.awk(857873804))
-            If AppState.elt = 6 Then
+            If AppState.LanguageId = 6 Then
                 sqlText = StringTable2.awk(857796158)
             Else
                 sqlText = StringTable2.awk(857792815)
@@ -1185,7 +1185,7 @@ Partial Module DataBootstrap
             Next
 
             If AppState.elr(5) = 1 Then
-                Select Case AppState.elt
+                Select Case AppState.LanguageId
                     Case 1
                         reportTitle = UCase(AppState.Messages(662)) & StringTable2.awk(858367208)
                     Case 2
@@ -1216,10 +1216,10 @@ Partial Module DataBootstrap
             AppState.erv(sqlText)
             AppState.AdvanceProgressBar()
 
-            ' Cleanup depends on the mode and elt. elt 6 removes five names, every other elt four.
+            ' Cleanup depends on the mode and LanguageId. LanguageId 6 removes five names, every other LanguageId four.
             ' Outside elr(5) = 1, only a single erw call runs.
             If AppState.elr(5) = 1 Then
-                Select Case AppState.elt
+                Select Case AppState.LanguageId
                     Case 1
                         AppState.erw(StringTable2.awk(858522395))
                         AppState.erw(StringTable2.awk(857794125))

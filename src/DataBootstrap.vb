@@ -5,7 +5,7 @@ Module DataBootstrap
     Public Sub ConcatenateFiles(ByRef files() As String, ByRef fileCount As Short)
 
         ' This is the same output path the normalization step writes to.
-        Dim outputPath As String = AppState.elw + StringTable2.awk(858523328)
+        Dim outputPath As String = AppState.CurrentFolder + StringTable2.awk(858523328)
         Dim index As Integer = 0
         Dim content As String
         Dim reader As System.IO.StreamReader
@@ -107,8 +107,8 @@ Module DataBootstrap
                 ' truncated and may fall under the limit.
                 If Len(tokens(index)) > 50 Then
                     token = tokens(index)
-                    ' epl keeps at most 150 characters of the token.
-                    AppState.epl = Left(token, 150)
+                    ' LastOversizedToken keeps at most 150 characters of the token.
+                    AppState.LastOversizedToken = Left(token, 150)
                     ' found and token are left untouched when nothing qualifies, so the caller
                     ' must set them beforehand.
                     found = True
@@ -164,8 +164,8 @@ Module DataBootstrap
             Dim text As String
             Dim oldText As String = String.Empty
             Dim newText As String = String.Empty
-            ' Any elt outside 1 to 6 falls back to the default query.
-            Select Case AppState.elt
+            ' Any LanguageId outside 1 to 6 falls back to the default query.
+            Select Case AppState.LanguageId
                 Case 1
                     AppState.ProbePath = StringTable2.awk(857758339)
                 Case 2
@@ -280,14 +280,14 @@ Module DataBootstrap
 
             Dim useWordTable As Boolean = False
             Call AppState.AdvanceProgressBar()
-            ' The word table is used only when elr(7) is not 3, elt is below 7 and the corpus is
+            ' The word table is used only when elr(7) is not 3, LanguageId is below 7 and the corpus is
             ' under 30,000,000 bytes. Otherwise ProbePath keeps the replacement query and the
             ' adapter below is never filled.
-            If AppState.elr(7) <> 3 And AppState.elt < 7 And sizeClass <> StringTable2.awk(857758457) Then
+            If AppState.elr(7) <> 3 And AppState.LanguageId < 7 And sizeClass <> StringTable2.awk(857758457) Then
                 useWordTable = True
                 AppState.eno = 2
                 Call AppState.CheckLengthLimit(AppState.eno)
-                Select Case AppState.elt
+                Select Case AppState.LanguageId
                     Case 1
                         AppState.ProbePath = StringTable2.awk(857756000)
                     Case 2
@@ -306,7 +306,7 @@ Module DataBootstrap
             Dim wordTable As New DataTable
             If useWordTable Then Call wordAdapter.Fill(wordTable)
 
-            Dim outputPath As String = AppState.elw & StringTable2.awk(858523328)
+            Dim outputPath As String = AppState.CurrentFolder & StringTable2.awk(858523328)
             Call AppState.ers(outputPath)
 
             ' Normalization of some chars
@@ -363,7 +363,7 @@ Module DataBootstrap
                 ' number of chunks
                 Dim chunkCount As Short
                 ' SplitFile sets chunkCount through its argument; chunks are numbered from 1.
-                Call SplitFile(corpusPath, AppState.elw, chunkSize, chunkCount)
+                Call SplitFile(corpusPath, AppState.CurrentFolder, chunkSize, chunkCount)
 
                 ' names of temporary files
                 Dim tempFiles(chunkCount) As String
@@ -409,11 +409,11 @@ Module DataBootstrap
                     End Try
 
                     ' write temporary file 
-                    tempFiles(chunk) = AppState.elw & StringTable2.awk(857756420) & Format(chunk, StringTable2.awk(858265709))
-                    Dim tempPath As String = AppState.elw & StringTable2.awk(857756420) & Format(chunk, StringTable2.awk(858265709))
+                    tempFiles(chunk) = AppState.CurrentFolder & StringTable2.awk(857756420) & Format(chunk, StringTable2.awk(858265709))
+                    Dim tempPath As String = AppState.CurrentFolder & StringTable2.awk(857756420) & Format(chunk, StringTable2.awk(858265709))
                     Call AppState.ers(tempPath)
 
-                    System.IO.File.WriteAllText(AppState.elw & StringTable2.awk(857756420) & Format(chunk, StringTable2.awk(858265709)), text)
+                    System.IO.File.WriteAllText(AppState.CurrentFolder & StringTable2.awk(857756420) & Format(chunk, StringTable2.awk(858265709)), text)
 
                 Next
 
@@ -437,9 +437,9 @@ Module DataBootstrap
             ' already written its output.
             If sizeClass = StringTable2.awk(857758236) Then
                 ' write  file 
-                Dim resultPath As String = AppState.elw & StringTable2.awk(858523328)
+                Dim resultPath As String = AppState.CurrentFolder & StringTable2.awk(858523328)
                 Call AppState.ers(resultPath)
-                System.IO.File.WriteAllText(AppState.elw & StringTable2.awk(858523328), text)
+                System.IO.File.WriteAllText(AppState.CurrentFolder & StringTable2.awk(858523328), text)
             End If
         Else
             MsgBox(StringTable2.awk(857756443))

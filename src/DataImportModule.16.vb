@@ -40,9 +40,9 @@ Partial Module DataImportModule
         ' Str puts a leading space before non-negative numbers, e.g. Str(120) is " 120".
         AppState.ekz(5) = Str(nw)
         AppState.ekz(6) = Str(restlaf)
-        ' Without epd no settings dialog is shown. ela, which becomes the topic count below, is
+        ' Without AdvancedMode no settings dialog is shown. ela, which becomes the topic count below, is
         ' 10, or 20 when erj is set.
-        If AppState.epd = False Then
+        If AppState.AdvancedMode = False Then
             AppState.elm = 0
             AppState.ela = 10
             If AppState.erj = True Then AppState.ela = 20
@@ -595,7 +595,7 @@ Partial Module DataImportModule
         AppState.ero(AppState.ProbePath, AppState.ProbeLength)
         Dim inCount As Integer = 0
         Dim modeNo As Integer
-        ' Below 10000 the modeNo 3 count is checked. With erj False and epd True, a count of 1 or
+        ' Below 10000 the modeNo 3 count is checked. With erj False and AdvancedMode True, a count of 1 or
         ' more asks before continuing. Any answer but Yes cancels with the same cleanup as a
         ' cancel from the settings dialog.
         If AppState.ProbeLength < 10000 Then
@@ -610,7 +610,7 @@ Partial Module DataImportModule
             AppState.err(AppState.ProbePath, AppState.ProbeLength)
             inCount = CInt(AppState.ProbeLength)
             If AppState.erj = False Then
-                If AppState.epd = True Then
+                If AppState.AdvancedMode = True Then
                     If inCount >= 1 Then
                         answer = CShort(MsgBox(StringTable2.awk(858464935) & Str(inCount) & StringTable2.awk(858378138) & Str(yy1) & StringTable2.awk(858447982) & _
                             AppState.Messages(1427) & StringTable2.awk(858402043) & AppState.Messages(276) & AppState.Messages(1429) & StringTable2.awk(857860381) & _

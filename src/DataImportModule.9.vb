@@ -79,10 +79,10 @@ Partial Module DataImportModule
                 End If
             End If
             AppState.elr(15) = 2
-            AppState.eky = False
-            ' Without epd the options dialog is skipped and these defaults are used instead: ela
+            AppState.DialogsEnabled = False
+            ' Without AdvancedMode the options dialog is skipped and these defaults are used instead: ela
             ' 10 and ReadMode 2. The same block appears in the second branch, so keep both equal.
-            If Not AppState.epd Then
+            If Not AppState.AdvancedMode Then
                 AppState.elr(7) = 0
                 AppState.ekz(13) = ""
                 AppState.epc = False
@@ -96,7 +96,7 @@ Partial Module DataImportModule
             Else
                 optionsDlg = New AnalysisForm
                 optionsDlg.ShowDialog()
-                AppState.eky = False
+                AppState.DialogsEnabled = False
             End If
             ' ValidationCode 99 triggers the import. It is set to 2 before ImportCsvFile, and if
             ' it reads 99 again afterwards, ReadMode 3 is set and nothing further runs in this
@@ -161,7 +161,7 @@ Partial Module DataImportModule
                         AppState.erv(AppState.ProbePath)
                         AppState.emu = 8
                         AppState.ValidationCode = 99
-                        AppState.emr = AppState.eli
+                        AppState.emr = AppState.ClusterCount
                         AppState.elr(13) = 3
                         AppState.erw(StringTable2.awk(858380373))
                         AppState.ProbePath = StringTable2.awk(858540028)
@@ -174,11 +174,11 @@ Partial Module DataImportModule
                         ' applies to every CShort in this method; the CInt conversions fail only
                         ' past the Int32 range.
                         AppState.emr = CShort(AppState.ProbeLength)
-                        ' eli takes the new value before the renumbering, so the later steps that
-                        ' embed eli use the current count. When the two values already match,
+                        ' ClusterCount takes the new value before the renumbering, so the later steps that
+                        ' embed ClusterCount use the current count. When the two values already match,
                         ' nothing is rewritten.
-                        If AppState.emr <> AppState.eli Then
-                            AppState.eli = AppState.emr
+                        If AppState.emr <> AppState.ClusterCount Then
+                            AppState.ClusterCount = AppState.emr
                             AppState.ProbePath = StringTable2.awk(858666668)
                             numberTable = AppState.glf(AppState.ProbePath)
                             For i = 0 To numberTable.Rows.Count - 1
@@ -206,19 +206,19 @@ Partial Module DataImportModule
                         End If
                         AppState.ekp = StringTable2.awk(858382138)
                         If Not AppState.gle(AppState.ekp) Then
-                            ' Trim(Str(eli)) embeds the count without the leading space that Str
+                            ' Trim(Str(ClusterCount)) embeds the count without the leading space that Str
                             ' adds, so 42 gives "42", not " 42".
-                            AppState.ProbePath = StringTable2.awk(858539525) & Trim(Str(AppState.eli)) & StringTable2.awk(858539660)
+                            AppState.ProbePath = StringTable2.awk(858539525) & Trim(Str(AppState.ClusterCount)) & StringTable2.awk(858539660)
                             AppState.erv(AppState.ProbePath)
                         End If
                         AppState.ProbePath = StringTable2.awk(858685864)
                         AppState.ProbeLength = 0
                         AppState.erq(AppState.ProbePath, AppState.ProbeLength)
                         AppState.emr = CShort(AppState.ProbeLength)
-                        AppState.eli = AppState.emr
+                        AppState.ClusterCount = AppState.emr
                         AppState.ekp = StringTable2.awk(858392515)
                         If Not AppState.gle(AppState.ekp) Then
-                            AppState.ProbePath = StringTable2.awk(858676073) & Trim(Str(AppState.eli)) & StringTable2.awk(858676017)
+                            AppState.ProbePath = StringTable2.awk(858676073) & Trim(Str(AppState.ClusterCount)) & StringTable2.awk(858676017)
                             AppState.erv(AppState.ProbePath)
                         End If
                         AppState.erw(StringTable2.awk(858435081))
@@ -343,7 +343,7 @@ Partial Module DataImportModule
             AppState.ProbeLength = 0
             AppState.err(AppState.ProbePath, AppState.ProbeLength)
             itemCount = AppState.ProbeLength
-            If Not AppState.epd Then
+            If Not AppState.AdvancedMode Then
                 AppState.ekz(1) = ""
             Else
                 ' The choice is offered only when the file probe succeeded, more than one item was
@@ -430,8 +430,8 @@ Partial Module DataImportModule
                 AppState.ExportTableToFile(newColumnsTable, columnsName)
             End If
             If directMode <> 1 Then
-                AppState.eky = False
-                If Not AppState.epd Then
+                AppState.DialogsEnabled = False
+                If Not AppState.AdvancedMode Then
                     AppState.elr(7) = 0
                     AppState.ekz(13) = ""
                     AppState.epc = False
@@ -445,7 +445,7 @@ Partial Module DataImportModule
                 Else
                     optionsDlg2 = New AnalysisForm
                     optionsDlg2.ShowDialog()
-                    AppState.eky = False
+                    AppState.DialogsEnabled = False
                     ' Either value ends the pass right after the options dialog, clearing ela and
                     ' elr(15) as the first branch does.
                     If AppState.ReadMode = 3 Or AppState.ReadMode = 1532 Then

@@ -414,7 +414,7 @@ Friend NotInheritable Class HostForms
     End Property
 
     ' MainForm.4's name for MainForm4 in its eng mode: RunUpdateCheck needs the table 858405888
-    ' that MainForm4 rebuilds there from 858405910 or 858406122, as its own choice (elz) picks.
+    ' that MainForm4 rebuilds there from 858405910 or 858406122, as its own choice (LemmiNormalized) picks.
     Friend ReadOnly Property InfoBoxForm As MainForm4
         Get
             Return My.Forms.MainForm4

@@ -296,12 +296,12 @@ Partial Public Class FormTabCharts
     Private Sub HandleCustomMenu(ByVal sender As Object, ByVal e As Gigasoft.ProEssentials.EventArg.CustomMenuEventArgs) Handles Pesgo1.PeCustomMenu
 
         ' Acts only on menu 0, and only while the first two characters of the Pesgo title differ
-        ' from the given string. Submenu 1 sets elz True and every other entry sets it False, then
+        ' from the given string. Submenu 1 sets LemmiNormalized True and every other entry sets it False, then
         ' BuildChart2 redraws.
         If e.MenuIndex = 0 And Strings.Left(GetPesgoControl().PeString.MainTitle, 2) <> awk(858444820) Then 'EXTRA MENU
             Select Case e.SubmenuIndex
-                Case 1 : elz = True : BuildChart2()
-                Case Else : elz = False : BuildChart2()
+                Case 1 : LemmiNormalized = True : BuildChart2()
+                Case Else : LemmiNormalized = False : BuildChart2()
             End Select
         End If
 

@@ -160,7 +160,7 @@ Partial Public Class FormTabCharts
             ' This replaces the blue foreground set above, so black is what shows.
             .PeColor.GraphForeground = Color.FromArgb(255, 0, 0, 0)  '' nero
             .PeUserInterface.HotSpot.GraphAnnotation = True
-            If AppState.elz Then
+            If AppState.LemmiNormalized Then
                 .PePlot.Allow.Bubble = True
                 .PePlot.Method = CType(7, SGraphPlottingMethod)
             Else

@@ -195,7 +195,7 @@ Partial Public Class FormTabTables
         If AppState.ekz(5) = StringLookup.awk(858380334) Then
 
             ' CDbl throws on non-numeric combo text, unlike the Val calls elsewhere in this form.
-            AppState.ProbePath = StringLookup.awk(858376944) & Trim(Str(AppState.eli)) & StringLookup.awk(858685613) & Trim(Str(AppState.eli)) & StringLookup.awk(858682785) & Trim(Str(AppState.eli)) & StringLookup.awk(858685590) & Trim(Str(AppState.eli)) & StringLookup.awk(858612987) & Trim(Str(AppState.eli)) & StringLookup.awk(858374746) & Trim(Str(CDbl(Combo1.Text))) & StringLookup.awk(858440087)
+            AppState.ProbePath = StringLookup.awk(858376944) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858685613) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858682785) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858685590) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858612987) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858374746) & Trim(Str(CDbl(Combo1.Text))) & StringLookup.awk(858440087)
             AppState.ProbeLength = 0
             AppState.erp(AppState.ProbePath, AppState.ProbeLength)
             Array2 = AppState.ProbeLength
@@ -208,7 +208,7 @@ Partial Public Class FormTabTables
             AppState.ProbeLength = 0
             AppState.erq(AppState.ProbePath, AppState.ProbeLength)
             Array3 = AppState.ProbeLength
-            AppState.ProbePath = StringLookup.awk(858700436) & Trim(Str(AppState.eli)) & StringLookup.awk(858612899) & Trim(Str(AppState.eli)) & StringLookup.awk(858682785) & Trim(Str(AppState.eli)) & StringLookup.awk(858682814) & Trim(Str(AppState.eli)) & StringLookup.awk(858612912) & Trim(Str(AppState.eli)) & StringLookup.awk(858374746) & CDbl(Combo1.Text) & String.Empty
+            AppState.ProbePath = StringLookup.awk(858700436) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858612899) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858682785) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858682814) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858612912) & Trim(Str(AppState.ClusterCount)) & StringLookup.awk(858374746) & CDbl(Combo1.Text) & String.Empty
             AppState.ProbeLength = 0
             AppState.erp(AppState.ProbePath, AppState.ProbeLength)
             Array2 = AppState.ProbeLength

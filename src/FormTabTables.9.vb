@@ -159,10 +159,10 @@ Partial Public Class FormTabTables
 
                     Dim RowClasse As DataRow
                     Dim EtichettaClasse As String
-                    ' One row is added per class from 1 to eli. When eli is 0, the table stays
+                    ' One row is added per class from 1 to ClusterCount. When ClusterCount is 0, the table stays
                     ' empty. Numbers below 10 get a prefix so one-digit and two-digit class
                     ' numbers are built alike; for example, 3 gets the prefix and 12 does not.
-                    For _rowIndex = 1 To AppState.eli
+                    For _rowIndex = 1 To AppState.ClusterCount
                         RowClasse = TabellaClassi.NewRow
                         If _rowIndex < 10 Then
                             Suffisso = StringLookup.awk(858418117) + Format(Trim(Str(_rowIndex)))
@@ -192,7 +192,7 @@ Partial Public Class FormTabTables
                     ' When fewer entries are counted than there are classes, the class table is
                     ' rebuilt from a second source. It is then stored under the same name,
                     ' replacing the first one.
-                    If NumClassi < AppState.eli Then
+                    If NumClassi < AppState.ClusterCount Then
                         AppState.erw(StringLookup.awk(858492177))
                         AppState.ProbePath = StringLookup.awk(858681383)
                         Call AppState.erv(AppState.ProbePath)
@@ -203,7 +203,7 @@ Partial Public Class FormTabTables
 
                         Dim RowClasse2 As DataRow
                         Dim EtichettaClasse2 As String
-                        For _rowIndex = 1 To AppState.eli
+                        For _rowIndex = 1 To AppState.ClusterCount
                             RowClasse2 = TabellaClassi2.NewRow
                             If _rowIndex < 10 Then
                                 Suffisso = StringLookup.awk(858418117) + Format(Trim(Str(_rowIndex)))
@@ -244,7 +244,7 @@ Partial Public Class FormTabTables
                 AppState.erq(AppState.ProbePath, AppState.ProbeLength)
                 NumParole = AppState.ProbeLength
 
-                AppState.ProbePath = StringLookup.awk(858682652) + Trim(Str(AppState.eli)) + StringLookup.awk(858682818) + Trim(Str(AppState.eli)) + StringLookup.awk(858682785) + Trim(Str(AppState.eli)) + StringLookup.awk(858682814) + Trim(Str(AppState.eli)) + ""
+                AppState.ProbePath = StringLookup.awk(858682652) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858682818) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858682785) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858682814) + Trim(Str(AppState.ClusterCount)) + ""
                 Dim TabellaCSV As System.Data.DataTable = AppState.glf(AppState.ProbePath)
                 NumLista = TabellaCSV.Rows.Count
 
@@ -347,9 +347,9 @@ Partial Public Class FormTabTables
                             Suffisso = Format(Trim(Str(_rowIndex)))
                         End If
 
-                        ' The query combines the padded suffix, eli twice, and the unpadded row
+                        ' The query combines the padded suffix, ClusterCount twice, and the unpadded row
                         ' number.
-                        AppState.ProbePath = StringLookup.awk(858688500) + Suffisso + StringLookup.awk(858688211) + Trim(Str(AppState.eli)) + StringLookup.awk(858688891) + Trim(Str(AppState.eli)) + StringLookup.awk(858374746) + Trim(Str(_rowIndex)) + StringLookup.awk(858688861)
+                        AppState.ProbePath = StringLookup.awk(858688500) + Suffisso + StringLookup.awk(858688211) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858688891) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858374746) + Trim(Str(_rowIndex)) + StringLookup.awk(858688861)
                         Dim TabellaCooc As System.Data.DataTable = AppState.glf(AppState.ProbePath)
                         NumRighe2 = TabellaCooc.Rows.Count
 
@@ -391,8 +391,8 @@ Partial Public Class FormTabTables
                     outputFile.WriteLine(StringLookup.awk(858479109))
                     outputFile.WriteLine(StringLookup.awk(858472173))
 
-                    ' This loop covers every class from 1 to eli, not just the selected number.
-                    For _rowIndex = 1 To AppState.eli
+                    ' This loop covers every class from 1 to ClusterCount, not just the selected number.
+                    For _rowIndex = 1 To AppState.ClusterCount
                         outputFile.WriteLine(StringLookup.awk(858472173))
                         outputFile.WriteLine(StringLookup.awk(858687901) + Str(_rowIndex) + StringLookup.awk(858395654))
                         outputFile.WriteLine(StringLookup.awk(858479573))
@@ -407,7 +407,7 @@ Partial Public Class FormTabTables
 
                         ' Classes below 3.84 get only their heading, with no documents.
                         If ValoreSoglia >= 3.84 Then
-                            AppState.ProbePath = StringLookup.awk(858689372) + Trim(Str(AppState.eli)) + StringLookup.awk(858689492) + Trim(Str(AppState.eli)) + StringLookup.awk(858374746) + Trim(Str(_rowIndex)) + StringLookup.awk(858689114)
+                            AppState.ProbePath = StringLookup.awk(858689372) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858689492) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858374746) + Trim(Str(_rowIndex)) + StringLookup.awk(858689114)
                             Dim TabellaDocumenti As System.Data.DataTable = AppState.glf(AppState.ProbePath)
 
                             For RigaDoc = 0 To TabellaDocumenti.Rows.Count - 1
@@ -546,8 +546,8 @@ Partial Public Class FormTabTables
 
             IndiceTesto = AppState.ProfileName
             Dim myFileName1 As String = AppState.ProfileName
-            ' Here the file name uses eli, the class count, rather than the selected number.
-            nFileTesto = myFileName1 + StringLookup.awk(858617497) + Trim(Str(AppState.eli)) + StringLookup.awk(858478742)
+            ' Here the file name uses ClusterCount, the class count, rather than the selected number.
+            nFileTesto = myFileName1 + StringLookup.awk(858617497) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858478742)
             MyString = nFileTesto + StringLookup.awk(858471576)
 
             Dim saveFileDialog1 As New SaveFileDialog()
@@ -628,7 +628,7 @@ Partial Public Class FormTabTables
 
                     Dim RowClasse As DataRow
                     Dim EtichettaClasse As String
-                    For _rowIndex = 1 To AppState.eli
+                    For _rowIndex = 1 To AppState.ClusterCount
                         RowClasse = TabellaClassi.NewRow
                         If _rowIndex < 10 Then
                             Suffisso = StringLookup.awk(858418117) + Format(Trim(Str(_rowIndex)))
@@ -651,7 +651,7 @@ Partial Public Class FormTabTables
                     AppState.erq(AppState.ProbePath, AppState.ProbeLength)
                     NumClassi = AppState.ProbeLength
 
-                    If NumClassi < AppState.eli Then
+                    If NumClassi < AppState.ClusterCount Then
                         AppState.erw(StringLookup.awk(858380373))
                         AppState.ProbePath = StringLookup.awk(858685716)
                         Call AppState.erv(AppState.ProbePath)
@@ -662,7 +662,7 @@ Partial Public Class FormTabTables
 
                         Dim RowClasse2 As DataRow
                         Dim EtichettaClasse2 As String
-                        For _rowIndex = 1 To AppState.eli
+                        For _rowIndex = 1 To AppState.ClusterCount
                             RowClasse2 = TabellaClassi2.NewRow
                             If _rowIndex < 10 Then
                                 Suffisso = StringLookup.awk(858418117) + Format(Trim(Str(_rowIndex)))
@@ -701,7 +701,7 @@ Partial Public Class FormTabTables
                 AppState.erq(AppState.ProbePath, AppState.ProbeLength)
                 NumParole = AppState.ProbeLength
 
-                AppState.ProbePath = StringLookup.awk(858376944) + Trim(Str(AppState.eli)) + StringLookup.awk(858685613) + Trim(Str(AppState.eli)) + StringLookup.awk(858682785) + Trim(Str(AppState.eli)) + StringLookup.awk(858685590) + Trim(Str(AppState.eli)) + ""
+                AppState.ProbePath = StringLookup.awk(858376944) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858685613) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858682785) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858685590) + Trim(Str(AppState.ClusterCount)) + ""
                 Dim TabellaCSV As System.Data.DataTable = AppState.glf(AppState.ProbePath)
                 NumLista = TabellaCSV.Rows.Count
 
@@ -796,9 +796,9 @@ Partial Public Class FormTabTables
                         Suffisso = Format(Trim(Str(_rowIndex)))
                     End If
 
-                    ' The query combines the padded suffix, eli twice, and the unpadded row
+                    ' The query combines the padded suffix, ClusterCount twice, and the unpadded row
                     ' number, as in the first branch.
-                    AppState.ProbePath = StringLookup.awk(858686777) + Suffisso + StringLookup.awk(858686489) + Trim(Str(AppState.eli)) + StringLookup.awk(858686599) + Trim(Str(AppState.eli)) + StringLookup.awk(858374746) + Trim(Str(_rowIndex)) + StringLookup.awk(858688861)
+                    AppState.ProbePath = StringLookup.awk(858686777) + Suffisso + StringLookup.awk(858686489) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858686599) + Trim(Str(AppState.ClusterCount)) + StringLookup.awk(858374746) + Trim(Str(_rowIndex)) + StringLookup.awk(858688861)
                     Dim TabellaCooc As System.Data.DataTable = AppState.glf(AppState.ProbePath)
                     NumRighe2 = TabellaCooc.Rows.Count
 

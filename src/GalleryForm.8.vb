@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class GalleryForm
         Dim bubbleForm As GalleFen.Form3Dbubble
         ' At least three periods are needed so that a from period, a to period and the period
         ' after it can all exist.
-        If AppState.emq < 3 Then
+        If AppState.DimensionCount < 3 Then
             MsgBox(" ! ")
             Exit Sub
         End If
@@ -17,12 +17,12 @@ Partial Friend NotInheritable Class GalleryForm
             Exit Sub
         End If
         ' The to period cannot be the last one, because the query also reads the period after it.
-        If Val(Trim(MarkerComboBox.Text)) = AppState.emq Then
-            MsgBox(StringTable2.awk(858416595) + Str(AppState.emq))
+        If Val(Trim(MarkerComboBox.Text)) = AppState.DimensionCount Then
+            MsgBox(StringTable2.awk(858416595) + Str(AppState.DimensionCount))
             Exit Sub
         End If
 
-        MaxValue = AppState.emq
+        MaxValue = AppState.DimensionCount
         If Val(Trim(LegendComboBox.Text)) < 1.0 Or Val(Trim(LegendComboBox.Text)) > MaxValue Then
             MsgBox(AppState.Messages(835))
             LegendComboBox.Focus()
@@ -50,29 +50,29 @@ Partial Friend NotInheritable Class GalleryForm
         End If
         '
         Dim periodTable As DataTable = AppState.glf(AppState.ProbePath)
-        ' erb is zero-based, with one slot per row. The eqw, eqx, eqv and eqy arrays get Count + 1
+        ' erb is zero-based, with one slot per row. The BubbleX, BubbleY, BubbleLabels and BubbleZ arrays get Count + 1
         ' slots because the loop below fills indices 1 to Count and leaves slot 0 unused. If the
-        ' table is empty, eqz gets no slots.
+        ' table is empty, BubbleSizes gets no slots.
         ReDim AppState.erb(periodTable.Rows.Count - 1)
 
         Dim Num_of_Period As Integer = periodTable.Rows.Count
-        ReDim AppState.eqw(Num_of_Period)
-        ReDim AppState.eqx(Num_of_Period)
-        ReDim AppState.eqv(Num_of_Period)
-        ReDim AppState.eqy(Num_of_Period)
-        ReDim AppState.eqz(Num_of_Period - 1)
+        ReDim AppState.BubbleX(Num_of_Period)
+        ReDim AppState.BubbleY(Num_of_Period)
+        ReDim AppState.BubbleLabels(Num_of_Period)
+        ReDim AppState.BubbleZ(Num_of_Period)
+        ReDim AppState.BubbleSizes(Num_of_Period - 1)
         '
         For CurrentIndex = 1 To periodTable.Rows.Count
-            AppState.eqw(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(Trim(Str(fromPeriod)))
-            AppState.eqx(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(Trim(Str(toPeriod)))
-            AppState.eqy(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(Trim(Str(nextPeriod)))
-            AppState.eqv(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(0)
+            AppState.BubbleX(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(Trim(Str(fromPeriod)))
+            AppState.BubbleY(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(Trim(Str(toPeriod)))
+            AppState.BubbleZ(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(Trim(Str(nextPeriod)))
+            AppState.BubbleLabels(CurrentIndex) = periodTable.Rows(CurrentIndex - 1).Item(0)
 
             ' Zero frequencies become 0.001 so that no coordinate passed to the chart is exactly
             ' zero.
-            If AppState.eqw(CurrentIndex) = 0 Then AppState.eqw(CurrentIndex) = 0.001
-            If AppState.eqx(CurrentIndex) = 0 Then AppState.eqx(CurrentIndex) = 0.001
-            If AppState.eqy(CurrentIndex) = 0 Then AppState.eqy(CurrentIndex) = 0.001
+            If AppState.BubbleX(CurrentIndex) = 0 Then AppState.BubbleX(CurrentIndex) = 0.001
+            If AppState.BubbleY(CurrentIndex) = 0 Then AppState.BubbleY(CurrentIndex) = 0.001
+            If AppState.BubbleZ(CurrentIndex) = 0 Then AppState.BubbleZ(CurrentIndex) = 0.001
         Next
 
         If AppState.eny = False Then
@@ -97,12 +97,12 @@ Partial Friend NotInheritable Class GalleryForm
         End If
         AppState.erv(AppState.ProbePath)
 
-        ' eqz has one slot per period-table row. LinkTable must not hold more rows than that, or
+        ' BubbleSizes has one slot per period-table row. LinkTable must not hold more rows than that, or
         ' the loop below runs past the end of the array.
         AppState.ProbePath = "Select * from LinkTable Order by RowNr asc"
         Dim linkTable As DataTable = AppState.glf(AppState.ProbePath)
         For CurrentIndex = 0 To linkTable.Rows.Count - 1
-            AppState.eqz(CurrentIndex) = linkTable.Rows(CurrentIndex)(1)
+            AppState.BubbleSizes(CurrentIndex) = linkTable.Rows(CurrentIndex)(1)
         Next
 
         Dim aw As String = "Stop Progress Bar"
@@ -110,11 +110,11 @@ Partial Friend NotInheritable Class GalleryForm
         '
         AppState.emu = AppState.emu
         If AppState.emu = 13 Then
-            AppState.erc = AppState.Messages(1151) + StringTable2.awk(858417079)
+            AppState.ChartTitle = AppState.Messages(1151) + StringTable2.awk(858417079)
         Else
-            AppState.erc = AppState.Messages(1151) + StringTable2.awk(858417031) + AppState.ekz(11)
+            AppState.ChartTitle = AppState.Messages(1151) + StringTable2.awk(858417031) + AppState.ekz(11)
         End If
-        AppState.erd = StringTable2.awk(858403443) + Str(fromPeriod) + StringTable2.awk(858403395) + Str(toPeriod) + StringTable2.awk(858414226) + Str(nextPeriod)
+        AppState.ChartSubtitle = StringTable2.awk(858403443) + Str(fromPeriod) + StringTable2.awk(858403395) + Str(toPeriod) + StringTable2.awk(858414226) + Str(nextPeriod)
         AppState.ekz(20) = StringTable2.awk(858395886)
         ' These shared values are set before the modal ShowDialog. Everything after it runs only
         ' once the chart window is closed.
@@ -130,28 +130,28 @@ Partial Friend NotInheritable Class GalleryForm
 
         ' The shared arrays and chart settings are cleared after the dialog returns, so the next
         ' chart does not start from stale data.
-        ReDim AppState.eqv(0)
-        ReDim AppState.eqw(0)
-        ReDim AppState.eqx(0)
-        ReDim AppState.eqy(0)
-        ReDim AppState.eqz(0)
+        ReDim AppState.BubbleLabels(0)
+        ReDim AppState.BubbleX(0)
+        ReDim AppState.BubbleY(0)
+        ReDim AppState.BubbleZ(0)
+        ReDim AppState.BubbleSizes(0)
         ReDim AppState.erb(0)
         AppState.era = 0
-        AppState.erc = Nothing
-        AppState.erd = Nothing
+        AppState.ChartTitle = Nothing
+        AppState.ChartSubtitle = Nothing
         AppState.ReadMode = 0
         AppState.ekz(20) = String.Empty
     End Sub
     '
     Public Sub LoadAndShowChart()
-        MaxValue = AppState.emq
+        MaxValue = AppState.DimensionCount
         Dim bubbleForm As GalleFen.Form3Dbubble
 
         ' Unlike ShowBubbleChart, these first two checks exit without any message.
         If Val(Trim(LegendComboBox.Text)) >= Val(Trim(MarkerComboBox.Text)) Then
             Exit Sub
         End If
-        If Val(Trim(MarkerComboBox.Text)) = AppState.emq Then
+        If Val(Trim(MarkerComboBox.Text)) = AppState.DimensionCount Then
             Exit Sub
         End If
         '
@@ -207,28 +207,28 @@ Partial Friend NotInheritable Class GalleryForm
         End If
 
         Dim Num_of_Period As Integer = wordTable.Rows.Count
-        ReDim AppState.eqw(Num_of_Period)
-        ReDim AppState.eqx(Num_of_Period)
-        ReDim AppState.eqv(Num_of_Period)
-        ReDim AppState.eqy(Num_of_Period)
-        ReDim AppState.eqz(Num_of_Period - 1)
+        ReDim AppState.BubbleX(Num_of_Period)
+        ReDim AppState.BubbleY(Num_of_Period)
+        ReDim AppState.BubbleLabels(Num_of_Period)
+        ReDim AppState.BubbleZ(Num_of_Period)
+        ReDim AppState.BubbleSizes(Num_of_Period - 1)
         ReDim AppState.erb(0)
 
-        ' Column 0 holds the label that goes to eqv, so each period sits one column to the right
+        ' Column 0 holds the label that goes to BubbleLabels, so each period sits one column to the right
         ' of its number. For example, from 2 and to 4 read columns 3, 5 and 6.
         Dim fromColumn As Short = 1.0 + Val(Trim(LegendComboBox.Text))
         Dim toColumn As Short = 1.0 + Val(Trim(MarkerComboBox.Text))
         Dim nextColumn As Short = 2.0 + Val(Trim(MarkerComboBox.Text))
         '
         For CurrentIndex = 1 To wordTable.Rows.Count
-            AppState.eqw(CurrentIndex) = wordTable.Rows(CurrentIndex - 1)(fromColumn)
-            AppState.eqx(CurrentIndex) = wordTable.Rows(CurrentIndex - 1)(toColumn)
-            AppState.eqy(CurrentIndex) = wordTable.Rows(CurrentIndex - 1)(nextColumn)
-            AppState.eqv(CurrentIndex) = wordTable.Rows(CurrentIndex - 1)(0)
+            AppState.BubbleX(CurrentIndex) = wordTable.Rows(CurrentIndex - 1)(fromColumn)
+            AppState.BubbleY(CurrentIndex) = wordTable.Rows(CurrentIndex - 1)(toColumn)
+            AppState.BubbleZ(CurrentIndex) = wordTable.Rows(CurrentIndex - 1)(nextColumn)
+            AppState.BubbleLabels(CurrentIndex) = wordTable.Rows(CurrentIndex - 1)(0)
             '
-            If AppState.eqw(CurrentIndex) = 0 Then AppState.eqw(CurrentIndex) = 0.001
-            If AppState.eqx(CurrentIndex) = 0 Then AppState.eqx(CurrentIndex) = 0.001
-            If AppState.eqy(CurrentIndex) = 0 Then AppState.eqy(CurrentIndex) = 0.001
+            If AppState.BubbleX(CurrentIndex) = 0 Then AppState.BubbleX(CurrentIndex) = 0.001
+            If AppState.BubbleY(CurrentIndex) = 0 Then AppState.BubbleY(CurrentIndex) = 0.001
+            If AppState.BubbleZ(CurrentIndex) = 0 Then AppState.BubbleZ(CurrentIndex) = 0.001
         Next
         '
         PointCount = CurrentIndex - 1
@@ -256,7 +256,7 @@ Partial Friend NotInheritable Class GalleryForm
             End If
         End If
         Dim docTable As DataTable = AppState.glf(AppState.ProbePath)
-        ' At least three rows are required. The rows are read into eqz, which has one slot per row
+        ' At least three rows are required. The rows are read into BubbleSizes, which has one slot per row
         ' of wordTable, so this table must not have more rows than wordTable.
         If docTable.Rows.Count < 3 Then
             MsgBox(StringTable2.awk(858422560))
@@ -266,17 +266,17 @@ Partial Friend NotInheritable Class GalleryForm
         ' reads row numbers
         '
         For CurrentIndex = 0 To docTable.Rows.Count - 1
-            AppState.eqz(CurrentIndex) = docTable.Rows(CurrentIndex)(2)
+            AppState.BubbleSizes(CurrentIndex) = docTable.Rows(CurrentIndex)(2)
         Next
 
         If AppState.emu = 13 Then
-            AppState.erc = AppState.Messages(1151) + StringTable2.awk(858321755)
+            AppState.ChartTitle = AppState.Messages(1151) + StringTable2.awk(858321755)
         Else
-            AppState.erc = AppState.Messages(1151) + StringTable2.awk(858448810) + AppState.ekz(11)
+            AppState.ChartTitle = AppState.Messages(1151) + StringTable2.awk(858448810) + AppState.ekz(11)
         End If
         ' Subtracting 1 turns the column numbers back into period numbers. For example, columns 3,
         ' 5 and 6 show as 2, 4 and 5.
-        AppState.erd = StringTable2.awk(858403443) + Str(fromColumn - 1) + StringTable2.awk(858403395) + Str(toColumn - 1) + StringTable2.awk(858414226) + Str(nextColumn - 1)
+        AppState.ChartSubtitle = StringTable2.awk(858403443) + Str(fromColumn - 1) + StringTable2.awk(858403395) + Str(toColumn - 1) + StringTable2.awk(858414226) + Str(nextColumn - 1)
         AppState.era = 1
         ' ere is False here but True in ShowBubbleChart. This path also leaves SecondaryChart
         ' untouched.
@@ -285,14 +285,14 @@ Partial Friend NotInheritable Class GalleryForm
         bubbleForm.ShowDialog()
         bubbleForm.Dispose()
 
-        ReDim AppState.eqv(0)
-        ReDim AppState.eqw(0)
-        ReDim AppState.eqx(0)
-        ReDim AppState.eqy(0)
-        ReDim AppState.eqz(0)
+        ReDim AppState.BubbleLabels(0)
+        ReDim AppState.BubbleX(0)
+        ReDim AppState.BubbleY(0)
+        ReDim AppState.BubbleZ(0)
+        ReDim AppState.BubbleSizes(0)
         AppState.era = 0
-        AppState.erc = Nothing
-        AppState.erd = Nothing
+        AppState.ChartTitle = Nothing
+        AppState.ChartSubtitle = Nothing
         AppState.ReadMode = 0
         ReDim AppState.erb(0)
     End Sub

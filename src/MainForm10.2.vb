@@ -131,17 +131,17 @@ Partial Friend NotInheritable Class MainForm10
     Private Sub HandleActionClick(ByVal sender As Object, _
                         ByVal e As System.EventArgs) Handles CategoryCombo.SelectionChangeCommitted
 
-        ' When eky is False the click does nothing, and the cursor is left unchanged.
-        If cv.eky = False Then Return
+        ' When DialogsEnabled is False the click does nothing, and the cursor is left unchanged.
+        If cv.DialogsEnabled = False Then Return
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
         If cv.emn = 3 And CategoryCombo.Text = UCase(_labels(11)) Then
             If cv.gle(w.awk(858426018)) = False Then Call ScaleAmounts()
 
-            ' ekz(12) and eli are changed only while the modal chart form is open. They are
+            ' ekz(12) and ClusterCount are changed only while the modal chart form is open. They are
             ' restored once ShowDialog returns.
             Dim savedEntry As String = cv.ekz(12)
-            Dim savedCount As Integer = cv.eli
+            Dim savedCount As Integer = cv.ClusterCount
 
             ' avvia modulo per grafici di occorrenze:
             cv.ekz(12) = w.awk(858426035)
@@ -149,9 +149,9 @@ Partial Friend NotInheritable Class MainForm10
             cv.ProbeLength = 0
             cv.erq(cv.ProbePath, cv.ProbeLength)
             ' CShort raises an overflow error when the length is above 32767.
-            cv.eli = CShort(cv.ProbeLength)
+            cv.ClusterCount = CShort(cv.ProbeLength)
 
-            ' ProbeLength is reset once it has been copied into eli, so a later probe starts from
+            ' ProbeLength is reset once it has been copied into ClusterCount, so a later probe starts from
             ' zero.
             cv.ProbeLength = 0
             Dim chartsForm As FormTabCharts
@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class MainForm10
             chartsForm.ShowDialog()
 
             cv.ekz(12) = savedEntry
-            cv.eli = CShort(savedCount)
+            cv.ClusterCount = CShort(savedCount)
 
             ' This leaves the category on the entry that the next branch handles.
             Me.CategoryCombo.Text = cv.Messages(1309)
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class MainForm10
             cv.ekz(20) = String.Empty
             cv.ProbePath = w.awk(858426728)
             Dim dataTable As DataTable = cv.glf(cv.ProbePath)
-            cv.eli = CShort(dataTable.Rows.Count)
+            cv.ClusterCount = CShort(dataTable.Rows.Count)
             ' Each action sets its own elp code before opening OptionsDialog2: 335 here, 332 for
             ' reading and 333 for export.
             cv.elp = 335
@@ -178,19 +178,19 @@ Partial Friend NotInheritable Class MainForm10
             Dim optionsDialog As New OptionsDialog2
             optionsDialog.ShowDialog()
 
-            ' When the dialog leaves ReadMode at 3, the action ends with elp and eli cleared and
+            ' When the dialog leaves ReadMode at 3, the action ends with elp and ClusterCount cleared and
             ' nothing is built.
             If cv.ReadMode = 3 Then
                 cv.elp = 0
-                cv.eli = 0
+                cv.ClusterCount = 0
             ElseIf cv.ekz(19) <> String.Empty Then
                 RunSammonMapping()
                 Me.SpacerPanel.Visible = True
 
             Else
-                cv.eli = 0
+                cv.ClusterCount = 0
                 cv.elp = 0
-                cv.elz = True
+                cv.LemmiNormalized = True
                 cv.ekz(7) = w.awk(858395886)
                 BuildPlot()
                 Me.SpacerPanel.Visible = True
@@ -216,17 +216,17 @@ Partial Friend NotInheritable Class MainForm10
                 cv.ProbePath = w.awk(858426728)
                 Dim projectTable As DataTable = cv.glf(cv.ProbePath)
                 'STABILISCE IL PROGETTO AL QUALE CONSEGNARE: crea nuovo o aggiunta ad uno esistente:
-                cv.eli = CShort(projectTable.Rows.Count)
+                cv.ClusterCount = CShort(projectTable.Rows.Count)
                 cv.elp = 332
                 ' Recupera il nome del file di dati da cui prende la variabile selezionata:
                 Dim optionsDialog As New OptionsDialog2
                 optionsDialog.ShowDialog()
                 If cv.ReadMode = 3 Then
                     cv.elp = 0
-                    cv.eli = 0
+                    cv.ClusterCount = 0
                 Else
                     If cv.ekz(19) <> String.Empty Then
-                        cv.eli = 0
+                        cv.ClusterCount = 0
                         isNoBibl = False
                         cv.ProbePath = w.awk(858426636) & cv.ekz(19) & w.awk(858426831)
                         Dim biblioTable As DataTable = cv.glf(cv.ProbePath)
@@ -241,7 +241,7 @@ Partial Friend NotInheritable Class MainForm10
                         ' up this file name again.
                         cv.ekz(19) = String.Empty
                     Else
-                        cv.eli = 0
+                        cv.ClusterCount = 0
                         isNoBibl = True
                     End If
                     ReportBuilder.RebuildTables(isNoBibl)
@@ -261,17 +261,17 @@ Partial Friend NotInheritable Class MainForm10
             cv.ProbePath = w.awk(858426728)
             Dim projectTable As DataTable = cv.glf(cv.ProbePath)
             'STABILISCE IL PROGETTO AL QUALE CONSEGNARE: crea nuovo o aggiunta ad uno esistente:
-            cv.eli = CShort(projectTable.Rows.Count)
+            cv.ClusterCount = CShort(projectTable.Rows.Count)
             cv.elp = 333
             ' Recupera il nome del file di dati da cui prende la variabile selezionata:
             Dim optionsDialog As New OptionsDialog2
             optionsDialog.ShowDialog()
             If cv.ReadMode = 3 Then
                 cv.elp = 0
-                cv.eli = 0
+                cv.ClusterCount = 0
             Else
                 If cv.ekz(19) <> String.Empty Then
-                    cv.eli = 0
+                    cv.ClusterCount = 0
                     isNoBibl = False
                     cv.ProbePath = w.awk(858426636) & cv.ekz(19) & w.awk(858426831)
                     Dim biblioTable As DataTable = cv.glf(cv.ProbePath)
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class MainForm10
                     cv.elp = cv.elp - 1
                     cv.ekz(19) = String.Empty
                 Else
-                    cv.eli = 0
+                    cv.ClusterCount = 0
                     isNoBibl = True
                 End If
                 ReportBuilder.ExportReport(isNoBibl)
@@ -349,17 +349,17 @@ Partial Friend NotInheritable Class MainForm10
                     RenderChart()
                 Case UCase(w.awk(858425909))
                     cv.erw(w.awk(858426811))
-                    cv.ept = True
+                    cv.SortAscending = True
                     Call BuildGraph()
 
                 Case UCase(w.awk(858425867))
                     cv.erw(w.awk(858426811))
-                    cv.ept = True
+                    cv.SortAscending = True
                     Call ExportToFile()
 
                 Case _labels(15)
                     cv.erw(w.awk(858426811))
-                    cv.ept = False
+                    cv.SortAscending = False
                     Call BuildGraph()
 
                 Case cv.Messages(1309)
@@ -380,11 +380,11 @@ Partial Friend NotInheritable Class MainForm10
                         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
 
-                        ' erk records which of the two variants last ran. Picking the other
+                        ' UseMap records which of the two variants last ran. Picking the other
                         ' variant calls erw first. RunAnalysis runs only when gle reports False,
-                        ' and erk is updated just before it.
-                        If cv.erk Then cv.erw(w.awk(858426429))
-                        If cv.gle(w.awk(858426429)) = False Then cv.erk = False : ReportBuilder.RunAnalysis()
+                        ' and UseMap is updated just before it.
+                        If cv.UseMap Then cv.erw(w.awk(858426429))
+                        If cv.gle(w.awk(858426429)) = False Then cv.UseMap = False : ReportBuilder.RunAnalysis()
                         RefreshResultsGrid()
 
                         Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -405,9 +405,9 @@ Partial Friend NotInheritable Class MainForm10
 
                         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-                        ' This branch mirrors the one above with erk inverted.
-                        If Not cv.erk Then cv.erw(w.awk(858426429))
-                        If cv.gle(w.awk(858426429)) = False Then cv.erk = True : ReportBuilder.RunAnalysis()
+                        ' This branch mirrors the one above with UseMap inverted.
+                        If Not cv.UseMap Then cv.erw(w.awk(858426429))
+                        If cv.gle(w.awk(858426429)) = False Then cv.UseMap = True : ReportBuilder.RunAnalysis()
                         RefreshResultsGrid()
 
                         Cursor.Current = System.Windows.Forms.Cursors.Default

@@ -115,10 +115,10 @@ Partial Friend NotInheritable Class MainForm10
 
         mydata = AppState.glf(AppState.QueryText)
         TotalNumberOfDocuments = mydata.Rows.Count
-        ' Column 0 of mydata is not a category, so categories are columns 1 to eli and every loop
+        ' Column 0 of mydata is not a category, so categories are columns 1 to ClusterCount and every loop
         ' below runs from 1. CShort limits this to 32767 categories.
-        AppState.eli = CShort(mydata.Columns.Count - 1)
-        s = StringTable2.awk(858392175) & Trim(CStr(AppState.eli))
+        AppState.ClusterCount = CShort(mydata.Columns.Count - 1)
+        s = StringTable2.awk(858392175) & Trim(CStr(AppState.ClusterCount))
 
         AppState.ProbePath = StringTable2.awk(858484475)
         dtTotalNumberOfWordsOFaROW = AppState.glf(AppState.ProbePath)
@@ -150,22 +150,22 @@ Partial Friend NotInheritable Class MainForm10
 
         NumberOfTypes = CInt(AppState.ProbeLength)
         ' Arrays are sized by upper bound, so index 0 of Sum, matrix and the per-type arrays is
-        ' never used. Types run 1..NumberOfTypes and categories run 1..eli.
-        ReDim Sum(AppState.eli)
-        ReDim matrix(NumberOfTypes, AppState.eli)
+        ' never used. Types run 1..NumberOfTypes and categories run 1..ClusterCount.
+        ReDim Sum(AppState.ClusterCount)
+        ReDim matrix(NumberOfTypes, AppState.ClusterCount)
 
         AppState.ProbePath = StringTable2.awk(858484475)
         dtProfilesWeighted = AppState.glf(AppState.ProbePath)
 
-        ' Needs at least eli rows in dtProfilesWeighted. Row k-1 holds the total for category k in
+        ' Needs at least ClusterCount rows in dtProfilesWeighted. Row k-1 holds the total for category k in
         ' column 1.
-        For _rowIndex = 1 To AppState.eli
+        For _rowIndex = 1 To AppState.ClusterCount
             TotalNumberOfWordsOfARow = TotalNumberOfWordsOfARow + dtProfilesWeighted.Rows(_rowIndex - 1).Item(1)
         Next
 
         ' Sum(k) is category k's share of the grand total. For example, totals 30 and 10 give 0.75
         ' and 0.25.
-        For _rowIndex = 1 To AppState.eli
+        For _rowIndex = 1 To AppState.ClusterCount
             Sum(_rowIndex) = dtProfilesWeighted.Rows(_rowIndex - 1).Item(1) / TotalNumberOfWordsOfARow
         Next
 
@@ -173,7 +173,7 @@ Partial Friend NotInheritable Class MainForm10
         ' and 184 depend on that. Row k-1 of dtTotalNumberOfWordsOFaROW gives the divisor for
         ' column k; for example, 6 over 30 gives 0.2. Null cells stay null.
         For _rowIndex = 0 To TotalNumberOfDocuments - 1
-            For _columnIndex = 1 To AppState.eli
+            For _columnIndex = 1 To AppState.ClusterCount
                 If mydata.Rows(_rowIndex).Item(_columnIndex) Is DBNull.Value Then
                 Else
                     mydata.Rows(_rowIndex).Item(_columnIndex) = mydata.Rows(_rowIndex).Item(_columnIndex) / dtTotalNumberOfWordsOFaROW.Rows(_columnIndex - 1).Item(1)
@@ -188,7 +188,7 @@ Partial Friend NotInheritable Class MainForm10
         ' Every type row starts as the category shares. A type with no entry in dtMeanDataTable
         ' keeps exactly those values.
         For _rowIndex = 1 To NumberOfTypes
-            For ReplaceIndex = 1 To AppState.eli
+            For ReplaceIndex = 1 To AppState.ClusterCount
                 matrix(_rowIndex, ReplaceIndex) = Sum(ReplaceIndex)
             Next
         Next
@@ -198,7 +198,7 @@ Partial Friend NotInheritable Class MainForm10
         ' 0.0001 instead of zero, so one missing value shrinks the product but cannot zero it. For
         ' example, 0.25 × 0.2 × 0.0001 = 0.000005.
         For _rowIndex = 0 To totale - 1
-            For ReplaceIndex = 1 To AppState.eli
+            For ReplaceIndex = 1 To AppState.ClusterCount
                 If mydata.Rows(dtMeanDataTable.Rows(_rowIndex).Item(1) - 1).Item(ReplaceIndex) Is DBNull.Value Then
                     matrix(dtMeanDataTable.Rows(_rowIndex).Item(0), ReplaceIndex) = matrix(dtMeanDataTable.Rows(_rowIndex).Item(0), ReplaceIndex) * (0.0001)
                 Else
@@ -216,14 +216,14 @@ Partial Friend NotInheritable Class MainForm10
         For _rowIndex = 1 To NumberOfTypes
             MaxJ = 0.0R
             MaxJ_2 = 0.0R
-            For _columnIndex = 1 To AppState.eli
+            For _columnIndex = 1 To AppState.ClusterCount
                 SumRows(_rowIndex) = SumRows(_rowIndex) + matrix(_rowIndex, _columnIndex)
                 If matrix(_rowIndex, _columnIndex) > MaxJ Then
                     MaxJ = matrix(_rowIndex, _columnIndex)
                     ArrayNameDataType(_rowIndex) = _columnIndex
                 End If
             Next
-            For _columnIndex = 1 To AppState.eli
+            For _columnIndex = 1 To AppState.ClusterCount
                 If Not _columnIndex = ArrayNameDataType(_rowIndex) And matrix(_rowIndex, _columnIndex) > MaxJ_2 Then
                     MaxJ_2 = matrix(_rowIndex, _columnIndex)
                     ArrayType(_rowIndex) = _columnIndex
@@ -237,7 +237,7 @@ Partial Friend NotInheritable Class MainForm10
         AppState.erw(swap)
         swap = StringTable2.awk(858482952)
         AppState.erw(swap)
-        s = CStr(AppState.eli)
+        s = CStr(AppState.ClusterCount)
         AppState.ProbePath = StringTable2.awk(858481562)
         AppState.erv(AppState.ProbePath)
 
@@ -300,14 +300,14 @@ Partial Friend NotInheritable Class MainForm10
         Next
 
         ' Each profile row is the matrix row divided by its total, so its cells sum to 1. For
-        ' example, 0.003 and 0.001 become 0.75 and 0.25. dtColumnNames must list at least eli
+        ' example, 0.003 and 0.001 become 0.75 and 0.25. dtColumnNames must list at least ClusterCount
         ' names, in mydata's column order. A row whose total is 0 keeps only its index and
         ' category, with the share cells empty.
         For _rowIndex = 1 To NumberOfTypes
             profileRow = dtProfilesTable.NewRow()
             profileRow(StringTable2.awk(858481830)) = Val(CStr(_rowIndex))
             profileRow(StringTable2.awk(858481840)) = ArrayNameDataType(_rowIndex)
-            For _columnIndex = 1 To AppState.eli
+            For _columnIndex = 1 To AppState.ClusterCount
                 If Not SumRows(_rowIndex) = 0.0R Then
                     cellValue = dtColumnNames.Rows(_columnIndex - 1).Item(0)
                     profileRow(StringTable2.awk(858416124) & cellValue & StringTable2.awk(858416017)) = matrix(_rowIndex, _columnIndex) / SumRows(_rowIndex)

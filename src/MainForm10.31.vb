@@ -98,7 +98,7 @@ Partial Class MainForm10
         AppState.erv(AppState.ProbePath)
         t2 = StringTable2.awk(858482952)
         AppState.erw(t2)
-        AppState.ProbePath = StringTable2.awk(858492811) & Trim(Str(AppState.eli)) & StringTable2.awk(858492483)
+        AppState.ProbePath = StringTable2.awk(858492811) & Trim(Str(AppState.ClusterCount)) & StringTable2.awk(858492483)
         AppState.erv(AppState.ProbePath)
         AppState.ProbePath = StringTable2.awk(858492658)
         AppState.erv(AppState.ProbePath)

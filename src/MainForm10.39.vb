@@ -223,15 +223,15 @@ Partial Friend NotInheritable Class MainForm10
     Private Sub ScaleAmounts()
         '
         AppState.ProbePath = StringTable2.awk(858458049)
-        ' eli is reset to 0 before err receives it.
-        AppState.eli = 0
+        ' ClusterCount is reset to 0 before err receives it.
+        AppState.ClusterCount = 0
         '
         Dim total, rowCount As Integer
         Dim shareName As String
         Dim amountsTable, shareTable As DataTable
         Dim filterText As String
         '
-        AppState.err(AppState.ProbePath, AppState.eli)
+        AppState.err(AppState.ProbePath, AppState.ClusterCount)
         AppState.ekz(20) = ""
         '
         Dim tableName As String = StringTable2.awk(858516791)

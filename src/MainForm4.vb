@@ -236,7 +236,7 @@ Partial Friend NotInheritable Class MainForm4
             AppState.eng = False
         End If
         If AppState.eng Then
-            If AppState.elz Then
+            If AppState.LemmiNormalized Then
                 If AppState.gle(StringTable2.awk(858405910)) Then
                     found = 1
                 End If

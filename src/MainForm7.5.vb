@@ -55,7 +55,7 @@ Partial Friend NotInheritable Class MainForm7
         ' CHART PIE
         AppState.ekz(12) = StringTable2.awk(858493390) : Dim FCp As New GalleFen.FormTabCharts : FCp.ShowDialog() : AppState.elp = 0
         AppState.erw(StringTable2.awk(858435051)) : AppState.erw(StringTable2.awk(858426018)) : AppState.erw(StringTable2.awk(858406051))
-        AppState.eky = True
+        AppState.DialogsEnabled = True
 
     End Sub
 
@@ -315,7 +315,7 @@ Partial Friend NotInheritable Class MainForm7
         End If
 
         AppState.erw(StringTable2.awk(858493158))
-        AppState.eky = True
+        AppState.DialogsEnabled = True
 
     End Sub
 

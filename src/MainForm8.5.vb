@@ -65,12 +65,12 @@ Partial Friend NotInheritable Class MainForm8
             If AppState.File_Exists(StringTable2.GetString(858364111)) Then UCWC = 2 : AppState.ProbePath = StringTable2.GetString(858364071) : UCWC = 0 : AppState.MeasureLines(AppState.ProbePath, UCWC)
             ' The corpus is registered only when UCWC ends at 1 or more.
             If UCWC < 1 Then MsgBox(StringTable2.GetString(858364048)) : AppState.Progression() : Exit Sub
-            AppState.elw = AppState.ResultText : AppState.ProfileName = Path.GetFileNameWithoutExtension(selected)
+            AppState.CurrentFolder = AppState.ResultText : AppState.ProfileName = Path.GetFileNameWithoutExtension(selected)
             AppState.Initialize_Globals() : GetProvvCorpusLabel().Text = StringTable2.GetString(858364025) + UCase(AppState.ProfileName) + AppState.TitleSuffix
-            Dim ForStatistics As DirectoryInfo = New DirectoryInfo(AppState.elw)
-            ' When elw is not an existing folder, the statistics folder becomes the selected
+            Dim ForStatistics As DirectoryInfo = New DirectoryInfo(AppState.CurrentFolder)
+            ' When CurrentFolder is not an existing folder, the statistics folder becomes the selected
             ' file's parent folder plus a fixed suffix.
-            If Not ForStatistics.Exists Then AppState.elw = ForStatistics.Parent.FullName + StringTable2.GetString(858364798)
+            If Not ForStatistics.Exists Then AppState.CurrentFolder = ForStatistics.Parent.FullName + StringTable2.GetString(858364798)
             Dim A1 As String = WorksheetOnly
             Dim SS As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + StringTable2.GetString(858364742)
 

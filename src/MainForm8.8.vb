@@ -178,7 +178,7 @@ Partial Friend NotInheritable Class MainForm8
                 Me.GetLabel41.Enabled = True
                 AppState.ekz(20) = String.Empty
                 '
-                AppState.elw = AppState.ResultText
+                AppState.CurrentFolder = AppState.ResultText
                 AppState.ProfileName = Strings.Left(docFileName, Strings.Len(docFileName) - 4) ' currentDocFilename
                 AppState.ReadMode = 1111 '
                 AppState.esa()
@@ -186,10 +186,10 @@ Partial Friend NotInheritable Class MainForm8
                 ' ***************************************************************
                 GetProvvCorpusLabel.Text = StringTable2.awk(858364025) & UCase(AppState.ProfileName) & AppState.TitleSuffix  ' title short document name
                 '
-                Dim docDir As New DirectoryInfo(AppState.elw)
-                ' DirectoryInfo.Exists is False for a file path, so elw falls back to the folder
+                Dim docDir As New DirectoryInfo(AppState.CurrentFolder)
+                ' DirectoryInfo.Exists is False for a file path, so CurrentFolder falls back to the folder
                 ' that holds the document.
-                If Not docDir.Exists Then AppState.elw = docDir.Parent.FullName & StringTable2.awk(858364798)
+                If Not docDir.Exists Then AppState.CurrentFolder = docDir.Parent.FullName & StringTable2.awk(858364798)
                 AppState.erv()
                 '
                 Select Case AppState.UnitIndex

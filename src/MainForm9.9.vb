@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class MainForm9
             ' (RunClusterAnalysis has closed gnt) and no results window is shown.
             If AppState.ele = False Then Exit Sub
             FormHost.glu.gnt.Close()
-            AppState.eky = False
+            AppState.DialogsEnabled = False
             AppState.eos = True
             Dim T_LABterg15 As New MainForm
             T_LABterg15.ShowDialog()
@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class MainForm9
             AppState.erv(AppState.ProbePath)
             AppState.ProbePath = StringTable2.awk(858418880)
             AppState.erv(AppState.ProbePath)
-            AppState.eky = True
+            AppState.DialogsEnabled = True
             ' eos is True while MainForm is shown. If it is still True afterwards, this form is
             ' restored and maximized. Otherwise erv() runs.
             If AppState.eos = False Then

@@ -443,13 +443,13 @@ Partial Module ReportBuilder
             Next i
         End If
 
-        AppState.eoy = 21
-        Dim CTF(AppState.eoy) As Double
+        AppState.ComponentCount = 21
+        Dim CTF(AppState.ComponentCount) As Double
         ' wa holds one coordinate per axis for each of the icm rows.
-        Dim wa(AppState.eoy - 1, icm) As Double
+        Dim wa(AppState.ComponentCount - 1, icm) As Double
         ' elp is 222 only while ayp runs.
         AppState.elp = 222
-        ReDim AppState.epu(AppState.eoy - 1, Imax)
+        ReDim AppState.epu(AppState.ComponentCount - 1, Imax)
 
         Calculator.ayp(Imax, icm, RowsNum, RowCnt, ColBeg, WVet, CTF, wa)
         AppState.elp = 0
@@ -459,8 +459,8 @@ Partial Module ReportBuilder
         ' The eigenvalues past axis 21 are extrapolated as a straight line that falls from the
         ' last computed one to zero at index Ufound-1. For example, CTF(20)=0.5 and Ufound=121
         ' give ads=0.5/100=0.005. This needs Ufound above 21 so the divisor is positive.
-        ads = CTF(AppState.eoy - 1) / (Ufound - 1 - (AppState.eoy - 1))
-        ilp = AppState.eoy - 1
+        ads = CTF(AppState.ComponentCount - 1) / (Ufound - 1 - (AppState.ComponentCount - 1))
+        ilp = AppState.ComponentCount - 1
         XSUM = 0.0
         For i As Integer = 0 To ilp
             Jdecide(i) = CTF(i) : XSUM += Jdecide(i)
@@ -490,7 +490,7 @@ Partial Module ReportBuilder
         End With
 
         ' Only axes 1 to 20 are listed. CTF(20) is used only to set the slope of the tail.
-        For i As Integer = 1 To AppState.eoy - 1
+        For i As Integer = 1 To AppState.ComponentCount - 1
             rx = D9.NewRow
             rx.Item(StringTable2.awk(858393204)) = i
             rx.Item(StringTable2.awk(858393155)) = CTF(i - 1)
@@ -501,7 +501,7 @@ Partial Module ReportBuilder
         longd = StringTable2.awk(858393557) : D5 = D9 : AppState.ern(D5, longd) : D9 = D5
 
         Dim D6 As New System.Data.DataTable
-        hm = AppState.eoy
+        hm = AppState.ComponentCount
         AppState.AddNumberedColumns(D6, hm, StringTable2.awk(858406022))
 
         Dim VIDD(icm) As String
@@ -525,7 +525,7 @@ Partial Module ReportBuilder
             rx1.Item(StringTable2.awk(858394088)) = VIDD(i)
             rx1.Item(StringTable2.awk(858394103)) = StringTable2.awk(858394050)
 
-            For jj As Integer = 0 To AppState.eoy - 1
+            For jj As Integer = 0 To AppState.ComponentCount - 1
                 rx1.Item(StringTable2.awk(858394056) + CStr(jj + 1)) = Format(Round(wa(jj, i), 5), String.Empty)
             Next jj
             D6.Rows.Add(rx1)
@@ -534,7 +534,7 @@ Partial Module ReportBuilder
         rowsKey = StringTable2.awk(858406022) : D5 = D6 : AppState.ern(D5, rowsKey) : D6 = D5
 
         Dim D8 As New System.Data.DataTable
-        hm = AppState.eoy
+        hm = AppState.ComponentCount
         AppState.AddNumberedColumns(D8, hm, StringTable2.awk(858393876))
 
         AppState.erw(StringTable2.awk(858406037))
@@ -550,7 +550,7 @@ Partial Module ReportBuilder
             rx2.Item(StringTable2.awk(858394088)) = Trim(AppState.emy(j + 1))
             rx2.Item(StringTable2.awk(858394103)) = StringTable2.awk(858390850)
 
-            For i As Integer = 0 To AppState.eoy - 1
+            For i As Integer = 0 To AppState.ComponentCount - 1
                 rx2.Item(StringTable2.awk(858394056) + CStr(i + 1)) = Format(Round(AppState.epu(i, j), 5), String.Empty)
                 ' Contribution is the sum over all 21 axes of |coordinate| times eigenvalue. Each
                 ' formatted term is turned back into a Double when added, so it keeps the rounding

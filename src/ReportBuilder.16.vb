@@ -283,7 +283,7 @@ Partial Friend Module ReportBuilder
 
         DTC_Result = New DataTable()
         If Not SP Then
-            NumCols = AppState.eli
+            NumCols = AppState.ClusterCount
             Script = StringTable2.awk(857747122)
             ' The last column is added outside the loop because it takes a different closing
             ' fragment.

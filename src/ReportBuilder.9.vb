@@ -78,12 +78,12 @@ Partial Module ReportBuilder
 
         '*** 4th part.
         topCount = 0
-        ' Eleven components are requested. eoy sizes singularValues and the first index of
+        ' Eleven components are requested. ComponentCount sizes singularValues and the first index of
         ' vectors, and the tables below read components 0..10 or 0..9.
-        AppState.eoy = 11
-        topCount = AppState.eoy
+        AppState.ComponentCount = 11
+        topCount = AppState.ComponentCount
         columnCount = lastGroup
-        ReDim singularValues(AppState.eoy), vectors(AppState.eoy - 1, columnCount)
+        ReDim singularValues(AppState.ComponentCount), vectors(AppState.ComponentCount - 1, columnCount)
 
         Calculator.ayp(columnCount, columnCount, rowCount, columnIndices, offsets, values, singularValues, vectors)
 
@@ -433,7 +433,7 @@ Partial Module ReportBuilder
             _reportCache.gki()
         Next j
         _mappedCoordinates = _reportCache.cio()
-        AppState.erk = True
+        AppState.UseMap = True
         AppState.ProbePath = StringTable2.awk(857737374)
         Dim tbWordAttributes As DataTable = AppState.glf(AppState.ProbePath)
         Dim pwr As Integer = tbWordAttributes.Rows.Count()

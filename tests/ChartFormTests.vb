@@ -287,14 +287,14 @@ Namespace GalleFen.Tests
             Dim path As String = IO.Path.GetTempFileName()
             IO.File.WriteAllText(path, "text of the corpus")
             Using form As New ChartForm()
-                AppState.eky = True : AppState.enh = path
+                AppState.DialogsEnabled = True : AppState.enh = path
                 form.FontCombo.Items.Add("text") : form.FontCombo.SelectedIndex = 0
                 form.RefreshTimer.Enabled = True
                 Raise(form, "LoadTabData", form.FontCombo, EventArgs.Empty)
                 Assert.Equal("text of the corpus", form.RichTextBox.Text.TrimEnd())
                 Assert.False(form.RefreshTimer.Enabled)
             End Using
-            AppState.eky = False
+            AppState.DialogsEnabled = False
             IO.File.Delete(path)
         End Sub
 
@@ -419,11 +419,11 @@ Namespace GalleFen.Tests
                 Assert.False(form.GraphControl.PeAnnotation.Graph.Underline(0))
                 Assert.True(form.GraphControl.PeAnnotation.Graph.Underline(1))   ' B, counted in this step
                 ' The highlight moved from A to B: a marker on each, one after the other.
-                Assert.Equal({41, 185}, {form.GraphControl.PeAnnotation.Graph.Type(AppState.eli + 2), form.GraphControl.PeAnnotation.Graph.Type(AppState.eli + 3)})
+                Assert.Equal({41, 185}, {form.GraphControl.PeAnnotation.Graph.Type(AppState.ClusterCount + 2), form.GraphControl.PeAnnotation.Graph.Type(AppState.ClusterCount + 3)})
                 DirectCast(Field(form, "Codes"), String())(3) = "B"
                 SetField(form, "Limit", 3)
                 Raise(form, "RefreshGraph", form.RefreshTimer, EventArgs.Empty)
-                Assert.Equal(8, form.GraphControl.PeAnnotation.Graph.Type(AppState.eli + 2))
+                Assert.Equal(8, form.GraphControl.PeAnnotation.Graph.Type(AppState.ClusterCount + 2))
                 Assert.Equal({1S, 1S}, DirectCast(Field(form, "Markers"), Short()).Skip(1))   ' on B, the second category
                 Assert.Equal(3, form.GraphControl.PeAnnotation.Table.Columns)   ' the count table: a caption column and one per category
                 Assert.Equal(Str(1), form.GraphControl.PeAnnotation.Table.Text(2, 1))   ' the first category's count is written in it
@@ -507,7 +507,7 @@ Namespace GalleFen.Tests
                 form.ChartTypeCombo.Items.Add("table") : form.QuinaryComboBox.Text = "3"
                 form.FontCombo.Items.AddRange({"dictionary", "IMPORT"})
                 form.CB_UPDATER_Situation.Items.AddRange({"counts", "words"}) : form.CB_UPDATER_Situation.Text = "counts"
-                AppState.WindowReady = True : AppState.eky = True : AppState.IsReady = True : AppState._isLocked = False : AppState.elr(13) = 0
+                AppState.WindowReady = True : AppState.DialogsEnabled = True : AppState.IsReady = True : AppState._isLocked = False : AppState.elr(13) = 0
                 Try
                     form.RefreshTimer.Enabled = True
                     Assert.Contains("TablesToolClick", FailureWithoutServer(Sub() click(0)).StackTrace)
@@ -536,7 +536,7 @@ Namespace GalleFen.Tests
                     AppState._isLocked = True
                     Assert.Equal({StringTable2.GetString(858720878)}, ShownBy(Sub() click(12)))
                 Finally
-                    AppState.WindowReady = False : AppState.eky = False : AppState.IsReady = False : AppState._isLocked = False : AppState.elr(13) = 0
+                    AppState.WindowReady = False : AppState.DialogsEnabled = False : AppState.IsReady = False : AppState._isLocked = False : AppState.elr(13) = 0
                     AppState.ekz(2) = String.Empty : AppState.ProfileName = profile
                 End Try
             End Using
@@ -782,7 +782,7 @@ Namespace GalleFen.Tests
         ''' no server here the reader used is seen in the failure.</summary>
         <Fact>
         Public Sub AllDataRefreshDrawsTheClustersAndCountsTheRowsOfTheDocumentList()
-            AppState.eky = False : AppState.ClusterCount = 2
+            AppState.DialogsEnabled = False : AppState.ClusterCount = 2
             Dim keyword As String = AppState.ekz(5)
             AppState.ekz(5) = "earlier"
             Try
@@ -810,7 +810,7 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
-        ''' <summary>The window is built quietly when earlier windows left eky (MainForm7's pie chart) and
+        ''' <summary>The window is built quietly when earlier windows left DialogsEnabled (MainForm7's pie chart) and
         ''' ComboReady (an earlier chart window) set: the LogRadio and FirstRadioButton checks in
         ''' InitializeComponent refresh and open nothing before Load. Once the window has reset its data-view
         ''' radios (ComboReady set, as ChartForm.2 and ChartForm.15 leave it), the second radio opens the
@@ -819,7 +819,7 @@ Namespace GalleFen.Tests
         ''' from the work tables (LoadData; no server here). The first radio goes back to the report's table (LoadReportTable).</summary>
         <Fact>
         Public Sub ChartWindowDataViewRadioOpensTheOriginalDataChoice()
-            AppState.eky = True : AppState.ComboReady = True : AppState.SuppressToggle = False
+            AppState.DialogsEnabled = True : AppState.ComboReady = True : AppState.SuppressToggle = False
             Dim built As ChartForm = Nothing
             Assert.Empty(ShownBy(Sub() built = New ChartForm()))
             Using form As ChartForm = built

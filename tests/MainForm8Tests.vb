@@ -309,7 +309,7 @@ Namespace GalleFen.Tests
             IO.Directory.CreateDirectory(folder)
             Dim corpus As String = IO.Path.Combine(folder, "corpus.txt")
             IO.File.WriteAllText(corpus, String.Join(Environment.NewLine, Enumerable.Repeat("some words of a text.", 400)))
-            AppState.elr(1) = 40000 : AppState.elr(4) = 7 : AppState.elw = Nothing : AppState.LanguageId = 0 : AppState.AnalysisMode = 0
+            AppState.elr(1) = 40000 : AppState.elr(4) = 7 : AppState.CurrentFolder = Nothing : AppState.LanguageId = 0 : AppState.AnalysisMode = 0
             Try
                 Using form As MainForm8 = NewMainForm(1)
                     ClickOn(form.GetButton15)
@@ -337,15 +337,15 @@ Namespace GalleFen.Tests
                     ' The other counts an earlier corpus left (elr(2) to elr(10)) are cleared by that measure: it shows none.
                     Assert.Equal(" 0", count)
                     ' The corpus folder, not the file, is left where the import reads it.
-                    Assert.StartsWith(folder, AppState.elw) : Assert.DoesNotContain("corpus.txt", AppState.elw)
+                    Assert.StartsWith(folder, AppState.CurrentFolder) : Assert.DoesNotContain("corpus.txt", AppState.CurrentFolder)
                     Assert.Equal("CORPUS.TXT", AppState.Tokens(3))
                     ' Closing the first-load window ends the import before its first step.
                     Assert.Null(form.ThumbnailPictureBox.Image)
                     Assert.Equal(0, CInt(AppState.ReadMode))
                     Assert.Equal(0, AppState.Counters(10))   ' the window's stop mark is taken back, so a later import does not stop on it
-                    ' The segmenter's choice 7 settles the corpus language the import reads (elt), as the
+                    ' The segmenter's choice 7 settles the corpus language the import reads (LanguageId), as the
                     ' demo corpus option does (MainForm8.6), and leaves the analysis mode step 2 reads.
-                    Assert.Equal(7, CInt(AppState.elt))
+                    Assert.Equal(7, CInt(AppState.LanguageId))
                     Assert.Equal(0, CInt(AppState.AnalysisMode))
                     ' The segmenter closed with no answer (Alt+F4; it has no close box) opens nothing: the
                     ' earlier choice's segments are discarded with their count.
@@ -362,7 +362,7 @@ Namespace GalleFen.Tests
                                           If demo IsNot Nothing Then demo.FileBox.Text = corpus : demo.DemoCombo.SelectedIndex = 2 : demo.OkButton.PerformClick()
                                       End Sub)
                     Assert.Equal({"FormTabDemo", "MainForm3"}, opened.ToArray())
-                    Assert.Equal(3, CInt(AppState.elt))
+                    Assert.Equal(3, CInt(AppState.LanguageId))
                     ' The build option opens the corpus builder, whose corpus goes on to the first-load window; its
                     ' cancel leaves no stop code behind for the next step, as on the two routes above. The corpus's folder
                     ' becomes the current one, as its size is measured.

@@ -166,7 +166,7 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
-        ''' <summary>After a decomposition that keeps its count as eoy (ExportPcaTables, twin of RunAnalysis), the
+        ''' <summary>After a decomposition that keeps its count as ComponentCount (ExportPcaTables, twin of RunAnalysis), the
         ''' factor graph takes axes 1 and 2 and goes on to read its tables; its top values (LoadTopValues), whose read
         ''' finds no row here, are their 20 slots at 0.</summary>
         <Fact>
@@ -653,9 +653,9 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AssociationsGalleryItemRunsTheCategoryItPuts()
             Dim form As MainForm10 = ShownAssociations()
-            Dim eky As Boolean = AppState.eky
+            Dim dialogsEnabled As Boolean = AppState.DialogsEnabled
             Try
-                AppState.eky = True
+                AppState.DialogsEnabled = True
                 Dim failure As Exception = ThirdModeItemFailure(form, 5, Sub()
                                                                               form.CategoryCombo.Items.AddRange({AppState.Messages(1309), UCase(xTrad(1079))})
                                                                               form.CategoryCombo.Text = AppState.Messages(1309)
@@ -667,7 +667,7 @@ Namespace GalleFen.Tests
                 Assert.Contains("RenderChart", ThirdModeItemFailure(form, 0).StackTrace)
                 Assert.Equal(UCase(AppState.Messages(796)), form.CategoryCombo.Text)
             Finally
-                AppState.eky = eky
+                AppState.DialogsEnabled = dialogsEnabled
                 form.Dispose()
             End Try
         End Sub
@@ -1134,9 +1134,9 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AssociationsCategoryPicksRunTheirCharts()
             Dim form As MainForm10 = ShownAssociations()
-            Dim mode As Integer = AppState.emn, eky As Boolean = AppState.eky
+            Dim mode As Integer = AppState.emn, dialogsEnabled As Boolean = AppState.DialogsEnabled
             Try
-                AppState.emn = 3 : AppState.eky = True : AppState.ekz(20) = "earlier item"
+                AppState.emn = 3 : AppState.DialogsEnabled = True : AppState.ekz(20) = "earlier item"
                 Assert.Contains("HandleActionClick", PickFailure(form.CategoryCombo, AppState.Messages(1309)).StackTrace)
                 Assert.Equal(String.Empty, AppState.ekz(20))   ' the map's options do not show an item an earlier step left
                 ' Its occurrence-charts entry _labels(11) first asks for its table (gle), not for the first mode's chart.
@@ -1161,7 +1161,7 @@ Namespace GalleFen.Tests
                     Assert.Contains("DropTable", PickFailure(form.CategoryCombo, entry).StackTrace)
                 Next
             Finally
-                AppState.emn = mode : AppState.eky = eky : AppState.ekz(5) = String.Empty : AppState.ekz(20) = String.Empty : AppState.ekz(6) = String.Empty : AppState.ekz(7) = String.Empty
+                AppState.emn = mode : AppState.DialogsEnabled = dialogsEnabled : AppState.ekz(5) = String.Empty : AppState.ekz(20) = String.Empty : AppState.ekz(6) = String.Empty : AppState.ekz(7) = String.Empty
                 form.Dispose()
             End Try
         End Sub
@@ -1572,7 +1572,7 @@ Namespace GalleFen.Tests
         <Fact>
         Public Sub AssociationsSecondOptionViewCaptionsTheSortGroup()
             Dim form As MainForm10 = ShownAssociations()
-            Dim viewMode As Integer = AppState.ViewMode, ready As Boolean = AppState.ComboReady, mode As Integer = AppState.emn, eky As Boolean = AppState.eky
+            Dim viewMode As Integer = AppState.ViewMode, ready As Boolean = AppState.ComboReady, mode As Integer = AppState.emn, dialogsEnabled As Boolean = AppState.DialogsEnabled
             Try
                 ' Its load, for the second option (ReportType 3), refreshes the view (RefreshView), which meets the missing server.
                 AppState.ReportType = 3
@@ -1598,7 +1598,7 @@ Namespace GalleFen.Tests
                 Assert.Equal(DockStyle.None, form.RecordsGrid.Dock)   ' unlike the other entries, it leaves the grid's docking as it was
                 ' Its bibliography entries _labels(10) and _labels(7) (858427792 in the first language), picked in the third mode's
                 ' category list, first ask for the active bibliography (erq).
-                AppState.emn = 3 : AppState.eky = True
+                AppState.emn = 3 : AppState.DialogsEnabled = True
                 Assert.Contains("AppState.erq", PickFailure(form.CategoryCombo, labels(10)).StackTrace)
                 Assert.Contains("AppState.erq", PickFailure(form.CategoryCombo, UCase(StringTable2.GetString(858427792))).StackTrace)
                 ' Its occurrence-charts entry _labels(11) (858427507 in the first language) first asks for its table (gle).
@@ -1608,7 +1608,7 @@ Namespace GalleFen.Tests
                 Assert.Contains("DropTable", PickFailure(form.CategoryCombo, StringTable2.GetString(858428682) & Strings.Left(AppState.Messages(796), 4) & StringTable2.GetString(858428696) &
                                                                              Strings.Left(AppState.Messages(890), 4) & StringTable2.GetString(858397353)).StackTrace)
             Finally
-                AppState.ViewMode = viewMode : AppState.ComboReady = ready : AppState.emn = mode : AppState.eky = eky : AppState.ReportType = 0 : FormHost.Current.ProgressWindow.Close()
+                AppState.ViewMode = viewMode : AppState.ComboReady = ready : AppState.emn = mode : AppState.DialogsEnabled = dialogsEnabled : AppState.ReportType = 0 : FormHost.Current.ProgressWindow.Close()
                 form.Dispose()
             End Try
         End Sub

@@ -699,17 +699,17 @@ Public Class ModulesTests
         ' PatchDatabaseScript: tempFiles(1..chunkCount), slot 0 unused.
         Dim root As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "r2cat" & Guid.NewGuid().ToString("N"))
         System.IO.Directory.CreateDirectory(root)
-        Dim savedFolder As String = AppState.elw
+        Dim savedFolder As String = AppState.CurrentFolder
         Try
-            AppState.elw = System.IO.Path.Combine(root, "w")
-            Dim output As String = AppState.elw + StringTable2.awk(858523328)
+            AppState.CurrentFolder = System.IO.Path.Combine(root, "w")
+            Dim output As String = AppState.CurrentFolder + StringTable2.awk(858523328)
             System.IO.File.WriteAllText(output, "head;")
             Dim files() As String = {System.IO.Path.Combine(root, "none"), System.IO.Path.Combine(root, "1"), System.IO.Path.Combine(root, "2"), System.IO.Path.Combine(root, "3")}
             System.IO.File.WriteAllText(files(1), "ab") : System.IO.File.WriteAllText(files(2), "cd") : System.IO.File.WriteAllText(files(3), "ef")
             DataBootstrap.ConcatenateFiles(files, 2S)
             Assert.Equal("head;abcd", System.IO.File.ReadAllText(output))
         Finally
-            AppState.elw = savedFolder
+            AppState.CurrentFolder = savedFolder
             System.IO.Directory.Delete(root, True)
         End Try
     End Sub

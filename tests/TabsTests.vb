@@ -198,7 +198,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The save button opens the popup menu of the chart on show; the scatter chart's menu 0 (Pesgo1's custom
-        ''' menu) turns the map flag elz on with its submenu 1 and off with any other, then redraws the correspondence map
+        ''' menu) turns the map flag LemmiNormalized on with its submenu 1 and off with any other, then redraws the correspondence map
         ''' (BuildChart2), which clears the read mode and reads the database.</summary>
         <Fact>
         Public Sub SaveButtonOpensTheChartMenuAndTheScatterMenuRedrawsTheMap()
@@ -216,7 +216,7 @@ Namespace GalleFen.Tests
                 For Each submenu As Integer In {1, 2}
                     AppState.ReadMode = 3   ' a stop code an earlier step left
                     Assert.Contains("BuildChart2", FailureWithoutServer(Sub() menu.DynamicInvoke(form.Pesgo1, New CustomMenuEventArgs(0, submenu))).StackTrace)
-                    Assert.Equal(submenu = 1, AppState.elz)
+                    Assert.Equal(submenu = 1, AppState.LemmiNormalized)
                     Assert.Equal(0, CInt(AppState.ReadMode))   ' the redraw clears it before its first read
                 Next
             End Using
