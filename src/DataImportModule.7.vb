@@ -257,24 +257,6 @@ Partial Module DataImportModule
 
             If AppState.ekz(1) <> StringTable2.GetText(858428922) Then
                 LoadRecords()
-                ' LoadRecords sets ReadMode 881 when reading fails. This branch then drops every
-                ' table built so far and disposes the progress form before leaving.
-                If AppState.ReadMode = 881 Then
-                    tableName = StringTable2.GetText(858429369)
-                    AppState.DropTable(tableName)
-                    tableName = StringTable2.GetText(858434276)
-                    AppState.DropTable(tableName)
-                    tableName = StringTable2.GetText(858429046)
-                    AppState.DropTable(tableName)
-                    tableName = StringTable2.GetText(858435355)
-                    AppState.DropTable(tableName)
-                    AppState.ProbePath = StringTable2.GetText(858450531)
-                    AppState.ExecuteSql(AppState.ProbePath)
-                    tableName = StringTable2.GetText(858434874)
-                    AppState.DropTable(tableName)
-                    progress.Dispose()
-                    Exit Sub
-                End If
 
             Else
 
@@ -320,22 +302,24 @@ Partial Module DataImportModule
                 tableName = StringTable2.GetText(858435355)
                 AppState.RefreshTable(tableName)
                 LoadRecords()
-                If AppState.ReadMode = 881 Then
-                    tableName = StringTable2.GetText(858429369)
-                    AppState.DropTable(tableName)
-                    tableName = StringTable2.GetText(858434276)
-                    AppState.DropTable(tableName)
-                    tableName = StringTable2.GetText(858429046)
-                    AppState.DropTable(tableName)
-                    tableName = StringTable2.GetText(858435355)
-                    AppState.DropTable(tableName)
-                    AppState.ProbePath = StringTable2.GetText(858450531)
-                    AppState.ExecuteSql(AppState.ProbePath)
-                    tableName = StringTable2.GetText(858434874)
-                    AppState.DropTable(tableName)
-                    progress.Dispose()
-                    Exit Sub
-                End If
+            End If
+            ' LoadRecords sets ReadMode 881 when reading fails. Either branch then drops every
+            ' table built so far and disposes the progress form before leaving.
+            If AppState.ReadMode = 881 Then
+                tableName = StringTable2.GetText(858429369)
+                AppState.DropTable(tableName)
+                tableName = StringTable2.GetText(858434276)
+                AppState.DropTable(tableName)
+                tableName = StringTable2.GetText(858429046)
+                AppState.DropTable(tableName)
+                tableName = StringTable2.GetText(858435355)
+                AppState.DropTable(tableName)
+                AppState.ProbePath = StringTable2.GetText(858450531)
+                AppState.ExecuteSql(AppState.ProbePath)
+                tableName = StringTable2.GetText(858434874)
+                AppState.DropTable(tableName)
+                progress.Dispose()
+                Exit Sub
             End If
 
             AppState.ProbePath = StringTable2.GetText(858313944)
