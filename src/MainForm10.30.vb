@@ -135,9 +135,9 @@ Partial Friend NotInheritable Class MainForm10
                     cv.DropTable(stAnswer)
 
                 Else
-                    cv.ProbePath = StringTable2.GetString(858485453) & cv.ekz(10) & StringTable2.GetString(858485436) & cv.ekz(4) & StringTable2.GetString(858460403) : cv.ExecuteSql(cv.ProbePath)
+                    cv.ProbePath = StringTable2.GetString(858485453) & Replace(cv.ekz(10), "'", "''") & StringTable2.GetString(858485436) & Replace(cv.ekz(4), "'", "''") & StringTable2.GetString(858460403) : cv.ExecuteSql(cv.ProbePath)
 
-                    cv.ProbePath = StringTable2.GetString(858485401) & cv.ekz(4) & StringTable2.GetString(858486132) & cv.ekz(10) & StringTable2.GetString(858486080) : cv.ExecuteSql(cv.ProbePath)
+                    cv.ProbePath = StringTable2.GetString(858485401) & Replace(cv.ekz(4), "'", "''") & StringTable2.GetString(858486132) & Replace(cv.ekz(10), "'", "''") & StringTable2.GetString(858486080) : cv.ExecuteSql(cv.ProbePath)
                 End If
                 DeleteButton.Enabled = False : EditButton.Enabled = False
                 cv.StatusCode = 98

@@ -1124,6 +1124,35 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's entry edit (EditSelectedEntry, in an automatic run) puts the name typed in the term dialog and
+        ''' the active term into its rename statements as quoted values: their apostrophes are doubled there, as the program's
+        ''' other quoted values are, while the name itself stays as typed.</summary>
+        <Fact>
+        Public Sub AssociationsEntryEditQuotesAnApostropheInTheNames()
+            Dim form As MainForm10 = ShownAssociations()
+            Dim readMode As Short = AppState.ReadMode, statusCode As Integer = AppState.StatusCode, runMode As Integer = AppState.RunMode
+            Try
+                GetType(MainForm10).GetField("_selectedName", Flags).SetValue(form, "amore") : AppState.ekz(4) = "L'AMORE" : AppState.IsAutomaticRun = True
+                Using answer As New Timer With {.Interval = 10}
+                    AddHandler answer.Tick, Sub()
+                                                Dim dialog = Application.OpenForms.OfType(Of InputDialog)().FirstOrDefault()
+                                                If dialog Is Nothing Then Return
+                                                answer.Stop()
+                                                dialog.ValueBox.Text = "l'amore"
+                                                dialog.OkButton.PerformClick()
+                                            End Sub
+                    answer.Start()
+                    Assert.Contains("EditSelectedEntry", FailureWithoutServer(Sub() Invoke(form.ExportButton, "OnClick", EventArgs.Empty)).StackTrace)
+                End Using
+                Assert.Equal(StringTable2.GetString(858485453) & "l''amore" & StringTable2.GetString(858485436) & "L''AMORE" & StringTable2.GetString(858460403), AppState.ProbePath)
+                Assert.Equal("l'amore", AppState.ekz(10))
+            Finally
+                AppState.IsAutomaticRun = False : AppState.ekz(4) = String.Empty : AppState.ekz(10) = String.Empty
+                AppState.ReadMode = readMode : AppState.StatusCode = statusCode : AppState.RunMode = runMode
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's category list (CategoryCombo) answers a pick as the gallery's items do after setting it
         ''' (HandleActionClick(CategoryCombo)): in the third mode's header panel, which the second option opens, its
         ''' Messages(1309) entry reads the variables for the map; in the window's first mode (emn 0, as its load leaves it)
