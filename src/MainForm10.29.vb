@@ -398,17 +398,17 @@ Partial Friend NotInheritable Class MainForm10
                 result_MsgBox = CShort(MsgBox(AppState.Messages(1356) & StringTable2.awk(858397869) & AppState.Messages(1427) & StringTable2.awk(858397869) & AppState.Messages(276) & StringTable2.awk(858487275) & LCase(AppState.Messages(313)) & StringTable2.awk(858468951), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, StringTable2.awk(858396743)))
                 If result_MsgBox = MsgBoxResult.Yes Then
                     ' Every listed label is passed through ekz(10) into three statements, each
-                    ' built from that label between fixed strings.
+                    ' built from that label, its apostrophes doubled, between fixed strings.
                     For _rowIndex = 1 To CInt(s)
                         AppState.ekz(10) = CStr(dtCategoryLabels.Rows(_rowIndex - 1).Item(0))
 
-                        AppState.ProbePath = StringTable2.awk(858487293) & AppState.ekz(10) & StringTable2.awk(858392976)
+                        AppState.ProbePath = StringTable2.awk(858487293) & Replace(AppState.ekz(10), "'", "''") & StringTable2.awk(858392976)
                         AppState.erv(AppState.ProbePath)
 
-                        AppState.ProbePath = StringTable2.awk(858487168) & AppState.ekz(10) & StringTable2.awk(858392976)
+                        AppState.ProbePath = StringTable2.awk(858487168) & Replace(AppState.ekz(10), "'", "''") & StringTable2.awk(858392976)
                         AppState.erv(AppState.ProbePath)
 
-                        AppState.ProbePath = StringTable2.awk(858486867) & AppState.ekz(10) & StringTable2.awk(858392976)
+                        AppState.ProbePath = StringTable2.awk(858486867) & Replace(AppState.ekz(10), "'", "''") & StringTable2.awk(858392976)
                         AppState.erv(AppState.ProbePath)
                     Next
 
