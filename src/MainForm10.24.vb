@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim intFirstCount As Integer
         Dim strSecondKey As String
         Dim intSecondCount As Integer
-        Dim strSecondUpper As String = UCase(Trim(strSecond))
+        Dim strSecondUpper As String = Replace(UCase(Trim(strSecond)), "'", "''")
         Dim strFirstUpper, strKind, strHtml As String
         Dim dtFirst, dtSecond As DataTable
         Dim strTitle As String
@@ -86,7 +86,7 @@ Partial Friend NotInheritable Class MainForm10
         AppState.ProbePath = StringTable2.GetString(858465476) & strSecondUpper & StringTable2.GetString(858466156)
         AppState.ExecuteSql(AppState.ProbePath)
 
-        strFirstUpper = UCase(Trim(strFirst))
+        strFirstUpper = Replace(UCase(Trim(strFirst)), "'", "''")
 
         strKind = String.Empty
         If AppState.DataSourceKind = 1 Then
@@ -125,9 +125,9 @@ Partial Friend NotInheritable Class MainForm10
         strFirstKey = UCase(Trim(strFirst))
         strSecondKey = UCase(Trim(strSecond))
 
-        AppState.ProbePath = StringTable2.GetString(858471548) & strFirstKey & StringTable2.GetString(858471587)
+        AppState.ProbePath = StringTable2.GetString(858471548) & Replace(strFirstKey, "'", "''") & StringTable2.GetString(858471587)
         dtFirst = AppState.GetDataTable(AppState.ProbePath)
-        AppState.ProbePath = StringTable2.GetString(858471548) & strSecondKey & StringTable2.GetString(858471587)
+        AppState.ProbePath = StringTable2.GetString(858471548) & Replace(strSecondKey, "'", "''") & StringTable2.GetString(858471587)
         dtSecond = AppState.GetDataTable(AppState.ProbePath)
 
         intFirstCount = dtFirst.Rows.Count
@@ -230,7 +230,7 @@ Partial Friend NotInheritable Class MainForm10
         Dim intFirstCount As Integer
         Dim strSecondKey As String
         Dim intSecondCount As Integer
-        Dim strSecondUpper As String = UCase(Trim(strSecond))
+        Dim strSecondUpper As String = Replace(UCase(Trim(strSecond)), "'", "''")
         Dim strFirstUpper As String
         Dim dlgSave As SaveFileDialog
         Dim dtFirst, dtSecond As DataTable
@@ -251,7 +251,7 @@ Partial Friend NotInheritable Class MainForm10
         AppState.ProbePath = StringTable2.GetString(858465476) & strSecondUpper & StringTable2.GetString(858466156)
         AppState.ExecuteSql(AppState.ProbePath)
 
-        strFirstUpper = UCase(Trim(strFirst))
+        strFirstUpper = Replace(UCase(Trim(strFirst)), "'", "''")
 
         If AppState.ekz(1) = StringTable2.GetString(858428922) Then
             If AppState.ekz(2) = StringTable2.GetString(858392959) Then
@@ -282,9 +282,9 @@ Partial Friend NotInheritable Class MainForm10
         strFirstKey = UCase(Trim(strFirst))
         strSecondKey = UCase(Trim(strSecond))
 
-        AppState.ProbePath = StringTable2.GetString(858471548) & strFirstKey & StringTable2.GetString(858471587)
+        AppState.ProbePath = StringTable2.GetString(858471548) & Replace(strFirstKey, "'", "''") & StringTable2.GetString(858471587)
         dtFirst = AppState.GetDataTable(AppState.ProbePath)
-        AppState.ProbePath = StringTable2.GetString(858471548) & strSecondKey & StringTable2.GetString(858471587)
+        AppState.ProbePath = StringTable2.GetString(858471548) & Replace(strSecondKey, "'", "''") & StringTable2.GetString(858471587)
         dtSecond = AppState.GetDataTable(AppState.ProbePath)
 
         intFirstCount = dtFirst.Rows.Count
