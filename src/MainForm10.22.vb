@@ -291,13 +291,13 @@ Partial Friend NotInheritable Class MainForm10
 
                 If found = 1 Then
 
-                    ' The trimmed type and status selections are spliced between the fixed
-                    ' statement parts. Their values come from the 1 to DimensionCount lists filled
-                    ' in LoadData.
-                    AppState.ProbePath = StringTable2.GetText(858464580) + Trim(TypeCombo.Text) + StringTable2.GetText(858404593) + Trim(StatusCombo.Text) + StringTable2.GetText(858464530)
+                    ' The type and status selections are spliced, as the numbers Val reads from
+                    ' them, between the fixed statement parts. Their values come from the 1 to
+                    ' DimensionCount lists filled in LoadData.
+                    AppState.ProbePath = StringTable2.GetText(858464580) + CStr(Val(Trim(TypeCombo.Text))) + StringTable2.GetText(858404593) + CStr(Val(Trim(StatusCombo.Text))) + StringTable2.GetText(858464530)
                     Call AppState.ExecuteSql(AppState.ProbePath)
 
-                    AppState.ProbePath = StringTable2.GetText(858464580) + Trim(TypeCombo.Text) + StringTable2.GetText(858404593) + Trim(StatusCombo.Text) + StringTable2.GetText(858464761)
+                    AppState.ProbePath = StringTable2.GetText(858464580) + CStr(Val(Trim(TypeCombo.Text))) + StringTable2.GetText(858404593) + CStr(Val(Trim(StatusCombo.Text))) + StringTable2.GetText(858464761)
                     Call AppState.ExecuteSql(AppState.ProbePath)
 
                     AppState.AnalysisMode = 0

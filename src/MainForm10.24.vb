@@ -20,10 +20,10 @@ Partial Friend NotInheritable Class MainForm10
             AppState.DropTable(StringTable2.GetString(858426811))
             AppState.DropTable(StringTable2.GetString(858406051))
 
-            AppState.ProbePath = StringTable2.GetString(858464580) & Trim(TypeCombo.Text) & StringTable2.GetString(858404593) & Trim(StatusCombo.Text) & StringTable2.GetString(858464530)
+            AppState.ProbePath = StringTable2.GetString(858464580) & Val(Trim(TypeCombo.Text)) & StringTable2.GetString(858404593) & Val(Trim(StatusCombo.Text)) & StringTable2.GetString(858464530)
             AppState.ExecuteSql(AppState.ProbePath)
 
-            AppState.ProbePath = StringTable2.GetString(858464580) & Trim(TypeCombo.Text) & StringTable2.GetString(858404593) & Trim(StatusCombo.Text) & StringTable2.GetString(858464761)
+            AppState.ProbePath = StringTable2.GetString(858464580) & Val(Trim(TypeCombo.Text)) & StringTable2.GetString(858404593) & Val(Trim(StatusCombo.Text)) & StringTable2.GetString(858464761)
             AppState.ExecuteSql(AppState.ProbePath)
         End If
     End Sub
