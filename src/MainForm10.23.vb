@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class MainForm10
 
         If AppState.ReadMode = 622 Then wrd = AppState.ekz(10) : AppState.ReadMode = 0
 
-        AppState.ProbePath = StringTable2.GetString(858464781) + wrd + StringTable2.GetString(858392976)
+        AppState.ProbePath = StringTable2.GetString(858464781) + Replace(wrd, "'", "''") + StringTable2.GetString(858392976)
         AppState.ProbeCount = 0
         AppState.CountRows(AppState.ProbePath, AppState.ProbeCount)
         matchCount = AppState.ProbeCount
@@ -39,7 +39,7 @@ Partial Friend NotInheritable Class MainForm10
             Exit Sub
         End If
 
-        AppState.ProbePath = StringTable2.GetString(858464940) + wrd + StringTable2.GetString(858464908)
+        AppState.ProbePath = StringTable2.GetString(858464940) + Replace(wrd, "'", "''") + StringTable2.GetString(858464908)
         Dim scalarValue As Double = 0
         AppState.ReadScalar(AppState.ProbePath, scalarValue)
         Dim scalarResult As Object = scalarValue
@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class MainForm10
 
         If AppState.ekz(4) = String.Empty Then AppState.ekz(4) = wrd
 
-        AppState.ProbePath = StringTable2.GetString(858465579) + wrd + StringTable2.GetString(858465561) + wrd + StringTable2.GetString(858465697) + wrd + StringTable2.GetString(858465671) + wrd + StringTable2.GetString(858465387)
+        AppState.ProbePath = StringTable2.GetString(858465579) + Replace(wrd, "'", "''") + StringTable2.GetString(858465561) + Replace(wrd, "'", "''") + StringTable2.GetString(858465697) + Replace(wrd, "'", "''") + StringTable2.GetString(858465671) + Replace(wrd, "'", "''") + StringTable2.GetString(858465387)
         AppState.ProbeLength = 0
         AppState.CountRows(AppState.ProbePath, AppState.ProbeLength)
         lengthCount = AppState.ProbeLength
@@ -74,7 +74,7 @@ Partial Friend NotInheritable Class MainForm10
         ReDim xValues(50), yValues(50), zValues(500)
 
         System.Array.Clear(_pointLabels, 0, 501)
-        AppState.ProbePath = StringTable2.GetString(858465579) + wrd + StringTable2.GetString(858465561) + wrd + StringTable2.GetString(858465396) + wrd + StringTable2.GetString(858465312) + wrd + StringTable2.GetString(858465343) + wrd + StringTable2.GetString(858465387)
+        AppState.ProbePath = StringTable2.GetString(858465579) + Replace(wrd, "'", "''") + StringTable2.GetString(858465561) + Replace(wrd, "'", "''") + StringTable2.GetString(858465396) + Replace(wrd, "'", "''") + StringTable2.GetString(858465312) + Replace(wrd, "'", "''") + StringTable2.GetString(858465343) + Replace(wrd, "'", "''") + StringTable2.GetString(858465387)
         Dim neighbourTable As System.Data.DataTable = AppState.QueryTable(AppState.ProbePath)
 
         pointCount = neighbourTable.Rows.Count

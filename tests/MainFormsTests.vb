@@ -1153,6 +1153,29 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>MainForm10's term chart (LoadChart2) puts the term, from the entry grid's current row or as the term dialog
+        ''' leaves it (ReadMode 622, ekz(10)), into its queries as a quoted value: its apostrophes are doubled there, as the
+        ''' program's other quoted values are.</summary>
+        <Fact>
+        Public Sub AssociationsTermChartQuotesAnApostropheInTheTerm()
+            Dim form As MainForm10 = ShownAssociations()
+            Try
+                Dim table As New DataTable
+                table.Columns.Add("entry") : table.Rows.Add("l'amore")
+                form.EntryGrid.DataSource = table
+                form.EntryGrid.CurrentCell = form.EntryGrid.Rows(0).Cells(0)
+                AppState.ekz(4) = String.Empty
+                Assert.Contains("LoadChart2", FailureWithoutServer(Sub() Invoke(form, "LoadChart2")).StackTrace)
+                Assert.Equal(StringTable2.GetString(858464781) & "l''amore" & StringTable2.GetString(858392976), AppState.ProbePath)
+                AppState.ReadMode = 622 : AppState.ekz(10) = "l'ora"
+                Assert.Contains("LoadChart2", FailureWithoutServer(Sub() Invoke(form, "LoadChart2")).StackTrace)
+                Assert.Equal(StringTable2.GetString(858464781) & "l''ora" & StringTable2.GetString(858392976), AppState.ProbePath)
+            Finally
+                AppState.ReadMode = 0 : AppState.ekz(4) = String.Empty : AppState.ekz(10) = String.Empty
+                form.Dispose()
+            End Try
+        End Sub
+
         ''' <summary>MainForm10's category list (CategoryCombo) answers a pick as the gallery's items do after setting it
         ''' (HandleActionClick(CategoryCombo)): in the third mode's header panel, which the second option opens, its
         ''' Messages(1309) entry reads the variables for the map; in the window's first mode (emn 0, as its load leaves it)
