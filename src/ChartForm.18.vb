@@ -61,8 +61,8 @@ Partial Friend NotInheritable Class ChartForm
         Dim sw_RF As Short = 0
         If AppState.FindInFile(StringTable2.GetString(858405910)) = True Then sw_RF = 1
 
-        AppState.ProbePath = StringTable2.GetString(858696773) & Trim(GetTertiaryComboBox().Text) & _
-         StringTable2.GetString(858696860) & Trim(GetQuaternaryComboBox().Text) & _
+        AppState.ProbePath = StringTable2.GetString(858696773) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+         StringTable2.GetString(858696860) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
          StringTable2.GetString(858697536)
 
         AppState.ExecuteScript(AppState.ProbePath)
@@ -117,45 +117,45 @@ Partial Friend NotInheritable Class ChartForm
 
 
         ' The script depends on IsAlternateMode and sw, and when sw is 1 also on sw_RF and the
-        ' facet text. Both range values are spliced into the script text.
+        ' facet text. Both range values are spliced into the script text as the numbers checked above.
         If AppState.IsAlternateMode = True Then
 
             If sw <> 1 Then
-                AppState.ProbePath = StringTable2.GetString(858404105) & Trim(GetTertiaryComboBox().Text) & _
-                      StringTable2.GetString(858404300) & Trim(GetQuaternaryComboBox().Text) & _
-                      StringTable2.GetString(858404261) & Trim(GetTertiaryComboBox().Text) & _
-                      StringTable2.GetString(858404300) & Trim(GetQuaternaryComboBox().Text) & _
+                AppState.ProbePath = StringTable2.GetString(858404105) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                      StringTable2.GetString(858404300) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                      StringTable2.GetString(858404261) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                      StringTable2.GetString(858404300) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                       StringTable2.GetString(858404103)
 
                 AppState.ExecuteScript(AppState.ProbePath)
 
             Else
 
-                AppState.ProbePath = StringTable2.GetString(858403870) & Trim(GetTertiaryComboBox().Text) & _
-                      StringTable2.GetString(858404300) & Trim(GetQuaternaryComboBox().Text) & _
+                AppState.ProbePath = StringTable2.GetString(858403870) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                      StringTable2.GetString(858404300) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                       StringTable2.GetString(858404007)
 
                 AppState.ExecuteScript(AppState.ProbePath)
 
                 If sw_RF = 1 And GetFacetGrid().Text = AppState.Messages(1248) Then
-                    AppState.ProbePath = StringTable2.GetString(858408503) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404633) & Trim(GetQuaternaryComboBox().Text) & _
-                          StringTable2.GetString(858408677) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404300) & Trim(GetQuaternaryComboBox().Text) & _
-                          StringTable2.GetString(858408616) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404300) & Trim(GetQuaternaryComboBox().Text) & _
+                    AppState.ProbePath = StringTable2.GetString(858408503) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404633) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                          StringTable2.GetString(858408677) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404300) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                          StringTable2.GetString(858408616) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404300) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                           StringTable2.GetString(858404103)
 
                     AppState.ExecuteScript(AppState.ProbePath)
 
                 ElseIf GetFacetGrid().Text = AppState.Messages(1248) Then
 
-                    AppState.ProbePath = StringTable2.GetString(858404650) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404633) & Trim(GetQuaternaryComboBox().Text) & _
-                          StringTable2.GetString(858404843) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404300) & Trim(GetQuaternaryComboBox().Text) & _
-                          StringTable2.GetString(858404783) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404300) & Trim(GetQuaternaryComboBox().Text) & _
+                    AppState.ProbePath = StringTable2.GetString(858404650) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404633) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404843) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404300) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404783) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404300) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                           StringTable2.GetString(858407824)
 
                     AppState.ExecuteScript(AppState.ProbePath)
@@ -168,40 +168,40 @@ Partial Friend NotInheritable Class ChartForm
 
             If sw <> 1 Then
 
-                AppState.ProbePath = StringTable2.GetString(858404399) & Trim(GetTertiaryComboBox().Text) & _
-                      StringTable2.GetString(858404593) & Trim(GetQuaternaryComboBox().Text) & _
-                      StringTable2.GetString(858404557) & Trim(GetTertiaryComboBox().Text) & _
-                      StringTable2.GetString(858404593) & Trim(GetQuaternaryComboBox().Text) & _
+                AppState.ProbePath = StringTable2.GetString(858404399) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                      StringTable2.GetString(858404593) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                      StringTable2.GetString(858404557) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                      StringTable2.GetString(858404593) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                       StringTable2.GetString(858404103)
                 AppState.ExecuteScript(AppState.ProbePath)
 
             Else
 
-                AppState.ProbePath = StringTable2.GetString(858409225) & Trim(GetTertiaryComboBox().Text) & _
-                      StringTable2.GetString(858404593) & Trim(GetQuaternaryComboBox().Text) & _
+                AppState.ProbePath = StringTable2.GetString(858409225) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                      StringTable2.GetString(858404593) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                       StringTable2.GetString(858409439)
 
                 AppState.ExecuteScript(AppState.ProbePath)
 
                 If sw_RF = 1 And GetFacetGrid().Text = AppState.Messages(1248) Then
-                    AppState.ProbePath = StringTable2.GetString(858408503) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404633) & Trim(GetQuaternaryComboBox().Text) & _
-                          StringTable2.GetString(858413166) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404593) & Trim(GetQuaternaryComboBox().Text) & _
-                          StringTable2.GetString(858413114) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404593) & Trim(GetQuaternaryComboBox().Text) & _
+                    AppState.ProbePath = StringTable2.GetString(858408503) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404633) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                          StringTable2.GetString(858413166) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404593) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                          StringTable2.GetString(858413114) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404593) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                           StringTable2.GetString(858404103)
 
                     AppState.ExecuteScript(AppState.ProbePath)
 
                 ElseIf GetFacetGrid().Text = AppState.Messages(1248) Then
 
-                    AppState.ProbePath = StringTable2.GetString(858404650) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404633) & Trim(GetQuaternaryComboBox().Text) & _
-                          StringTable2.GetString(858408428) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404593) & Trim(GetQuaternaryComboBox().Text) & _
-                          StringTable2.GetString(858408162) & Trim(GetTertiaryComboBox().Text) & _
-                          StringTable2.GetString(858404593) & Trim(GetQuaternaryComboBox().Text) & _
+                    AppState.ProbePath = StringTable2.GetString(858404650) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404633) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                          StringTable2.GetString(858408428) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404593) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
+                          StringTable2.GetString(858408162) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                          StringTable2.GetString(858404593) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                           StringTable2.GetString(858408066)
 
                     AppState.ExecuteScript(AppState.ProbePath)
@@ -379,11 +379,11 @@ Partial Friend NotInheritable Class ChartForm
 
         For _rowIndex = 0 To (AppState.ClusterCount - 1)
 
-            AppState.ProbePath = StringTable2.GetString(858693653) & Trim(GetTertiaryComboBox().Text) & _
-                StringTable2.GetString(858693850) & Trim(GetQuaternaryComboBox().Text) & _
+            AppState.ProbePath = StringTable2.GetString(858693653) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                StringTable2.GetString(858693850) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                 StringTable2.GetString(858693811) & (_rowIndex + 1) & _
-                StringTable2.GetString(858694441) & Trim(GetTertiaryComboBox().Text) & _
-                StringTable2.GetString(858693850) & Trim(GetQuaternaryComboBox().Text) & _
+                StringTable2.GetString(858694441) & Trim(Str(Val(Trim(GetTertiaryComboBox().Text)))) & _
+                StringTable2.GetString(858693850) & Trim(Str(Val(Trim(GetQuaternaryComboBox().Text)))) & _
                 StringTable2.GetString(858694643)
 
             nhmer1 = AppState.ReadTable(AppState.ProbePath)
