@@ -41,9 +41,8 @@ Partial Public Class FormTabCharts
         End If
         mdt = AppState.ExecuteQuery(AppState.ProbePath)
         val1 = 0
-        ' PointCount is shared state. BuildRepertoireChart later reads it to size its label array,
-        ' as its point count on the stored-data path, and as the grid table target, so the order
-        ' the two charts are built in matters.
+        ' PointCount is shared state. BuildRepertoireChart later reads it to size its label array
+        ' and as the grid table target, so the order the two charts are built in matters.
         AppState.PointCount = mdt.Rows.Count
         If AppState.PointCount > 50 Then
             ReDim nres(AppState.PointCount)
@@ -205,8 +204,8 @@ Partial Public Class FormTabCharts
         Dim etiq() As String
         Dim i As Integer
         Dim nValF(50) As Single
-        ' The array is sized from PointCount, which was set elsewhere. The stored-data path writes
-        ' to index Rows.Count, so the row count must not exceed PointCount.
+        ' The array is sized from PointCount, which was set elsewhere. The stored-data path sizes
+        ' it again to the rows it reads.
         ReDim etiq(AppState.PointCount)
 
 
@@ -220,14 +219,15 @@ Partial Public Class FormTabCharts
         If AppState.Lector(qsrc1) And AppState.ReembedMca = 3 Then
             AppState.ProbePath = StringLookup.GetString(858593417)
             mdt = AppState.ExecuteQuery(AppState.ProbePath)
+            ReDim etiq(mdt.Rows.Count)
             For i = 0 To mdt.Rows.Count - 1
                 nValF(i + 1) = mdt.Rows(i).Item(3)
                 etiq(i + 1) = mdt.Rows(i).Item(1)
 
 
             Next
-            ' On this path the plotted count comes from PointCount, not from the rows just read.
-            nPnt = AppState.PointCount
+            ' On this path the plotted count is the number of rows just read.
+            nPnt = mdt.Rows.Count
 
         Else
             MyComputeRepert(nValF, etiq, nPnt)
