@@ -151,7 +151,7 @@ Partial Public Class FormTabCharts
         Dim N, K, L, Ind As Integer, C As String
         ' For this input kind and column option, a message is shown, the target chart is drawn
         ' instead and nothing else runs.
-        If AppState.InputKind = 2 And UCase(AppState.ColumnOptions(2)) = AppState.Messages(1298) Then
+        If AppState.InputKind = 2 And UCase(AppState.ColumnOptions(2)) = UCase(AppState.Messages(1298)) Then
             MsgBox(StringLookup.GetText(858422560))
             GetPepcoControl().Visible = True
             RenderTargetChart()

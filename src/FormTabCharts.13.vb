@@ -82,9 +82,9 @@ Partial Public Class FormTabCharts
                 Y = y1  ' sulla variabile output SINGLE non ci vuole la conversione mi pare
                 GetPegoControl().PeData.Y(0, NumRighe) = Y
 
-                ' Only the left side is upper-cased here, so this branch is taken only when
-                ' Messages(1298) is already upper case. Any other value uses the 1.96 thresholds.
-                If UCase(AppState.ekz(2)) = AppState.Messages(1298) Then  ' TSCORE
+                ' Both sides are upper-cased, as for Messages(785) above. Any other value uses the
+                ' 1.96 thresholds.
+                If UCase(AppState.ekz(2)) = UCase(AppState.Messages(1298)) Then  ' TSCORE
                     X = Y
                     ' The bounds are inclusive, so a score of exactly 3.84 or -3.84 is coloured.
                     ' Note that 3.84 is 1.96 squared (1.96 × 1.96 ≈ 3.84).

@@ -339,10 +339,9 @@ Partial Public Class FormTabCharts
             ' none.
             If AppState.ValueMode = 2 Then
                 pointValue = CSng(Val(AppState.ChartValues(k)))
-                ' Only the column name is upper-cased, so this matches only when
-                ' Messages(1298) is already upper case. A match uses the ±3.84 cut-off and
-                ' anything else uses ±1.96, both inclusive.
-                If UCase(AppState.ekz(2)) = AppState.Messages(1298) Then
+                ' Both sides are upper-cased. A match uses the ±3.84 cut-off and anything else
+                ' uses ±1.96, both inclusive.
+                If UCase(AppState.ekz(2)) = UCase(AppState.Messages(1298)) Then
                     Select Case pointValue
                         Case Is >= 3.84F
                             GetPegoControl().PeColor.PointColors(0, x) = Color.FromArgb(255, 124, 252, 34)

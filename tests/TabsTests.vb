@@ -76,6 +76,31 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>Under the t-score option, whose interface text (Messages 1298) is not all capitals, the target
+        ''' chart colours its bars at 3.84 and -3.84, and the pie button under input kind 2 warns and draws that chart.</summary>
+        <Fact>
+        Public Sub TScoreOptionInLowerCaseColoursTheTargetChartAtItsOwnCutOff()
+            SetTargetChartInput()
+            Dim tScore As String = AppState.Messages(1298)
+            AppState.Messages(1298) = "T-score" : AppState.ekz(2) = "T-score"
+            Try
+                Using form As New FormTabCharts()
+                    Raise(form, "ApplyTabSelection", form, EventArgs.Empty)
+                    Dim chart = form.GetPegoControl()
+                    Assert.Equal(Color.FromArgb(255, 192, 192, 192), chart.PeColor.PointColors(0, 0))   ' 2.5 is under 3.84
+                    Assert.Equal(Color.FromArgb(255, 192, 192, 192), chart.PeColor.PointColors(0, 1))   ' -3 is above -3.84
+                End Using
+                AppState.InputKind = 2 : AppState.ChartValues = {"", "2", "4", "6"}
+                Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
+                    form.CmdPie.PerformClick()
+                    Assert.Equal(0, form.GetPepcoControl().PeData.Points)
+                    Assert.Equal(3, form.GetPegoControl().PeData.Points)
+                End Using
+            Finally
+                AppState.InputKind = 0 : AppState.Messages(1298) = tScore
+            End Try
+        End Sub
+
         ''' <summary>The word chart's title follows the map flag BuildChart3 builds by: the unit's name off the map, the map's title on it.</summary>
         <Fact>
         Public Sub WordChartTitleFollowsTheMapFlagOfItsChart()
