@@ -139,6 +139,7 @@ Partial Module ReportBuilder
         G1 = 0
         For M% = 0 To noRows - 1
             For K% = 0 To noCols - 1
+                matrix(M, K) = Ristr(G1)
                 G1 += 1
             Next
         Next

@@ -613,6 +613,15 @@ Public Class ModulesTests
     End Sub
 
     <Fact>
+    Public Sub NormalizeCorrelation_GivesTheCorrelationOfACovarianceMatrix()
+        ' The covariance is read 1-based and the correlation written 0-based.
+        Dim m(2, 2) As Single
+        m(1, 1) = 4 : m(1, 2) = 2 : m(2, 1) = 2 : m(2, 2) = 9
+        ReportBuilder.NormalizeCorrelation(2, 2, m)
+        Assert.Equal(1.0, m(0, 0), 5) : Assert.Equal(1.0, m(1, 1), 5)
+    End Sub
+
+    <Fact>
     Public Sub OptimizeLayout_TakesTheRowDistancesOfAnAssociationMatrix()
         ' ReportBuilder.ExportCenteredCoordinates passes its matrix as "viewclu": rows at 3, 4 and 5 apart.
         Dim b(3, 3) As Single, coords(3, 2) As Single
