@@ -146,7 +146,7 @@ Partial Module ReportBuilder
 
         For rowIndex% = 0 To noRows - 1
             For colIndex% = 0 To noCols - 1
-                matrix(rowIndex, colIndex) /= Math.Sqrt(matrix(rowIndex, rowIndex)) * Math.Sqrt(matrix(colIndex, colIndex))
+                matrix(rowIndex, colIndex) /= Math.Sqrt(Ristr(rowIndex * noCols + rowIndex)) * Math.Sqrt(Ristr(colIndex * noCols + colIndex))
             Next
         Next
 

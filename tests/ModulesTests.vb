@@ -619,6 +619,9 @@ Public Class ModulesTests
         m(1, 1) = 4 : m(1, 2) = 2 : m(2, 1) = 2 : m(2, 2) = 9
         ReportBuilder.NormalizeCorrelation(2, 2, m)
         Assert.Equal(1.0, m(0, 0), 5) : Assert.Equal(1.0, m(1, 1), 5)
+        ' Each cell is divided by the standard deviations of the covariance, 2 and 3, not by a
+        ' diagonal the same pass has already made 1.
+        Assert.Equal(1 / 3, m(0, 1), 5) : Assert.Equal(1 / 3, m(1, 0), 5)
     End Sub
 
     <Fact>
