@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class AnalysisForm
         Dim nVariables As Integer
         Dim DTInt As DataTable
         Dim rowIndex As Integer
-        Dim selectedValue As Integer
+        Dim selectedValue As Object
         ' For an ordinary variable the unit total is a record count. For the entry compared here
         ' it is the sum of column 1 of a stored table.
         If SourceComboBox.Text <> StringTable2.GetString(858540363) Then
