@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class MainForm6
             AppState.ekz(2) = term1_GW.Text
             AppState.ekz(3) = TargetCombo.Text
             If AppState.ekz(2) <> vbNullString And AppState.ekz(3) <> vbNullString Then
-                AppState.ProbePath = StringTable2.GetString(858596726) + AppState.ekz(2) + StringTable2.GetString(858315267) + AppState.ekz(3) + StringTable2.GetString(858596448)
+                AppState.ProbePath = StringTable2.GetString(858596726) + AppState.ekz(2) + StringTable2.GetString(858315267) + Replace(AppState.ekz(3), "'", "''") + StringTable2.GetString(858596448)
                 AppState.ProbeLength = 0
                 Call AppState.GetRecordCount(AppState.ProbePath, AppState.ProbeLength)
                 If AppState.ProbeLength < 3 Then

@@ -628,6 +628,23 @@ Namespace GalleFen.Tests
             End Using
         End Sub
 
+        ''' <summary>A target with an apostrophe (l'anno) goes into the count's query with the apostrophe doubled, as a
+        ''' quoted value takes it; the target kept for the later steps and the message stays as picked.</summary>
+        <Fact>
+        Public Sub CoOccurrenceTargetWithAnApostropheIsDoubledInTheCountQuery()
+            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
+            Using form As New MainForm6()
+                Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                Dim word As ComboBox = CType(GetType(MainForm6).GetProperty("term1_GW", flags).GetValue(form), ComboBox)
+                form.FormatRadioOne.Checked = True
+                word.Items.Add("alpha") : word.SelectedIndex = 0
+                form.TargetCombo.Items.Add("l'anno") : form.TargetCombo.SelectedIndex = 0
+                Assert.Contains("RunSearch", FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty})).StackTrace)
+                Assert.Equal("l'anno", AppState.ekz(3))
+                Assert.Equal(StringTable2.GetString(858596726) & "alpha" & StringTable2.GetString(858315267) & "l''anno" & StringTable2.GetString(858596448), AppState.ProbePath)
+            End Using
+        End Sub
+
         ''' <summary>The export button (a left click) opens the row menu of exports.</summary>
         <Fact>
         Public Sub CoOccurrenceExportButtonOpensTheRowMenu()
