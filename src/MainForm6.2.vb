@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class MainForm6
 
                 End If
                 If z <= 1 Then
-                    AppState.ProbePath = StringTable2.GetString(858597205) + term1_GW.Text + StringTable2.GetString(858392976)
+                    AppState.ProbePath = StringTable2.GetString(858597205) + Replace(term1_GW.Text, "'", "''") + StringTable2.GetString(858392976)
 
                     Dim zText As String = ""
                     Call AppState.GetScalarText(AppState.ProbePath, zText)
