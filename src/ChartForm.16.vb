@@ -84,14 +84,14 @@ Partial Friend NotInheritable Class ChartForm
                 Next
 
 
-                AppState.ProbePath = StringTable2.GetString(858693304) & AppState.ekz(11) & StringTable2.GetString(858660153) & Trim(LegendCombo.Text) & StringTable2.GetString(858689822)
+                AppState.ProbePath = StringTable2.GetString(858693304) & AppState.ekz(11) & StringTable2.GetString(858660153) & Replace(Trim(LegendCombo.Text), "'", "''") & StringTable2.GetString(858689822)
                 ln = 0
                 AppState.CountRows(AppState.ProbePath, ln)
 
                 AppState.ProbePath = StringTable2.GetString(858682652) & Trim(Str(AppState.ClusterCount)) & _
                 StringTable2.GetString(858682818) & Trim(Str(AppState.ClusterCount)) & _
                 StringTable2.GetString(858682785) & Trim(Str(AppState.ClusterCount)) & _
-                StringTable2.GetString(858690011) & AppState.ekz(11) & StringTable2.GetString(858660153) & Trim(LegendCombo.Text) & _
+                StringTable2.GetString(858690011) & AppState.ekz(11) & StringTable2.GetString(858660153) & Replace(Trim(LegendCombo.Text), "'", "''") & _
                 StringTable2.GetString(858689609) & Trim(Str(AppState.ClusterCount)) & _
                 String.Empty
                 countTable = AppState.GetTable(AppState.ProbePath)
