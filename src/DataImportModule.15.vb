@@ -33,7 +33,7 @@ Partial Friend Module DataImportModule
         If cv.ekz(1) = StringTable2.GetString(858406261) Then
             cv.DropTable(StringTable2.GetString(858313581))
             cv.DropTable(StringTable2.GetString(858313541))
-            cv.ProbePath = StringTable2.GetString(858313564) & cv.ekz(2) & StringTable2.GetString(857845871) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857845817) & cv.ekz(2) & StringTable2.GetString(858416017)
+            cv.ProbePath = StringTable2.GetString(858313564) & cv.ekz(2) & StringTable2.GetString(857845871) & cv.ekz(2) & StringTable2.GetString(858315267) & Replace(cv.ekz(3), "'", "''") & StringTable2.GetString(857845817) & cv.ekz(2) & StringTable2.GetString(858416017)
             cv.ExecuteSql(cv.ProbePath)
             cv.ProbePath = StringTable2.GetString(858313610)
             cv.ExecuteSql(cv.ProbePath)
@@ -57,7 +57,7 @@ Partial Friend Module DataImportModule
             docCount = CInt(cv.ProbeLength)
         Else
             cv.DropTable(StringTable2.GetString(858434333))
-            cv.ProbePath = StringTable2.GetString(857845996) & cv.ekz(2) & StringTable2.GetString(857845926) & cv.ekz(2) & StringTable2.GetString(858313642) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857846379)
+            cv.ProbePath = StringTable2.GetString(857845996) & cv.ekz(2) & StringTable2.GetString(857845926) & cv.ekz(2) & StringTable2.GetString(858313642) & cv.ekz(2) & StringTable2.GetString(858315267) & Replace(cv.ekz(3), "'", "''") & StringTable2.GetString(857846379)
             cv.ExecuteSql(cv.ProbePath)
             cv.ProbePath = StringTable2.GetString(857812283)
             cv.ProbeLength = 0
@@ -87,9 +87,9 @@ Partial Friend Module DataImportModule
                 End If
             Else
                 If cv.ekz(11) <> StringTable2.GetString(858391274) Then
-                    cv.ProbePath = StringTable2.GetString(857847397) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857852209) & passNumber & StringTable2.GetString(857852303)
+                    cv.ProbePath = StringTable2.GetString(857847397) & cv.ekz(2) & StringTable2.GetString(858315267) & Replace(cv.ekz(3), "'", "''") & StringTable2.GetString(857852209) & passNumber & StringTable2.GetString(857852303)
                 Else
-                    cv.ProbePath = StringTable2.GetString(857852017) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857852706) & passNumber & StringTable2.GetString(857852840)
+                    cv.ProbePath = StringTable2.GetString(857852017) & cv.ekz(2) & StringTable2.GetString(858315267) & Replace(cv.ekz(3), "'", "''") & StringTable2.GetString(857852706) & passNumber & StringTable2.GetString(857852840)
                 End If
             End If
         Else
@@ -101,9 +101,9 @@ Partial Friend Module DataImportModule
                 End If
             Else
                 If cv.ekz(11) <> StringTable2.GetString(858391274) Then
-                    cv.ProbePath = StringTable2.GetString(857847397) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857853166) & passNumber & StringTable2.GetString(857852303)
+                    cv.ProbePath = StringTable2.GetString(857847397) & cv.ekz(2) & StringTable2.GetString(858315267) & Replace(cv.ekz(3), "'", "''") & StringTable2.GetString(857853166) & passNumber & StringTable2.GetString(857852303)
                 Else
-                    cv.ProbePath = StringTable2.GetString(857852017) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857853764) & passNumber & StringTable2.GetString(857852840)
+                    cv.ProbePath = StringTable2.GetString(857852017) & cv.ekz(2) & StringTable2.GetString(858315267) & Replace(cv.ekz(3), "'", "''") & StringTable2.GetString(857853764) & passNumber & StringTable2.GetString(857852840)
                 End If
             End If
         End If
@@ -241,7 +241,7 @@ Partial Friend Module DataImportModule
                         If cv.ekz(1) <> StringTable2.GetString(858406261) Then
                             cv.ProbePath = StringTable2.GetString(857851885)
                         Else
-                            cv.ProbePath = StringTable2.GetString(857851572) & cv.ekz(2) & StringTable2.GetString(857856075) & cv.ekz(2) & StringTable2.GetString(857856085) & cv.ekz(2) & StringTable2.GetString(858315267) & cv.ekz(3) & StringTable2.GetString(857856048)
+                            cv.ProbePath = StringTable2.GetString(857851572) & cv.ekz(2) & StringTable2.GetString(857856075) & cv.ekz(2) & StringTable2.GetString(857856085) & cv.ekz(2) & StringTable2.GetString(858315267) & Replace(cv.ekz(3), "'", "''") & StringTable2.GetString(857856048)
                         End If
                         cv.ExecuteSql(cv.ProbePath)
                         queryText = Nothing

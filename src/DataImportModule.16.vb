@@ -77,7 +77,7 @@ Partial Module DataImportModule
         If AppState.ekz(1) = StringTable2.awk(858430429) Then
             gen = StringTable2.awk(858429369)
             AppState.erw(gen)
-            AppState.ProbePath = StringTable2.awk(858307784) & AppState.ekz(2) & StringTable2.awk(858602820) & AppState.ekz(2) & StringTable2.awk(858315267) & AppState.ekz(3) & StringTable2.awk(858392976)
+            AppState.ProbePath = StringTable2.awk(858307784) & AppState.ekz(2) & StringTable2.awk(858602820) & AppState.ekz(2) & StringTable2.awk(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.awk(858392976)
             AppState.erv(AppState.ProbePath)
         End If
 

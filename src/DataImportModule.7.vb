@@ -277,7 +277,7 @@ Partial Module DataImportModule
                 If AppState.ekz(2) <> StringTable2.GetText(858392959) Then
                     AppState.ProbePath = StringTable2.GetText(857823254)
                 Else
-                    AppState.ProbePath = StringTable2.GetText(857824183) & AppState.ekz(2) & StringTable2.GetText(857823938) & AppState.ekz(2) & StringTable2.GetText(858315267) & AppState.ekz(3) & StringTable2.GetText(858392976)
+                    AppState.ProbePath = StringTable2.GetText(857824183) & AppState.ekz(2) & StringTable2.GetText(857823938) & AppState.ekz(2) & StringTable2.GetText(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetText(858392976)
                 End If
                 AppState.ExecuteSql(AppState.ProbePath)
 

@@ -278,7 +278,7 @@ Partial Module DataImportModule
             AppState.ProbePath = StringTable2.GetString(857825897) & AppState.ekz(3) & StringTable2.GetString(857825808)
             AppState.SQL_TBL_EXECUTE(AppState.ProbePath)
         Else
-            AppState.ProbePath = StringTable2.GetString(858307784) & AppState.ekz(2) & StringTable2.GetString(858602820) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858392976)
+            AppState.ProbePath = StringTable2.GetString(858307784) & AppState.ekz(2) & StringTable2.GetString(858602820) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858392976)
             AppState.SQL_TBL_EXECUTE(AppState.ProbePath)
             If AppState.Analysis_Type = 1 Then
                 SQL_Text_Command = StringTable2.GetString(857826030)

@@ -612,7 +612,7 @@ Partial Module DataImportModule
             Else
                 If directMode = 1 Then
                     AppState.erw(StringTable2.awk(858429369))
-                    AppState.ProbePath = StringTable2.awk(858307784) & AppState.ekz(2) & StringTable2.awk(857830262) & AppState.ekz(2) & StringTable2.awk(858365385) & AppState.ekz(2) & StringTable2.awk(858315267) & AppState.ekz(3) & StringTable2.awk(858392976)
+                    AppState.ProbePath = StringTable2.awk(858307784) & AppState.ekz(2) & StringTable2.awk(857830262) & AppState.ekz(2) & StringTable2.awk(858365385) & AppState.ekz(2) & StringTable2.awk(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.awk(858392976)
                     AppState.erv(AppState.ProbePath)
                 End If
                 AppState.ProbePath = StringTable2.awk(857830344)

@@ -28,9 +28,9 @@ Partial Public Class FormTabCharts
         ' First compute the total number of occurrences
         If AppState.ExtenUse = 5 Then
             If AppState.Exten <> 10 Then
-                AppState.ProbePath = StringLookup.GetString(858590221) & AppState.ekz(2) & StringLookup.GetString(858315267) & AppState.ekz(3) & StringLookup.GetString(858591050)
+                AppState.ProbePath = StringLookup.GetString(858590221) & AppState.ekz(2) & StringLookup.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringLookup.GetString(858591050)
             Else
-                AppState.ProbePath = StringLookup.GetString(858588820) & AppState.ekz(2) & StringLookup.GetString(858593594) & AppState.ekz(2) & StringLookup.GetString(858365385) & AppState.ekz(2) & StringLookup.GetString(858315267) & AppState.ekz(3) & StringLookup.GetString(858593676)
+                AppState.ProbePath = StringLookup.GetString(858588820) & AppState.ekz(2) & StringLookup.GetString(858593594) & AppState.ekz(2) & StringLookup.GetString(858365385) & AppState.ekz(2) & StringLookup.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringLookup.GetString(858593676)
             End If
         Else
             If AppState.Exten <> 10 Then

@@ -21,9 +21,9 @@ Partial Class FormTabCharts
             ' Language 10 uses its own query text; mode 5 builds the query around ekz(2) and
             ' ekz(3).
             If AppState.LanguageGALLEFEN <> 10 Then
-                AppState.ProbePath = StringLookup.GetString(858590221) & AppState.ekz(2) & StringLookup.GetString(858315267) & AppState.ekz(3) & StringLookup.GetString(858591050)
+                AppState.ProbePath = StringLookup.GetString(858590221) & AppState.ekz(2) & StringLookup.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringLookup.GetString(858591050)
             Else
-                AppState.ProbePath = StringLookup.GetString(858591026) & AppState.ekz(2) & StringLookup.GetString(858315267) & AppState.ekz(3) & StringLookup.GetString(858590837)
+                AppState.ProbePath = StringLookup.GetString(858591026) & AppState.ekz(2) & StringLookup.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringLookup.GetString(858590837)
             End If
         Else
             If AppState.LanguageGALLEFEN <> 10 Then

@@ -77,7 +77,7 @@ Partial Public Class FormTabTables
                         AppState.ReadValue(AppState.ProbePath, AppState.ProbeValue)
                         _itemCount = CInt(AppState.ProbeValue)
                     Else
-                        AppState.ProbePath = StringLookup.GetString(858603829) & AppState.ekz(2) & StringLookup.GetString(858315267) & AppState.ekz(3) & StringLookup.GetString(858603961)
+                        AppState.ProbePath = StringLookup.GetString(858603829) & AppState.ekz(2) & StringLookup.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringLookup.GetString(858603961)
                         AppState.ProbeValue = 0
                         AppState.ReadMacroValue(AppState.ProbePath, AppState.ProbeValue)
                         _itemCount = CInt(AppState.ProbeValue)

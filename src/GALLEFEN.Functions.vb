@@ -237,7 +237,7 @@ Partial Module ReportBuilder
         If ekz(1) = StringTable2.awk(858431215) Then
             If Not tableName = StringTable2.awk(858392959) Then
                 msg = StringTable2.awk(858429369) : erw(msg)
-                ProbePath = StringTable2.awk(858307784) & tableName & StringTable2.awk(858602820) & tableName & StringTable2.awk(858315267) & fieldName & StringTable2.awk(858392976)
+                ProbePath = StringTable2.awk(858307784) & tableName & StringTable2.awk(858602820) & tableName & StringTable2.awk(858315267) & Replace(fieldName, "'", "''") & StringTable2.awk(858392976)
                 erv(ProbePath)
             Else
                 msg = StringTable2.awk(858429369) : erw(msg)

@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class GalleryForm
                     ' ekz(3) still holds the first-pass value of ekz(10).
                     AppState.ekz(2) = ThemeComboBox().Text
                     AppState.ekz(3) = AppState.ekz(10)
-                    AppState.ProbePath = StringTable2.GetString(858328702) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858325478)
+                    AppState.ProbePath = StringTable2.GetString(858328702) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858325478)
                 End If
                 AppState.ExecuteSql(AppState.ProbePath)
                 AppState.DropTable(StringTable2.GetString(858306750))
@@ -165,7 +165,7 @@ Partial Friend NotInheritable Class GalleryForm
                 If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                     AppState.ProbePath = StringTable2.GetString(858425573)
                 Else
-                    AppState.ProbePath = StringTable2.GetString(858325986) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858325600)
+                    AppState.ProbePath = StringTable2.GetString(858325986) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858325600)
                 End If
                 AppState.ProbeLength = 0
                 AppState.QueryLong(AppState.ProbePath, AppState.ProbeLength)
@@ -440,7 +440,7 @@ Partial Friend NotInheritable Class GalleryForm
                                 If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                                     AppState.ProbePath = StringTable2.GetString(858328227)
                                 Else
-                                    AppState.ProbePath = StringTable2.GetString(858332119) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858332522)
+                                    AppState.ProbePath = StringTable2.GetString(858332119) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858332522)
                                 End If
                                 AppState.ExecuteSql(AppState.ProbePath)
                                 AppState.DropTable(StringTable2.GetString(858306750))
@@ -456,7 +456,7 @@ Partial Friend NotInheritable Class GalleryForm
                                 If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                                     AppState.ProbePath = StringTable2.GetString(858425573)
                                 Else
-                                    AppState.ProbePath = StringTable2.GetString(858325986) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858325600)
+                                    AppState.ProbePath = StringTable2.GetString(858325986) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858325600)
                                 End If
                                 AppState.ProbeLength = 0
                                 AppState.QueryLong(AppState.ProbePath, AppState.ProbeLength)

@@ -436,7 +436,7 @@ Partial Friend NotInheritable Class GalleryForm
         If AppState.ekz(1) = StringTable2.awk(858307077) Then
             AppState.ExecuteStep(StringTable2.awk(858314906))
             AppState.ProbePath = StringTable2.awk(858315645) + AppState.ekz(2) + StringTable2.awk(858315267) +
-                AppState.ekz(3) + StringTable2.awk(858315279)
+                Replace(AppState.ekz(3), "'", "''") + StringTable2.awk(858315279)
             AppState.ExecuteSql(AppState.ProbePath)
             AppState.ProbePath = StringTable2.awk(858315487)
             AppState.ExecuteSql(AppState.ProbePath)

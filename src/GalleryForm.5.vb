@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class GalleryForm
                 AppState.DropTable(tableName)
                 '@@@
                 AppState.ProbePath = StringTable2.Lookup(858313564) & AppState.ekz(2) & StringTable2.Lookup(858313491) & AppState.ekz(2) & StringTable2.Lookup(858313642) & AppState.ekz(2) &
-                StringTable2.Lookup(858315267) & AppState.ekz(3) & StringTable2.Lookup(858392976)
+                StringTable2.Lookup(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.Lookup(858392976)
                 AppState.ExecuteSql(AppState.ProbePath)
                 '@@@
                 AppState.ProbePath = StringTable2.Lookup(858313610)

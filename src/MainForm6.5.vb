@@ -13,7 +13,7 @@ Partial Friend NotInheritable Class MainForm6
         cmd = StringTable2.GetString(858434795) : AppState.RunCommand(cmd)
         If AppState.ekz(1) = StringTable2.GetString(858601475) Then
             cmd = StringTable2.GetString(858429369) : AppState.RunCommand(cmd)
-            AppState.ProbePath = StringTable2.GetString(858307784) & user & StringTable2.GetString(858602820) & user & StringTable2.GetString(858315267) & group & StringTable2.GetString(858392976)
+            AppState.ProbePath = StringTable2.GetString(858307784) & user & StringTable2.GetString(858602820) & user & StringTable2.GetString(858315267) & Replace(group, "'", "''") & StringTable2.GetString(858392976)
             AppState.ExecuteSql(AppState.ProbePath)
         End If
 
@@ -146,7 +146,7 @@ Partial Friend NotInheritable Class MainForm6
 
         If AppState.ekz(1) = StringTable2.GetString(858601475) Then
             cmd = StringTable2.GetString(858429369) : AppState.RunCommand(cmd)
-            AppState.ProbePath = StringTable2.GetString(858307784) & user & StringTable2.GetString(858602820) & user & StringTable2.GetString(858315267) & group & StringTable2.GetString(858392976)
+            AppState.ProbePath = StringTable2.GetString(858307784) & user & StringTable2.GetString(858602820) & user & StringTable2.GetString(858315267) & Replace(group, "'", "''") & StringTable2.GetString(858392976)
             AppState.ExecuteSql(AppState.ProbePath)
         End If
 

@@ -59,7 +59,7 @@ Partial Friend NotInheritable Class MainForm7
             If AppState.ekz(1) <> StringTable2.GetString(858647247) Then
                 AppState.ProbePath = StringTable2.GetString(858541485)
             Else
-                AppState.ProbePath = StringTable2.GetString(857866583) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(857866272)
+                AppState.ProbePath = StringTable2.GetString(857866583) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(857866272)
             End If
             AppState.ExecuteQuery(AppState.ProbePath)
             AppState.ProbePath = StringTable2.GetString(858780187)
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class MainForm7
                 If AppState.ekz(1) <> StringTable2.GetString(858647247) Then
                     AppState.ProbePath = StringTable2.GetString(857868052)
                 Else
-                    AppState.ProbePath = StringTable2.GetString(857867844) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(857867913)
+                    AppState.ProbePath = StringTable2.GetString(857867844) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(857867913)
                 End If
             End If
             t_pivot = AppState.GetTable(AppState.ProbePath)

@@ -54,7 +54,7 @@ Partial Friend Class MainForm7
                 AppState.DropTable(sql)
 
                 If AppState.ekz(1) = StringTable2.GetString(858647247) Then
-                    AppState.ProbePath = StringTable2.GetString(858647263) & AppState.ekz(2) & StringTable2.GetString(858647923) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858647941) & AppState.ekz(2) & StringTable2.GetString(858647587) & Replace(selectedWord, "'", "''") & StringTable2.GetString(858392976)
+                    AppState.ProbePath = StringTable2.GetString(858647263) & AppState.ekz(2) & StringTable2.GetString(858647923) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858647941) & AppState.ekz(2) & StringTable2.GetString(858647587) & Replace(selectedWord, "'", "''") & StringTable2.GetString(858392976)
                     AppState.ExecuteSql(AppState.ProbePath)
                     If AppState.DbMode = 1 Then
                         AppState.ProbePath = StringTable2.GetString(858647560) & AppState.ekz(2) & StringTable2.GetString(858305804) & AppState.ekz(3) & StringTable2.GetString(858648523)
@@ -96,7 +96,7 @@ Partial Friend Class MainForm7
                 sql = StringTable2.GetString(858645995)
                 AppState.DropTable(sql)
                 If AppState.ekz(1) = StringTable2.GetString(858647247) Then
-                    AppState.ProbePath = StringTable2.GetString(858645958) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858645676)
+                    AppState.ProbePath = StringTable2.GetString(858645958) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858645676)
                 Else
                     AppState.ProbePath = StringTable2.GetString(858646391)
                 End If

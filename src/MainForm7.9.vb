@@ -71,10 +71,10 @@ Partial Friend NotInheritable Class MainForm7
                 AppState.DropTable(StringTable2.GetString(858624509))
                 If AppState.ekz(1) = StringTable2.GetString(858647247) Then
                     If Not AppState.MultiCorpus Then
-                        AppState.ProbePath = StringTable2.GetString(858651734) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858652458)
+                        AppState.ProbePath = StringTable2.GetString(858651734) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858652458)
                         AppState.ExecuteSql(AppState.ProbePath)
                     Else
-                        AppState.ProbePath = StringTable2.GetString(858652643) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858652458)
+                        AppState.ProbePath = StringTable2.GetString(858652643) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858652458)
                         AppState.ExecuteSql(AppState.ProbePath)
                     End If
                     If AppState.AnalysisType = 1 Then

@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class MainForm8
               If AppState.ekz(1) = StringTable2.GetString(858428922) Then
                 AppState.ProbePath = StringTable2.GetString(858364555) + AppState.ekz(2) + StringTable2.GetString(858365267) + _
                                      AppState.ekz(2) + StringTable2.GetString(858365385) + _
-                                     AppState.ekz(2) + StringTable2.GetString(858315267) + AppState.ekz(3) + StringTable2.GetString(858392976)
+                                     AppState.ekz(2) + StringTable2.GetString(858315267) + Replace(AppState.ekz(3), "'", "''") + StringTable2.GetString(858392976)
               Else
                 AppState.ProbePath = StringTable2.GetString(858364927)
               End If
@@ -222,7 +222,7 @@ Partial Friend NotInheritable Class MainForm8
                 Exit Sub
               End If
 
-              AppState.ProbePath = StringTable2.GetString(858365355) + AppState.ekz(2) + StringTable2.GetString(858315267) + AppState.ekz(3) + StringTable2.GetString(858327051)
+              AppState.ProbePath = StringTable2.GetString(858365355) + AppState.ekz(2) + StringTable2.GetString(858315267) + Replace(AppState.ekz(3), "'", "''") + StringTable2.GetString(858327051)
               AppState.ProbeLength = 0
               AppState.MeasureEntries(AppState.ProbePath, AppState.ProbeLength)
               TotalAvailableMemory = AppState.ProbeLength

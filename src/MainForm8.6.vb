@@ -679,7 +679,7 @@ Partial Friend NotInheritable Class MainForm8
                         Exit Sub
                     End If
 
-                    AppState.ProbePath = StringTable2.GetString(858327320) & AppState.ekz(2) & StringTable2.GetString(858315267) & AppState.ekz(3) & StringTable2.GetString(858327051)
+                    AppState.ProbePath = StringTable2.GetString(858327320) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858327051)
                     AppState.ProbeLength = 0
                     AppState.QueryRowCount(AppState.ProbePath, AppState.ProbeLength)
                     ' At least 10 rows are required. Str puts a leading space before a positive

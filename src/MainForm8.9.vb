@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class MainForm8
                         AppState.DialogResultCode = 0 : AppState.AnalysisActive = 0
                         Exit Sub
                     Else
-                        AppState.ProbePath = StringTable2.GetText(858327320) & AppState.ekz(2) & StringTable2.GetText(858315267) & AppState.ekz(3) & StringTable2.GetText(858327051)
+                        AppState.ProbePath = StringTable2.GetText(858327320) & AppState.ekz(2) & StringTable2.GetText(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetText(858327051)
                         AppState.ProbeLength = 0
                         AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength)
                         ' A selection with fewer than 10 rows is refused, and the row count is
@@ -290,7 +290,7 @@ Partial Friend NotInheritable Class MainForm8
                 ' This extra size check applies only to the third analysis kind combined with that
                 ' table selection. A size below 50 aborts the step.
                 If AppState.ekz(11) = StringTable2.GetText(858391274) And AppState.ekz(1) = StringTable2.GetText(858406261) Then
-                    AppState.ProbePath = StringTable2.GetText(858307784) & AppState.ekz(2) & StringTable2.GetText(858366262) & AppState.ekz(2) & StringTable2.GetText(858315267) & AppState.ekz(3) & StringTable2.GetText(858392976)
+                    AppState.ProbePath = StringTable2.GetText(858307784) & AppState.ekz(2) & StringTable2.GetText(858366262) & AppState.ekz(2) & StringTable2.GetText(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetText(858392976)
                     AppState.ProbeLength = 0
                     AppState.ReadCount(AppState.ProbePath, AppState.ProbeLength)
                     Dim size As Integer = CInt(AppState.ProbeLength)

@@ -38,7 +38,7 @@ Partial Module ReportBuilder
                 AppState.ProbePath = StringTable2.GetString(857974310) & _
                  AppState.ekz(2) & _
                 StringTable2.GetString(858315267) & _
-                 AppState.ekz(3) & _
+                 Replace(AppState.ekz(3), "'", "''") & _
                 StringTable2.GetString(858392976)
             End If
 
@@ -68,7 +68,7 @@ Partial Module ReportBuilder
                     AppState.ProbePath = StringTable2.GetString(858590221) & _
                      AppState.ekz(2) & _
                      StringTable2.GetString(858315267) & _
-                     AppState.ekz(3) & _
+                     Replace(AppState.ekz(3), "'", "''") & _
                     StringTable2.GetString(857979672)
                 End If
 
@@ -231,7 +231,7 @@ Partial Module ReportBuilder
                             AppState.ProbePath = StringTable2.GetString(857977956) & _
                              AppState.ekz(2) & _
                             StringTable2.GetString(858315267) & _
-                             AppState.ekz(3) & _
+                             Replace(AppState.ekz(3), "'", "''") & _
                             StringTable2.GetString(857978711)
                             AppState.ExecuteSql(AppState.ProbePath)
 

@@ -135,6 +135,32 @@ Namespace GalleFen.Tests
             End Try
         End Sub
 
+        ''' <summary>The percentage chart of a chosen value (analysis mode 5), opened and redrawn by the pie button, puts a
+        ''' value with an apostrophe (L'Aquila) into its counts with the apostrophe doubled, as a quoted value takes it, in
+        ''' each language's query; ekz(3) keeps the value as chosen.</summary>
+        <Fact>
+        Public Sub PercentageChartOfAValueWithAnApostropheDoublesItInItsQueries()
+            Dim language As Integer = AppState.LanguageGALLEFEN, exten As Integer = AppState.Exten, mode As Integer = AppState.AnalysisMode
+            AppState.ekz(12) = StringTable2.GetString(858583695) : AppState.AnalysisMode = 5
+            AppState.ekz(2) = "place" : AppState.ekz(3) = "L'Aquila"
+            Try
+                For Each tenth As Boolean In {False, True}
+                    AppState.LanguageGALLEFEN = If(tenth, 10, 1) : AppState.Exten = AppState.LanguageGALLEFEN
+                    Using form As New FormTabCharts()
+                        Assert.Contains("BuildPercentageChart", FailureWithoutServer(Sub() Raise(form, "ApplyTabSelection", form, EventArgs.Empty)).StackTrace)
+                        Assert.Equal(StringTable2.GetString(If(tenth, 858591026, 858590221)) & "place" & StringTable2.GetString(858315267) & "L''Aquila" & StringTable2.GetString(If(tenth, 858590837, 858591050)), AppState.ProbePath)
+                        Assert.Contains("BuildSubsetChart2", FailureWithoutServer(Sub() form.CmdPie.PerformClick()).StackTrace)
+                        Assert.Equal(If(tenth, StringTable2.GetString(858588820) & "place" & StringTable2.GetString(858593594) & "place" & StringTable2.GetString(858365385) & "place" & StringTable2.GetString(858315267) & "L''Aquila" & StringTable2.GetString(858593676),
+                                        StringTable2.GetString(858590221) & "place" & StringTable2.GetString(858315267) & "L''Aquila" & StringTable2.GetString(858591050)), AppState.ProbePath)
+                    End Using
+                Next
+                Assert.Equal("L'Aquila", AppState.ekz(3))
+            Finally
+                AppState.LanguageGALLEFEN = language : AppState.Exten = exten : AppState.AnalysisMode = mode
+                AppState.ekz(12) = String.Empty : AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty : AppState.MenuLocked = False
+            End Try
+        End Sub
+
         ''' <summary>The pie button of that window turns the row its caller handed on into a pie of
         ''' shares of the row's total, a category with no occurrence among them.</summary>
         <Fact>
