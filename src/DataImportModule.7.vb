@@ -263,11 +263,11 @@ Partial Module DataImportModule
                 If AppState.ekz(2) <> StringTable2.GetText(858392959) Then
                     tableName = StringTable2.GetText(858429369)
                     AppState.DropTable(tableName)
-                    AppState.ProbePath = StringTable2.GetText(858307784) & AppState.ekz(2) & StringTable2.GetText(858307767) & AppState.ekz(2) & StringTable2.GetText(857823237) & AppState.ekz(3) & StringTable2.GetText(858392976)
+                    AppState.ProbePath = StringTable2.GetText(858307784) & AppState.ekz(2) & StringTable2.GetText(858307767) & AppState.ekz(2) & StringTable2.GetText(857823237) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetText(858392976)
                 Else
                     tableName = StringTable2.GetText(858429369)
                     AppState.DropTable(tableName)
-                    AppState.ProbePath = StringTable2.GetText(857972148) & Trim(AppState.ekz(3)) & StringTable2.GetText(858392976)
+                    AppState.ProbePath = StringTable2.GetText(857972148) & Replace(Trim(AppState.ekz(3)), "'", "''") & StringTable2.GetText(858392976)
                 End If
                 AppState.ExecuteSql(AppState.ProbePath)
 

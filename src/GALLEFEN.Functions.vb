@@ -241,7 +241,7 @@ Partial Module ReportBuilder
                 erv(ProbePath)
             Else
                 msg = StringTable2.awk(858429369) : erw(msg)
-                ProbePath = StringTable2.awk(857972148) & Trim(ekz(3)) & StringTable2.awk(858392976)
+                ProbePath = StringTable2.awk(857972148) & Replace(Trim(ekz(3)), "'", "''") & StringTable2.awk(858392976)
                 erv(ProbePath)
             End If
         End If

@@ -319,7 +319,7 @@ Friend NotInheritable Partial Class GalleryForm
             ' This runs outside the Try, so a failure in the query is not caught here.
             If AppState.ekz(1) = StringTable2.GetString(858307832) Then
                 AppState.DropTable(StringTable2.GetString(858429369))
-                AppState.ProbePath = StringTable2.GetString(858307784) & AppState.ekz(2) & StringTable2.GetString(858307767) & AppState.ekz(2) & StringTable2.GetString(858406293) & AppState.ekz(3) & StringTable2.GetString(858392976)
+                AppState.ProbePath = StringTable2.GetString(858307784) & AppState.ekz(2) & StringTable2.GetString(858307767) & AppState.ekz(2) & StringTable2.GetString(858406293) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858392976)
                 AppState.ExecuteQuery(AppState.ProbePath)
             End If
             PreviewPictureBox.Top = 228

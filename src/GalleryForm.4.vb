@@ -29,7 +29,7 @@ Partial Friend NotInheritable Class GalleryForm
                     StringTable2.awk(858304543) + PaletteComboBox.Text + StringTable2.awk(858304765)
             Else
                 AppState.ProbePath = StringTable2.awk(858307784) + AppState.ekz(2) + StringTable2.awk(858304700) + AppState.ekz(2) +
-                    StringTable2.awk(858305406) + AppState.ekz(3) + StringTable2.awk(858392976)
+                    StringTable2.awk(858305406) + Replace(AppState.ekz(3), "'", "''") + StringTable2.awk(858392976)
                 AppState.ExecuteSql(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.awk(858304780) + PaletteComboBox.Text + StringTable2.awk(858305349) + modo +
                     StringTable2.awk(858304543) + PaletteComboBox.Text + StringTable2.awk(858305095)
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class GalleryForm
                         End If
                     Else
                         AppState.ProbePath = StringTable2.awk(858307784) + AppState.ekz(2) + StringTable2.awk(858304700) + AppState.ekz(2) +
-                            StringTable2.awk(858305406) + AppState.ekz(3) + StringTable2.awk(858392976)
+                            StringTable2.awk(858305406) + Replace(AppState.ekz(3), "'", "''") + StringTable2.awk(858392976)
                         AppState.ExecuteSql(AppState.ProbePath)
                         If GetRadioSlot06.Checked Then
                             AppState.ProbePath = StringTable2.awk(858304780) + ThemeComboBox.Text + StringTable2.awk(858305349) + modo +

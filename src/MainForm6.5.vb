@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class MainForm6
             Case StringTable2.GetString(858261368)
 
                 AppState.ProbePath = StringTable2.GetString(858307784) & user & StringTable2.GetString(858304700) & user &
-                    StringTable2.GetString(858305406) & group & StringTable2.GetString(858392976)
+                    StringTable2.GetString(858305406) & Replace(group, "'", "''") & StringTable2.GetString(858392976)
                 AppState.ExecuteSql(AppState.ProbePath)
 
                 AppState.ProbePath = StringTable2.GetString(858304780) & AnalyisUnit &
@@ -185,7 +185,7 @@ Partial Friend NotInheritable Class MainForm6
             Case StringTable2.GetString(858601531)
 
                 AppState.ProbePath = StringTable2.GetString(858307784) & user & StringTable2.GetString(858304700) & user &
-                    StringTable2.GetString(858305406) & group & StringTable2.GetString(858392976)
+                    StringTable2.GetString(858305406) & Replace(group, "'", "''") & StringTable2.GetString(858392976)
                 AppState.ExecuteSql(AppState.ProbePath)
                 AppState.ProbePath = StringTable2.GetString(858305769) & AnalyisUnit &
                     StringTable2.GetString(858305349) & vector &
