@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class GalleryForm
                         ' The work table is dropped before it is created and again right after it
                         ' is read, so it never outlives this query.
                         AppState.DropTable(StringTable2.GetString(858326723))
-                        AppState.ProbePath = StringTable2.GetString(858326738) & Trim(ThemeComboBox().Text) & StringTable2.GetString(858315267) & AppState.ekz(10) & StringTable2.GetString(858331624)
+                        AppState.ProbePath = StringTable2.GetString(858326738) & Trim(ThemeComboBox().Text) & StringTable2.GetString(858315267) & Replace(AppState.ekz(10), "'", "''") & StringTable2.GetString(858331624)
                         AppState.ExecuteSql(AppState.ProbePath)
                         AppState.ProbePath = StringTable2.GetString(858331541)
                         groupsTable = AppState.GetDataTable(AppState.ProbePath)
@@ -526,7 +526,7 @@ Partial Friend NotInheritable Class GalleryForm
                                 lineCounter = 1
 
                                 AppState.DropTable(StringTable2.GetString(858326723))
-                                AppState.ProbePath = StringTable2.GetString(858326738) & Trim(ThemeComboBox().Text) & StringTable2.GetString(858315267) & AppState.ekz(10) & StringTable2.GetString(858331624)
+                                AppState.ProbePath = StringTable2.GetString(858326738) & Trim(ThemeComboBox().Text) & StringTable2.GetString(858315267) & Replace(AppState.ekz(10), "'", "''") & StringTable2.GetString(858331624)
                                 AppState.ExecuteSql(AppState.ProbePath)
                                 AppState.ProbePath = StringTable2.GetString(858331541)
                                 secondGroups = AppState.GetDataTable(AppState.ProbePath)
