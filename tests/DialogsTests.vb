@@ -602,7 +602,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>In the word-pair format, picking the target (a mouse pick) once the word is given runs the search,
-        ''' which first counts the pair's records (no server here: the count fails in RunSearch).</summary>
+        ''' which first counts the pair's records (no server here: the count fails in RunSearch); a target with an apostrophe
+        ''' (l'anno) goes into that query doubled, as a quoted value takes it, and is kept as picked.</summary>
         <Fact>
         Public Sub CoOccurrenceTargetPickRunsTheSearch()
             AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
@@ -611,7 +612,7 @@ Namespace GalleFen.Tests
                 Dim word As ComboBox = CType(GetType(MainForm6).GetProperty("term1_GW", flags).GetValue(form), ComboBox)
                 form.FormatRadioOne.Checked = True
                 word.Items.Add("alpha") : word.SelectedIndex = 0
-                form.TargetCombo.Items.Add("word") : form.TargetCombo.SelectedIndex = 0
+                form.TargetCombo.Items.Add("l'anno") : form.TargetCombo.SelectedIndex = 0
                 AppState.ekz(2) = String.Empty : AppState.ekz(3) = String.Empty
                 AppState.ReadMode = 3   ' a stop code an earlier step left
                 Dim failure As Exception = FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty}))
@@ -619,29 +620,12 @@ Namespace GalleFen.Tests
                 ' The word and the picked target are kept for the count's query, which names the word, then the target;
                 ' the search clears the read mode.
                 Assert.Equal("alpha", AppState.ekz(2))
-                Assert.Equal("word", AppState.ekz(3))
-                Assert.Equal(StringTable2.GetString(858596726) & "alpha" & StringTable2.GetString(858315267) & "word" & StringTable2.GetString(858596448), AppState.ProbePath)
+                Assert.Equal("l'anno", AppState.ekz(3))
+                Assert.Equal(StringTable2.GetString(858596726) & "alpha" & StringTable2.GetString(858315267) & "l''anno" & StringTable2.GetString(858596448), AppState.ProbePath)
                 Assert.Equal(0, CInt(AppState.ReadMode))
                 ' With no word the pick asks for one (one message) and counts nothing.
                 word.SelectedIndex = -1
                 Assert.Single(ShownBy(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty})))
-            End Using
-        End Sub
-
-        ''' <summary>A target with an apostrophe (l'anno) goes into the count's query with the apostrophe doubled, as a
-        ''' quoted value takes it; the target kept for the later steps and the message stays as picked.</summary>
-        <Fact>
-        Public Sub CoOccurrenceTargetWithAnApostropheIsDoubledInTheCountQuery()
-            AppState.Messages = Enumerable.Repeat("text", 2000).ToArray()
-            Using form As New MainForm6()
-                Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-                Dim word As ComboBox = CType(GetType(MainForm6).GetProperty("term1_GW", flags).GetValue(form), ComboBox)
-                form.FormatRadioOne.Checked = True
-                word.Items.Add("alpha") : word.SelectedIndex = 0
-                form.TargetCombo.Items.Add("l'anno") : form.TargetCombo.SelectedIndex = 0
-                Assert.Contains("RunSearch", FailureWithoutServer(Sub() GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(form.TargetCombo, {EventArgs.Empty})).StackTrace)
-                Assert.Equal("l'anno", AppState.ekz(3))
-                Assert.Equal(StringTable2.GetString(858596726) & "alpha" & StringTable2.GetString(858315267) & "l''anno" & StringTable2.GetString(858596448), AppState.ProbePath)
             End Using
         End Sub
 

@@ -77,7 +77,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>Under the t-score option, whose interface text (Messages 1298) is not all capitals, the target
-        ''' chart colours its bars at 3.84 and -3.84, and the pie button under input kind 2 warns and draws that chart.</summary>
+        ''' chart colours its bars at 3.84 and -3.84.</summary>
         <Fact>
         Public Sub TScoreOptionInLowerCaseColoursTheTargetChartAtItsOwnCutOff()
             SetTargetChartInput()
@@ -90,14 +90,8 @@ Namespace GalleFen.Tests
                     Assert.Equal(Color.FromArgb(255, 192, 192, 192), chart.PeColor.PointColors(0, 0))   ' 2.5 is under 3.84
                     Assert.Equal(Color.FromArgb(255, 192, 192, 192), chart.PeColor.PointColors(0, 1))   ' -3 is above -3.84
                 End Using
-                AppState.InputKind = 2 : AppState.ChartValues = {"", "2", "4", "6"}
-                Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
-                    form.CmdPie.PerformClick()
-                    Assert.Equal(0, form.GetPepcoControl().PeData.Points)
-                    Assert.Equal(3, form.GetPegoControl().PeData.Points)
-                End Using
             Finally
-                AppState.InputKind = 0 : AppState.Messages(1298) = tScore
+                AppState.Messages(1298) = tScore
             End Try
         End Sub
 
@@ -170,9 +164,9 @@ Namespace GalleFen.Tests
             AppState.ChartValues = {"", "2", "0", "8"}
             AppState.ChartVarNames = {"", "a", "b", "c"}
             AppState.ekz(7) = "genres"
-            ' The t-score option (Messages 1298) in ekz(2) alone, without input kind 2, still gives the pie.
+            ' The t-score option (Messages 1298, not in capitals) in ekz(2) alone, without input kind 2, still gives the pie.
             Dim tScore As String = AppState.Messages(1298)
-            AppState.Messages(1298) = "Z"
+            AppState.Messages(1298) = "z"
             Using form As New FormTabCharts(), answer As Timer = AnswerDialogs()
                 form.CmdPie.PerformClick()
 
