@@ -16,7 +16,7 @@ Partial Class MainForm10
             Case 3
 
                 AppState.ekz(12) = "Dictionary(4,2,0)|Essay|Dictionary" ' essay
-                AppState.ekz(4) = EntryGrid.CurrentRow.Cells(0).Value.ToString
+                If EntryGrid.CurrentRow IsNot Nothing Then AppState.ekz(4) = EntryGrid.CurrentRow.Cells(0).Value.ToString
         End Select
 
         ' Stops here with nothing opened, but the mode string and thresholds stored above stay

@@ -17,7 +17,7 @@ Partial Friend NotInheritable Class MainForm10
 
         _isBusy = True
 
-        If AppState.ekz(4) = String.Empty Then AppState.ekz(4) = EntryGrid.CurrentRow.Cells(0).Value.ToString
+        If AppState.ekz(4) = String.Empty AndAlso EntryGrid.CurrentRow IsNot Nothing Then AppState.ekz(4) = EntryGrid.CurrentRow.Cells(0).Value.ToString
 
         If AppState.ekz(4) = String.Empty Then Exit Sub
 

@@ -1160,6 +1160,8 @@ Namespace GalleFen.Tests
         Public Sub AssociationsTermChartQuotesAnApostropheInTheTerm()
             Dim form As MainForm10 = ShownAssociations()
             Try
+                AppState.ekz(4) = String.Empty
+                Assert.Null(Record.Exception(Sub() Invoke(form, "LoadChart2")))   ' with no term and no row in the entry grid it draws nothing
                 Dim table As New DataTable
                 table.Columns.Add("entry") : table.Rows.Add("l'amore")
                 form.EntryGrid.DataSource = table
@@ -1648,6 +1650,9 @@ Namespace GalleFen.Tests
                 form.SortCombo.SelectedIndex = 0 : form.RecordsGrid.Dock = DockStyle.None
                 Assert.Contains("FormTabTables", ShownBy(Sub() Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty))))
                 Assert.Equal(DockStyle.None, form.RecordsGrid.Dock)   ' unlike the other entries, it leaves the grid's docking as it was
+                ' In the third mode (emn 3) it opens the tables window too while the entry grid has no row to pick from.
+                AppState.emn = 3
+                Assert.Contains("FormTabTables", ShownBy(Sub() Record.Exception(Sub() Invoke(form.SortCombo, "OnSelectionChangeCommitted", EventArgs.Empty))))
                 ' Its bibliography entries _labels(10) and _labels(7) (858427792 in the first language), picked in the third mode's
                 ' category list, first ask for the active bibliography (erq).
                 AppState.emn = 3 : AppState.DialogsEnabled = True
