@@ -57,7 +57,7 @@ Partial Friend NotInheritable Class MainForm10
         cbar = 15
         AppState.ProbePath = "CREATE TABLE wf1 (n varchar(" & CStr(cbar) & "), x double, y double, " & selparole & " double)"
         AppState.ExecuteSql(AppState.ProbePath)
-        AppState.ProbePath = "CREATE TABLE wf1 (n varchar(" & CStr(cbar) & "), p" & selparole & " double)"
+        AppState.ProbePath = "CREATE TABLE WT (n varchar(" & CStr(cbar) & "), p" & selparole & " double)"
         AppState.ExecuteSql(AppState.ProbePath)
 
         d2 = 10
