@@ -231,13 +231,13 @@ Partial Friend NotInheritable Class MainForm10
                 End If
 
                 vr = CallStringsFunction(dt1.Rows(_rowIndex).Item(0))
-                ' For the last row, nx is its own key and vr becomes the previous row's key, so vr
-                ' = nx means the last row continues the group above.
+                ' For the last row, nx is its own key and vr becomes the previous row's key (a lone
+                ' row keeps its own), so vr = nx means the last row continues the group above.
                 Select Case _rowIndex
                     Case Is < last
                         nx = CallStringsFunction(dt1.Rows(_rowIndex + 1).Item(0))
                     Case last
-                        nx = CallStringsFunction(dt1.Rows(_rowIndex).Item(0)) : vr = CallStringsFunction(dt1.Rows(_rowIndex - 1).Item(0))
+                        nx = CallStringsFunction(dt1.Rows(_rowIndex).Item(0)) : If _rowIndex > 0 Then vr = CallStringsFunction(dt1.Rows(_rowIndex - 1).Item(0))
                 End Select
 
                 ' A row followed by a row with the same key gets the continuing template. The last
