@@ -268,6 +268,8 @@ Partial Friend NotInheritable Class MainForm10
                 End If
             Next
         Next
+        AppState.erw(StringTable2.awk(858435051))
+        AppState.ern(amountsTable, StringTable2.awk(858435051))
         '
         AppState.ProbePath = StringTable2.awk(858517424)
         AppState.erv(AppState.ProbePath)
