@@ -225,9 +225,9 @@ Partial Friend NotInheritable Class MainForm10
             MessageBox.Show(ex.Message)
         End Try
 
-        ' This needs at least one row in the grid. It runs even after a caught SQL error, and
-        ' stores the first cell of the first row in ekz(4).
-        AppState.ekz(4) = EntryGrid.Rows(0).Cells(0).Value.ToString
+        ' This runs even after a caught SQL error. It stores the first cell of the first row in
+        ' ekz(4), or nothing when the grid has no row, so BuildGraph gives its message.
+        If EntryGrid.Rows.Count > 0 Then AppState.ekz(4) = EntryGrid.Rows(0).Cells(0).Value.ToString Else AppState.ekz(4) = String.Empty
 
         MainLayout.Visible = True
         HeaderPanel.Visible = True
@@ -239,15 +239,17 @@ Partial Friend NotInheritable Class MainForm10
         EntryGrid.Refresh()
 
         ' Dividing with / gives a Double that is rounded on assignment. A width of 401 gives 301
-        ' and 80.
-        EntryGrid.Columns(0).Width = EntryGrid.Width * 75 / 100
-        EntryGrid.Columns(1).Width = EntryGrid.Width * 20 / 100
+        ' and 80. A failed fill leaves the grid with no column to lay out.
+        If EntryGrid.Columns.Count > 1 Then
+            EntryGrid.Columns(0).Width = EntryGrid.Width * 75 / 100
+            EntryGrid.Columns(1).Width = EntryGrid.Width * 20 / 100
 
-        EntryGrid.Columns(0).ReadOnly = True
-        EntryGrid.Columns(1).ReadOnly = True
+            EntryGrid.Columns(0).ReadOnly = True
+            EntryGrid.Columns(1).ReadOnly = True
 
-        EntryGrid.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-        EntryGrid.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            EntryGrid.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            EntryGrid.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        End If
         EntryGrid.Cursor = Cursors.Hand
 
         ' The progress window is disposed only after the grid is filled and laid out.
