@@ -467,7 +467,7 @@ Partial Friend NotInheritable Class MainForm10
                 AddButton.Visible = True
                 TitleTextBox.Location = New Point(0, ToolbarPanel.Top + 45)
                 MoveUpButton.Enabled = False
-            Else
+            ElseIf AppState.FromFileOpenConc <> 3 Then
                 AddButton.Visible = False
             End If
         End If
