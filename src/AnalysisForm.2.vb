@@ -264,7 +264,7 @@ Partial Friend NotInheritable Class AnalysisForm
             AppState.ShowPrintReport = False
             chartWindow = New ChartForm
             chartWindow.ShowDialog(Me)
-            Me.Dispose()
+            If AppState.ReadMode <> 69 Then Me.Dispose()
 
             If AppState.ReadMode = 69 Then
                 AppState._isLocked = False
