@@ -205,7 +205,7 @@ Partial Public Class FormTabCharts
         Dim i As Integer
         Dim nValF(50) As Single
         ' The array is sized from PointCount, which was set elsewhere. The stored-data path sizes
-        ' it again to the rows it reads.
+        ' it, and nValF, again to the rows it reads.
         ReDim etiq(AppState.PointCount)
 
 
@@ -219,7 +219,7 @@ Partial Public Class FormTabCharts
         If AppState.Lector(qsrc1) And AppState.ReembedMca = 3 Then
             AppState.ProbePath = StringLookup.GetString(858593417)
             mdt = AppState.ExecuteQuery(AppState.ProbePath)
-            ReDim etiq(mdt.Rows.Count)
+            ReDim etiq(mdt.Rows.Count), nValF(mdt.Rows.Count)
             For i = 0 To mdt.Rows.Count - 1
                 nValF(i + 1) = mdt.Rows(i).Item(3)
                 etiq(i + 1) = mdt.Rows(i).Item(1)
