@@ -63,8 +63,8 @@ Partial Friend NotInheritable Class GalleryForm
         Me.PrimaryChart.Visible = False
 
 
-        ' These arrays hold indices 0 to 300. Slot 0 is never filled, so row k of the table goes
-        ' to slot k and at most 300 rows fit.
+        ' These arrays hold indices 0 to 300, and are enlarged below when the table has more rows.
+        ' Slot 0 is never filled, so row k of the table goes to slot k.
         Dim px(300) As Double
         Dim py(300) As Double
         Dim l1(300) As String
@@ -134,6 +134,7 @@ Partial Friend NotInheritable Class GalleryForm
         End If
 
         Dim periodTable As DataTable = AppState.GetTable(AppState.ProbePath)
+        If periodTable.Rows.Count > 300 Then ReDim px(periodTable.Rows.Count), py(periodTable.Rows.Count), l1(periodTable.Rows.Count), pc(periodTable.Rows.Count)
 
         With Me
             For .CurrentIndex = 1 To periodTable.Rows.Count
