@@ -448,7 +448,7 @@ Partial Friend NotInheritable Class MainForm6
                     tx3 = d5.Rows(_rowIndex).Item(0)
                     TargetCombo.Items.Add(tx3)
                 Next
-                TargetCombo.Text = TargetCombo.Items(0).ToString
+                If TargetCombo.Items.Count > 0 Then TargetCombo.Text = TargetCombo.Items(0).ToString
             End If
 
             AppState.ProbePath = StringTable2.GetText(858313944)
