@@ -195,8 +195,9 @@ Partial Friend NotInheritable Class MainForm10
             maxValue = CInt(RecordsGrid.Rows.Cast(Of DataGridViewRow)().Max(Function(row As DataGridViewRow) row.Cells(e.ColumnIndex - 1).Value))
             cellValue = CInt(RecordsGrid.Rows(e.RowIndex).Cells(e.ColumnIndex - 1).Value)
             barBounds = e.CellBounds
-            ' For example, a width of 120, a value of 30 and a maximum of 60 give a 60 pixel bar.
-            barBounds.Width = CInt(barBounds.Width * cellValue / maxValue)
+            ' For example, a width of 120, a value of 30 and a maximum of 60 give a 60 pixel bar. A
+            ' column of zeros gives no bar.
+            barBounds.Width = If(maxValue = 0, 0, CInt(barBounds.Width * cellValue / maxValue))
             If barBounds.Width > 0 Then
                 fillBrush = New LinearGradientBrush(barBounds, Color.WhiteSmoke, Color.Blue, 90.0F)
                 ' The whole cell is cleared first so the bar sits on a plain background. The 90

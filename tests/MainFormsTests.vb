@@ -778,6 +778,9 @@ Namespace GalleFen.Tests
                                                   Return painting.Handled
                                               End Function
                                 Assert.True(painted())
+                                ' A column of zeros draws no bar (its largest value, 0, divided the width).
+                                For Each row As DataRow In table.Rows : row(0) = 0 : Next
+                                Assert.True(painted())
                                 ' In another mode of the window, or under another sort entry, the column is painted as usual.
                                 AppState.emn = 2
                                 Assert.False(painted())
