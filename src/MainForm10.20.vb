@@ -128,9 +128,8 @@ Partial Class MainForm10
         End If
 
         Const maxPoints As Integer = 500
-        ' Bounds of 500 give 501 slots. Slot 0 is never used and points occupy 1..500. More than
-        ' 500 rows from crpcusters raise IndexOutOfRange inside the Try below, which leaves the
-        ' arrays only partly filled.
+        ' Bounds of 500 give 501 slots. Slot 0 is never used and points occupy 1..500. When
+        ' crpcusters returns more than 500 rows, the Try below raises these bounds to its row count.
         Dim xValues(maxPoints) As Double, yValues(maxPoints) As Double, labels(maxPoints) As String, sizes(maxPoints) As Double
         ' _pointLabels must hold at least 501 elements.
         Array.Clear(_pointLabels, 0, 501)
@@ -156,6 +155,8 @@ Partial Class MainForm10
             Dim ary As DataTable = QueryTable(ProbePath)
             comparisons = ary.Rows.Count
             ComparisonCount = CShort(comparisons)
+            If comparisons > maxPoints Then ReDim xValues(comparisons), yValues(comparisons), labels(comparisons), sizes(comparisons)
+            If _pointLabels.Length <= comparisons Then ReDim Preserve _pointLabels(comparisons)
 
             maxValue = -999999
             For _rowIndex = 0 To comparisons - 1 ' find max value
