@@ -351,7 +351,7 @@ Partial Class MainForm10
                 ProbePath = "select * from [cluster 2D Map] pairs order by active_words desc, euc_distance"
             End If
             Dim orb = QueryTable(ProbePath)
-            For _rowIndex = 1 To (orb.Rows.Count)
+            For _rowIndex = 1 To Math.Min(orb.Rows.Count, comparisons)
                 SetPrimaryChart.PeAnnotation.Graph.X(_rowIndex - 1) = xValues(_rowIndex)
                 SetPrimaryChart.PeAnnotation.Graph.Y(_rowIndex - 1) = yValues(_rowIndex)
                 SetPrimaryChart.PeAnnotation.Graph.Type(_rowIndex - 1) = 37
