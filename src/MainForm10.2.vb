@@ -148,8 +148,8 @@ Partial Friend NotInheritable Class MainForm10
             cv.ProbePath = w.awk(858425990)
             cv.ProbeLength = 0
             cv.erq(cv.ProbePath, cv.ProbeLength)
-            ' CShort raises an overflow error when the length is above 32767.
-            cv.ClusterCount = CShort(cv.ProbeLength)
+            ' The whole probed length is copied, as ClusterCount is an Integer.
+            cv.ClusterCount = CInt(cv.ProbeLength)
 
             ' ProbeLength is reset once it has been copied into ClusterCount, so a later probe starts from
             ' zero.
