@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class GalleryForm
         Me.PrimaryChart.Visible = False
 
 
-        ' These arrays hold indices 0 to 300, and are enlarged below when the table has more rows.
+        ' These arrays hold indices 0 to 300, and are enlarged below when a table has more rows.
         ' Slot 0 is never filled, so row k of the table goes to slot k.
         Dim px(300) As Double
         Dim py(300) As Double
@@ -243,6 +243,7 @@ Partial Friend NotInheritable Class GalleryForm
                     .TotalValue = .TotalValue + freqTable.Rows(.CurrentIndex).Item(1)
                 Next
 
+                If .RowCount > UBound(pc) Then ReDim Preserve pc(.RowCount)
                 For .CurrentIndex = 1 To .RowCount
                     ' Each share is a percentage of the column total. For example, counts 30 and
                     ' 10 give a total of 40 and shares 75 and 25. pc(k) is paired with px(k) and
