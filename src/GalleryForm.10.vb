@@ -144,9 +144,8 @@ Partial Friend NotInheritable Class GalleryForm
                 If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                     AppState.ProbePath = StringTable2.GetString(858328227)
                 Else
-                    ' ekz(2) and ekz(3) are set only on this branch, and the queries
-                    ' at 144, 359 and 375 read them. The second pass does not reset them, so
-                    ' ekz(3) still holds the first-pass value of ekz(10).
+                    ' ekz(2) and ekz(3) are set on this branch for the queries that read
+                    ' them. The second pass sets ekz(3) again to its switched ekz(10).
                     AppState.ekz(2) = ThemeComboBox().Text
                     AppState.ekz(3) = AppState.ekz(10)
                     AppState.ProbePath = StringTable2.GetString(858328702) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858325478)
@@ -372,7 +371,8 @@ Partial Friend NotInheritable Class GalleryForm
                         Cursor.Current = Cursors.Default
 
                         ' Unless RadioSlot04 is checked, the export runs a second time for the
-                        ' other token. ekz(10) stays switched after this method returns.
+                        ' other token. ekz(10), and in the theme-restricted mode ekz(3), stay
+                        ' switched after this method returns.
                         If Not GetRadioSlot04().Checked Then
                             ' If ekz(10) is neither token, it becomes Tokens(1).
                             If AppState.ekz(10) = AppState.Tokens(1) Then
@@ -440,6 +440,7 @@ Partial Friend NotInheritable Class GalleryForm
                                 If AppState.ekz(1) <> StringTable2.GetString(858307832) Then
                                     AppState.ProbePath = StringTable2.GetString(858328227)
                                 Else
+                                    AppState.ekz(3) = AppState.ekz(10)
                                     AppState.ProbePath = StringTable2.GetString(858332119) & AppState.ekz(2) & StringTable2.GetString(858315267) & Replace(AppState.ekz(3), "'", "''") & StringTable2.GetString(858332522)
                                 End If
                                 AppState.ExecuteSql(AppState.ProbePath)
