@@ -626,34 +626,33 @@ Partial Friend NotInheritable Class ChartForm
             GraphControl().PeAnnotation.InFront = True
             GraphControl().PeUserInterface.Menu.AnnotationControl = True
 
-            ' Annotation indexes restart at 0 here. In annotation mode these entries therefore
-            ' take the place of the word annotations stored at the same indexes in the subset
-            ' loop.
+            ' Annotation indexes go on from I2, past the word annotations the subset loop stored in
+            ' annotation mode (I2 stays 0 otherwise), so these entries are added beside them.
             For _rowIndex = 0 To (NUM_R - 1)
-                GraphControl().PeAnnotation.Graph.X(_rowIndex) = nhmer2.Rows(_rowIndex).Item(2)
-                GraphControl().PeAnnotation.Graph.Y(_rowIndex) = nhmer2.Rows(_rowIndex).Item(3)
-                GraphControl().PeAnnotation.Graph.Type(_rowIndex) = 37
-                GraphControl().PeAnnotation.Graph.Text(_rowIndex) = CStr(nhmer2.Rows(_rowIndex).Item(1))
-                GraphControl().PeAnnotation.Graph.InFront(_rowIndex) = AnnotationInFront.False
+                GraphControl().PeAnnotation.Graph.X(I2 + _rowIndex) = nhmer2.Rows(_rowIndex).Item(2)
+                GraphControl().PeAnnotation.Graph.Y(I2 + _rowIndex) = nhmer2.Rows(_rowIndex).Item(3)
+                GraphControl().PeAnnotation.Graph.Type(I2 + _rowIndex) = 37
+                GraphControl().PeAnnotation.Graph.Text(I2 + _rowIndex) = CStr(nhmer2.Rows(_rowIndex).Item(1))
+                GraphControl().PeAnnotation.Graph.InFront(I2 + _rowIndex) = AnnotationInFront.False
                 ' Rows whose column 0 matches the string-table value get the colour 207, 0, 51 and
                 ' one font. All other rows get blue and a different font.
                 If nhmer2.Rows(_rowIndex).Item(0) = StringTable2.GetString(858394050) Then
-                    GraphControl().PeAnnotation.Graph.Color(_rowIndex) = Color.FromArgb(255, 207, 0, 51)
+                    GraphControl().PeAnnotation.Graph.Color(I2 + _rowIndex) = Color.FromArgb(255, 207, 0, 51)
 
                     ' GraphAnnotationTextSize is one setting for the whole graph, not per row. It
                     ' ends at 130 whenever there is at least one row, and stays at 90 only when
                     ' NUM_R is 0.
                     GraphControl().PeFont.GraphAnnotationTextSize = 130
 
-                    GraphControl().PeAnnotation.Graph.Font(_rowIndex) = StringTable2.GetString(858395664)
-                    GraphControl().PeAnnotation.Graph.InFront(_rowIndex) = AnnotationInFront.False
+                    GraphControl().PeAnnotation.Graph.Font(I2 + _rowIndex) = StringTable2.GetString(858395664)
+                    GraphControl().PeAnnotation.Graph.InFront(I2 + _rowIndex) = AnnotationInFront.False
 
                 Else
-                    GraphControl().PeAnnotation.Graph.Color(_rowIndex) = Color.FromArgb(255, 0, 0, 255)
+                    GraphControl().PeAnnotation.Graph.Color(I2 + _rowIndex) = Color.FromArgb(255, 0, 0, 255)
 
                     GraphControl().PeFont.GraphAnnotationTextSize = 130
-                    GraphControl().PeAnnotation.Graph.Font(_rowIndex) = StringTable2.GetString(858400784)
-                    GraphControl().PeAnnotation.Graph.InFront(_rowIndex) = AnnotationInFront.False
+                    GraphControl().PeAnnotation.Graph.Font(I2 + _rowIndex) = StringTable2.GetString(858400784)
+                    GraphControl().PeAnnotation.Graph.InFront(I2 + _rowIndex) = AnnotationInFront.False
 
                 End If
             Next
