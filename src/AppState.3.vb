@@ -316,6 +316,10 @@ Partial Module AppState
 
     Public Function CreateDataTableFromValues(ByVal values() As Object) As DataTable
         Dim table As New DataTable()
+        ' One untyped column for each value, so the row takes the values as they are.
+        For Each value As Object In values
+            table.Columns.Add(String.Empty, GetType(Object))
+        Next
         table.LoadDataRow(values, True)
         Return table
     End Function

@@ -40,6 +40,13 @@ Public Class AppStateTests
         Assert.Equal("12", table.Rows(0)(1))
     End Sub
 
+    <Fact>
+    Public Sub CreateDataTableFromValues_GivesOneRowOfTheValues()
+        Dim table As DataTable = AppState.CreateDataTableFromValues(New Object() {"sun", 12})
+        Assert.Equal(2, table.Columns.Count)
+        Assert.Equal(New Object() {"sun", 12}, table.Rows(0).ItemArray)
+    End Sub
+
     ' --- numbers ---
 
     <Fact>
