@@ -45,6 +45,10 @@ Partial Friend NotInheritable Class MainForm3
             MessageBox.Show(AppState.Messages(1709))
         Catch excp As Exception
             MessageBox.Show(excp.Message)
+            ' A failed read or write leaves the corpus as it was, not replaced by the partial output.
+            srInputFile.Close()
+            Cursor.Current = Cursors.Default
+            Exit Sub
         End Try
 
         strInputFileName &= StringTable2.GetString(858469974)

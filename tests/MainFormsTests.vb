@@ -365,7 +365,7 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The dialog's trailing-blank tool (GetHyperlinkButton) rewrites the corpus file with each line's trailing
-        ''' blanks taken off, over the files an earlier run left, says it is done and turns itself off.</summary>
+        ''' blanks taken off, over the files an earlier run left, says it is done and turns itself off; a write error keeps the corpus.</summary>
         <Fact>
         Public Sub TrailingBlankToolTrimsTheCorpusLines()
             AppState.UnitIndex = 1 : AppState.LoadMessages()
@@ -377,6 +377,13 @@ Namespace GalleFen.Tests
                 Assert.Equal({AppState.Messages(1709)}, ShownBy(Sub() Invoke(form.GetHyperlinkButton, "OnClick", EventArgs.Empty)))
                 Assert.Equal({"ab", "c d"}, IO.File.ReadAllLines(IO.Path.Combine(folder, "corpus" & StringTable2.GetString(858469974))))
                 Assert.False(form.GetHyperlinkButton.Enabled)
+            End Using
+            ' A write error (here a folder where the temporary output goes) is shown and leaves the corpus as it was.
+            IO.Directory.CreateDirectory(IO.Path.Combine(folder, "corpus" & StringTable2.GetString(858774894)))
+            Using form As New MainForm3()
+                Assert.Single(ShownBy(Sub() Invoke(form.GetHyperlinkButton, "OnClick", EventArgs.Empty)))
+                Assert.Equal({"ab", "c d"}, IO.File.ReadAllLines(IO.Path.Combine(folder, "corpus" & StringTable2.GetString(858469974))))
+                Assert.True(form.GetHyperlinkButton.Enabled)
             End Using
         End Sub
 
