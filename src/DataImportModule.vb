@@ -517,8 +517,8 @@ Partial Module DataImportModule
                 lastItem = 0
 
                 ' Stops one row short of the end because the last row is written below with a
-                ' different closing string. lastItem ends on Count - 1. Each listed table must
-                ' hold at least one row, or Rows(lastItem) below throws outside any Try.
+                ' different closing string. lastItem ends on Count - 1. A table with no rows gets
+                ' no entries.
                 For itemRow = 0 To itemTable.Rows.Count - 2
 
                     AppState.CsvBuffer = AppState.CsvBuffer & StringTable2.GetString(858503666) & StringTable2.GetString(858437401) & NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {itemTable.Rows(itemRow)(1)}, Nothing, Nothing, Nothing) & """"c & StringTable2.GetString(857739645) & """"c & Str(itemTable.Rows(itemRow)(2)) & """"c & StringTable2.GetString(858503646) & StringTable2.GetString(858391109)
@@ -526,7 +526,9 @@ Partial Module DataImportModule
 
                 Next
 
-                AppState.CsvBuffer = AppState.CsvBuffer & StringTable2.GetString(858503666) & StringTable2.GetString(858437401) & NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {itemTable.Rows(lastItem)(1)}, Nothing, Nothing, Nothing) & """"c & StringTable2.GetString(857739645) & """"c & Str(itemTable.Rows(lastItem)(2)) & """"c & StringTable2.GetString(858397945) & StringTable2.GetString(858391109)
+                If itemTable.Rows.Count > 0 Then
+                    AppState.CsvBuffer = AppState.CsvBuffer & StringTable2.GetString(858503666) & StringTable2.GetString(858437401) & NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable2.GetString(858401983), New Object() {itemTable.Rows(lastItem)(1)}, Nothing, Nothing, Nothing) & """"c & StringTable2.GetString(857739645) & """"c & Str(itemTable.Rows(lastItem)(2)) & """"c & StringTable2.GetString(858397945) & StringTable2.GetString(858391109)
+                End If
                 AppState.CsvBuffer = AppState.CsvBuffer & StringTable2.GetString(857805343)
                 AppState.CsvBuffer = AppState.CsvBuffer & StringTable2.GetString(858472033)
 
