@@ -339,7 +339,7 @@ Partial Module ChartConfigurator
                     ' same order as the nLa/nLu ranges.
                     For i4 = 1 To ierr
                         mySTREAM.WriteLine(StringTable2.GetString(858472173))
-                        mySTREAM.WriteLine(StringTable2.GetString(857863218) & AppState.ekz(11) & StringTable2.GetString(858392945) + dt10.Rows(i4 - 1).Item(1) + StringTable2.GetString(858395654))
+                        mySTREAM.WriteLine(StringTable2.GetString(857863218) & AppState.ekz(11) & StringTable2.GetString(858392945) & dt10.Rows(i4 - 1).Item(1) & StringTable2.GetString(858395654))
                         mySTREAM.WriteLine(StringTable2.GetString(858479573))
                         mySTREAM.WriteLine(StringTable2.GetString(858476168))
                         mySTREAM.WriteLine(StringTable2.GetString(858510537))
@@ -391,7 +391,7 @@ Partial Module ChartConfigurator
                         mySTREAM.WriteLine(StringTable2.GetString(858472173))
 
                         ' /* rows   */
-                        mySTREAM.WriteLine(StringTable2.GetString(857863218) & AppState.ekz(11) & StringTable2.GetString(858392945) + dt10.Rows(i4 - 1).Item(1) + StringTable2.GetString(858395654))
+                        mySTREAM.WriteLine(StringTable2.GetString(857863218) & AppState.ekz(11) & StringTable2.GetString(858392945) & dt10.Rows(i4 - 1).Item(1) & StringTable2.GetString(858395654))
                         mySTREAM.WriteLine(StringTable2.GetString(858479573))
                         mySTREAM.WriteLine(StringTable2.GetString(858476168))
                         mySTREAM.WriteLine(StringTable2.GetString(858510537))
