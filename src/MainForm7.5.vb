@@ -203,7 +203,7 @@ Partial Friend NotInheritable Class MainForm7
 
         '****************************************************************************************************************************
         ' stemming
-        If AppState.elj > 100 Then
+        If AppState.elj > 0 Then
             If CorpusHasChanged = 1 And AppState.elj <> 10 Then
 
                 ' Lettura della tabella COMB dal DB
