@@ -40,16 +40,16 @@ Partial Module ReportBuilder
         z = Math.Sqrt(z)
         a = -999999
         b = +999999
-        For j = 1 To AppState.ItemCount
+        For j = 1 To n
             E(j) = (x(j) - m) / z
             If E(j) > a Then a = E(j)
             If E(j) < b Then b = E(j)
         Next j
-        ' With k fixed at 1 just above, h equals v and the loop below sets only y(1).
+        ' With k fixed at 1 just above, h equals v; the loop below copies the n standardized values into y.
         v = b + Math.Abs(a)
         h = v / k
-        For j = 1 To k
-            y(j) = 2
+        For j = 1 To n
+            y(j) = E(j)
         Next j
     End Function
     ''' <summary>

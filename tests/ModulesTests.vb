@@ -271,6 +271,15 @@ Public Class ModulesTests
     ' --- more entry points the windows call ---
 
     <Fact>
+    Public Sub Standardize_PutsTheVectorsZScoresInY()
+        ' The n values 1, 2, 3, 6 (slot 0 unused), whatever ItemCount the matrix twin left: mean 3, deviation Sqrt(3.5).
+        AppState.ItemCount = 2
+        Dim x() As Double = {0, 1, 2, 3, 6}, y(4) As Double
+        ReportBuilder.Standardize(x, 4.0, y, 0)
+        Assert.Equal(New Double() {-2, -1, 0, 3}.Select(Function(d) Math.Round(d / Math.Sqrt(3.5), 10)), y.Skip(1).Select(Function(d) Math.Round(d, 10)))
+    End Sub
+
+    <Fact>
     Public Sub StandardizeAndClassify_SpreadsTheSevenBandsOverTheWholeRange()
         ' ChartForm.28 / ChartConfigurator.6: an ItemCount x ItemCount matrix, seven bands.
         ' Values 0 to 6, divided by n = 10, fall one in each band, top band coded 1.
