@@ -455,10 +455,11 @@ Partial Module ReportBuilder
         AppState.elp = 0
 
         ' CREATE row (text unit) Coordinates on Principal Axes
-        Dim Jdecide(Ufound - 1) As Double
+        ' At least 21 slots, one for each computed eigenvalue, also for a vocabulary of fewer words.
+        Dim Jdecide(Max(Ufound, AppState.ComponentCount) - 1) As Double
         ' The eigenvalues past axis 21 are extrapolated as a straight line that falls from the
         ' last computed one to zero at index Ufound-1. For example, CTF(20)=0.5 and Ufound=121
-        ' give ads=0.5/100=0.005. This needs Ufound above 21 so the divisor is positive.
+        ' give ads=0.5/100=0.005. Only Ufound above 21, where the divisor is positive, uses ads.
         ads = CTF(AppState.ComponentCount - 1) / (Ufound - 1 - (AppState.ComponentCount - 1))
         ilp = AppState.ComponentCount - 1
         XSUM = 0.0
@@ -470,8 +471,8 @@ Partial Module ReportBuilder
             Jdecide(j) = Jdecide(j - 1) - ads : XSUM += Jdecide(j)
         Next j
 
-        ' Percentages are taken over the sum of computed plus extrapolated values, so the 20
-        ' listed shares add up to less than 100.
+        ' Percentages are taken over the sum of computed plus extrapolated values, so with more
+        ' than 20 words the 20 listed shares add up to less than 100.
         For i As Integer = 0 To Ufound - 1
             Jdecide(i) = (Jdecide(i) / XSUM) * 100.0
         Next i
