@@ -253,7 +253,8 @@ Partial Friend NotInheritable Class MainForm10
 
         strFirstUpper = Replace(UCase(Trim(strFirst)), "'", "''")
 
-        If AppState.ekz(1) = StringTable2.GetString(858428922) Then
+        ' The same data source test as BuildHtmlReport, so the saved report reads what the screen shows.
+        If AppState.ekz(1) = If(AppState.DataSourceKind = 1, StringTable2.GetString(858425651), If(AppState.DataSourceKind = 3, StringTable2.GetString(858428922), String.Empty)) Then
             If AppState.ekz(2) = StringTable2.GetString(858392959) Then
                 AppState.ProbePath = StringTable2.GetString(858466135)
                 AppState.ExecuteSql(AppState.ProbePath)
