@@ -84,9 +84,8 @@ Module MatrixAnalysis
                             ' c/(ni+nj-c), so the example values give 4/16=0.25.
                             MatriceIniziale(i, j) = MatriceIniziale(i, j) / (ConteggioParoleRiga(i) + (ConteggioParoleRiga(j) - MatriceIniziale(i, j)))
                         Case 4 ' Kulczynski
-                            ' This is the same formula as the Phi branch, c²/(ni*nj), so the
-                            ' example values give 16/64=0.25.
-                            MatriceIniziale(i, j) = (MatriceIniziale(i, j) ^ 2) / (ConteggioParoleRiga(i) * ConteggioParoleRiga(j))
+                            ' The mean of c/ni and c/nj, so the example values give (0.25+1)/2=0.625.
+                            MatriceIniziale(i, j) = (MatriceIniziale(i, j) / ConteggioParoleRiga(i) + MatriceIniziale(i, j) / ConteggioParoleRiga(j)) / 2
                         Case 5
                             MatriceIniziale(i, j) = MatriceIniziale(i, j) / ReportBuilder.SimilarityDenominator(ConteggioParoleRiga(i), ConteggioParoleRiga(j))
                         Case 6 ' Mutual Information
