@@ -328,8 +328,10 @@ Partial Module ReportBuilder
         ReDim fm(ex.Rows.Count - 1)
 
         For v1 = 0 To ex.Rows.Count - 1
+            ' A row that is all zero gets norm 1, so it stays 0 instead of 0/0, which is NaN.
+            If co_occ(v1) = 0 Then co_occ(v1) = 1
             For v2 = 0 To ex.Rows.Count - 1
-                ' Each row is divided by its norm. A row that is all zero gives 0/0, which is NaN.
+                ' Each row is divided by its norm.
                 as_bon(v1, v2) = CSng(as_bon(v1, v2) / Math.Sqrt(co_occ(v1)))
                 fm(v2) += as_bon(v1, v2)
             Next v2
