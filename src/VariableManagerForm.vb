@@ -743,8 +743,7 @@ Public NotInheritable Class VariableManagerForm
     ''' <summary>
     ''' Writes the layout LoadSchemeFromXml reads: a root element, one variable element per column
     ''' with a name attribute, and one value element per non-blank cell. The element and attribute
-    ''' names here and in the loader must stay identical. Any write error is dropped without a
-    ''' message.
+    ''' names here and in the loader must stay identical. A write error is shown.
     ''' </summary>
     Private Sub saveFileDialog1_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles saveFileDialog1.FileOk
         Try
@@ -782,7 +781,7 @@ Public NotInheritable Class VariableManagerForm
                 .Close()
             End With
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 

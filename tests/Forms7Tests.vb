@@ -19,13 +19,13 @@ Namespace GalleFen.Tests
             Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
         End Function
 
-        ''' <summary>Runs the action, saving under the proposed name and folder in every save dialog it opens and acknowledging message boxes.</summary>
+        ''' <summary>Runs the action, saving under the proposed name and folder in every save dialog it opens and acknowledging message boxes,
+        ''' the last opened first and outside the timer's tick (a message box a save dialog shows is answered before the dialog).</summary>
         Private Shared Sub AnsweringDialogs(action As Action)
             Using answer As New Timer With {.Interval = 200}
                 AddHandler answer.Tick, Sub()
-                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                                If f.Modal Then If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.Close()
-                                            Next
+                                            Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(m) m.Modal)
+                                            If f IsNot Nothing Then f.BeginInvoke(New Action(Sub() If f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick() Else f.Close()))
                                         End Sub
                 answer.Start()
                 action()
@@ -1514,7 +1514,8 @@ Namespace GalleFen.Tests
         End Sub
 
         ''' <summary>The manager's save button writes the scheme file under the name confirmed in its save dialog (here it
-        ''' stays empty: its first write takes a hidden string as white space, which the writer refuses).</summary>
+        ''' stays empty: its first write takes a hidden string as white space, which the writer refuses); a name it cannot
+        ''' be written under is told, not passed over as saved.</summary>
         <Fact>
         Public Sub VariableManagerSavesItsSchemeUnderTheConfirmedName()
             Dim builder As FormBuilder = BuilderWith("Sex,Text", 6)
@@ -1527,6 +1528,8 @@ Namespace GalleFen.Tests
             AddVariable(manager, "Region", "North", "South")
             AnsweringDialogs(Sub() CType(Member(manager, "btnSaveScheme"), Button).PerformClick())
             Assert.True(File.Exists(path))
+            CType(Member(manager, "saveFileDialog1"), SaveFileDialog).FileName = ExportFolder()
+            Assert.Single(ShownBy(Sub() Run(manager, "saveFileDialog1_FileOk", manager, New System.ComponentModel.CancelEventArgs())))
             manager.Close()
             builder.Close()
         End Sub
